@@ -1,0 +1,25 @@
+namespace AlsaDex {
+    using System.Xml.Serialization;
+    
+    
+    /// <remarks/>
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3")]
+    [System.Xml.Serialization.XmlRootAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3", IsNullable=false)]
+    [System.SerializableAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]
+    [System.Runtime.InteropServices.ComVisibleAttribute(true)]
+    public enum enumLocationOfComponent {
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlEnumAttribute("inside thermal envelope")]
+        insidethermalenvelope,
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlEnumAttribute("not available")]
+        notavailable,
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlEnumAttribute("outside thermal envelope")]
+        outsidethermalenvelope,
+    }
+}

@@ -1,0 +1,25 @@
+using DIN18599DataModel;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P0GeneralModel.ResultsEnergy;
+using CyvaNo;
+using BAFA_2012_Input;
+
+namespace AlveRel
+{
+    [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
+    [System.Runtime.InteropServices.ComVisible(true)]
+    public partial class Supplement3DataMapping : IAlveRel
+    {
+        /// <summary>
+        /// fcd is the report model being filled, and fce is the building calculation read from.
+        /// </summary>
+        Supplement3Project fcd;
+        DIN18599Building fce;
+
+        /// <summary>
+        /// Scales annual energy results. COP and expenditure ratios are computed from the unscaled
+        /// values.
+        /// </summary>
+        float fcf;  //final energy correction factor
+    }
+}

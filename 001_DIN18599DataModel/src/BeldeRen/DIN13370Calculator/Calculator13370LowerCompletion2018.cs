@@ -1,0 +1,15 @@
+using DIN18599DataModel.DIN18599MethodParameters.P3Structures;
+using DIN18599DataModel.P0GeneralModel;
+
+namespace BeldeRen.DIN13370Calculator
+{
+    /// <summary>
+    /// The 2018 variant adds nothing and keeps the base calculation.
+    /// </summary>
+    public class Calculator13370LowerCompletion2018 : Calculator13370LowerCompletion
+    {
+        public Calculator13370LowerCompletion2018() : base()
+        {
+        }
+    }
+}

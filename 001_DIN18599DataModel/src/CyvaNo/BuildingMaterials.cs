@@ -1,0 +1,32 @@
+namespace CyvaNo {
+    using System.Xml.Serialization;
+    using System.Collections.Generic;
+    
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]
+    [System.SerializableAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
+    [System.Runtime.InteropServices.ComVisibleAttribute(true)]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3")]
+    [System.Xml.Serialization.XmlRootAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3", IsNullable=true)]
+    public class BuildingMaterials {
+        
+        private System.Collections.Generic.List<Material> materialField;
+        
+        public BuildingMaterials() {
+            this.materialField = new System.Collections.Generic.List<Material>();
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute("Material", Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+        public System.Collections.Generic.List<Material> Material {
+            get {
+                return this.materialField;
+            }
+            set {
+                this.materialField = value;
+            }
+        }
+    }
+}

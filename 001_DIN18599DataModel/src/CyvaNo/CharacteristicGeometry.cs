@@ -1,0 +1,43 @@
+namespace CyvaNo {
+    using System.Xml.Serialization;
+    
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]
+    [System.SerializableAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
+    [System.Runtime.InteropServices.ComVisibleAttribute(true)]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3")]
+    [System.Xml.Serialization.XmlRootAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3", IsNullable=true)]
+    public class CharacteristicGeometry : BaseGeometry {
+        
+        private string numberOfFloorsField;
+        
+        private float wholeBuildingField;
+        
+        public CharacteristicGeometry() {
+            this.numberOfFloorsField = "k.A.";
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        [System.ComponentModel.DefaultValueAttribute("k.A.")]
+        public string NumberOfFloors {
+            get {
+                return this.numberOfFloorsField;
+            }
+            set {
+                this.numberOfFloorsField = value;
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public float WholeBuilding {
+            get {
+                return this.wholeBuildingField;
+            }
+            set {
+                this.wholeBuildingField = value;
+            }
+        }
+    }
+}

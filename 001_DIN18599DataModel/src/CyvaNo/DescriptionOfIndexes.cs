@@ -1,0 +1,32 @@
+namespace CyvaNo {
+    using System.Collections.Generic;
+    using System.Xml.Serialization;
+    
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]
+    [System.SerializableAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
+    [System.Runtime.InteropServices.ComVisibleAttribute(true)]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3")]
+    [System.Xml.Serialization.XmlRootAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3", IsNullable=true)]
+    public class DescriptionOfIndexes {
+        
+        private System.Collections.Generic.List<Designation> indexField;
+        
+        public DescriptionOfIndexes() {
+            this.indexField = new List<Designation>();
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute("Index", Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+        public System.Collections.Generic.List<Designation> Index {
+            get {
+                return this.indexField;
+            }
+            set {
+                this.indexField = value;
+            }
+        }
+    }
+}

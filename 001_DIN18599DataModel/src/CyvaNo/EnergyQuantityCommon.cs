@@ -1,0 +1,29 @@
+namespace CyvaNo {
+    using System.Xml.Serialization;
+    
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]
+    [System.SerializableAttribute()]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3")]
+    [System.Xml.Serialization.XmlRootAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3", IsNullable=true)]
+    [System.Xml.Serialization.XmlIncludeAttribute(typeof(Q_del))]
+    [System.Xml.Serialization.XmlIncludeAttribute(typeof(Q_del_in))]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
+    [System.Runtime.InteropServices.ComVisibleAttribute(true)]
+    public class EnergyQuantityCommon : EnergyQuantityBase {
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public float AuxiliaryEnergy {
+            get {
+                return this.auxiliaryEnergyField;
+            }
+            set {
+                this.auxiliaryEnergyField = value;
+            }
+        }
+        
+        private float auxiliaryEnergyField;
+    }
+}

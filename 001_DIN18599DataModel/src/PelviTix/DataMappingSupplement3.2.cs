@@ -1,0 +1,653 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.InteropServices;
+using System.Xml.Serialization;
+using CyvaNo;
+using CyvaNo.Buildings;
+using CyvaNo.Construction;
+using DIN18599DataModel.DIN18599Calculation;
+using DIN18599DataModel.DIN18599Climate;
+using DIN18599DataModel.DIN18599Enumerations;
+using DIN18599DataModel.DIN18599MethodParameters;
+using DIN18599DataModel.DIN18599Translation;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P0SpecialModel;
+using DIN18599DataModel.P10OutputDataModel;
+using DIN18599DataModel.P1Navigator;
+using DIN18599DataModel.P1SizeMethod;
+using DIN18599DataModel.P2HeatingCooling;
+using DIN18599DataModel.P3Lighting;
+using DIN18599DataModel.P4AirConditioning;
+using DIN18599DataModel.P5Humidification;
+using DIN18599DataModel.P6MechanicalVentilation;
+using DIN18599DataModel.P7DomesticHotWater;
+
+using CyvaNo.Energy;
+using CyvaNo.Systems;
+using P1Enums = DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using P2Enums = DIN18599DataModel.DIN18599Enumerations.P2Enums;
+
+namespace PelviTix
+{
+    public partial class DataMappingSupplement3 : IDataMappingSupplement3
+    {
+        private void MapBuilding(CyvaNo.Building erc)
+        {
+            if (fsf.ResultsParameterBuilding == null) return;
+
+            fse.Name = fsf.strName;
+            fse.FullName = fsf.strName;
+            fse.Variant = new ProjectVariant();
+            fse.Variant.Name = fse.FullName = fsf.strName;
+
+            fse.TypeOfProject = new TypeOfProject();
+            // The calculation basis text decides the project kind. Any basis containing "EnEV" or
+            // "GEG" is treated as an energy performance certificate. Every other basis is treated
+            // as energy advice, where the reference-building flag is forced to false.
+            if ((fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV")) ||
+                (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG")))
+            {
+                fse.TypeOfProject.EPC = true;
+                if (fsf.IsReferenceBuilding)
+                {
+                    fse.Variant.IsReferenceBuilding = true;
+                }
+
+                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
+                {
+                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                }
+
+                // This check comes after the EnEV check, so if both markers appear, the 2018
+                // edition wins.
+                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
+                {
+                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                }
+            }
+            else
+            {
+                fse.TypeOfProject.EnergyAdvice = true;
+                fse.Variant.IsReferenceBuilding = false;
+                fse.Variant.IsBuildingAssessment = true;
+
+                // These checks run in order and the last match wins. A text holding "2007" ends as
+                // the 2007 edition even if it also contains "2011" or "2018". If none match, the
+                // edition is left as it was.
+                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
+                {
+                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                }
+                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
+                {
+                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                }
+                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
+                {
+                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
+                }
+            }
+
+            // A reference building is always flagged as a building assessment too. This can only
+            // be true on the certificate path.
+            if (fse.Variant.IsReferenceBuilding)
+            {
+                fse.Variant.IsBuildingAssessment = fse.Variant.IsReferenceBuilding;
+            }
+
+            if (fsf.InputEnEV.bIsExistingBuilding)
+            {
+                fse.TypeOfProject.NewBuilding = false;
+                fse.TypeOfProject.ExistingBuilding = true;
+            }
+            else
+            {
+                fse.TypeOfProject.NewBuilding = true;
+                fse.TypeOfProject.ExistingBuilding = false;
+
+            }
+
+            // The version reported for the software is the version of the assembly that runs this
+            // mapping.
+            fse.Software = new ProjectSoftware
+            {
+                Name = "evdania - Rechenkern zur DIN 18599",
+                SoftwareManufacturer = "Bravavex-Institut für Bauphyik (SOLRETEC)",
+                SoftwareVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString()
+            };
+
+            fse.BuildingContext = new BuildingContext();
+            // Without a climate zone, the climate name is an empty string and the zone is not the
+            // reference climate. Reference status is detected by the zone name containing
+            // "Referenz".
+            if (fsf.ResultsParameterBuilding.ClimaticZone != null)
+            {
+                fse.BuildingContext.NameOfClimate = fsf.ResultsParameterBuilding.ClimaticZone.strName;
+                fse.BuildingContext.IsReferenceClimate = fsf.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
+            }
+            else
+            {
+                fse.BuildingContext.NameOfClimate = "";
+                fse.BuildingContext.IsReferenceClimate = false;
+            }
+
+
+            fse.Building.NumberOfFullFloors = fsf.BuildingGeometry.sn_G;
+
+
+            fse.Building.Utilization = new Utilization
+            {
+                TypeOfBuildingUse = new TypeOfBuildingUse(),
+                ModelType = new ModelType()
+            };
+
+            float? dblLiving = 0f;
+
+            erc.Geometry = new BuildingGeometry
+            {
+                NetFloorAreaTotal = fsf.BuildingAreaAndVolume.AreaVolume_total.fA_NGF,
+                NetFloorAreaOnlyThermallyConditioned = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF
+            };
+
+            // The non-conditioned area is total net floor area minus the conditioned part. For
+            // example, 1200 total with 1000 conditioned gives 200. A difference below 0.01,
+            // including a negative one, is stored as 0.
+            dblLiving = fsf.BuildingAreaAndVolume.AreaVolume_total.fA_NGF - fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+
+            float refTO_Residential = 0;
+
+            erc.Geometry.NetFloorAreaOnlyNotThermallyConditioned = (dblLiving < 0.01f) ? 0f : (float)dblLiving;
+
+            erc.Geometry.TotalAreas = new ConditionedAreaQuantities { NetArea = fsf.BuildingAreaAndVolume.AreaVolume_total.fA_NGF };
+
+            // The conditioned-area block is written only when it has more than 0.01 of area. It is
+            // the one flagged as the reference area.
+            if (fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF > 0.01f)
+            {
+                erc.Geometry.ThermalConditionedAreas = new ConditionedAreaQuantities { NetArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF, IsReferenceArea = true };
+            }
+
+            erc.Geometry.NotConditionedAreas = new ConditionedAreaQuantities { NetArea = erc.Geometry.NetFloorAreaOnlyNotThermallyConditioned };
+
+            // The calculated area comes from the residential results only when they exist and
+            // exceed 0.1. Otherwise it stays unset.
+            if (fsf.ResultsGEG20 != null && fsf.ResultsGEG20.Residential != null && fsf.ResultsGEG20.Residential.fA_N > .1f)
+                erc.Geometry.CalculatedArea = new ConditionedAreaQuantities { NetArea = fsf.ResultsGEG20.Residential.fA_N };
+
+            refTO_Residential = 0;
+            if (fsf.Zones.Values.Cast<P0Zone>().Select(x => x).Where(ZoneIsReferenceZoneResidential).Any())
+            {
+                erc.Geometry.LivingArea = new ConditionedAreaQuantities { NetArea = refTO_Residential };
+                erc.Geometry.NumberOfLivingUnits = 0;
+                fsf.Zones.Values.Cast<P0Zone>().Select(c =>
+                {
+                    if (c.bZoneIsResidential)
+                    {
+                        erc.Geometry.NumberOfLivingUnits += 1;
+                    }
+
+                    return 0;
+                });
+            }
+
+            var blnFndExSimpGeoAssigned = false;
+            {
+                // The simplified flag is computed once and stored in blnFndExSimpGeoAssigned, so
+                // that detailed entry is always its exact opposite. It is true only when
+                // simplified geometry exists and holds at least one construction element.
+                erc.Characteristics =
+                    new BuildingCharacteristics
+                    {
+                        IsSimplifiedEntryOfConstructionElements =
+                            blnFndExSimpGeoAssigned = fsf.SimplifiedGeometryAssigningFromBuilding != null &&
+                                                      fsf.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Count > 0,
+                        IsDetailedEntryOfConstructionElements = !blnFndExSimpGeoAssigned,
+                        IsCharacteristicLengthAndWidthApproximation = fsf.BuildingGeometry.bGetLandBFromSimplificationP1,
+                        IsCharacteristicLengthAndWidthStandard = !fsf.BuildingGeometry.bGetLandBFromSimplificationP1
+                    };
+            }
+
+            erc.EnergyResults = new EnergyResults { EnergyNeed = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() } };
+
+
+            // Energy need is taken from the net energy results before any per-carrier processing.
+            MapEnergyResultsWithShares(erc.EnergyResults.EnergyNeed.Absolute, fsf.NetEnergy);
+            erc.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
+            erc.EnergyResults.PrimaryEnergy = new EnergyResultPrimaryEnergyCO2();
+            erc.EnergyResults.CO2 = new EnergyResultPrimaryEnergyCO2();
+
+
+            EnergyResultsWithSharesAndListOfEnergyCarriers DeliEnergySum = null;
+            EnergyResultConversionSharesAndListOfEnergyCarriers PrimarySum = null;
+            EnergyResultConversionSharesAndListOfEnergyCarriers CO2Sum = null;
+            DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = null;
+
+            float dblConversionP = 0, dblConversionCO2 = 0;
+
+            foreach (P1FinalEnergyValues finalEnergyValue in fsf.FinalEnergyHs.FinalEnergyByEnergySource.Values)
+            {
+                DeliEnergySum = null;
+                PrimarySum = null;
+                CO2Sum = null;
+
+                // The factors are reset to 1 on every pass. A carrier whose source cannot be found
+                // is then skipped entirely, because nothing below runs when energySource is null.
+                dblConversionP = 1f;
+                dblConversionCO2 = 1f;
+
+                // Carriers are matched by their source ID. A missing source leaves this carrier
+                // out of every delivered, primary and CO2 block.
+                energySource = fsf.GetEnergySource(finalEnergyValue.strEnergySourceID);
+
+
+                if (energySource != null)
+
+                {
+                    bool Demand = false, Used = false, Produced = false;
+
+                    // Only the non-renewable share of the primary-energy factor is used. The CO2
+                    // factor converts final energy to emissions for this carrier.
+                    dblConversionP = energySource.GetConversionFactorFromFinalEnergyToPrimaryOnlyRenewable();
+                    dblConversionCO2 = energySource.GetConversionFactorFromFinalEnergyToCO2();
+
+                    switch (finalEnergyValue.enTypeOfEnergySource)
+                    {
+                        // A purchased carrier fills its own result slots. Every block is created
+                        // fresh here, so if two purchased electrical carriers appear, the later
+                        // one replaces the earlier. Only the last carrier of each kind stays in
+                        // the result.
+                        case P1Enums.TypeOfEnergySource.In:
+                            Demand = true;
+                            if (energySource.enCategory == P1Enums.CategoryEnergySource.Electrical)
+                            {
+                                erc.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
+                                erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                erc.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+
+                                // The chained assignments fill the output model and keep a local
+                                // handle in one step. The helper calls below then write into the
+                                // same objects that end up in erc.
+                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = erc.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+
+                                if (DeliEnergySum != null)
+                                {
+                                    // Electrical demand is mapped with the demand-sum helpers. The
+                                    // plain "in" block below uses the ordinary sum helpers on the
+                                    // same final-energy value, so the two blocks can differ.
+                                    MappingHelper.MapEnergyResultsWithSharesDemandSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+
+                                    MappingHelper.MapEnergyResultsConversionDemandSum(PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>(), PrimarySum, CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2Sum, finalEnergyValue, dblConversionP, dblConversionCO2);
+                                }
+
+                                // Grid-drawn electricity is mapped after the demand block. Its
+                                // Total is subtracted from the demand Total further down to get
+                                // the self-used share.
+                                erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = new EnergyResult();
+                                erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                erc.EnergyResults.CO2.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+
+                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = erc.EnergyResults.CO2.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+
+
+                                if (DeliEnergySum != null)
+                                {
+                                    MappingHelper.MapEnergyResultsWithSharesSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+
+
+                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    MappingHelper.MapEnergyResultsConversionSum(
+                                        PrimarySum.ByEnergyCarrier,
+                                        PrimarySum,
+                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum,
+                                        finalEnergyValue,
+                                        dblConversionP,
+                                        dblConversionCO2);
+                                }
+                            }
+                            else
+                            {
+                                erc.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
+                                erc.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                erc.EnergyResults.CO2.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+
+                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = erc.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = erc.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+
+                                if (DeliEnergySum != null)
+                                {
+                                    MappingHelper.MapEnergyResultsWithSharesSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+
+
+
+                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    MappingHelper.MapEnergyResultsConversionSum(
+                                        PrimarySum.ByEnergyCarrier,
+                                        PrimarySum,
+                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum,
+                                        finalEnergyValue,
+                                        dblConversionP, dblConversionCO2);
+                                }
+                            }
+
+                            break;
+
+                        case P1Enums.TypeOfEnergySource.Produced:
+                            Produced = true;
+
+                            // Produced carriers are split by the energy source's object ID, not by
+                            // its category as purchased carriers are. Any ID containing
+                            // "Electrical" counts as produced electricity, and everything else
+                            // goes to produced and used thermal energy.
+                            if (energySource.strObjectID.Contains("Electrical"))
+                            {
+                                erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = new EnergyResult();
+                                erc.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                erc.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+
+                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = erc.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+
+                                if (DeliEnergySum != null)
+                                {
+                                    MappingHelper.MapEnergyResultsWithSharesProducedSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+
+
+                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    MappingHelper.MapEnergyResultsConversionProducedSum(
+                                        PrimarySum.ByEnergyCarrier,
+                                        PrimarySum,
+                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum,
+                                        finalEnergyValue,
+                                        dblConversionP,
+                                        dblConversionCO2);
+                                }
+                            }
+                            else
+                            {
+                                erc.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
+                                erc.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                erc.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+
+
+                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = erc.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+
+
+                                if (DeliEnergySum != null)
+                                {
+                                    MappingHelper.MapEnergyResultsWithSharesProducedSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+
+
+                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    MappingHelper.MapEnergyResultsConversionProducedSum(
+                                        PrimarySum.ByEnergyCarrier,
+                                        PrimarySum,
+                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum,
+                                        finalEnergyValue,
+                                        dblConversionP,
+                                        dblConversionCO2);
+                                }
+                            }
+
+                            break;
+                    }
+                }
+            }
+
+            // The self-used electrical share is the electrical demand total minus the grid-drawn
+            // electrical total. When no grid-drawn electricity was mapped, nothing is subtracted.
+            // For example, a demand of 12000 with 9000 drawn in gives 3000.
+            erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyUsedProduced.Absolute.Total = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total - (erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn?.Absolute.Total ?? 0);
+
+            // The primary-energy self-used electrical share follows the same rule as the delivered
+            // one, for both delivered energy and the converted value. A missing electrical-in
+            // block counts as 0.
+            erc.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion
+            {
+                Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers
+                {
+                    DeliveredEnergy = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy - (erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn?.Absolute.DeliveredEnergy ?? 0),
+                    PrimaryEnergyOrCO2 = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - (erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn?.Absolute.PrimaryEnergyOrCO2 ?? 0)
+                }
+            };
+
+            // The CO2 self-used electrical share uses the same subtraction as the primary-energy
+            // block above. The shared result type stores the CO2 figure in PrimaryEnergyOrCO2.
+            erc.EnergyResults.CO2.ElectricalEnergyUsedProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion
+            {
+                Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers
+                {
+                    DeliveredEnergy = erc.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy - (erc.EnergyResults.CO2.ElectricalEnergyIn?.Absolute.DeliveredEnergy ?? 0),
+                    PrimaryEnergyOrCO2 = erc.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - (erc.EnergyResults.CO2.ElectricalEnergyIn?.Absolute.PrimaryEnergyOrCO2 ?? 0)
+                }
+            };
+
+
+            // These totals are rebuilt from the building-wide final energy. The "without
+            // environmental" variants use Q_f_in, while the "including environmental" variants use
+            // Q_f.
+            erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsWithoutEnvironmentalWithoutAux("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsWithoutEnvironmentalOnlyAux("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsWithoutEnvironmentalIncludingAux("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsIncludingEnvironmentalWithoutAux("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsIncludingEnvironmentalOnlyAux("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            // Only the total that includes both environmental energy and auxiliary energy gets a
+            // monthly list prepared in advance, because its helper fills monthly values.
+            erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers { MonthlyValues = new List<EnergyResultsWithSharesAndListOfEnergyCarriers>() } };
+            MappingHelper.MapEnergyResultsIncludingEnvironmentalIncludingAux("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+
+            // Primary energy is mapped only for the variants that exclude environmental energy,
+            // using the non-renewable primary energy input.
+            erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsWithoutEnvironmentalWithoutAux("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+            erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsWithoutEnvironmentalOnlyAux("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+            erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            MappingHelper.MapEnergyResultsWithoutEnvironmentalIncludingAux("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+
+            erc.EnvelopeElements = new LisOfElementsAndTotals();
+
+            var totalAreaOfTransparentConstructionElements = 0f;
+
+            EnvelopeElement envelopeElement = null;
+            EnvelopeElement sub = null;
+            ElementCollection collectionOfElements = null;
+            P2ResultsParameterConstructionElement resultsParameterConstructionElement = null;
+            P2ResultsParameterFenestrationSystem resultsParameterFenestrationSystem = null;
+
+            // Envelope elements are listed only from simplified geometry. When it is null or
+            // empty, the envelope lists stay empty.
+            if (fsf.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements != null)
+                if (fsf.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements.Count > 0)
+                {
+                    foreach (P0ConstructionElement constructionElement in fsf.SimplifiedGeometryAssigningFromBuilding
+                                 .ConstructionElements.Values)
+                    {
+                        envelopeElement = new EnvelopeElement();
+                        envelopeElement.ReferenceID = constructionElement.strObjectID;
+                        envelopeElement.Prefix = MappingHelper.GetPrefixText(constructionElement, null);
+                        envelopeElement.Name = constructionElement.strName;
+                        envelopeElement.Area = constructionElement.fA;
+                        envelopeElement.Orientiation = MappingHelper.GetOriantationText(constructionElement.enOrientation);
+                        envelopeElement.Inclination = MappingHelper.GetInclinationText(constructionElement.enIncline);
+
+                        // A single element calculated with Fx is enough to mark the whole building
+                        // as using temperature correction factors for heat flow to soil. The flag
+                        // is never reset to false here.
+                        if (constructionElement.Fx.bCalculateCaseHeatingWithFx)
+                        {
+                            erc.Characteristics.IsHeatFlowToSoilWithTemperatureCorrectionFactors = true;
+                        }
+
+                        resultsParameterConstructionElement = MappingHelper.GetP2ResultsParameterConstructionElement(fsf, constructionElement.strObjectID);
+                        // When no result parameters exist for an element, the U value and Fx are
+                        // written as 0 rather than left unset.
+                        if (resultsParameterConstructionElement != null)
+                        {
+                            envelopeElement.UValue = resultsParameterConstructionElement.fU;
+                            envelopeElement.TemperatureCorrectionFactor = resultsParameterConstructionElement.fFx;
+                        }
+                        else
+                        {
+                            envelopeElement.UValue = 0;
+                            envelopeElement.TemperatureCorrectionFactor = 0;
+                        }
+
+                        // Elements with zero or negative area are not added to any collection, but
+                        // their windows are still processed below.
+                        if (constructionElement.fA > 0)
+                        {
+                            collectionOfElements = MappingHelper.GetElementCollection(erc, fsf, false, constructionElement);
+                            if (collectionOfElements != null)
+                            {
+                                // The index numbers elements per prefix within the target
+                                // collection and starts at 1. For example, with two elements of
+                                // the same prefix already present, the new one gets 3.
+                                envelopeElement.Index = collectionOfElements.ListOfElements.Where(x => x.Prefix == envelopeElement.Prefix).Count() + 1;
+                                collectionOfElements.ListOfElements.Add(envelopeElement);
+                            }
+                            else
+                            {
+                                // When no collection is found, the index continues the count of
+                                // this prefix across all zones, but the element itself is not
+                                // added anywhere.
+                                envelopeElement.Index = erc.Zones.Select(x => x.EnvelopeElements.ListOfElements.Where(y => y.Prefix == envelopeElement.Prefix).Count()).Sum() + 1;
+                            }
+                        }
+
+                        foreach (P0FenestrationSystem fenestrationSystem in constructionElement.FenestrationSystems)
+                        {
+                            sub = new EnvelopeElement();
+                            sub.ReferenceID = fenestrationSystem.strObjectID;
+                            sub.Prefix = MappingHelper.GetPrefixText(fenestrationSystem, constructionElement);
+                            sub.Name = fenestrationSystem.strName;
+                            sub.Area = fenestrationSystem.fA;
+                            // This sums window areas over all construction elements, including
+                            // windows in walls with zero area.
+                            totalAreaOfTransparentConstructionElements += fenestrationSystem.fA;
+                            // A window has no orientation, inclination or Fx of its own here. It
+                            // takes them from its parent element.
+                            sub.Orientiation = envelopeElement.Orientiation;
+                            sub.Inclination = envelopeElement.Inclination;
+
+
+                            resultsParameterFenestrationSystem = MappingHelper.GetP2ResultsParameterFenestrationSystem(fsf, fenestrationSystem.strObjectID);
+                            if (resultsParameterFenestrationSystem != null)
+                            {
+                                sub.UValue = resultsParameterFenestrationSystem.fU;
+                                sub.TotalSolarTransmission = resultsParameterFenestrationSystem.fg;
+                                sub.taud65 = resultsParameterFenestrationSystem.ftau_D_65_SNA;
+                                sub.TotalSolarTransmissionWinter = resultsParameterFenestrationSystem.g_eff_winter_heating.fg_tot;
+                                // The summer g value has its own figure only when the window has
+                                // separate winter and summer shading. Otherwise it copies the
+                                // winter value.
+                                if (fenestrationSystem.bDifferentShadingSystemsForWinterAndSummer)
+                                {
+                                    sub.TotalSolarTransmissionSummer = resultsParameterFenestrationSystem.g_eff_summer_heating.fg_tot;
+                                }
+                                else
+                                {
+                                    sub.TotalSolarTransmissionSummer = sub.TotalSolarTransmissionWinter;
+                                }
+                            }
+                            else
+                            {
+                                sub.UValue = 0;
+                                sub.TotalSolarTransmission = 0;
+                                sub.taud65 = 0;
+                                sub.TotalSolarTransmissionWinter = 0;
+                                sub.TotalSolarTransmissionSummer = 0;
+                            }
+
+
+                            sub.TemperatureCorrectionFactor = envelopeElement.TemperatureCorrectionFactor;
+
+
+                            // The shading mode only sets building-level flags. Windows in
+                            // different modes can set both flags, and other modes set neither.
+                            switch ((P2Enums.CalculationModeShadingByBuildings)fenestrationSystem.enumCalculationShadingByBuildings)
+                            {
+                                case P2Enums.CalculationModeShadingByBuildings.Simplified:
+                                    erc.Characteristics.AreShadingCorrectionFactorsForLightingFromStandardValues = true;
+                                    break;
+
+                                case P2Enums.CalculationModeShadingByBuildings.DetailedCaluclation:
+                                    erc.Characteristics.AreShadingCorrectionFactorsForLightingFreeEntry = true;
+                                    break;
+                            }
+
+                            collectionOfElements = MappingHelper.GetElementCollection(erc, fsf, false, constructionElement, fenestrationSystem);
+                            if (collectionOfElements != null)
+                            {
+                                sub.Index = collectionOfElements.ListOfElements.Where(x => x.Prefix == sub.Prefix).Count() + 1;
+                                collectionOfElements.ListOfElements.Add(sub);
+                            }
+                            else
+                            {
+                                sub.Index = erc.Zones.Select(x => x.EnvelopeElements.ListOfElements.Where(y => y.Prefix == sub.Prefix).Count()).Sum() + 1;
+                            }
+                        }
+                    }
+
+                    // Ground slabs are collected in a second pass so they are listed separately
+                    // from the envelope elements above. They always use prefix C, and their area
+                    // is stored as the area to ground.
+                    foreach (P0ConstructionElement constructionElement in fsf.SimplifiedGeometryAssigningFromBuilding
+                                 .ConstructionElements.Values)
+                    {
+                        // Only elements whose ground type is defined become slab entries. Types
+                        // outside the cases below are built but not added anywhere.
+                        if (constructionElement.DIN13370Ground != null &&
+                            constructionElement.DIN13370Ground.enConstructionElementToGroundType !=
+                            P2Enums.ConstructionElementToGroundType.NotDefined)
+                        {
+                            envelopeElement = new EnvelopeElement();
+                            envelopeElement.ReferenceID = constructionElement.strObjectID;
+                            envelopeElement.Prefix = CyvaNo.enumCodePrefix.C;
+                            envelopeElement.Name = constructionElement.strName;
+                            envelopeElement.TemperatureCorrectionFactor = constructionElement.ResultsParameter.fFx;
+                            envelopeElement.ExposedPerimeter =
+                                constructionElement.DIN13370Ground
+                                    .fP;
+                            envelopeElement.AreaToGround = constructionElement.fA;
+                            envelopeElement.SlabMeasurement = constructionElement.Fx.fB;
+
+                            switch (constructionElement.DIN13370Ground.enConstructionElementToGroundType)
+                            {
+                                case P2Enums.ConstructionElementToGroundType.Underfloor: //erdberührend
+                                    erc.EnvelopeElements.SlabToGround.ListOfElements.Add(envelopeElement);
+                                    break;
+
+                                // Both basement-floor types are listed under slabs to a heated
+                                // basement.
+                                case P2Enums.ConstructionElementToGroundType.EC5BasementFloor:
+                                case P2Enums.ConstructionElementToGroundType.BasementFloor: //erdberührend
+                                    erc.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(envelopeElement);
+                                    break;
+                            }
+                        }
+                    }
+                }
+
+            return;
+        }
+    }
+}

@@ -1,0 +1,585 @@
+using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using DIN18599DataModel.DIN18599EventHandling;
+using DIN18599DataModel.DIN18599IO;
+using DIN18599DataModel.DIN18599MethodParameters;
+using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
+using DIN18599DataModel.EnEV;
+using DIN18599DataModel.P0GeneralModel;
+using TalveLio.P1CalculatorGEG20;
+using TalveLio.P9Calculator;
+using BeldeRen;
+using SyraTia.P3Calculator2018;
+using SyraTia.P58Calculator2018;
+using SyraTia.P7Calculator2018;
+using System;
+using System.IO;
+using System.Runtime.InteropServices;
+
+namespace TalveLio
+{
+    [ClassInterface(ClassInterfaceType.AutoDual)]
+    [ComVisible(true)]
+    public class KernelGEG20 : IGalriMex, IBeldeRenBase
+    {
+        internal db m_ElementDistribution;
+
+        internal cy m_ZoneCalculation;
+
+        internal cw m_EnergeticCalculation;
+
+        internal UseOfRenewableEnergies.cr m_RenewableEnergies;
+
+        internal cz m_ReferenceAdjustment = new cz();
+
+        //!< Klasse für den allgemeinen Navigator
+        internal  P1NavigatorCalulationControl d = new  P1NavigatorCalulationControl();
+
+        //!< Klsse für zusätzliche Interfaces
+        internal  AdditionalInterfaces f = new  AdditionalInterfaces();
+
+        //!< Klasse für Teilberechnungen
+        internal  CalculatorsInterfaces g = new  CalculatorsInterfaces();
+
+        internal DIN13370ForEvdaNia.DIN13370ForKernel h = new DIN13370ForEvdaNia.DIN13370ForKernel();
+
+        /// <summary>
+        /// Konstruktor 
+        /// </summary>
+        public KernelGEG20()
+        {
+            //Das Mitteilungsobjekt erzeugen und einklinken
+            this.f.theEvents = new EventHandling();
+
+            //Die Ein/-Ausgabefunktionen erzeugen und einklinken
+            this.f.theIIO = new IO(f);
+
+            //Die Methodenparameteraklasse erzeugen und einklinken
+            this.f.theMethodParameters = new MethodParametersGEG20(this.f);
+
+            //Erzeugen der Verteilerklasse
+            this.f.theDistributionOfCEsFromBuildingToZone = new DIN18599DataModel.SimplifiedDistribution.DistributeCEsFromBuildingToZone();
+
+            //Die Datenbankobjekt aus einer Ressource lesen und in den Speicher laden:
+            DataTablesAndStructures dataBase = null;
+
+            //Lesen des in Ressource eingebetteten Objektes.
+            using (Stream stream = new MemoryStream(SyraTia.Properties.Resources.e))
+            {
+                // The database is read from an embedded resource; a null result is reported as an
+                // error but still passed on to the method parameters.
+                dataBase = this.f.theIIO.ReadObjectFromStream(stream, true) as DataTablesAndStructures;
+            }
+
+            if (dataBase == null)
+            {
+                this.f.theEvents.TriggerError(0x27, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+            }
+            this.f.theMethodParameters.SetDataBaseobject(dataBase);
+
+            //CalculatorClasses
+            g.CalculatorP1 = new dg(this.f, this.g);
+            g.CalculatorP2 = new DIN18599P2CalculatorGEG20.P2CalcGEG20(this.f, this.g);
+            g.CalculatorP3 = new P3Calc2018(this.f);
+            g.CalculatorP4 = new P4CalculatorGEG20.P4CalcGEG20(this.f);
+            g.CalculatorP58 = new P58Calc2018(this.f);
+            g.CalculatorP7 = new P7Calc2018(this.f);
+            // P9 is shared: the same instance is assigned to the calculator set and to the P58
+            // calculator.
+            g.CalculatorP9 = g.CalculatorP58.m_CalculatorP9 = new P9CalcGEG20(this.f);
+
+            // Replaces the control created by the field initializer so that it is built with the
+            // filled interfaces and calculators.
+            this.d = new P1NavigatorCalulationControl(f, g);
+
+            this.h.AdviseMethodParameters(this.f, this.g);
+
+            // The helper objects are created last because they depend on the interfaces and
+            // calculators set up above.
+            this.m_RenewableEnergies = new UseOfRenewableEnergies.cr(this);
+            this.m_EnergeticCalculation = new cw(this.f);
+            this.m_ElementDistribution = new db(f);
+            this.m_ZoneCalculation = new cy(g, f);
+        }
+
+        /// <summary>
+        /// Berechnung für BEG21
+        /// </summary>
+        /// <param name="pOriginalBuilding"></param>
+        /// <returns></returns>
+        public  DIN18599Building CalculateForBEG21(DIN18599Building pOriginalBuilding)
+        {
+            // Renewable-energy use is computed only when the main calculation succeeded; an
+            // exception there is swallowed so the reference building is still returned.
+            DIN18599Building building = this.CalculateInternally(pOriginalBuilding, true, "BEG21");
+
+            try
+            {
+                if (building != null)
+                {
+                    this.m_RenewableEnergies.CalculateUseOfRenewableEnergies(pOriginalBuilding);
+                }
+            }
+            catch { return building; }
+            return building;
+        }
+
+        internal DIN18599Building s_m_CalculateForBeg21_Postprocessing(DIN18599Building pOriginalBuilding)
+        {
+            DIN18599Building building = this.CalculateInternally(pOriginalBuilding, true, "BEG21");
+
+            return building;
+        }
+
+
+        /// <summary>
+        /// Berechnung nach EnEV
+        /// </summary>
+        /// <param name="pOriginalBuilding"></param>
+        /// <returns></returns>
+        public  DIN18599Building CalculateForGEG20(DIN18599Building pOriginalBuilding)
+        {
+            // The method name string passed is "GEG23", while the combined renewables variant
+            // below passes "GEG20".
+            return (this.CalculateInternally(pOriginalBuilding, false, "GEG23"));
+        }
+
+
+        public DIN18599Building CalculateForGEG20AndUseOfRenewables(DIN18599Building pOriginalBuilding)
+        {
+            DIN18599Building building = this.CalculateInternally(pOriginalBuilding, false, "GEG20");
+            try
+            {
+                if (building != null)
+                {
+                    this.m_RenewableEnergies.CalculateUseOfRenewableEnergies(pOriginalBuilding);
+                }
+            }
+            catch { return building; }
+
+
+            return building;
+        }
+
+
+        /// <summary>
+        /// Calculates the building and the reference building derived from it.
+        /// </summary>
+        /// <param name="pOriginalBuilding">The building to calculate</param>
+        /// <param name="pForBEGBuildAttribute">True, if the calculation is done for BEG</param>
+        /// <param name="pEnEVLIkeBezeichnung">Name of the calculation method</param>
+        /// <returns>The calculated reference building or null on error</returns>
+        private DIN18599Building CalculateInternally(DIN18599Building pOriginalBuilding, bool pForBEGBuildAttribute,
+            string pEnEVLIkeBezeichnung)
+        {
+            if (pOriginalBuilding == null)
+            {
+                if (this.f.theEvents != null)
+                {
+                    this.f.theEvents.TriggerError(0x15, "P1_Navigator_Error_0001", false);
+                }
+                return null;
+            }
+
+            //Add missing data bases and set 
+            this.UpdateDataBaseAndReferences(pOriginalBuilding);
+
+            try
+            {
+                // The original building must be prepared, its automation class set and its zones
+                // filled from user profiles before HVAC links are generated and relations checked.
+                this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(pOriginalBuilding, 10);
+                this.g.CalculatorP1.DetermineAutomationClass(pOriginalBuilding);
+
+                this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(pOriginalBuilding);
+
+                pOriginalBuilding.GenerateZoneHVACConfig();
+
+                this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(pOriginalBuilding);
+                this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(pOriginalBuilding, true);
+
+                this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(pOriginalBuilding);
+            }
+            catch (Exception exception)
+            {
+                // DIN18599InternalException is not reported again here, only other exceptions; any
+                // failure yields null.
+                if (!(exception is DIN18599InternalException) && (this.f.theEvents != null))
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                        exception.Source + ": " + exception.Message + "\r\n" + exception.StackTrace, false);
+                }
+                return null;
+            }
+
+            try
+            {
+                // Distribution must run before the full calculation of the original building; if
+                // it throws, its effect is undone with e before returning null.
+                this.m_ElementDistribution.a(pOriginalBuilding, pForBEGBuildAttribute);
+            }
+            catch (Exception exception3)
+            {
+                if (!(exception3 is DIN18599InternalException) && (this.f.theEvents != null))
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
+                }
+                this.m_ElementDistribution.e(pOriginalBuilding);
+                return null;
+            }
+
+            //Rufe die gesamte Navigatorberechnung für die weitere energetische Berechnung und den Vergleich der Energiequellen
+            //untereinander auf.
+            if (this.d.RunTheFullCalculation(pOriginalBuilding,true,true,false,pEnEVLIkeBezeichnung,pForBEGBuildAttribute) < 0)
+            {
+                this.m_ElementDistribution.e(pOriginalBuilding);
+                return null;
+            }
+
+            //Erzeuge ein Refernezgebäude durch die buildingsubstraction function
+            DIN18599Building reference = null;
+            // The reference building is a copy of the calculated original, so it inherits the
+            // original's results and settings; either cloning path must produce an independent
+            // object because the reference is altered from here on.
+            if (pOriginalBuilding.Settings.UseCopyConstructorForCloning)
+                reference = pOriginalBuilding.CloneThis();
+            else
+                reference = this.f.theIIO.CloneBuilding(pOriginalBuilding);
+            if (reference == null)
+            {
+                if (this.f.theEvents !=null)
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                        "Fehler beim Klonen des Gebäudes aufgetreten", false);
+                }
+                m_ElementDistribution.e(pOriginalBuilding);
+                return null;
+            }
+            
+            // The clone must be pointed at this kernel's interfaces and have its method parameter
+            // references resolved before any preparation step reads them.
+            this.UpdateDataBaseAndReferences(reference);
+            this.f.theMethodParameters.CheckReferenceForMethodParametersAndGetObjectIfOnlyIDIsSet(reference);
+
+            #region PV limitation
+
+            // The flag is set before the reference-specific steps below, which run on the
+            // reference building only.
+            reference.IsReferenceBuilding = true;
+            #endregion
+
+            try
+            {
+                // The order below is significant: elements are replaced from the original first,
+                // then the building and its zones are prepared, HVAC links are regenerated, and
+                // consistency is checked before zone results are adjusted.
+                this.m_ElementDistribution.k(pOriginalBuilding, reference, pForBEGBuildAttribute);
+                this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(reference, 10);
+                this.m_ElementDistribution.h(reference);
+                //Generate Zone <-> HVAC "Links"
+                reference.GenerateZoneHVACConfig();
+                this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(reference);
+
+                this.m_ElementDistribution.i(pOriginalBuilding, reference);
+
+                this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(reference);
+                this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(reference);
+
+                // i is applied a second time, after the consistency and air-conditioning link
+                // checks, which may have changed the reference.
+                this.m_ElementDistribution.i(pOriginalBuilding, reference);
+
+                this.m_ElementDistribution.j(pOriginalBuilding, reference, pForBEGBuildAttribute);
+
+                #region for current GEG
+                this.g.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(reference);
+                #endregion
+
+                // Air-conditioning data is collected only for non-residential zones, each from its
+                // own mechanical ventilation for non-residential zones.
+                foreach (P0Zone zone2 in reference.Zones.Values)
+                {
+                    if (zone2.ResultsParameterZone.bIsNonResidentialZone)
+                    {
+                        this.g.CalculatorP3.P3Consistency.CollectACInformationForUnitFromZones(reference, zone2, zone2.ZoneVentilation.MechanicalVentilationForNonResZone, zone2.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation);
+                    }
+                }
+
+                this.m_ReferenceAdjustment.a(reference);
+
+
+                this.m_ZoneCalculation.a(reference, pOriginalBuilding);
+
+                this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(reference, true);
+
+            }
+            catch (Exception exception2)
+            {
+                if (!(exception2 is DIN18599InternalException) && (this.f.theEvents != null))
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                        exception2.Source + ": " + exception2.Message + "\r\n" + exception2.StackTrace, false);
+                }
+                this.m_ElementDistribution.e(pOriginalBuilding);
+
+                return null;
+            }
+
+            // The original building's element distribution is undone here, after the reference has
+            // been derived from it and before the reference is calculated; every earlier exit path
+            // makes the same call so the original is never left in its distributed state.
+            this.m_ElementDistribution.e(pOriginalBuilding);
+            //Now do final calculation
+            if (this.d.RunTheFullCalculation(reference, true, true, false, pEnEVLIkeBezeichnung, pForBEGBuildAttribute) < 0)
+            {
+                // The original's distribution was already undone above, so a failure here needs no
+                // further cleanup.
+                return null;
+            }
+
+            //Lösche die Energiefinaldaten durch die verschiedenen Energiequellen, die in keiner Berechnung verwendet werden
+            this.d.CleanUpUnusedFinalEnergyByEnergySources(pOriginalBuilding);
+            this.d.CleanUpUnusedFinalEnergyByEnergySources(reference);
+
+            // Both buildings are fully calculated at this point; primary energy and the mean
+            // U-value comparison read results from both, taking the electrical energy source from
+            // the original.
+            this.m_ReadPEBergsAndNRegsFromResults(pOriginalBuilding, reference, pOriginalBuilding.BuildingParameters.strEnergySourceIDForElectricalEnergy, pForBEGBuildAttribute);
+            this.AddPrimaryEnergyForCoolingSimplified(pOriginalBuilding,
+                reference,
+                pOriginalBuilding.InputEnEV.bIsExistingBuilding,
+                pOriginalBuilding.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied,
+                pForBEGBuildAttribute);
+
+
+
+            // The reference building is returned, not the original; the original's results are
+            // written into the passed object.
+            return reference;
+        }
+
+        internal virtual void AddPrimaryEnergyForCoolingSimplified(DIN18599Building pOriginalBuilding,
+                                                            DIN18599Building pReferenceBuilding,
+                                                            bool pForExistingBuilding,
+                                                            bool bIsSimplifiedCalculation,
+                                                            bool pWithOverrulingByKfW)
+        {
+            this.m_EnergeticCalculation.AddPrimaryEnergyForCoolingSimplified(pOriginalBuilding, pReferenceBuilding, pForExistingBuilding, bIsSimplifiedCalculation, pWithOverrulingByKfW);
+        }
+
+
+        private void m_ReadPEBergsAndNRegsFromResults(DIN18599Building pOriginalBuilding,
+                                                      DIN18599Building pReferenceBuilding,
+                                                      string pElectricalEnergySource,
+                                                      bool pForBuilding)
+        {
+            this.m_EnergeticCalculation.GetPrimaryEnergyExistAndRef_EnEV(pOriginalBuilding,
+                       pReferenceBuilding,
+                       pOriginalBuilding.InputEnEV.bIsExistingBuilding,
+                       pOriginalBuilding.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied,
+                       pElectricalEnergySource,
+                       pForBuilding);
+            this.m_EnergeticCalculation.q(pOriginalBuilding, pReferenceBuilding, pForBuilding);
+        }
+
+        public  short CalculateHeatTransferToGroundDIN13370(DIN18599Building pBuilding)
+        {
+            // Interfaces are attached only if missing, unlike UpdateDataBaseAndReferences, which
+            // always overwrites them.
+            if (pBuilding.AdditionalInterfaces == null)
+            {
+                pBuilding.AdditionalInterfaces = this.f;
+            }
+            return this.h.CalculateHeatTransferToGroundDIN13370(pBuilding, true);
+        }
+
+        public  bool CalculateHeatTransferCoefficientForExtensionOfBuilding(DIN18599Building pOriginalBuilding, bool pWithOverrulingForKfW)
+        {
+            if (pOriginalBuilding == null)
+            {
+                if (this.f.theEvents != null)
+                {
+                    this.f.theEvents.TriggerError(0x15, "P1_Navigator_Error_0001", false);
+                }
+                return false;
+            }
+            this.UpdateDataBaseAndReferences(pOriginalBuilding);
+
+            try
+            {
+                this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(pOriginalBuilding, 10);
+                this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(pOriginalBuilding);
+
+                pOriginalBuilding.GenerateZoneHVACConfig();
+                this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(pOriginalBuilding);
+
+                this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(pOriginalBuilding, true);
+                this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(pOriginalBuilding);
+
+            }
+            catch (Exception exception)
+            {
+                if (!(exception is DIN18599InternalException) && (this.f.theEvents != null))
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                        exception.Source + ": " + exception.Message + "\r\n" + exception.StackTrace, false);
+                }
+                return false;
+            }
+
+            try
+            {
+                this.m_ElementDistribution.a(pOriginalBuilding, pWithOverrulingForKfW);
+            }
+            catch (Exception exception3)
+            {
+                if (!(exception3 is DIN18599InternalException) && (this.f.theEvents != null))
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
+                }
+                this.m_ElementDistribution.e(pOriginalBuilding);
+                return false;
+            }
+
+            // The extension case always uses "GEG20" and no KfW overruling for the full
+            // calculation, whatever pWithOverrulingForKfW is.
+            if (this.d.RunTheFullCalculation(pOriginalBuilding,true,true,false,"GEG20",false) < 0)
+            {
+                this.m_ElementDistribution.e(pOriginalBuilding);
+                return false;
+            }
+
+            #region Überschreiben des U-Wert Kriteriums bei Erweiterung
+            // Runs only after a successful full calculation and replaces the U-value criterion for
+            // a building extension.
+            this.m_EnergeticCalculation.r(pOriginalBuilding);
+            #endregion
+
+            return true;
+        }
+
+        public ResultsEnEV09MeanUandA GetMaxMeanU(bool pAbove19Degrees, bool pIsExistingBuilding, bool pWithOverrulingByKfW)
+        {
+
+            return this.m_EnergeticCalculation.u(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW,false);
+        }
+
+        /// <summary>
+        /// Returns the error handling interface.
+        /// </summary>
+        /// <returns>Returns the error handling interface</returns>
+        public EventHandling GetEventHandling()
+        {
+            if (this.f.theEvents != null)
+            {
+                return this.f.theEvents;
+            }
+            return null;
+        }
+
+        public void ReplaceEventHandler(IDIN18599EventHandling pEventHandling)
+        {
+            // The cast throws if the handler passed in is not an EventHandling.
+            f.theEvents = (EventHandling)pEventHandling;
+
+        }
+
+        public MethodParameters GetMethodParameters()
+        {
+            return this.f.theMethodParameters;
+        }
+
+        public  IO GetIO()
+        {
+            return this.f.theIIO;
+        }
+
+        public  string GetKernelVersion()
+        {
+            return "evdania for DIN V 18599\r\n" + "Bravavex Institut für Bauphysik\r\n" + "Copyright: 2006\r\n" + "Version: " + this.GetType().Assembly.GetName().Version?.ToString();
+        }
+
+        public  void ExitEngine()
+        {
+        }
+
+        public  AdditionalInterfaces GetAdditionalInterfaces()
+        {
+            return this.f;
+        }
+
+        public  object GetCalculatorsInterfaces()
+        {
+            return this.g;
+        }
+
+        public  DIN18599Building NewBuilding()
+        {
+            return new DIN18599Building(this.f);
+        }
+
+        public  float GetPrimaryEnergyFactor(DIN18599Building pBuilding, P1EnergySource pESrc, TypeOfPrimaryEnergyFactor pTypeOfPrimaryEnergyFactor)
+        {
+            // With no energy source the factor is 0; with no building the source's own
+            // non-renewable factor is used without building-specific adjustment.
+            if (pESrc == null)
+            {
+                return 0f;
+            }
+            if (pBuilding == null)
+            {
+                return pESrc.ff_p_notRenewable;
+            }
+            return this.g.CalculatorP1.GetPrimaryEnergyFactor(pBuilding, pESrc, pTypeOfPrimaryEnergyFactor);
+        }
+
+        public  float GetCO2EmissionFactor(DIN18599Building pBuilding, P1EnergySource pESrc)
+        {
+            if (pESrc == null)
+            {
+                return 0f;
+            }
+            // Without a building the source's stored CO2 factor is returned directly.
+            if (pBuilding == null)
+            {
+                return pESrc.fCO2;
+            }
+            return this.g.CalculatorP1.GetCO2EmissionFactor(pBuilding, pESrc);
+        }
+
+        public  DIN18599Building NewBuilding(string pID, string pName)
+        {
+            return new DIN18599Building(pID, pName, this.f);
+        }
+
+        public  void UpdateDataBaseAndReferences(DIN18599Building pBuilding)
+        {
+            // Always overwrites, so every building processed by this kernel uses the same shared
+            // interfaces.
+            pBuilding.AdditionalInterfaces = this.f;
+        }
+
+        public  void DistributeConstructionElementsFromBuildingToZones(DIN18599Building pBuilding,bool AddElementsToFirstLightingDomain)
+        {
+            if (pBuilding == null) { return; }
+            try
+            {
+                this.f.theDistributionOfCEsFromBuildingToZone.Distribute(pBuilding, AddElementsToFirstLightingDomain);
+            }
+            catch (Exception exception)
+            {
+                if (this.f.theEvents != null)
+                {
+                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                        exception.Source + ": " + exception.Message + "\r\n" + exception.StackTrace, false);
+                }
+            }
+            
+        }
+
+
+
+        public void SetLicence(string pLicenceString)
+        {
+        }
+    }
+}

@@ -1,0 +1,29 @@
+using DIN18599DataModel.P0GeneralModel;
+using BeldeRen;
+using System.Runtime.InteropServices;
+
+namespace TalveLio
+{
+    /// <summary>
+    /// Holds the building, original and zone for reference processing along with shared interfaces
+    /// and calculators.
+    /// </summary>
+    [ComVisible(false)]
+    internal class dc
+    {
+        DIN18599Building m_Building;
+        DIN18599Building m_OriginalBuilding;
+        P0Zone m_Zone;
+        internal AdditionalInterfaces d;
+        internal CalculatorsInterfaces e = new CalculatorsInterfaces();
+        public dc(CalculatorsInterfaces pCalculators, AdditionalInterfaces pAdditionalInterfaces) 
+        {
+            // The calculator set created by the field initializer is replaced by the one passed
+            // in.
+            e = pCalculators;
+            d=pAdditionalInterfaces;
+            }
+        internal virtual void SetReferencePVSystem(DIN18599Building pBuild, DIN18599Building pOriginalBuilding)
+        { }
+    }
+}

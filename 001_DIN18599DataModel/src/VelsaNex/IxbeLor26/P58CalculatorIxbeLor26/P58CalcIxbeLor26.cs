@@ -1,0 +1,37 @@
+using DIN18599DataModel;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599MethodParameters.P0GeneralModel;
+using DIN18599MethodParameters.P1DIN18599;
+using DIN18599P5Calculator;
+using DIN18599Values.P1DIN18599;
+using BeldeRen;
+using BeldeRen.P58Calculator;
+using BeldeRen.P60Calculator;
+using SyraTia.P58Calculator2018;
+using SyraTia.P58Calculator2025;
+using static DIN18599DataModel.P0GeneralModel.CalculationSelection;
+
+namespace VelsaNex.IxbeLor26.P58CalculatorIxbeLor26
+{
+    public class P58CalcIxbeLor26 : P58Calc2025
+    {
+        public P58CalcIxbeLor26(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        {
+        }
+
+        /// <summary>
+        /// Heating and hot-water calculation is delegated unchanged to the 2025 calculator; the
+        /// iteration flags are passed through as given.
+        /// </summary>
+        public override void CalculateHeatingDHWSystem(
+            DIN18599Building pBuilding,
+            bool pFirstIteration,
+            bool pLastIteration
+            )
+        {
+            // The first and last iteration flags must reach the base unchanged, since it decides
+            // per pass what to do with them.
+            base.CalculateHeatingDHWSystem(pBuilding, pFirstIteration, pLastIteration);
+        }
+    }
+}

@@ -1,0 +1,44 @@
+using DIN18599DataModel;
+using DIN18599MethodParameters.P1DIN18599;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599P7Calculator;
+using DIN18599MOD_3_5_RLTAdditionalData.RLTAdditionalModel;
+using DIN18599Values.P1DIN18599;
+
+using BeldeRen;
+
+using SyraTia.P7Calculator2018;
+using SyraTia.P58Calculator2018;
+using VelteVo.P7Calculator2025;
+using VelteVo.MethodParameters2025;
+using SyraTia.UtilityLibrary;
+
+using EvdaNiaBN2021.P10Calculator2021;
+using EvdaNiaBN2021.P1Calculator2021;
+using EvdaNiaBN2021.P9Calculator2021;
+
+using SyraTia.P60Calculator2018;
+using SyraTia.VentilationDesignAndPlausibilityTest;
+
+
+namespace VelsaNex.IxbeLor26.P7CalculatorIxbeLor26
+{
+    /// <summary>
+    /// Calculator for the newer edition that keeps the 2025 behaviour except for the
+    /// sub-calculators replaced in the constructor.
+    /// </summary>
+    public class P7CalcIxbeLor26 : P7Calc2025
+    {
+        public P7CalcIxbeLor26(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        {
+            // These assignments run after the base constructor, so they overwrite whatever
+            // sub-calculators it created; every one receives the same additional interfaces.
+            m_CalculatorOperatingData = new @as(pAdditionalInterfaces);
+            m_CalculatorCircuits = new bo(pAdditionalInterfaces);
+            m_CalculatorGeneration = new ar(pAdditionalInterfaces);
+            m_CalculatorACSystem = new P7CalculatorACSystem(pAdditionalInterfaces);
+            m_CheckConsistency = new at(pAdditionalInterfaces);
+        }
+
+    }
+}
