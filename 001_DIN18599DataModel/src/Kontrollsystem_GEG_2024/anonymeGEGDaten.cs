@@ -206,6 +206,88 @@ namespace Kontrollsystem_GEG_2024 {
             }
         }
         
+        private bool nutzungzurErfuellungvonEEneueAnlageField;
+        
+        [System.Xml.Serialization.XmlElementAttribute("Nutzung-zur-Erfuellung-von-EE-neue-Anlage")]
+        public bool NutzungzurErfuellungvonEEneueAnlage {
+            get {
+                return this.nutzungzurErfuellungvonEEneueAnlageField;
+            }
+            set {
+                this.nutzungzurErfuellungvonEEneueAnlageField = value;
+            }
+        }
+        
+        private bool[] items1Field;
+        
+        private Items1ChoiceType[] items1ElementNameField;
+        
+        [System.Xml.Serialization.XmlElementAttribute("Dezentral-elektrische-Warmwasserbereitung", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Hausuebergabestation", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Heizungsanlage-Biomasse-Wasserstoff-Wasserstoffderivale", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Keine-Pauschale-Erfuellungsoptionen-Anlagentyp", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Solarthermie-Hybridheizung", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Solarthermische-Anlage", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Stromdirektheizung", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Waermepumpe", typeof(bool))]
+        [System.Xml.Serialization.XmlElementAttribute("Waermepumpen-Hybridheizung", typeof(bool))]
+        [System.Xml.Serialization.XmlChoiceIdentifierAttribute("Items1ElementName")]
+        public bool[] Items1 {
+            get {
+                return this.items1Field;
+            }
+            set {
+                this.items1Field = value;
+            }
+        }
+        
+        [System.Xml.Serialization.XmlElementAttribute("Items1ElementName")]
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public Items1ChoiceType[] Items1ElementName {
+            get {
+                return this.items1ElementNameField;
+            }
+            set {
+                this.items1ElementNameField = value;
+            }
+        }
+        
+        private bool eEAngabeHeizungField;
+        
+        [System.Xml.Serialization.XmlElementAttribute("EE-Angabe-Heizung")]
+        public bool EEAngabeHeizung {
+            get {
+                return this.eEAngabeHeizungField;
+            }
+            set {
+                this.eEAngabeHeizungField = value;
+            }
+        }
+        
+        private bool eEAngabeWarmwasserField;
+        
+        [System.Xml.Serialization.XmlElementAttribute("EE-Angabe-Warmwasser")]
+        public bool EEAngabeWarmwasser {
+            get {
+                return this.eEAngabeWarmwasserField;
+            }
+            set {
+                this.eEAngabeWarmwasserField = value;
+            }
+        }
+        
+        private bool nutzungbeiBestandsanlagenField;
+        
+        [System.Xml.Serialization.XmlElementAttribute("Nutzung-bei-Bestandsanlagen")]
+        public bool NutzungbeiBestandsanlagen {
+            get {
+                return this.nutzungbeiBestandsanlagenField;
+            }
+            set {
+                this.nutzungbeiBestandsanlagenField = value;
+            }
+        }
+        
         [System.Xml.Serialization.XmlElementAttribute("Lueftungsart-Fensterlueftung")]
         public bool LueftungsartFensterlueftung {
             get {
@@ -846,7 +928,7 @@ namespace Kontrollsystem_GEG_2024 {
         
         private object[] items1Field;
         
-        private Items1ChoiceType[] items1ElementNameField;
+        private Items1ChoiceType1[] items1ElementNameField;
         
         private decimal spezifischerTransmissionswaermeverlustverschaerftField;
         
@@ -1373,7 +1455,7 @@ namespace Kontrollsystem_GEG_2024 {
         
         [System.Xml.Serialization.XmlElementAttribute("Items1ElementName")]
         [System.Xml.Serialization.XmlIgnoreAttribute()]
-        public Items1ChoiceType[] Items1ElementName {
+        public Items1ChoiceType1[] Items1ElementName {
             get {
                 return this.items1ElementNameField;
             }
@@ -1953,5 +2035,20 @@ namespace Kontrollsystem_GEG_2024 {
         /// <remarks/>
         [System.Xml.Serialization.XmlEnumAttribute("Wärmeschutz-Variante D")]
         WaermeschutzVarianteD,
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.8.3928.0")]
+    [System.SerializableAttribute()]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2024_V1_0.xsd", IncludeInSchema=false)]
+    public enum Items1ChoiceType1 {
+        
+        [System.Xml.Serialization.XmlEnumAttribute("Anforderung-nach-GEG-16-unterschritten")]
+        AnforderungnachGEG16unterschritten,
+        
+        [System.Xml.Serialization.XmlEnumAttribute("nicht-verschaerft-nach-GEG-34")]
+        nichtverschaerftnachGEG34,
+        
+        [System.Xml.Serialization.XmlEnumAttribute("verschaerft-nach-GEG-34")]
+        verschaerftnachGEG34,
     }
 }
