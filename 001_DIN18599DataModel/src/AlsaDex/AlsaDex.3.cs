@@ -40,7 +40,7 @@ namespace AlsaDex {
                 //Energieberechnung hat schon stattgefunden. 
                 ExtensionEnergyResults.PopulateEnergyGroup(this.EnergyResults, null);
             }
-            float netFloorArea = Convert.ToSingle(Geometry.NetFloorArea);
+            float netFloorArea = Geometry.NetFloorArea < 0.01f ? 0f : 1f / Convert.ToSingle(Geometry.NetFloorArea);
             ExtensionEnergyResult.FillResultsFromAbsoluteValuesAndFactor(this.EnergyResults.EnergyNeed, netFloorArea);
             FillEnergieResults(this.EnergyResults.DeliveredEnergy, netFloorArea);
             FillCommonEnergieResults(this.EnergyResults.DeliveredEnergy, netFloorArea);

@@ -13,7 +13,7 @@ namespace AlsaDex
         /// stays whatever the source carried. Ventilation and the OnlyAC fields are not touched
         /// here. A null pEnergyToAdd throws.
         /// </summary>
-        internal static void Add(this EnergyResultsWithShares pSourceObject, EnergyResultsWithShares pEnergyToAdd, float pFactor = 1.0f)
+        internal static void AddEnergyMultipliedByAreaIfUseZones(this EnergyResultsWithShares pSourceObject, EnergyResultsWithShares pEnergyToAdd, float pFactor = 1.0f)
         {
             if (pSourceObject == null)
             {   return; }
@@ -31,7 +31,7 @@ namespace AlsaDex
         /// Ventilation is left out of both the sums and Total. Any Ventilation already held is
         /// therefore dropped from Total.
         /// </summary>
-        internal static void Add(this EnergyResultsWithShares pSourceObject, Q_del pEnergyData, float pFactor)
+        internal static void AddValueWithoutAuxIfUseZones(this EnergyResultsWithShares pSourceObject, Q_del pEnergyData, float pFactor = 1.0f)
         {
             if (pSourceObject == null)
             { return; }
@@ -50,7 +50,7 @@ namespace AlsaDex
         /// Adds only the auxiliary energy per service. Total is recomputed with Ventilation but
         /// without Lighting, so Lighting already stored is dropped from Total.
         /// </summary>
-        internal static void AddAux(this EnergyResultsWithShares pSourceObject, Q_del pEnergyData, float pFactor)
+        internal static void AddValueOnlyAuxIfUseZones(this EnergyResultsWithShares pSourceObject, Q_del pEnergyData, float pFactor = 1.0f)
         {
             if (pSourceObject == null)
             { return; }
@@ -68,7 +68,7 @@ namespace AlsaDex
         /// Adds service energy plus auxiliary energy for all six services, then recomputes Total
         /// from all six. Example: Heating 100 plus aux 5 with pFactor 2 adds 210 to HeatingTotal.
         /// </summary>
-        internal static void AddWithAux(this EnergyResultsWithShares pSourceObject, Q_del pEnergyData, float pFactor)
+        internal static void AddValueIncludingAuxIfUseZones(this EnergyResultsWithShares pSourceObject, Q_del pEnergyData, float pFactor = 1.0f)
         {
             if (pSourceObject == null)
             { return; }
@@ -86,7 +86,7 @@ namespace AlsaDex
         /// pRelevantList, creating that entry on first use. The matched or new entry is returned.
         /// No factor is applied here.
         /// </summary>
-        internal static EnergyResultsWithShares Add(this EnergyResultsWithShares pSourceObject, List<EnergyResultsWithShares> pRelevantList, EnergySource pEnergyObject, Q_del pEnergyData, bool pAdd_AuxiliaryEnergy = false)
+        internal static EnergyResultsWithShares AddValueIfUseZones(this EnergyResultsWithShares pSourceObject, List<EnergyResultsWithShares> pRelevantList, EnergySource pEnergyObject, Q_del pEnergyData, bool pAdd_AuxiliaryEnergy = false)
         {
             EnergyResultsWithShares lLocalTarget = null;
             // A full scan with no break, so when several entries share the referenceID the last

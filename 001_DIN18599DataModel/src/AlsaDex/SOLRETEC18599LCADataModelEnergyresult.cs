@@ -15,7 +15,7 @@ namespace AlsaDex
       // Hi divides by HsHi and anything else multiplies by it. For example, with HsHi 1.11, a
       // value of 111 becomes 100 for Hi. A zero HsHi gives an infinite float factor rather than an
       // exception.
-      float factor = designatedReference==enumCalorificValueUsed.Hi? 1/pSourceObject.Absolute.HsHi: pSourceObject.Absolute.HsHi;
+      float factor = designatedReference==enumCalorificValueUsed.LowerCalorificValue? 1/pSourceObject.Absolute.HsHi: pSourceObject.Absolute.HsHi;
 
       // This rescales Absolute in place from itself. It must run before the next line, which
       // derives RelatedToArea from the already converted Absolute values.
@@ -27,7 +27,7 @@ namespace AlsaDex
         foreach (var energCarrierdAbs in pSourceObject.Absolute.ByEnergyCarrier)
         {
           // Each carrier is converted by its own HsHi, not the aggregate one used above.
-          var factor2 = designatedReference == enumCalorificValueUsed.Hi ? 1 / energCarrierdAbs.HsHi : energCarrierdAbs.HsHi;
+          var factor2 = designatedReference == enumCalorificValueUsed.LowerCalorificValue ? 1 / energCarrierdAbs.HsHi : energCarrierdAbs.HsHi;
           energCarrierdAbs.AddAndMultiply(energCarrierdAbs, factor2);
         }
         

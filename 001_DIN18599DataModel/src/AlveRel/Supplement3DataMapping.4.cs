@@ -1,16 +1,9 @@
 using DIN18599DataModel.P0GeneralModel;
-using GG18599ProjectCalculation;
-using DIN18599DataModel.DIN18599MethodParameters.P4HeatingDHW;
-using DIN18599DataModel.DIN18599MethodParameters.P5HeatingDHW;
-using DIN18599DataModel.DIN18599MethodParameters.P5HeatingDHW.P58HeatGeneratorComponents;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599EnumerationsClassExtensions;
-using DIN18599DataModel.DIN18599EnumerationsClassExtensions.P0GeneralModel;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.BasicElements;
 using DIN18599DataModel.P9Renewable;
 using CyvaNo;
 using DIN18599DataModel.P7Cooling;

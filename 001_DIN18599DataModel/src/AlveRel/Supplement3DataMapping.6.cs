@@ -1,13 +1,9 @@
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.ResultsEnergy;
 using CyvaNo;
-using BAFA_2012_Input;
 
 namespace AlveRel
 {
-    [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
-    [System.Runtime.InteropServices.ComVisible(true)]
     public partial class Supplement3DataMapping : IAlveRel
     {
         /// <summary>

@@ -2,8 +2,8 @@ using System;
 using System.Collections.Generic;
 
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P58HeatingDHWSystems;

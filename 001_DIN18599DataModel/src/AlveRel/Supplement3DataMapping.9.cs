@@ -1,17 +1,9 @@
 using DIN18599DataModel.P0GeneralModel;
 using CyvaNo;
 using System.Collections.Generic;
-using SOLRETECCoreTools;
 using DIN18599DataModel;
-using DIN18599DataModel.Paths;
-using DIN18599DataModel.P10Lighting;
-using DIN18599DataModel.P3Building;
-using DIN18599DataModel.P4LivingBathLighting;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P6Humidification;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P9ElectricityProd;
-using SerializationTools;
 
 
 namespace AlveRel

@@ -1,10 +1,7 @@
-using DIN18599CompleteTechnology;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P9Renewable;
 using CyvaNo;
-using CyvaNo.BAFA_Exceptions;
-using CyvaNo.SOLRETECKernel2012Exceptions;
 using System.Collections.Generic;
 
 namespace AlveRel

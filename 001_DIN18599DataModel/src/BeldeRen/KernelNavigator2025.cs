@@ -4,7 +4,6 @@ using System.Linq;
 using System.IO;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P3UsageConditions;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.SimplifiedDistribution;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
@@ -12,12 +11,10 @@ using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using VelteVo.P1Calculator2025;
 using SyraTia;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
-using BeldeRen.P1NavigatorCalulationControl;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using BeldeRen.P10Calculator;
+using static BeldeRen.P1NavigatorCalulationControl;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using VelteVo.P2Calculator2025;
 using VelteVo.P7Calculator2025;
-using DIN18599DataModel.DIN18599Calculator;
 using VelteVo.P9Calculator2025;
 using DIN13370ForEvdaNia;
 

@@ -2,7 +2,7 @@ using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
 using DIN18599MethodParameters = DIN18599DataModel.DIN18599MethodParameters;
 

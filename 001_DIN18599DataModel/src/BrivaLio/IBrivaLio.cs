@@ -4,14 +4,8 @@ using DIN18599DataModel;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.P0GeneralModel;
 using BeldeRen;
-using T1DINMethods.NA;
-using DIN18599DataModel.DIN18599Zones;
 using DIN18599DataModel.DIN18599Enumerations;
-using EvdaNiaBaseCalculators;
 using DIN18599DataModel.DIN18599IO;
-using EvdaNiaList;
-using DIN18599DataModel.Supplement2;
-using EvdaNiaBaseDatamapping;
 
 namespace BrivaLio
 {

@@ -109,7 +109,7 @@ namespace CyvaNo
             float totalAreaOfAllThermallyConditionedZones = 0f;
             if (Geometry != null)
             {
-                totalAreaOfAllThermallyConditionedZones = Geometry.NetFloorAreaOnlyThermallyConditioned.SetDefaultIfNanOrInf();
+                totalAreaOfAllThermallyConditionedZones = (1f / Geometry.NetFloorAreaOnlyThermallyConditioned).SetDefaultIfNanOrInf();
             }
 
             if (this.EnergyResults.EnergyNeed.Absolute != null)

@@ -1,15 +1,11 @@
 using System.Collections.Generic;
-using Contracts.BuildingData;
 using System;
 using System.Xml.Serialization;
 using System.IO;
 using System.Text;
-using Contracts.WrapperInterfaces;
-using Contracts.SerializedData;
 using System.Runtime.InteropServices;
 using System.Linq;
 using System.Text.RegularExpressions;
-using Wrapper_BuildingElements;
 using System.Xml.Linq;
 
 namespace CyvaNo

@@ -125,9 +125,9 @@ namespace DIN18599DataModel
 
                 this.m_strLinkedStorageHeatingID = pExistingObject.m_strLinkedStorageHeatingID;
                 this.m_strLinkedStorageDHWID = pExistingObject.m_strLinkedStorageDHWID;
-                // yf is copied as plain data. Unlike the link setters, this does not change any
+                // m_strLinkedDHWUnitID is copied as plain data. Unlike the link setters, this does not change any
                 // reference counts.
-                this.yf = pExistingObject.yf;
+                this.m_strLinkedDHWUnitID = pExistingObject.m_strLinkedDHWUnitID;
                 this.m_enumSolarSize = pExistingObject.m_enumSolarSize;
 				this.m_enumStorageType = pExistingObject.m_enumStorageType;
 				this.m_bOrientation_Standard = pExistingObject.m_bOrientation_Standard;
@@ -206,12 +206,12 @@ namespace DIN18599DataModel
 		    /// </summary>
 		    internal P58HeatGeneratorSolarComponent(string pObjectID, string pName, P0GeneralModel.DIN18599Building pBuilding, string pParentUnitID)
             {
-				this.bed = pObjectID;
-				this.bee = pName;
+				this.m_strObjectID = pObjectID;
+				this.m_strName = pName;
 				this.m_strParentUnitID = pParentUnitID;
-                this.b(pBuilding);
+                this.SetBuilding(pBuilding);
                 this.SetSolarDefaults();
-                this.sx = new P0GeneralModel.P0AmbientTemperature(bef, this.strObjectID, false);
+                this.m_AmbientTemperature = new P0GeneralModel.P0AmbientTemperature(m_Building, this.strObjectID, false);
             }
 
         /// <summary>
@@ -219,7 +219,7 @@ namespace DIN18599DataModel
         /// reference counting runs. Writing the ID fields directly would leave the storages' counts
         /// too high.
         /// </summary>
-        internal void a() // Hilfsfunktion: Verknüpfungen lösen
+        internal override void SetObjectValuesToZero() // Hilfsfunktion: Verknüpfungen lösen
         {
             if (this.m_strLinkedStorageHeatingID != null)
             {
@@ -233,13 +233,13 @@ namespace DIN18599DataModel
                     }
                 }
             }            
-            if (this.yf != null)
+            if (this.m_strLinkedDHWUnitID != null)
             {
-                if (this.yf != "")
+                if (this.m_strLinkedDHWUnitID != "")
                 {
                     if(this.LinkedDHWUnit != null)
                     {
-                        // The DHW link is released only when yf is non-empty, LinkedDHWUnit
+                        // The DHW link is released only when m_strLinkedDHWUnitID is non-empty, LinkedDHWUnit
                         // resolves, and the storage ID and storage both resolve.
                         if (this.strLinkedStorageDHWID != null && this.strLinkedStorageDHWID != "") 
                         {
@@ -359,8 +359,8 @@ namespace DIN18599DataModel
             {
                 // Returns null instead of throwing when the parent heating unit is missing, so
                 // readers can probe the link safely.
-                if(bef.GetUnitHeating(m_strParentUnitID) == null) { return null; }
-                return bef.GetUnitHeating(m_strParentUnitID).GetStorage(this.m_strLinkedStorageHeatingID); 
+                if(m_Building.GetUnitHeating(m_strParentUnitID) == null) { return null; }
+                return m_Building.GetUnitHeating(m_strParentUnitID).GetStorage(this.m_strLinkedStorageHeatingID); 
             }
             // Same counting rule as strLinkedStorageHeatingID, but the new storage object is
             // incremented directly, even if it does not belong to the parent unit. Only its
@@ -397,14 +397,14 @@ namespace DIN18599DataModel
     	{ 
     		get { return this.m_strLinkedStorageDHWID; }
 
-    		// Unlinking removes one reference from the DHW unit held in yf and, if a storage ID is
+    		// Unlinking removes one reference from the DHW unit held in m_strLinkedDHWUnitID and, if a storage ID is
     		// set, one from that storage. Both happen before any new value is applied.
     		set 
             {
                 // Reference counting
-                if (this.yf != null && this.yf != "")
+                if (this.m_strLinkedDHWUnitID != null && this.m_strLinkedDHWUnitID != "")
                 {
-                    P58GenerationUnit unit = this.Building.GetUnitDHW(this.yf);
+                    P58GenerationUnit unit = this.Building.GetUnitDHW(this.m_strLinkedDHWUnitID);
                     if (unit != null)
                     {
                         unit.iReferenceCount--;
@@ -419,32 +419,32 @@ namespace DIN18599DataModel
                     }
                 }
 
-                // Clearing resets both the storage ID and yf to "", so LinkedStorageDHW afterwards
+                // Clearing resets both the storage ID and m_strLinkedDHWUnitID to "", so LinkedStorageDHW afterwards
                 // returns null.
                 if (value == null || value == "")
                 {
                     this.m_strLinkedStorageDHWID = "";
-                    this.yf = "";
+                    this.m_strLinkedDHWUnitID = "";
                 }
                 else
                 {
                     this.m_strLinkedStorageDHWID = value;
-                    // Every DHW unit is searched for a storage with this ID, and yf is set to the
+                    // Every DHW unit is searched for a storage with this ID, and m_strLinkedDHWUnitID is set to the
                     // owning unit's ID. If several units match, the last one enumerated wins. If
-                    // none matches, yf keeps its previous value.
-                    foreach (P58GenerationUnit g in bef.UnitDHW.Values) 
+                    // none matches, m_strLinkedDHWUnitID keeps its previous value.
+                    foreach (P58GenerationUnit g in m_Building.UnitDHW.Values) 
                     {
                         foreach (P58StorageComponent i in g.Storage) 
                         {
                             if (i.strObjectID == this.m_strLinkedStorageDHWID) 
                             {
-                                this.yf = g.strObjectID;
+                                this.m_strLinkedDHWUnitID = g.strObjectID;
                             }
                         }
                     }
 
                     // Reference counting
-                    P58StorageComponent storage = this.Building.GetUnitDHW(this.yf).GetStorage(this.m_strLinkedStorageDHWID);
+                    P58StorageComponent storage = this.Building.GetUnitDHW(this.m_strLinkedDHWUnitID).GetStorage(this.m_strLinkedStorageDHWID);
                     if (storage != null)
                     {
                         storage.iReferenceCount++;
@@ -452,9 +452,9 @@ namespace DIN18599DataModel
 
                     // The unit count is raised only when the storage lives in a unit other than
                     // the parent unit.
-                    if (m_strParentUnitID != this.yf) 
+                    if (m_strParentUnitID != this.m_strLinkedDHWUnitID) 
                     {
-                        P58GenerationUnit unit = this.Building.GetUnitDHW(this.yf);
+                        P58GenerationUnit unit = this.Building.GetUnitDHW(this.m_strLinkedDHWUnitID);
                         if (unit != null)
                         {
                             unit.iReferenceCount++;
@@ -469,26 +469,26 @@ namespace DIN18599DataModel
         [System.Xml.Serialization.XmlIgnore()]
 		public P58StorageComponent LinkedStorageDHW
         {
-            // Each missing piece, whether an empty yf, a missing unit or an empty storage ID,
+            // Each missing piece, whether an empty m_strLinkedDHWUnitID, a missing unit or an empty storage ID,
             // yields null instead of an exception.
             get
             {
-                if(this.yf == null) { return null; }
-                if(this.yf == "") { return null; }
-                if (bef.GetUnitDHW(this.yf) == null) { return null; }
+                if(this.m_strLinkedDHWUnitID == null) { return null; }
+                if(this.m_strLinkedDHWUnitID == "") { return null; }
+                if (m_Building.GetUnitDHW(this.m_strLinkedDHWUnitID) == null) { return null; }
                 if(this.m_strLinkedStorageDHWID == null) { return null; }
                 if(this.m_strLinkedStorageDHWID == "") { return null; }
-                return bef.GetUnitDHW(this.yf).GetStorage(this.m_strLinkedStorageDHWID); 
+                return m_Building.GetUnitDHW(this.m_strLinkedDHWUnitID).GetStorage(this.m_strLinkedStorageDHWID); 
             }
 
             // Same unlink steps as the strLinkedStorageDHWID setter. The unit is looked up by the
-            // ID stored in yf.
+            // ID stored in m_strLinkedDHWUnitID.
             set
             {
                 // Reference counting
-                if (this.yf != null && this.yf != "")
+                if (this.m_strLinkedDHWUnitID != null && this.m_strLinkedDHWUnitID != "")
                 {
-                    P58GenerationUnit unit = this.Building.GetUnitDHW(this.yf);
+                    P58GenerationUnit unit = this.Building.GetUnitDHW(this.m_strLinkedDHWUnitID);
                     if (unit != null)
                     {
                         unit.iReferenceCount--;
@@ -506,20 +506,20 @@ namespace DIN18599DataModel
                 if(value == null)
                 {
                     this.m_strLinkedStorageDHWID = "";
-                    this.yf = "";
+                    this.m_strLinkedDHWUnitID = "";
                 }
                 else
                 {
                     this.m_strLinkedStorageDHWID = value.strObjectID;
                     // The owning unit is found the same way as in strLinkedStorageDHWID: last
-                    // match wins, and yf is unchanged when nothing matches.
-                    foreach(P58GenerationUnit g in bef.UnitDHW.Values) 
+                    // match wins, and m_strLinkedDHWUnitID is unchanged when nothing matches.
+                    foreach(P58GenerationUnit g in m_Building.UnitDHW.Values) 
                     {
                         foreach (P58StorageComponent i in g.Storage) 
                         {
                             if (i.strObjectID == this.m_strLinkedStorageDHWID) 
                             {
-                                this.yf = g.strObjectID;
+                                this.m_strLinkedDHWUnitID = g.strObjectID;
                             }
                         }
                     }
@@ -527,7 +527,7 @@ namespace DIN18599DataModel
                     // Reference counting
                     value.iReferenceCount++;
 
-                    P58GenerationUnit unit = this.Building.GetUnitHeating(this.yf);
+                    P58GenerationUnit unit = this.Building.GetUnitHeating(this.m_strLinkedDHWUnitID);
                     if (unit != null)
                     {
                         unit.iReferenceCount++;
@@ -1049,10 +1049,10 @@ namespace DIN18599DataModel
             }
 
 			// Streams older than 49913 carry the DHW unit link under its own key here, and only
-			// those are read into yf. Newer streams do not get it from this constructor.
+			// those are read into m_strLinkedDHWUnitID. Newer streams do not get it from this constructor.
 			if (iVersion < 49913)
 			{	
-				this.yf = info.GetString("m_strLinkedDHWUnitID");
+				this.m_strLinkedDHWUnitID = info.GetString("m_strLinkedDHWUnitID");
 			}
 		}
 

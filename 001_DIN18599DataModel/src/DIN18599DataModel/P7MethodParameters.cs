@@ -4,9 +4,9 @@ using System.Reflection;
 using BeldeRen;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.DIN18599Utilities;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P3Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P3Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 
 
 namespace DIN18599DataModel

@@ -1,7 +1,7 @@
 using System;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using BeldeRen;
 
 namespace DIN18599P1Calculator

@@ -1,5 +1,4 @@
 using DIN18599DataModel.DIN18599MethodParameters;
-using DIN18599DataModel.KGroupXML;
 using DIN18599DataModel.P0GeneralModel;
 using BeldeRen;
 using BeldeRen.DIN13370Calculator;

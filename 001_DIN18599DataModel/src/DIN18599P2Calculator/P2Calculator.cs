@@ -2,6 +2,7 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.DIN18599Enumerations;
 using System.Diagnostics;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 
 namespace DIN18599P2Calculator

@@ -1,6 +1,4 @@
-using DIN18599DataModel.DIN18599P12;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Projects;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;

@@ -1,14 +1,6 @@
-using DIN18599.Utility;
-using DIN18599DataModel.Common;
-using DIN18599DataModel.Const;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1AreaZoneLayoutMatrix;
-using DIN18599DataModel.P1_8_DomesticHotWater_LegionellaPrevention;
 using DIN18599DataModel.P2HeatingCooling;
-using DIN18599DataModel.P5GeneratorProcessTech;
-using DIN18599DIN12831;
-using DIN18599DIN13790;
 using System;
 using AdjacentTo = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo;
 

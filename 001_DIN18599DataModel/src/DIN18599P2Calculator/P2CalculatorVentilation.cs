@@ -1,21 +1,14 @@
 using System;
 using BeldeRen;
-using DIN18599DataModel.P0GeneralModel.ExceptionClasses;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1UsageProfiles;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P3AirConditioning;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
-using DIN18599DataModel.DIN18599Constants;
-using DIN18599DataModel.P5Lighting;
-using DIN18599DataModel.P2HeatingCooling.ExceptionClasses;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 using DIN18599DataModel.DIN18599Utilities;
-using DIN18599DataModel.P8BuildingServices;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P0GeneralModel.InternalClasses;
 
 
 namespace DIN18599P2Calculator

@@ -4,18 +4,10 @@ using System.Linq;
 using BeldeRen;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1DailyUse;
 using DIN18599DataModel.P2HeatingCooling;
-using DIN18599DataModel.P3Ventilation;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P4Lighting.Results;
-using DIN18599DataModel.P5DomesticHotWater;
-using DIN18599DataModel.P6TechnicalBuilding;
-using DIN18599DataModel.P7Renewables;
 using DIN18599DataModel.DIN18599MethodParameters;
-using DIN18599DataModel.DIN18599MethodParameters.P5;
-using DIN18599DataModel.DBAccessHVAC;
-using DIN18599DataModel.DBAccessVentilation;
 
 namespace DIN18599P2Calculator
 {
@@ -36,8 +28,8 @@ namespace DIN18599P2Calculator
             CheckConsistency = new ConsistencyChecker(pAdditionalInterfaces, theCalculator13370Ground);
             CalculatorMaximumPower = new MaximumHeatingPowerCalculator();
             CalculatorRadiation = new RadiationCalculator(pAdditionalInterfaces);
-            CalculatorVentilation = new VentilationCalculator(pAdditionalInterfaces, pCalculatorsInterfaces);
-            CalculatorTemperatures = new TemperatureCalculator();
+            CalculatorVentilation = new HeatedAndOrCooledZoneVentilation(pAdditionalInterfaces, pCalculatorsInterfaces);
+            CalculatorTemperatures = new HeatedAndOrCooledZoneTemperatures();
         }
     }
 

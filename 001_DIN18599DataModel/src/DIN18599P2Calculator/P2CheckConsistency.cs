@@ -6,9 +6,6 @@ namespace DIN18599P2Calculator {
 	using DIN18599DataModel.P2HeatingCooling;
 	using DIN18599DataModel.P4Lighting;
 	using DIN18599DataModel.DIN18599Enumerations;
-	using BeldeRen.DIN18599BaseClasses;
-	using BeldeRen.BauteilKatalog;
-	using SOLRETEC18599P2.Shared;
 	using AdjacentTo = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo;
 
 	// Entscheidung, welche Bedingungen für eine Berechnung herangezogen werden

@@ -1,21 +1,22 @@
 using System;
 using System.Linq;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P2EnEVDINV18599;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599P1Calculator;
 using BeldeRen;
 using BeldeRen.DIN13370Calculator;
 using AdjacentTo = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo;
+using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 namespace DIN18599P2Calculator
 {
-    class _CheckConstructionElementAndItsFs : P2CheckConsistency
+    class ConsistencyChecker : P2CheckConsistency
     {
         #region ctor
 
-        internal _CheckConstructionElementAndItsFs(AdditionalInterfaces pAdditionalInterfaces, Calculator13370LowerCompletion pCalculator13370LowerCompletion) : 
+        internal ConsistencyChecker(AdditionalInterfaces pAdditionalInterfaces, Calculator13370LowerCompletion pCalculator13370LowerCompletion) : 
             base(pAdditionalInterfaces, pCalculator13370LowerCompletion)
         {
         }

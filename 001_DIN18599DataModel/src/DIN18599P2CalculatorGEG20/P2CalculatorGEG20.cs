@@ -13,12 +13,12 @@ namespace DIN18599P2CalculatorGEG20 {
         }
     }
 
-    class P2NetEnergyCalculatorGEG20 : SyraTia.P2Calculator2018.bc {
+    class P2NetEnergyCalculatorGEG20 : SyraTia.P2Calculator2018.P2CalculatorNetEnergy2018 {
         internal P2NetEnergyCalculatorGEG20(DIN18599P2Calculator.P2CalculatorVentilation pCalculatorVentilation) : base(pCalculatorVentilation) {
         }
     }
 
-    class P2CheckConsistencyGEG20 : SyraTia.P2Calculator2018.bh {
+    class P2CheckConsistencyGEG20 : SyraTia.P2Calculator2018.P2CheckConsistency2018 {
         protected internal P2CheckConsistencyGEG20(BeldeRen.AdditionalInterfaces pAdditionalInterfaces, BeldeRen.DIN13370Calculator.Calculator13370LowerCompletion pCalculator13370Ground) : base(pAdditionalInterfaces, pCalculator13370Ground) {
         }
     }

@@ -1,16 +1,11 @@
 using DIN18599DataModel;
-using DIN18599DataModel.DIN18599Constants;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.DIN18599MethodParameters.P3AirConditioning;
 using DIN18599DataModel.DIN18599Utilities;
-using DIN18599DataModel.SOLRETEC.SortingUtilities;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1UseProfiles;
 using DIN18599DataModel.P3AirConditioning;
 using DIN18599DataModel.P4Lighting;
-using DIN18599DataModel.P6NetEnergies;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P8Primary;
 using System;
 using AirConditioning = DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning;
 using HeatRecovery = DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery;

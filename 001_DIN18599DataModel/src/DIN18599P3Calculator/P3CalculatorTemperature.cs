@@ -5,18 +5,14 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P0GeneralModel.Results;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P3AirConditioning;
-using DIN18599DataModel.P3MethodParameters;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P8Lighting;
 using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 using static DIN18599DataModel.DIN18599Enumerations.P8Enums;
-using static DIN18599kernelNavigator.Helpers;
 using static System.Math;
 using static DIN18599DataModel.DIN18599Globals;
-using DIN18599DataModel.P4Humidification;
 
 namespace DIN18599P3Calculator
 {

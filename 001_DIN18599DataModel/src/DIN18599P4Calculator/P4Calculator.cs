@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 
-using DIN18599DataModel.DIN18599Constants;
 
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P4Lighting;

@@ -2,6 +2,7 @@ using DIN18599DataModel;
 using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P4Lighting;
+using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
 
 namespace DIN18599P4Calculator
 {

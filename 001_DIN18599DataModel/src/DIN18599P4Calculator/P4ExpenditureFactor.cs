@@ -1,5 +1,4 @@
 using BeldeRen;
-using DIN18599TechBase;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;

@@ -1,34 +1,10 @@
 using System;
 using System.Linq;
-using DIN18599.Utilities;
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1Zoning;
-using DIN18599DataModel.P32EnergyGeneration;
-using DIN18599DataModel.P32EnergyGeneration.P3Operating;
-using DIN18599DataModel.P32EnergyGeneration.P4Letloads;
-using DIN18599DataModel.P42SolarPV;
-using DIN18599DataModel.P4OutdoorAirDemand.P0GeneralModel;
-using DIN18599DataModel.P4OutdoorAirDemand;
-using DIN18599DataModel.P5LightingDemand;
-using DIN18599DataModel.P5LightingDemand.P0GeneralModel;
-using DIN18599DataModel.P5LightingDemand.P5OperatingData;
-using DIN18599.P5LightingDemand;
-using DIN18599.P4OutdoorAirDemand;
-using DIN18599P32EnergyGeneration;
-using DIN18599P42SolarPV;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P4ProcessHeatCoolDemand.P4Rooms;
-using DIN18599DataModel.P5Humidification;
-using DIN18599DataModel.P5Humidification.P5OperatingData;
-using DIN18599DataModel.P4ProcessHeatCoolDemand.P0GeneralModel;
-using DIN18599DataModel.P5HeatingDHWSystems;
-using DIN18599DataModel.P6Cooling.P3BoundaryConditions;
-using DIN18599DataModel.P5HeatingDHWSystems.ResultsDHW;
-using DIN18599.P7HeatingFinalEnergyDem;
 using BeldeRen;
-using DIN18599_P5_HeatingDHW;
 namespace DIN18599P58Calculator
 {
     #region class P58_Calculator_Generation

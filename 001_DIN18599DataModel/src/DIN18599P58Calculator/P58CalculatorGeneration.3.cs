@@ -8,6 +8,10 @@ using DIN18599DataModel;
 
 
 using BeldeRen;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
+using P0GeneralModel = DIN18599DataModel.P0GeneralModel;
+using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
+using P6ResidentialVentilation = DIN18599DataModel.P6ResidentialVentilation;
 
 namespace DIN18599P58Calculator
 {

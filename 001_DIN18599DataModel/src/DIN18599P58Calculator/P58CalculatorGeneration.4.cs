@@ -3,7 +3,7 @@ using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.DIN18599MethodParameters;
 

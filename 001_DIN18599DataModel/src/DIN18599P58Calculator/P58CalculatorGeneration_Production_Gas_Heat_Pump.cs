@@ -9,10 +9,8 @@ using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599P58Calculator;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.Common;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 
-using SOLRETEC18599XMLNamespace;
 
 #endregion
 

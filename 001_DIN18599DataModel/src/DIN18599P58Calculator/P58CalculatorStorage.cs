@@ -2,12 +2,9 @@ using System;
 using BeldeRen;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P51HeatingGenerationSystems;
-using DIN18599DataModel.P52CoolingSupplySystems;
-using DIN18599DataModel.P53VentilationSystems;
-using DIN18599DataModel.P5770187HumidificationSystem;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel;
+using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
 
 namespace DIN18599P58Calculator
 {

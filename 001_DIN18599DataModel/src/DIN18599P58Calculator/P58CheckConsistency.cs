@@ -1,7 +1,6 @@
 using System;
 using System.Linq;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P5Materialization;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using BeldeRen;
 using DIN18599DataModel.DIN18599Enumerations;

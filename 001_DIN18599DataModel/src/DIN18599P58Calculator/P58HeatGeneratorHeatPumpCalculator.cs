@@ -1,5 +1,4 @@
 using System;
-using DIN18599Database;
 using DIN18599DataModel.P58HeatingDHWSystems;
 
 

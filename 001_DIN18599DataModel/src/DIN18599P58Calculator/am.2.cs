@@ -1,16 +1,7 @@
-using DIN18599DataModel.DIN18599Constants;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P11Building;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P7ElectricLighting;
-using DIN18599DataModel.P8HeatingCooling;
-using DIN18599DataModel.P9OutputGeneration;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P60PVSystem;
-using DIN18599DataModel.P6DIN4710;
-using DIN18599DataModel.DIN18599Commons;
-using DIN18599DataModel.General;
 using DIN18599DataModel.DIN18599Utilities;
 using System;
 using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
@@ -19,7 +10,7 @@ using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 namespace DIN18599P58Calculator
 {
     // Amendment 1
-    internal class am : P58CalculatorGeneration
+    internal partial class am : P58CalculatorGeneration
     {
         #region Heating Systems
 

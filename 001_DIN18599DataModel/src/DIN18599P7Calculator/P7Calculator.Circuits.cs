@@ -1,10 +1,10 @@
 using System;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Resources;
 using DIN18599DataModel;
 using BeldeRen;
-using DIN18599DataModel.DIN18599DataModelVariables;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
+using P0GeneralModel = DIN18599DataModel.P0GeneralModel;
 
 namespace DIN18599P7Calculator
 {

@@ -5,7 +5,6 @@ namespace DIN18599P7Calculator
 	using DIN18599DataModel.P0GeneralModel;
 	using DIN18599DataModel.P1Navigator;
 	using DIN18599DataModel.P4Lighting;
-	using DIN18599DataModel.P5Heating;
 	using DIN18599DataModel.P6ResidentialVentilation;
 	using DIN18599DataModel.P7Cooling;
 	using DIN18599P7Calculator;
@@ -13,10 +12,9 @@ namespace DIN18599P7Calculator
 	using System.Runtime.InteropServices;
 	using BeldeRen;
 	using System.Linq;
-	using EvdaNia;
 	using CircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType;
 	using HumidificationSystem = DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationSystem;
-	using HeatRecoverySystem = DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecoverySystem;
+	using HeatRecoverySystem = DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery;
 
 	[ClassInterface(ClassInterfaceType.AutoDual)]
 	[ComVisible(true)]
@@ -475,7 +473,7 @@ namespace DIN18599P7Calculator
 				m_CalculatorACSystem.SetHeatCircuitTemperatures(unit);	//Hier findet die Ermittlung der Phasen statt! Muss vor Hilfsenergie Wärmerückgewinnung stattfinden
 				m_CalculatorACSystem.SetAirVolumeFlow(unit, pBuilding);
 
-				if (unit.enTypeHeatRecovery != HeatRecoverySystem.Without)	//Wenn Zentrales Gerät vor dem Komfortzugriff zum Zug kommt, wird das Gerät unter P7Circuit ausgewertet! Dann muss wieder auf die Fläche verteilt werden
+				if (unit.enTypeHeatRecovery != HeatRecoverySystem.NoHeatExchange)	//Wenn Zentrales Gerät vor dem Komfortzugriff zum Zug kommt, wird das Gerät unter P7Circuit ausgewertet! Dann muss wieder auf die Fläche verteilt werden
 				{
 					m_CalculatorACSystem.CalculatePumpHeatRecovery(unit, pBuilding);
 

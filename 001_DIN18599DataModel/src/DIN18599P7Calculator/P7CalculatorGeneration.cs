@@ -1,15 +1,9 @@
-using DIN18599Utilities.UserPaths;
-using DIN18599Utilities.Conversion;
 using BeldeRen;
 
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1Weathermodel;
-using DIN18599DataModel.P2Lighting;
-using DIN18599DataModel.P5Heating;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using _350_DataModelDefaults;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
 
 namespace DIN18599P7Calculator
 {

@@ -2,8 +2,8 @@ using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P9Renewable;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 
 namespace DIN18599P9Calculator {

@@ -3,19 +3,13 @@ using System.Collections.Generic;
 using System.Linq;
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599MethodParameters.P0General;
 using AlsaDex;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P16L;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P6ResidentialVentilation.ML;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P8Lighting;
 using DIN18599DataModel.P9Renewable;
-using DIN18599DataModel.P9Renewable.DIN18599MethodParameters.P9Renewable;
-using DIN18599DataModel.P9Renewable.ML;
 
 namespace DalveDex
 {

@@ -1,6 +1,6 @@
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -9,7 +9,6 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P7Cooling;
 using AlsaDex;
-using DalveDex.Properties;
 using static DIN18599DataModel.LCA.LCAEnums;
 
 namespace DalveDex

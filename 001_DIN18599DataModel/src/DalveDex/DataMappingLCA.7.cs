@@ -1,12 +1,9 @@
-using EvdaNiaDataModel.OtherModel.Result;
-using EvdaNiaDataModel;
 using System;
 using System.Linq;
 using System.Runtime.CompilerServices;
 using DIN18599DataModel;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P2Modules;
 using AlsaDex;
 
 namespace DalveDex

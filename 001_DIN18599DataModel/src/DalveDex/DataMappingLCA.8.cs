@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Runtime.InteropServices;
 
-using DalveDex.Properties;
 
 using AlsaDex;
 
@@ -12,17 +11,15 @@ using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
-using DIN18599DataModel.DIN18599Enumerations.P4Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P4Enums;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599MethodParameters;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 
 namespace DalveDex
 {
-    [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
-    [System.Runtime.InteropServices.ComVisible(true)]
     public partial class DataMappingLCA : IDataMappingLCA
     {
         /// <summary>

@@ -3,16 +3,12 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Xml.Serialization;
 using System.Runtime.Serialization.Formatters.Soap;
-using STEPDataExchangeEngine.DinLibraries;
 using A=DIN18599DataModel.InjectedClasses;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.P4Illumination;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P75CoolingSystems;
 
 using DIN18599DataModel;
-using DIN18599DataModel.P6AirConditioning;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.EnEV;
 using AlsaDex;

@@ -1,17 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using DIN18599DataModel.BaseCalculationTypes;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.P26EnvelopeAndStructure;
-using DIN18599DataModel.P53HeatingAndVentilationGeometry;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using AlsaDex;
-using P1ProductList;
-using StaticUtilities;
-using Utilities;
 using EnergySource = AlsaDex.EnergySource;
 using System.Runtime.InteropServices;
 

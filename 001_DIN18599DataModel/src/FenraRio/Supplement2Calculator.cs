@@ -1,10 +1,10 @@
+using DIN18599DataModel.DIN18599EventHandling;
 namespace FenraRio
 {
     using System.Runtime.InteropServices;
 
     using DIN18599DataModel.P0GeneralModel;
     using DIN18599DataModel.P1Navigator;
-    using DIN18599DataModel.OperationProfiles;
     using BeldeRen;
 
     /// <summary>

@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using System.Linq;
 using FenreRia;
-using FenreRia.DataModel.Extensions;
 
 namespace FenreRia
 {

@@ -1,13 +1,11 @@
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P14RenewableEnergy;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
 using GarvoZa;
 using FenreRia;
-using EvdaNia;
 using System;
 using System.Linq;
 using System.Runtime.Serialization.Formatters.Soap;

@@ -1,5 +1,3 @@
-using DIN18599DataModel.DIN18599MethodParameters.P0GeneralModel;
-using DIN18599DataModel.DIN18599DataCoupling.P0BasicModel;
 
 using System;
 using System.ComponentModel.Design.Serialization;
@@ -10,14 +8,8 @@ using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P9Renewable;
-using DIN18599DataModel.DIN18599MethodParameters.P0GeneralModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using SYMERIXGlobalConstants;
 using System.Xml.Serialization;
-using DIN18599DataModel.DIN18599DataCoupling.P1Navigator;
-using DIN18599DataModel.DIN18599DataCalculationResults.P3Results;
-using DIN18599DataModel.DIN18599DataCalculationResults.P1Navigator;
-using DIN18599DataModel.DIN18599MethodParameters.P2Building;
 using FenreRia;
 using System.Security.Cryptography;
 

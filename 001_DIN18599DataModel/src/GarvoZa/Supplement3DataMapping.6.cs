@@ -6,18 +6,10 @@ using System.Xml.Serialization;
 
 using TorlaFen;
 using TorlaFen.AlveRelTemp;
-using ResultsKernelSingleCalcCase;
 
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P3Cooling;
 using DIN18599DataModel.P4Lighting;
-using DIN18599DataModel.P5Heating;
-using DIN18599DataModel.P7DHW;
-using DIN18599DataModel.P10Ventilation;
-using EvdaNia.Kernel.Modules._Skeleton;
-using EvdaNia._Skeleton.KernelInterfaces;
-using EvdaNia.Kernel.Modules;
 
 using FenreRia;
 

@@ -8,14 +8,10 @@ namespace GarvoZa
 	using DIN18599DataModel;
 	using DIN18599DataModel.DIN18599MethodParameters;
 	using DIN18599DataModel.DIN18599Enumerations;
-	using DIN18599DataModel.DIN18599MethodParameters.P4BaseClasses;
-	using DIN18599DataModel.DIN18599MethodParameters.P2CommomTypes;
 	using DIN18599DataModel.P0GeneralModel;
 	using static System.String;
-	using DIN18599DataModel.DIN18599MethodParameters.P0Balancing;
-	using DIN18599DataModel.DIN18599MethodParameters.P6PrimaryEnergy;
 	using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
-	using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+	using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 	using FenreRia;
 	using P2Enums = DIN18599DataModel.DIN18599Enumerations.P2Enums;
 	using LampType = DIN18599DataModel.DIN18599Enumerations.P4Enums.LampType;

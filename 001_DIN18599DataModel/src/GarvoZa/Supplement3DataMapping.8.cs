@@ -1,9 +1,8 @@
 namespace GarvoZa
 {
     using System.Collections.Generic;
-    using DIN18599DataModel.LCA.LCAEnums;
+    using static DIN18599DataModel.LCA.LCAEnums;
     using FenreRia;
-    using EvdaNia.Utility;
 
     /// <summary>
     /// Class Supplement3DataMapping

@@ -3,21 +3,17 @@ using System.Linq;
 using System.CodeDom.Compiler;
 using System.Runtime.InteropServices;
 using BeldeRen;
-using DIN18599BasicsClassLibrary;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P6DHW;
-using DIN18599DataModel.P2EnergyBalance.P2UsageProfiles;
-using DIN18599UDL;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
-using DIN18599DataModel.DIN18599Enumerations.P4Enums;
-using DIN18599DataModel.DIN18599Enumerations.P5Enums;
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
-using DIN18599DataModel.DIN18599Enumerations.P8Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P4Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P5Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P8Enums;
 namespace IxroVex
 {
     [ComVisible(false)]

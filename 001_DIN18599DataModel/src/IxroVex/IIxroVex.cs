@@ -4,12 +4,8 @@ using DIN18599DataModel;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.P0GeneralModel;
 using BeldeRen;
-using T1DINMethods.NA;
-using DIN18599DataModel.DIN18599Zones;
 using DIN18599DataModel.DIN18599Enumerations;
-using EvdaNiaBaseCalculators;
 using DIN18599DataModel.DIN18599IO;
-using EvdaNiaList;
 
 namespace IxroVex
 {

@@ -5,27 +5,12 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Xml.Serialization;
 using CyvaNo;
-using CyvaNo.Buildings;
-using CyvaNo.Construction;
-using DIN18599DataModel.DIN18599Calculation;
-using DIN18599DataModel.DIN18599Climate;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.DIN18599MethodParameters;
-using DIN18599DataModel.DIN18599Translation;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0SpecialModel;
-using DIN18599DataModel.P10OutputDataModel;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.P1SizeMethod;
 using DIN18599DataModel.P2HeatingCooling;
-using DIN18599DataModel.P3Lighting;
-using DIN18599DataModel.P4AirConditioning;
-using DIN18599DataModel.P5Humidification;
-using DIN18599DataModel.P6MechanicalVentilation;
-using DIN18599DataModel.P7DomesticHotWater;
 
-using CyvaNo.Energy;
-using CyvaNo.Systems;
 using P1Enums = DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using P2Enums = DIN18599DataModel.DIN18599Enumerations.P2Enums;
 

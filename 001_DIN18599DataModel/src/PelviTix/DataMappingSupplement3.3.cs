@@ -1,5 +1,4 @@
 using DIN18599DataModel;
-using DIN18599DataModel.DataTypes;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P7Cooling;

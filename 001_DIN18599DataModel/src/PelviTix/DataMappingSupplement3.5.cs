@@ -3,33 +3,14 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Xml.Serialization;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P3Lighting;
-using DIN18599DataModel.P4Iteration;
-using DIN18599DataModel.P8DHW;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P10Hydraulic;
-using DIN18599DataModel.P11Meteo;
-using DIN18599DataModel.P51SolarEnergy;
-using DIN18599DataModel.P56Boiler;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P14Errors;
-using DIN18599DataModel.P6NonResidentialVentilation;
-using DIN18599DataModel.P54VltHeatExchanger;
-using DIN18599DataModel.P51PVPowerGenerator;
-using DIN18599DataModel.P65SlabOrWall;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P68Window;
-using D3BaseClass;
 using DIN18599DataModel;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 using CyvaNo;
-using DIN18599DataModel.P53CoolingSystem;
-using DIN18599DataModel.P9Lighting;
-using DIN18599DataModel.P12Constructions;
-using DIN18599DataModel.P1ZoneAndSpaceUsage;
 using System.Runtime.InteropServices.WindowsRuntime;
-using start18599;
 
 namespace PelviTix
 {

@@ -1,16 +1,11 @@
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
-using DIN18599DataModel.DIN18599MethodParameters.P3Setting;
-using DIN18599DataModel.DIN18599PublicationResults;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.P0Geometry;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P8Humidification;
 using DIN18599DataModel.P9Renewable;
 using CyvaNo;
-using EvdaNiaConstants;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -1,26 +1,17 @@
 using System;
 using System.Collections.Generic;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599DataModel4ProcessSteps;
 using DIN18599DataModel.DIN18599MethodParameters;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
-using DIN18599DataModel.DIN18599Enumerations.P3Enums;
-using DIN18599DataModel.DIN18599Enumerations.P52Enums;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-using DIN18599DataModel.DIN18599Enumerations.P5Enums;
-using DIN18599DataModel.DIN18599Enumerations.P21Enums;
-using DIN18599DataModel.DIN18599Enumerations.P35Enums;
-using DIN18599DataModel.DIN18599Enumerations.P51Enums;
-using DIN18599DataModel.DIN18599Enumerations.P54Enums;
-using DIN18599DataModel.DIN18599Enumerations.P57Enums;
-using DIN18599DataModel.DIN18599Enumerations.P31Enums;
-using DIN18599DataModel.DIN18599Enumerations.P4Enums;
-using DIN18599DataModel.DIN18599Enumerations.P53Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
-using DIN18599DataModel.DIN18599Enumerations.P8Enums;
-using DIN18599DataModel.DIN18599Enumerations.P9Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P3Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P5Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P4Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P8Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P9Enums;
 
 namespace PelviTix
 {

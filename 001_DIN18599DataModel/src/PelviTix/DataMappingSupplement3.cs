@@ -1,8 +1,5 @@
 using System;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P5UtilityApparentEnergyModel;
-using DIN18599DataModel.P10UtilityFinalEnergyModel;
-using DIN18599DataModel.P9UtilityUsefulEnergyModel;
 using CyvaNo;
 
 

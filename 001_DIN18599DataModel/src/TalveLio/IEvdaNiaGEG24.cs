@@ -1,13 +1,10 @@
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using DIN18599DataModel;
-using DIN18599DataModel.DIN18599ConstructionElements;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
 using DIN18599DataModel.DIN18599MethodParameters;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599Zones;
-using EvdaNiaCalculator;
 using TalveLio;
 using BeldeRen;
 

@@ -1,4 +1,4 @@
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
 using DIN18599DataModel.DIN18599MethodParameters;

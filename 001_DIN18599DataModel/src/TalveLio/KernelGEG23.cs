@@ -3,7 +3,6 @@ using System.IO;
 using BeldeRen;
 using DIN18599DataModel.EnEV;
 using System.Runtime.InteropServices;
-using SyraTia.EnEV09Calculator2018;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
 using DIN18599DataModel.SimplifiedDistribution;

@@ -1,3 +1,4 @@
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 namespace TalveLio
 {
     using DIN18599DataModel.DIN18599Enumerations;

@@ -4,6 +4,10 @@ using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.P1Navigator;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
+using DIN18599Utilities = DIN18599DataModel.DIN18599Utilities;
+using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
+using P9Renewable = DIN18599DataModel.P9Renewable;
 
 
 namespace TalveLio

@@ -2,9 +2,6 @@ using System.Linq;
 
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.InputGlassHouse;
-using DIN18599DataModel.InputNonResidential;
-using DIN18599DataModel.InputResidential;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.P6ResidentialVentilation;
@@ -12,11 +9,7 @@ using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P3AirConditioning;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P10BoundaryConditions;
-using DIN18599DataModel.P12Summary;
-using DIN18599DataModel.P13Exchange;
-using DIN18599DataModel.IESModel;
-using DIN18599DataModel.DIN18599MethodValues;
-using DIN18599DataModel.UHP_BESTEC;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
 
 namespace TalveLio
 {

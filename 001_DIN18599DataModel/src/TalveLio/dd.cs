@@ -5,7 +5,6 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P1Navigator;
 using BeldeRen;
 using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DatabaseDataModel;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 
 namespace TalveLio

@@ -1,5 +1,4 @@
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P8Systems;
 using DIN18599DataModel.P9Renewable;
 using BeldeRen;
 using System.Runtime.InteropServices;

@@ -37,6 +37,7 @@ namespace TorlaFen
 				{
 					return null;
 				}
+				this.b = pBuilding.AdditionalInterfaces;
 				// A building whose total final energy is below 0.1 counts as not yet calculated,
 				// so no confirmation object is built and null is returned, as for a missing
 				// building.

@@ -1,5 +1,4 @@
 using DIN18599DataModel.P0GeneralModel;
-using DinCalculation;
 
 namespace TorlaFen
 {

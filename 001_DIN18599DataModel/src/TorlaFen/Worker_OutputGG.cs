@@ -9,6 +9,7 @@ using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P9Renewable;
 using DIN18599DataModel.P58HeatingDHWSystems;
+using DIN18599Utilities = DIN18599DataModel.DIN18599Utilities;
 
 namespace TorlaFen
 {

@@ -6,7 +6,7 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.DIN18599EventHandling;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using VelsaNex.GModG26;
 
 namespace VelsaNex

@@ -1,4 +1,3 @@
-using DIN18599_DT = DIN18599DataModel.DIN18599Utilities.DIN18599TransferData;
 using P1Nav = DIN18599DataModel.P1Navigator;
 using P0 = DIN18599DataModel.P0GeneralModel;
 using EnEV = DIN18599DataModel.EnEV;
@@ -8,7 +7,6 @@ using P1Enums = DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using P2Enums = DIN18599DataModel.DIN18599Enumerations.P2Enums;
 using P1Lists = DIN18599DataModel.DIN18599ListModel.ListDatasetP1_Navigator;
 using P0Lists = DIN18599DataModel.DIN18599ListModel.ListDatasetP0_GeneralModel;
-using DIN18599DataModel.P1AirHandling;
 
 
 namespace VelvaFen

@@ -4,7 +4,7 @@ namespace AlsaDex.Extensions
 {
     public static class ExtensionEnergyResultConversion
     {
-        internal static void AddConversion(this EnergyResultsConversion _this, List<EnergyResultsConversion> enLst, EnergySource engConv, EnergyQuantityCommon eqc, float resultFactor = 1, bool aux = false)
+        internal static void AddValueIfUseZones(this EnergyResultsConversion _this, List<EnergyResultsConversion> enLst, EnergySource engConv, EnergyQuantityCommon eqc, float resultFactor = 1, bool aux = false)
         {
             EnergyResultsConversion erc2Sum = null;
             foreach (EnergyResultsConversion _erc in enLst)

@@ -5,23 +5,10 @@ using BeldeRen;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P0GeneralModel.Results;
-using DIN18599DataModel.P1DailyUse;
 using DIN18599DataModel.P2HeatingCooling;
-using DIN18599DataModel.P3Ventilation;
-using DIN18599DataModel.P3Ventilation.Results;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P4Lighting.Results;
-using DIN18599DataModel.P5DomesticHotWater;
-using DIN18599DataModel.P6TechnicalBuilding;
-using DIN18599DataModel.P7Renewables;
 using DIN18599DataModel.DIN18599MethodParameters;
-using DIN18599DataModel.DIN18599MethodParameters.P0;
-using DIN18599DataModel.DIN18599MethodParameters.P2;
-using DIN18599DataModel.DIN18599MethodParameters.P3;
-using DIN18599DataModel.DIN18599MethodParameters.P4;
-using DIN18599DataModel.DIN18599MethodParameters.P5;
-using DIN18599DataModel.DBAccessHVAC;
-using DIN18599DataModel.DBAccessVentilation;
 
 namespace BeldeRen.DIN13370Calculator
 {

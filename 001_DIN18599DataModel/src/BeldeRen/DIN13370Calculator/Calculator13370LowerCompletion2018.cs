@@ -1,4 +1,3 @@
-using DIN18599DataModel.DIN18599MethodParameters.P3Structures;
 using DIN18599DataModel.P0GeneralModel;
 
 namespace BeldeRen.DIN13370Calculator

@@ -1,9 +1,6 @@
 using DIN18599P2Calculator;
 using BrivaLio;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P2Airconditioning;
-using EvdaNiaDataCache;
-using DIN18599DataModel.P9Tables;
 using BeldeRen;
 
 namespace BrivaLio.P2CalculatorEnEV09

@@ -2,10 +2,8 @@ using System;
 using DIN18599P2Calculator;
 using DIN18599P4Calculator;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P2Airconditioning;
 using DIN18599DataModel.P4Lighting;
 using BeldeRen;
-using EvdaNiaDataCache;
 
 
 namespace BrivaLio.P4CalculatorEnEV09

@@ -1,10 +1,9 @@
 using DIN18599DataModel.LCA;
 using System.Collections.Generic;
 using System;
-using DIN18599DataModel.LCA.LCAEnums;
+using static DIN18599DataModel.LCA.LCAEnums;
 using CalreBex.DataModel.Database;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.LCA.Methods;
 using DIN18599DataModel.DIN18599EventHandling;
 
 namespace CalreBex.Calculation

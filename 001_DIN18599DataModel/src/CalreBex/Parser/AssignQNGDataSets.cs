@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.P7Cooling;

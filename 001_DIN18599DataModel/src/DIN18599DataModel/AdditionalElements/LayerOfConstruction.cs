@@ -6,9 +6,7 @@ namespace DIN18599DataModel.AdditionalElements
     using System.Runtime.InteropServices;
 
     using DIN18599DataModel.DIN18599Enumerations;
-    using DIN18599DataModel.DINXMLEnumerations;
     using DIN18599DataModel.P0GeneralModel;
-    using DIN18599DataModel.P2ThermalZones;
 
     /// <summary>
     /// Summary description for LayerOfConstruction

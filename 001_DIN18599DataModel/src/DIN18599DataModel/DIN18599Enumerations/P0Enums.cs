@@ -135,5 +135,46 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			UseObstructionOfConstructionElement,
 			UseOwnObstruction
 		}
+
+		/// <summary>
+		/// Older names of P2Enums.AdjacentTo (the stored value is that numbering).
+		/// </summary>
+		[System.Runtime.InteropServices.ComVisibleAttribute(true)]
+		public enum AdjacentTo : short
+		{
+			ZONE = (short)P2Enums.AdjacentTo.ZoneZone,
+			OUTSIDE = (short)P2Enums.AdjacentTo.ZoneOutside,
+			GROUND = (short)P2Enums.AdjacentTo.ZoneGround,
+			INTERNAL = (short)P2Enums.AdjacentTo.Internal,
+		}
+
+		/// <summary>
+		/// Older names of P2Enums.UseWhichHeatTransferCoefficient (the stored value is that numbering).
+		/// </summary>
+		[System.Runtime.InteropServices.ComVisibleAttribute(true)]
+		public enum UseWhichHeatTransferCoefficient : short
+		{
+			USE_CONSTRUKTION = (short)P2Enums.UseWhichHeatTransferCoefficient.Construction,
+			USE_DEFAULTS = (short)P2Enums.UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement,
+			USE_EnEV09 = (short)P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09,
+		}
+
+		/// <summary>
+		/// Older names of P2Enums.ConsiderationOfThermalBridges, matched by their surcharge (the stored value is that numbering).
+		/// </summary>
+		[System.Runtime.InteropServices.ComVisibleAttribute(true)]
+		public enum ThermalBridge : short
+		{
+			NachEnEV2014 = (short)P2Enums.ConsiderationOfThermalBridges.HeatBridgesIncluded,
+			Trocken = (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_010,
+			Normal = (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_015,
+			Erhoeht = (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_005,
+			Calculated = (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_Calculated,
+			EncounteredLinearAndPointwise = (short)P2Enums.ConsiderationOfThermalBridges.LinearThermalHeatCoefficients,
+			CalculatingAccordingEN10211 = (short)P2Enums.ConsiderationOfThermalBridges.LinearThermalHeatCoefficients,
+			GeneralSurcharge = (short)P2Enums.ConsiderationOfThermalBridges.Use_Default,
+			SorgfaeltigeAusfuehrung = (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_003,
+			WithoutExternalGroundcontact = 8,
+		}
 	}
 }

@@ -1,6 +1,5 @@
 using System.Runtime.Remoting.Metadata.W3cXsd2001;
 using System.Runtime.InteropServices;
-using DIN18599DataModel.DataModel;
 
 namespace DIN18599DataModel.DIN18599Enumerations
 {

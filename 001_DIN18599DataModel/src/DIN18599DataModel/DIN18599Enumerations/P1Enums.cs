@@ -117,6 +117,42 @@ namespace DIN18599DataModel.DIN18599Enumerations
             Total = 1
         }
 
+
+        /// <summary>
+        /// Finer category of an energy source as the EnEV transfers and the 2011 calculators read it
+        /// (one value per kind, unlike the coarser CategoryEnergySource).
+        /// </summary>
+        [ComVisible(true)]
+        public enum EnergySourceCategory : short
+        {
+            Electrical = 0,
+            Electricity = 1,
+            ElectricalRenewable = 2,
+            Gaseous = 3,
+            NaturalGasHL = 4,
+            Hydrogen = 5,
+            BiogasEnEV2009 = 6,
+            BiogasUNICO = 7,
+            FossilLiquid = 8,
+            HeatingOilEL = 9,
+            BiomassOil = 10,
+            BiomassOilEnEV2009 = 11,
+            BiomassLiquid = 12,
+            Solid = 13,
+            GroundHeatingSystemCoal = 14,
+            OtherCarbon = 15,
+            BiomassPellets = 16,
+            BiomassNonSustainable = 17,
+            DistrictHeating = 18,
+            HeaterDistrict = 19,
+            CHPDistrict = 20,
+            CoGen = 21,
+            EnvironmentalEnergy = 22,
+            EnvironmentalEnthalpy = 23,
+            RenewableEnvironmental = 24,
+            LocalRenewable = 25,
+            ImmissionsschutzGesetz = 26,
+        }
         #endregion Enums
     }
 }

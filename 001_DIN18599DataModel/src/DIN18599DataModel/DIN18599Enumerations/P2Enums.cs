@@ -729,5 +729,15 @@ namespace DIN18599DataModel.DIN18599Enumerations
             VentilationSystemWithSupplyAndExhaustAir = 2
         }
         #endregion Type of Characteristic properties
+
+        /// <summary>
+        /// Kind of an unconditioned zone as the 2018 transmission reads it; Internal (a zone inside
+        /// the building, without solar gains) follows the UnconditionedZoneType values.
+        /// </summary>
+        [ComVisible(true)]
+        public enum TypeUnconditionedZone : short
+        {
+            Internal = 3,
+        }
     }
 }

@@ -1,8 +1,6 @@
-using DIN18599DataModel.enc;
 using System;
 using System.Runtime.InteropServices;
 using System.Xml.Serialization;
-using DIN18599DataModel.Class_Extensions;
 
 namespace DIN18599DataModel.DIN18599Enumerations
 {
@@ -167,6 +165,35 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			SodiumHighPressure,
 			MercuryHighPressure,
 			NoBallast
+		}
+
+		/// <summary>
+		/// Kind of light distribution of the luminaires.
+		/// </summary>
+		[ComVisible(true)]
+		public enum LightingType : short
+		{
+			Direct = 0,
+			DirectIndirect = 1,
+			Indirect = 2,
+		}
+
+		/// <summary>
+		/// Older names of PresenceControlType.
+		/// </summary>
+		[ComVisible(true)]
+		public enum PresenceControl : short
+		{
+			PresenseControl = (short)PresenceControlType.Automatic,
+		}
+
+		/// <summary>
+		/// Older names of DaylightDependingControl.
+		/// </summary>
+		[ComVisible(true)]
+		public enum DaylightDependentControl : short
+		{
+			NoLightingControl = (short)DaylightDependingControl.Manual,
 		}
 	}
 }

@@ -1,8 +1,6 @@
-using DIN18599DataModel.enc;
 using System;
 using System.Runtime.InteropServices;
 using System.Xml.Serialization;
-using DIN18599DataModel.Class_Extensions;
 
 namespace DIN18599DataModel.DIN18599Enumerations
 {
@@ -984,5 +982,116 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			StandardBoundaryHeatedWithDistributionOfInternalGainsWithinBuilding = 5
 		}
 
+
+		/// <summary>
+		/// Additional kind of a boiler.
+		/// </summary>
+		[ComVisible(true)]
+		public enum BoilerTypeAdditional : short
+		{
+			Standard = 0,
+			NoChimney = 1,
+			Exchange = 2,
+		}
+
+		/// <summary>
+		/// Older names of HpHeatPumpType (the stored value is that numbering).
+		/// </summary>
+		[ComVisible(true)]
+		public enum HeatPumpType : short
+		{
+			AirWater = (short)HpHeatPumpType.AirToWater,
+			Air_Outside_Air = (short)HpHeatPumpType.AirToWater,
+			AirAir = (short)HpHeatPumpType.AirToAir,
+			BrineWater = (short)HpHeatPumpType.BrineToWater,
+			Brine_Water = (short)HpHeatPumpType.BrineToWater,
+			WaterWater = (short)HpHeatPumpType.WaterToWater,
+			Water_Water = (short)HpHeatPumpType.WaterToWater,
+			Aqua_Water = (short)HpHeatPumpType.WaterToWater,
+			Waterice_melting_is_by_air = (short)HpHeatPumpType.ExhaustToWater,
+		}
+
+		/// <summary>
+		/// Kind of a condensing boiler.
+		/// </summary>
+		[ComVisible(true)]
+		public enum CondensingBurnerType : short
+		{
+			Standard = 0,
+			EnhancedCondensingBoiler = 1,
+			HTC = 2,
+		}
+
+		/// <summary>
+		/// Kind of a biomass boiler.
+		/// </summary>
+		[ComVisible(true)]
+		public enum BiomassBurnerType : short
+		{
+			Standard = 0,
+			PelletBoiler = 1,
+			ChipBoiler = 2,
+		}
+
+		/// <summary>
+		/// Older names of HpHeatPumpDrive.
+		/// </summary>
+		[ComVisible(true)]
+		public enum HeatPumpDrive : short
+		{
+			Gas = (short)HpHeatPumpDrive.GasEngineDriven,
+		}
+
+		/// <summary>
+		/// Older names of HgHeatGenerationType (the stored value is that numbering).
+		/// </summary>
+		[ComVisible(true)]
+		public enum HeatGeneratorType : short
+		{
+			ElectricalCentral = (short)HgHeatGenerationType.ElectricHeating,
+			FuelDestributed = (short)HgHeatGenerationType.DecentralFuelSystem,
+		}
+
+		/// <summary>
+		/// Distribution that matters for hot water (default: none).
+		/// </summary>
+		[ComVisible(true)]
+		public enum P58DHWRelevantDistribution : short
+		{
+			None = 0,
+		}
+
+		/// <summary>
+		/// Older names of HdCirculationType.
+		/// </summary>
+		[ComVisible(true)]
+		public enum ComponentsWithNonCirculation : short
+		{
+			no_Circulation = (short)HdCirculationType.WithoutCirculation,
+		}
+
+		/// <summary>
+		/// Older names of HgHallDecentralType.
+		/// </summary>
+		[ComVisible(true)]
+		public enum HallDecentralType : short
+		{
+			DunkelstrahlerZU = (short)HgHallDecentralType.DarkRadiation,
+			HellstrahlerZU = (short)HgHallDecentralType.LightRadiation,
+			WarmluftZU = (short)HgHallDecentralType.WarmAir,
+		}
+
+		/// <summary>
+		/// Older names of HgFuelDecentralType.
+		/// </summary>
+		[ComVisible(true)]
+		public enum FuelDecentralType : short
+		{
+			GAS_WALL_CHIMNEY = (short)HgFuelDecentralType.GasHeaterChimney,
+			GAS_WALL_NO_CHIMNEY = (short)HgFuelDecentralType.GasHeaterOuterWall,
+			OIL_VAPORIZER = (short)HgFuelDecentralType.OilStove,
+			TILE_OVEN = (short)HgFuelDecentralType.TiledStove,
+			IRON_OVEN = (short)HgFuelDecentralType.CoalStove,
+		}
 	}
 }

@@ -3,9 +3,6 @@ namespace DIN18599DataModel.DIN18599Enumerations
     using System;
     using System.Runtime.InteropServices;
 
-    using DIN18599DataModel.DINXMLEnumerations;
-    using DIN18599DataModel.P4GeneralModel;
-    using DIN18599DataModel.P6EmissionModel;
 
     /// <summary>
     /// Container for the option lists of the cooling, ventilation and heat pump systems. It is
@@ -256,5 +253,29 @@ namespace DIN18599DataModel.DIN18599Enumerations
         }
 
         #endregion
+
+        /// <summary>
+        /// System type of residential cooling (the number ends each name).
+        /// </summary>
+        [ComVisible(true)]
+        public enum SystemTypeRV : short
+        {
+            IdealCoolingSystem_0 = 0,
+            NonIdealCoolingSystem_1 = 1,
+            PassiveCoolingSystem_2 = 2,
+            PassiveCoolingSystem_3 = 3,
+        }
+
+        /// <summary>
+        /// User-defined air-tightness categories.
+        /// </summary>
+        [ComVisible(true)]
+        public enum UserAirTightness : short
+        {
+            Category_UserDefined1 = 0,
+            Category_UserDefined2 = 1,
+            Category_UserDefined3 = 2,
+            Category_UserDefined4 = 3,
+        }
     }
 }

@@ -3,9 +3,6 @@ namespace DIN18599DataModel.DIN18599Enumerations
     using System;
     using System.Runtime.InteropServices;
 
-    using DIN18599DataModel.DINXMLEnumerations;
-    using DIN18599DataModel.P4GeneralModel;
-    using DIN18599DataModel.P6EmissionModel;
 
     /// <summary>
     /// Container for the option lists of the active cooling system. Like the other enum holders, it
@@ -593,5 +590,36 @@ namespace DIN18599DataModel.DIN18599Enumerations
             H2O_Silikagel_ZA = 3
         }
         #endregion
+
+        /// <summary>
+        /// Older names of ChillerCompression.
+        /// </summary>
+        [ComVisible(true)]
+        public enum ChillerType : short
+        {
+            WaterCooled = (short)ChillerCompression.WaterCooled,
+            AirCooled = (short)ChillerCompression.AirCooled,
+            DRC = (short)ChillerCompression.RoomACSystem,
+            ReversibleChiller = 3,
+        }
+
+        /// <summary>
+        /// Kind of a room air conditioner.
+        /// </summary>
+        [ComVisible(true)]
+        public enum RoomSystemType : short
+        {
+            Compact = 0,
+            CompactPlusRecoolingSolar = 1,
+        }
+
+        /// <summary>
+        /// Older names of ChillerRecooling.
+        /// </summary>
+        [ComVisible(true)]
+        public enum RecoolingType : short
+        {
+            CoolingTower = (short)ChillerRecooling.Evaporation,
+        }
     }
 }

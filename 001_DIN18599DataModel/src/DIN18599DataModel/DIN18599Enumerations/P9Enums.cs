@@ -3,9 +3,6 @@ namespace DIN18599DataModel.DIN18599Enumerations
     using System;
     using System.Runtime.InteropServices;
 
-    using DIN18599DataModel.DINXMLEnumerations;
-    using DIN18599DataModel.P4GeneralModel;
-    using DIN18599DataModel.P6EmissionModel;
 
     /// <summary>
     /// Container for the option lists of photovoltaics, batteries and storage operation. It is

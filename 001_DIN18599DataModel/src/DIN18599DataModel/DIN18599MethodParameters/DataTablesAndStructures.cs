@@ -8,11 +8,9 @@ using System.Xml.Serialization;
 using System.Runtime.Serialization.Formatters.Soap;
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Utilities;
-using DIN18599DataModel.P57CoolingSystems;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.DIN18599PhysicsUtilities;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
-using DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling.P2Structures;
+using static DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling.P2Structures;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 
 namespace DIN18599DataModel.DIN18599MethodParameters

@@ -3,7 +3,6 @@ using System.CodeDom;
 using System.Runtime.InteropServices;
 using BeldeRen;
 using DIN18599DataModel;
-using DIN18599DataModel.DIN18599Material;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;

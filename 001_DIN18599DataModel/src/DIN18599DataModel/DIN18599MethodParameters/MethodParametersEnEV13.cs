@@ -1,6 +1,4 @@
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.KGroupXML;
-using DIN18599DataModel.P1Model;
 using BeldeRen;
 
 namespace DIN18599DataModel.DIN18599MethodParameters;

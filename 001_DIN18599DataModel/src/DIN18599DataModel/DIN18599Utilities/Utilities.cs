@@ -1,7 +1,6 @@
 using System;
 using System.Security.Permissions;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Global;
 using System.Runtime.InteropServices;
 
 namespace DIN18599DataModel.DIN18599Utilities

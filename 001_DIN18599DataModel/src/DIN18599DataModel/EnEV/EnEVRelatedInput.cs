@@ -2,7 +2,7 @@ namespace DIN18599DataModel.EnEV {
 	using System;
 	using System.Runtime.Serialization;
 	using System.Runtime.InteropServices;
-	using DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
+	using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
 	using DIN18599DataModel.EnEV.Supplement2;
 	using DIN18599DataModel.P0GeneralModel;
 

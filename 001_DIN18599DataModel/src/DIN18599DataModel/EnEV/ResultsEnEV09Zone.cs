@@ -4,13 +4,6 @@ using System.Runtime.InteropServices;
 using System.Security;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.EnEVGeometricModel;
-using DIN18599DataModel.P14LightingModel;
-using DIN18599DataModel.P13DomesticHotWaterModel;
-using DIN18599DataModel.P12VentilationModel;
-using DIN18599DataModel.P11HeatingModel;
-using DIN18599DataModel.P6HeatTransferModel;
-using DIN18599DataModel.P5CoolingModel;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.LCA;
 

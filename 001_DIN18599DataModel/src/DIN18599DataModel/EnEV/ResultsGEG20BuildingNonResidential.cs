@@ -1,4 +1,3 @@
-using DIN18599DataModel.Climate;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.EnEV.Supplement2;

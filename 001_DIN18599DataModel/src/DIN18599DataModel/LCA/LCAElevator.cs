@@ -1,7 +1,6 @@
 using System;
 using System.Text;
 using System.Runtime.Serialization;
-using DIN18599LP.util;
 
 using System.Runtime.InteropServices;
 namespace DIN18599DataModel.LCA

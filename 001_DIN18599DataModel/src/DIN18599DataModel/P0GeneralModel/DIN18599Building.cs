@@ -5,7 +5,7 @@ using System.Runtime.Serialization;
 using System.Runtime.InteropServices;
 using System.Reflection;
 
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
 
 namespace DIN18599DataModel.P0GeneralModel
 {

@@ -1,8 +1,8 @@
 using System;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 //
 
 namespace DIN18599DataModel.P0GeneralModel {

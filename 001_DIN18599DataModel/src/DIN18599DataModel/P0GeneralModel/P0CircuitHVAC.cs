@@ -1,6 +1,6 @@
 using System;
 using System.Runtime.Serialization;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
 using DIN18599DataModel.P0GeneralModel.Results;
 namespace DIN18599DataModel.P0GeneralModel
 {

@@ -1,6 +1,6 @@
 using System;
 using System.Runtime.Serialization;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
 using DIN18599DataModel.P0GeneralModel.Results;
 namespace DIN18599DataModel.P0GeneralModel
 {
@@ -99,6 +99,20 @@ namespace DIN18599DataModel.P0GeneralModel
             set
             {
                 m_iReferenceCount = value;
+            }
+        }
+        /// <summary>
+        /// name of the component (the name of P0BaseClass, as the P5..P8 components call it)
+        /// </summary>
+        public string strObjectName
+        {
+            get
+            {
+                return this.m_strName;
+            }
+            set
+            {
+                this.m_strName = value;
             }
         }
         /// <summary>

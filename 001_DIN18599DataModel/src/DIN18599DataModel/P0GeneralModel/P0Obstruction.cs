@@ -61,8 +61,8 @@ namespace DIN18599DataModel.P0GeneralModel
         public P0Obstruction(string pID, string pName)
         {
             // All factors keep their defaults: 0, or 1 for fa_IN_AT and fb_IN_AT.
-            m_sID = pID;
-            m_sName = pName;
+            m_strObjectID = pID;
+            m_strName = pName;
         }
         #region Clone
         /// <summary>

@@ -153,7 +153,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			// This constructor does not chain to a base constructor with arguments, so ID and name
 			// are set directly on the inherited fields.
-			m_strIDN = pID;
+			m_strObjectID = pID;
 			m_strName = pName;
 			m_enumControlShadingDevice = 0;
 		}
@@ -165,7 +165,7 @@ namespace DIN18599DataModel.P0GeneralModel
 			float pfC_TL_Vers_Sa, short piType, short pControlShadingDevice) 
 		{
 			// Every value is taken as given; the transmittance and type are not range-checked.
-			m_strIDN = pID;
+			m_strObjectID = pID;
 			m_strName = pName;
 			m_fC_TL_Vers_Sa = pfC_TL_Vers_Sa;
 			m_iType    = piType;

@@ -1,6 +1,6 @@
 using System;
 using System.Linq;
-using static DIN18599DataModel.DIN18599Enumerations;
+using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 
 namespace DIN18599DataModel.P1Navigator {

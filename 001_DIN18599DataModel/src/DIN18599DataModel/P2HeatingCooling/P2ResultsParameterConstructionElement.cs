@@ -1,5 +1,5 @@
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 using DIN18599DataModel.LCA;
 using DIN18599DataModel.P0GeneralModel;
 using System;

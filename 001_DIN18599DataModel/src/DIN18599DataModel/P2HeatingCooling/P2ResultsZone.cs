@@ -2,6 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using System.Runtime.Serialization;
 using DIN18599DataModel.P0GeneralModel;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 namespace DIN18599DataModel.P2HeatingCooling
 {

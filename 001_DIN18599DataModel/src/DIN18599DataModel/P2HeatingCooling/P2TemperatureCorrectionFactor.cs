@@ -3,7 +3,7 @@ using System.Runtime.InteropServices;
 
 using DIN18599DataModel.P0GeneralModel;
 
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 using DIN18599DataModel.DIN18599Utilities;
 

@@ -76,8 +76,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWDistribution(string pID,string pName, DIN18599Building pParentBuilding)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
-                base.SetParentBuilding (pParentBuilding);
+                base.strName = pName;
+                base.Building = pParentBuilding;
                 // Only the constructor used by NewStorageDistribution applies these defaults; the
                 // public constructors leave the fields at their initialisers.
                 SetDefaults();
@@ -91,7 +91,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             /// This function sets all "user defined" variables to sensible default values.
             private void SetDefaults()
                 {
-                enHeatingDHW=HeatingDHW.DHW;
+                enTypeOfDistribution=HeatingDHW.DHW;
                 sCirculation=0;
                 enumDHWSystemType=0;
                 }
@@ -545,7 +545,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWEmission(string pID,string pName)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
+                base.strName = pName;
                 enumCircuitType = (short)CircuitType.DHW;
                 }
             //***********************
@@ -623,8 +623,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWEmissionComponent(string pID,string pName, DIN18599Building pParentBuilding)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
-                base.SetParentBuilding (pParentBuilding);
+                base.strName = pName;
+                base.Building = pParentBuilding;
                 }
             //***********************
             #endregion
@@ -753,10 +753,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWGenerationUnit(string pID,string pName, DIN18599Building pParentBuilding)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
-                base.SetParentBuilding (pParentBuilding);
+                base.strName = pName;
+                base.Building = pParentBuilding;
 
-                enHeatingDHW = HeatingDHW.DHW;
+                enUnitType = HeatingDHW.DHW;
                 }
             //***********************
             #endregion
@@ -773,7 +773,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
                 // Only electric and heated-storage components are reset here; station, gas flow
                 // heater and heating-linked components keep their values.
-                foreach (P58HeatGeneratorComponent tleh_GEComp in this.m_Components)
+                foreach (P58HeatGeneratorComponent tleh_GEComp in this.m_Generators)
                     {
                     if (tleh_GEComp.enumGenerationType == (short)HeatGeneratorType.Electric)
                         {
@@ -804,12 +804,12 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             //  Elektrospeicher  
             public P58HeatGeneratorComponent NewGeneratorElectric (string pID,string pName)
                 {
-                P58HeatGeneratorComponent tleh_GE = new P58HeatGeneratorComponent (pID, pName, this.m_ParentBuilding);                
+                P58HeatGeneratorComponent tleh_GE = new P58HeatGeneratorComponent (pID, pName, this.m_Building);                
                 // Each new component takes the unit type of this generation unit at creation time;
                 // later changes to the unit are not passed on.
                 tleh_GE.enUnitType =  this.enUnitType;
 
-                this.m_Components.Add (tleh_GE);
+                this.m_Generators.Add (tleh_GE);
 
                 return tleh_GE;
                 }
@@ -819,8 +819,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             //  Elektrospeicher  
             public P8DHWGeneratorHeatedStorageComponent NewGeneratorHeatedStorage (string pID,string pName)
                 {
-                P8DHWGeneratorHeatedStorageComponent tlhs = new P8DHWGeneratorHeatedStorageComponent (pID, pName, this.m_ParentBuilding);
-                this.m_Components.Add (tlhs);
+                P8DHWGeneratorHeatedStorageComponent tlhs = new P8DHWGeneratorHeatedStorageComponent (pID, pName, this.m_Building);
+                this.m_Generators.Add (tlhs);
                 // The storage component is added to the list before its unit type and parent ID
                 // are set; anything reading the list in between sees the values as constructed.
                 tlhs.enUnitType =  this.enUnitType;
@@ -835,8 +835,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             //  Durchlauferhitzer  
             public P8DHWGeneratorStationComponent NewGeneratorStation (string pID,string pName)
                 {
-                P8DHWGeneratorStationComponent tlst = new P8DHWGeneratorStationComponent (pID, pName, this.m_ParentBuilding);
-                this.m_Components.Add (tlst);
+                P8DHWGeneratorStationComponent tlst = new P8DHWGeneratorStationComponent (pID, pName, this.m_Building);
+                this.m_Generators.Add (tlst);
                 tlst.enUnitType =  this.enUnitType;
 
                 return tlst;
@@ -847,8 +847,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             //  Durchlauferhitzer  
             public P8DHWGeneratorGasFlowHeaterComponent NewGeneratorGasFlowHeater (string pID,string pName)
                 {
-                P8DHWGeneratorGasFlowHeaterComponent tlst = new P8DHWGeneratorGasFlowHeaterComponent (pID, pName, this.m_ParentBuilding);
-                this.m_Components.Add (tlst);
+                P8DHWGeneratorGasFlowHeaterComponent tlst = new P8DHWGeneratorGasFlowHeaterComponent (pID, pName, this.m_Building);
+                this.m_Generators.Add (tlst);
                 tlst.enUnitType =  this.enUnitType;
 
                 return tlst;
@@ -859,8 +859,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             //  DHW via Heating  
             public P8DHWGeneratorLinkedToHeating NewGeneratorLinkedToHeating (string pID,string pName)
                 {
-                P8DHWGeneratorLinkedToHeating tlst = new P8DHWGeneratorLinkedToHeating (pID, pName, this.m_ParentBuilding);
-                this.m_Components.Add (tlst);
+                P8DHWGeneratorLinkedToHeating tlst = new P8DHWGeneratorLinkedToHeating (pID, pName, this.m_Building);
+                this.m_Generators.Add (tlst);
                 tlst.enUnitType =  this.enUnitType;
                 tlst.strParentUnitID = this.strObjectID;
 
@@ -872,7 +872,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             //  Verteilung  
             public P8DHWDistribution NewStorageDistribution (string pID,string pName)
                 {
-                P8DHWDistribution tlnd = new P8DHWDistribution (pID, pName, this.m_ParentBuilding);
+                P8DHWDistribution tlnd = new P8DHWDistribution (pID, pName, this.m_Building);
                 this.m_Distributions.Add (tlnd);
 
                 return tlnd;
@@ -1002,7 +1002,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWGeneratorElectric(string pID,string pName)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
+                base.strName = pName;
                 enumGenerationType = (short)HeatGeneratorType.Electric;
                 }
             //***********************
@@ -1089,7 +1089,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWGeneratorGasFlowHeater(string pID,string pName)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
+                base.strName = pName;
                 enumGenerationType = (short)HeatGeneratorType.GasFlowHeater;
                 }
 
@@ -1189,15 +1189,15 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWGeneratorGasFlowHeaterComponent(string pID,string pName, DIN18599Building pParentBuilding)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
+                base.strName = pName;
                 enumGenerationType = (short)HeatGeneratorType.GasFlowHeater;
-                base.SetParentBuilding (pParentBuilding);
+                base.Building = pParentBuilding;
 
                 SetDefaults();
 
                 // The ambient temperature is built after SetParentBuilding so that it receives the
                 // parent building rather than null.
-                this.m_AmbientTemperature = new P0AmbientTemperature (this.m_ParentBuilding, this.strObjectID, false);
+                this.m_AmbientTemperature = new P0AmbientTemperature (this.m_Building, this.strObjectID, false);
                 }
 
 
@@ -1302,7 +1302,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             internal P8DHWGeneratorHeatedStorage(string pID,string pName)
                 {
                 base.strObjectID = pID;
-                base.strObjectName = pName;
+                base.strName = pName;
                 enumGenerationType = (short)HeatGeneratorType.HeatedStorage;
                 }
 

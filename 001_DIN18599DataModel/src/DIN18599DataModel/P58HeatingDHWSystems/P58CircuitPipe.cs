@@ -104,8 +104,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// at time of creation.</param>
 		internal P58CircuitPipe(string strNewObjectID, string strCreatorID)
 		{
-			bed = strNewObjectID;
-			bee = strCreatorID;
+			m_strObjectID = strNewObjectID;
+			m_strName = strCreatorID;
 		}
 
 		/// <summary>

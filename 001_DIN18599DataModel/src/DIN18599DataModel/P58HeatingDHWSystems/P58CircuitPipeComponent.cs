@@ -2,7 +2,7 @@ using System;
 using System.Runtime.InteropServices;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 
 namespace DIN18599DataModel.P58HeatingDHWSystems
 {
@@ -130,13 +130,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// locally registered.</param>
 		internal P58CircuitPipeComponent(string strNewObjectID, string strCreatorID, DIN18599Building oBuilding)
 		{
-			bed = strNewObjectID;
-			bee = strCreatorID;
+			m_strObjectID = strNewObjectID;
+			m_strName = strCreatorID;
 			// The building must be registered before the ambient temperature is built, because
 			// that constructor is handed the member RegisterBuilding sets.
 			RegisterBuilding(oBuilding);
 
-			m_AmbientTemperature = new P0AmbientTemperature(bef, strObjectID, true);
+			m_AmbientTemperature = new P0AmbientTemperature(m_Building, strObjectID, true);
 			// Only this constructor applies SetDefaults. The other constructors keep the field
 			// initializers or the copied or loaded values.
 			SetDefaults();
@@ -252,7 +252,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <param name="oBuilding">Building at which context this object is registered.</param>
 		internal void RegisterBuilding(DIN18599Building oBuilding)
 		{
-			bef = oBuilding;
+			m_Building = oBuilding;
 		}
 		#endregion
 		#region Public Data Access

@@ -127,8 +127,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// at time of creation.</param>
 		internal P58CircuitPump(string strNewObjectID, string strCreatorID)
 		{
-			bed = strNewObjectID;
-			bee = strCreatorID;
+			m_strObjectID = strNewObjectID;
+			m_strName = strCreatorID;
 			// Only this constructor applies SetDefaults. The copy and deserialization constructors
 			// keep the copied or loaded values.
 			SetDefaults();

@@ -121,10 +121,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		internal P58HeatGeneratorBoiler(string pAttribute, string pDescription)
 		{
 			// your attribute here:
-			this.bed = pAttribute;
+			this.m_strObjectID = pAttribute;
 
 			// your description here:
-			this.bee = pDescription;
+			this.m_strName = pDescription;
 
 			// initial values
 			this.enumGenerationType = 0;

@@ -207,14 +207,14 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		internal P58HeatGeneratorBoilerComponent(string pObjectID, string pObjectName, DIN18599Building pBuilding) : base()
 		{
 			m_strObjectID = pObjectID;
-			m_strObjectName = pObjectName;
-			enumGenerationType = EN_GenerationType.en_Boiler;
-			SetParentNodesDown(pBuilding);
+			m_strName = pObjectName;
+			enGenerationType = DIN18599Enumerations.P58Enums.HgHeatGenerationType.Boiler;
+			SetBuilding(pBuilding);
 
-            // Initialize runs after SetParentNodesDown, so SetDefaults sees the parent links.
+            // Initialize runs after SetBuilding, so SetDefaults sees the parent links.
             Initialize();
-			// This reads m_BuildingParent, so it must stay after SetParentNodesDown.
-			m_sAmbientTemperatureThermalZone = new P0AmbientTemperature(m_BuildingParent, strObjectID, false);
+			// This reads m_Building, so it must stay after SetBuilding.
+			m_AmbientTemperature = new P0AmbientTemperature(m_Building, strObjectID, false);
 		}
 
         private void Initialize()
@@ -1060,7 +1060,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		internal P58HeatGeneratorBoilerEfficiencyMeasurement(string pObjectID, string pObjectName, DIN18599Building pBuilding) : base()
 		{
 			m_strObjectID = pObjectID;
-			m_strObjectName = pObjectName;
+			m_strName = pObjectName;
 			Initialize();
 		}
 

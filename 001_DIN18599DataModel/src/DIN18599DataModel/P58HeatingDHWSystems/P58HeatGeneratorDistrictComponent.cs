@@ -96,17 +96,17 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         internal P58HeatGeneratorDistrictComponent(string strParentObjectID, string strParentObjectType, 
                                                     DIN18599Building pBui)
         {
-			m_strParentObjectID = strParentObjectID;
-			m_strParentObjectType = strParentObjectType;
+			m_strObjectID = strParentObjectID;
+			m_strName = strParentObjectType;
 
 			// Set before ResetValues so defaults apply to a district-station generator.
-			enumGenerationType = ENUM_GENERATIONTYPE.Netzstation;
+			enGenerationType = DIN18599Enumerations.P58Enums.HgHeatGenerationType.DistrictHeating;
 			Building = pBui;
 			
 			ResetValues();
 
-			// Needs Building assigned first, since the location comes from its building data.
-			sx = new P0AmbientTemperature(Building.BuildingData.enumLocation, strObjectID, false);
+			// Needs Building assigned first, since the ambient temperature is built for it.
+			m_AmbientTemperature = new P0AmbientTemperature(Building, strObjectID, false);
         }
 
         #endregion

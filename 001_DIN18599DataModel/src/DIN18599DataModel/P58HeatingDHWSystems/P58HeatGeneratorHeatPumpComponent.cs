@@ -367,20 +367,20 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <remarks></remarks>
 		internal P58HeatGeneratorHeatPumpComponent(string pstrName, string pstrSizeComment, DIN18599Building pInsitingBuilding, string pParentUnitID)
 		{
-			// Name and size comment are set before Init. Init receives the building used by the
+			// ID and name are set before SetBuilding, which receives the building used by the
 			// following steps.
-			Name = pstrName;
-			SizeComment = pstrSizeComment;
+			m_strObjectID = pstrName;
+			m_strName = pstrSizeComment;
 			this.enumGenerationType = 5;
 			m_strParentUnitID = pParentUnitID;
-			// Init must run before the two ambient temperatures below, because they take
-			// theParentBuilding and strObjectID.
-			Init(pInsitingBuilding);
+			// SetBuilding must run before the two ambient temperatures below, because they take
+			// m_Building and strObjectID.
+			SetBuilding(pInsitingBuilding);
 			SetDefaults();
-			m_AmbientTemperatureForIntermittentReductionTime = new P0AmbientTemperature(theParentBuilding, strObjectID, false);
+			m_AmbientTemperature = new P0AmbientTemperature(m_Building, strObjectID, false);
 			// The third argument differs from the line above: true here for the air source, false
 			// for intermittent reduction.
-			m_AirSourceTemperature = new P0AmbientTemperature(theParentBuilding, strObjectID, true);
+			m_AirSourceTemperature = new P0AmbientTemperature(m_Building, strObjectID, true);
 			// fn is sized from fsn_bin after SetDefaults, so a bin count set there is honored.
 			fn = new P58ResultsHeatPumpPerBin[fsn_bin];
 			for (short i = 0; i < fn.Length; i++)
@@ -469,7 +469,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			// The linked generator is reset only when it is a heat pump. The cast would fail for
 			// other types.
 			if (strGeneratorID != null && Generator != null)
-				switch (this.enumHeatGenerationType)
+				switch (this.enGenerationType)
 				{
 					case P58Enums.HgHeatGenerationType.HeatPump:
 						{
@@ -534,7 +534,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				this.fn[i].AddUp();
 			// As in Reset, the generator is totalled only for the heat pump type.
 			if (strGeneratorID != null && Generator != null)
-				switch (this.enumHeatGenerationType)
+				switch (this.enGenerationType)
 				{
 					case P58Enums.HgHeatGenerationType.HeatPump:
 						{
@@ -658,7 +658,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			get
 			{
 				P58StorageComponent LinkedStorageHeating = default(P58StorageComponent);
-				LinkedStorageHeating = theParentBuilding.GetUnitHeating(m_strParentUnitID).GetStorage(m_strLinkedStorageHeatingID);
+				LinkedStorageHeating = m_Building.GetUnitHeating(m_strParentUnitID).GetStorage(m_strLinkedStorageHeatingID);
 				return LinkedStorageHeating;
 			}
 			set
@@ -723,7 +723,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 					m_strLinkedStorageDHWID = value;
 					// The owning DHW unit is found by searching every DHW unit's storages. If IDs
 					// repeat, the last match wins. Without a match, the previous unit ID is kept.
-					foreach (P58GenerationUnit kvPair in theParentBuilding.UnitDHW.Values)
+					foreach (P58GenerationUnit kvPair in m_Building.UnitDHW.Values)
 					{
 						foreach (P58StorageComponent _Store in kvPair.Storage)
 						{
@@ -763,7 +763,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				if (m_strLinkedStorageDHWID == "")
 					return null;
 
-				LinkedStorageDHW = theParentBuilding.GetUnitDHW(m_strLinkedDHWUnitID).GetStorage(m_strLinkedStorageDHWID);
+				LinkedStorageDHW = m_Building.GetUnitDHW(m_strLinkedDHWUnitID).GetStorage(m_strLinkedStorageDHWID);
 				return LinkedStorageDHW;
 			}
 			set
@@ -792,7 +792,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				else
 				{
 					m_strLinkedStorageDHWID = value.strObjectID;
-					foreach (P58GenerationUnit kvPair in theParentBuilding.UnitDHW.Values)
+					foreach (P58GenerationUnit kvPair in m_Building.UnitDHW.Values)
 					{
 						foreach (P58StorageComponent _Store in kvPair.Storage)
 						{

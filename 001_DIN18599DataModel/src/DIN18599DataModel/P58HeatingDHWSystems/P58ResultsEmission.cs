@@ -108,11 +108,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             // hold.
             if (_ > 0.0F)
             {
-                kb = _ + rad + im + hydr + roomaut;
+                fValue = _ + rad + im + hydr + roomaut;
             }
             else
             {
-                kb = str + ctr + emb + rad + im + hydr + roomaut;
+                fValue = str + ctr + emb + rad + im + hydr + roomaut;
             }
         }
 

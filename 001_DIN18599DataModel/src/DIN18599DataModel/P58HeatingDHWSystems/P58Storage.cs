@@ -84,8 +84,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// </summary>
 		internal P58Storage(string  pid, string  pstrObjectID)
 		{
-			bed					= pid;
-			bee			=pstrObjectID;
+			m_strObjectID					= pid;
+			m_strName			=pstrObjectID;
 			Initialize();
 		}
 		/// <summary>
@@ -101,10 +101,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		}
 		private void Initialize()
 		{
-			enumDHWStorageType			= (short)EHeatingDhwStorageTypes.DHWhydraulicIntegrated;
-			if( enumDHWStorageType == (short)EHeatingDhwStorageTypes.DHWelectricIntegrated )
+			enumDHWStorageType			= (short)P58Enums.HsDHWStorageType.IndirectHeated;
+			if( enumDHWStorageType == (short)P58Enums.HsDHWStorageType.ElectricHeated )
 			{
-				enumDHWElectricStorageType	= (short)EElectricStorageType.NoElectricStratification;
+				enumDHWElectricStorageType	= (short)P58Enums.HsDHWElectricStorageType.NightStorage;
 			}
 			// Default build year used when a storage is created in code.
 			sAgeStorage					= 1990;

@@ -127,16 +127,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		
 		}
 		/// <summary>
-		/// SetBuilding must run first, because the ambient temperature is built from bef. Only this
+		/// SetBuilding must run first, because the ambient temperature is built from m_Building. Only this
 		/// constructor creates m_AmbientTemperature, and Reset and AddUp use it without checking
 		/// for null.
 		/// </summary>
 		internal P58StorageComponent (string  pstrName, string  pstrObjectID,DIN18599Building World)
 		{
-			bed					= pstrName;
-			bee			=pstrObjectID;
+			m_strObjectID					= pstrName;
+			m_strName			=pstrObjectID;
 			SetBuilding(World);
-			m_AmbientTemperature			= new DIN18599DataModel.P0GeneralModel.P0AmbientTemperature(bef, strObjectID, false);
+			m_AmbientTemperature			= new DIN18599DataModel.P0GeneralModel.P0AmbientTemperature(m_Building, strObjectID, false);
 			Initialize();
 		}
 		/// <summary>
@@ -151,7 +151,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		}
 		private void Initialize()
 		{
-			m_enumPositioningType	= Convert.ToInt16(EAngle3.Below);
+			m_enumPositioningType	= (short)P58Enums.PositioningTypeDHW.ColderRoom_Basement;
 		}
 		/// <summary>
 		/// Clears the calculated values only. fV_s_max, ftheta_w_m and the input values stay as
@@ -185,7 +185,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		}
 		internal void SetBuilding(DIN18599Building World)
 		{
-			bef=World;
+			m_Building=World;
 		}
 		#endregion
 		#region section of get/set
@@ -467,10 +467,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			// The version is set to the current one so that a re-save writes all keys.
 			ObjectVersionInCurrentProgram	= 40099;
 			// Before 40099 the unit type was not stored on its own, so it is taken from the base
-			// member bfm that was loaded earlier.
+			// member m_sType that was loaded earlier.
 			if(version<40099)
 			{
-				m_enUnitType=(P58Enums.HeatingDHW)bfm;
+				m_enUnitType=(P58Enums.HeatingDHW)m_sType;
 			}
 			else
 			{

@@ -80,10 +80,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
             // Every element of this collection must be a P5HeatEmissionComponent, otherwise the
             // foreach cast throws InvalidCastException.
-            foreach (P5HeatEmissionComponent p5EmissionComponent in dt)
+            foreach (P5HeatEmissionComponent p5EmissionComponent in m_Emissions)
                 p5EmissionComponent.Reset();
 
-            foreach (P5HeatDistribution hd in du)
+            foreach (P5HeatDistribution hd in m_Distributions)
                 hd.Reset();
         }
 
@@ -103,8 +103,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         public P5HeatDistribution NewDistribution(string pID, string pName)
         {
-            P5HeatDistribution p5HeatDistribution = new P5HeatDistribution(pID, pName, bef);
-            du.Add(p5HeatDistribution);
+            P5HeatDistribution p5HeatDistribution = new P5HeatDistribution(pID, pName, m_Building);
+            m_Distributions.Add(p5HeatDistribution);
             return (p5HeatDistribution);
         }
 
@@ -114,7 +114,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         public P5HeatDistribution GetDistribution(string pID)
         {
-            foreach (P5HeatDistribution hd in du)
+            foreach (P5HeatDistribution hd in m_Distributions)
             {
                 if (hd.strObjectID.Equals(pID))
                 {

@@ -1,6 +1,6 @@
 using System;
 using System.Runtime.InteropServices;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.P0GeneralModel;
 
 namespace DIN18599DataModel.P58HeatingDHWSystems

@@ -1,7 +1,7 @@
 using System;
 using System.Runtime.InteropServices;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.P0GeneralModel;
 
 namespace DIN18599DataModel.P58HeatingDHWSystems
@@ -87,9 +87,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         internal P5HeatDistribution(string pID, string pName, DIN18599Building pBuilding)
         {
-            bed = pID;
-            bee = pName;
-            b(pBuilding);
+            m_strObjectID = pID;
+            m_strName = pName;
+            m_Building = pBuilding;
             enTypeOfDistribution = HeatingDHW.Heating;
         }
         /// <summary>

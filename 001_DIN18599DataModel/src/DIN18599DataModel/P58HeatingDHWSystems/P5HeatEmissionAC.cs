@@ -51,10 +51,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         internal P5HeatEmissionAC(string pID, string pName)
         {
-            bed = pID;
-            bee = pName;
-            lg = DIN18599Enumerations.P58Enums.HceEmissionType.ACSystem;
-            gk = DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
+            m_strObjectID = pID;
+            m_strName = pName;
+            m_enHceEmissionType = DIN18599Enumerations.P58Enums.HceEmissionType.ACSystem;
+            m_enCircuitType = DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
         }
 
         protected P5HeatEmissionAC(System.Runtime.Serialization.SerializationInfo data,

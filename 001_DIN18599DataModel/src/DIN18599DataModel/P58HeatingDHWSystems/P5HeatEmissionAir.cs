@@ -59,10 +59,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         internal P5HeatEmissionAir(string pID, string pName)
         {
-            bed = pID;
-            bee = pName;
-            lg = DIN18599Enumerations.P58Enums.HceEmissionType.AirHeating;
-            gk = DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
+            m_strObjectID = pID;
+            m_strName = pName;
+            m_enHceEmissionType = DIN18599Enumerations.P58Enums.HceEmissionType.AirHeating;
+            m_enCircuitType = DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
             m_enumHeaterType = 0;
             m_enumControlVariable = 0;
             m_enumPerformance = 0;

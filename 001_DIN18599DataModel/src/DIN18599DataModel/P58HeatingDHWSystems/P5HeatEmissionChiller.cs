@@ -53,10 +53,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         internal P5HeatEmissionChiller(string pID, string pName)
         {
-            bed = pID;
-            bee = pName;
-            lg = DIN18599Enumerations.P58Enums.HceEmissionType.Chiller;
-            gk = DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
+            m_strObjectID = pID;
+            m_strName = pName;
+            m_enHceEmissionType = DIN18599Enumerations.P58Enums.HceEmissionType.Chiller;
+            m_enCircuitType = DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
         }
 
         // Konstruktor beim Laden

@@ -5,8 +5,6 @@ using System.Runtime.Serialization.Formatters.Binary;
 using System.Runtime.InteropServices;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P5Distribution;
-using DIN18599DataModel.P5HeatingDHW;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.DIN18599Enumerations;
 
@@ -83,7 +81,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         internal P5HeatEmissionNonEnergetic(string pID, string pName)
         {
             m_strObjectID = pID;
-            m_strObjectName = pName;
+            m_strName = pName;
             enHceEmissionType = P58Enums.HceEmissionType.NonEnergetic;
             enCircuitType = P0Enums.CircuitType.HeatWater;
         }

@@ -5,7 +5,6 @@ using System.Runtime.Serialization.Formatters.Binary;
 using System.Runtime.InteropServices;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P5HeatingDHW;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.DIN18599Enumerations;
 
@@ -91,7 +90,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         internal P5HeatEmissionWaterPanel(string pID, string pName)
         {
             m_strObjectID = pID;
-            m_strObjectName = pName;
+            m_strName = pName;
             enHceEmissionType = P58Enums.HceEmissionType.PanelHeating;
             enCircuitType = P0Enums.CircuitType.HeatWater;
             SetDefaultValues();

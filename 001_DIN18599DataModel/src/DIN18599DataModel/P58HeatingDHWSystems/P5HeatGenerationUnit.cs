@@ -7,7 +7,6 @@ using System.Runtime.Serialization.Formatters.Binary;
 using System.Runtime.InteropServices;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P5HeatingDHW;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.DIN18599Enumerations;
 
@@ -23,6 +22,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     {
         //serialization version number of this class
         private int m_SerVersionP5HeatGenerationUnit = 10902;
+
+        /// <summary>
+        /// Older names of P58Enums.HgHeatGenerationType, the numbering of enumGenerationType.
+        /// </summary>
+        [ComVisible(true)]
+        public enum GenerationType : short
+        {
+            DecentralHeatingDevice = (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.DecentralFuelSystem,
+            ElectricHeating = (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.ElectricHeating,
+        }
 
         /// <summary>
         /// Monthly values, operating data, final energy and ratios start as new objects, so a new
@@ -143,9 +152,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         internal P5HeatGenerationUnit(string pID, string pName, DIN18599Building pParentBuilding)
         {
             m_strObjectID = pID;
-            m_strObjectName = pName;
-            SetReferencesToParentBuilding(pParentBuilding);           
-            enUsage = P58Enums.HeatingDHW.Heating;
+            m_strName = pName;
+            m_Building = pParentBuilding;           
+            enUnitType = P58Enums.HeatingDHW.Heating;
         }
 
         /// <summary>

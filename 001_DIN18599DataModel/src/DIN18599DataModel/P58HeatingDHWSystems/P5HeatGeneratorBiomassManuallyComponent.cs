@@ -132,15 +132,14 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
 		internal P5HeatGeneratorBiomassManuallyComponent(string pCode18599, string pShortID, DIN18599Building pBuilding)
 		{
-			strCode = pCode18599;
-			strShortID = pShortID;
+			m_strObjectID = pCode18599;
+			m_strName = pShortID;
 			// Generation type 2 is shared with P5HeatGeneratorBiomassManuallyLoaded, so the type
 			// number alone does not tell the two apart.
 			enumGenerationType = 2;
 
-			// Defaults are loaded first and SetDefaults runs after them, so values set by
-			// SetDefaults win over those from InitDefaultParameter.
-			InitDefaultParameter(pBuilding);
+			// The building is set first, so SetDefaults and the ambient temperature below see it.
+			SetBuilding(pBuilding);
 
 			SetDefaults();
             m_bConstantTemperatureBoilerWithBlender = false;

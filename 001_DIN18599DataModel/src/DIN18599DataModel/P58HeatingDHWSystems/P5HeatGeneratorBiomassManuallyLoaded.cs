@@ -78,8 +78,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
         internal P5HeatGeneratorBiomassManuallyLoaded(string pCode18599, string pShortID)
 		{
-			strCode = pCode18599;
-			strShortID = pShortID;
+			m_strObjectID = pCode18599;
+			m_strName = pShortID;
 			// Type 2 is the same number that P5HeatGeneratorBiomassManuallyComponent uses.
 			enumGenerationType = 2;
 

@@ -4,7 +4,7 @@ using System.Xml.Serialization;
 
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.LCA;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.P6ResidentialVentilation;
 namespace DIN18599DataModel.P58HeatingDHWSystems
 {
@@ -262,6 +262,15 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             this.m_bGeneratorIsNewDeterminedByAge = pExistingObject.m_bGeneratorIsNewDeterminedByAge;
         }
 
+        /// <summary>
+        /// Releases the links of this generator that SetCommonValuesToZero does not release itself;
+        /// here the link to the DHW unit it heats. Generators with storage links override it.
+        /// </summary>
+        internal virtual void SetObjectValuesToZero()
+        {
+            m_strLinkedDHWUnitID = "";
+        }
+
         internal void SetCommonValuesToZero()
         {
             // Going through the Generator setter with null releases this component's reference on
@@ -273,7 +282,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
             // Each case casts this object to the subclass matching GenerationType; the cast throws
             // InvalidCastException if the stored type does not match the actual runtime class.
-            switch (GenerationType)
+            switch (enGenerationType)
             {
                 case HgHeatGenerationType.HallHeatingDecentral:
                     P58HeatGeneratorHallHeatingComponent thelHallHeatingGeneratorComponent =
@@ -343,12 +352,12 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 #endregion Cloning
         internal P58HeatGeneratorComponent(string strObjectIDIn, string strNameIn, DIN18599Building theBuilding)
         {
-            ObjectID = strObjectIDIn;
-            Name = strNameIn;
+            m_strObjectID = strObjectIDIn;
+            m_strName = strNameIn;
             SetBuilding(theBuilding);
             // The ambient temperature needs the building, so SetBuilding must run before it is
             // created.
-            m_AmbientTemperature = new P0AmbientTemperature(m_theBuilding, this.strObjectID, false);
+            m_AmbientTemperature = new P0AmbientTemperature(m_Building, this.strObjectID, false);
         }
 
 #region Public Methodes
@@ -436,7 +445,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// </summary>
         internal void SetBuilding(DIN18599Building theBuilding)
         {
-            m_theBuilding = theBuilding;
+            m_Building = theBuilding;
         }
 
         #endregion Public Methodes
@@ -941,11 +950,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             }
         
 			// Before version 49971 the unit type was not stored for this class and is taken from
-			// the base field m_nType, and the generation type was written as a short rather than
+			// the base field m_sType, and the generation type was written as a short rather than
 			// as the enum.
 			if(SerVersionP58HeatGeneratorComponent < 49971)
 			{
-				m_enumUnitType= (HeatingDHW) m_nType; // factually only one time used!!!!
+				m_enumUnitType= (HeatingDHW) m_sType; // factually only one time used!!!!
 				m_enumGenerationType=(HgHeatGenerationType)info.GetInt16("m_enumGenerationType");
 			}
 			else
@@ -1099,8 +1108,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
         internal P58HeatGeneratorDistrict(string strObjectIDIn, string strNameIn):base()
         {
-            ObjectID = strObjectIDIn;
-            Name = strNameIn;
+            m_strObjectID = strObjectIDIn;
+            m_strName = strNameIn;
 			// The generation type is set before SetDefaults, so a component linked to this
 			// generator takes DistrictHeating as its generation type.
 			enumGenerationType=(short)HgHeatGenerationType.DistrictHeating;

@@ -55,8 +55,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		
 		internal P5HeatGeneratorElectric(string pCode18599, string pShortID)
 		{
-			strCode = pCode18599;
-			strShortID = pShortID;
+			m_strObjectID = pCode18599;
+			m_strName = pShortID;
             // Generation type 4 marks the electric generator.
             enumGenerationType = 4;
 			InitDefaultParameter();

@@ -85,8 +85,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		
 		internal P5HeatGeneratorFuelDecentral(string pCode18599, string pShortID)
 		{
-			strCode = pCode18599;
-			strShortID = pShortID;
+			m_strObjectID = pCode18599;
+			m_strName = pShortID;
             // Generation type 3; this constructor does not call InitDefaultParameter, so the type
             // enum stays 0.
             enumGenerationType = 3;

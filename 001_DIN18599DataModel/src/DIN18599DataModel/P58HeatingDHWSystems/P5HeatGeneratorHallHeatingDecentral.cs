@@ -74,8 +74,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
 		internal P5HeatGeneratorHallHeatingDecentral(string pCode18599, string pShortID)
 		{
-			strCode = pCode18599;
-			strShortID = pShortID;
+			m_strObjectID = pCode18599;
+			m_strName = pShortID;
             // Generation type 11 marks the decentral hall heating.
             enumGenerationType = 11;
 

@@ -82,9 +82,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     /// </summary>
     internal P5HeatWaterCircuit(string pID, string pName, DIN18599Building pBuilding)
     {
-      this.strID = pID;
+      this.strObjectID = pID;
       this.strName = pName; 
-      this.InitClassOrigin(pBuilding);
+      this.m_Building = pBuilding;
       // The circuit type is fixed per class and is the only thing separating this constructor from
       // the other circuit classes' constructors.
       this.enCircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWater;
@@ -96,16 +96,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     {
       // The component shares this circuit's building reference, so this circuit must have been
       // created with a building first.
-      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_BuildingRef);
+      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_Building);
       // The component gets the same circuit type as its parent. Code that reads the component's
       // type sees which kind of circuit created it.
       emission.enCircuitType     = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWater;
       // The parent link is the circuit's ID at call time. Changing strID later does not update
       // components created earlier.
-      emission.strParentID       = this.strID;
+      emission.strParentID       = this.strObjectID;
       // The ID is not checked for duplicates. Calling twice with the same pID adds two separate
       // components to the list.
-      this.actualEmissionList.Add(emission);
+      this.m_Emissions.Add(emission);
       return emission;
     }
 
@@ -224,9 +224,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     /// </summary>
     internal P5HeatWaterForACCircuit(string pID, string pName, DIN18599Building pBuilding)
     {
-      this.strID = pID;
+      this.strObjectID = pID;
       this.strName = pName; 
-      this.InitClassOrigin(pBuilding);
+      this.m_Building = pBuilding;
       // The type HeatWaterForAC is fixed here and copied to every emission component this circuit
       // creates.
       this.enCircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
@@ -236,12 +236,12 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
     public P5HeatEmissionComponent NewEmissionHeatWaterAC(string pID, string pName)
     {
-      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_BuildingRef);
+      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_Building);
       // This must match the parent circuit's type, which the constructor set to HeatWaterForAC.
       emission.enCircuitType     = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForAC;
       // The parent link is the circuit's current ID. No duplicate check is made on pID.
-      emission.strParentID       = this.strID;
-      this.actualEmissionList.Add(emission);
+      emission.strParentID       = this.strObjectID;
+      this.m_Emissions.Add(emission);
       return emission;
     }
 
@@ -337,9 +337,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     /// </summary>
     internal P5HeatWaterForChillerCircuit(string pID, string pName, DIN18599Building pBuilding)
     {
-      this.strID = pID;
+      this.strObjectID = pID;
       this.strName = pName; 
-      this.InitClassOrigin(pBuilding);
+      this.m_Building = pBuilding;
       // The type HeatWaterForChiller is fixed here and copied to every emission component this
       // circuit creates.
       this.enCircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForChiller;
@@ -349,12 +349,12 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
     public P5HeatEmissionComponent NewEmissionHeatWaterChiller(string pID, string pName)
     {
-      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_BuildingRef);
+      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_Building);
       // This must match the parent circuit's type, which the constructor set to
       // HeatWaterForChiller.
       emission.enCircuitType     = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForChiller;
-      emission.strParentID       = this.strID;
-      this.actualEmissionList.Add(emission);
+      emission.strParentID       = this.strObjectID;
+      this.m_Emissions.Add(emission);
       return emission;
     }
 
@@ -455,9 +455,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     /// </summary>
     internal P5HeatWaterForRVCircuit(string pID, string pName, DIN18599Building pBuilding)
     {
-      this.strID = pID;
+      this.strObjectID = pID;
       this.strName = pName; 
-      this.InitClassOrigin(pBuilding);
+      this.m_Building = pBuilding;
       // The type HeatWaterForRV is fixed here and copied to every emission component this circuit
       // creates.
       this.enCircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForRV;
@@ -467,11 +467,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
     public P5HeatEmissionComponent NewEmissionHeatWaterRV(string pID, string pName)
     {
-      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_BuildingRef);
+      P5HeatEmissionComponent emission = new P5HeatEmissionComponent(pID, pName, this.m_Building);
       // This must match the parent circuit's type, which the constructor set to HeatWaterForRV.
       emission.enCircuitType     = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWaterForRV;
-      emission.strParentID       = this.strID;
-      this.actualEmissionList.Add(emission);
+      emission.strParentID       = this.strObjectID;
+      this.m_Emissions.Add(emission);
       return emission;
     }
 
@@ -646,9 +646,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     public bool bHeatPump
     { get { return m_bHeatPump; } set { m_bHeatPump = value; } }
     /// <summary>
-    /// This property is named Chp but reads and writes m_bCHP.
+    /// Reads and writes m_bCHP.
     /// </summary>
-    public bool Chp
+    public bool bCHP
     { get { return m_bCHP; } set { m_bCHP = value; } }
     /// <summary>
     /// Tiefste Vorlauftemperatur der Erzeuger zur Belegung der Einflussfaktoren
@@ -707,9 +707,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
       set { m_ftheta_h_ac_RL = value; }
     }
     /// <summary>
-    /// The public name PumpFactor maps to the field m_ff_d_PM.
+    /// Pump management factor, field m_ff_d_PM.
     /// </summary>
-    public float PumpFactor
+    public float ff_d_PM
     {
       get { return m_ff_d_PM; }
       set { m_ff_d_PM = value; }

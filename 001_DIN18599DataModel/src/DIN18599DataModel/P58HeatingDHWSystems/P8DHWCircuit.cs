@@ -95,11 +95,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		internal P8DHWCircuit(string pID, string pName, DIN18599Building pOwner) : base()
 		{
 			// These protected base fields are set directly. SetNodeOwner must run before any
-			// NewEmissionDHW or NewDistribution call, because those pass _MyOwner to the new
+			// NewEmissionDHW or NewDistribution call, because those pass m_Building to the new
 			// components.
 			m_strObjectID = pID;
-			m_strObjectName = pName;
-			SetNodeOwner(pOwner);
+			m_strName = pName;
+			m_Building = pOwner;
 			enCircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.DHW;
 		}
 		#endregion
@@ -129,7 +129,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <returns>pointer to the newly created component</returns>
 		public P8DHWEmissionComponent NewEmissionDHW(string pID, string pName)
 		{
-			P8DHWEmissionComponent _E = new P8DHWEmissionComponent(pID, pName, _MyOwner);
+			P8DHWEmissionComponent _E = new P8DHWEmissionComponent(pID, pName, m_Building);
 			// The circuit type is set after construction so the tap matches this DHW circuit.
 			_E.enCircuitType = DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.DHW;
 			m_Emissions.Add(_E);
@@ -144,7 +144,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <returns>pointer to the newly created distribution</returns>
 		public P8DHWDistribution NewDistribution(string pID, string pName)
 		{
-			P8DHWDistribution _pimpDHWD = new P8DHWDistribution(pID, pName, _MyOwner);
+			P8DHWDistribution _pimpDHWD = new P8DHWDistribution(pID, pName, m_Building);
 			m_Distributions.Add(_pimpDHWD);
 			return _pimpDHWD;
 		}

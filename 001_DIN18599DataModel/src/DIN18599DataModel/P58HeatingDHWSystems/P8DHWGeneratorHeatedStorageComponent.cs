@@ -5,9 +5,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     using System.Runtime.Serialization;
     using System.Xml.Serialization;
     using DIN18599DataModel.DIN18599Enumerations;
-    using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+    using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
     using DIN18599DataModel.P0GeneralModel;
-    using DIN18599DataModel.ProjectStandard;
 
     /// <summary>
     /// Domestic hot water generator of storage type. It links to one storage of its parent DHW unit
@@ -92,24 +91,24 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                                                         DIN18599Building pBuilding)
             : base()
         {
-            m_strKey = strKey;
-            m_strObjectID = strObjectID;
+            m_strObjectID = strKey;
+            m_strName = strObjectID;
             // Storage type is set here only. Copies and deserialized objects take it from the base
             // class.
-            enumGenerationType = EN18599_HeatGenerationType.Storage;
+            enGenerationType = DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWHeatedStorage;
 
-            // The building must be set before Initialize and before ep_sys, because both use it.
+            // The building must be set before Initialize and before m_AmbientTemperature, because both use it.
             SetBuilding(pBuilding);
             Initialize();
 
-            ep_sys = new P0AmbientTemperature(m_ptrB, m_strObjectID, false);
+            m_AmbientTemperature = new P0AmbientTemperature(m_Building, m_strObjectID, false);
         }
 
         /// <summary>
         /// Drops the link through the LinkedStorage setter, so the storage's reference count is
         /// lowered once. Nothing happens when the ID is empty or the storage no longer resolves.
         /// </summary>
-        internal void FixDependencies()
+        internal override void SetObjectValuesToZero()
         {
             if ((m_strLinkedStorageID != null && m_strLinkedStorageID != string.Empty) && LinkedStorage != null)
                 LinkedStorage = null;

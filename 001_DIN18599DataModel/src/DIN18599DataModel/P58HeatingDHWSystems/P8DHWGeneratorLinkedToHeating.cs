@@ -1,3 +1,4 @@
+using DIN18599DataModel.P0GeneralModel;
 namespace DIN18599DataModel.P58HeatingDHWSystems
 {
     using System;
@@ -5,8 +6,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     using System.Runtime.Serialization;
     using System.Xml.Serialization;
     using DIN18599DataModel.DIN18599Enumerations;
-    using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-    using DIN18599DataModel.ProjectStandard;
+    using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 
     /// <summary>
     /// DHW generator coupled to a space-heating generator. It refers to a generator in a heating
@@ -86,21 +86,21 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                                                 DIN18599Building pBuilding)
             : base()
         {
-            m_strKey = strKey;
-            m_strObjectID = strObjectID;
+            m_strObjectID = strKey;
+            m_strName = strObjectID;
             // Coupled type is set here only.
-            enumGenerationType = EN18599_HeatGenerationType.BivalentlySupported;
+            enGenerationType = DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWLinkedToHeating;
 
             SetBuilding(pBuilding);
 
-            ep_sys = new P0AmbientTemperature(m_ptrB, m_strObjectID, false);
+            m_AmbientTemperature = new P0AmbientTemperature(m_Building, m_strObjectID, false);
         }
 
         /// <summary>
         /// Releases the link through the LinkedGenerator setter, which lowers the counts on both
         /// the unit and the generator.
         /// </summary>
-        internal void FixDependencies()
+        internal override void SetObjectValuesToZero()
         {
             if ((m_strLinkedGeneratorID != null && m_strLinkedGeneratorID != string.Empty) && LinkedGenerator != null)
                 LinkedGenerator = null;
@@ -147,7 +147,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
                 // Every heating unit is searched for a generator with this ID. If several match,
                 // the last one wins. If none match, m_strLinkedUnitID keeps its previous value.
-                foreach (P58GenerationUnit u2 in m_ptrB.UnitHeating.Values)
+                foreach (P58GenerationUnit u2 in m_Building.UnitHeating.Values)
                 {
                     foreach (P58HeatGeneratorComponent e2 in u2.Generators)
                     {
@@ -166,9 +166,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 // The generator found must be a P58HeatGeneratorBoilerComponent, or the cast
                 // throws. It gets a back link to this DHW unit and key, and this generator takes
                 // the boiler's energy source.
-                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_ptrB.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
+                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
                 r.strLinkedUnitDHWID = m_strParentUnitID;
-                r.strLinkedGeneratorDHWID = m_strKey;
+                r.strLinkedGeneratorDHWID = m_strObjectID;
 
                 // The field is written directly here, while the LinkedGenerator setter goes
                 // through the strEnergySource property.
@@ -211,7 +211,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
                 m_strLinkedGeneratorID = value.strObjectID;
 
-                foreach (P58GenerationUnit u2 in m_ptrB.UnitHeating.Values)
+                foreach (P58GenerationUnit u2 in m_Building.UnitHeating.Values)
                 {
                     foreach (P58HeatGeneratorComponent e2 in u2.Generators)
                     {
@@ -227,15 +227,15 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 if (p != null)
                     p.iReferenceCount++;
 
-                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_ptrB.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
+                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
                 r.strLinkedUnitDHWID = m_strParentUnitID;
-                r.strLinkedGeneratorDHWID = m_strKey;
+                r.strLinkedGeneratorDHWID = m_strObjectID;
 
                 strEnergySource = r.strEnergySource;
             }
             get
             {
-                return (m_ptrB.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID));
+                return (m_Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID));
             }
         }
 
@@ -259,7 +259,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         {
             get
             {
-                return (m_ptrB.GetUnitHeating(m_strLinkedUnitID));
+                return (m_Building.GetUnitHeating(m_strLinkedUnitID));
             }
         }
 

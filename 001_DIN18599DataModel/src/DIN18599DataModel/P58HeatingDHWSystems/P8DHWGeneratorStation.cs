@@ -4,8 +4,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     using System.Runtime.InteropServices;
     using System.Runtime.Serialization;
     using System.Xml.Serialization;
-    using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-    using DIN18599DataModel.ProjectStandard;
+    using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 
     /// <summary>
     /// DHW transfer station. It holds temperature differences and a flag for an electric backup
@@ -116,10 +115,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         internal P8DHWGeneratorStation(string strKey, string strObjectID)
             : base()
         {
-            m_strKey = strKey;
-            m_strObjectID = strObjectID;
-            // Unlike the other generators, this constructor takes no building and sets no ep_sys.
-            enumGenerationType = EN18599_HeatGenerationType.Station;
+            m_strObjectID = strKey;
+            m_strName = strObjectID;
+            // Unlike the other generators, this constructor takes no building and sets no m_AmbientTemperature.
+            enGenerationType = DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWStation;
         }
 
         #endregion C'tors

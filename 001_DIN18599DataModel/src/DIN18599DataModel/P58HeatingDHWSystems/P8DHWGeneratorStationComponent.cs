@@ -5,9 +5,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     using System.Runtime.Serialization;
     using System.Xml.Serialization;
     using DIN18599DataModel.DIN18599Enumerations;
-    using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+    using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
     using DIN18599DataModel.P0GeneralModel;
-    using DIN18599DataModel.ProjectStandard;
 
     /// <summary>
     /// Station component. It links to a heating unit and a heating water circuit by ID, adjusts
@@ -97,14 +96,14 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                                                         DIN18599Building pBuilding)
             : base()
         {
-            m_strKey = strKey;
-            m_strObjectID = strObjectID;
-            // Station type is set here. The building must be set before Initialize and ep_sys.
-            enumGenerationType = EN18599_HeatGenerationType.Station;
+            m_strObjectID = strKey;
+            m_strName = strObjectID;
+            // Station type is set here. The building must be set before Initialize and m_AmbientTemperature.
+            enGenerationType = DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWStation;
 
             SetBuilding(pBuilding);
             Initialize();
-            ep_sys = new P0AmbientTemperature(m_ptrB, m_strObjectID, false);
+            m_AmbientTemperature = new P0AmbientTemperature(m_Building, m_strObjectID, false);
         }
 
         /// <summary>

@@ -309,19 +309,19 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 												  string										strThisName, 
 												  P0GeneralModel.DIN18599Building	p_refBuilding)
 		{
-			// Used when the building adds a CHP unit. The ID and name are set before SourceT is
-			// created, because SourceT is built with strObjectID.
+			// Used when the building adds a CHP unit. The ID and name are set before the ambient
+			// temperature is created, because it is built with strObjectID.
 			m_strObjectID		= strThisID;
-			m_strObjectName		= strThisName;
+			m_strName		= strThisName;
 			// 6 is the generation type code for this component within P58HeatGeneratorComponent.
 			enumGenerationType	= 6;
-			SetRefBuilding(p_refBuilding);
-			// The building reference must be set before InitialiseValues and SourceT, since
-			// SourceT is built from m_refBuilding.
+			SetBuilding(p_refBuilding);
+			// The building reference must be set before InitialiseValues and the ambient
+			// temperature, since that is built from m_Building.
 			InitialiseValues();
 
 			// false is passed as given; its meaning belongs to P0AmbientTemperature.
-			SourceT = new P0GeneralModel.P0AmbientTemperature(m_refBuilding, 
+			m_AmbientTemperature = new P0GeneralModel.P0AmbientTemperature(m_Building, 
 															  strObjectID, 
 															  false);
 		}	// P9CombinedHeatPowerGeneration()

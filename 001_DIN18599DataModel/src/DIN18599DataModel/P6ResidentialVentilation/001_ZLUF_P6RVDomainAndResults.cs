@@ -1,4 +1,4 @@
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 using DIN18599DataModel.P0GeneralModel;
 using System;
 using System.Linq;

@@ -6,7 +6,7 @@ using System.Runtime.Serialization;
 using System.Xml.Serialization;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 
 namespace DIN18599DataModel.P7Cooling
 {

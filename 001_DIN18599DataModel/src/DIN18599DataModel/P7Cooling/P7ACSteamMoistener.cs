@@ -9,10 +9,8 @@ using System.Runtime.Serialization.Formatters.Binary;
 using System.Runtime.Serialization.Formatters.Soap; 
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.DataModelObjects;
 
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.RPF;
 
 namespace DIN18599DataModel.P7Cooling
 {
@@ -86,9 +84,9 @@ namespace DIN18599DataModel.P7Cooling
         /// </summary>
         internal P7ACSteamMoistener(string pstrLabel, string pstrUser, DIN18599Building pDIN18599Building)
         {
-            labelBoiler = pstrLabel;
-            userBoiler = pstrUser;
-            R_B_Buildiung(pDIN18599Building);
+            strObjectID = pstrLabel;
+            strName = pstrUser;
+            SetBuildOwnerTo(pDIN18599Building);
         }
         internal void ResetEnergySource()
         {
@@ -101,9 +99,9 @@ namespace DIN18599DataModel.P7Cooling
         {
             m_ff_m_ac_f = 0.0f;
         }
-        internal void R_B_Buildiung(DIN18599Building pDIN18599Building)
+        internal void SetBuildOwnerTo(DIN18599Building pDIN18599Building)
         {
-            m_R_B_Building = pDIN18599Building;
+            m_Building = pDIN18599Building;
         }
         #endregion
 

@@ -1,4 +1,4 @@
-using DIN18599DataModel.DIN18599Enumerations.P3Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P3Enums;
 using DIN18599DataModel.LCA;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P3AirConditioning;
@@ -278,6 +278,13 @@ namespace DIN18599DataModel.P7Cooling
         [System.Xml.Serialization.XmlIgnore]
         public short enumTypeHeatRecovery { get { return (short)m_enumTypeHeatRecovery; } set { m_enumTypeHeatRecovery = (HeatRecovery)value; } }
         public HeatRecovery enTypeHeatRecovery { get { return m_enumTypeHeatRecovery; } set { m_enumTypeHeatRecovery = value; } }
+        /// <summary>
+        /// Int16 codes of enumTypeHeatRecovery: Null is the unit without heat recovery.
+        /// </summary>
+        public static class EnumTypeHeatRecovery
+        {
+            public const short Null = (short)HeatRecovery.NoHeatExchange;
+        }
 
         private float m_fHeatRecoveryRate;
         public float fHeatRecoveryRate { get { return m_fHeatRecoveryRate; } set { m_fHeatRecoveryRate = value; } }
@@ -328,7 +335,7 @@ namespace DIN18599DataModel.P7Cooling
         private bool m_bHasIndirectEvaporativeCooling;
         public bool bHasIndirectEvaporativeCooling { get { return m_bHasIndirectEvaporativeCooling; } set { m_bHasIndirectEvaporativeCooling = value; } }
 
-        private AlternativeCoolingProcesses m_enumAlternativeCoolingProcesses = AlternativeCoolingProcesses.noAlternativeCooling;
+        private AlternativeCoolingProcesses m_enumAlternativeCoolingProcesses = AlternativeCoolingProcesses.ConventionalChiller;
         public short enumAlternativeCoolingProcesses { get { return (short)m_enumAlternativeCoolingProcesses; } set { m_enumAlternativeCoolingProcesses = (AlternativeCoolingProcesses)value; } }
         public AlternativeCoolingProcesses enAlternativeCoolingProcesses { get { return m_enumAlternativeCoolingProcesses; } set { m_enumAlternativeCoolingProcesses = value; } }
 

@@ -4,14 +4,13 @@ using System.Runtime.InteropServices;
 using System.Runtime.Serialization;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.Overall;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P5Enums;
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
-using DIN18599DataModel.DIN18599Enumerations.P8Enums;
-using DIN18599DataModel.DIN18599Enumerations.P10Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P5Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P8Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P10Enums;
 
 
 namespace DIN18599DataModel.P7Cooling
@@ -1012,7 +1011,7 @@ namespace DIN18599DataModel.P7Cooling
 			// m_enumCircuitTypeDEP, which the base constructor has already filled by this point.
 			if (SerVersionP7CircuitPump < 40099) 
 			{
-				this.m_enumCircuitType = (DIN18599Enumerations.P0Enums.CircuitType) this.m_enumCircuitTypeDEP;				
+				this.m_enumCircuitType = (DIN18599Enumerations.P0Enums.CircuitType) this.m_sType;				
 			}
 			else
 			{

@@ -958,7 +958,7 @@ namespace DIN18599DataModel.P7Cooling
 		/// </summary>
 		public P7ColdWaterDistribution NewDistribution( string pID, string pName )
 		{
-			P7ColdWaterDistribution pSubNew = new P7ColdWaterDistribution(pID, pName, base.enumLibraryType );
+			P7ColdWaterDistribution pSubNew = new P7ColdWaterDistribution(pID, pName, Building );
 			if ( !m_AddOns.Add(pSubNew) )	
 				return null;
 			else
@@ -1424,7 +1424,7 @@ namespace DIN18599DataModel.P7Cooling
 		/// </summary>
 		public P7ColdWaterForACDistribution NewDistribution( string pID, string pName )
 		{
-			P7ColdWaterForACDistribution pSubNew = new P7ColdWaterForACDistribution(pID, pName, base.enumLibraryType );
+			P7ColdWaterForACDistribution pSubNew = new P7ColdWaterForACDistribution(pID, pName, Building );
 			m_AddOns.Add(pSubNew);
 			pSubNew.enCircuitType = base.enCircuitType;
 

@@ -5,8 +5,6 @@ using System.Xml.Schema;
 using System.Text;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0ProjectData;
-using DIN18599DataModel.P5WaterDataModel;  
 using System.Runtime.Serialization; 
 using DIN18599DataModel.LCA;  
 
@@ -393,7 +391,7 @@ namespace DIN18599DataModel.P7Cooling
         /// </summary>
         internal P7ColdGeneratorComponent(string pstrGUID, string pstrName, DIN18599Building refBuilding)
         {
-            this.m_strGUID = pstrGUID;
+            this.m_strObjectID = pstrGUID;
             this.m_strName = pstrName;
             SetBuilding(refBuilding);
             SetDefaults();
@@ -471,6 +469,15 @@ namespace DIN18599DataModel.P7Cooling
         internal void SetBuilding(DIN18599Building refBuilding)
         {
             this.Building = refBuilding;
+        }
+
+
+        /// <summary>
+        /// Defaults that come from the building: the component is bound to it.
+        /// </summary>
+        protected void SetDefaults(DIN18599Building refBuilding)
+        {
+            SetBuilding(refBuilding);
         }
 
 

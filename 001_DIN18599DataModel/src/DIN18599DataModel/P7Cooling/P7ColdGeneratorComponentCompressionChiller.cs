@@ -4,8 +4,6 @@ using System.Xml.Serialization;
 using System.Xml.Schema;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0ProjectData;
-using DIN18599DataModel.P5WaterDataModel;  
 using System.Runtime.Serialization; 
 
 namespace DIN18599DataModel.P7Cooling

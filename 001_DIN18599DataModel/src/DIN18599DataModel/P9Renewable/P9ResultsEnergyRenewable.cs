@@ -6,7 +6,6 @@ using System.Runtime.InteropServices;  // for ClassInterface
 using System.Runtime.Serialization.Formatters.Binary;
 using System.Runtime.Serialization.Formatters.Soap;
 
-using DIN18599DataModel.RPF;
 
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;

@@ -8,7 +8,6 @@ using System.Runtime.Serialization;
 
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.DataModelObjects;
 
 using DIN18599DataModel.DIN18599Enumerations; 
 

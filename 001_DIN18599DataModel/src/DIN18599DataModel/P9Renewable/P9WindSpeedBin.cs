@@ -11,9 +11,7 @@ using System.Runtime.Serialization.Formatters.Binary;
 using System.Runtime.Serialization;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.DataModelObjects;
 
-using DIN18599DataModel.RPF;
 
 using DIN18599DataModel.DIN18599Enumerations; 
 

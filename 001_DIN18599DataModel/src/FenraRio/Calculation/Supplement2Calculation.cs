@@ -6,7 +6,7 @@ using DIN18599DataModel.EnEV;
 using DIN18599DataModel.EnEV.Supplement2;
 using DIN18599DataModel.EnEV.Supplement2.Measures;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.DIN18599Building;
+using static DIN18599DataModel.P0GeneralModel.DIN18599Building;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;

@@ -1,17 +1,5 @@
-using DIN18599DataModel.P0BasicData;
-using DIN18599DataModel.P0DataModelBasicClasses;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P7RenewabelEnergy.P7P2Supplement2;
-using DIN18599DataModel.P7RenewabelEnergy;
-using DIN18599DataModel.P1Lighting;
-using DIN18599DataModel.P9Cost;
-using DIN18599DataModel.P1Domhw;
-using DIN18599DataModel.P1Heating;
-using DIN18599DataModel.P1Cooling;
-using DIN18599DataModel.P1BuildingZoneUsage;
-using DIN18599DataModel.P1HeatingCooling;
 using System.Xml.Serialization;
-using DIN18599P7;
 using DIN18599P1Calculator;
 using BrivaLio;
 using BeldeRen;

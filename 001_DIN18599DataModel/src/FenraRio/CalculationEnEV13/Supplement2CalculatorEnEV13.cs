@@ -3,7 +3,6 @@ using System.Runtime.InteropServices;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.EnEV.Supplement2;
 using DIN18599DataModel.EnEV.Supplement2.Measures;
-using DIN18599DataModel.KGroupXML;
 using DIN18599DataModel.P0GeneralModel;
 using VelvaFen;
 using BeldeRen;

@@ -1,18 +1,6 @@
-using DIN18599DataModel.P0BasicData;
-using DIN18599DataModel.P0DataModelBasicClasses;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1BuildingZoneUsage;
-using DIN18599DataModel.P1HeatingCooling;
-using DIN18599DataModel.P1Heating;
-using DIN18599DataModel.P1Domhw;
-using DIN18599DataModel.P1Cooling;
-using DIN18599DataModel.P2Shading;
 using DIN18599DataModel.P3AirConditioning;
 using DIN18599DataModel.P4Lighting;
-using DIN18599DataModel.P5Supply;
-using DIN18599DataModel.P7RenewabelEnergy;
-using DIN18599DataModel.P9Cost;
-using DIN18599DataModel.P0AncillaryData;
 using BeldeRen;
 using DIN18599P1Calculator;
 

@@ -7,6 +7,7 @@ using DIN18599P2Calculator;
 using DIN18599DataModel.DIN18599Enumerations;
 using BeldeRen;
 using AdjacentTo = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 namespace IxroVex.P2CalculatorEnEV07
 {

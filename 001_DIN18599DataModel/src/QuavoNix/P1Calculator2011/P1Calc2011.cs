@@ -1,31 +1,21 @@
 using DIN18599DataModel;
 
-using DIN18599MethodParameters;
-using DIN18599DataModel.DIN18599MethodParameters.P1General;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.P3ElectricLightning;
-using DIN18599DataModel.P4GeneralHeatingForTheBuilding;
-using DIN18599DataModel.P5HeatingSpace;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P8GeneralDomesticHotWater;
-using DIN18599DataModel.P9Humidification;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.DIN18599StandardValues;
 
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P0General;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P5Enums;
-using DIN18599DataModel.DIN18599Enumerations.P8Enums;
-using DIN18599DataModel.DIN18599Enumerations.P9Enums;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-using DIN18599DataModel.DIN18599Enumerations.P4Enums;
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P5Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P8Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P9Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P4Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 
-using DIN18599WD2011.PowerNorm;
 
 using DIN18599P1Calculator;
 
@@ -33,7 +23,6 @@ using DIN18599P1Calculator;
 using BeldeRen;
 using QuavoNix.P1Calculator2011;
 
-using DINCommunication;
 
 namespace QuavoNix.P1Calculator2011
 {
@@ -45,7 +34,7 @@ namespace QuavoNix.P1Calculator2011
             CalculatorsInterfaces pCalculatorsInterfaces)
             : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
-            CheckConsistency = new CheckConsistencyForP1Calculator(pAdditionalInterfaces, pCalculatorsInterfaces);
+            CheckConsistency = new P1CheckConsistency2011(pAdditionalInterfaces, pCalculatorsInterfaces);
         }
 
         #endregion

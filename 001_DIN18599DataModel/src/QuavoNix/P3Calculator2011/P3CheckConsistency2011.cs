@@ -1,4 +1,4 @@
-using DIN18599DataModel.DIN18599Enumerations.P3Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P3Enums;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P3AirConditioning;

@@ -3,11 +3,10 @@ using System.Linq;
 using DIN18599P58Calculator;
 using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0MonthlyValues;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 
 namespace QuavoNix.P58Calculator2011
 {

@@ -1,14 +1,10 @@
 using System;
 using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P2ZoneModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P3Enums;
-using DIN18599DataModel.P4EnergyCarrier;
-using DIN18599DataModel.P5Systems;
-using DIN18599DataModel.P56Lighting;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P3Enums;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.DIN18599Utilities;

@@ -4,7 +4,9 @@ using System;
 using BeldeRen;
 using DIN18599P7Calculator;
 using DIN18599DataModel;
-using DIN18599.CSVExchange.IO;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P7Cooling;
 
 #endregion
 

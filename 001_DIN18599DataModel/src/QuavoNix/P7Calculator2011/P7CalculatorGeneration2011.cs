@@ -1,18 +1,17 @@
 using System;
 using System.Linq;
 using BeldeRen;
-using BeldeRen.Calculator;
 using DIN18599DataModel;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 using DIN18599P7Calculator;
 using DIN18599DataModel.DIN18599Utilities;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
-using DIN18599DataModel.DIN18599Enumerations.P6Enums;
-using DIN18599DataModel.DIN18599Enumerations.P0Enums;
-using DIN18599DataModel.DIN18599Enumerations.DINCalculationcore;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
+using DIN18599DataModel.DIN18599EventHandling;
 
 namespace QuavoNix.P7Calculator2011
 {

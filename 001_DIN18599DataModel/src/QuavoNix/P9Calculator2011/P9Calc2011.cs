@@ -7,6 +7,8 @@ using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P9Renewable;
 using DIN18599P9Calculator;
 using BeldeRen;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
+using DIN18599Utilities = DIN18599DataModel.DIN18599Utilities;
 
 namespace QuavoNix.P9Calculator2011
 {

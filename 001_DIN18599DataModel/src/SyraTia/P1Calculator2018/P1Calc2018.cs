@@ -1,7 +1,7 @@
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using HeatingDHW=DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P0GeneralModel;
@@ -9,7 +9,6 @@ using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.P3AirConditioning;
 using DIN18599DataModel.P4Lighting;
 using BeldeRen;
-using SyraTia.P1CheckConsistency2018;
 using DIN18599DataModel.DIN18599Utilities;
 using System;
 using DIN18599DataModel.P6ResidentialVentilation;

@@ -16,15 +16,15 @@ namespace SyraTia.P2Calculator2018
                            CalculatorsInterfaces pCalculatorsInterfaces) : 
             base (pAdditionalInterfaces, pCalculatorsInterfaces)
         {
-            CheckConsistency     = new bh    (pAdditionalInterfaces, theCalculator13370Ground);
+            CheckConsistency     = new P2CheckConsistency2018 (pAdditionalInterfaces, theCalculator13370Ground);
 
             CalculatorMaximumPower  = new P2CalculatorMaximumPower2018 ();
             
-            CalculatorRadiation  = new bd    (pAdditionalInterfaces);
-            CalculatorVentilation = new bg   (pAdditionalInterfaces, pCalculatorsInterfaces);
-            CalculatorNetEnergy   = new bc   (CalculatorVentilation);
-            CalculatorTemperatures = new be  ();        
-            CalculatorTransmission = new bf  (pAdditionalInterfaces);
+            CalculatorRadiation  = new P2CalculatorRadiation2018 (pAdditionalInterfaces);
+            CalculatorVentilation = new P2CalculatorVentilation2018 (pAdditionalInterfaces, pCalculatorsInterfaces);
+            CalculatorNetEnergy   = new P2CalculatorNetEnergy2018 (CalculatorVentilation);
+            CalculatorTemperatures = new P2CalculatorTemperatures2018 ();        
+            CalculatorTransmission = new P2CalculatorTransmission2018 (pAdditionalInterfaces);
         }
     }
 

@@ -2,7 +2,6 @@ using System;
 
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1StandardData;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.DIN18599Enumerations;
 using AdjacentTo = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo;

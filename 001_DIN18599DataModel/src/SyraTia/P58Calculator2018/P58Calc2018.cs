@@ -1,15 +1,10 @@
 using System;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1Geometry;
 
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P10Chiller;
-using DIN18599DataModel.P11HeatingElement;
 
-using DIN18599DataModel.P58HeatingDHWSystems.MiscEmission;
-using DIN18599DataModel.P58HeatingDHWSystems.Operating;
 using DIN18599P58Calculator;
 using BeldeRen;
 using SyraTia.P9Calculator2018;

@@ -1,15 +1,11 @@
 using System;
 using System.Runtime.Serialization.Formatters.Soap;
 using BeldeRen;
-using EvdaNiaModel;
-using EvdaNiaModel.Enumerations;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P5Lighting;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel;
-using EvdaNia2017;
 
 namespace SyraTia.P7Calculator2018
 {

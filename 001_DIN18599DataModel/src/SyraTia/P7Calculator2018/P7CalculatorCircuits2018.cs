@@ -4,8 +4,6 @@ using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.DIN18599Enumerations;
 using BeldeRen;
-using BeldeRen.Enumerations;
-using EvdaNiaModel.Enumerations;
 using DIN18599P7Calculator;
 
 namespace SyraTia.P7Calculator2018

@@ -1,7 +1,7 @@
 using System;
 using BeldeRen;
 using DIN18599P7Calculator;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Utilities;

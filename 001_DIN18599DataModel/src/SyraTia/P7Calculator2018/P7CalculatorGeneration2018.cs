@@ -2,14 +2,9 @@ using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P7Cooling.Generators;
 using BeldeRen;
 using DIN18599DataModel.DIN18599Enumerations;
-using EvdaNiaModel;
-using BeldeRen.Enumerations;
-using EvdaNiaModel.Enumerations;
 using DIN18599P7Calculator;
-using EvdaNia2011;
 
 namespace SyraTia.P7Calculator2018
 {

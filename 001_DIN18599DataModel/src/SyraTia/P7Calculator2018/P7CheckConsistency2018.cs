@@ -3,8 +3,6 @@ using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P7Cooling;
 using BeldeRen;
-using BeldeRen.Enumerations;
-using EvdaNiaModel.Enumerations;
 using DIN18599P7Calculator;
 
 namespace SyraTia.P7Calculator2018

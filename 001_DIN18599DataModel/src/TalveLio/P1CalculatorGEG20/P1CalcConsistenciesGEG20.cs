@@ -2,7 +2,6 @@ using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P10BoundaryConditions;
 using DIN18599DataModel.P1Navigator;
-using BeldeRen.P1Calculator;
 using BeldeRen;
 
 namespace TalveLio.P1CalculatorGEG20

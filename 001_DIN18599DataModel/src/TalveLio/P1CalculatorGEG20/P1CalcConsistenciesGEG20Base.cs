@@ -1,7 +1,6 @@
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P10BoundaryConditions;
-using BeldeRen.P1Calculator;
 
 namespace TalveLio.P1CalculatorGEG20
 {

@@ -1,12 +1,11 @@
 using TalveLio.P1CalculatorGEG20;
 using BeldeRen;
-using BeldeRen.P1Calculator;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using DIN18599DataModel.LCA;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P10BoundaryConditions;
 using DIN18599DataModel.P1Navigator;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 
 namespace TalveLio.P1CalculatorGEG20
@@ -15,9 +14,9 @@ namespace TalveLio.P1CalculatorGEG20
     /// Calculator variant that adds additional electricity demand per room-use profile and from LCA
     /// results.
     /// </summary>
-    class P1CalcGEG20 : P1CalcGEG20Base
+    class P1CalcLCA : P1CalcGEG20Base
     {
-        internal P1CalcGEG20(BeldeRen.AdditionalInterfaces pAdditionalInterfaces, BeldeRen.CalculatorsInterfaces pCalculatorsInterfaces) : base(pAdditionalInterfaces, pCalculatorsInterfaces)
+        internal P1CalcLCA(BeldeRen.AdditionalInterfaces pAdditionalInterfaces, BeldeRen.CalculatorsInterfaces pCalculatorsInterfaces) : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
             this.CheckConsistency = new P1CalcConsistenciesGEG20(pAdditionalInterfaces, pCalculatorsInterfaces);
         }

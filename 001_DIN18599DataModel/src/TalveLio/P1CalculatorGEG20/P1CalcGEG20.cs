@@ -1,16 +1,12 @@
 using BeldeRen;
-using BeldeRen.P1Calculator;
 using SyraTia.P1Calculator2018;
-using BeldeRen.P1Navigator;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P10BoundaryConditions;
-using DIN18599DataModel.DIN18599MethodParameters.P1DomainSystems;
-using DIN18599DataModel.DIN18599MethodParameters.P1Region;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 namespace TalveLio.P1CalculatorGEG20
 {

@@ -1,5 +1,4 @@
 using DIN18599DataModel.P0GeneralModel;
-using BeldeRen.P1Calculator;
 
 namespace TalveLio.P1CalculatorGEG20
 {

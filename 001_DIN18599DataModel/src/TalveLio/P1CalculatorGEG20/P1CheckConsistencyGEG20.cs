@@ -3,6 +3,11 @@ using System.Xml.XPath;
 
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Utilities;
+using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
+using DIN18599MethodParameters = DIN18599DataModel.DIN18599MethodParameters;
+using P0GeneralModel = DIN18599DataModel.P0GeneralModel;
+using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
+using P6ResidentialVentilation = DIN18599DataModel.P6ResidentialVentilation;
 
 namespace TalveLio.P1CalculatorGEG20
 {

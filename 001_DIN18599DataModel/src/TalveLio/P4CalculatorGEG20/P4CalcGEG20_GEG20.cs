@@ -1,7 +1,5 @@
 using System;
 using BeldeRen;
-using BeldeRen.P4Navigator;
-using BeldeRen.P4Calculator;
 using SyraTia.P4Calculator2018;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Enumerations;

@@ -1,19 +1,12 @@
 using System;
-using DIN18599DataModel.Climate;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 using DIN18599DataModel.EnEV;
-using DIN18599DataModel.EnEV.LocationDataReference;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1ProcessHeat;
 using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P5Recording;
-using DIN18599DataModel.P7Ventilation;
 using DIN18599DataModel.P9Renewable;
-using DIN18599VDN4108DataModel.VDN4108;
-using EvdaNia;
 using BzA_Aantragsbestaetigung_V6;
 
 namespace TorlaFen.Utilities

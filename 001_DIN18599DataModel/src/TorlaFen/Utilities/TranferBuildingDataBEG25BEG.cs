@@ -1,14 +1,8 @@
-using DIN18599DataModel.BasisBuildingDataModel;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.EnEV.Supplement2.Measures;
-using DIN18599DataModel.Geometry;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P2Transparent;
-using DIN18599DataModel.P4Opaque;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P7Ventilation;
-using DIN18599DataModel.P8Lighting;
 using DIN18599DataModel.P9Renewable;
 using TorlaFen.KfWMarch2025BEG;
 using System;

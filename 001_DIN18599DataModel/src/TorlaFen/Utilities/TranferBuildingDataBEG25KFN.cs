@@ -1,4 +1,4 @@
-using DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
+using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
 using DIN18599DataModel.EnEV.Supplement2.Measures;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.P58HeatingDHWSystems;

@@ -8,7 +8,6 @@ using TorlaFen.Utilities;
 using TorlaFen.DataModel;
 using TorlaFen.DataModel.EnEV;
 
-using DIN18599DataModel.DIN18599KernelDataParsing;
 using DIN18599DataModel.DIN18599MethodParameters;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;
@@ -16,7 +15,6 @@ using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.ExceptionTypes;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.EnEV.Supplement2;

@@ -10,6 +10,8 @@ using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.EnEV;
 using Kontrollsystem_GEG_2024;
 using DIN18599DataModel.DIN18599Enumerations;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 namespace TorlaFen.Utilities
 {

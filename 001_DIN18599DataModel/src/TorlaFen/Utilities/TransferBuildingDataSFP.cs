@@ -4,7 +4,6 @@ using System.Linq;
 using System.Runtime.InteropServices;
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P0General;
 using DIN18599DataModel.EnEV;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;

@@ -1,25 +1,3 @@
-using EvdaNiaSimulationRoom.GModG1;
-using EvdaNiaSimulationRoom.FuelSource;
-using EvdaNiaSimulationRoom.GModG11.Academic;
-using EvdaNiaSimulationRoom.GModG11;
-using DIN18599DataModel.GModG11;
-using EvdaNiaSimulationRoom.GModG11.HealthCare;
-using EvdaNiaSimulationRoom.GModG11.Other;
-using EvdaNiaSimulationRoom.GModG11.Industry;
-using EvdaNiaSimulationRoom.GModG11.Restaurant;
-using EvdaNiaSimulationRoom.GModG12;
-using EvdaNiaSimulationRoom.GModG16;
-using EvdaNiaSimulationRoom.GModG2;
-using EvdaNiaSimulationRoom.GModG25;
-using DIN18599DataModel.GModG22;
-using EvdaNiaSimulationRoom.GModG22;
-using EvdaNiaSimulationRoom.GModG20;
-using DIN18599DataModel.GModG20;
-using EvdaNiaSimulationRoom.GModG26;
-using EvdaNiaSimulationRoom.GModG17;
-using EvdaNiaSimulationRoom.GModG14;
-using EvdaNiaSimulationRoom.GModG21;
-using DIN18599DataModel.GModG17;
 using System.Reflection.Emit;
 
 namespace VelsaNex.GModG26

@@ -3,8 +3,6 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using DIN18599DataModel.P7Cooling;
-using EvdaNiaCalculatorInterface;
-using EvdaNiaGeneric;
 using BeldeRen;
 using System;
 using System.Collections.Generic;

@@ -5,8 +5,6 @@ using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
 
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599MethodParameters.P7Lighting;
-using DIN18599DataModel.DIN18599MethodParameters.P4EndUseEnergyRequirement;
 using VelteVo.MethodParameters2025.P2HeatingCooling;
 using VelteVo.MethodParameters2025.P10BoundaryConditions;
 

@@ -4,8 +4,6 @@ using DIN18599DataModel;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.P0GeneralModel;
 
-using DataModel.CalculationCaseData2020;
-using SyraTia.Schema;
 
 namespace VelteVo.P2Calculator2025
 {
@@ -21,7 +19,7 @@ namespace VelteVo.P2Calculator2025
             CalculatorTransmission = new P2Calc2025Transmission(pAdditionalInterfaces);
             CalculatorVentilation = new P2Calc2025Ventilation(pAdditionalInterfaces, pCalculatorsInterfaces);
             // The consistency check gets the ground calculator the base has already created.
-            CheckConsistency = new P2Calc2025CheckConsistency(pAdditionalInterfaces, theCalculator13370Ground);
+            CheckConsistency = new P2CheckConsistency2025(pAdditionalInterfaces, theCalculator13370Ground);
         }
     }
 

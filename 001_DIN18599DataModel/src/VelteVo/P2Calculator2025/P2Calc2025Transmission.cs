@@ -2,10 +2,7 @@ using SyraTia.P2Calculator2018;
 using BeldeRen;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1Envelope;
 using DIN18599DataModel.P7Cooling;
-using DIN18599DataModel.P9RoomRequirements;
-using DIN18599DataModel.P8VentilationCooling;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.P2HeatingCooling;
@@ -16,7 +13,7 @@ namespace VelteVo.P2Calculator2025
     /// Transmission calculator for the 2025 rules; only the temperature correction factors are
     /// overridden.
     /// </summary>
-    class P2Calc2025Transmission : P2Calc2018Or2025Transmission
+    class P2Calc2025Transmission : P2CalculatorTransmission2018
     {
 
 

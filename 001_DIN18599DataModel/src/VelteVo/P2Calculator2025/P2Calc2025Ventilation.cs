@@ -4,8 +4,6 @@ using DIN18599DataModel;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P1Envelope;
-using DIN18599DataModel.P8VentilationCooling;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P2HeatingCooling;
 
@@ -15,7 +13,7 @@ namespace VelteVo.P2Calculator2025
     /// Ventilation calculator for the 2025 rules for the minimum window air change rate and the
     /// mechanical air change rate.
     /// </summary>
-    class P2Calc2025Ventilation : P2Calc2018Or2025Ventilation
+    class P2Calc2025Ventilation : P2CalculatorVentilation2018
     {
         internal P2Calc2025Ventilation(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces) : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {

@@ -11,9 +11,9 @@ namespace VelteVo.P2Calculator2025
     /// heating and cooling, picks its U-value source and fills the heat transfer coefficients per
     /// zone.
     /// </summary>
-    internal class P2TransmissionCalculator2025 : SyraTia.P2Calculator2018.P2TransmissionCalculator2018
+    internal class P2CheckConsistency2025 : SyraTia.P2Calculator2018.P2CheckConsistency2018
     {
-        internal P2TransmissionCalculator2025(AdditionalInterfaces pAdditionalInterfaces, Calculator13370LowerCompletion pLowerCompletion)
+        internal P2CheckConsistency2025(AdditionalInterfaces pAdditionalInterfaces, Calculator13370LowerCompletion pLowerCompletion)
             : base(pAdditionalInterfaces, pLowerCompletion)
         {
         }

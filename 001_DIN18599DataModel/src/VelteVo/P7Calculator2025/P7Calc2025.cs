@@ -2,10 +2,8 @@ using SyraTia.P7Calculator2018;
 using BeldeRen;
 using DIN18599DataModel;
 using DIN18599DataModel.DIN18599EventHandling;
-using SyraTia.Schema;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Utilities;
-using PublicClasses;
 
 namespace VelteVo.P7Calculator2025
 {

@@ -1,4 +1,3 @@
-using BeldeRen.P7Calculator;
 using SyraTia.P7Calculator2018;
 using BeldeRen;
 using DIN18599DataModel;
@@ -7,7 +6,6 @@ using DIN18599DataModel.P4Lighting;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.DIN18599Utilities;
-using PublicClasses;
 using DIN18599DataModel.DIN18599EventHandling;
 
 namespace VelteVo.P7Calculator2025

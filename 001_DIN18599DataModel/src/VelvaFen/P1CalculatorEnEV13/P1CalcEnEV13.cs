@@ -4,6 +4,7 @@ using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;
 using BeldeRen;
 using QuavoNix.P1Calculator2011;
+using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
 
 namespace VelvaFen.P1CalculatorEnEV13
 {

@@ -1,5 +1,5 @@
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P10Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P10Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.EnEV;
@@ -13,7 +13,7 @@ using System;
 
 namespace VelvaFen.P1CalculatorEnEV13
 {
-  internal class cp : QuavoNix.P1Calculator2011.al
+  internal class cp : QuavoNix.P1Calculator2011.P1CheckConsistency2011
   {
     protected internal cp(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
       : base(pAdditionalInterfaces, pCalculatorsInterfaces)

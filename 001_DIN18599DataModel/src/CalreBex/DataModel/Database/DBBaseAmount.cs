@@ -1,5 +1,5 @@
 using DIN18599DataModel.LCA;
-using DIN18599DataModel.LCA.LCAEnums;
+using static DIN18599DataModel.LCA.LCAEnums;
 using System;
 
 namespace CalreBex.DataModel.Database

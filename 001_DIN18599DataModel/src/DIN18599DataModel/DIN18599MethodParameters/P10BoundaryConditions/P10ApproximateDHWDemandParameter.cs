@@ -1,6 +1,6 @@
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using System;
 using System.Runtime.Serialization;
 using System.Runtime.InteropServices;

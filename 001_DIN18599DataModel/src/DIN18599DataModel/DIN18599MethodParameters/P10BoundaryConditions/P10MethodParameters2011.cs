@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using DIN18599DataModel.P0GeneralModel;
 using BeldeRen;
-using DIN18599DataModel.DIN18599Enumerations.P10Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P10Enums;
 
 namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 {

@@ -4,7 +4,6 @@ using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599MethodInterfaces;
 using DIN18599DataModel.DIN18599Utilities;
 
 namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions

@@ -1,8 +1,8 @@
 using System.Runtime.InteropServices;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599MethodParameters.P2Structures;
 using DIN18599DataModel.P0GeneralModel;
 using BeldeRen;
+using static DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling.P2Structures;
 
 
 namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling

@@ -1,11 +1,7 @@
 using System;
 using System.Collections;
 using System.Linq;
-using DIN18599DataModel.DIN18599Enumerations.DIN18599Tables;
-using DIN18599DataModel.DIN18599Enumerations.P58Enums;
-using DIN18599DataModel.DIN18599ExceptionHandling;
-using DIN18599DataModel.DIN18599StandardValues;
-using DIN18599DataModel.DIN18599StandardValues.DIN18599StandardValues2024;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using System.Runtime.CompilerServices;

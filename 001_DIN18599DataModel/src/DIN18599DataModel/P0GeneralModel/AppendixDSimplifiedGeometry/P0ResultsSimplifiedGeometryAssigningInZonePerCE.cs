@@ -1,11 +1,8 @@
 using System.Collections.Generic;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.Interfaces;
-using DIN18599DataModel.ContainerLists;
 using System.Xml.Serialization;
-using DIN18599DataModel.DIN18599Enumerations.P2Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 using System.Runtime.InteropServices;
-using DIN18599DataModel.P0GeneralModel.DIN18599Results;
 
 
 namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry

@@ -3,8 +3,6 @@ using System.Runtime;
 using System.Runtime.Serialization;
 using System.Runtime.InteropServices;
 using DIN18599DataModel.DIN18599Enumerations;
-using ixbeRio.ERPModel.Common.CrossSectionDesign;
-using ixbeRio;
 
 namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
 {

@@ -3,8 +3,6 @@ using DIN18599DataModel.DIN18599MethodParameters;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using DIN18599DataModel.EnEV;
-using DIN18599DataModel.P0Climate;
-using DIN18599DataModel.P01BoundaryConditions;
 using DIN18599DataModel.P1Navigator;
 using DIN18599DataModel.P10BoundaryConditions;
 using System.Runtime.InteropServices;

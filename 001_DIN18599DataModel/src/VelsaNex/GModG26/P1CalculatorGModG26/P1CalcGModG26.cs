@@ -5,20 +5,7 @@ using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 using DIN18599DataModel.DIN18599Enumerations;
 using BeldeRen;
-using BeldeRen.Tools;
-using DIN16798Data.P2_2WholeBuilding.P2_2Controller_RangeDefinition_5_1;
-using DIN16798Data.P2_2WholeBuilding.P2_2AirFlow_5_4_1and_5_4_2;
-using DIN16798Data.P2_2WholeBuilding.P2_2InhomogeneousConcentration_6_2_1;
-using DIN16798Data.P2_3Subzone.P2_3AHU_5_3;
-using DIN16798Data.P2_3Subzone.P2_3DuctPressureLoss_5_2_1and5_2_2;
-using DIN16798Data.P2_3Subzone.P2_3PressureChanges_5_2_4_1;
-using DIN16798Data.P2_3Subzone.P2_3ADP_5_2_5;
-using DIN16798Data.P2_3Subzone.P2_3RecirculationAndMixing_5_8;
-using DIN18599VentilationParser.Writer;
-using DIN18599DataModel.DIN18599MethodParameters.P1ConversionSystems;
 using System.Runtime.Serialization.Formatters.Soap;
-using DIN18599DataModel.DIN18599MethodParameters.P6SubzoneVentilationUnit;
-using DIN18599DataModel.DIN18599Symbols;
 
 namespace VelsaNex.GModG26.P1CalculatorGModG26
 {

@@ -5,47 +5,21 @@ using BeldeRen;
 using VelteVo;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P0GeneralModel.Content;
 using DIN18599DataModel.P0GeneralModel.Results;
 using DIN18599DataModel.P3AirConditioning;
-using DIN18599DataModel.P3AirConditioning.Content;
-using DIN18599DataModel.P3AirConditioning.Resources;
-using DIN18599DataModel.P3AirConditioning.VentilationSystem;
 using DIN18599DataModel.P58HeatingDHWSystems;
-using DIN18599DataModel.P58HeatingDHWSystems.Content;
-using DIN18599DataModel.P58HeatingDHWSystems.Demand;
-using DIN18599DataModel.P58HeatingDHWSystems.Emission;
-using DIN18599DataModel.P58HeatingDHWSystems.PumpPipeCirculates;
-using DIN18599DataModel.P58HeatingDHWSystems.Resources;
-using DIN18599DataModel.P58HeatingDHWSystems.Storage;
-using DIN18599DataModel.P58HeatingDHWSystems.TransferStation;
 using DIN18599DataModel.P6ResidentialVentilation;
-using DIN18599DataModel.P7ElectricalLighting.Content;
-using DIN18599DataModel.P7ElectricalLighting.Areas;
-using DIN18599DataModel.P7ElectricalLighting.StationaryLightings;
-using DIN18599DataModel.P8PVSystems;
-using DIN18599DataModel.P8PVSystems.Content;
 using DIN18599DataModel.P10BoundaryConditions;
-using DIN18599DataModel.P10BoundaryConditions.Content;
-using DIN18599DataModel.DIN18599MethodParameters.P0GeneralModel.Content;
 using DIN18599DataModel.DIN18599MethodParameters.P3AirConditioning;
-using DIN18599DataModel.DIN18599MethodParameters.P3AirConditioning.Resources;
-using DIN18599DataModel.DIN18599MethodParameters.P3AirConditioning.VentiationSystem;
-using DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems.Emission;
-using DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems.PipeCirculate;
-using DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems.Resource;
-using DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems.StorageDevice;
-using DIN18599DataModel.DIN18599MethodParameters.P6ResidentialVentilation.Results;
-using DIN18599DataModel.DIN18599MethodParameters.P7ElectricalLighting;
-using DIN18599DataModel.DIN18599MethodParameters.P8PVSystems;
-using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions.Content;
 
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.DIN18599Enumerations.P1Enums;
-using DIN18599DataModel.DIN18599Enumerations.P7Enums;
-using DIN18599DataModel.DIN18599Enumerations.P10Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P1Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P7Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P10Enums;
 
 using DIN18599DataModel.DIN18599Utilities;
+using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P2Enums;
 
 #region -------------- temporaere Klassen -----------------------
 

@@ -1,12 +1,7 @@
-using BeldeRen.SOLRETEC18599Exception;
-using DIN18599DataModel.DIN18599MethodParameters.P7MultiZone;
 using DIN18599DataModel.DIN18599Enumerations;
-using DIN18599DataModel.Factories;
-using DIN18599DataModel.Parser;
 using BeldeRen;
 using DIN18599DataModel.P0GeneralModel;
 using System.Runtime.Serialization.Formatters.Soap;
-using DIN18599Common.Translation;
 
 namespace VelsaNex.GModG26.P9CalculatorGModG26
 {

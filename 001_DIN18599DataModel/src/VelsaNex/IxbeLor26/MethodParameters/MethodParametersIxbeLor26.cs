@@ -1,10 +1,8 @@
 using Kontrollsystem_GEG_2020;
 
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P7GenerationModel;
 
 using BeldeRen;
-using BeldeRen.P21Calculator;
 
 
 using VelteVo.MethodParameters2025;

@@ -1,15 +1,8 @@
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599MethodParameters.P0GeneralModel;
-using DIN18599MethodParameters.P1DIN18599;
-using DIN18599P5Calculator;
-using DIN18599Values.P1DIN18599;
 using BeldeRen;
-using BeldeRen.P58Calculator;
-using BeldeRen.P60Calculator;
 using SyraTia.P58Calculator2018;
 using SyraTia.P58Calculator2025;
-using static DIN18599DataModel.P0GeneralModel.CalculationSelection;
 
 namespace VelsaNex.IxbeLor26.P58CalculatorIxbeLor26
 {

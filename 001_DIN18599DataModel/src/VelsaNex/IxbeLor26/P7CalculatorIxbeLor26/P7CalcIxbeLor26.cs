@@ -1,9 +1,6 @@
 using DIN18599DataModel;
-using DIN18599MethodParameters.P1DIN18599;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599P7Calculator;
-using DIN18599MOD_3_5_RLTAdditionalData.RLTAdditionalModel;
-using DIN18599Values.P1DIN18599;
 
 using BeldeRen;
 
@@ -11,14 +8,8 @@ using SyraTia.P7Calculator2018;
 using SyraTia.P58Calculator2018;
 using VelteVo.P7Calculator2025;
 using VelteVo.MethodParameters2025;
-using SyraTia.UtilityLibrary;
 
-using EvdaNiaBN2021.P10Calculator2021;
-using EvdaNiaBN2021.P1Calculator2021;
-using EvdaNiaBN2021.P9Calculator2021;
 
-using SyraTia.P60Calculator2018;
-using SyraTia.VentilationDesignAndPlausibilityTest;
 
 
 namespace VelsaNex.IxbeLor26.P7CalculatorIxbeLor26

@@ -2,13 +2,9 @@ using System;
 using System.Collections.Generic;
 using BeldeRen;
 
-using DIN18599DataModel.DIN18599Enumerations.P10Enums;
+using static DIN18599DataModel.DIN18599Enumerations.P10Enums;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using DIN18599DataModel.P0GeneralModel;
-using DIN18599DataModel.P11W.P11WTableB;
-using DIN18599DataModel.P7DTAndDF.P7DTAndDFTableB;
-using DIN18599DataModel.P5CoolingAndAirConditioning.P5CoolingAndAirConditioningTableB;
-using DIN18599DataModel.P6Ventilation.P6NaturalVentilationTableB;
 
 namespace VelteVo.MethodParameters2025.P10BoundaryConditions
 {

@@ -2,13 +2,6 @@ using System;
 using System.Xml;
 using System.Xml.Serialization;
 using System.Runtime.InteropServices;
-using DIN18599DataModel.P7Model;
-using DIN18599DataModel.P3Model;
-using DIN18599DataModel.P3Model.P3Boundary;
-using DIN18599DataModel.P4Model;
-using DIN18599DataModel.P9Model;
-using DIN18599DataModel.P7Model.HeatingCoolingModel;
-using DIN18599DataModel.P9Model.P91EnEVTable;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P0GeneralModel;
 

@@ -1,0 +1,291 @@
+using System;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P58HeatingDHWSystems;
+using DIN18599DataModel.P7Cooling;
+using DIN18599DataModel.P6ResidentialVentilation;
+using DIN18599DataModel.DIN18599Enumerations;
+using BeldeRen;
+
+namespace DIN18599P58Calculator
+{
+    /// <summary>
+    /// Operating data of DIN V 18599-5 and -8 (5.5 Betriebsdaten): collects the configuration of
+    /// the generation units, takes the monthly demand, heating times and temperatures of the
+    /// zones (or supplied units) into the emission components, sums them up to the circuits and
+    /// units, and forms the load degrees of storage and generation. The temperature level of the
+    /// heating circuit (CalcMediumTemperature) and the configuration of a unit
+    /// (GetConfigurationUnit) depend on the edition of the standard and are written by the
+    /// edition calculators (CalculatorOperating_DIN_V_18599_5_2007_12 and the later ones).
+    /// </summary>
+    internal abstract class P58CalculatorOperatingData
+    {
+        #region Attribute/Eigenschaften
+        internal AdditionalInterfaces theAdditionalInterfaces;
+        #endregion
+
+        #region Konstruktoren/Destruktor
+        protected internal P58CalculatorOperatingData(AdditionalInterfaces pAdditionalInterfaces)
+        {
+            theAdditionalInterfaces = pAdditionalInterfaces;
+        }
+        #endregion
+
+        #region Methoden der Ausgaben
+
+        /// <summary>
+        /// 6 Berechnung des Temperaturniveaus: monthly flow, return and mean temperature of the
+        /// heating circuit from the load degree.
+        /// </summary>
+        protected internal abstract void CalcMediumTemperature(P5OperatingData op, P58HeatGeneratorComponent pGen = null);
+
+        /// <summary>
+        /// 5.2 Betreiberkonfiguration: the kinds of generators of a heating unit.
+        /// </summary>
+        protected internal abstract P5OperatingConfiguration GetConfigurationUnit(P5HeatGenerationUnit pUnit, DIN18599Building pBuilding);
+
+        /// <summary>
+        /// Sets the configuration of every heating unit from its generators, and tells each heating
+        /// unit whether it supplies ventilation or AC units and whether a DHW unit is heated by it.
+        /// Runs after ResetData, before the circuits are calculated.
+        /// </summary>
+        protected internal virtual void CollectSystemConfiguration(DIN18599Building pBuilding)
+        {
+            foreach (P5HeatGenerationUnit oUnit in pBuilding.UnitHeating.Values)
+            {
+                oUnit.OperatingData.Configuration = GetConfigurationUnit(oUnit, pBuilding);
+
+                // A unit that also serves heat water circuits for AC or ventilation units supplies
+                // those units; the temperature level then follows their heating coils.
+                foreach (P0CircuitHVAC oCircuit in pBuilding.UnitCircuitInterrelation.GetAllRelatedCircuits(oUnit.strObjectID))
+                {
+                    if (oCircuit is P5HeatWaterForACCircuit)
+                        oUnit.OperatingData.Configuration.bACUnitSupply = true;
+                    if (oCircuit is P5HeatWaterForChillerCircuit)
+                        oUnit.OperatingData.Configuration.bChillerUnitSupply = true;
+                    if (oCircuit is P5HeatWaterForRVCircuit)
+                    {
+                        oUnit.OperatingData.RVConfiguration.bRVUnitSupply = true;
+                        P0CircuitRelation oRelation = new P0CircuitRelation();
+                        oRelation.strCircuitID = oCircuit.strObjectID;
+                        oRelation.fContribution = 1.0f;
+                        oUnit.OperatingData.CircuitRelationHeatWaterForRV.Add(oRelation);
+                    }
+                }
+
+                foreach (P8DHWGenerationUnit oUnitDHW in pBuilding.UnitDHW.Values)
+                {
+                    if (oUnitDHW.OperatingData.strLinkingHeatUnitID == oUnit.strObjectID)
+                        oUnit.OperatingData.Configuration.bCombinedHeatingDHW = true;
+                }
+            }
+        }
+
+        /// <summary>
+        /// Operating data of a heating emission component from what it supplies. A zone gives its
+        /// monthly heating demand, heating hours and days, set-point and maximum heating load; an
+        /// AC unit the heat of its heating coil; a ventilation unit the heat of its heater. Each
+        /// value is taken with the share fContribution of the emission. The design temperatures
+        /// are those of the circuit.
+        /// </summary>
+        protected internal virtual void CalcOperatingData(P5HeatEmissionComponent pEmission, P5Circuit pCircuit, DIN18599Building pBuilding)
+        {
+            P5OperatingData op = pEmission.OperatingData;
+            float fShare = pEmission.fContribution;
+
+            op.Configuration.ftheta_VA = pCircuit.ftheta_VA;
+            op.Configuration.ftheta_RA = pCircuit.ftheta_RA;
+
+            P0Zone oZone = pBuilding.GetZone(pEmission.strIDLink);
+            if (oZone != null)
+            {
+                op.ftheta_i_h_soll = oZone.ResultsParameterZone.ftheta_i_h_setpoint;
+                op.fA_NGF = oZone.ResultsParameterZone.fA_NGF * fShare;
+                op.fd_nutz_a = oZone.ResultsParameterZone.fd_nutz_a;
+                op.fQdot_x_max = oZone.P2Results.Qdot_h_max.fQdot_h_max * fShare;
+                op.fh_R = oZone.Geometry.fh_G;
+                for (short i = 0; i < 12; i++)
+                {
+                    float fQ = oZone.P2Results.Q_h_b_a.Q_b_mth[i].fValue * fShare;
+                    float ft = oZone.P2Results.Q_h_b_a.t_x[i];
+                    op.Monthly[i].fQ_h_b = fQ;
+                    op.Monthly[i].fQ_x_b = fQ;
+                    op.Monthly[i].ft_x = ft;
+                    op.Monthly[i].ft_h_rL = ft;
+                    // Heating days of the month: the heating hours as whole days of 24 h.
+                    op.Monthly[i].fd_h_rB = ft / 24.0f;
+                    op.Monthly[i].ftheta_i = oZone.ResultsParameterZone.ftheta_i_h_setpoint;
+                    op.Monthly[i].ftheta_e = pBuilding.ResultsParameterBuilding.ClimaticZone.OutsideTemperatures[i];
+                }
+            }
+            else if (pBuilding.GetUnitAC(pEmission.strIDLink) != null)
+            {
+                P7ACSystemUnit oUnitAC = pBuilding.GetUnitAC(pEmission.strIDLink);
+                for (short i = 0; i < 12; i++)
+                {
+                    float fQ = oUnitAC.ResultsEnergy.Monthly[i].fQ_vh.outg * fShare;
+                    op.Monthly[i].fQ_h_ac_b = fQ;
+                    op.Monthly[i].fQ_x_b = fQ;
+                    op.Monthly[i].ft_x_ACUnitSupply = oUnitAC.OperatingData.Monthly[i].ft_x;
+                    op.Monthly[i].ft_x = oUnitAC.OperatingData.Monthly[i].ft_x;
+                }
+                op.fA_NGF_ac = oUnitAC.OperatingData.fA_NGF * fShare;
+            }
+            else if (pBuilding.GetUnitRV(pEmission.strIDLink) != null)
+            {
+                P6RVSystemUnit oUnitRV = pBuilding.GetUnitRV(pEmission.strIDLink);
+                for (short i = 0; i < 12; i++)
+                {
+                    float fQ = oUnitRV.OperatingData.Monthly[i].fQ_rv_outg * fShare;
+                    op.Monthly[i].fQ_rv_b = fQ;
+                    op.Monthly[i].fQ_x_b = fQ;
+                    op.Monthly[i].ft_x = oUnitRV.OperatingData.Monthly[i].ft_rv_mech_mth;
+                }
+                op.fA_NGF_rv = oUnitRV.OperatingData.fA_NGF * fShare;
+                op.enRVSystem = oUnitRV.OperatingData.enRVSystem;
+                op.bHeatRecovery = oUnitRV.OperatingData.bHeatRecovery;
+            }
+
+            // Load degree of the emission: demand over maximum load times heating hours.
+            for (short i = 0; i < 12; i++)
+            {
+                float fDenominator = op.fQdot_x_max * op.Monthly[i].ft_x;
+                op.Monthly[i].fbeta_h = (fDenominator > 0) ? Math.Min(1.0f, op.Monthly[i].fQ_x_b / fDenominator) : 0.0f;
+            }
+            op.AddUpMonth();
+        }
+
+        /// <summary>
+        /// Operating data of a DHW emission component from the zone it supplies: monthly DHW
+        /// demand, days of use, daily demand and daily hours of use, each with the share
+        /// fContribution. The zone is recorded as supplied by the emission.
+        /// </summary>
+        protected internal virtual void CalcOperatingData(P8DHWEmissionComponent pEmission, DIN18599Building pBuilding)
+        {
+            P8OperatingData op = pEmission.OperatingData;
+            P0Zone oZone = pBuilding.GetZone(pEmission.strIDLink);
+            if (oZone == null)
+                return;
+
+            float fShare = pEmission.fContribution;
+            op.ZoneRelationDHW.Add(new P0ZoneRelation(oZone.strObjectID, fShare));
+            op.ftheta_i_h_soll = oZone.ResultsParameterZone.ftheta_i_h_setpoint;
+            op.fA_NGF = oZone.ResultsParameterZone.fA_NGF * fShare;
+            op.ft_nutz_d = oZone.ResultsParameterZone.ft_nutz_d;
+            op.fQ_w_b_d = oZone.ResultsParameterZone.fQ_w_b_d * fShare;
+            op.fd_op_a = oZone.ResultsParameterZone.fd_nutz_a;
+            for (short i = 0; i < 12; i++)
+            {
+                op.Monthly[i].fQ_w_b = oZone.ResultsParameterZone.fQ_w_b[i] * fShare;
+                op.Monthly[i].fd_nutz = oZone.ResultsParameterZone.d_nutz[i];
+                op.Monthly[i].ft_x = oZone.ResultsParameterZone.d_nutz[i] * oZone.ResultsParameterZone.ft_nutz_d;
+            }
+            op.AddUpMonth();
+        }
+
+        /// <summary>
+        /// Adds the operating data of an emission or circuit (pSource) with the weight pWeight to
+        /// the operating data of its circuit or unit (pTarget): demands, outputs and areas are
+        /// summed; set-point, times and maximum load are taken as their largest values. Example:
+        /// two emissions with 300 and 200 kWh of demand in January give 500 kWh for the circuit.
+        /// </summary>
+        protected internal virtual void CalcOperatingData(P5OperatingData pTarget, P5OperatingData pSource, float pWeight)
+        {
+            pTarget.fA_NGF += pSource.fA_NGF * pWeight;
+            pTarget.fA_NGF_ac += pSource.fA_NGF_ac * pWeight;
+            pTarget.fA_NGF_rv += pSource.fA_NGF_rv * pWeight;
+            pTarget.fA_NGF_r += pSource.fA_NGF_r * pWeight;
+            pTarget.fQdot_x_max += pSource.fQdot_x_max * pWeight;
+            pTarget.ftheta_i_h_soll = Math.Max(pTarget.ftheta_i_h_soll, pSource.ftheta_i_h_soll);
+            pTarget.fd_nutz_a = Math.Max(pTarget.fd_nutz_a, pSource.fd_nutz_a);
+            pTarget.fh_R = Math.Max(pTarget.fh_R, pSource.fh_R);
+            pTarget.fn = Math.Max(pTarget.fn, pSource.fn);
+            for (short i = 0; i < 12; i++)
+            {
+                P5OperatingDataMonth oTarget = pTarget.Monthly[i];
+                P5OperatingDataMonth oSource = pSource.Monthly[i];
+                oTarget.fQ_x_b += oSource.fQ_x_b * pWeight;
+                oTarget.fQ_h_b += oSource.fQ_h_b * pWeight;
+                oTarget.fQ_h_ac_b += oSource.fQ_h_ac_b * pWeight;
+                oTarget.fQ_h_r_b += oSource.fQ_h_r_b * pWeight;
+                oTarget.fQ_rv_b += oSource.fQ_rv_b * pWeight;
+                oTarget.fQ_x_outg += oSource.fQ_x_outg * pWeight;
+                oTarget.fQ_rv_outg += oSource.fQ_rv_outg * pWeight;
+                oTarget.ft_x = Math.Max(oTarget.ft_x, oSource.ft_x);
+                oTarget.ft_x_ACUnitSupply = Math.Max(oTarget.ft_x_ACUnitSupply, oSource.ft_x_ACUnitSupply);
+                oTarget.ft_x_ColdUnitSupply = Math.Max(oTarget.ft_x_ColdUnitSupply, oSource.ft_x_ColdUnitSupply);
+                oTarget.ft_h_rL = Math.Max(oTarget.ft_h_rL, oSource.ft_h_rL);
+                oTarget.fd_h_rB = Math.Max(oTarget.fd_h_rB, oSource.fd_h_rB);
+                oTarget.ftheta_i = Math.Max(oTarget.ftheta_i, oSource.ftheta_i);
+                oTarget.ftheta_e = oSource.ftheta_e;
+            }
+            pTarget.AddUpMonth();
+        }
+
+        /// <summary>
+        /// DHW counterpart: demands and outputs are summed with the weight; the zones supplied are
+        /// passed on; daily hours and days are taken as their largest values.
+        /// </summary>
+        protected internal virtual void CalcOperatingData(P8OperatingData pTarget, P8OperatingData pSource, float pWeight)
+        {
+            foreach (P0ZoneRelation oRelation in pSource.ZoneRelationDHW)
+                pTarget.ZoneRelationDHW.Add(new P0ZoneRelation(oRelation.strZoneID, oRelation.fContribution * pWeight));
+            pTarget.fA_NGF += pSource.fA_NGF * pWeight;
+            pTarget.fQ_w_b_d += pSource.fQ_w_b_d * pWeight;
+            pTarget.ftheta_i_h_soll = Math.Max(pTarget.ftheta_i_h_soll, pSource.ftheta_i_h_soll);
+            pTarget.ft_nutz_d = Math.Max(pTarget.ft_nutz_d, pSource.ft_nutz_d);
+            pTarget.fd_op_a = Math.Max(pTarget.fd_op_a, pSource.fd_op_a);
+            for (short i = 0; i < 12; i++)
+            {
+                pTarget.Monthly[i].fQ_w_b += pSource.Monthly[i].fQ_w_b * pWeight;
+                pTarget.Monthly[i].fQ_w_outg += pSource.Monthly[i].fQ_w_outg * pWeight;
+                pTarget.Monthly[i].fd_nutz = Math.Max(pTarget.Monthly[i].fd_nutz, pSource.Monthly[i].fd_nutz);
+                pTarget.Monthly[i].ft_x = Math.Max(pTarget.Monthly[i].ft_x, pSource.Monthly[i].ft_x);
+            }
+            pTarget.AddUpMonth();
+        }
+
+        /// <summary>
+        /// Load degree of the storage (DIN V 18599-5, 5.4): the heat the unit has to deliver in the
+        /// month over the design output running for the heating hours of the month, limited to 1.
+        /// Example: 1000 kWh with 10 kW over 200 h gives 0.5.
+        /// </summary>
+        protected internal virtual void CalcLoadDegreeStorage(P5OperatingData op, P5ResultsEnergyHeat pResults)
+        {
+            for (short i = 0; i < 12; i++)
+            {
+                float fDenominator = op.fQdot_N * op.Monthly[i].ft_x;
+                op.Monthly[i].fbeta_h = (fDenominator > 0) ? Math.Min(1.0f, op.Monthly[i].fQ_x_outg / fDenominator) : 0.0f;
+            }
+        }
+
+        /// <summary>
+        /// Load degree of the generation (DIN V 18599-5, 5.4) from the heat the generators have to
+        /// deliver after storage and distribution losses. With pPTimesRho (heat pumps, CHP, solar
+        /// or stoves in the unit) the whole month is the running time, because such generators
+        /// run before the others; otherwise the heating hours of the month. The load degree of
+        /// months without running time is 0.
+        /// </summary>
+        protected internal virtual void CalcLoadDegreeGeneration(P5OperatingData op, P5ResultsEnergyHeat pResults, bool pPTimesRho)
+        {
+            for (short i = 0; i < 12; i++)
+            {
+                float ft = pPTimesRho ? 24.0f * DateTime.DaysInMonth(2001, i + 1) : op.Monthly[i].ft_x;
+                float fDenominator = op.fQdot_N * ft;
+                op.Monthly[i].fbeta_h = (fDenominator > 0) ? Math.Min(1.0f, op.Monthly[i].fQ_x_outg / fDenominator) : 0.0f;
+            }
+            op.AddUpMonth();
+        }
+
+        /// <summary>
+        /// Return temperature of a heating circuit connected to a DHW station in the month: the
+        /// station cools the flow by the design spread of the circuit (fdeltatheta_HK), but not below the set-point
+        /// temperature. Example: flow 60 °C with a spread of 15 K gives 45 °C.
+        /// </summary>
+        protected internal float CalcDeltaThetaRL(P5OperatingData op, short pMonth)
+        {
+            return Math.Max(op.ftheta_i_h_soll, op.Monthly[pMonth].ftheta_VL - op.fdeltatheta_HK);
+        }
+
+        #endregion
+    }
+}

@@ -1,0 +1,41 @@
+namespace FenreRia {
+    using System.Xml.Serialization;
+
+
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]
+    [System.SerializableAttribute()]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3")]
+    [System.Xml.Serialization.XmlRootAttribute(Namespace="http://www.18599siegel.de/schema/Beiblatt3", IsNullable=true)]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
+    [System.Runtime.InteropServices.ComVisibleAttribute(true)]
+    public class ProjectSoftware: BaseObject {
+        
+        private string softwareManufacturerField;
+        
+        private string softwareVersionField;
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string SoftwareManufacturer {
+            get {
+                return this.softwareManufacturerField;
+            }
+            set {
+                this.softwareManufacturerField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
+        public string SoftwareVersion {
+            get {
+                return this.softwareVersionField;
+            }
+            set {
+                this.softwareVersionField = value;
+            }
+        }
+    }
+}
