@@ -1,0 +1,34 @@
+using System.IO;
+using Xunit;
+
+namespace DIN18599DataModel.Tests
+{
+    // Beiblatt-3 result files (job 16): the building's results related to its conditioned floor area, and the
+    // file written and read back.
+    public class Supplement3ProjectTests
+    {
+        [Fact]
+        public void CyvaNo_RelatesEnergyToTheConditionedAreaAndRoundTripsTheFile()
+        {
+            var project = new CyvaNo.Supplement3Project();
+            var zone = new CyvaNo.Zone { Name = "Büro", ObjectID = "Z1" };
+            zone.Geometry.NetFloorArea = 200f;
+            project.Building.Zones.Add(zone);
+            project.Building.Geometry.NetFloorAreaOnlyThermallyConditioned = 200f;
+            project.Building.EnergyResults.EnergyNeed.Absolute.Total = 10000f;
+
+            project.CalculateValuesAndValidateValues(true);
+            Assert.Equal(50f, project.Building.EnergyResults.EnergyNeed.RelatedToArea.Total, 3);
+
+            string file = Path.GetTempFileName();
+            try
+            {
+                Assert.Null(project.SaveToFile(file));
+                var read = CyvaNo.Supplement3Project.LoadFromFile(file);
+                Assert.Equal("Z1", read.Building.Zones[0].ObjectID);
+                Assert.Equal(50f, read.Building.EnergyResults.EnergyNeed.RelatedToArea.Total, 3);
+            }
+            finally { File.Delete(file); }
+        }
+    }
+}
