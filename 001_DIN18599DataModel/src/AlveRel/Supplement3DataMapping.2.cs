@@ -24,91 +24,91 @@ namespace AlveRel
     public partial class Supplement3DataMapping : IAlveRel
     {
         /// <summary>
-        /// Fills the report model (fd and the given building) from the calculation results in fce.
-        /// It does nothing when fce has no building results, so fd keeps whatever it held before.
+        /// Fills the report model (fcd and the given building) from the calculation results in fce.
+        /// It does nothing when fce has no building results, so fcd keeps whatever it held before.
         /// </summary>
         void GetSupplement3Data(Building building)
         {
             if (fce.ResultsParameterBuilding == null)
                 return;
 
-            fd.Name = fce.strName;
-            fd.FullName = fce.strName;
+            fcd.Name = fce.strName;
+            fcd.FullName = fce.strName;
 
 
-            fd.Variant = new ProjectVariant();
-            // The chained assignment sets both the variant name and fd.FullName to fce.strName.
-            fd.Variant.Name = fd.FullName = fce.strName;
+            fcd.Variant = new ProjectVariant();
+            // The chained assignment sets both the variant name and fcd.FullName to fce.strName.
+            fcd.Variant.Name = fcd.FullName = fce.strName;
 
-            fd.TypeOfProject = new TypeOfProject();
+            fcd.TypeOfProject = new TypeOfProject();
 
             // The rule text decides the project type. If it names EnEV or GEG, the project is an
             // energy performance certificate; otherwise it is energy advice.
             if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV") || fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
             {
-                fd.TypeOfProject.EPC = true;
+                fcd.TypeOfProject.EPC = true;
                 if (fce.IsReferenceBuilding)
                 {
-                    fd.Variant.IsReferenceBuilding = true;
+                    fcd.Variant.IsReferenceBuilding = true;
                 }
 
                 // The two checks are independent. If the text contains both EnEV and GEG, the
                 // later GEG check wins and the 2018-09 edition is reported.
                 if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
                 {
-                    fd.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
                 }
 
                 if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
                 {
-                    fd.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
                 }
             }
             else
             {
-                fd.TypeOfProject.EnergyAdvice = true;
-                fd.Variant.IsReferenceBuilding = false;
-                fd.Variant.IsBuildingAssessment = true;
+                fcd.TypeOfProject.EnergyAdvice = true;
+                fcd.Variant.IsReferenceBuilding = false;
+                fcd.Variant.IsBuildingAssessment = true;
 
                 // The later checks overwrite the earlier ones. If the text contains several of the
                 // years, 2007 wins over 2018, and 2018 wins over 2011. With none of them, the
                 // edition is left unset here.
                 if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
                 {
-                    fd.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
                 }
                 if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
                 {
-                    fd.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
                 }
                 if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
                 {
-                    fd.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
+                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
                 }
             }
 
             // A reference building is always also flagged as a building assessment. In the EPC
             // branch, this is the only place that flag can become true.
-            if (fd.Variant.IsReferenceBuilding)
+            if (fcd.Variant.IsReferenceBuilding)
             {
-                fd.Variant.IsBuildingAssessment = fd.Variant.IsReferenceBuilding;
+                fcd.Variant.IsBuildingAssessment = fcd.Variant.IsReferenceBuilding;
             }
 
             // The new-building and existing-building flags are always set as opposites.
             if (fce.InputEnEV.bIsExistingBuilding)
             {
-                fd.TypeOfProject.NewBuilding = false;
-                fd.TypeOfProject.ExistingBuilding = true;
+                fcd.TypeOfProject.NewBuilding = false;
+                fcd.TypeOfProject.ExistingBuilding = true;
             }
             else
             {
-                fd.TypeOfProject.NewBuilding = true;
-                fd.TypeOfProject.ExistingBuilding = false;
+                fcd.TypeOfProject.NewBuilding = true;
+                fcd.TypeOfProject.ExistingBuilding = false;
             }
 
             // The version is read from the executing assembly, so the report carries the version
             // of the assembly that holds this code.
-            fd.Software = new ProjectSoftware()
+            fcd.Software = new ProjectSoftware()
             {
                 Name = "evdania - Rechenkern zur DIN 18599",
                 SoftwareManufacturer = "Example Energy Lab",
@@ -116,24 +116,24 @@ namespace AlveRel
             };
 
 
-            fd.BuildingContext = new BuildingContext();
+            fcd.BuildingContext = new BuildingContext();
 
             if (fce.ResultsParameterBuilding.ClimaticZone != null)
             {
-                fd.BuildingContext.NameOfClimate = fce.ResultsParameterBuilding.ClimaticZone.strName;
+                fcd.BuildingContext.NameOfClimate = fce.ResultsParameterBuilding.ClimaticZone.strName;
                 // string.Contains is ordinal and case-sensitive, so only names holding exactly
                 // "Referenz" count as a reference climate.
-                fd.BuildingContext.IsReferenceClimate = fce.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
+                fcd.BuildingContext.IsReferenceClimate = fce.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
             }
             else
             {
-                fd.BuildingContext.NameOfClimate = "";
-                fd.BuildingContext.IsReferenceClimate = false;
+                fcd.BuildingContext.NameOfClimate = "";
+                fcd.BuildingContext.IsReferenceClimate = false;
             }
 
-            fd.Building.NumberOfFullFloors = fce.BuildingGeometry.sn_G;
+            fcd.Building.NumberOfFullFloors = fce.BuildingGeometry.sn_G;
 
-            fd.Building.Utilization = new Utilization()
+            fcd.Building.Utilization = new Utilization()
             {
                 TypeOfBuildingUse = new TypeOfBuildingUse(),
                 ModelType = new ModelType()
@@ -234,7 +234,7 @@ namespace AlveRel
 
             // The energy need is mapped from the net energy results before any delivered-energy
             // categories are built.
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.EnergyNeed.Absolute, fce.NetEnergy);
+            MapEnergyResults(building.EnergyResults.EnergyNeed.Absolute, fce.NetEnergy);
 
             building.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
             building.EnergyResults.PrimaryEnergy = new EnergyResultPrimaryEnergyCO2();
@@ -302,10 +302,10 @@ namespace AlveRel
 
                             // A fresh ByEnergyCarrier list is attached before mapping, so the
                             // carrier list holds only this source's entries.
-                            var enshares = MapEnergyResultsWithSharesAndListOfEnergyCarriers(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                            var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
                             // The primary energy and CO2 results are mapped in one call, each with
                             // its own carrier list and its own conversion factor.
-                            MapEnergyResultConversionSharesAndListOfEnergyCarriers(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
 
                             building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = new EnergyResult();
                             building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
@@ -318,8 +318,8 @@ namespace AlveRel
                             if (ergys == null)
                                 continue;
 
-                            enshares = MapEnergyResultsWithSharesAndListOfEnergyCarriers(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                            MapEnergyResultConversionSharesAndListOfEnergyCarriers(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                            enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                         }
                         else
                         {
@@ -334,8 +334,8 @@ namespace AlveRel
                             if (ergys == null)
                                 continue;
 
-                            var enshares = MapEnergyResultsWithSharesAndListOfEnergyCarriers(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                            MapEnergyResultConversionSharesAndListOfEnergyCarriers(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                            var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                         }
                         break;
 
@@ -356,8 +356,8 @@ namespace AlveRel
 
                             if (ergys != null)
                             {
-                                var enshares = MapEnergyResultsWithSharesAndListOfEnergyCarriers(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                                MapEnergyResultConversionSharesAndListOfEnergyCarriers(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                                var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                             }
                         }
                         else
@@ -374,8 +374,8 @@ namespace AlveRel
 
                             if (ergys != null)
                             {
-                                var enshares = MapEnergyResultsWithSharesAndListOfEnergyCarriers(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                                MapEnergyResultConversionSharesAndListOfEnergyCarriers(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                                var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                             }
                         }
 
@@ -420,34 +420,34 @@ namespace AlveRel
 
             // The "without environmental" delivered entries are mapped from Q_f_in, and the
             // "including environmental" entries from Q_f.
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, "", fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
             building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, "", fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
 
             building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, "", fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
 
             building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new CyvaNo.EnergyResult()
             {
                 Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, "", fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, "", fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             // Only this entry gets a MonthlyValues list created up front, before the mapping call.
             building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new CyvaNo.EnergyResult()
@@ -458,7 +458,7 @@ namespace AlveRel
                 }
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, "", fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
             {
@@ -466,21 +466,21 @@ namespace AlveRel
             };
 
             // The primary energy entries are all mapped from the non-renewable Q_p_in.
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, "", fce.PrimaryEnergyNonRenewable.Q_p_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.PrimaryEnergyNonRenewable.Q_p_in);
 
             building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, "", fce.PrimaryEnergyNonRenewable.Q_p_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.PrimaryEnergyNonRenewable.Q_p_in);
 
             building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            MapEnergyResultsWithSharesAndListOfEnergyCarriers(building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, "", fce.PrimaryEnergyNonRenewable.Q_p_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fce.PrimaryEnergyNonRenewable.Q_p_in);
 
             building.EnvelopeElements = new LisOfElementsAndTotals();
 
@@ -504,11 +504,11 @@ namespace AlveRel
                     {
                         envelopeElementConstructionElemennt = new EnvelopeElement();
                         envelopeElementConstructionElemennt.ReferenceID = p0ce.strObjectID;
-                        envelopeElementConstructionElemennt.Prefix = GetPrefix(p0ce, null);
+                        envelopeElementConstructionElemennt.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(p0ce, null);
                         envelopeElementConstructionElemennt.Name = p0ce.strName;
                         envelopeElementConstructionElemennt.Area = p0ce.fA;
-                        envelopeElementConstructionElemennt.Orientiation = GetOrientation(p0ce.enOrientation);
-                        envelopeElementConstructionElemennt.Inclination = GetIncline(p0ce.enIncline);
+                        envelopeElementConstructionElemennt.Orientiation = PelviTix.Lorrevio.GetOrientationText(p0ce.enOrientation);
+                        envelopeElementConstructionElemennt.Inclination = PelviTix.Lorrevio.GetInclineText(p0ce.enIncline);
 
                         // The flag is only ever set to true here. One element calculated with Fx
                         // is enough for the whole building.
@@ -519,7 +519,7 @@ namespace AlveRel
 
                         // Results are looked up by object ID. If no result exists, U-value and Fx
                         // are reported as 0.
-                        resConstructionElement = GetConstructionElement(fce, p0ce.strObjectID);
+                        resConstructionElement = PelviTix.Lorrevio.GetP2HeatingCoolingFromConstructionElementsWithStringReference(fce, p0ce.strObjectID);
 
                         if (resConstructionElement != null)
                         {
@@ -536,7 +536,7 @@ namespace AlveRel
                         // windows of a zero-area element are still processed below.
                         if (p0ce.fA > 0)
                         {
-                            ElementCollection = GetTypeOfConstructionElement(building, fce, false, p0ce);
+                            ElementCollection = PelviTix.Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, fce, false, p0ce);
                             if (ElementCollection != null)
                             {
                                 // The index counts only entries that have a ReferenceID, plus 1.
@@ -557,7 +557,7 @@ namespace AlveRel
                         {
                             envelopeElementWindowElemennt = new EnvelopeElement();
                             envelopeElementWindowElemennt.ReferenceID = p0fw.strObjectID;
-                            envelopeElementWindowElemennt.Prefix = GetPrefix(p0fw, p0ce);
+                            envelopeElementWindowElemennt.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(p0fw, p0ce);
                             envelopeElementWindowElemennt.Name = p0fw.strName;
                             envelopeElementWindowElemennt.Area = p0fw.fA;
 
@@ -569,7 +569,7 @@ namespace AlveRel
                             envelopeElementWindowElemennt.Orientiation = envelopeElementConstructionElemennt.Orientiation;
                             envelopeElementWindowElemennt.Inclination = envelopeElementConstructionElemennt.Inclination;
 
-                            resFenestrationSystem = GetFenestration(fce, p0fw.strObjectID);
+                            resFenestrationSystem = PelviTix.Lorrevio.GetP2HeatingCoolingFromFenestrationSystemsWithStringReference(fce, p0fw.strObjectID);
 
                             if (resFenestrationSystem != null)
                             {
@@ -620,7 +620,7 @@ namespace AlveRel
 
                             // The collection is chosen with the window passed along, so windows
                             // can land in a different collection than their construction element.
-                            ElementCollection = GetTypeOfConstructionElement(building, fce, false, p0ce, p0fw);
+                            ElementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, fce, false, p0ce, p0fw);
                             if (ElementCollection != null)
                             {
                                 envelopeElementWindowElemennt.Index = ElementCollection.ListOfElements.Where(ecd => ecd.ReferenceID != null).Count() + 1;
@@ -658,7 +658,7 @@ namespace AlveRel
 
                                 switch (p0ce.DIN13370Ground.enConstructionElementToGroundType)
                                 {
-                                    case ConstructionElementToGroundType.ToOutdoorAirSlab:
+                                    case ConstructionElementToGroundType.FloorToGround:
                                         {
                                             building.EnvelopeElements.SlabToGround.ListOfElements.Add(envelopeElementConstructionElemennt);
                                             break;
@@ -667,8 +667,8 @@ namespace AlveRel
                                     // Walls to outdoor air and elements to a heated basement both
                                     // go to SlabToHeatedBasement. Any other ground type is not
                                     // added to either list.
-                                    case ConstructionElementToGroundType.ToOutdoorAirWall:
-                                    case ConstructionElementToGroundType.ToHeatedBasement:
+                                    case ConstructionElementToGroundType.BasementWallToGround:
+                                    case ConstructionElementToGroundType.BasementFloorToGround:
                                         {
                                             building.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(envelopeElementConstructionElemennt);
                                             break;

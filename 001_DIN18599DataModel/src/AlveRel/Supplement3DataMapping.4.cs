@@ -43,7 +43,7 @@ namespace AlveRel
                         case P58Enums.HgHeatGenerationType.Boiler:
                             // Every boiler type other than BoilerWood, including ones not named
                             // here, is counted as gas or oil.
-                            if(((gen as P58HeatGeneratorBoilerComponent).Generator as P58HeatGeneratorBoiler).enumBoilerType == P58Enums.P58enumBoilerType.BoilerWood)
+                            if(((gen as P58HeatGeneratorBoilerComponent).Generator as P58HeatGeneratorBoiler).enumBoilerType == (short)P58Enums.HgBoilerType.BiomassBoiler)
                                 ch.HasHeatGenerationBoilerWood = true;
                             else
                                 ch.HasHeatGenerationBoilerGasOrOil = true;
@@ -250,9 +250,9 @@ namespace AlveRel
                     // Any distribution type other than the enum's default member counts as
                     // decentral, whatever the circulation setting. Only default-type distributions
                     // are split into central and circulation.
-                    if (distr.enumDistributionType != default(P58Enums.P58DHWRelevantDistribution))
+                    if (distr.enumDistributionType != (short)default(P58Enums.P58DHWRelevantDistribution))
                         ch.HasDHWDistributionDecentral = true;
-                    else if (distr.enumCirculation == P58Enums.P58Circulation.CentralWithoutCirculation)
+                    else if (distr.enumCirculation == (short)P58Enums.HdCirculationType.WithoutCirculation)
                         ch.HasDHWDistributionCentral = true;
                     else
                     {
@@ -357,13 +357,13 @@ namespace AlveRel
 
                     //brines not supported by DIN 18599/GG18599
 
-                    if (gen.enumFreeCooling == P7Enums.FreeCoolingMode.StaticFreeCooling)
+                    if (gen.enumFreeCooling == (short)P7Enums.FreecoolingType.FreecoolingParallel)
                         ch.HasColdGeneratorFreeCooling = true;
 
                     // Negative design fractions mean none were entered. Both must be negative for
                     // standard: for example, -1 and -1 give standard, while -1 and 0.5 give
                     // detailed planning.
-                    if (gen.enumMultiProcessingSystemType != P7Enums.MultiProcessingSystemType.SingleGenerator)
+                    if (gen.enumMultiProcessingSystemType != (short)P7Enums.MultiProcessingSystemTypes.NoMultiProcessing)
                         if ((gen.ff_Par_design < 0.0f) && (gen.ff_Seq_design < 0.0f))
                             ch.AreCoolingContributionFactorsForMultiGeneratorSystemsStandard = true;
                         else
@@ -408,7 +408,7 @@ namespace AlveRel
                             ch.AreCoolingAuxiliaryEnergyFromDetailedPlanning = true;
                         else
                         {
-                            if (pump.enumCalculationModePump == DIN18599DataModel.DIN18599Enumerations.P7Enums.PumpCalculationMode.Detailed)
+                            if (pump.enumCalculationModePump == (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.CalculationModePump.DetailedCalculation)
                                 ch.AreCoolingAuxiliaryEnergyCalculatedWithDetailedApproach = true;
                             else
                                 ch.AreCoolingAuxiliaryEnergyCalculatedWithSimplifiedApproach = true;
@@ -431,12 +431,12 @@ namespace AlveRel
             {
                 // Zones with NoAC are skipped entirely, so their ventilation mode and
                 // humidification are never reported.
-                if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.NoAC)
+                if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.NotAirConditionioned)
                 {
                     // Ventilation modes other than these three set no system flag.
                     if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.ExtractionOnly)
                         fcd.Building.Characteristics.HasACSystemsWithOnlyExhaustAir = true;
-                    else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.InjectionOnly)
+                    else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.ProvidingOnlySupplyAir)
                         fcd.Building.Characteristics.HasACSystemsWithOnlySupplyAir = true;
                     else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
                         fcd.Building.Characteristics.HasACSystemsWithExhaustAndSupplyAir = true;
@@ -476,10 +476,10 @@ namespace AlveRel
 
                 // Any heat recovery type also marks detailed-planning recovery rates. No
                 // standard-rate flag is set here.
-                if (acUnit.enTypeHeatRecovery != P2Enums.HeatRecovery.NoHeatRecovery)
+                if (acUnit.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange)
                     fcd.Building.Characteristics.HasACSystemsWithHeatRecovery = true;
 
-                if (acUnit.enTypeHeatRecovery != P2Enums.HeatRecovery.NoHeatRecovery)
+                if (acUnit.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange)
                     fcd.Building.Characteristics.AreHeatRecoveryRatesFromDetailedPlanning = true;
 
                 // A negative minimum design volume flow means none was entered. Zero or more
@@ -562,7 +562,7 @@ namespace AlveRel
             {
                 case P58Enums.HgHeatGenerationType.Boiler:
 
-                    if (((gen as P58HeatGeneratorBoilerComponent).Generator as P58HeatGeneratorBoiler).enumBoilerType == P58Enums.P58enumBoilerType.BoilerWood)
+                    if (((gen as P58HeatGeneratorBoilerComponent).Generator as P58HeatGeneratorBoiler).enumBoilerType == (short)P58Enums.HgBoilerType.BiomassBoiler)
                         ch.HasDHWGenerationBoilerWood = true;
                     else
                         ch.HasDHWGenerationBoilerGasOrOil = true;

@@ -357,6 +357,31 @@ namespace AlveRel
             return GetLocationOfComponent((HAmbientType)ambientTypeCode);
         }
 
+        /// <summary>
+        /// Fills the technical characteristic of a cold water distribution from the pumps of the
+        /// circuit. Cold water distributions hold no pipes, so when pumps exist a new
+        /// TechnicalCharacteristic without Network replaces the one the distribution was created
+        /// with. Pump power below 0.01 is reported as exactly 0.
+        /// </summary>
+        private void SetDistributionNetLengthAndOutdoorDuctSurface(P7Circuit circuit, Distribution distribution)
+        {
+            foreach (P7DistributionWithPump circuitDistribution in circuit.Distributions)
+            {
+                if (circuitDistribution.Pumps.Count > 0)
+                {
+                    distribution.TechnicalCharacteristic = new TechnicalCharacteristic();
+                }
+                foreach (P7CircuitPumpComponent pump in circuitDistribution.Pumps)
+                {
+                    distribution.TechnicalCharacteristic.PumpPower += pump.fP_Pump;
+                }
+                if (distribution.TechnicalCharacteristic != null && distribution.TechnicalCharacteristic.PumpPower < 0.01f)
+                {
+                    distribution.TechnicalCharacteristic.PumpPower = 0;
+                }
+            }
+        }
+
         private CyvaNo.CharacteristicGeometry FillCharacteristicGeometry(CyvaNo.CharacteristicGeometry target, P0Geometry geometry)
         {
             // Non-positive values become "k.A.". Otherwise values are formatted with two decimals
@@ -720,17 +745,17 @@ namespace AlveRel
             // second class.
             if (daylightFactor >= 6)
             {
-                return Supplement3.e;
+                return TorlaFen.AlveRelTemp.Supplement3.Daylight_Good;
             }
             if (daylightFactor >= 4)
             {
-                return Supplement3.g;
+                return TorlaFen.AlveRelTemp.Supplement3.Daylight_Middle;
             }
             if (daylightFactor >= 2)
             {
-                return Supplement3.f;
+                return TorlaFen.AlveRelTemp.Supplement3.Daylight_Low;
             }
-            return Supplement3.h;
+            return TorlaFen.AlveRelTemp.Supplement3.Daylight_None;
         }
     }
 }

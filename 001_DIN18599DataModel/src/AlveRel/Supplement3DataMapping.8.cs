@@ -313,11 +313,11 @@ namespace AlveRel
                     // n50 and q50 are recorded only above 0.015 and otherwise stay null.
                     if (dinZone.ResultsParameterZone.fn_50 > 0.015f)
                     {
-                        zone.Envelope.AirTightnessPerVolume_n_50 = new float?(dinZone.ResultsParameterZone.fn_50);
+                        zone.Envelope.AirTightnessPerVolume_n_50 = dinZone.ResultsParameterZone.fn_50;
                     }
                     if (dinZone.ResultsParameterZone.fq_50 > 0.015f)
                     {
-                        zone.Envelope.AirTightnessPerArea_q_50 = new float?(dinZone.ResultsParameterZone.fq_50);
+                        zone.Envelope.AirTightnessPerArea_q_50 = dinZone.ResultsParameterZone.fq_50;
                     }
                     // The air-tightness flags are only ever set to true, so they accumulate across
                     // zones and several can be true at once. Enum values not listed set no flag.
@@ -340,7 +340,7 @@ namespace AlveRel
                     // stays null.
                     if (dinZone.ResultsParameterZone.fDelta_U_WB > 0.0001f)
                     {
-                        zone.Envelope.ThermalBridgesSurcharge = new float?(dinZone.ResultsParameterZone.fDelta_U_WB);
+                        zone.Envelope.ThermalBridgesSurcharge = dinZone.ResultsParameterZone.fDelta_U_WB;
                     }
                     DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges enModeThermalBridge = dinZone.enModeThermalBridge;
                     // Both standard surcharge groups set the same with-proof flag. Modes not
@@ -366,16 +366,16 @@ namespace AlveRel
                     switch (enCalculateC_wirk)
                     {
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ModeCalculateC_wirk.DIN_EN_13786:
-                            zone.ConstructionWeight.TypeOfZone = CyvaNo.enumTypeOfZoneWithConstructionWeight.CalculationAccordingDINEN13786;
+                            zone.ConstructionWeight.TypeOfZone = TorlaFen.AlveRelTemp.Supplement3.ModeCalculateC_wirk_DIN_EN_13786;
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ModeCalculateC_wirk.Simplified_Lightweight:
-                            zone.ConstructionWeight.TypeOfZone = CyvaNo.enumTypeOfZoneWithConstructionWeight.SimplifiedLightWeight;
+                            zone.ConstructionWeight.TypeOfZone = TorlaFen.AlveRelTemp.Supplement3.ModeCalculateC_wirk_Simplified_Lightweight;
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ModeCalculateC_wirk.Simplified_Middleweight:
-                            zone.ConstructionWeight.TypeOfZone = CyvaNo.enumTypeOfZoneWithConstructionWeight.SimplifiedMiddleWeight;
+                            zone.ConstructionWeight.TypeOfZone = TorlaFen.AlveRelTemp.Supplement3.ModeCalculateC_wirk_Simplified_Middleweight;
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ModeCalculateC_wirk.Simplified_Heavyweight:
-                            zone.ConstructionWeight.TypeOfZone = CyvaNo.enumTypeOfZoneWithConstructionWeight.SimplifiedHeavyWeight;
+                            zone.ConstructionWeight.TypeOfZone = TorlaFen.AlveRelTemp.Supplement3.ModeCalculateC_wirk_Simplified_Heavyweight;
                             break;
                     }
                     zone.ConstructionWeight.EffectiveStorageCapacity = dinZone.P2Results.fC_wirk;
@@ -440,11 +440,11 @@ namespace AlveRel
                         // its orientation, inclination and temperature-correction factor.
                         elementContext.fds = new CyvaNo.EnvelopeElement();
                         elementContext.fds.ReferenceID = constructionElement.strObjectID;
-                        elementContext.fds.Prefix = df.z(constructionElement, null);
+                        elementContext.fds.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(constructionElement, null);
                         elementContext.fds.Name = constructionElement.strName;
                         elementContext.fds.Area = constructionElement.fA;
-                        elementContext.fds.Orientiation = df.x(constructionElement.enOrientation);
-                        elementContext.fds.Inclination = df.y(constructionElement.enIncline);
+                        elementContext.fds.Orientiation = PelviTix.Lorrevio.GetOrientationAbbreviation(constructionElement.enOrientation);
+                        elementContext.fds.Inclination = PelviTix.Lorrevio.GetInclineText(constructionElement.enIncline);
                         elementContext.fds.UValue = constructionElement.ResultsParameter.fU;
                         elementContext.fds.TemperatureCorrectionFactor = constructionElement.ResultsParameter.fFx;
                         if (constructionElement.Fx.bCalculateCaseHeatingWithFx)
@@ -460,18 +460,18 @@ namespace AlveRel
                         // area.
                         if (constructionElement.fA > 0f)
                         {
-                            elementCollection = df.aa(building, this.fce, true, constructionElement);
+                            elementCollection = PelviTix.Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, this.fce, true, constructionElement);
                             if (elementCollection != null)
                             {
                                 // The index is one past the number of entries already in the
                                 // target list that pass the filter, giving a 1-based running
                                 // number within that group.
-                                elementContext.fds.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(elementContext.a).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.fds.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
                                 elementCollection.ListOfElements.Add(elementContext.fds);
                             }
                             else
                             {
-                                elementContext.fds.Index = opaqueElements.Where<CyvaNo.EnvelopeElement>(elementContext.b).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.fds.Index = opaqueElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
                             }
                             opaqueElements.Add(elementContext.fds);
                         }
@@ -479,7 +479,7 @@ namespace AlveRel
                         {
                             elementContext.fdt = new CyvaNo.EnvelopeElement();
                             elementContext.fdt.ReferenceID = fenestration.strObjectID;
-                            elementContext.fdt.Prefix = df.z(fenestration, constructionElement);
+                            elementContext.fdt.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(fenestration, constructionElement);
                             elementContext.fdt.Name = fenestration.strName;
                             elementContext.fdt.Area = fenestration.fA;
                             windowArea += fenestration.fA;
@@ -515,15 +515,15 @@ namespace AlveRel
                             {
                                 elementContext.fdt.TotalSolarTransmissionSummer = elementContext.fdt.TotalSolarTransmissionWinter;
                             }
-                            elementCollection = df.ab(building, this.fce, true, constructionElement, fenestration);
+                            elementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, this.fce, true, constructionElement, fenestration);
                             if (elementCollection != null)
                             {
-                                elementContext.fdt.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(elementContext.c).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.fdt.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
                                 elementCollection.ListOfElements.Add(elementContext.fdt);
                             }
                             else
                             {
-                                elementContext.fdt.Index = transparentElements.Where<CyvaNo.EnvelopeElement>(elementContext.d).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.fdt.Index = transparentElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
                             }
                             transparentElements.Add(elementContext.fdt);
                         }
@@ -540,17 +540,17 @@ namespace AlveRel
                             elementContext.fds.Prefix = CyvaNo.enumCodePrefix.C;
                             elementContext.fds.Name = groundElement.strName;
                             elementContext.fds.TemperatureCorrectionFactor = groundElement.ResultsParameter.fFx;
-                            elementContext.fds.ExposedPerimeter = new float?(groundElement.DIN13370Ground.fP);
+                            elementContext.fds.ExposedPerimeter = groundElement.DIN13370Ground.fP;
                             elementContext.fds.AreaToGround = groundElement.fA;
-                            elementContext.fds.SlabMeasurement = new float?(groundElement.Fx.fB);
+                            elementContext.fds.SlabMeasurement = groundElement.Fx.fB;
                             DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType enConstructionElementToGroundType = groundElement.DIN13370Ground.enConstructionElementToGroundType;
-                            if (enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.SlabToGround)
+                            if (enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.FloorToGround)
                             {
                                 building.EnvelopeElements.SlabToGround.ListOfElements.Add(elementContext.fds);
                             }
                             else
                             {
-                                if (enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.SlabToUnHeatedBasement || enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.WallToUnHeatedBasement)
+                                if (enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementFloorToGround || enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementWallToGround)
                                 {
                                     building.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(elementContext.fds);
                                 }
@@ -565,7 +565,7 @@ namespace AlveRel
                     // Elements are reported sorted by the eqo.fch key, and the area is summed
                     // again after sorting.
                     zone.EnvelopeElements.OpaqueElements.ListOfElements = (from x in opaqueElements
-                                                                           orderby Supplement3DataMapping.eqo.fch.z(x)
+                                                                           orderby x.Name
                                                                            select x).ToList<CyvaNo.EnvelopeElement>();
                     zone.EnvelopeElements.OpaqueElements.Area = 0f;
                     foreach (CyvaNo.EnvelopeElement opaqueElement in zone.EnvelopeElements.OpaqueElements.ListOfElements)
@@ -573,7 +573,7 @@ namespace AlveRel
                         zone.EnvelopeElements.OpaqueElements.Area += opaqueElement.Area;
                     }
                     zone.EnvelopeElements.TransparentElements.ListOfElements = (from x in transparentElements
-                                                                                orderby Supplement3DataMapping.eqo.fch.aa(x)
+                                                                                orderby x.Name
                                                                                 select x).ToList<CyvaNo.EnvelopeElement>();
                     foreach (CyvaNo.EnvelopeElement transparentElement in zone.EnvelopeElements.TransparentElements.ListOfElements)
                     {
@@ -845,7 +845,7 @@ namespace AlveRel
                     DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource p1EnergySource = null;
                     float primaryFactor = 0f;
                     float co2Factor = 0f;
-                    this.bv(zone.EnergyResults.EnergyNeed.Absolute, dinZone.NetEnergy);
+                    this.MapEnergyResults(zone.EnergyResults.EnergyNeed.Absolute, dinZone.NetEnergy);
                     foreach (DIN18599DataModel.P1Navigator.P1EnergySummary energySummary in dinZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                     {
                         deliveredShares = null;
@@ -889,10 +889,10 @@ namespace AlveRel
                                             deliveredShares = (zone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
                                             primaryShares = (zone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
                                             co2Shares = (zone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = df.a(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
                                             primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            df.b(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         else
                                         {
@@ -902,10 +902,10 @@ namespace AlveRel
                                             deliveredShares = (zone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
                                             primaryShares = (zone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
                                             co2Shares = (zone.EnergyResults.CO2.OtherEnergySources.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = df.a(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
                                             primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            df.b(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         break;
                                     }
@@ -923,10 +923,10 @@ namespace AlveRel
                                             deliveredShares = (zone.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
                                             primaryShares = (zone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
                                             co2Shares = (zone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = df.a(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
                                             primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            df.b(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         else
                                         {
@@ -936,18 +936,18 @@ namespace AlveRel
                                             deliveredShares = (zone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
                                             primaryShares = (zone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
                                             co2Shares = (zone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = df.a(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
                                             primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            df.b(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         break;
                                     }
                             }
                             if (deliveredShares != null)
                             {
-                                carrierShares = df.a(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
-                                df.b(primaryShares.ByEnergyCarrier, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
+                                carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
+                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryShares.ByEnergyCarrier, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
                             }
                         }
                     }
@@ -972,54 +972,54 @@ namespace AlveRel
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.i(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.FinalEnergyHs.NonRenewableFinalEnergy);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValues(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.FinalEnergyHs.NonRenewableFinalEnergy);
                     zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.j(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.FinalEnergyHs.NonRenewableFinalEnergy);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForAuxEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.FinalEnergyHs.NonRenewableFinalEnergy);
                     zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.k(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, dinZone.FinalEnergyHs.NonRenewableFinalEnergy);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForTotalEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, dinZone.FinalEnergyHs.NonRenewableFinalEnergy);
                     zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.i(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, dinZone.FinalEnergyHs.TotalFinalEnergy);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValues(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, dinZone.FinalEnergyHs.TotalFinalEnergy);
                     zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.j(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, dinZone.FinalEnergyHs.TotalFinalEnergy);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForAuxEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, dinZone.FinalEnergyHs.TotalFinalEnergy);
                     zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.k(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, dinZone.FinalEnergyHs.TotalFinalEnergy);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForTotalEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, dinZone.FinalEnergyHs.TotalFinalEnergy);
                     zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.i(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.PrimaryEnergyNonRenewable);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValues(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.PrimaryEnergyNonRenewable);
                     zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.j(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.PrimaryEnergyNonRenewable);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForAuxEnergyConversion(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, dinZone.PrimaryEnergyNonRenewable);
                     zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new CyvaNo.EnergyResult
                     {
                         Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
                     };
-                    df.k(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, dinZone.PrimaryEnergyNonRenewable);
+                    PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForTotalEnergyConversion(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, dinZone.PrimaryEnergyNonRenewable);
                 }
             }
             // Zones are re-sorted by the eqo.fch.ab key and then renumbered. The final Index is
             // 1-based in sorted order, so the indices assigned inside the main loop do not
             // survive, and nothing should keep them.
             this.fcd.Building.Zones = (from x in zones
-                                       orderby Supplement3DataMapping.eqo.fch.ab(x)
+                                       orderby x.Name
                                        select x).ToList<CyvaNo.Zone>();
             zoneIndex = 1;
             foreach (CyvaNo.Zone sortedZone in this.fcd.Building.Zones)

@@ -41,7 +41,7 @@ namespace AlveRel
             // Every unit's fQ_c_ac results are passed into the same EnergyAbsolute object.
             foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
             {
-                MapHVACEnergyBalanceAtBuildingLevel(dinColdGen.ResultsEnergy.Annual.fQ_c_ac, hvacEBL.EnergyAbsolute);
+                AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_ac, hvacEBL.EnergyAbsolute);
             }
         }
 
@@ -75,7 +75,7 @@ namespace AlveRel
             foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
             {
                 // This balance uses fQ_c_rc, whereas the non-residential air balance uses fQ_c_ac.
-                MapHVACEnergyBalanceAtBuildingLevel(dinColdGen.ResultsEnergy.Annual.fQ_c_rc, hvacEBL.EnergyAbsolute);
+                AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_rc, hvacEBL.EnergyAbsolute);
             }
         }
 
@@ -108,7 +108,7 @@ namespace AlveRel
 
             foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
             {
-                MapHVACEnergyBalanceAtBuildingLevel(dinColdGen.ResultsEnergy.Annual.fQ_c_ac, hvacEBL.EnergyAbsolute);
+                AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_ac, hvacEBL.EnergyAbsolute);
             }
         }
 
@@ -141,7 +141,7 @@ namespace AlveRel
 
             foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
             {
-                MapHVACEnergyBalanceAtBuildingLevel(dinColdGen.ResultsEnergy.Annual.fQ_c_rc, hvacEBL.EnergyAbsolute);
+                AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_rc, hvacEBL.EnergyAbsolute);
             }
         }
 
@@ -359,7 +359,7 @@ namespace AlveRel
                 // This is reset for every unit, so the increment never carries over and each
                 // storage entry gets Index 1.
                 int csCounter = 1;
-                if (dinGenerationUnit.enumCoolingStorageType != CoolingStorageType.Without)
+                if (dinGenerationUnit.enumCoolingStorageType != (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdStorageType.NoStorage)
                 {
                     hvacSys.ListStorage.Add(new Storage()
                     {
@@ -408,7 +408,7 @@ namespace AlveRel
                         AuxiliaryEnergy = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * fcf,
                         ExpenditureNumber = dinWaterCircuit.ExpenditureNumbers.e_d.fe
                     },
-                    SuppliedAreaGeometry = MapCharacteristicGeometry(new CharacteristicGeometry(), dinWaterCircuit.Geometry),
+                    SuppliedAreaGeometry = FillCharacteristicGeometry(new CharacteristicGeometry(), dinWaterCircuit.Geometry),
                     TechnicalCharacteristic = new TechnicalCharacteristic()
                     {
                         Network = new Network(),
@@ -486,7 +486,7 @@ namespace AlveRel
 
             foreach (P7ACSystemUnit unitAC in fce.UnitAC.Values)
             {
-                MapHNVACEnergyBalanceAtBuildingLevel(unitAC.ResultsEnergy.Annual.fQ_m_ac, hvacEBL.EnergyAbsolute);
+                AddCoolingResultsM(unitAC.ResultsEnergy.Annual.fQ_m_ac, hvacEBL.EnergyAbsolute);
             }
         }
 

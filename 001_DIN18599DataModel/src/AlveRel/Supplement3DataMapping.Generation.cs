@@ -88,13 +88,13 @@ namespace AlveRel
                         {
                             EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
                             Power = dinGenerationUnit.OperatingData.fQdot_c_x_max,
-                            TypeOfRecooling = MapRecooling(dinGenerator.Generator.enumRecooling)
+                            TypeOfRecooling = GetRecoolingText(dinGenerator.Generator.enumRecooling)
                         },
                         Specification = dinGenerator.Generator == null ? null : new Specification()
                         {
                             ConstructionDate = dinGenerator.Generator.sGeneratorAge.ToString()
                         },
-                        SuppliedAreaGeometry = MapCharacteristicGeometry(new CharacteristicGeometry(), dinGenerationUnit.Geometry)
+                        SuppliedAreaGeometry = FillCharacteristicGeometry(new CharacteristicGeometry(), dinGenerationUnit.Geometry)
                     };
 
                     cs.ListGeneration.Add(cgOfCs);
@@ -106,7 +106,7 @@ namespace AlveRel
 
                 // A storage entry is added only when the unit has a storage type other than
                 // Without.
-                if (dinGenerationUnit.enumCoolingStorageType != CoolingStorageType.Without)
+                if (dinGenerationUnit.enumCoolingStorageType != (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdStorageType.NoStorage)
                 {
                     Storage csOfCs = new Storage()
                     {
@@ -164,7 +164,7 @@ namespace AlveRel
                         AuxiliaryEnergy = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_aux.d_aux * fcf,
                         ExpenditureNumber = dinWaterCircuit.ExpenditureNumbers.e_d.fe
                     },
-                    SuppliedAreaGeometry = MapCharacteristicGeometry(new CharacteristicGeometry(), dinWaterCircuit.Geometry),
+                    SuppliedAreaGeometry = FillCharacteristicGeometry(new CharacteristicGeometry(), dinWaterCircuit.Geometry),
                     TechnicalCharacteristic = new TechnicalCharacteristic()
                     {
                         Network = new Network(),

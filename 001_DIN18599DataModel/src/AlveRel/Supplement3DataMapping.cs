@@ -1,7 +1,6 @@
 using DIN18599DataModel.P0GeneralModel;
 using CyvaNo;
 using TorlaFen;
-using ControlOfHeating = GG18599DataModel.Tables.General.ControlOfHeating;
 
 namespace AlveRel
 {
@@ -27,18 +26,22 @@ namespace AlveRel
                 // can write into them directly.
                 ivSupplement3Project = new Supplement3Project {Building = new Building {Utilization = new Utilization()}};
                 ivDin18599Building = pBuilding;
+                fcd = ivSupplement3Project;
+                fce = ivDin18599Building;
                 // A missing result set means no calculation exists, so there is nothing to report.
                 if (ivDin18599Building.ResultsParameterBuilding == null) {return null;}
                 // Fewer than one iteration means the calculation never completed. Values from it
                 // would be meaningless, so null is returned instead of a partial report.
                 if (ivDin18599Building.ResultsParameterBuilding.StatusOfCalculation.sNumberOfIterations < 1) {return null;}
                 ivSupplement3Project.DoVisibilitiesCheck();
+                // The energy results of the system parts are reported per m² of conditioned net floor area.
+                fcf = 1f / fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
                 // Order matters here. The general part and table values are filled before the zone
                 // parts, and all data is in place before the final calculate-and-validate call
                 // runs over it.
-                transferGeneralPart(ivSupplement3Project.Building);
+                GetSupplement3Data(ivSupplement3Project.Building);
                 fillTableValues();
-                transferConditionedZonePart(ivSupplement3Project.Building);
+                bu();
                 transferThermalZonePart();
                 getParametersForEnergytransferAndDemand();
                 // Runs last so that the checks see the fully populated model.
@@ -47,6 +50,53 @@ namespace AlveRel
             }
             catch {throw new OutputTemplateException("Error while Transferring data");}
 
+        }
+
+        /// <summary>
+        /// Fills the characteristics table of the building (heating, DHW, cooling, ventilation,
+        /// final energy and renewables flags).
+        /// </summary>
+        private void fillTableValues()
+        {
+            mapHeating();
+            mapDHW();
+            mapCooling();
+            mapVentilation();
+            mapGridUsedByEnergySourceHs();
+            mapRenewables();
+        }
+
+        /// <summary>
+        /// Maps the lighting of the zones and its energy balance.
+        /// </summary>
+        private void transferThermalZonePart()
+        {
+            MapLighting();
+        }
+
+        /// <summary>
+        /// Maps the cooling systems (AC energy balances first, since MapCoolingEnergyBalanceAC
+        /// creates CoolingSystem_AC anew), the electrical system (CHP, electricity balance,
+        /// battery, PV and wind) and the system integration. MapCHPUnit runs before the balance
+        /// and battery steps, which write into the ElectricalSystem it creates.
+        /// </summary>
+        private void getParametersForEnergytransferAndDemand()
+        {
+            MapCoolingEnergyBalanceAC();
+            MapCoolingEnergyBalanceResAC();
+            MapCoolingEnergyBalanceWaterForACNonRes();
+            MapCoolingEnergyBalanceWaterForACRes();
+            MapCoolingACControlAndEmissionAndDistributionNonRes();
+            MapCoolingACControlAndEmissionAndDistributionRes();
+            MapCoolingACGenerationAndStorage();
+            MapCoolingEnergyBalanceMoistenerAC();
+            MapCoolingGenerationAndStorage();
+            MapCHPUnit();
+            MapElectricityBalance();
+            MapBatteryStorage();
+            MapSystemIntegration();
+            MapRenewableElectricalSystemPhotovoltaicField();
+            MapRenewableElectricalSystemMicroWindPower();
         }
     }
 }

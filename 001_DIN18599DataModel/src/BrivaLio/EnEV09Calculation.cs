@@ -239,7 +239,7 @@ namespace BrivaLio
                         // Events are optional. Without a listener, the warning is dropped and
                         // calculation continues.
                         if (theKernelNavigator.theEvents != null)
-                            theKernelNavigator.theEvents.TriggerError(theBuilding.strObjectID, ERROR_CODE.WARNING_ENEV_09_0006, "EnEV_Error_0006", "", true);
+                            theKernelNavigator.theEvents.TriggerError(theBuilding.strObjectID, (short)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.EnEV_Error_0006, "EnEV_Error_0006", "", true);
                     }
                     fCooling += theBuilding.InputEnEV.fAreaOfCooledServiceArea * 50;
                 }
@@ -316,7 +316,7 @@ namespace BrivaLio
             {
                 // Only electrical sources are collected per source, because only they can be
                 // offset by on-site PV.
-                if (theEnergySummary.enTypeOfEnergySource != DIN18599DataModel.DIN18599Enumerations.P2Enums.TypeOfEnergySource.ElectricalEnergy)
+                if (theEnergySummary.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     continue;
                 }
@@ -393,7 +393,7 @@ namespace BrivaLio
 
             foreach (DIN18599DataModel.P1Navigator.P1EnergySummary theEnergySummary in theZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (theEnergySummary.enTypeOfEnergySource != DIN18599DataModel.DIN18599Enumerations.P2Enums.TypeOfEnergySource.ElectricalEnergy)
+                if (theEnergySummary.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     continue;
                 }
@@ -553,7 +553,7 @@ namespace BrivaLio
 
             foreach (DIN18599DataModel.P1Navigator.P1EnergySummary theEnergySummary in theZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (theEnergySummary.enTypeOfEnergySource != DIN18599DataModel.DIN18599Enumerations.P2Enums.TypeOfEnergySource.ElectricalEnergy)
+                if (theEnergySummary.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     continue;
                 }
@@ -610,21 +610,21 @@ namespace BrivaLio
             float fFaktor = 1;
             switch (theBuilding.InputEnEV.enumConsiderationOfCoolingForResidential)
             {
-                case DIN18599Enumerations.LCC.ConsiderationOfCoolingForResidential.SplitAirCondition:
+                case (short)DIN18599Enumerations.EnEVEnums.ConsiderationOfCoolingForResidential.FixedCoolingDevice:
                     // Rates are per m² of cooled residential area. fValue is primary energy and
                     // fDHW is final electricity, which is added to Aux_Cooling despite its name.
                     fValue = 16.2f * fFaktor;
                     fDHW = 6 * fFaktor;
                     break;
-                case DIN18599Enumerations.LCC.ConsiderationOfCoolingForResidential.SplitAirConditionWithEnergyEfficiencyClass:
+                case (short)DIN18599Enumerations.EnEVEnums.ConsiderationOfCoolingForResidential.CooledSurfaces:
                     fValue = 10.8f * fFaktor;
                     fDHW = 4 * fFaktor;
                     break;
-                case DIN18599Enumerations.LCC.ConsiderationOfCoolingForResidential.MultiSplitAirConditionWithEnergyEfficiencyClass:
+                case (short)DIN18599Enumerations.EnEVEnums.ConsiderationOfCoolingForResidential.RenewableSources:
                     fValue = 2.7f * fFaktor;
                     fDHW = 1 * fFaktor;
                     break;
-                case DIN18599Enumerations.LCC.ConsiderationOfCoolingForResidential.MultiSplitAirCondition:
+                case (short)DIN18599Enumerations.EnEVEnums.ConsiderationOfCoolingForResidential.OtherDevices:
                     fValue = 18.9f * fFaktor;
                     fDHW = 7 * fFaktor;
                     break;
@@ -639,7 +639,7 @@ namespace BrivaLio
             {
                 fCooledAreaOfResidentialBuilding = 0;
                 if (theKernelNavigator.theEvents != null)
-                    theKernelNavigator.theEvents.TriggerWarning(theBuilding.strObjectID, theBuilding.strObjectID, theBuilding.strName, ERROR_CODE.WARNING_ENEV_09_0008, "EnEV_Warning_0008");
+                    theKernelNavigator.theEvents.TriggerWarning(theBuilding.strObjectID, theBuilding.strObjectID, theBuilding.strName, (short)43, "EnEV_Warning_0008");
             }
             // Example: SplitAirCondition on 100 m² gives 1620 primary and 600 final.
             fValue *= fCooledAreaOfResidentialBuilding;
@@ -956,7 +956,7 @@ namespace BrivaLio
                 {
                     EnergySourceCurrent = theBuilding.GetEnergySource(theFinalEnergy.strObjectID);
                     if (EnergySourceCurrent != null)
-                        if (EnergySourceCurrent.enumCategory == DIN18599DataModel.DIN18599Enumerations.DIN18599EnergyCarriers.EnergySourceCategory.Electrical)
+                        if (EnergySourceCurrent.enumCategory == (short)DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                             DeductPowerFromRenewables(theResultsEnEV09, theResultsEnEV09NonRes, thePowerFromRenewablesGeneratedInBuildingAccordingEnEVArticle5, theFinalEnergy);
                 }
             }
@@ -1289,7 +1289,7 @@ namespace BrivaLio
                 {
                     EnergySourceCurrent = theBuilding.GetEnergySource(theFinalEnergy.strEnergySourceID);
                     if (EnergySourceCurrent != null)
-                        if (EnergySourceCurrent.enumCategory == DIN18599DataModel.DIN18599Enumerations.DIN18599EnergyCarriers.EnergySourceCategory.Electrical)
+                        if (EnergySourceCurrent.enumCategory == (short)DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                             DeductPowerFromRenewables(theResultsEnEV09, theResultsEnEV09Res, thePowerFromRenewablesGeneratedInBuildingAccordingEnEVArticle5, theFinalEnergy);
                 }
             }
@@ -1666,7 +1666,7 @@ namespace BrivaLio
             }
             switch (theSourceBuilding.InputEnEV.enumResidentialBuildingType)
             {
-                case DIN18599Enumerations.LCC.ResidentialBuildingType.LessThan400m2Ceiling:
+                case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.DetachedHouse:
                     // For this type the limit depends on living area. Above 350 m² it is 0.5,
                     // otherwise 0.4. An unknown type leaves fH_T_max unchanged.
                     if (theSourceBuilding.ResultsEnEV09.Residential.fA_N > 350)
@@ -1674,13 +1674,13 @@ namespace BrivaLio
                     else
                         theSourceBuilding.ResultsEnEV09.Residential.fH_T_max = 0.4f* fValue;
                     break;
-                case DIN18599Enumerations.LCC.ResidentialBuildingType.MoreThan400m2Ceiling:
+                case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.SemiDetachedHouse:
                     theSourceBuilding.ResultsEnEV09.Residential.fH_T_max = 0.45f* fValue;
                     break;
-                case DIN18599Enumerations.LCC.ResidentialBuildingType.RegisteredMonuments:
+                case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.OtherResidentialBuildings:
                     theSourceBuilding.ResultsEnEV09.Residential.fH_T_max = 0.65f* fValue;
                     break;
-                case DIN18599Enumerations.LCC.ResidentialBuildingType.MinorResidentialBuildings:
+                case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.Extension:
                     theSourceBuilding.ResultsEnEV09.Residential.fH_T_max = 0.65f* fValue;
                     break;
                 default:
@@ -1844,27 +1844,27 @@ namespace BrivaLio
 
                     // These element categories are kept in the loop but add zero area and zero
                     // U·A, so they do not dilute the mean. Their windows are still summed below.
-                    if(theCE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.Nichts)
+                    if(theCE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     {
                         fArea = 0;
                         fUA = 0;
                     }
-                    if (theCE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuBelueftungsBauteilMitNichtWohnbebauung)
+                    if (theCE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fArea = 0;
                         fUA = 0;
                     }
-                    if (theCE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.AndereDacheZuAbgeschlossenemBauteilMitNichtWohnbebauung)
+                    if (theCE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU)
                     {
                         fArea = 0;
                         fUA = 0;
                     }
-                    if (theCE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.WandZuAbgeschlossenemBauteilZuNichtWohnnutzung)
+                    if (theCE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                     {
                         fArea = 0;
                         fUA = 0;
                     }
-                    if (theCE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.GegenueberliegendeBebauung)
+                    if (theCE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                     {
                         fArea = 0;
                         fUA = 0;
@@ -1894,33 +1894,33 @@ namespace BrivaLio
 
                         switch (theFS.enumEnEV09FenestrationSystemType)
                         {
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.VorhangfassadenelementRaumseitigLuftdicht:
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.VorhangfassadenelementRaumseitigLuftdurchlaessig:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
                                 theMeanUValue.CurtainWalls.fSumA += fArea;
                                 theMeanUValue.CurtainWalls.fSumUmultA += fUA;
                                 theMeanUValueToComplete.CurtainWalls.fSumA += fArea;
                                 theMeanUValueToComplete.CurtainWalls.fSumUmultA += fUA;
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.LichtlichtkuppelLeichtkonstruktion:
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.LichtfirstAblutfirstRWAFuellungseinbaute:
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.SheddachKonstruktion:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightDome:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightBand:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.GlassRoof:
                                 theMeanUValue.Rooflights.fSumA += fArea;
                                 theMeanUValue.Rooflights.fSumUmultA += fUA;
                                 theMeanUValueToComplete.Rooflights.fSumA += fArea;
                                 theMeanUValueToComplete.Rooflights.fSumUmultA += fUA;
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.FensterTuerMitVerglasung:
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.SeitlichLichteinflankonstruktionLFLK:
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.VertikaleLichtbandonstruktionMitKopflicht:
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.VertikaleLichtbandonstruktionOhneKopflicht:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
                                 theMeanUValue.TransparentFenestrationSystems.fSumA += fArea;
                                 theMeanUValue.TransparentFenestrationSystems.fSumUmultA += fUA;
                                 theMeanUValueToComplete.TransparentFenestrationSystems.fSumA += fArea;
                                 theMeanUValueToComplete.TransparentFenestrationSystems.fSumUmultA += fUA;
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.Nichts:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined:
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.TuerohneGlas:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV:
                                 break;
                             default:
                                 break;
@@ -2121,11 +2121,11 @@ namespace BrivaLio
                     continue;
                 // Excluded categories add neither area nor H_T, so they also do not count towards
                 // the envelope area dividing H_T.
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.Nichts)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuBelueftungsBauteilMitNichtWohnbebauung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.WandZuAbgeschlossenemBauteilZuNichtWohnnutzung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                     continue;
                 {
                     a = theCEParameter.fFx;
@@ -2142,9 +2142,9 @@ namespace BrivaLio
                         theAssignedFS = theFS.GetResultsForFs(theCurrentZone.strObjectID);
                         // Doors without glass and untyped systems are left out of both H_T and
                         // area.
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.Nichts)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined)
                             continue;
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.TuerohneGlas)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                             continue;
                         fSum_H_T += a * theFSParameter.fU * theFS.fA;
                         fSum_H_T += theAssignedFS.fH_T_wb;
@@ -2191,11 +2191,11 @@ namespace BrivaLio
                 theAssignedCE = GE.GetResultsForCe(theCurrentZone.strObjectID);
                 if (theAssignedCE.enAdjacentToCaseHeating == AdjacentTo.Internal)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.Nichts)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuBelueftungsBauteilMitNichtWohnbebauung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.WandZuAbgeschlossenemBauteilZuNichtWohnnutzung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                     continue;
                 {
                     a = theCEParameter.fFx;
@@ -2208,9 +2208,9 @@ namespace BrivaLio
                     {
                         theFSParameter = theFS.ResultsParameter;
                         theAssignedFS = theFS.GetResultsForFs(theCurrentZone.strObjectID);
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.Nichts)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined)
                             continue;
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.TuerohneGlas)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                             continue;
 
                         fSum_H_T += theAssignedFS.Heating.fH_T_D;
@@ -2254,15 +2254,15 @@ namespace BrivaLio
                 theAssignedCE = GE.GetResultsForCe(theCurrentZone.strObjectID);
                 if (theAssignedCE.enAdjacentToCaseHeating == AdjacentTo.Internal)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.Nichts)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuBelueftungsBauteilMitNichtWohnbebauung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.WandZuAbgeschlossenemBauteilZuNichtWohnnutzung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                     continue;
                 {
                     a = theCEParameter.fFx;
-                    if(GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuAussenluft)
+                    if(GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                     {
                         fc_H_T = theCEParameter.fU;
                     }
@@ -2270,7 +2270,7 @@ namespace BrivaLio
                     {
                         fc_H_T = theCEParameter.fU_Ref;
                     }
-                    if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.GegenueberliegendeBebauung)
+                    if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                     {
                         fc_H_T = theCEParameter.fU;
                     }
@@ -2286,12 +2286,12 @@ namespace BrivaLio
                     {
                         theFSParameter = theFS.ResultsParameter;
                         theAssignedFS = theFS.GetResultsForFs(theCurrentZone.strObjectID);
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.Nichts)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined)
                             continue;
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.TuerohneGlas)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                             continue;
 
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.FensterTuerLuftdichtesSystem)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                         {
                             fc_H_T = theFSParameter.fU;
                         }
@@ -2338,16 +2338,16 @@ namespace BrivaLio
                 theAssignedCE = GE.GetResultsForCe(theCurrentZone.strObjectID);
                 if (theAssignedCE.enAdjacentToCaseHeating == AdjacentTo.Internal)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.Nichts)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuBelueftungsBauteilMitNichtWohnbebauung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     continue;
-                if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.WandZuAbgeschlossenemBauteilZuNichtWohnnutzung)
+                if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                     continue;
                 {
                     a = theCEParameter.fFx;
 
-                    if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.OpakesBauteilZuAussenluft)
+                    if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                     {
                         fc_H_T = theCEParameter.fU;
                     }
@@ -2355,7 +2355,7 @@ namespace BrivaLio
                     {
                         fc_H_T = theCEParameter.fU_Ref;
                     }
-                    if (GE.enumEnEV09ConstructionElementType == DIN18599Enumerations.P4KategorisationEnEV09.StrategieErfuellungAnforderung.GegenueberliegendeBebauung)
+                    if (GE.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                     {
                         fc_H_T = theCEParameter.fU;
                     }
@@ -2372,11 +2372,11 @@ namespace BrivaLio
                     {
                         theFSParameter = theFS.ResultsParameter;
                         theAssignedFS = theFS.GetResultsForFs(theCurrentZone.strObjectID);
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.Nichts)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined)
                             continue;
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.TuerohneGlas)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                             continue;
-                        if (theFS.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P4KategorisationEnEV09.FenestrationsTypen.FensterTuerLuftdichtesSystem)
+                        if (theFS.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                         {
                             fc_H_T = theFSParameter.fU;
                         }

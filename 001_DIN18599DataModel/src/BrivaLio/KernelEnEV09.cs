@@ -33,8 +33,8 @@ namespace BrivaLio
 		private cb buildingPreparer;
 		private cc referenceParameterizer;
 		private BeldeRen.P1NavigatorCalulationControl calculationControl;
-		private ca resultEvaluator;
-		private cd airConditioningAdjuster = new cd();
+		private EnEV09Calculation resultEvaluator;
+		private ReferenceCoolingCodeCreator airConditioningAdjuster = new ReferenceCoolingCodeCreator();
 		internal BeldeRen.AdditionalInterfaces f = new BeldeRen.AdditionalInterfaces();
 		internal BeldeRen.CalculatorsInterfaces g = new BeldeRen.CalculatorsInterfaces();
 		private DIN13370ForEvdaNia.DIN13370ForKernel din13370Kernel = new DIN13370ForEvdaNia.DIN13370ForKernel();
@@ -68,13 +68,13 @@ namespace BrivaLio
 
 			if (DataBaseobject==null)
 			{
-				f.theEvents.TriggerError(ExceptionEnums.EventErrorDataBase, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+				f.theEvents.TriggerError((short)ErrorCodes.DataBase_Error_0002, "DataBase_Error_0002", "Could not read database object. Please check.", true);
 			}
 			
 			f.theMethodParameters.SetDataBaseobject(DataBaseobject);		
 			
 			// create and advise calculators
-			g.CalculatorP1 = new BrivaLio.P1CalculatorEnEV09.cg(f, g);
+			g.CalculatorP1 = new BrivaLio.P1CalculatorEnEV09.EnEV09P1Calculator(f, g);
 			g.CalculatorP2 = new BrivaLio.P2CalculatorEnEV09.P2CalcEnEV09(f, g);
 			g.CalculatorP3 = new DIN18599P3Calculator.P3Calculator(f);
 			g.CalculatorP4 = new BrivaLio.P4CalculatorEnEV09.P4CalcEnEV09(f);
@@ -88,7 +88,7 @@ namespace BrivaLio
 			din13370Kernel.AdviseMethodParameters(f, g);  // notwending für die Berechnung der Jahresschichtlinien für das Erdreich (DIN13370)
 			buildingPreparer = new cb(f);
 			referenceParameterizer = new cc(f);
-			resultEvaluator = new ca(f);
+			resultEvaluator = new EnEV09Calculation(f);
             // The supplement calculator is initialised last, since it receives this fully built
             // kernel.
             supplement2Calculator.InitFenraRio(f, g, this);
@@ -120,7 +120,7 @@ namespace BrivaLio
 			{
 				if (f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorInput, "P1_Navigator_Error_0001", false);
+					f.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001", false);
 				}
 				return null;
 			}
@@ -141,13 +141,13 @@ namespace BrivaLio
 				// are turned into a general error event.
 				if (!(ex is DIN18599InternalException) && f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorGeneral, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
 				}
 				return null;
 			}
 			try
 			{
-                // From here on, every exit path calls buildingPreparer.e on the original building.
+                // From here on, every exit path calls buildingPreparer.RestoreOriginalUserProfiles on the original building.
                 // Without that call, changes made by buildingPreparer.a would remain on the
                 // caller's object.
                 buildingPreparer.a(originalBuilding);
@@ -156,18 +156,18 @@ namespace BrivaLio
 			{
 				if (!(ex is DIN18599InternalException) && f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorGeneral, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
 				}
-				buildingPreparer.e(originalBuilding);
+				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
 			}
 			if (calculationControl.RunTheFullCalculation(originalBuilding, true, true, false, regulation, isKfW) < 0)
 			{
 				if (f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorGeneral, "general_error_0001", "Die Berechnung des Originalgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
+					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Die Berechnung des Originalgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
 				}
-				buildingPreparer.e(originalBuilding);
+				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
 			}
             // The clone is taken only after the original calculation has succeeded, so the
@@ -177,9 +177,9 @@ namespace BrivaLio
 			{
 				if (f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorGeneral, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
+					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
 				}
-				buildingPreparer.e(originalBuilding);
+				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
 			}
 			// The clone is linked back to this kernel's interfaces and method parameter objects
@@ -195,7 +195,7 @@ namespace BrivaLio
 				// buildingPreparer.i is called both before and after the consistency checks,
 				// because those checks can change the values it copies from the original building.
 				buildingPreparer.i(originalBuilding, building);
-				buildingPreparer.h(building);
+				buildingPreparer.AdjustConditioningOfZones(building);
 				g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(building);
 				g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(building);
 				buildingPreparer.i(originalBuilding, building);
@@ -224,7 +224,7 @@ namespace BrivaLio
 							g.CalculatorP3.P3Consistency.CollectACInformationForUnitFromZones(building, zone, zone.ZoneVentilation.MechanicalVentilationForNonResZone, zone.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation);
 						}
 					}
-					airConditioningAdjuster.a(building);
+					airConditioningAdjuster.CreateCoolingCodeLists(building);
 					referenceParameterizer.b(building, originalBuilding);
 				}
 				g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(building, true);
@@ -233,19 +233,19 @@ namespace BrivaLio
 			{
 				if (!(ex is DIN18599InternalException) && f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorGeneral, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
 				}
-				buildingPreparer.e(originalBuilding);
+				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
 			}
 			// The original building is restored before the reference calculation, so it stays
 			// restored even if that calculation fails.
-			buildingPreparer.e(originalBuilding);
+			buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 			if (calculationControl.RunTheFullCalculation(building, true, true, false, regulation, isKfW) < 0)
 			{
 				if (f.theEvents != null)
 				{
-					f.theEvents.TriggerError(ExceptionEnums.EventErrorGeneral, "general_error_0001", "Die Berechnung des Referenzgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
+					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Die Berechnung des Referenzgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
 				}
 				return null;
 			}
@@ -259,8 +259,8 @@ namespace BrivaLio
 
 		private void EvaluateResults(DIN18599Building originalBuilding, DIN18599Building referenceBuilding, P1EnergySource electricalEnergySource, bool isKfW)
 		{
-			resultEvaluator.a(originalBuilding, referenceBuilding, originalBuilding.InputEnEV.bIsExistingBuilding, originalBuilding.ResultsEnEV09.bSimplifiedCalculationForNRBuildingsIsApplied, electricalEnergySource, isKfW);
-			resultEvaluator.s(originalBuilding, referenceBuilding);
+			resultEvaluator.CalculateEnEV09PrimaryEnergy(originalBuilding, referenceBuilding, originalBuilding.InputEnEV.bIsExistingBuilding, originalBuilding.ResultsEnEV09.bSimplifiedCalculationForNRBuildingsIsApplied, electricalEnergySource, isKfW);
+			resultEvaluator.CalculateEnev09AdditionalParameter(originalBuilding, referenceBuilding);
 		}
 
 		/// <summary>
@@ -326,7 +326,7 @@ namespace BrivaLio
 					// the cooling value.
 					if (existingBuilding.InputEnEV.fAreaOfCooledServiceArea > 450.01f && f.theEvents != null)
 					{
-						f.theEvents.TriggerError(existingBuilding.strObjectID, ExceptionEnums.EventWarningInput, "EnEV_Error_0006", "", true);
+						f.theEvents.TriggerError(existingBuilding.strObjectID, (short)ErrorCodes.EnEV_Error_0006, "EnEV_Error_0006", "", true);
 					}
 					value += existingBuilding.InputEnEV.fAreaOfCooledServiceArea * 50f;
 				}

@@ -134,7 +134,7 @@ namespace BrivaLio
                 if (zone.ResultsParameterZone.bIsNonResidentialZone)
                 {
                     // non-res zone is conditioned by cooling system
-                    if (zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningByStaticSystems.Cooling || zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningByStaticSystems.CoolingAndAirConditioning)
+                    if (zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Cooled || zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.HeatedAndCooled)
                     {
                         hasCoolingZones = true;
                         // A statically cooled zone always needs the standard cold water circuit,
@@ -322,7 +322,7 @@ namespace BrivaLio
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
                         // if zone is conditioned by static cooling system or cooling and air-conditioning system
-                        if (zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningByStaticSystems.Cooling || zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningByStaticSystems.CoolingAndAirConditioning)
+                        if (zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Cooled || zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.HeatedAndCooled)
                         {
                             // The zone object id is part of the component id so each zone gets a
                             // distinct emission.
@@ -397,7 +397,7 @@ namespace BrivaLio
         internal void SetColdGenerationUnitParameters(DIN18599DataModel.P7Cooling.P7ColdGenerationUnit coolingUnit)
         {
             // attribute: Cooling system, options: "Direct cooling (P7.1)" = 0, "Indirect cooling (P7.2)" = 1
-            coolingUnit.enumCoolingSystem = DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolingSystem.DirectCooling;
+            coolingUnit.enumCoolingSystem = DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolingSystem.ColdWater;
 
             // temperatures threshold 5000m² in Nichtwohngebäude
             if (coolingUnit.strObjectID == this.coldUnit14To18ID)
@@ -419,22 +419,22 @@ namespace BrivaLio
         {
             // attribute: Chiller,
             // options: "reversible chiller" = 0, "non-reversible chiller" = 1
-            generatorType.enumChiller = DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerType.ReversibleChiller;
+            generatorType.enumChiller = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerType.ReversibleChiller;
 
             // attribute: Refrigerant medium,
             // options: "vapour compression chiller (P7.3)" = 0, "sorption chiller (P7.4)" = 1
-            generatorType.enumRefrigerantMedium = DIN18599DataModel.DIN18599Enumerations.P7Enums.Refrigerant.VapourCompression;
+            generatorType.enumRefrigerantMedium = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerRefrigerantMedium.R134a;
 
             // attribute: CompressionChillerCompressor,
             // options: "reciprocating compressor (P7.3.1)" = 0, "centrifugal compressor (P7.3.2)" = 1, "Scroll compressor (P7.3.3)" = 2, "screw compresso (P7.3.4)" = 3
-            generatorType.enumCompressor = DIN18599DataModel.DIN18599Enumerations.P7Enums.Compressor.ReciprocatingCompressor;
+            generatorType.enumCompressor = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressor.ReciprocatingScrollCompressor;
 
             // attribute: Control of reciprocating compressors,
             // options: "none" = 0, "cylinder activation (P7.5)" = 1, "cylinder deactivation (P7.6)" = 2, "Variable speed compressor (P7.7)" = 3
-            generatorType.enumControlReciprocatingCompressor = DIN18599DataModel.DIN18599Enumerations.P7Enums.ControlReciprocatingCompressor.CylinderActivation;
+            generatorType.enumControlReciprocatingCompressor = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlAirCooled.MultistageOperation;
 
             // attribute: Compression chiller, options: split = 0, compact = 1
-            generatorType.enumCompressionChiller = DIN18599DataModel.DIN18599Enumerations.P7Enums.CompressionChiller.CompactSystem;
+            generatorType.enumCompressionChiller = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.AirCooled;
         }
 
         // append energy source for electrical energy
@@ -451,7 +451,7 @@ namespace BrivaLio
             // 0.6 whenever any heat recovery type is set.
             acUnit.bIntegratedFluidCirculationSystem = false;
             acUnit.btheta_h_ac_Standard = true;
-            if (acUnit.enumTypeHeatRecovery == DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeHeatRecovery.WithoutHeatRecovery)
+            if (acUnit.enumTypeHeatRecovery == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange)
                 acUnit.fHeatRecoveryRate = 0f;
             else
                 acUnit.fHeatRecoveryRate = 0.6f;
@@ -464,7 +464,7 @@ namespace BrivaLio
 
             // Every AC unit that is not NonAC gets specific fan powers of 1.5 for supply and 1.0
             // for exhaust air, since the added demand is zero.
-            if (acUnit.P3ResultsForUnit.enAirConditioning != DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.NonAC)
+            if (acUnit.P3ResultsForUnit.enAirConditioning != DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.NotAirConditionioned)
             {
                 float specificPowerDemand = 0;
                 acUnit.fP_sfp_ZUL = 1.5f + specificPowerDemand;
@@ -493,7 +493,7 @@ namespace BrivaLio
         internal void SetColdWaterEmissionParameters(DIN18599DataModel.P7Cooling.P7ColdWaterEmission emissionType)
         {
             // The reference building always uses overhead ceiling emission for static cooling.
-            emissionType.enumEmissionType = DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdWaterEmissionType.OverheadCeiling;
+            emissionType.enumEmissionType = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.EmissionType.Coldwater16_18_Ceiling;
         }
 
         // parameters for cold-air emission type
@@ -529,7 +529,7 @@ namespace BrivaLio
         internal void SetColdWaterForACDistributionParameters(DIN18599DataModel.P7Cooling.P7ColdWaterForACDistribution distribution)
         {
             // The RLT distribution pipes are taken as uninsulated and indoors.
-            distribution.enumPipePlacement = DIN18599DataModel.DIN18599Enumerations.P7Enums.PipePlacement.UnisulatedIndoor;
+            distribution.enumPipePlacement = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.DistributionPipePlacement.InsideBuilding;
         }
 
         // parameters for pump type
@@ -546,7 +546,7 @@ namespace BrivaLio
             // circuit type.
             pumpComponent.bHydraulicBalance = true;
             pumpComponent.bHydraulicDecoupling = true;
-            pumpComponent.enumOperationModePumps = DIN18599DataModel.P7Cooling.P7CircuitPumpComponent.PumpOperatingMode.TwoPumpsRedundant;
+            pumpComponent.enumOperationModePumps = 2; // Drehzahl-Anpassung, as the P7 calculator reads it for the reference
 
             if (circuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.ColdWater)
             {

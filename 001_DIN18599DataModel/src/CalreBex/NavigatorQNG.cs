@@ -61,7 +61,7 @@ namespace CalreBex
 
             {
                 //Read data if not already done!
-                DataAdmin.b(pBuilding.InputEnEV.enumVersionQNGDefinition);
+                DataAdmin.SetVersion(pBuilding.InputEnEV.enumVersionQNGDefinition);
             }
 
             // Codes are assigned before parsing, since the parse step collects data by strQNGCode.
@@ -125,20 +125,20 @@ namespace CalreBex
                         {
                             pData.strName = fug.name;
                         }
-                        ImpactCalculator.CalculateImpactEnergyDemandB6_1(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, fug, DataAdmin.g, pData);
+                        ImpactCalculator.CalculateImpactEnergyDemandB6_1(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, fug, DataAdmin.activePValueTable, pData);
                         // B6_2 and B6_3 run only for the electricity dataset named in the version
                         // annotations.
-                        if (pData.strQNGCode == DataAdmin.g.DatasetID_Electrical)
+                        if (pData.strQNGCode == DataAdmin.activePValueTable.DatasetID_Electrical)
                         {
-                            ImpactCalculator.CalculateImpactEnergyDemandB6_2(pBuilding, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, DataAdmin.GetRechenwertByCode(DataAdmin.g.DatasetID_Electrical), pData);
-                            ImpactCalculator.CalculateImpactEnergyDemandB6_3(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, DataAdmin.GetRechenwertByCode(DataAdmin.g.DatasetID_Electrical), pData);
+                            ImpactCalculator.CalculateImpactEnergyDemandB6_2(pBuilding, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, DataAdmin.GetRechenwertByCode(DataAdmin.activePValueTable.DatasetID_Electrical), pData);
+                            ImpactCalculator.CalculateImpactEnergyDemandB6_3(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, DataAdmin.GetRechenwertByCode(DataAdmin.activePValueTable.DatasetID_Electrical), pData);
                         }
                     }
                 }
 
                 // B6 runs after the energy-source loop, because that loop fills the per-source
                 // B6_1 values first.
-                ImpactCalculator.CalculateImpactEnergyDemandB6(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, DataAdmin.GetRechenwertByCode(DataAdmin.g.DatasetID_Electrical));
+                ImpactCalculator.CalculateImpactEnergyDemandB6(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, DataAdmin.GetRechenwertByCode(DataAdmin.activePValueTable.DatasetID_Electrical));
                 ImpactCalculator.CalculateImpactB1(pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, pBuilding.theAdditionalInputLCA.CoolingFluids);
 
                 // A building may match neither the residential nor the non-residential flag. In
@@ -161,7 +161,7 @@ namespace CalreBex
                 {
                     //Non residential buildings use another base amount definition.
                     DataAdmin.GetBaseAmountByLCAClass_LevelOfRequirementAndModule_NonResidential(pBuilding, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, pBuilding.EnergyResultsLCA.RatioResidentialBuildingAsIsToReferenceBuilding, pBuilding.theAdditionalInputLCA);
-                    ImpactCalculator.CalculateRequiredMaximumImpactsNonResidentialBuildings(pBuilding, ExtraInterfaces.theEvents, pBuilding.theAdditionalInputLCA, pBuilding.EnergyResultsLCA, DataAdmin.GetRechenwertByCode(DataAdmin.g.DatasetID_Electrical), DataAdmin.GetRechenwertByCode("b 1"));
+                    ImpactCalculator.CalculateRequiredMaximumImpactsNonResidentialBuildings(pBuilding, ExtraInterfaces.theEvents, pBuilding.theAdditionalInputLCA, pBuilding.EnergyResultsLCA, DataAdmin.GetRechenwertByCode(DataAdmin.activePValueTable.DatasetID_Electrical), DataAdmin.GetRechenwertByCode("b 1"));
                 }
 
                 // The totals run last because they read the base amounts set just above.

@@ -550,6 +550,12 @@ namespace CyvaNo {
 
         private float totalSolarTransmissionWinterField;
 
+        /// <summary>
+        /// An additional facade is left out when the elements of a collection are numbered. Not part of the schema.
+        /// </summary>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool IsAdditionalFacade { get; set; }
+
         [System.Xml.Serialization.XmlElementAttribute(Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
         public float AreaToGround {
             get {

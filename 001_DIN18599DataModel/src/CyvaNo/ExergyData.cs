@@ -293,6 +293,18 @@ namespace CyvaNo {
                 this.opaqueElementsField = value;
             }
         }
+
+        /// <summary>
+        /// The opaque and then the transparent elements of the zone. Not part of the schema.
+        /// </summary>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public System.Collections.Generic.List<EnvelopeElement> ListOfElements {
+            get {
+                var all = new System.Collections.Generic.List<EnvelopeElement>(this.opaqueElementsField.ListOfElements);
+                all.AddRange(this.transparentElementsField.ListOfElements);
+                return all;
+            }
+        }
     }
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("Xsd2Code", "3.4.1")]

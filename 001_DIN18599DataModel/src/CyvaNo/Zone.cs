@@ -101,6 +101,18 @@ namespace CyvaNo
       }
     }
 
+    /// <summary>
+    /// Number of opaque and transparent envelope elements of the zone. Not part of the schema.
+    /// </summary>
+    [System.Xml.Serialization.XmlIgnoreAttribute()]
+    public int NumberOfElements
+    {
+      get
+      {
+        return this.envelopeElementsField.OpaqueElements.ListOfElements.Count + this.envelopeElementsField.TransparentElements.ListOfElements.Count;
+      }
+    }
+
     /// <remarks/>
     [System.Xml.Serialization.XmlElementAttribute(Form = System.Xml.Schema.XmlSchemaForm.Unqualified)]
     public ThermalDemandCharacteristics ThermalDemand

@@ -11,6 +11,25 @@ namespace DIN18599DataModel
 		[System.Runtime.InteropServices.ComVisible(true)]
 		public class P58HeatGeneratorSolarComponent: P58HeatGeneratorComponent, System.Runtime.Serialization.ISerializable, System.ICloneable	// Serialisable (XML) und Clone-fähig
         {
+            /// <summary>
+            /// Size classes of the solar system for enumSolarSize (P58Enums.HgSolarSize).
+            /// </summary>
+            public static class SolarSize
+            {
+                public const short Small = (short)DIN18599Enumerations.P58Enums.HgSolarSize.SmallSolarSystems;
+                public const short Large = (short)DIN18599Enumerations.P58Enums.HgSolarSize.LargeSolarSystems;
+            }
+
+            /// <summary>
+            /// Storage of the solar system for enumStorageType (P58Enums.HgSolarStorageType): one
+            /// combined storage or two storages.
+            /// </summary>
+            public static class StorageType
+            {
+                public const short Single = (short)DIN18599Enumerations.P58Enums.HgSolarStorageType.CombinedStorage;
+                public const short Twin = (short)DIN18599Enumerations.P58Enums.HgSolarStorageType.DualStorage;
+            }
+
 			// Versionsnummer für Serialisierung (muss unique sein in Bezug auf mögliche davon abgeleitete Klassen!)
 			private int m_iSerVersion = 49913;
 

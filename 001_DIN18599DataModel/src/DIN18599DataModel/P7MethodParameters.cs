@@ -222,7 +222,7 @@ namespace DIN18599DataModel
                         // Cold-water systems interpolate over the supply temperature.
                         // Direct-evaporation systems read a single value by emission type. All
                         // other system types return 0.
-                        case (int)P7_heat_distribution_system_with_water_or_direct_evaporationcooling.ColdWater:
+                        case (int)CoolingSystem.ColdWater:
                             // The point count comes from row 0, and the emission type then selects
                             // the row that is read.
                             int n = m_Data.m_Part7_f_c_ce_aux_ColdWater[0].Length;
@@ -237,7 +237,7 @@ namespace DIN18599DataModel
                             }
                             return Interpolation.InterpolateNonAequidistantArray(inter, ptheta_VL);
                             
-                        case (int)P7_heat_distribution_system_with_water_or_direct_evaporationcooling.DirectEvapoartion:
+                        case (int)CoolingSystem.DirectEvaporation:
                             // The direct-evaporation table is one-dimensional, indexed by emission
                             // type only.
                             return m_Data.m_Part7_f_c_ce_aux_DirectEvaporation[pEmissionType];
@@ -504,10 +504,10 @@ namespace DIN18599DataModel
                             switch (pSystem)
                             {
                                 //indirect, return inter1
-                                case (int)P7_water_system_for_EER_Level.indirect:
+                                case (int)ChillerSystem.IndirectCooling:
                                     return Interpolation.InterpolateNonAequidistantArray(inter1, pWaterOutletTemperature);
                                 //direct, return inter2
-                                case (int)P7_water_system_for_EER_Level.direct:
+                                case (int)ChillerSystem.DirectEvaporation:
                                     return Interpolation.InterpolateNonAequidistantArray(inter2, pEvaporationTemperature);
 
                                 //in case of bad controlling, return 0.0 
@@ -541,10 +541,10 @@ namespace DIN18599DataModel
                             switch (pSystem)
                             {
                                 //indirect, return inter1
-                                case (int)P7_water_system_for_EER_Level.indirect:
+                                case (int)ChillerSystem.IndirectCooling:
                                     return Interpolation.InterpolateNonAequidistantArray(inter1, pWaterOutletTemperature);
                                 //direct, return inter2
-                                case (int)P7_water_system_for_EER_Level.direct:
+                                case (int)ChillerSystem.DirectEvaporation:
                                     return Interpolation.InterpolateNonAequidistantArray(inter2, pEvaporationTemperature);
 
                                 //in case of bad controlling, return 0.0 
@@ -600,10 +600,10 @@ namespace DIN18599DataModel
                             switch (pSystem)
                             {
                                 //indirect, return inter1
-                                case (int)P7_water_system_for_EER_Level.indirect:
+                                case (int)ChillerSystem.IndirectCooling:
                                     return Interpolation.InterpolateNonAequidistantArray(inter1, pWaterOutletTemperature);
                                 //direct, return inter2
-                                case (int)P7_water_system_for_EER_Level.direct:
+                                case (int)ChillerSystem.DirectEvaporation:
                                     return Interpolation.InterpolateNonAequidistantArray(inter2, pEvaporationTemperature);
 
                                 //in case of bad controlling, return 0.0 
@@ -632,10 +632,10 @@ namespace DIN18599DataModel
                             switch (pSystem)
                             {
                                 //indirect, return inter1
-                                case (int)P7_water_system_for_EER_Level.indirect:
+                                case (int)ChillerSystem.IndirectCooling:
                                     return Interpolation.InterpolateNonAequidistantArray(inter1, pWaterOutletTemperature);
                                 //direct, return inter2
-                                case (int)P7_water_system_for_EER_Level.direct:
+                                case (int)ChillerSystem.DirectEvaporation:
                                     return Interpolation.InterpolateNonAequidistantArray(inter2, pEvaporationTemperature);
 
                                 //in case of bad controlling, return 0.0 
@@ -886,43 +886,43 @@ namespace DIN18599DataModel
 
                                     switch (pCompressor)
                                     {
-                                        case (int)P7_type_of_CCcooling.ReciprocatingCompressor:
+                                        case (int)ChillerCompressor.ReciprocatingScrollCompressor:
                                             switch (pControlReciprocatingCompressor)
                                             {
                                                 //2-step cluster
-                                                case (int)P7_reciprocating_compressor_regulationcooling.TwoStepCluster:
+                                                case (int)ChillerCompressorControlWaterCooled.TwoStepSychronized:
                                                     return (short)SystemType.CompressionWaterScrollCompressorTwoStepSychronized_1;
 
                                                 //Multistage
-                                                case (int)P7_reciprocating_compressor_regulationcooling.MultiStage:
+                                                case (int)ChillerCompressorControlWaterCooled.MultistageOperation:
                                                     return (short)SystemType.CompressionWaterScrollCompressorMultistageOperation_2;
 
                                                 //CylinderCutOff
-                                                case (int)P7_reciprocating_compressor_regulationcooling.CylinderCutOff:
+                                                case (int)ChillerCompressorControlWaterCooled.CylinderCutoff:
                                                     return (short)SystemType.CompressionWaterScrollCompressorCylinderCutoff_3;
 
                                                 //Hotgas activated
-                                                case (int)P7_reciprocating_compressor_regulationcooling.HotGas:
+                                                case (int)ChillerCompressorControlWaterCooled.HotGasBypass:
                                                     return (short)SystemType.CompressionWaterScrollCompressorHotGasBypass_4;
 
                                                 // An inverter control on a reciprocating compressor
                                                 // is mapped to the inverter screw type (_7).
-                                                case (int)P7_reciprocating_compressor_regulationcooling.Inverter:
+                                                case (int)ChillerCompressorControlWaterCooled.Inverter:
                                                     return (short)SystemType.CompressionWaterInverterControlledScrewCompressor_7;
 
                                                 default: return 0;
                                             }// endswitch 
                                         //ScrewCompresssor
-                                        case (int)P7_type_of_CCcooling.ScrewCompressor:
+                                        case (int)ChillerCompressor.RotaryScrewCompressor:
                                             return (short)SystemType.CompressionWaterScrewCompressor_5;
 
                                         //TurboCompressor
-                                        case (int)P7_type_of_CCcooling.TurboCompressor:
+                                        case (int)ChillerCompressor.TurboCompressor:
                                             // Turbo compressors reuse the reciprocating-control
                                             // field. Only the Inverter value selects the inverter
                                             // turbo type; every other value gives the plain turbo
                                             // type.
-                                            if (pControlReciprocatingCompressor == (int)P7_reciprocating_compressor_regulationcooling.Inverter)
+                                            if (pControlReciprocatingCompressor == (int)ChillerCompressorControlWaterCooled.Inverter)
                                                 return (short)SystemType.CompressionWaterInverterControlledTurboCompressor_8;
                                             return (short)SystemType.CompressionWaterTurboCompressor_6;
 
@@ -935,32 +935,32 @@ namespace DIN18599DataModel
                                 case (int)ChillerCompression.AirCooled:
                                     switch (pCompressor)
                                     {
-                                        case (int)P7_type_of_CCcooling.ReciprocatingCompressor:
+                                        case (int)ChillerCompressor.ReciprocatingScrollCompressor:
                                             switch (pControlReciprocatingCompressor)
                                             {
                                                 //2-step cluster
-                                                case (int)P7_reciprocating_compressor_regulationcooling.TwoStepCluster:
+                                                case (int)ChillerCompressorControlWaterCooled.TwoStepSychronized:
                                                     return (short)SystemType.CompressionAirScrollCompressorTwoStepSychronized_A;
 
                                                 //multistage
-                                                case (int)P7_reciprocating_compressor_regulationcooling.MultiStage:
+                                                case (int)ChillerCompressorControlWaterCooled.MultistageOperation:
                                                     return (short)SystemType.CompressionAirScrollCompressorMultistageOperation_B;
 
-                                                case (int)P7_reciprocating_compressor_regulationcooling.HotGas:
+                                                case (int)ChillerCompressorControlWaterCooled.HotGasBypass:
                                                     return (short)SystemType.CompressionAirDigitalScrollCompressor_F;
 
                                                 default: return 0;
                                             }// endswitch 
 
-                                        case (int)P7_type_of_CCcooling.ScrewCompressor:
+                                        case (int)ChillerCompressor.RotaryScrewCompressor:
                                             // For an air-cooled screw compressor, the
                                             // CylinderCutOff control value selects the inverter
                                             // screw type (_D).
-                                            if (pControlReciprocatingCompressor == (int)P7_reciprocating_compressor_regulationcooling.CylinderCutOff)
+                                            if (pControlReciprocatingCompressor == (int)ChillerCompressorControlWaterCooled.CylinderCutoff)
                                                 return (short)SystemType.CompressionAirScrewCompressorWithInverter_D;
                                             return (short)SystemType.CompressionAirScrewCompressor_C;
 
-                                        case (int)P7_type_of_CCcooling.TurboCompressor:
+                                        case (int)ChillerCompressor.TurboCompressor:
                                             return (short)SystemType.CompressionAirTurboCompressorWithInverter_E;
 
                                         default: return 0;
@@ -973,16 +973,16 @@ namespace DIN18599DataModel
                                     // compressor type is ignored.
                                     switch (pControlReciprocatingCompressor)
                                     {
-                                        case (int)P7_reciprocating_compressor_regulationcooling.TwoStepCluster:
+                                        case (int)ChillerCompressorControlWaterCooled.TwoStepSychronized:
                                             return (short)SystemType.RoomACSystemTwoStepSychronizedOneZone_D;
 
-                                        case (int)P7_reciprocating_compressor_regulationcooling.MultiStage:
+                                        case (int)ChillerCompressorControlWaterCooled.MultistageOperation:
                                             return (short)SystemType.RoomACSystemTwoStepSychronizedMultiZone_E;
 
-                                        case (int)P7_reciprocating_compressor_regulationcooling.CylinderCutOff:
+                                        case (int)ChillerCompressorControlWaterCooled.CylinderCutoff:
                                             return (short)SystemType.RoomACSystemContinousOneZone_F;
 
-                                        case (int)P7_reciprocating_compressor_regulationcooling.HotGas:
+                                        case (int)ChillerCompressorControlWaterCooled.HotGasBypass:
                                             return (short)SystemType.RoomACSystemContinousMultiZone_G;
 
                                         default: return 0;
@@ -1141,8 +1141,8 @@ namespace DIN18599DataModel
                         case CircuitType.ColdWaterForAC:
                             switch( pHumidificationRequirement )
                             {
-                                case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_humidification_requirement_for_sensitive_emission.No_humidification_required:
-                                case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_humidification_requirement_for_sensitive_emission.Humidification_required:
+                                case (int)HumidificationRequirement.NoRequirements:
+                                case (int)HumidificationRequirement.WithTolerance:
                                     switch( pTypeHeatRecovery )
                                     {
                                         case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_type_heat_thermal_recovery.None:
@@ -1154,7 +1154,7 @@ namespace DIN18599DataModel
                                             break;
                                     }
                                     break;
-								case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_humidification_requirement_for_sensitive_emission.Humidification_required_by_Adhoc:
+								case (int)HumidificationRequirement.NoTolerance:
                                     switch (pTypeHeatRecovery)
                                     {
                                         case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_type_heat_thermal_recovery.None:
@@ -1209,19 +1209,19 @@ namespace DIN18599DataModel
                         case (int)SystemType.AbsorptionWater_7:
                             switch( pChillerWaterInlet )
                             {
-                                case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_water_inlet_temperature_for_PLV_AV.min_29C:
+                                case (int)ChillerWaterInlet.Constant:
                                     iInlet = 0;
                                     break;
-                                case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_water_inlet_temperature_for_PLV_AV.min_19C:
+                                case (int)ChillerWaterInlet.Variable:
                                     iInlet = 4;
                                     break;
                             }
                             switch( pChillerRecooling )
                             {
-                                case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_type_of_heat_rejectioncooling.Wet:
+                                case (int)ChillerRecooling.Evaporation:
                                     iRecooling = 0;
                                     break;
-                                case (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.P7_type_of_heat_rejectioncooling.Hybrid:
+                                case (int)ChillerRecooling.Dry:
                                     iRecooling = 2;
                                     break;
                             }
@@ -2001,19 +2001,19 @@ namespace DIN18599DataModel
                     short recooling = 0;
                     switch (pChillerWaterInlet)
                     {
-                        case (int)P7_water_inlet_temperature_for_PLV_AV.min_29C:
+                        case (int)ChillerWaterInlet.Constant:
                             inlet = 0;
                             break;
-                        case (int)P7_water_inlet_temperature_for_PLV_AV.min_19C:
+                        case (int)ChillerWaterInlet.Variable:
                             inlet = 4;
                             break;
                     }
                     switch (pChillerRecooling)
                     {
-                        case (int)P7_type_of_heat_rejectioncooling.Wet:
+                        case (int)ChillerRecooling.Evaporation:
                             recooling = 0;
                             break;
-                        case (int)P7_type_of_heat_rejectioncooling.Hybrid:
+                        case (int)ChillerRecooling.Dry:
                             recooling = 2;
                             break;
                     }
@@ -2109,8 +2109,8 @@ namespace DIN18599DataModel
                             switch (pHumidificationRequirement)
                             {
                                 //DIN4.99beta
-                                case (int)P7_humidification_requirement_for_sensitive_emission.No_humidification_required:
-                                case (int)P7_humidification_requirement_for_sensitive_emission.Humidification_required:
+                                case (int)HumidificationRequirement.NoRequirements:
+                                case (int)HumidificationRequirement.WithTolerance:
                                     switch (pTypeHeatRecovery)
                                     {
                                         //DIN4.99beta
@@ -2125,7 +2125,7 @@ namespace DIN18599DataModel
                                     break;
 
                                 //DIN4.99beta
-                                case (int)P7_humidification_requirement_for_sensitive_emission.Humidification_required_by_Adhoc:
+                                case (int)HumidificationRequirement.NoTolerance:
                                     switch (pTypeHeatRecovery)
                                     {
                                         //DIN4.99beta

@@ -154,7 +154,7 @@ namespace DIN18599P1Calculator
                 // expected to be at least Hi.
                 if (lvESrc.ff_HS_HI < 0.99f && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, lvESrc.strObjectID, lvESrc.strName, (short)Warning.Simulation, "P1_Calculator_Warning_0004");
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, lvESrc.strObjectID, lvESrc.strName, (short)22, "P1_Calculator_Warning_0004");
                 }
             }
 
@@ -374,15 +374,15 @@ namespace DIN18599P1Calculator
             foreach (P1FinalEnergyValues lvFinalEnergyByESrc in pBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
                 // Fossile, regenerative oder netz-bezogene Quellen
-                if (lvFinalEnergyByESrc.enTypeOfEnergySource == TypeOfEnergySource.Bought)
+                if (lvFinalEnergyByESrc.enTypeOfEnergySource == TypeOfEnergySource.In)
                 {
                     // Energieimport = Bedarf
                     lvFinalEnergyByESrc.Q_f_in.TransferEnergiesFrom_Q_f(lvFinalEnergyByESrc.Q_f);
                     lvEnergySource = pBuilding.GetEnergySource(lvFinalEnergyByESrc.strEnergySourceID);
 
                     // EnEV2014
-                    if ((lvEnergySource != null) && (lvEnergySource.enumCategory == (short)ESrcCategory.ElectricityGeneral)
-                        && (lvEnergySource.enTypeOfEnergySource == TypeOfEnergySource.Bought))
+                    if ((lvEnergySource != null) && (lvEnergySource.enumCategory == (short)CategoryEnergySource.Electrical)
+                        && (lvEnergySource.enTypeOfEnergySource == TypeOfEnergySource.In))
                     {
                         // Only bought general electricity is weighted month by month with
                         // alpha_f_in. Other bought carriers keep the import equal to demand.
@@ -550,7 +550,7 @@ namespace DIN18599P1Calculator
             }
 
             // heating systems
-            foreach (var unit in pBuilding.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit unit in pBuilding.UnitHeating.Values)
             {
                 foreach (P0ZoneRelation zoneRelationHeatWater in unit.OperatingData.ZoneRelationHeatWater)
                 {
@@ -580,7 +580,7 @@ namespace DIN18599P1Calculator
             }
 
             // ventilation systems RV
-            foreach (var unitRV in pBuilding.UnitRV.Values)
+            foreach (DIN18599DataModel.P6ResidentialVentilation.P6RVSystemUnit unitRV in pBuilding.UnitRV.Values)
             {
                 foreach (P0ZoneRelation zoneRelationHeatRV in unitRV.OperatingData.ZoneRelationHeatAirRV)
                 {
@@ -672,7 +672,7 @@ namespace DIN18599P1Calculator
                 // correct lvQ_out_gen_tot[Month] with factor for CHP
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent lvHeatGen in lvUnitHeating.Generators)
                 {
-                    if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.ChpFuelCell)
+                    if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                     {
                         DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration lvHeatGenCHP
                             = (DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration)lvHeatGen;
@@ -887,7 +887,7 @@ namespace DIN18599P1Calculator
                                 break;
                             }
 
-                        case (short)HgHeatGenerationType.ReheatAirHeating:
+                        case (short)HgHeatGenerationType.HeatPumpRV:
                             {
                                 DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent lvHeatGenHP
                                     = (DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent)lvHeatGen;
@@ -959,7 +959,7 @@ namespace DIN18599P1Calculator
                                 break;
                             }
 
-                        case (short)HgHeatGenerationType.ChpFuelCell:
+                        case (short)HgHeatGenerationType.CombinedHeatPowerGeneration:
                             {
                                 DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration lvHeatGenCHP
                                     = (DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration)lvHeatGen;
@@ -1182,7 +1182,7 @@ namespace DIN18599P1Calculator
                                 break;
                             }
 
-                        case (short)HgHeatGenerationType.ReheatAirHeating:
+                        case (short)HgHeatGenerationType.HeatPumpRV:
                             {
                                 DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent lvDHWGenHP
                                         = (DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent)lvDHWGen;
@@ -1215,7 +1215,7 @@ namespace DIN18599P1Calculator
                                 break;
                             }
 
-                        case (short)HgHeatGenerationType.ChpFuelCell:
+                        case (short)HgHeatGenerationType.CombinedHeatPowerGeneration:
                             {
                                 DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration lvDHWGenCHP
                                     = (DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration)lvDHWGen;
@@ -1747,7 +1747,7 @@ namespace DIN18599P1Calculator
                             lvFinalEnergyZone[month] = lvGen.ResultsEnergy.fQ_x[month] + lvGen.fQ_outg_g[month];
                             lvChpZone[month] = 0;
                         }
-                        else if (lvGen.enumGenerationType == (short)HgHeatGenerationType.ChpFuelCell)
+                        else if (lvGen.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                         {
                             lvFinalEnergyZone[month] = (lvGen as DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration).fQ_w_f[month];
                             // CHP DHW heat is not booked as produced energy here.
@@ -1758,7 +1758,7 @@ namespace DIN18599P1Calculator
                             lvFinalEnergyZone[month] = (lvGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent).fQ_w_f[month];
                             lvChpZone[month] = (lvGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent).fQ_w_in[month];
                         }
-                        else if (lvGen.enumGenerationType == (short)HgHeatGenerationType.ReheatAirHeating)
+                        else if (lvGen.enumGenerationType == (short)HgHeatGenerationType.HeatPumpRV)
                         {
                             lvFinalEnergyZone[month] = (lvGen as DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent).fQ_rv_w_f_WP[month];
                             lvChpZone[month] = (lvGen as DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent).fQ_rv_w_reg[month];
@@ -1775,7 +1775,7 @@ namespace DIN18599P1Calculator
                             lvFinalEnergyZone[month] = lvGen.fQ_outg_g[month] + lvGen.ResultsEnergy.fQ_x[month];
                             lvChpZone[month] = 0;
                         }
-                        else if (lvGen.enumGenerationType == (short)HgHeatGenerationType.Sorption)
+                        else if (lvGen.enumGenerationType == (short)HgHeatGenerationType.SorptionGasHeatPump)
                         {
                             lvFinalEnergyZone[month] = lvGen.fQ_outg_g[month] + (lvGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSorptionHeatPumpComponent).ResultsEnergyDHW.fQ_x[month];
                             lvChpZone[month] = (lvGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSorptionHeatPumpComponent).ResultsEnergyDHW.fQ_x_prod[month];
@@ -1832,7 +1832,7 @@ namespace DIN18599P1Calculator
                     {
                         if (lvHeatGen != null)
                         {
-                            if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.ChpFuelCell)
+                            if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                             {
                                 DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration lvHeatGenCHP
                                     = (DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration)lvHeatGen;
@@ -1878,7 +1878,7 @@ namespace DIN18599P1Calculator
                                     }
                                 }
                             }
-                            if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.ReheatAirHeating)
+                            if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.HeatPumpRV)
                             {
                                 DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent lvHeatGenHP
                                     = (DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent)lvHeatGen;
@@ -1970,7 +1970,7 @@ namespace DIN18599P1Calculator
                         {
                             lvFinalEnergyZone[month] = lvHeatGen.ResultsEnergy.fQ_x[month] + lvHeatGen.fQ_outg_g[month];
                         }
-                        else if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.ChpFuelCell)
+                        else if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                         {
                             lvFinalEnergyZone[month] = (lvHeatGen as DIN18599DataModel.P58HeatingDHWSystems.P9CombinedHeatPowerGeneration).fQ_h_f[month];
                         }
@@ -1979,12 +1979,12 @@ namespace DIN18599P1Calculator
                             lvFinalEnergyZone[month] = (lvHeatGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent).fQ_h_f[month];
                             lvProducedThermalHeatingEnergy[month] = (lvHeatGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent).fQ_h_in[month];
                         }
-                        else if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.Sorption)
+                        else if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.SorptionGasHeatPump)
                         {
                             lvFinalEnergyZone[month] = (lvHeatGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSorptionHeatPumpComponent).Qh_f[month];
                             lvProducedThermalHeatingEnergy[month] = (lvHeatGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSorptionHeatPumpComponent).ResultsEnergy.fQ_x_prod[month];
                         }
-                        else if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.ReheatAirHeating)
+                        else if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.HeatPumpRV)
                         {
                             lvFinalEnergyZone[month] = (lvHeatGen as DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent).fQ_rv_h_f_WP[month];
                             lvProducedThermalHeatingEnergy[month] = (lvHeatGen as DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent).fQ_rv_h_reg[month];
@@ -2573,7 +2573,7 @@ namespace DIN18599P1Calculator
 
                         // Absorption chillers book thermal final energy. All other chillers book
                         // electrical final energy, both on the generator's carrier.
-                        if (lvColdGen.Generator.enumChiller == (short)ChillerType.AbsorptionChiller)
+                        if (lvColdGen.Generator.enumChiller == (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.AbsorptionChiller)
                         {
                             lvFinalZoneByESrc.Cooling.c[month] += lvColdGen.fQ_C_f_therm[month] * lvResultGen * pRatioZone[month];
                         }
@@ -2589,7 +2589,7 @@ namespace DIN18599P1Calculator
                             lvResultGen = pUnit.ResultsEnergy.Monthly[month].fQ_c_ac.outg / lvQ_w_out_gen_tot;
                         }
 
-                        if (lvColdGen.Generator.enumChiller == (short)ChillerType.AbsorptionChiller)
+                        if (lvColdGen.Generator.enumChiller == (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.AbsorptionChiller)
                         {
                             lvFinalZoneByESrc.Cooling.c_ac[month] += lvColdGen.fQ_C_f_therm[month] * lvResultGen * pRatioZone[month];
                         }
@@ -2605,7 +2605,7 @@ namespace DIN18599P1Calculator
                             lvResultGen = pUnit.ResultsEnergy.Monthly[month].fQ_c_rc.outg / lvQ_w_out_gen_tot;
                         }
 
-                        if (lvColdGen.Generator.enumChiller == (short)ChillerType.AbsorptionChiller)
+                        if (lvColdGen.Generator.enumChiller == (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.AbsorptionChiller)
                         {
                             lvFinalZoneByESrc.Cooling.c_rc[month] += lvColdGen.fQ_C_f_therm[month] * lvResultGen * pRatioZone[month];
                         }
@@ -2815,7 +2815,7 @@ namespace DIN18599P1Calculator
             // Diese Anahme ist zwar in P7-Kältebedarfsfall wahrscheinlich gegeben -> muss später mal noch getestet werden.
             // ACHTUNG: Negative op Energiebedarfe (<0) müssen als Bereedstellung von Energie interpretiert werden!!.
             //   Dann ist der Energiebedarf = 0 Null vorerst einzutragen in pZone.FinalEnergyHs.NonRenewableFinalEnergy
-            if (FinalZoneByESrc.enTypeOfEnergySource == TypeOfEnergySource.Bought)
+            if (FinalZoneByESrc.enTypeOfEnergySource == TypeOfEnergySource.In)
             {
                 pZone.FinalEnergyHs.NonRenewableFinalEnergy += FinalZoneByESrc;
             }
@@ -2885,7 +2885,7 @@ namespace DIN18599P1Calculator
             // The biogenic blend applies only to bought carriers with a share above 1 % that point
             // to a different carrier. For example, fa_bio 0.3, own factor 1.1 and biogenic factor
             // 0.2 give 1.1 × 0.7 + 0.2 × 0.3 = 0.83.
-            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.Bought && pESrc.fa_bio > 0.01f
+            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.In && pESrc.fa_bio > 0.01f
                 && pESrc.strIDofEnergySourceforBiogenicComponent != null && pESrc.strIDofEnergySourceforBiogenicComponent != ""
                 && pESrc.strObjectID != pESrc.strIDofEnergySourceforBiogenicComponent) // do not calculate recursive !!!
             {
@@ -2913,7 +2913,7 @@ namespace DIN18599P1Calculator
         {
             float lvCO2EmissionFactor = pESrc.fCO2;
 
-            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.Bought && pESrc.fa_bio > 0.01f
+            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.In && pESrc.fa_bio > 0.01f
                 && pESrc.strIDofEnergySourceforBiogenicComponent != null && pESrc.strIDofEnergySourceforBiogenicComponent != ""
                 && pESrc.strObjectID != pESrc.strIDofEnergySourceforBiogenicComponent) // do not calculate recursive !!!
             {
@@ -2952,7 +2952,7 @@ namespace DIN18599P1Calculator
                 // error event when events are available. Neither is rethrown.
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError((short)FatalCode.ProgramFlowNotOk, "general_error_0001",
+                    theAdditionalInterfaces.theEvents.TriggerError((short)42, "general_error_0001",
                         ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
                 }
             }
@@ -2972,7 +2972,7 @@ namespace DIN18599P1Calculator
             {
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError((short)FatalCode.ProgramFlowNotOk, "general_error_0001",
+                    theAdditionalInterfaces.theEvents.TriggerError((short)42, "general_error_0001",
                         ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
                 }
             }

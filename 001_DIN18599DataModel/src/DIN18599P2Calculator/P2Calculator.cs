@@ -469,7 +469,7 @@ namespace DIN18599P2Calculator
 											// An unconditioned neighbour only counts when its type
 											// is set to something other than the enum default. A
 											// neighbour that can't be found is skipped.
-											if ((zone2 != null) && (zone2.enumTypeUnconditionedZone != default(P2Enums.TypeUnconditionedZone)))
+											if ((zone2 != null) && (zone2.enumTypeUnconditionedZone != (short)default(P2Enums.TypeUnconditionedZone)))
 											{
 												ResultEnEV.fA_W += fhelp;
 												ResultEnEV.fA_AW += fAwHelp;

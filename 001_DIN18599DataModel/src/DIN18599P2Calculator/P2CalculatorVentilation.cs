@@ -9,6 +9,7 @@ using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P6ResidentialVentilation;
+using static DIN18599DataModel.DIN18599Globals;
 
 
 namespace DIN18599P2Calculator
@@ -131,7 +132,7 @@ namespace DIN18599P2Calculator
                             {
                                 continue;
                             }
-                            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                            for (short a = 0; a < Constants.cnTwelve; a++)
                             {
                                 theQ_b_x = pQ_b_a.Q_b_mth[a].Q_b_nutz;
                                 if (bHeat)
@@ -188,7 +189,7 @@ namespace DIN18599P2Calculator
             }
 
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 theQ_b_x = pQ_b_a.Q_b_mth[a].Q_b_nutz;
                 // Infiltration and window air bring in outdoor air, so the monthly mean outside
@@ -325,7 +326,7 @@ namespace DIN18599P2Calculator
         protected internal void CalculateHeatTransferCoefficientAirVolumeFlowsAndAirChangeRatesForMechanicalVentilation(DIN18599Building pBuild, P0Zone pZone, bool pForEnEV)
         {
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 pZone.P2Results.H_V_mech_nutz[a].Reset();
                 pZone.P2Results.H_V_mech_we[a].Reset();
@@ -569,7 +570,7 @@ namespace DIN18599P2Calculator
             float fValue = fn_ZUL * pZone.ResultsParameterZone.fV * 0.34f;
 
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 P2HeatTransferCoefficientVentilationMechanical theH_V = pZone.P2Results.H_V_mech_nutz[a];
                 theH_V.fn_mech = fn_ZUL;
@@ -620,7 +621,7 @@ namespace DIN18599P2Calculator
                 fn_ABL = Getn_mech_zul(pBuild, pZone);
             }
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 P2HeatTransferCoefficientVentilationMechanical theH_V = pZone.P2Results.H_V_mech_nutz[a];
                 theH_V.fn_mech_ABL = fn_ABL;
@@ -685,7 +686,7 @@ namespace DIN18599P2Calculator
                 aVolumeFlowPartLoad.Vdot_ABL_we.Reset();
             }
 
-            for (short m = 0; m < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; m++)
+            for (short m = 0; m < Constants.cnTwelve; m++)
             {
                 fV_dot_ZUL_b = 0f;
                 fV_dot_ZUL_we_j = 0f;
@@ -1009,7 +1010,7 @@ namespace DIN18599P2Calculator
             {
                 pZone.P3Results.fVdot_ac_ABL = Utilities.GetMax2Vals(fV_dot_sup_m, fV_dot_ABL_m);
             }
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 pZone.P2Results.H_V_mech_nutz[a].fn_mech_ABL = fV_dot_sup_w;
                 pZone.P2Results.H_V_mech_we[a].fn_mech_ABL = fV_dot_ABL_w;
@@ -1053,7 +1054,7 @@ namespace DIN18599P2Calculator
                 pZone.P3Results.fVdot_ac_ZUL = Utilities.GetMax2Vals(pV_dot_ZUL_nutz, pV_dot_ZUL_we);
             }
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 P2HeatTransferCoefficientVentilationMechanical theH_V = pZone.P2Results.H_V_mech_nutz[a];
                 theH_V.fn_mech = fn_mech_ZUL_nutz;
@@ -1127,7 +1128,7 @@ namespace DIN18599P2Calculator
 
             if (pZone.P2Results.H_V_mech_nutz == null)
             {
-                for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                for (short a = 0; a < Constants.cnTwelve; a++)
                 {
                     aH_V = theQ_x_b.Q_b_mth[a].Q_b_nutz.H_V;
                     fSum_UUD = aH_V.H_V_inf.fn_inf + 0.1f + aH_V.H_V_win.fdelta_n_win + aH_V.H_V_win.fdelta_n_win_mech + aH_V.H_V_z.fn_z_ZUL;
@@ -1140,7 +1141,7 @@ namespace DIN18599P2Calculator
                 return;
             }
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 aH_V = theQ_x_b.Q_b_mth[a].Q_b_nutz.H_V;
                 fSum_UUD = pZone.P2Results.H_V_mech_nutz[a].fn_mech_ZUL + aH_V.H_V_inf.fn_inf + 0.1f + aH_V.H_V_win.fdelta_n_win + aH_V.H_V_win.fdelta_n_win_mech + aH_V.H_V_z.fn_z_ZUL;
@@ -1183,7 +1184,7 @@ namespace DIN18599P2Calculator
             float f_V_sum_inf;
             float f_vergl;
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 if (pZone.P2Results.H_V_mech_nutz[a].fn_mech_ABL > pZone.P2Results.H_V_mech_nutz[a].fn_mech_ZUL + CONSTANT_CALCULATION_PRECISION)
                 {
@@ -1272,7 +1273,7 @@ namespace DIN18599P2Calculator
                 pZone.ZoneVentilation.n_ue_design.AddUp();
                 if (pZone.ZoneVentilation.n_ue_design.fValue > 0.1f)
                 {
-                    for (x = 0; x < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; x++)
+                    for (x = 0; x < Constants.cnTwelve; x++)
                     {
                         theNueDesign[x] = pZone.ZoneVentilation.n_ue_design[x];
                     }
@@ -1281,14 +1282,14 @@ namespace DIN18599P2Calculator
                 {
                     if (pZone.enumTypeUnconditionedZone == TypeUnconditionedZone.UnderGround)
                     {
-                        for (x = 0; x < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; x++)
+                        for (x = 0; x < Constants.cnTwelve; x++)
                         {
                             theNueDesign[x] = 10f;
                         }
                     }
                     else
                     {
-                        for (x = 0; x < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; x++)
+                        for (x = 0; x < Constants.cnTwelve; x++)
                         {
                             theNueDesign[x] = 0.6f;
                         }
@@ -1297,7 +1298,7 @@ namespace DIN18599P2Calculator
             }
             else
             {
-                for (x = 0; x < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; x++)
+                for (x = 0; x < Constants.cnTwelve; x++)
                 {
                     theNueDesign[x] = 0f;
                 }
@@ -1307,7 +1308,7 @@ namespace DIN18599P2Calculator
             if ((!pZone.ResultsParameterZone.IsHeated) && (pZone.P2Results.Theta_u_h != null))
             {
                 P2ResultsUnconditionedZoneCaseHeating theZone_Ue_Heating = pZone.P2Results.Theta_u_h;
-                for (x = 0; x < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; x++)
+                for (x = 0; x < Constants.cnTwelve; x++)
                 {
                     theZone_Ue_Heating.n_ue[x] = theNueDesign[x];
                 }
@@ -1327,7 +1328,7 @@ namespace DIN18599P2Calculator
                 if (pZone.P2Results.Theta_u_c != null)
                 {
                     theZone_Ue_Cooling = pZone.P2Results.Theta_u_c;
-                    for (x = 0; x < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; x++)
+                    for (x = 0; x < Constants.cnTwelve; x++)
                     {
                         theZone_Ue_Cooling.n_ue[x] = theNueDesign[x];
                     }
@@ -1346,7 +1347,7 @@ namespace DIN18599P2Calculator
             float ftheta_i_tag_script;
             if ((!pZone.ResultsParameterZone.IsVentilated) || (pZone.P3Results == null))
             {
-                for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                for (short a = 0; a < Constants.cnTwelve; a++)
                 {
                     pQ_x_b.Q_b_mth[a].Q_b_nutz.H_V.fH_V_mech_theta = 0f;
                     pQ_x_b.Q_b_mth[a].Q_b_we.H_V.fH_V_mech_theta = 0f;
@@ -1382,7 +1383,7 @@ namespace DIN18599P2Calculator
                     ftheta_i_tag_script = pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - 2f;
                 }
 
-                for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                for (short a = 0; a < Constants.cnTwelve; a++)
                 {
                     pQ_x_b.Q_b_mth[a].Q_b_nutz.H_V.fH_V_mech_theta = pZone.P2Results.H_V_mech_nutz[a].fValue * (ftheta_i_tag_script - pQ_x_b.Q_b_mth[a].Q_b_nutz.H_V.ftheta_V_mech) / 6f;
                     // When the fans stop outside operating times, the non-operating-day value is
@@ -1397,7 +1398,7 @@ namespace DIN18599P2Calculator
             {
                 if (pZone.ResultsParameterZone.IsHeatedByACSystem)
                 {
-                    for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                    for (short a = 0; a < Constants.cnTwelve; a++)
                     {
                         // When heated by an air-conditioning system, a supply temperature at or
                         // above the reference temperature means the mechanical air adds no loss,
@@ -1416,7 +1417,7 @@ namespace DIN18599P2Calculator
                 }
                 else
                 {
-                    for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                    for (short a = 0; a < Constants.cnTwelve; a++)
                     {
                         pQ_x_b.Q_b_mth[a].Q_b_nutz.H_V.fH_V_mech_theta = pZone.P2Results.H_V_mech_nutz[a].fValue;
                         pQ_x_b.Q_b_mth[a].Q_b_we.H_V.fH_V_mech_theta = pZone.P2Results.H_V_mech_we[a].fValue;
@@ -1466,7 +1467,7 @@ namespace DIN18599P2Calculator
             float fn_mech_ZUL, fn_mech_ABL;
             P2HeatTransferCoefficientVentilation aH_V;
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 if (pZone.ResultsParameterZone.IsHeated)
                 {
@@ -1530,7 +1531,7 @@ namespace DIN18599P2Calculator
 
             P2HeatTransferCoefficientVentilationInfiltration aH_V;
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 if (pZone.ResultsParameterZone.IsHeated)
                 {
@@ -1685,7 +1686,7 @@ namespace DIN18599P2Calculator
                         f_V_z = fVdot_sup_z * 0.34f; // [W / K];
                         f_n_ABL_sum = fVdot_ABL_z / f_V_Zone;
 
-                        for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                        for (short a = 0; a < Constants.cnTwelve; a++)
                         {
                             if (pZone.ResultsParameterZone.IsHeated)
                             {
@@ -1723,7 +1724,7 @@ namespace DIN18599P2Calculator
                         f_V_z = fVdot_sup_z * 0.34f * theZone1.BoundaryCondition.UserProfile.ft_v_op_d / 24f;  // [W / K];
                         f_n_ABL_sum = fVdot_ABL_z / f_V_Zone;
 
-                        for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+                        for (short a = 0; a < Constants.cnTwelve; a++)
                         {
                             if (pZone.ResultsParameterZone.IsHeated)
                             {
@@ -1798,7 +1799,7 @@ namespace DIN18599P2Calculator
 
             bool bIncludeNonOperatingTimes;
 
-            for (short a = 0; a < P0GeneralConstants.NUMBER_OF_MONTHS_PER_YEAR; a++)
+            for (short a = 0; a < Constants.cnTwelve; a++)
             {
                 if (pZone.ResultsParameterZone.IsHeated)
                 {

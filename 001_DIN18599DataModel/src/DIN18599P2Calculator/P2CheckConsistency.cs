@@ -121,7 +121,7 @@ namespace DIN18599P2Calculator {
 
 			// Innenbedingung setzen
 			switch (pCE.enumAdjacentTo) {
-				case AdjacentTo.Zone: {
+				case (short)AdjacentTo.ZoneZone: {
 					P0Zone ZoneAdjacent = pCE.GetAdjacentZone(pZone.strObjectID);
 					if (ZoneAdjacent == null) {
 						//Fehler: Adjacent keine Zone/unkonditioniert/Zone gefunden
@@ -155,13 +155,13 @@ namespace DIN18599P2Calculator {
 					}
 				}
 				break;
-				case AdjacentTo.Outside: {
+				case (short)AdjacentTo.ZoneOutside: {
 					theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
 					theResParam.bHasSolarGains = true;
 					IamHeatedToUnconditionedOrOutside = true;
 				}
 				break;
-				case AdjacentTo.Ground: {
+				case (short)AdjacentTo.ZoneGround: {
 					theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
 					theResParam.bHasSolarGains = false;
 					IamHeatedToUnconditionedOrOutside = true;
@@ -171,7 +171,7 @@ namespace DIN18599P2Calculator {
 					theResultsCeZoneX.bUseValueOfDIN13370 = true;
 				}
 				break;
-				case AdjacentTo.UnheatedAdjacentZone: {
+				case (short)AdjacentTo.ZoneUnconditionedZone: {
 					theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.Internal;
 				}
 				break;
@@ -302,7 +302,7 @@ namespace DIN18599P2Calculator {
 			// Außenbedingung setzen
 			if (!IAmCooled) {
 				switch (pCE.enumAdjacentTo) {
-					case AdjacentTo.Zone: {
+					case (short)AdjacentTo.ZoneZone: {
 						P0Zone ZoneAdjacent = pCE.GetAdjacentZone(pZone.strObjectID);
 						if (ZoneAdjacent == null) {
 							//Fehler: Adjacent keine Zone/unkonditioniert/Zone gefunden
@@ -333,11 +333,11 @@ namespace DIN18599P2Calculator {
 						}
 					}
 					break;
-					case AdjacentTo.Outside: {
+					case (short)AdjacentTo.ZoneOutside: {
 						theResultsCeZoneX.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;
 					}
 					break;
-					case AdjacentTo.Ground: {
+					case (short)AdjacentTo.ZoneGround: {
 						theResultsCeZoneX.enAdjacentToCaseCooling = AdjacentTo.ZoneGround;
 						// For cooling, a ground element is put back on the DIN 13370 path even if
 						// an Fx type turned it off for heating.
@@ -345,7 +345,7 @@ namespace DIN18599P2Calculator {
 						theResultsCeZoneX.bUseValueOfDIN13370 = true;
 					}
 					break;
-					case AdjacentTo.UnheatedAdjacentZone: {
+					case (short)AdjacentTo.ZoneUnconditionedZone: {
 						theResultsCeZoneX.enAdjacentToCaseCooling = AdjacentTo.Internal;
 					}
 					break;
@@ -377,7 +377,7 @@ namespace DIN18599P2Calculator {
 			}
 
 			// U-Werte gemäß DIN 18599 holen
-			switch (pCE.enumUseWhichHeatTransferCoefficient) {
+			switch ((P0ConstructionElement.enumUseWhichHeatTransferCoefficientForCE)pCE.enumUseWhichHeatTransferCoefficient) {
 				case P0ConstructionElement.enumUseWhichHeatTransferCoefficientForCE.Construction: {
 					GetCEValues_Construction(pBuilding, pZone, pCE, pF_v_UP, theResParam);
 				}
@@ -388,15 +388,15 @@ namespace DIN18599P2Calculator {
 				break;
 				case P0ConstructionElement.enumUseWhichHeatTransferCoefficientForCE.EnEV09: {
 					if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled &&
-					pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.none) {
+					(P0ConstructionElement.enumEnEV09BaseClass)pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.none) {
 						theAdditionalInterfaces.theEvents?.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065", true);
 					}
 					// Existing element types keep their own construction U. All other EnEV types
 					// get reference values.
-					if (pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingWall ||
-					pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingCeiling ||
-					pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingWindow ||
-					pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingUpperFloor) {
+					if ((P0ConstructionElement.enumEnEV09BaseClass)pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingWall ||
+					(P0ConstructionElement.enumEnEV09BaseClass)pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingCeiling ||
+					(P0ConstructionElement.enumEnEV09BaseClass)pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingWindow ||
+					(P0ConstructionElement.enumEnEV09BaseClass)pCE.enumEnEV09ConstructionElementType == P0ConstructionElement.enumEnEV09BaseClass.ExistingUpperFloor) {
 						GetCEValues_Construction(pBuilding, pZone, pCE, pF_v_UP, theResParam);
 					} else {
 						GetCEValues_Reference(pBuilding, pZone, pCE, pF_v_UP, theResParam);
@@ -412,14 +412,14 @@ namespace DIN18599P2Calculator {
 
 			// WB holen
 			float fDeltaU_wbDIN13370 = pCE.fdelta_U_wb_calculated;  // erstmal die Bauteilwerte holen
-			P0ConstructionElement.enumModeThermalBridgeCE theModeThermalBridge = pCE.enumModeThermalBridge;
+			P0ConstructionElement.enumModeThermalBridgeCE theModeThermalBridge = (P0ConstructionElement.enumModeThermalBridgeCE)pCE.enumModeThermalBridge;
 			switch (theModeThermalBridge) {
 				// Take_from_Zone swaps in both the zone's mode and the zone's calculated ΔU_wb.
 				// The second switch then works with the zone's setting.
 				case P0ConstructionElement.enumModeThermalBridgeCE.Take_from_Zone: {
 					// dann Zonenwerte holen falls gefragt wird ob die Zonenwerte verwendet werden sollen
 					fDeltaU_wbDIN13370 = pZone.fdelta_U_wb_calculated;
-					theModeThermalBridge = pZone.enumModeThermalBridge;
+					theModeThermalBridge = (P0ConstructionElement.enumModeThermalBridgeCE)pZone.enumModeThermalBridge;
 				}
 				break;
 			}
@@ -749,9 +749,9 @@ namespace DIN18599P2Calculator {
 			if (theResParamFS.bHasSolarGains) {
 				// The standard sun protection is not allowed in residential zones. It warns and is
 				// reset to None on the data object itself.
-				if (!pZone.ResultsParameterZone.bIsNonResidentialZone && pFS.enumTypeSolarProtection == P0FenestrationSystem.enumFenestrationSolarProtection.DIN18599_Sonnenschutz) {
+				if (!pZone.ResultsParameterZone.bIsNonResidentialZone && (P0FenestrationSystem.enumFenestrationSolarProtection)pFS.enumTypeSolarProtection == P0FenestrationSystem.enumFenestrationSolarProtection.DIN18599_Sonnenschutz) {
 					theAdditionalInterfaces.theEvents?.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, 24, "P2_Calculator_Warning_0022");
-					pFS.enumTypeSolarProtection = P0FenestrationSystem.enumFenestrationSolarProtection.None;
+					pFS.enumTypeSolarProtection = (short)P0FenestrationSystem.enumFenestrationSolarProtection.None;
 				}
 				// A window F_V above 0.01 wins over the zone value. The value methods below may
 				// overwrite it using a threshold of 0.0001.
@@ -762,7 +762,7 @@ namespace DIN18599P2Calculator {
 				}
 			}
 
-			switch (pFS.enumUseWhichHeatTransferCoefficient) {
+			switch ((P0FenestrationSystem.enumUseWhichHeatTransferCoefficientForFS)pFS.enumUseWhichHeatTransferCoefficient) {
 				case P0FenestrationSystem.enumUseWhichHeatTransferCoefficientForFS.Window: {
 					GetFSValues_Window(pBuilding, pZone, pCE, pFS, theResParamFS, pF_v_UP);
 				}
@@ -773,11 +773,11 @@ namespace DIN18599P2Calculator {
 				break;
 				case P0FenestrationSystem.enumUseWhichHeatTransferCoefficientForFS.EnEV09: {
 					if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled &&
-						pFS.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.none) {
+						(P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass)pFS.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.none) {
 						theAdditionalInterfaces.theEvents?.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065", true);
 					}
-					if (pFS.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingWindow ||
-						pFS.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingDoorWithGlazing) {
+					if ((P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass)pFS.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingWindow ||
+						(P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass)pFS.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingDoorWithGlazing) {
 						GetFSValues_Window(pBuilding, pZone, pCE, pFS, theResParamFS, pF_v_UP);
 					} else {
 						GetFSEValues_Reference(pBuilding, pZone, pCE, pFS, theResParamFS, pF_v_UP);
@@ -788,7 +788,7 @@ namespace DIN18599P2Calculator {
 			// Window transmission uses the full window area, for example 5 m² × 1.3 = 6.5 W/K.
 			theResultsFsZoneX.fH_T_net = pFS.fA * theResParamFS.fU;
 
-			switch (pFS.enumModeThermalBridge) {
+			switch ((P0FenestrationSystem.enumModeThermalBridgeFS)pFS.enumModeThermalBridge) {
 				case P0FenestrationSystem.enumModeThermalBridgeFS.Take_from_CE: {
 					// Take_from_CE reuses the element's ΔU_wb on the window area.
 					theResParamFS.fDeltaU_wb = theResParamCE.fDeltaU_wb;
@@ -1208,7 +1208,7 @@ namespace DIN18599P2Calculator {
 			P0FenestrationSystem.enumUseWhichHeatTransferCoefficientForFS enumUseWhichHeatTransferCoefficient = 0;
 			P2ResultsParameterFenestrationSystem theResParamFS = null;
 			foreach (P0FenestrationSystem tempFen in pCE.FenestrationSystems) {
-				enumUseWhichHeatTransferCoefficient = tempFen.enumUseWhichHeatTransferCoefficient;
+				enumUseWhichHeatTransferCoefficient = (P0FenestrationSystem.enumUseWhichHeatTransferCoefficientForFS)tempFen.enumUseWhichHeatTransferCoefficient;
 
 				theResParamFS = tempFen.ResultsParameter;
 				// Only windows the full check skipped get here, for example those of
@@ -1238,11 +1238,11 @@ namespace DIN18599P2Calculator {
 						case P0FenestrationSystem.enumUseWhichHeatTransferCoefficientForFS.EnEV09: {
 							// Keine Fehlermöglichkeit bei NONE&Zone-Zone --> warum sollte angegeben werden, welche Komponenten zwischen den Zonen sind, wenn nicht beheizt wird!!!
 							if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled &&
-								tempFen.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.none) {
+								(P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass)tempFen.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.none) {
 								theAdditionalInterfaces.theEvents?.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065", true);
 							}
-							if (tempFen.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingWindow ||
-							tempFen.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingDoorWithGlazing) {
+							if ((P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass)tempFen.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingWindow ||
+							(P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass)tempFen.enumEnEV09FenestrationSystemType == P0FenestrationSystem.enumEnEV09FenestrationSystemBaseClass.ExistingDoorWithGlazing) {
 								GetFSValues_WindowForLightingOnly(pBuilding, pZone, pCE, tempFen, theResParamFS, pF_v_UP);
 							} else {
 								GetFSEValues_ReferenceForLightingOnly(pBuilding, pZone, pCE, tempFen, theResParamFS, pF_v_UP);

@@ -34,7 +34,7 @@ namespace DIN18599P2Calculator
                 && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.e_NotFoundInList && theAdditionalInterfaces.theEvents != null)
             {
 
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                     "P0_DataModel_Error_0065", true);
             }
             P2ResultsParameterConstructionElement PAConstrPara = pCE.ResultsParameter;
@@ -60,7 +60,7 @@ namespace DIN18599P2Calculator
             // whatever value the results object already held.
             switch (pCE.enumAdjacentTo)
             {
-                case (Int16)AdjacentTo.Zone:
+                case (Int16)AdjacentTo.ZoneZone:
                     adjacentZone = pCE.GetAdjacentZone(pZone.strObjectID);
                     // A zone link without a zone found is treated like an outside wall, with a
                     // warning, so the element is not lost from the envelope.
@@ -69,7 +69,7 @@ namespace DIN18599P2Calculator
                         //Warnung rausgeben:
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                         "P2_Calculator_Warning_0024");
                         }
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;//Ist Gebaeudehuelle
@@ -102,14 +102,14 @@ namespace DIN18599P2Calculator
                         needSummerHeatProtectionConsideration = true;//Zulaessig	
                     }
                     break;
-                case (Int16)AdjacentTo.Outside:
+                case (Int16)AdjacentTo.ZoneOutside:
                     B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                     PAConstrPara.bHasSolarGains = true;//Zulaessig	
                     needSummerHeatProtectionConsideration = true;//Zulaessig
                     break;
                 // Ground contact turns off solar gains and switches on the DIN EN ISO 13370 ground
                 // value.
-                case (Int16)AdjacentTo.Ground:
+                case (Int16)AdjacentTo.ZoneGround:
                     B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                     PAConstrPara.bHasSolarGains = false;
                     needSummerHeatProtectionConsideration = true;//Zulaessig
@@ -131,7 +131,7 @@ namespace DIN18599P2Calculator
                     case (Int16)ConstructionElementType.e_Roof://AW_ueberDach
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                         "P2_Calculator_Warning_0017");
                         }
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
@@ -302,14 +302,14 @@ namespace DIN18599P2Calculator
                     {
                         switch (pCE.enumAdjacentTo)
                         {
-                            case (Int16)AdjacentTo.Zone:
+                            case (Int16)AdjacentTo.ZoneZone:
                                 adjacentZone = pCE.GetAdjacentZone(pZone.strObjectID);
                                 if (adjacentZone == null) //Angrenzende Zone fehlt
                                 {
                                     //Warnung rausgeben:
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                                     "P2_Calculator_Warning_0024");
                                     }
                                     B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;//gehört zur Gebaeudehuelle
@@ -338,10 +338,10 @@ namespace DIN18599P2Calculator
                                     B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneUnconditionedZone;
                                 }
                                 break;
-                            case (Int16)AdjacentTo.Outside:
+                            case (Int16)AdjacentTo.ZoneOutside:
                                 B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;
                                 break;
-                            case (Int16)AdjacentTo.Ground:
+                            case (Int16)AdjacentTo.ZoneGround:
                                 B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneGround;
                                 needToConsiderGround = true;
                                 B_T_SO.bUseValueOfDIN13370 = true;
@@ -373,7 +373,7 @@ namespace DIN18599P2Calculator
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)CheckCategory.NoObjectError,
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)25,
                                   "P2_Calculator_Error_0001", true);
                     }
                 }
@@ -383,7 +383,7 @@ namespace DIN18599P2Calculator
                     // the element as not needing consideration.
                     if ((heatTransferToGround.fL_s < 0.0001f) && !pCE.DIN13370Ground.bNotNecessaryToBeConsidered && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)CheckCategory.DataConsitencyWarning,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24,
                                  "P2_Calculator_Warning_0001", "Bauteil: " + pCE.strName + " (" + pCE.strObjectID + ")");
                     }
                 }
@@ -392,21 +392,21 @@ namespace DIN18599P2Calculator
             //das eigentliche Berechnen:
             switch (pCE.enumUseWhichHeatTransferCoefficient)
             {
-                case (short)UseWhichHeatTransferCoefficient.e_U_Value:
+                case (short)UseWhichHeatTransferCoefficient.Construction:
                     _UMethod(pBuilding, pZone, pCE, pF_v_UP, PAConstrPara, WithOverrulingForKfW);
                     break;
-                case (short)UseWhichHeatTransferCoefficient.e_U_Design:
+                case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     _U_DesignMethod(pBuilding, pZone, pCE, pF_v_UP, PAConstrPara, WithOverrulingForKfW);
                     break;
                 // Avoid-uncertainty method: catalogue-less, internal and, without the KfW
                 // overruling, external-door elements still use their own U. All others take the
                 // reference U for their type.
-                case (short)UseWhichHeatTransferCoefficient.e_UncertaincyMethod:
+                case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
 
                     if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.e_NotFoundInList
                         && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                                 "P0_DataModel_Error_0065", true);
                     }
                     bool CalculatewithU = false;
@@ -451,7 +451,7 @@ namespace DIN18599P2Calculator
             // both the mode and the value come from the zone instead.
             myDelta_U_wb_Or_L2p = pCE.fdelta_U_wb_calculated;
             Int16 thermalBridgeModel = pCE.enumModeThermalBridge;
-            if (thermalBridgeModel == (Int16)UseWhichThermalBridge.e_TakeFromParent)
+            if (thermalBridgeModel == (Int16)ConsiderationOfThermalBridges.Use_Default)
             {
                 thermalBridgeModel = pZone.enumModeThermalBridge;
                 myDelta_U_wb_Or_L2p = pZone.fdelta_U_wb_calculated;
@@ -462,41 +462,41 @@ namespace DIN18599P2Calculator
             // branch, so an unknown mode leaves fDeltaU_wb and fH_T_wb unchanged.
             switch (thermalBridgeModel)
             {
-                case (Int16)UseWhichThermalBridge.e_NoThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                     PAConstrPara.fDeltaU_wb = 0f;
                     B_T_SO.fH_T_wb = 0f;
                     break;
-                case (Int16)UseWhichThermalBridge.e_StdThermalBridgeBeforeThe2016:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_010:
                     PAConstrPara.fDeltaU_wb = 0.1f;
                     B_T_SO.fH_T_wb = (PAConstrPara.fA_net * PAConstrPara.fDeltaU_wb);
                     break;
-                case (Int16)UseWhichThermalBridge.e_StdThermalBridge2014Method:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_015:
                     PAConstrPara.fDeltaU_wb = 0.15f;
                     B_T_SO.fH_T_wb = (PAConstrPara.fA_net * PAConstrPara.fDeltaU_wb);
                     break;
-                case (Int16)UseWhichThermalBridge.e_ImprovedThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_005:
                     PAConstrPara.fDeltaU_wb = 0.05f;
                     B_T_SO.fH_T_wb = (PAConstrPara.fA_net * PAConstrPara.fDeltaU_wb);
                     break;
-                case (Int16)UseWhichThermalBridge.e_MinimalThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_003:
                     PAConstrPara.fDeltaU_wb = 0.03f;
                     B_T_SO.fH_T_wb = (PAConstrPara.fA_net * PAConstrPara.fDeltaU_wb);
                     break;
-                case (Int16)UseWhichThermalBridge.e_DetailedThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                     PAConstrPara.fDeltaU_wb = myDelta_U_wb_Or_L2p;
                     B_T_SO.fH_T_wb = (PAConstrPara.fA_net * myDelta_U_wb_Or_L2p);
                     break;
                 // In this mode the area-based surcharge is zero and only the linear bridges count:
                 // the sum of length × ψ. For example, 5 m at 0.1 W/(mK) plus 3 m at 0.2 gives 1.1
                 // W/K. With no bridges, a warning is raised and the value stays 0.
-                case (Int16)UseWhichThermalBridge.e_ZoneInputDetailedThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                     PAConstrPara.fDeltaU_wb = 0f;
                     B_T_SO.fH_T_wb = 0f;
                     if (pCE.LinearThermalBridges == null || pCE.LinearThermalBridges.Count < 1)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                      "P2_Calculator_Warning_0003");
                         }
                     }
@@ -626,7 +626,7 @@ namespace DIN18599P2Calculator
                 //Fehler rausgeben, weil CeDef im System nicht gefunden wurde:
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                              "P0_DataModel_Error_0001", true);
                 }
             }
@@ -665,7 +665,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                     "P2_Calculator_Warning_0025", "R_e");
 
                         pConstrPara.fR_e = 0.04f; //worse case
@@ -677,7 +677,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                     "P2_Calculator_Warning_0025", "F_f");
 
                         pConstrPara.fF_F = 1f; //worse case
@@ -690,7 +690,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                     "P2_Calculator_Warning_0025", "g_TI");
                         pConstrPara.fg_TI = 0.35f; //worse case
                     }
@@ -711,7 +711,7 @@ namespace DIN18599P2Calculator
                         else
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                         "P2_Calculator_Warning_0025", "g_TI");
                             pConstrPara.fF_w = 0.9f; //worse case
                         }
@@ -753,7 +753,7 @@ namespace DIN18599P2Calculator
             // is.
             if (pCE.fU_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                          "P0_DataModel_Error_0064", true);
             }
             pConstrPara.fU = pCE.fU_design;
@@ -806,7 +806,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                     "P2_Calculator_Warning_0025", "R_e");
                         pConstrPara.fR_e = 0.04f; //worse case
                     }
@@ -817,7 +817,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                     "P2_Calculator_Warning_0025", "F_f");
                         pConstrPara.fF_F = 1f; //worse case
                     }
@@ -829,7 +829,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                     "P2_Calculator_Warning_0025", "g_TI");
                         pConstrPara.fg_TI = 0.35f; //worse case
                     }
@@ -848,7 +848,7 @@ namespace DIN18599P2Calculator
                         else
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                                         "P2_Calculator_Warning_0025", "g_TI");
                             pConstrPara.fF_w = 0.9f; //worse case
                         }
@@ -882,7 +882,7 @@ namespace DIN18599P2Calculator
             if (!pIsReferenceBuilding && !pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)FSType.e_NotFoundInList
                 && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                         "P0_DataModel_Error_0065", true);
             }
 
@@ -930,17 +930,17 @@ namespace DIN18599P2Calculator
 
             switch (pFS.enumUseWhichHeatTransferCoefficient)
             {
-                case (Int16)UseWhichHeatTransferCoefficient.e_U_Value:
+                case (Int16)UseWhichHeatTransferCoefficient.Construction:
                     _UMethodFs(pBuilding, pZone, pCE, pFS, fsPara, pF_v_UP);
                     break;
-                case (Int16)UseWhichHeatTransferCoefficient.e_U_Design:
+                case (Int16)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     _V_DesignMethodFs(pBuilding, pZone, pCE, pFS, fsPara, pF_v_UP);
                     break;
-                case (Int16)UseWhichHeatTransferCoefficient.e_UncertaincyMethod:
+                case (Int16)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                     if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)FSType.e_NotFoundInList
                          && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                                 "P0_DataModel_Error_0065", true);
                     }
 
@@ -993,35 +993,35 @@ namespace DIN18599P2Calculator
             {
                 // Taking the value from the parent reuses the element's ΔU_wb, applied to the
                 // window area.
-                case (Int16)UseWhichThermalBridge.e_TakeFromParent:
+                case (Int16)ConsiderationOfThermalBridges.Use_Default:
                     fsPara.fDeltaU_wb = constrPara.fDeltaU_wb;
                     resultsFs.fH_T_wb = fsPara.fA_net * fsPara.fDeltaU_wb;
                     break;
-                case (Int16)UseWhichThermalBridge.e_NoThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                     fsPara.fDeltaU_wb = 0f;
                     resultsFs.fH_T_wb = 0f;
                     break;
-                case (Int16)UseWhichThermalBridge.e_StdThermalBridgeBeforeThe2016:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_010:
                     fsPara.fDeltaU_wb = 0.1f;
                     resultsFs.fH_T_wb = fsPara.fA_net * fsPara.fDeltaU_wb;
                     break;
-                case (Int16)UseWhichThermalBridge.e_StdThermalBridge2014Method:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_015:
                     fsPara.fDeltaU_wb = 0.15f;
                     resultsFs.fH_T_wb = fsPara.fA_net * fsPara.fDeltaU_wb;
                     break;
-                case (Int16)UseWhichThermalBridge.e_ImprovedThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_005:
                     fsPara.fDeltaU_wb = 0.05f;
                     resultsFs.fH_T_wb = fsPara.fA_net * fsPara.fDeltaU_wb;
                     break;
-                case (Int16)UseWhichThermalBridge.e_MinimalThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_003:
                     fsPara.fDeltaU_wb = 0.03f;
                     resultsFs.fH_T_wb = fsPara.fA_net * fsPara.fDeltaU_wb;
                     break;
-                case (Int16)UseWhichThermalBridge.e_DetailedThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                     fsPara.fDeltaU_wb = pFS.fdelta_U_wb_calculated;
                     resultsFs.fH_T_wb = fsPara.fA_net * fsPara.fDeltaU_wb;
                     break;
-                case (Int16)UseWhichThermalBridge.e_ZoneInputDetailedThermalBridge:
+                case (Int16)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                     fsPara.fDeltaU_wb = 0f;
                     resultsFs.fH_T_wb = 0f;
 
@@ -1031,7 +1031,7 @@ namespace DIN18599P2Calculator
                     if (pCE.LinearThermalBridges == null || pCE.LinearThermalBridges.Count < 1)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                     "P2_Calculator_Warning_0003");//"The Zone demands a linear thermal bridge, but there is not one defined")
                     }
                     else
@@ -1114,7 +1114,7 @@ namespace DIN18599P2Calculator
             float uRef = 0f, uMax = 0f, gRef = 0f, tauRef = 0f;
             if (pFS.Window == null && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
                             "P0_DataModel_Error_0008", true);
             }
             // Reference U, g and τ for the fenestration type are always fetched. They serve as
@@ -1134,7 +1134,7 @@ namespace DIN18599P2Calculator
             if (pFS.Window.fU < 0.01f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                  "P2_Calculator_Warning_0025", "U"); //U-Value
                 pFS.Window.fU = uRef; //Default Value from list
             }
@@ -1154,7 +1154,7 @@ namespace DIN18599P2Calculator
                 else
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                   "P2_Calculator_Warning_0025", "f_F"); //FF = Area factor that considers the carrier material
                     pFsPara.fF_F = 0.7f; //worse case
                 }
@@ -1163,7 +1163,7 @@ namespace DIN18599P2Calculator
                 if (pFS.Window.fg_perpendicular < 0.01f)
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                 "P2_Calculator_Warning_0025", "g_senkrecht");
                     pFsPara.fg = gRef; //Default Value from list
                 }
@@ -1175,7 +1175,7 @@ namespace DIN18599P2Calculator
                 if (pFS.Window.ftau_D65_SNA < 0.01f)
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                    "P2_Calculator_Warning_0025", "tau_D65_SNA");
                     pFsPara.ftau_D_65_SNA = tauRef; //Default Value from list
                 }
@@ -1193,7 +1193,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                  "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1206,7 +1206,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                      "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1253,19 +1253,19 @@ namespace DIN18599P2Calculator
             float uRef = 0f, uMax = 0f, gRef = 0f, tauRef = 0f;
             if (pFS.fU_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
                             "P0_DataModel_Error_0064", true);
             }
 
             if (pFS.fg_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
                         "P0_DataModel_Error_0066", true);
             }
 
             if (pFS.ftau_d_65_SNA_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
                             "P0_DataModel_Error_0067", true);
             }
 
@@ -1300,7 +1300,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                  "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1313,7 +1313,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                                  "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1381,7 +1381,7 @@ namespace DIN18599P2Calculator
                 else
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                      "P2_Calculator_Warning_0025", "f_F");
                     pFsPara.fF_F = 0.7f; //worse case     // The factor that considers the proportion of translucent materials due to the frame
                 }
@@ -1398,7 +1398,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                          "P2_Calculator_Warning_0025", "g_tot_summer");
                         pFsPara.fg_tot = 0f; //flase value 
                     }
@@ -1410,7 +1410,7 @@ namespace DIN18599P2Calculator
                     if (ftoteff < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                          "P2_Calculator_Warning_0025", "g_tot");
                         ftoteff = 0f; //flase value 
                     }
@@ -1424,7 +1424,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                          "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = 0f;//flase value 
                     }
@@ -1472,7 +1472,7 @@ namespace DIN18599P2Calculator
 
             if (pFS.Window == null && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
                             "P2_Calculator_Warning_0025", true);
             }
  
@@ -1489,7 +1489,7 @@ namespace DIN18599P2Calculator
             if (pFS.Window.ftau_D65_SNA <0.01f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
                              "P2_Calculator_Warning_0025", "tau_D65_SNA");
                 pFsPara.ftau_D_65_SNA = tauRef; //Default Value from list
             }
@@ -1519,7 +1519,7 @@ namespace DIN18599P2Calculator
 
             if (pFS.ftau_d_65_SNA_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
                             "P0_DataModel_Error_0067", true);
             }
 

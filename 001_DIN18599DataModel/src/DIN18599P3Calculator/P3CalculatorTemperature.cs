@@ -321,7 +321,7 @@ namespace DIN18599P3Calculator
                 bWithHeatRecovery = ActResiDomain.ResultsParameterRVDomain.LinkedRVUnit.bRVHeatExchanger;
                 // Exhaust-only and supply-only systems never count as having heat recovery, even
                 // when the unit reports a heat exchanger.
-                if (ActResiDomain.enRVSystem == RVSystem.ExhaseFan) { bWithHeatRecovery = false; };
+                if (ActResiDomain.enRVSystem == RVSystem.ExhaustSystem) { bWithHeatRecovery = false; };
                 if (ActResiDomain.enRVSystem == RVSystem.SupplySystem) { bWithHeatRecovery = false; };
 
                 if (bWithHeatRecovery == true)
@@ -420,7 +420,7 @@ namespace DIN18599P3Calculator
                 if (ActResiDomain.ResultsParameterRVDomain.LinkedRVUnit == null) { continue; };
 
                 bWithHeatRecovery = ActResiDomain.ResultsParameterRVDomain.LinkedRVUnit.bRVHeatExchanger;
-                if (ActResiDomain.enRVSystem == RVSystem.ExhaseFan) { bWithHeatRecovery = false; };
+                if (ActResiDomain.enRVSystem == RVSystem.ExhaustSystem) { bWithHeatRecovery = false; };
                 if (ActResiDomain.enRVSystem == RVSystem.SupplySystem) { bWithHeatRecovery = false; };
 
                 if (bWithHeatRecovery == true)

@@ -38,7 +38,7 @@ namespace DIN18599P4Calculator
             // An unknown mode raises Error_0003 and leaves fp unchanged.
             switch (pLightingDomain.ArtificialLighting.enumArtificialLightingMode)
             {
-                case (int)P4Enums.ArtificialLightingMode.StandardValueMode:
+                case (int)P4Enums.ArtificialLightingMode.Extern:
                     // In standard value mode an external value below 0.0001 counts as not given.
                     // fp is then set to 0 with only a warning, so the calculation goes on.
                     if (pLightingDomain.ArtificialLighting.fp_external < 0.0001f)
@@ -54,10 +54,10 @@ namespace DIN18599P4Calculator
                         pLightingDomain.fp = pLightingDomain.ArtificialLighting.fp_external;
                     }
                     break;
-                case (int)P4Enums.ArtificialLightingMode.TabularMethod:
+                case (int)P4Enums.ArtificialLightingMode.Tabular:
                     pLightingDomain.fp = pTabularMethod(pLightingDomain);
                     break;
-                case (int)P4Enums.ArtificialLightingMode.SimplifiedLuminousFlux:
+                case (int)P4Enums.ArtificialLightingMode.SplitFlux:
                     pLightingDomain.fp = pSimplifiedLuminousFlux(pLightingDomain);
                     break;
                 case (int)P4Enums.ArtificialLightingMode.ExternalLampReading:

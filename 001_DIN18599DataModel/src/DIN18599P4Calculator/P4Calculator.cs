@@ -87,7 +87,7 @@ namespace DIN18599P4Calculator
                 l_LD.SetUserProfile(l_ZO.BoundaryCondition.UserProfile);
             // copy construction elements if demanded
             if (l_ZO.UseConstructionElementsFromZoneForAllLightingDomains == true
-                && l_LD.enumMode == Enumerations.enumP4LightingDomainMode.Simple2D_S23)
+                && l_LD.enumMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.OperationMode.Simple2D)
             {
                 // The domain's element list is rebuilt from the zone, keeping only the elements
                 // that count for this zone's daylight calculation.
@@ -106,7 +106,7 @@ namespace DIN18599P4Calculator
             m_ArtificialLightingCalculator.CalculateArtificialLighting(l_LD);
 
             // for P4 calculation: geometric fraction of artificial and daylight areas
-            if (l_LD.enumMode == Enumerations.enumP4LightingDomainMode.UseAreasForCalculationsInfluencedByDaylight_A)
+            if (l_LD.enumMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.OperationMode.A_TLandF_TL_external)
             {
                 // The areas and monthly fractions come from outside this calculator. The geometric
                 // daylight calculation is skipped in this mode.
@@ -267,7 +267,7 @@ namespace DIN18599P4Calculator
             if (pLD.fA_TL > 0.0f)
             {
                 // fenestration system substitutes of simple 2D mode
-                if (pLD.enumMode == Enumerations.enumP4LightingDomainMode.Simple2D_S23)
+                if (pLD.enumMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.OperationMode.Simple2D)
                 {
                     // loop over all window surfaces
                     if (pLD.alFsSubstitutesForSimple2D != null)
@@ -340,7 +340,7 @@ namespace DIN18599P4Calculator
                                         // The optional part 4 orientation takes precedence; the
                                         // element's own orientation is used only when the optional
                                         // one is None.
-                                        if (nOrientation == (short)DIN18599DataModel.DIN18599Constants.Enumerations.enumOrientation.None)
+                                        if (nOrientation == (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.Orientations.NotDefined)
                                             nOrientation = ce.enumOrientation;
 
                                         // fraction of contributed light areas
@@ -411,7 +411,7 @@ namespace DIN18599P4Calculator
             else
             {
                 // no shading
-                shading_type = (short)DIN18599DataModel.DIN18599Constants.Enumerations.enumTypeOfShadingSystem.NoShading;
+                shading_type = (short)DIN18599DataModel.DIN18599MethodParameters.P4Lighting.P4StaticDefinitions.FenestrationShadingType.NoShading;
             }
 
             for (int i = 0; i < 12; i++)
@@ -515,17 +515,17 @@ namespace DIN18599P4Calculator
 
                 // Only polygonal domains have an area here. The other modes and any failure return
                 // -1, so callers must treat a negative value as "no area".
-                if (pLD.enumMode == Enumerations.enumP4LightingDomainMode.Simple2D_S23)
+                if (pLD.enumMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.OperationMode.Simple2D)
                 {
                     return -1; // only polygonial
                 }
 
-                if (pLD.enumMode == Enumerations.enumP4LightingDomainMode.Standard_Vereinfacht)
+                if (pLD.enumMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.OperationMode.Simple)
                 {
                     return -1; // only polygonial
                 }
 
-                if (pLD.enumMode == Enumerations.enumP4LightingDomainMode.UseAreasForCalculationsInfluencedByDaylight_A)
+                if (pLD.enumMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.OperationMode.A_TLandF_TL_external)
                 {
                     return -1; // only polygonial
                 }

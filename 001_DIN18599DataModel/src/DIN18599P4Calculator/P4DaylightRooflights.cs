@@ -56,7 +56,7 @@ namespace DIN18599P4Calculator
 			// parameters are set.
 			bool enev = pForEnEV && pBuild.IsReferenceBuilding;
 
-			if (!enev && pLD.Daylighting != null && pLD.Daylighting.enumDaylightMode == DaylightMode.UseUserParameter)
+			if (!enev && pLD.Daylighting != null && pLD.Daylighting.enumDaylightMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.DaylightingMode.DFExtern)
 			{
 				// Values below -0.01 raise an error, but the calculation continues with fD_RB set
 				// to 0.

@@ -413,15 +413,15 @@ namespace DIN18599P4Calculator
         {
             // Unlike the full-geometry path, this one dispatches on the facade model. If none
             // matches, nothing is computed and the earlier values stay.
-            if (p_Subst.enumP4FacadeModel == P4FacadeModel.Tabular)
+            if (p_Subst.enumP4FacadeModel == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.FacadeModel.Tabular)
             {
                 Calculate_C_TL_Vers_FacadeModelTabular_Simple2D(p_Subst, p_fh_Ne, p_sOrientation, p_fE_m);
             }
-            else if (p_Subst.enumP4FacadeModel == P4FacadeModel.Analytical)
+            else if (p_Subst.enumP4FacadeModel == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.FacadeModel.Analytical)
             {
                 Calculate_C_TL_Vers_FacadeModelAnalytical_Simple2D(pBuild, pLD, p_Subst, p_fh_Ne, p_sOrientation, p_fE_m, pForEnEV, pForEnEV07);
             }
-            else if (p_Subst.enumP4FacadeModel == P4FacadeModel.Detailed)
+            else if (p_Subst.enumP4FacadeModel == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.FacadeModel.Detailed)
             {
                 Calculate_C_TL_Vers_FacadeModelDetailed_Simple2D(p_Subst, p_fh_Ne, p_sOrientation, p_fE_m);
             }

@@ -38,15 +38,15 @@ namespace DIN18599P58Calculator
 
                         //5. measures to reduce standby losses
                         aDHWDistribution.fz = Standard_z(aDHWDistribution.bz_Standard, aDHWDistribution.fz, aP8OperatingData.ft_nutz_d, aP8OperatingData.bIsNonResidential, pGeometry, HasMFH(aDHWDistribution, aP8OperatingData));
-                        if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.WithOutCirculation
+                        if (aDHWDistribution.enumCirculation == (short)HdCirculationType.WithoutCirculation
                             || aDHWDistribution.enDistributionType == HdDistributionType.Decentral)
                         {	//no circulation 
                             // Without circulation, or when decentral, only ft_Nutz_T is set. The
                             // on and off hours keep their earlier values.
                             aDHWDistribution.ft_Nutz_T = 24f;
                         }
-                        else if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.StandardCirculation
-                            || aDHWDistribution.enumCirculation == HdDHWCirculatePump.THSChannel)
+                        else if (aDHWDistribution.enumCirculation == (short)HdCirculationType.WithCirculation
+                            || aDHWDistribution.enumCirculation == (short)HdCirculationType.PipeTraceHeating)
                         {	//with circulation
                             aDHWDistribution.ft_Nutz_T_circOn = aDHWDistribution.fz;
                             // The on and off hours add up to 24. A user fz above 24 would make the
@@ -193,7 +193,7 @@ namespace DIN18599P58Calculator
                         float fH = pPipe.fU * pPipe.fL * (57.5f - aP8OperatingData.ftheta_i_h_soll);
 
                         //put the heat losses of the individual components together
-                        if (pPipe.enumPipeType != HdDHWPipeType.Riser)
+                        if (pPipe.enumPipeType != (short)HdPipeType.ConnectionPipe)
                         {
                             // fQdot_w_d is only ever added to. CalculateDistribution does not
                             // reset it, so the caller must start it at zero before the pipes of a
@@ -210,17 +210,17 @@ namespace DIN18599P58Calculator
                             // Risers follow the no-circulation formula even in circulating
                             // systems, so they always use ft_Nutz_T, which CalculateDistribution
                             // sets to 24.
-                            if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.WithOutCirculation
+                            if (aDHWDistribution.enumCirculation == (short)HdCirculationType.WithoutCirculation
                                 || aDHWDistribution.enumDistributionType == (short)HdDistributionType.Decentral
-                                || pPipe.enumPipeType == HdDHWPipeType.Riser)
+                                || pPipe.enumPipeType == (short)HdPipeType.ConnectionPipe)
                             {
                                 // 0.001 converts W to kW, so the result is kWh per month: U
                                 // [W/(m·K)] × L [m] × ΔT [K] × hours per day × days of use.
                                 pPipe.ResultsEnergy.fQ_x[nMonth] = 0.001f * pPipe.fU * pPipe.fL * (pPipe.ftheta_w_m - pPipe.AmbientTemperature.ftheta_i[nMonth])
                                     * aDHWDistribution.ft_Nutz_T * aP8OperatingData.Monthly[nMonth].fd_nutz;
                             }
-                            else if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.StandardCirculation
-                                || aDHWDistribution.enumCirculation == HdDHWCirculatePump.THSChannel)	//with circulation
+                            else if (aDHWDistribution.enumCirculation == (short)HdCirculationType.WithCirculation
+                                || aDHWDistribution.enumCirculation == (short)HdCirculationType.PipeTraceHeating)	//with circulation
                             {
                                 // While circulation is on, the full loss applies for
                                 // ft_Nutz_T_circOn hours at theta_w_m_circOn. While it is off, the
@@ -236,14 +236,14 @@ namespace DIN18599P58Calculator
                             {
                                 float RIO = (float)theAdditionalInterfaces.theP58MethodParameters.Get_U_Pipe_OuterWall_Usable(pPipe.Pipe.enumPipeInsulation);
 
-                                if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.WithOutCirculation ||
+                                if (aDHWDistribution.enumCirculation == (short)HdCirculationType.WithoutCirculation ||
                                     aDHWDistribution.enumDistributionType == (short)HdDistributionType.Decentral)
                                 {
                                     pPipe.ResultsEnergy.fQ_I_x[nMonth] = 0.001f * RIO * pPipe.fL * (pPipe.ftheta_w_m - pPipe.AmbientTemperature.ftheta_i[nMonth])
                                      * aDHWDistribution.ft_Nutz_T * aP8OperatingData.Monthly[nMonth].fd_nutz;
                                 }
-                                else if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.StandardCirculation
-                                         || aDHWDistribution.enumCirculation == HdDHWCirculatePump.THSChannel)	//with circulation
+                                else if (aDHWDistribution.enumCirculation == (short)HdCirculationType.WithCirculation
+                                         || aDHWDistribution.enumCirculation == (short)HdCirculationType.PipeTraceHeating)	//with circulation
                                 {
                                     // heat losses if pipes insulation is on the inside of the usable envelope
                                     pPipe.ResultsEnergy.fQ_I_x[nMonth] = 0.001f * RIO * pPipe.fL
@@ -264,7 +264,7 @@ namespace DIN18599P58Calculator
 							// to the auxiliary slot and the internal share is set to zero. This
 							// runs after the clamp above, so fQ_x_aux is not clamped and can be
 							// negative.
-							if (aDHWDistribution.enumCirculation == HdDHWCirculatePump.THSChannel)
+							if (aDHWDistribution.enumCirculation == (short)HdCirculationType.PipeTraceHeating)
 							{
 								pPipe.ResultsEnergy.fQ_x_aux[nMonth] = pPipe.ResultsEnergy.fQ_I_x[nMonth];
 								pPipe.ResultsEnergy.fQ_I_x[nMonth] = 0;
@@ -395,7 +395,7 @@ namespace DIN18599P58Calculator
 
                         //12. correction factor due to network
                         //single pipe circuits (gross heat output)
-                        if (aDistribution.enumNetworkType == HdHeatDistributionType.SinglepipeCircuit)
+                        if (aDistribution.enumNetworkType == (short)HdNetworkType.SinglePipeNetwork)
                         {
                             // For single pipe circuits the circuit factor grows with the mass flow
                             // ratio. Example: a ratio of 0.5 gives 5.0.
@@ -403,7 +403,7 @@ namespace DIN18599P58Calculator
                             pPump.fl_d = pPump.Geometry.fL + pPump.Geometry.fB;
                         }
                         //two pipe circuits, pipe section until reaching radiators (from fig. 25.3)
-                        else if (aDistribution.enumNetworkType == HdHeatDistributionType.TwopipeCircuit)
+                        else if (aDistribution.enumNetworkType == (short)HdNetworkType.DoublePipeNetwork)
                         {
                             pPump.ff_Sch = 1;
                             pPump.fl_d = 10;
@@ -458,7 +458,7 @@ namespace DIN18599P58Calculator
                         {
                             //for single pipe circuits there is no beta_h
                             float fbeta_h = 0;
-                            if (aDistribution.enumNetworkType == HdHeatDistributionType.SinglepipeCircuit)
+                            if (aDistribution.enumNetworkType == (short)HdNetworkType.SinglePipeNetwork)
                             {
                                 // Single pipe circuits always run at full flow, so the partial
                                 // load ratio is fixed at 1.
@@ -692,37 +692,37 @@ namespace DIN18599P58Calculator
             {
                 if (b4701)
                 {
-                    return Standard_L_4701(pStandard, pL, pGeometry, pPipeType, (pPipeRunning == HdHeatPipeRunning.Centered), pfA_N);
+                    return Standard_L_4701(pStandard, pL, pGeometry, pPipeType, (pPipeRunning == (short)HdPipeRunning.InnerWall), pfA_N);
                 }
-                else if (pPipeType == HdHeatingPipeType.Supply && pNetworkType == HdHeatDistributionType.TwopipeCircuit
-                            && pPipeRunning == HdHeatPipeRunning.UserEdge)
+                else if (pPipeType == (short)HdPipeType.DistributionPipe && pNetworkType == (short)HdNetworkType.DoublePipeNetwork
+                            && pPipeRunning == (short)HdPipeRunning.OuterWall)
                 {
                     // The user edge supply length grows with the square of the width. Example:
                     // L=20, B=10 gives 40+32.5=72.5 m.
                     return 2 * pGeometry.fL + 0.01625f * pGeometry.fL * (float)Math.Pow(pGeometry.fB, 2);
                 }
-                else if (pPipeType == HdHeatingPipeType.Supply && pNetworkType == HdHeatDistributionType.TwopipeCircuit
-                            && pPipeRunning == HdHeatPipeRunning.Centered)
+                else if (pPipeType == (short)HdPipeType.DistributionPipe && pNetworkType == (short)HdNetworkType.DoublePipeNetwork
+                            && pPipeRunning == (short)HdPipeRunning.InnerWall)
                 {
                     return 2 * pGeometry.fL + 0.0325f * pGeometry.fL * pGeometry.fB + 6;
                 }
-                else if (pPipeType == HdHeatingPipeType.Supply && pNetworkType == HdHeatDistributionType.SinglepipeCircuit)
+                else if (pPipeType == (short)HdPipeType.DistributionPipe && pNetworkType == (short)HdNetworkType.SinglePipeNetwork)
                 {
                     return 2 * pGeometry.fL + 0.0325f * pGeometry.fL * pGeometry.fB + 6;
                 }
-                else if (pPipeType == HdHeatingPipeType.Colonnade && pNetworkType == HdHeatDistributionType.TwopipeCircuit)
+                else if (pPipeType == (short)HdPipeType.RiserPipe && pNetworkType == (short)HdNetworkType.DoublePipeNetwork)
                 {
                     return 0.025f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G * pGeometry.fh_G;
                 }
-                else if (pPipeType == HdHeatingPipeType.Colonnade && pNetworkType == HdHeatDistributionType.SinglepipeCircuit)
+                else if (pPipeType == (short)HdPipeType.RiserPipe && pNetworkType == (short)HdNetworkType.SinglePipeNetwork)
                 {
                     return 0.025f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G * pGeometry.fh_G + 2 * (pGeometry.fL + pGeometry.fB) * pGeometry.sn_G;
                 }
-                else if (pPipeType == HdHeatingPipeType.Riser && pNetworkType == HdHeatDistributionType.TwopipeCircuit)
+                else if (pPipeType == (short)HdPipeType.ConnectionPipe && pNetworkType == (short)HdNetworkType.DoublePipeNetwork)
                 {
                     return 0.55f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G;
                 }
-                else if (pPipeType == HdHeatingPipeType.Riser && pNetworkType == HdHeatDistributionType.SinglepipeCircuit)
+                else if (pPipeType == (short)HdPipeType.ConnectionPipe && pNetworkType == (short)HdNetworkType.SinglePipeNetwork)
                 {
                     return 0.1f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G;
                 }
@@ -745,31 +745,31 @@ namespace DIN18599P58Calculator
             {
                 if (pb4701)
                 {
-                    return Standard_L_DHW_4701(pStandard, pL, pGeometry, pPipeType, (pCirculation == HdDHWCirculatePump.StandardCirculation), pbSameWall, pfA_N);
+                    return Standard_L_DHW_4701(pStandard, pL, pGeometry, pPipeType, (pCirculation == (short)HdCirculationType.WithCirculation), pbSameWall, pfA_N);
                 }
                 else if (pDistributionType == (short)HdDistributionType.Central)
                 {
-                    if (pPipeType == HdDHWPipeType.Supply && pCirculation == HdDHWCirculatePump.StandardCirculation)
+                    if (pPipeType == (short)HdPipeType.DistributionPipe && pCirculation == (short)HdCirculationType.WithCirculation)
                     {
                         return 2 * pGeometry.fL + 0.0125f * pGeometry.fL * pGeometry.fB;
                     }
-                    else if (pPipeType == HdDHWPipeType.Supply && pCirculation != HdDHWCirculatePump.StandardCirculation)
+                    else if (pPipeType == (short)HdPipeType.DistributionPipe && pCirculation != (short)HdCirculationType.WithCirculation)
                     {
                         return pGeometry.fL + 0.0625f * pGeometry.fL * pGeometry.fB;
                     }
-                    else if (pPipeType == HdDHWPipeType.Colonnade && pCirculation == HdDHWCirculatePump.StandardCirculation)
+                    else if (pPipeType == (short)HdPipeType.RiserPipe && pCirculation == (short)HdCirculationType.WithCirculation)
                     {
                         return 0.075f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G * pGeometry.fh_G;
                     }
-                    else if (pPipeType == HdDHWPipeType.Colonnade && pCirculation != HdDHWCirculatePump.StandardCirculation)
+                    else if (pPipeType == (short)HdPipeType.RiserPipe && pCirculation != (short)HdCirculationType.WithCirculation)
                     {
                         return 0.038f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G * pGeometry.fh_G;
                     }
-                    else if (pPipeType == HdDHWPipeType.Riser && pSharedInstallation)
+                    else if (pPipeType == (short)HdPipeType.ConnectionPipe && pSharedInstallation)
                     {
                         return 0.05f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G;
                     }
-                    else if (pPipeType == HdDHWPipeType.Riser && !pSharedInstallation)
+                    else if (pPipeType == (short)HdPipeType.ConnectionPipe && !pSharedInstallation)
                     {
                         return 0.075f * pGeometry.fL * pGeometry.fB * pGeometry.sn_G;
                     }
@@ -801,17 +801,17 @@ namespace DIN18599P58Calculator
             float value = -1f;
             switch (pPipeType)
             {
-                case HdHeatingPipeType.Riser:
+                case (short)HdPipeType.ConnectionPipe:
                     {
                         value = 0.55f * pA_N;
                         break;
                     }
-                case HdHeatingPipeType.Colonnade:
+                case (short)HdPipeType.RiserPipe:
                     {
                         value = 0.075f * pA_N;
                         break;
                     }
-                case HdHeatingPipeType.Supply:
+                case (short)HdPipeType.DistributionPipe:
                     {
                         if (!pPipeInsideEnvelope)
                         {
@@ -835,7 +835,7 @@ namespace DIN18599P58Calculator
             switch (pPipeType)
             {
                 //riser
-                case HdDHWPipeType.Riser:
+                case (short)HdPipeType.ConnectionPipe:
                     {
                         //same wall
                         if (pbSameWall)
@@ -853,7 +853,7 @@ namespace DIN18599P58Calculator
                         break;
                     }
                 //colonnade
-                case HdDHWPipeType.Colonnade:
+                case (short)HdPipeType.RiserPipe:
                     {
                         if (pbCirculation)
                         {
@@ -866,7 +866,7 @@ namespace DIN18599P58Calculator
                         break;
                     }
                 //Supply
-                case HdDHWPipeType.Supply:
+                case (short)HdPipeType.DistributionPipe:
                     {
                         if (pbCirculation)
                         {

@@ -54,7 +54,7 @@ namespace DIN18599P58Calculator
 				theHeatPump.DataPerBinHeating = Standard_DataPerBinHeating(theHeatPump.enumHeatPumpDrive, theHeatPump.enumHeatPumpType, theHeatPump.enumAbsorptionHeatPumpType, theHeatPump.sGeneratorAge, theHeatPump.strObjectID, theHeatPump.strName, HpHeatPumpExternalDataType.SingleStage);
 			}
 			theHeatPump.fdeltatheta_M = Standard_deltatheta_M(theHeatPump.bdeltatheta_M_Standard, theHeatPump.fdeltatheta_M);
-			if (theHeatPump.enumHeatPumpDrive == (int) HpHeatPumpDriveType.Electric_Motor)
+			if (theHeatPump.enumHeatPumpDrive == (int) P58EnumHeatpumpDriveType.Electric_Motor)
 			{
 				theHeatPump.fp_rd_mot = Standard_p_rd_mot(theHeatPump.bp_rd_mot_Standard, theHeatPump.fp_rd_mot);
 			}
@@ -78,15 +78,15 @@ namespace DIN18599P58Calculator
 					{
 						switch (pHeatPump.enumBackupHeatingMode)
 						{
-							case (int) HpBackupHeatingMode.Parallel:
+							case (int) HpBackupHeatingMode.ParallelOperation:
 								//Parallelbetrieb
 								pHeatPump.fp_bu_h[i] = pHeatPump.fHDH_theta_ltc[i] / pHeatPump.fHDH_t[i];
 								break;
-							case (int) HpBackupHeatingMode.Alternative:
+							case (int) HpBackupHeatingMode.AlternativeOperation:
 								//Alternativbetrieb
 								pHeatPump.fp_bu_h[i] = (pHeatPump.fHDH_theta_bp[i] - (pHeatPump.ftheta_i - pHeatPump.ftheta_bp) * pHeatPump.fn_hours_theta_bp[i]) / pHeatPump.fHDH_t[i];
 								break;
-							case (int) HpBackupHeatingMode.ParallelAlternative:
+							case (int) HpBackupHeatingMode.PartlyParallelOperation:
 								//Mischbetrieb
 								pHeatPump.fp_bu_h[i] = (pHeatPump.fHDH_theta_bp[i] - (pHeatPump.ftheta_i - pHeatPump.ftheta_bp) * (pHeatPump.fn_hours_theta_bp[i] - pHeatPump.fn_hours_theta_ltc[i])) / pHeatPump.fHDH_t[i];
 								break;
@@ -94,7 +94,7 @@ namespace DIN18599P58Calculator
 					}
 				}
 			}
-			if (theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Air_Water || theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Brine_Water)
+			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.AirToWater || theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.BrineToWater)
 			{
 				for (short i = 0; i < 12; i++)
 				{
@@ -123,7 +123,7 @@ namespace DIN18599P58Calculator
 				pHeatPump.bin[i].ftheta_OperatingPoint_i = this.theAdditionalInterfaces.theP58MethodParameters.Get_theta_OperatingPoint(i);
 				pHeatPump.bin[i].ftheta_source_i = Get_theta_Source_i(theHeatPump.enumHeatPumpType, pHeatPump.bin[i], pHeatPump.AirSourceTemperature);
 			}
-			if (theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Air_Water)
+			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.AirToWater)
 			{
 				for (short i = 0; i < 12; i++)
 				{
@@ -166,7 +166,7 @@ namespace DIN18599P58Calculator
 						Sum_w[m] += Sum_deltatheta[m];
 						if (pHeatPump.bBivalentOperationHeating)
 						{
-							if (pHeatPump.enumBackupHeatingMode == (int) HpBackupHeatingMode.Parallel || pHeatPump.enumBackupHeatingMode == (int) HpBackupHeatingMode.ParallelAlternative)
+							if (pHeatPump.enumBackupHeatingMode == (int) HpBackupHeatingMode.ParallelOperation || pHeatPump.enumBackupHeatingMode == (int) HpBackupHeatingMode.PartlyParallelOperation)
 							{
 								// Bei Parallelbetrieb: 
 								// Unter Grenztemperatur wird Jahresheizstunde der Nachheizung komplett zugerechnet
@@ -235,7 +235,7 @@ namespace DIN18599P58Calculator
 
 			for (short m = 0; m < 12; m++)
 			{
-				if (theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Brine_Water || theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Water_Water || theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.WasserDampf_Wasser)
+				if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.BrineToWater || theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.WaterToWater || theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.DXToWater)
 				{
 					pHeatPump.fdeltatheta_B[m] = pOP.Monthly[m].fdeltatheta_HK;
 					pHeatPump.ff_deltatheta[m] = this.theAdditionalInterfaces.theP58MethodParameters.Get_f_deltatheta(pHeatPump.fdeltatheta_B[m], theHeatPump.fdeltatheta_M);
@@ -273,7 +273,7 @@ namespace DIN18599P58Calculator
 				}
 			}
 
-			if (theHeatPump.enumHeatPumpDrive == (int) HpHeatPumpDriveType.Electric_Motor)
+			if (theHeatPump.enumHeatPumpDrive == (int) P58EnumHeatpumpDriveType.Electric_Motor)
 			{
 				DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource theEnergySource;
 				theEnergySource = pBuilding.GetEnergySourceOrDefault(pHeatPump.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy);
@@ -287,7 +287,7 @@ namespace DIN18599P58Calculator
 				{
 					// Without simultaneous combined operation, or for air-to-water pumps, the
 					// single and combined COPs are set equal and the combined output is zero.
-					if (!pHeatPump.bCombinedHeatPump || pHeatPump.enumCombinedOperation != (int) HpCombinedOperationType.Simultaneous || theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Air_Water)
+					if (!pHeatPump.bCombinedHeatPump || pHeatPump.enumCombinedOperation != (int) HpCombinedOperation.Simultaneous || theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.AirToWater)
 					{
 						pHeatPump.bin[i].fCOP_sin_i[m] = pHeatPump.bin[i].fCOP_pint[m];
 						pHeatPump.bin[i].fQ_h_outg_sng[m] = pHeatPump.bin[i].fQ_h_outg_WP_i[m];
@@ -326,11 +326,11 @@ namespace DIN18599P58Calculator
 								pHeatPump.bin[i].fQ_h_outg_bu_i[m] = 0;
 							}
 						}
-						if (theHeatPump.enumHeatPumpDrive == (int) HeatPumpAbsorptionTypes.Gas_Thermal_Motor || theHeatPump.enumHeatPumpDrive == (int) HeatPumpAdsorptionCompressorTypes.Adsorption_Thermal_Compressor)
+						if (theHeatPump.enumHeatPumpDrive == (int) P58EnumHeatpumpDriveType.Gas_Engine || theHeatPump.enumHeatPumpDrive == (int) P58EnumHeatpumpDriveType.Absorption)
 						{
 							pHeatPump.bin[i].fQ_h_f_1_i[m] = (pHeatPump.bin[i].fQ_h_outg_sng[m] + pHeatPump.bin[i].fQ_h_g_i[m] - (1 - pHeatPump.fp_h_combi[m]) * pHeatPump.fk_rd_g * pHeatPump.bin[i].W_h_gen[m]) / pHeatPump.bin[i].fCOP_sin_i[m] + (pHeatPump.bin[i].fQ_h_outg_combi_i[m] + pHeatPump.bin[i].fQ_h_g_i[m] - pHeatPump.fp_h_combi[m] * pHeatPump.fk_rd_g * pHeatPump.bin[i].W_h_gen[m]) / pHeatPump.bin[i].fCOP_combi_i[m];
 						}
-						else if (theHeatPump.enumHeatPumpDrive == (int) HpHeatPumpDriveType.Electric_Motor)
+						else if (theHeatPump.enumHeatPumpDrive == (int) P58EnumHeatpumpDriveType.Electric_Motor)
 						{
 							// The electric path divides by the motor term (1 + p_rd_mot) and uses
 							// the calorific-value ratio of the chosen energy source.
@@ -346,7 +346,7 @@ namespace DIN18599P58Calculator
 					}
 				}
 			}
-			if (theHeatPump.enumHeatPumpType == (int) HeatPumpTypes.Brine_Water)
+			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.BrineToWater)
 			{
 				// Brine-to-water pumps get no primary auxiliary power, and their primary flow is
 				// not recomputed.

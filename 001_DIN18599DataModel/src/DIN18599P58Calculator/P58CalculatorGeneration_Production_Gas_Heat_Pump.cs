@@ -68,7 +68,7 @@ namespace DIN18599P58Calculator
             if (pUnit.bCalculateAuxiliaryEnergyFans)
             {
                 //Es wird nur der EWUET Zuschlaf zu den mech RV-AUnden hinzugefügt.
-                if (pUnit.enumDefrostingOperation == defrostingOperation.During_heating_mode && vlOP.enRVSystem != RVsystem.none)
+                if (pUnit.enumDefrostingOperation == (short)DIN18599Globals.DefrostingOperation.energetic && vlOP.enRVSystem != RVsystem.none)
                 {
                     pUnit.ff_EWUET = 0.2f;
                 }
@@ -82,7 +82,7 @@ namespace DIN18599P58Calculator
 
                 pUnit.fp_el_Vent = this.Standard_p_el_Vent(pUnit.bp_el_Vent_Standard, pUnit.fp_el_Vent, vlOP.enRVSystem, bHasLinkedDistribution, vlOP.RVConfiguration.bHeatPumpSinkAir, pUnit.bRVHeatExchanger, pUnit.enumFanType, vlOP.RVConfiguration.sSystemAge);
 
-                for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+                for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
                 {
                     float fmax = 0f;
 
@@ -100,7 +100,7 @@ namespace DIN18599P58Calculator
             if (pUnit.bCalculateAuxiliaryEnergyControl)
             {
 
-                for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+                for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
                 {
                     pUnit.fQ_Reg_aux[i] = (pUnit.fP_el_Reg * vlOP.Monthly[i].ft_rv_mech_mth * vlOP.ft_rv_mech_day) / 1000f;
                 }
@@ -113,13 +113,13 @@ namespace DIN18599P58Calculator
 
             if (pUnit.bElectricalPreheating)
             {
-                float[] vlF_Gt_Vorw = new float[(short)cFinalValues.MonthsPerYear];
+                float[] vlF_Gt_Vorw = new float[DIN18599Globals.Constants.cnTwelve];
 
                 // The preallocated array is replaced by the returned one, which must hold at least
                 // 12 months.
                 vlF_Gt_Vorw = this.theAdditionalInterfaces.theP6MethodParameters.Get_F_Gt_Vorw(pUnit.ftheta_ActivationFrostPrevention);
 
-                for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+                for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
                 {
                     pUnit.fF_Gt_Vorw[i] = vlF_Gt_Vorw[i];
 
@@ -157,7 +157,7 @@ namespace DIN18599P58Calculator
             // Only a warning is raised for beta_h > 1; the calculation continues and extrapolates.
             // The generator ID selects which warning code is used.
             bool vlHasBelastungsgrad_groeser_1_flag = false;
-            for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+            for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
             {
                 if (pBoiler.fbeta_h[i] > 1f)
                 {
@@ -185,7 +185,7 @@ namespace DIN18599P58Calculator
 
 
             #region Report: '2.2.2.4.11 Erzeugung: Standardkessel'
-            for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+            for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
             {
                 // The month is skipped entirely when efficiency, nominal power or part-load ratio
                 // is zero. Efficiency and part-load ratio are divisors below. Values from skipped
@@ -264,7 +264,7 @@ namespace DIN18599P58Calculator
                     // carry only their load share. The loss is therefore weighted by beta_h as
                     // well. The same condition is repeated for the room heat further down and must
                     // stay in step with this one.
-                    if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == MultiGeneratorPlant_MainGenenerationUnit.MainHeatingDHWGenenerator && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
+                    if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == 1 && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
                     {
                         pBoiler.ResultsEnergy.fQ_x[i] = (pBoiler.fQ_h_g_v[i] * pOP.Monthly[i].fd_h_rB) * pBoiler.fbeta_h[i];
                     }
@@ -297,7 +297,7 @@ namespace DIN18599P58Calculator
                     // With no heating runtime this month, no heat is released to the room.
                     if (pOP.Monthly[i].ft_h_rL_d > 0.0001f)
                     {
-                        if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == MultiGeneratorPlant_MainGenenerationUnit.MainHeatingDHWGenenerator && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
+                        if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == 1 && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
                         {
                             pBoiler.ResultsEnergy.fQ_I_x[i] = pBoiler.fq_s_theta_h[i] * (pBoiler.fQdot_N / pBoiler.feta_k_Pn) * (pOP.Monthly[i].ft_h_rL_d - pBoiler.ft_w_100[i]) * pOP.Monthly[i].fd_h_rB * pBoiler.fbeta_h[i];
                         }
@@ -401,7 +401,7 @@ namespace DIN18599P58Calculator
 
             vlGeneratorDHW.AmbientTemperature = pBoiler.AmbientTemperature;
 
-            for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+            for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
             {
                 vlGeneratorDHW.ResultsEnergy.fQ_x[i] = pBoiler.ResultsEnergy.fQ_x[i];
                 vlGeneratorDHW.ResultsEnergy.fQ_x_aux[i] = pBoiler.ResultsEnergy.fQ_x_aux[i];
@@ -450,7 +450,7 @@ namespace DIN18599P58Calculator
 
             #endregion
 
-            for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+            for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
             {
                 // The product guards the divisions by efficiency, use days and nominal power
                 // below. It also skips months with no hot-water demand.
@@ -662,7 +662,7 @@ namespace DIN18599P58Calculator
 
             this.Parameter_DistrictHeatingDHW(pDistrict, pDistrict.Theta_sek_DS);
 
-            for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+            for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
             {
                 switch (pType)
                 {
@@ -724,7 +724,7 @@ namespace DIN18599P58Calculator
             #endregion
 
             #region Report: '1.4.2.2.4 Messwert'
-            for (short i = 0; i < (short)cFinalValues.MonthsPerYear; i++)
+            for (short i = 0; i < DIN18599Globals.Constants.cnTwelve; i++)
             {
                 // Station temperature is a weighted mix of primary and secondary temperature, with
                 // D_DS as the primary weight.

@@ -122,11 +122,11 @@ namespace DIN18599P58Calculator
                 P7ACSystemUnit oUnitAC = pBuilding.GetUnitAC(pEmission.strIDLink);
                 for (short i = 0; i < 12; i++)
                 {
-                    float fQ = oUnitAC.ResultsEnergy.Monthly[i].fQ_vh.outg * fShare;
+                    float fQ = oUnitAC.ResultsEnergy.Monthly[i].fQ_vh.fValue * fShare;
                     op.Monthly[i].fQ_h_ac_b = fQ;
                     op.Monthly[i].fQ_x_b = fQ;
-                    op.Monthly[i].ft_x_ACUnitSupply = oUnitAC.OperatingData.Monthly[i].ft_x;
-                    op.Monthly[i].ft_x = oUnitAC.OperatingData.Monthly[i].ft_x;
+                    op.Monthly[i].ft_x_ACUnitSupply = oUnitAC.OperatingData.Monthly[i].ft_h_ac_op;
+                    op.Monthly[i].ft_x = oUnitAC.OperatingData.Monthly[i].ft_h_ac_op;
                 }
                 op.fA_NGF_ac = oUnitAC.OperatingData.fA_NGF * fShare;
             }

@@ -170,11 +170,11 @@ namespace DIN18599P58Calculator
                     //f_s
                     switch (pStorage.enumPositioningType)
                     {
-                        case (short)P58Enums.PositioningTypeDHW.ColderRoom_Basement:
+                        case (short)P8Enums.PositioningType.IsolatedHeatedRoomLoessThanOneMeterFromBuildingShell:
                             pStorage.feta_s = 0.95f;
                             break;
 
-                        case (short)P58Enums.PositioningTypeDHW.HeatedArea_Staircase:
+                        case (short)P8Enums.PositioningType.UnsulatedHeatedRoomWithMoreThanOneMeterDistanceFromBuildingShell:
                             pStorage.feta_s = 0.90f;
                             break;
                     }

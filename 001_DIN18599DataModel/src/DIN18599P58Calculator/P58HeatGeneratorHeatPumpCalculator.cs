@@ -5,7 +5,7 @@ using DIN18599DataModel.P58HeatingDHWSystems;
 
 namespace DIN18599P58Calculator
 {
-    internal partial class P58HeatGeneratorHeatPumpCalculator : P58CalculatorGeneration
+    internal partial class am : P58CalculatorGeneration
 	{
         protected internal override void Calculate_Solar_DHW(P58HeatGeneratorSolarComponent pSolar
                                 , P8OperatingData pOP
@@ -74,12 +74,12 @@ namespace DIN18599P58Calculator
                                 // 0.50 = 12.5 m². An achieved share of zero makes this divide by
                                 // zero.
                                 pSolar.fA_c = (pSolar.fA_c / fFractionDHW) * pSolar.fContributionTargetDHW;
-                                this.Calculate_Solar(pSolar, null, pOP, pBuilding);
+                                this.CalculateCollectorYield(pSolar, null, pOP, pBuilding);
                             }
                         }
                         else
                         {
-                            this.Calculate_Solar(pSolar, null, pOP, pBuilding);
+                            this.CalculateCollectorYield(pSolar, null, pOP, pBuilding);
                         }
                         iLoopCount += 1;
                         // At most six passes, one for the standard area and up to five rescalings.
@@ -132,7 +132,7 @@ namespace DIN18599P58Calculator
                 {
                     // No target share, so the collector area as entered is calculated once and
                     // never adjusted.
-                    this.Calculate_Solar(pSolar, null, pOP, pBuilding);
+                    this.CalculateCollectorYield(pSolar, null, pOP, pBuilding);
 
                     for (short h = 0; h < 12; h++)
                     {

@@ -35,8 +35,8 @@ namespace DIN18599P58Calculator
                     // efficiency from the outdoor temperature. All other types get one constant
                     // factor.
                     if (gen.enumHallDecentralType == (short)HgHallDecentralType.WarmAir &&
-                        (gen.enumHallDecentralTypeDetailed == (short)HgWarmAirHallHeatingType.LightRadiationIndirectExhaustV3 ||
-                         gen.enumHallDecentralTypeDetailed == (short)HgWarmAirHallHeatingType.LightRadiationIndirectExhaustV4))
+                        (gen.enumHallDecentralTypeDetailed == (short)HgHallDecentralTypeDetailed.LightRadiationIndirectExhaust_WithoutAdjustment ||
+                         gen.enumHallDecentralTypeDetailed == (short)HgHallDecentralTypeDetailed.LightRadiationIndirectExhaust_WithAdjustment))
                     {
                         // These values overwrite any input on the generator object, so the
                         // constants are written back to the model as well.
@@ -45,9 +45,9 @@ namespace DIN18599P58Calculator
 
                         switch (gen.enumHallDecentralTypeDetailed)
                         {
-                            case (short)HgWarmAirHallHeatingType.LightRadiationIndirectExhaustV3:
+                            case (short)HgHallDecentralTypeDetailed.LightRadiationIndirectExhaust_WithoutAdjustment:
                                 gen.ff_LR = 0.985f; break;
-                            case (short)HgWarmAirHallHeatingType.LightRadiationIndirectExhaustV4:
+                            case (short)HgHallDecentralTypeDetailed.LightRadiationIndirectExhaust_WithAdjustment:
                                 gen.ff_LR = 1.015f; break;
                         }
 
@@ -57,7 +57,7 @@ namespace DIN18599P58Calculator
                         if (hmean <= 0)
                             hmean = pOP.fh_R;
 
-                        for (short i = 0; i < NumberConst.MONTHS; i++)
+                        for (short i = 0; i < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; i++)
                         {
                             // Per month the efficiency is f_LR minus exhaust losses, and those
                             // losses grow with room height and with the gap between the set-point
@@ -70,7 +70,7 @@ namespace DIN18599P58Calculator
 
                         hallgen.Eta_h_gen.AddUpAverage();
                     }
-                    else if (gen.enumHallDecentralTypeDetailed < (short)HgWarmAirHallHeatingType.LightRadiationIndirectExhaustV3)
+                    else if (gen.enumHallDecentralTypeDetailed < (short)HgHallDecentralTypeDetailed.LightRadiationIndirectExhaust_WithoutAdjustment)
                     {
                         float factor = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_gen(gen.enumHallDecentralType, gen.enumHallDecentralTypeDetailed);
 
@@ -105,7 +105,7 @@ namespace DIN18599P58Calculator
                     }
                 }
 
-                for (short i = 0; i < NumberConst.MONTHS; i++)
+                for (short i = 0; i < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; i++)
                 {
                     // The loss is (Hs/Hi / eta - 1) times the delivered heat. Example: with Hs/Hi
                     // 1.11, eta 0.9 and 1000 delivered, the loss is (1.2333-1)*1000 = 233.3. An
@@ -119,7 +119,7 @@ namespace DIN18599P58Calculator
                 }
             }
             else if (theAdditionalInterfaces.theEvents != null)
-                theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0029", P58_Error_Calc.P58_Calculator_Error_0029, true);
+                theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0029", "", true);
 
 
         }
@@ -131,7 +131,7 @@ namespace DIN18599P58Calculator
         {
             P5HeatGeneratorFuelDecentral gen = (P5HeatGeneratorFuelDecentral)pGenerator.Generator;
 
-            for (short i = 0; i < NumberConst.MONTHS; i++)
+            for (short i = 0; i < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; i++)
             {
                 // Only the indirect share of the hot-water demand is assigned to the stove. That
                 // share is removed from the operating data, so later generators see only the
@@ -155,7 +155,7 @@ namespace DIN18599P58Calculator
         {
             bool stove = false;
             P5HeatGeneratorFuelDecentral gen = (P5HeatGeneratorFuelDecentral)pGenerator.Generator;
-            for (short i = 0; i < NumberConst.MONTHS; i++)
+            for (short i = 0; i < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; i++)
             {
                 // A positive design efficiency replaces the per-type factors. For example, 0.8
                 // gives 1/0.8-1 = 0.25 times the heat need as loss.
@@ -271,7 +271,7 @@ namespace DIN18599P58Calculator
 
         protected internal override void Calculate_Electric_DHW(P58HeatGeneratorComponent pGenerator, P8OperatingData pOP)
         {
-            for(short m = 0; m < NumberConst.MONTHS; m++)
+            for(short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
             {
                 // Intermittent control (value 1) has no standby loss. Otherwise the loss is 1 % of
                 // the delivered hot water. The cast returns null for a generator that is not
@@ -322,9 +322,9 @@ namespace DIN18599P58Calculator
             // When the station cannot cover everything and no electric backup is set, this reports
             // a message that is not flagged as an error.
             if (pGenerator.Kappa.fValue < 0.9999f && !STAT.bBackupHeatingElectric && theAdditionalInterfaces.theEvents != null)
-                theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0042", Erros.P58_Calculator_Error_0042, false);
+                theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0042", "", false);
 
-            for (short m = 0; m < NumberConst.MONTHS; m++)
+            for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
             {
                 pGenerator.Kappa[m] = pGenerator.Kappa.fValue;
 
@@ -346,7 +346,7 @@ namespace DIN18599P58Calculator
         {
             P8DHWGeneratorGasFlowHeater STAT = pGenerator.Generator as P8DHWGeneratorGasFlowHeater;
 
-            for (short m = 0; m < NumberConst.MONTHS; m++)
+            for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
             {
                 // Ignition energy is 40 per unit per month. It is added to the loss as well as to
                 // the recoverable part, so calling this twice doubles it.
@@ -362,12 +362,12 @@ namespace DIN18599P58Calculator
         /// </summary>
         protected internal override void Calculate_District_heating_DHW(P58HeatGeneratorDistrictComponent pDistrict, P58OperatingData pOP, HeatingDHW pType)
         {
-            int[] days_per_mon = new int[NumberConst.MONTHS];
+            int[] days_per_mon = new int[DIN18599DataModel.DIN18599Globals.Constants.cnTwelve];
             days_per_mon = Utilities.GetDaysPerMonth();
 
             P5OperatingData pOpH;
             P8OperatingData pOpDHW;
-            float[] fQ_WVH_m = new float[NumberConst.MONTHS]; // heat source for DHW preparation
+            float[] fQ_WVH_m = new float[DIN18599DataModel.DIN18599Globals.Constants.cnTwelve]; // heat source for DHW preparation
 
             // A hot-water district station that has a linked generator is sized for the larger of
             // the two rated outputs.
@@ -380,7 +380,7 @@ namespace DIN18599P58Calculator
             {
                 case HeatingDHW.Heating:
                     pOpH = (P5OperatingData)pOP;
-                    for (short m = 0; m < NumberConst.MONTHS; m++)
+                    for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
                     {
                         if (pOpH.Monthly[m].ftheta_HK_UESV > 0.0001f)
                             pDistrict.Theta_sek_DS[m] = pOpH.Monthly[m].ftheta_HK_UESV;
@@ -404,7 +404,7 @@ namespace DIN18599P58Calculator
             // reads them.
             Parameter_DistrictHeatingDHW(pDistrict, pDistrict.Theta_sek_DS);
 
-            for (short m = 0; m < NumberConst.MONTHS; m++) // district specific calculations
+            for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++) // district specific calculations
             {
                 switch (pType)
                 {
@@ -489,7 +489,7 @@ namespace DIN18599P58Calculator
 
             if (pUnit.bCalculateAuxiliaryEnergyFans)
             {
-                if (pUnit.enumDefrostingOperation == (short)RVDefrosting.DefrostingElectricallyHeated)
+                if (pUnit.enumDefrostingOperation == (short)DIN18599DataModel.DIN18599Globals.DefrostingOperation.energetic)
                 {
                     // Electric defrosting gives a factor of 0.2. This is assigned here and is not
                     // used further in this method.
@@ -505,7 +505,7 @@ namespace DIN18599P58Calculator
 
 
                 // Amendment 1
-                for (short m = 0; m < NumberConst.MONTHS; m++)
+                for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
                 {
                     pUnit.ff_gr_exch[m] = FF_GR_EXCH_Amendment(pUnit, m);
                     pUnit.ff_sol_pan[m] = FF_SOL_PAN_Amendment(pUnit, m);
@@ -529,7 +529,7 @@ namespace DIN18599P58Calculator
 
             if (pUnit.bCalculateAuxiliaryEnergyControl)
             {
-                for (short m = 0; m < NumberConst.MONTHS; m++)
+                for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
                 {
                     pUnit.fQ_Reg_aux[m] = pUnit.fP_el_Reg * pOP.Monthly[m].ft_rv_mech_mth * pOP.ft_rv_mech_day / 1000f;
                 }
@@ -539,10 +539,10 @@ namespace DIN18599P58Calculator
 
             if (pUnit.bElectricalPreheating)
             {
-                float[] fF_Gt_Vorw = new float[NumberConst.MONTHS];
+                float[] fF_Gt_Vorw = new float[DIN18599DataModel.DIN18599Globals.Constants.cnTwelve];
                 fF_Gt_Vorw = theAdditionalInterfaces.theP6MethodParameters.Get_F_Gt_Vorw(pUnit.ftheta_ActivationFrostPrevention);
 
-                for (short m = 0; m < NumberConst.MONTHS; m++)
+                for (short m = 0; m < DIN18599DataModel.DIN18599Globals.Constants.cnTwelve; m++)
                 {
                     pUnit.fF_Gt_Vorw[m] = fF_Gt_Vorw[m];
                     // Electric preheating energy is flow times 0.34 times the frost-prevention
@@ -665,12 +665,12 @@ namespace DIN18599P58Calculator
                     case (short)HgBoilerType.StandardBoiler:
                         switch (pTypeAdditional)
                         {
-                            case (short)HgStandardLowTemperatureBoilerType.StandardForedraftNo:
-                            case (short)HgStandardLowTemperatureBoilerType.StandardWarm_AirtightNo_Chimeney_Or_StandardForedraftYes:
-                            case (short)HgStandardLowTemperatureBoilerType.AirtightYes_Chimeney_No_StandardForedraftNo_Chimeney_Or_AirTightNo_Chimeney_OrStandardForedraftYes:
+                            case (short)HgStandardLowTemperatureBoilerType.GasBoiler:
+                            case (short)HgStandardLowTemperatureBoilerType.BellowBoiler:
+                            case (short)HgStandardLowTemperatureBoilerType.BellowBoilerNewBurner:
                                 switch (pCondensingBurnerType)
                                 {
-                                    case (short)HceBurnerType.Conventional:
+                                    case (short)HceBurnerType.Atmospheric:
                                         // Conventional burners use a linear rule split at 250 kW.
                                         // Example: 100 kW gives (40+0.35*100)/1000 = 0.075 kW.
                                         if (pQdot_N < 250f)
@@ -743,7 +743,7 @@ namespace DIN18599P58Calculator
                     case (short)HgBoilerType.LowTemperatureBoiler:
                         switch (pTypeAdditional)
                         {
-                            case (short)HgStandardLowTemperatureBoilerType.StandardForedraftNo:
+                            case (short)HgStandardLowTemperatureBoilerType.GasBoiler:
                                 if (pQdot_N < 250f)
                                 {
                                     P100_constant = 40f;
@@ -757,8 +757,8 @@ namespace DIN18599P58Calculator
                                     P100_root = 1f;
                                 }
                                 break;
-                            case (short)HgStandardLowTemperatureBoilerType.StandardWarm_AirtightNo_Chimeney_Or_StandardForedraftYes:
-                            case (short)HgStandardLowTemperatureBoilerType.AirtightYes_Chimeney_No_StandardForedraftNo_Chimeney_Or_AirTightNo_Chimeney_OrStandardForedraftYes:
+                            case (short)HgStandardLowTemperatureBoilerType.BellowBoiler:
+                            case (short)HgStandardLowTemperatureBoilerType.BellowBoilerNewBurner:
                                 P100_constant = 0f;
                                 P100_slope = 45f;
                                 P100_root = 0.48f;

@@ -141,8 +141,8 @@ namespace DIN18599P58Calculator
                                     fC = 1.0f;
                                 }
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgStandardLowTemperatureBoilerType.Standard:
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgStandardLowTemperatureBoilerType.Blower:
+                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgStandardLowTemperatureBoilerType.BellowBoiler:
+                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgStandardLowTemperatureBoilerType.BellowBoilerNewBurner:
                                 fA = 	0.0f;
                                 fB = 15.0f;
                                 fC = 0.48f;

@@ -17,6 +17,11 @@ namespace DIN18599P58Calculator
     /// </summary>
     internal partial class am : P58CalculatorGeneration
     {
+        protected internal am(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
+            : base(pAdditionalInterfaces)
+        {
+        }
+
         protected internal override void Calculate_HeatPump_RV(
             P6HeatGeneratorHeatPumpComponent pHeatPump,
             P58OperatingData pOP_Heating,

@@ -960,9 +960,9 @@ namespace DIN18599P7Calculator
 					// the unit.
 					if (generator is P7ColdGeneratorComponentAbsorptionChiller && generator.Generator.fHeatWaterInletTemperature < 110)
 					{
-						foreach (var heatingCircuit in pBuilding.CircuitHeatWaterChiller.Values)
+						foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterForChillerCircuit heatingCircuit in pBuilding.CircuitHeatWaterChiller.Values)
 						{
-							foreach (var heatingEmission in heatingCircuit.Emissions)
+							foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionComponent heatingEmission in heatingCircuit.Emissions)
 							{
 								// A heating emission belongs to this cooling unit when its link
 								// matches the unit's object ID.
@@ -999,7 +999,7 @@ namespace DIN18599P7Calculator
 			}
 			// Circuits only get the emission and distribution stages, because storage and
 			// generation are balanced at the unit.
-			foreach (var circuit in pBuilding.CircuitColdWater.Values)
+			foreach (P7ColdWaterCircuit circuit in pBuilding.CircuitColdWater.Values)
 			{
 				float fbd = circuit.ResultsEnergy.Annual.fQ_c.b + circuit.ResultsEnergy.Annual.fQ_c_ac.b + circuit.ResultsEnergy.Annual.fQ_c_rc.b;  // Bedarf
 				float febd = circuit.ResultsEnergy.Annual.fQ_c.ce + circuit.ResultsEnergy.Annual.fQ_c_ac.ce + circuit.ResultsEnergy.Annual.fQ_c_rc.ce; // Erzeugerverluste
@@ -1007,7 +1007,7 @@ namespace DIN18599P7Calculator
 				circuit.ExpenditureNumbers.e_ce.SetAndCalc(fbd + febd, fbd); // Zwischenbilanz 1: mit c_ce
 				circuit.ExpenditureNumbers.e_d.SetAndCalc(fbd + febd + fdbd, fbd + febd); // Zwischenbilanz 1: mit c_d
 			}
-			foreach (var circuit in pBuilding.CircuitColdWaterAC.Values)
+			foreach (P7ColdWaterForACCircuit circuit in pBuilding.CircuitColdWaterAC.Values)
 			{
 				float fbd = circuit.ResultsEnergy.Annual.fQ_c.b + circuit.ResultsEnergy.Annual.fQ_c_ac.b + circuit.ResultsEnergy.Annual.fQ_c_rc.b;  // Bedarf
 				float febd = circuit.ResultsEnergy.Annual.fQ_c.ce + circuit.ResultsEnergy.Annual.fQ_c_ac.ce + circuit.ResultsEnergy.Annual.fQ_c_rc.ce; // Erzeugerverluste

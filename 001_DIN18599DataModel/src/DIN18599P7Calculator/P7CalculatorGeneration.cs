@@ -61,7 +61,7 @@ namespace DIN18599P7Calculator
                 //Erzeugung
                 switch(theGenerator.enumChiller)
                 {
-                    case (short)P7ColdChillerType.CompressionChiller:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.CompressionChiller:
                         //Energieefizienzzahl EER
                         if (pGenerator.bEER_ExternalData == false)
                         {
@@ -73,7 +73,7 @@ namespace DIN18599P7Calculator
                             {
                                 if (this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName,
-                                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                                        (short)35,
                                                                                         "P7_Calculator_Error_0001",
                                                                                         "EER für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen 20, 22, 24 und 25.", false);
                                 pGenerator.fEER = 0f;
@@ -121,7 +121,7 @@ namespace DIN18599P7Calculator
                             }
                         }
                         break;
-                    case (short)P7ColdChillerType.AbsorberChiller:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.AbsorptionChiller:
                         //thermische auf elektrische Energie bezogene Leistungszahl zeta
                         if (pGenerator.bzeta_ExternalData == false)
                         {
@@ -134,7 +134,7 @@ namespace DIN18599P7Calculator
                             {
                                 if (this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName,
-                                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                                        (short)35,
                                                                                         "P7_Calculator_Error_0001",
                                                                                         "zeta für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 27.", false);
                                 pGenerator.fzeta = 0f;
@@ -220,7 +220,7 @@ namespace DIN18599P7Calculator
                 /* ------------------------------------------------------------------------- */
                 //Leistungsabdruck des Rückkühlkreislaufs bei KKM
                 /* ------------------------------------------------------------------------- */
-                if(theGenerator.enumCompressionChiller == (short)P7ColdChillerType.CompressionChiller)
+                if(theGenerator.enumCompressionChiller == (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.CompressionChiller)
                 {
                     //Rückkühlkreislauf muss immer nach Berechnung des Kälteerzeugers berechnet werden, denn es wird QdotSK gesucht
                     //und für letztere muss EER bzw. zeta ermittelt sein
@@ -241,7 +241,7 @@ namespace DIN18599P7Calculator
                     {
                         if (this.theAdditionalInterfaces.theEvents != null)
                             this.theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName,
-                                                                                (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                                (short)35,
                                                                                 "P7_Calculator_Error_0001",
                                                                                 "q_R_elektr für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 28.", false);
                         pGenerator.fq_R_elektr = 0f;
@@ -301,7 +301,7 @@ namespace DIN18599P7Calculator
                 {
                     if (this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                            (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                            (short)35,
                                                                             "P7_Calculator_Error_0001",
                                                                             "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                     pCircuit.OperatingData.fPLV_AV = 0f;
@@ -328,7 +328,7 @@ namespace DIN18599P7Calculator
                 {
                     if (this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                            (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                            (short)35,
                                                                             "P7_Calculator_Error_0001",
                                                                             "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                     pCircuit.OperatingData.fPLV_AV = 0f;
@@ -355,7 +355,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                        (short)35,
                                                                         "P7_Calculator_Error_0001",
                                                                         "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pCircuit.OperatingData.fPLV_AV = 0f;
@@ -424,7 +424,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                        (short)35,
                                                                         "P7_Calculator_Error_0001",
                                                                         "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pCircuit.OperatingData.ff_R_AV = 0f;
@@ -500,7 +500,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                        (short)35,
                                                                         "P7_Calculator_Error_0001",
                                                                         "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pUnit.OperatingData.fPLV_AV = 0f;
@@ -565,7 +565,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
+                                                                        (short)35,
                                                                         "P7_Calculator_Error_0001",
                                                                         "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pUnit.OperatingData.ff_R_AV = 0f;

@@ -77,7 +77,7 @@ namespace IxroVex
                 {
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        if (zone.enumConditioningByStaticSystems == Enum_ConditioningByStaticSystems.NonResidential_CentralThermostatsOrLocalThermostats || zone.enumConditioningByStaticSystems == Enum_ConditioningByStaticSystems.NonResidential_LocalThermostatsOnly)
+                        if (zone.enumConditioningByStaticSystems == (short)ConditioningStatic.Only_Cooled || zone.enumConditioningByStaticSystems == (short)ConditioningStatic.HeatedAndCooled)
                         {
                             bNeedsColdUnit = true;
                             bNeedsColdWaterCircuit = true;
@@ -105,7 +105,7 @@ namespace IxroVex
                         // bNeedsACUnit may already be true from an earlier zone, so humidification
                         // can be taken from a zone whose own air conditioning is not present, as
                         // long as that zone asks for humidification.
-                        if (bNeedsACUnit && zone.BoundaryCondition.UserProfile.enumHumidificationRequirement != Enum_HumidificationRequirement.NoHumidification && zone.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation.bWithHumidification == true)
+                        if (bNeedsACUnit && zone.BoundaryCondition.UserProfile.enumHumidificationRequirement != (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationRequirement.NoRequirements && zone.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation.bWithHumidification == true)
                         {
                             bHumidification = true;
                         }
@@ -143,17 +143,17 @@ namespace IxroVex
             // set the flag.
             foreach (P7ACSystemUnit acUnit in building.UnitAC.Values)
             {
-                if (acUnit.OperatingData.enumTypeHeatRecovery == Enum_TypeOfHeatRecovery.HighEfficHeatRecoveryWithFrostControl || acUnit.OperatingData.enumTypeHeatRecovery == Enum_TypeOfHeatRecovery.StandardHeatRecoveryWithFrostControl)
+                if (acUnit.OperatingData.enumTypeHeatRecovery == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.Recovery_NoTransfer || acUnit.OperatingData.enumTypeHeatRecovery == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.Recovery_WithTransfer)
                 {
                     bHeatRecovery = true;
                 }
                 if (bHumidification == true)
                 {
-                    if (acUnit.enumTypeHumidification == Enum_TypeHumidification.WaterMoistenerStandard || acUnit.enumTypeHumidification == Enum_TypeHumidification.WaterMoistenerBipolarElectrode)
+                    if (acUnit.enumTypeHumidification == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationSystem.Evaporative_NotControlable || acUnit.enumTypeHumidification == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationSystem.Evaporative_Controlable)
                     {
                         bWaterMoistener = true;
                     }
-                    else if (acUnit.enumTypeHumidification == Enum_TypeHumidification.SteamMoistenerAir)
+                    else if (acUnit.enumTypeHumidification == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationSystem.Steam)
                     {
                         bSteamMoistener = true;
                     }
@@ -248,7 +248,7 @@ namespace IxroVex
                     // This test is wider than the one in AnalyzeBuilding. Every non-residential
                     // zone with any air conditioning gets an emission, not only the zones that
                     // caused the circuit to be created.
-                    if (zone.ResultsParameterZone.bIsNonResidentialZone && zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != AirConditioning.NotPresent)
+                    if (zone.ResultsParameterZone.bIsNonResidentialZone && zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != AirConditioning.NotAirConditionioned)
                     {
                         // Each zone's object ID is added to the component ID, keeping the IDs
                         // unique per zone.
@@ -279,7 +279,7 @@ namespace IxroVex
                 {
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        if (zone.enumConditioningByStaticSystems == Enum_ConditioningByStaticSystems.NonResidential_CentralThermostatsOrLocalThermostats || zone.enumConditioningByStaticSystems == Enum_ConditioningByStaticSystems.NonResidential_LocalThermostatsOnly)
+                        if (zone.enumConditioningByStaticSystems == (short)ConditioningStatic.Only_Cooled || zone.enumConditioningByStaticSystems == (short)ConditioningStatic.HeatedAndCooled)
                         {
                             P7EmissionComponent emissionComponent = circuit.NewEmission("EnEV_ColdWaterCircuit_Emission " + zone.strObjectID, "EnEV Referenzanlage - Kaltwasserkreis Übergabe Zone " + zone.strName);
                             SetEmissionComponentParameters(emissionComponent, circuit.enCircuitType);
@@ -317,19 +317,19 @@ namespace IxroVex
         internal void SetColdUnitParameters (P7ColdGenerationUnit coldUnit)
         {
             // Supply/return 6/12 °C on the generator side, giving a 6 K spread.
-            coldUnit.enumCoolingSystem = Enum_CoolingSystem.StandardColdWaterCooling;
+            coldUnit.enumCoolingSystem = CoolingSystem.ColdWater;
             coldUnit.ftheta_VL = 6.00f;
             coldUnit.ftheta_RL = 12.00f;
         }
 
         internal void SetColdGeneratorParameters (P7ColdGenerator generator)
         {
-            generator.enumChiller = Enum_Chiller.ElectricCompressionReciprocatingCompressorChiller;
-            generator.enumRefrigerantMedium = Enum_RefrigerantMediumColdGenerator.R134a;
-            generator.enumCompressor = Enum_Compressor.StandardType;
+            generator.enumChiller = (short)Chiller.CompressionChiller;
+            generator.enumRefrigerantMedium = (short)ChillerRefrigerantMedium.R134a;
+            generator.enumCompressor = (short)ChillerCompressor.ReciprocatingScrollCompressor;
             // TemperatureDependentNoLOLoad is used as it stands in the enumeration.
-            generator.enumControlReciprocatingCompressor = Enum_ControlReciprocatingCompressor.TemperatureDependentNoLOLoad;
-            generator.enumCompressionChiller = Enum_CompressionChiller.TwoStep;
+            generator.enumControlReciprocatingCompressor = (short)ChillerCompressorControlAirCooled.MultistageOperation;
+            generator.enumCompressionChiller = (short)ChillerCompression.AirCooled;
         }
 
         internal void SetColdGeneratorComponentParameters (DIN18599Building building, P7ColdGeneratorComponent generatorComponent)
@@ -350,7 +350,7 @@ namespace IxroVex
 
         internal void SetSteamMoistenerParameters (DIN18599Building building, P7ACSteamMoistener steamMoistener)
         {
-            steamMoistener.enumSteamGeneration = Enum_SteamGeneration.WithElectricalEnergy;
+            steamMoistener.enumSteamGeneration = (short)ACSteamGeneration.Electric;
             steamMoistener.strEnergySource = building.BuildingParameters.strEnergySourceIDForElectricalEnergy;
         }
 
@@ -359,15 +359,15 @@ namespace IxroVex
             waterMoistener.enumTypeWaterMoistener = Enum_TypeWaterMoistener.AdiabaticMoistening;
             // Only SimpleHumidification and AdvancedHumidification set a moisture setpoint. Any
             // other value, including the initial -1, leaves the setpoint untouched.
-            if (sHumidificationRequirement == (short)Enum_HumidificationRequirement.SimpleHumidification)
+            if (sHumidificationRequirement == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationRequirement.WithTolerance)
             {
-                waterMoistener.enumSetpointMoisture = Enum_SetpointMoisture.SimpleHumidification;
+                waterMoistener.enumSetpointMoisture = (short)ACSetpointMoisturisation.Setpoint6;
             }
             else
             {
-                if (sHumidificationRequirement == (short)Enum_HumidificationRequirement.AdvancedHumidification)
+                if (sHumidificationRequirement == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationRequirement.NoTolerance)
                 {
-                    waterMoistener.enumSetpointMoisture = Enum_SetpointMoisture.AdvancedHumidification;
+                    waterMoistener.enumSetpointMoisture = (short)ACSetpointMoisturisation.Setpoint8;
                 }
             }
         }
@@ -392,7 +392,7 @@ namespace IxroVex
 
         internal void SetColdWaterEmissionParameters(P7ColdWaterEmission emission)
         {
-            emission.enumEmissionType = Enum_TypeOfColdWaterEmission.WithChilledCeiling;
+            emission.enumEmissionType = (short)EmissionType.Coldwater16_18_Ceiling;
         }
 
         internal void SetAirEmissionParameters(P7AirEmission emission)
@@ -423,7 +423,7 @@ namespace IxroVex
 
         internal void SetColdWaterACDistributionParameters(P7ColdWaterForACDistribution distribution)
         {
-            distribution.enumPipePlacement = Enum_TypeOfPipePlacement.InConditionedZone;
+            distribution.enumPipePlacement = (short)DistributionPipePlacement.InsideBuilding;
         }
 
         /// <summary>
@@ -438,7 +438,7 @@ namespace IxroVex
         {
             pumpComponent.bHydraulicBalance = true;
             pumpComponent.bHydraulicDecoupling = true;
-            pumpComponent.enumOperationModePumps = Enum_OperationModePumps.ConstantWithCubicRule;
+            pumpComponent.enumOperationModePumps = 2; // Drehzahl-Anpassung, as the P7 calculator reads it for the reference
             // The zone cold-water circuit uses a controlled pump with a 0.10 ratio. The primary
             // and AC circuits use an uncontrolled pump with a 0.30 ratio. Other types only get the
             // three shared settings above.

@@ -36,7 +36,7 @@ namespace IxroVex
 		/// <summary>
 		/// Adaption of the reference building.
 		/// </summary>
-		private ReferenceBuildingAdaption referenceBuildingAdaption = new ReferenceBuildingAdaption();
+		private EnEVReferenceCoolingSystem referenceBuildingAdaption = new EnEVReferenceCoolingSystem();
 		/// <summary>
 		/// The part of the kernel which determines the heat losses through the ground according to EN ISO 13370. 
 		/// </summary>
@@ -242,7 +242,7 @@ namespace IxroVex
 				//additional preparations of calculation core
 				prepareVariantCalculation.PrepareReference( pOriginalBuilding, myRefBuilding );
 				myCalculators.CalculatorP1.CheckConsistency.DetermineNetEnergyForDHWForRefBuilding( myRefBuilding );
-				referenceBuildingAdaption.Apply( myRefBuilding );
+				referenceBuildingAdaption.CreateReferenceSystem( myRefBuilding );
 				prepareReferenceBuilding.PrepareCalculation( myRefBuilding );
 			}
 			catch ( Exception e )

@@ -15,14 +15,14 @@ using BeldeRen;
 namespace IxroVex
 {
 	[System.Runtime.InteropServices.ComVisible(false)]
-	internal class bt
+	internal class PrepareVariantCalculation
 	{
 		internal AdditionalInterfaces fil;
-		public bt(AdditionalInterfaces bzp)
+		public PrepareVariantCalculation(AdditionalInterfaces bzp)
 		{
 			fil = bzp;
 		}
-		internal void a(DIN18599Building bzq)
+		internal void PrepareCalculation(DIN18599Building bzq)
 		{
 			// Define EnEV-Building
 			bzq.ResultsEnEV07 = new ResultsEnEVBuilding();
@@ -119,7 +119,7 @@ namespace IxroVex
 								break;
 							}
 						}
-						else if (dhw.enumBasedOn == (short)EnumAreaBasedOn.Area)
+						else if (dhw.enumBasedOn == (short)P10Enums.DHWDemandBasedOn.Area)
 						{
 							zone.ResultsEnEV07.bConsiderDHW = true;
 							bzq.ResultsEnEV07.bConsiderDHW = true;
@@ -232,25 +232,25 @@ namespace IxroVex
 					switch (bzq.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
 					{
 						// BBR: Büro- und Verwaltungsgebäude
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Office:
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Restaurant:
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Admin:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithBusiness:
 							zone.BoundaryCondition.strUserProfileID = new P10StandardUserProfileIDs().u01_Single_Office;
 							break;
 						// BBR: Schulen
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.School:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.School:
 							zone.BoundaryCondition.strUserProfileID = new P10StandardUserProfileIDs().u08_classroom_school;
 							break;
 						// BBR: Beherbergungsstätte, Hotel
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Hotel:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.Hotel:
 							zone.BoundaryCondition.strUserProfileID = new P10StandardUserProfileIDs().u11_hotel_room;
 							break;
 						// These building types have no standard profile for the simplified method;
 						// an error is raised and the zone keeps its own profile.
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.AssemblyBuilding:
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Hospital:
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Gaming:
-						case (short)EnumNonResBuildingTypesForSimplifiedCalculation.Sports:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.RetailStoreUpTo1000sm:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.WorkshopUpTo1000sm:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.Gym:
+						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.Library:
 							// für diesen Gebäudetyp wurde keine Vorgabe für das vereinfachte Verfahren der
 							// EnEV-Berechnung definiert
 							if (fil.theEvents != null)
@@ -290,7 +290,7 @@ namespace IxroVex
 			P0Zone zone = (P0Zone)buil.Zones[0];
 			// Static conditioning beyond the allowed level, or air conditioning with a heating
 			// function, rules out the simplified method.
-			if ((zone.enumConditioningByStaticSystems > (short)EnumConditioningByStaticSystems.ControlledWithStaticOrWithoutHeatingSystem) ||
+			if ((zone.enumConditioningByStaticSystems > (short)ConditioningStatic.Only_Heated) ||
 				(zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingFunction))
 			{
 				if (fil.theEvents != null)
@@ -299,7 +299,7 @@ namespace IxroVex
 			}
 			// A restaurant building with no seats still qualifies; this case raises only a
 			// warning.
-			if (((buil.InputEnEV.enumBuildingTypesForSimplifiedCalculation == (Int16)EnumNonResBuildingTypesForSimplifiedCalculation.Restaurant) &&
+			if (((buil.InputEnEV.enumBuildingTypesForSimplifiedCalculation == (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant) &&
 				(buil.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant < 1)))
 			{
 				// Das vereinfachte Verfahren für nicht Wohngebäude basiert auf der Definition von Standardnutzungsprofilen.
@@ -315,7 +315,7 @@ namespace IxroVex
 		/// Puts back the profile ID saved in strUserIDForSimplifiedCalculation and links the
 		/// lighting domains to that profile again.
 		/// </summary>
-		internal void c(DIN18599Building buil)
+		internal void Cleanup(DIN18599Building buil)
 		{
 			// Power is always available
 			buil.IsUsedEnergySourceAvailable(buil.BuildingParameters.strEnergySourceIDForElectricalEnergy);
@@ -341,7 +341,7 @@ namespace IxroVex
 			}
 		}
 
-		internal void d(DIN18599Building build, DIN18599Building buil)
+		internal void PrepareReference(DIN18599Building build, DIN18599Building buil)
 		{
 			AssignResultsEnEV07(build, buil);
 		}
@@ -372,14 +372,14 @@ namespace IxroVex
 			// configuration, whatever was entered.
 			foreach (P4ArtificialLighting al in buil.ArtificialLightings.Values)
 			{
-				al.enumArtificialLightingMode = (short)EnumArtificialLightingMode.OneAndOnly;
-				al.enumLigthingType = (Int16)EnumArtificialLightingType.ArtificialMainLighting;
-				al.enumLamp = (Int16)EnumArtificialLightingLamp.T26m;
+				al.enumArtificialLightingMode = (short)P4Enums.ArtificialLightingMode.Tabular;
+				al.enumLigthingType = (Int16)P4Enums.LightingType.Direct;
+				al.enumLamp = (Int16)P4Enums.LampType.FluorescentTubeEB;
 			}
 			foreach (P4LightingControl lc in buil.LightingControls.Values)
 			{
-				lc.enumC_prae_kon = (Int16)EnumPreandConciliatoryfactorArtificialLightCtrl.Standard;
-				lc.enumDaylightDependingControl = (Int16)EnumDaylightDependingArtificialLightControl.NoControl;
+				lc.enumC_prae_kon = (Int16)P4Enums.PresenceControlType.Manual;
+				lc.enumDaylightDependingControl = (Int16)P4Enums.DaylightDependingControl.Manual;
 			}
 
 			foreach (P0Window win in buil.Windows.Values)
@@ -388,23 +388,23 @@ namespace IxroVex
 				// other type keep their entered values.
 				switch (win.enumEnEVGlazingType)
 				{
-					case (Int16)EnumEnEVGlazingType.WoSchuWetterfest:
+					case (Int16)EnEVEnums.EnEVGlazingType.TwoPaneGlazing:
 						win.fg_perpendicular = 0.65f;
 						win.ftau_D65_SNA = 0.78f;
 						break;
-					case (Int16)EnumEnEVGlazingType.Zweischeib:
+					case (Int16)EnEVEnums.EnEVGlazingType.TripplePaneGlazing:
 						win.fg_perpendicular = 0.48f;
 						win.ftau_D65_SNA = 0.72f;
 						break;
-					case (Int16)EnumEnEVGlazingType.Dreischeib:
+					case (Int16)EnEVEnums.EnEVGlazingType.SunProtectionGlazing:
 						win.fg_perpendicular = 0.35f;
 						win.ftau_D65_SNA = 0.62f;
 						break;
-					case (Int16)EnumEnEVGlazingType.Daemmstreif:
+					case (Int16)EnEVEnums.EnEVGlazingType.LightBand:
 						win.fg_perpendicular = 0.7f;
 						win.ftau_D65_SNA = 0.62f;
 						break;
-					case (Int16)EnumEnEVGlazingType.Zweischeibwaermeschutz:
+					case (Int16)EnEVEnums.EnEVGlazingType.LightDome:
 						win.fg_perpendicular = 0.72f;
 						win.ftau_D65_SNA = 0.73f;
 						break;
@@ -522,7 +522,7 @@ namespace IxroVex
 							// buildings report the same H_T_ref.
 							zoneRes1.fH_T_ref = zoneRes.fH_T_ref;
 							// The reference zone always gets the high air-tightness level.
-							zoneCopy.ZoneVentilation.enumAirTightness = (Int16)EnumAirTightness.HighQualityAirTightness;
+							zoneCopy.ZoneVentilation.enumAirTightness = (Int16)AirTightness.Category_I;
 						}
 					}
 				}
@@ -742,7 +742,7 @@ namespace IxroVex
 		/// Collects the transmission losses of each conditioned non-residential zone by element
 		/// type and adds zone volume and floor area to the building totals.
 		/// </summary>
-		internal void g(DIN18599Building buil, bool vfOpen)
+		internal void PreparePostProcessing(DIN18599Building buil, bool vfOpen)
 		{
 			ResultsEnEVBuilding buildingRes = buil.ResultsEnEV07;
 			ResultsEnEVZone zoneRes;

@@ -162,13 +162,13 @@ namespace PelviTix
                 erc.Geometry.CalculatedArea = new ConditionedAreaQuantities { NetArea = fsf.ResultsGEG20.Residential.fA_N };
 
             refTO_Residential = 0;
-            if (fsf.Zones.Values.Cast<P0Zone>().Select(x => x).Where(ZoneIsReferenceZoneResidential).Any())
+            if (fsf.Zones.Values.Cast<P0Zone>().Select(x => x).Where(fsf.IsLivingArea).Any())
             {
                 erc.Geometry.LivingArea = new ConditionedAreaQuantities { NetArea = refTO_Residential };
                 erc.Geometry.NumberOfLivingUnits = 0;
                 fsf.Zones.Values.Cast<P0Zone>().Select(c =>
                 {
-                    if (c.bZoneIsResidential)
+                    if (fsf.IsLivingArea(c))
                     {
                         erc.Geometry.NumberOfLivingUnits += 1;
                     }
@@ -198,7 +198,7 @@ namespace PelviTix
 
 
             // Energy need is taken from the net energy results before any per-carrier processing.
-            MapEnergyResultsWithShares(erc.EnergyResults.EnergyNeed.Absolute, fsf.NetEnergy);
+            WriteEnergyResultValues(erc.EnergyResults.EnergyNeed.Absolute, fsf.NetEnergy);
             erc.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
             erc.EnergyResults.PrimaryEnergy = new EnergyResultPrimaryEnergyCO2();
             erc.EnergyResults.CO2 = new EnergyResultPrimaryEnergyCO2();
@@ -263,9 +263,9 @@ namespace PelviTix
                                     // Electrical demand is mapped with the demand-sum helpers. The
                                     // plain "in" block below uses the ordinary sum helpers on the
                                     // same final-energy value, so the two blocks can differ.
-                                    MappingHelper.MapEnergyResultsWithSharesDemandSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalAfterDistribution(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
-                                    MappingHelper.MapEnergyResultsConversionDemandSum(PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>(), PrimarySum, CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2Sum, finalEnergyValue, dblConversionP, dblConversionCO2);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>(), PrimarySum, CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2Sum, finalEnergyValue, dblConversionP, dblConversionCO2);
                                 }
 
                                 // Grid-drawn electricity is mapped after the demand block. Its
@@ -282,11 +282,11 @@ namespace PelviTix
 
                                 if (DeliEnergySum != null)
                                 {
-                                    MappingHelper.MapEnergyResultsWithSharesSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
                                     PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
-                                    MappingHelper.MapEnergyResultsConversionSum(
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
                                         CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
@@ -308,12 +308,12 @@ namespace PelviTix
 
                                 if (DeliEnergySum != null)
                                 {
-                                    MappingHelper.MapEnergyResultsWithSharesSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
 
                                     PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
-                                    MappingHelper.MapEnergyResultsConversionSum(
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
                                         CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
@@ -344,11 +344,11 @@ namespace PelviTix
 
                                 if (DeliEnergySum != null)
                                 {
-                                    MappingHelper.MapEnergyResultsWithSharesProducedSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
                                     PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
-                                    MappingHelper.MapEnergyResultsConversionProducedSum(
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
                                         CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
@@ -372,11 +372,11 @@ namespace PelviTix
 
                                 if (DeliEnergySum != null)
                                 {
-                                    MappingHelper.MapEnergyResultsWithSharesProducedSum(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
                                     PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
-                                    MappingHelper.MapEnergyResultsConversionProducedSum(
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
                                         CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
@@ -425,28 +425,28 @@ namespace PelviTix
             // environmental" variants use Q_f_in, while the "including environmental" variants use
             // Q_f.
             erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsWithoutEnvironmentalWithoutAux("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForOnsite("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
             erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsWithoutEnvironmentalOnlyAux("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForInSitu("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
             erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsWithoutEnvironmentalIncludingAux("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
             erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsIncludingEnvironmentalWithoutAux("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForOnsite("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
             erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsIncludingEnvironmentalOnlyAux("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInSitu("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
             // Only the total that includes both environmental energy and auxiliary energy gets a
             // monthly list prepared in advance, because its helper fills monthly values.
             erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers { MonthlyValues = new List<EnergyResultsWithSharesAndListOfEnergyCarriers>() } };
-            MappingHelper.MapEnergyResultsIncludingEnvironmentalIncludingAux("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             // Primary energy is mapped only for the variants that exclude environmental energy,
             // using the non-renewable primary energy input.
             erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsWithoutEnvironmentalWithoutAux("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForOnsite("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
             erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsWithoutEnvironmentalOnlyAux("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForInSitu("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
             erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            MappingHelper.MapEnergyResultsWithoutEnvironmentalIncludingAux("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
 
             erc.EnvelopeElements = new LisOfElementsAndTotals();
 
@@ -468,11 +468,11 @@ namespace PelviTix
                     {
                         envelopeElement = new EnvelopeElement();
                         envelopeElement.ReferenceID = constructionElement.strObjectID;
-                        envelopeElement.Prefix = MappingHelper.GetPrefixText(constructionElement, null);
+                        envelopeElement.Prefix = Lorrevio.GetPrefixByIfcType(constructionElement, null);
                         envelopeElement.Name = constructionElement.strName;
                         envelopeElement.Area = constructionElement.fA;
-                        envelopeElement.Orientiation = MappingHelper.GetOriantationText(constructionElement.enOrientation);
-                        envelopeElement.Inclination = MappingHelper.GetInclinationText(constructionElement.enIncline);
+                        envelopeElement.Orientiation = Lorrevio.GetOrientationText(constructionElement.enOrientation);
+                        envelopeElement.Inclination = Lorrevio.GetInclineText(constructionElement.enIncline);
 
                         // A single element calculated with Fx is enough to mark the whole building
                         // as using temperature correction factors for heat flow to soil. The flag
@@ -482,7 +482,7 @@ namespace PelviTix
                             erc.Characteristics.IsHeatFlowToSoilWithTemperatureCorrectionFactors = true;
                         }
 
-                        resultsParameterConstructionElement = MappingHelper.GetP2ResultsParameterConstructionElement(fsf, constructionElement.strObjectID);
+                        resultsParameterConstructionElement = Lorrevio.GetP2HeatingCoolingFromConstructionElementsWithStringReference(fsf, constructionElement.strObjectID);
                         // When no result parameters exist for an element, the U value and Fx are
                         // written as 0 rather than left unset.
                         if (resultsParameterConstructionElement != null)
@@ -500,7 +500,7 @@ namespace PelviTix
                         // their windows are still processed below.
                         if (constructionElement.fA > 0)
                         {
-                            collectionOfElements = MappingHelper.GetElementCollection(erc, fsf, false, constructionElement);
+                            collectionOfElements = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(erc, fsf, false, constructionElement);
                             if (collectionOfElements != null)
                             {
                                 // The index numbers elements per prefix within the target
@@ -522,7 +522,7 @@ namespace PelviTix
                         {
                             sub = new EnvelopeElement();
                             sub.ReferenceID = fenestrationSystem.strObjectID;
-                            sub.Prefix = MappingHelper.GetPrefixText(fenestrationSystem, constructionElement);
+                            sub.Prefix = Lorrevio.GetPrefixByIfcType(fenestrationSystem, constructionElement);
                             sub.Name = fenestrationSystem.strName;
                             sub.Area = fenestrationSystem.fA;
                             // This sums window areas over all construction elements, including
@@ -534,7 +534,7 @@ namespace PelviTix
                             sub.Inclination = envelopeElement.Inclination;
 
 
-                            resultsParameterFenestrationSystem = MappingHelper.GetP2ResultsParameterFenestrationSystem(fsf, fenestrationSystem.strObjectID);
+                            resultsParameterFenestrationSystem = Lorrevio.GetP2HeatingCoolingFromFenestrationSystemsWithStringReference(fsf, fenestrationSystem.strObjectID);
                             if (resultsParameterFenestrationSystem != null)
                             {
                                 sub.UValue = resultsParameterFenestrationSystem.fU;
@@ -579,7 +579,7 @@ namespace PelviTix
                                     break;
                             }
 
-                            collectionOfElements = MappingHelper.GetElementCollection(erc, fsf, false, constructionElement, fenestrationSystem);
+                            collectionOfElements = Lorrevio.GetFenestrationElementFromFenestrationType(erc, fsf, false, constructionElement, fenestrationSystem);
                             if (collectionOfElements != null)
                             {
                                 sub.Index = collectionOfElements.ListOfElements.Where(x => x.Prefix == sub.Prefix).Count() + 1;
@@ -617,14 +617,14 @@ namespace PelviTix
 
                             switch (constructionElement.DIN13370Ground.enConstructionElementToGroundType)
                             {
-                                case P2Enums.ConstructionElementToGroundType.Underfloor: //erdberührend
+                                case P2Enums.ConstructionElementToGroundType.FloorToGround: //erdberührend
                                     erc.EnvelopeElements.SlabToGround.ListOfElements.Add(envelopeElement);
                                     break;
 
                                 // Both basement-floor types are listed under slabs to a heated
                                 // basement.
-                                case P2Enums.ConstructionElementToGroundType.EC5BasementFloor:
-                                case P2Enums.ConstructionElementToGroundType.BasementFloor: //erdberührend
+                                case P2Enums.ConstructionElementToGroundType.BasementFloorToGround:
+                                case P2Enums.ConstructionElementToGroundType.BasementWallToGround: //erdberührend
                                     erc.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(envelopeElement);
                                     break;
                             }

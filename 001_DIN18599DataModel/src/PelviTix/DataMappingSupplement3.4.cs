@@ -212,7 +212,7 @@ namespace PelviTix
 
 			//Distribution
 
-			foreach (var circuit in fsf.CircuitHeatWater.Values)
+			foreach (P5HeatWaterCircuit circuit in fsf.CircuitHeatWater.Values)
 			{
 				if (circuit.Distributions.Count == 0)
 				{
@@ -507,12 +507,12 @@ namespace PelviTix
 
 			//Residential buildings are not ventilated and air-conditioned in DIN18599 -> assigned in 7-30 if Non-Res-Building
 			foreach (
-				var zone in this.fsf.Zones.Values)
+				P0Zone zone in this.fsf.Zones.Values)
 			{
 				// Zones without air conditioning are skipped completely, so their ventilation type
 				// never reaches the flags.
 				if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning !=
-					P2Enums.AirConditioning.Not)
+					P2Enums.AirConditioning.NotAirConditionioned)
 				{
 					//Look at type of General air supply and exhaust in the correct ventilation system        
 					if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone ==
@@ -521,7 +521,7 @@ namespace PelviTix
 						bc.HasACSystemsWithOnlyExhaustAir = true;
 					}
 					else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone ==
-							 P2Enums.MechanicalVentilationInZone.ExhaustAndSupply)
+							 P2Enums.MechanicalVentilationInZone.ProvidingOnlySupplyAir)
 					{
 						// ExhaustAndSupply maps to the supply-only flag, while the separate
 						// supply-and-exhaust system type maps to the combined flag.
@@ -565,13 +565,13 @@ namespace PelviTix
 				bc.HasACDistributionCentral = true;
 
 				//Heat recovery
-				if (acSystem.enTypeHeatRecovery != P3Enums.TypeHeatRecovery.Not)
+				if (acSystem.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange)
 				{
 					bc.HasACSystemsWithHeatRecovery = true;
 				}
 
 				//eta_HX
-				if (acSystem.enTypeHeatRecovery != P3Enums.TypeHeatRecovery.Not)
+				if (acSystem.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange)
 				{
 					bc.AreHeatRecoveryRatesFromDetailedPlanning = true;
 				}
@@ -812,7 +812,7 @@ namespace PelviTix
 			float totalVolume = 0;
 			// Area and volume are summed over all zones, but the totals are not used later in this
 			// method.
-			foreach (var zone in this.fsf.Zones.Values)
+			foreach (P0Zone zone in this.fsf.Zones.Values)
 			{
 				float area = zone.Geometry.fA_NGF;
 				totalArea += area;
@@ -860,7 +860,7 @@ namespace PelviTix
 
 			//Read for all areas the lighting and generalized L_VAC values
 			int counter = 1;
-			foreach (var zone in this.fsf.Zones.Values)
+			foreach (P0Zone zone in this.fsf.Zones.Values)
 			{
 				//Only if ventilated and Non-residential we can do something here      
 				if (zone.ResultsParameterZone.IsVentilated && zone.ResultsParameterZone.bIsNonResidentialZone)
@@ -905,7 +905,7 @@ namespace PelviTix
 			{
 				// Each DHW unit's annual fQ_w is added into the same absolute-energy object, so
 				// the result is the total over all units.
-				this.AddEnergyValues(unit.ResultsEnergy.Annual.fQ_w, eb.EnergyAbsolute);
+				this.ajAuxSetResultL(unit.ResultsEnergy.Annual.fQ_w, eb.EnergyAbsolute);
             }
 		}
 	}

@@ -39,7 +39,7 @@ namespace PelviTix
             foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit u in this.fsf.UnitHeating.Values)
             {
                 // Energy of the heating unit
-                this.PGeneretionUnitHeatingToEnergyBalanceAtBuildingLevel(u.ResultsEnergy.Annual.fQ_rv, hvac_aebl.EnergyAbsolute);
+                this.ajAuxSetResultL(u.ResultsEnergy.Annual.fQ_rv, hvac_aebl.EnergyAbsolute);
             }
         }
 
@@ -258,10 +258,10 @@ namespace PelviTix
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            CombinedGenerationDHW = this.GetCombinedGenerationDHW(u),
-                            CombinedGenerationCooling = this.GetCombinedGenerationCooling(u),
-                            CombinedGenerationHeating = this.GetCombinedGenerationHeating(u),
-                            EnergyCarrier = this.GetEnergyCarrier(g.strEnergySource),
+                            CombinedGenerationDHW = this.HeatingSystemIsCombinedWithDHW(u),
+                            CombinedGenerationCooling = this.GenerationUnitSystemRelevant(u),
+                            CombinedGenerationHeating = this.GenerationUnitHeatingRelevant(u),
+                            EnergyCarrier = this.GetEnergySourceTypeFromChillerGenerator(g.strEnergySource),
                             Power = g.fQdot_N,
                             CollectorArea = g is DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolarComponent ?
                                 (g as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolarComponent).fA_c : 0
@@ -307,7 +307,7 @@ namespace PelviTix
                         },
                         Specification = new CyvaNo.Specification()
                         {
-                            Location = this.GetStorageLocation(s.AmbientTemperature.enumAmbientType),
+                            Location = this.GetPositionOfMSR(s.AmbientTemperature.enumAmbientType),
                             ConstructionDate = s.Storage.sAgeStorage.ToString() //Conversion from integer to string
                         }
                     });
@@ -341,7 +341,7 @@ namespace PelviTix
                         AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.fsg,
                         ExpenditureNumber = dist.ExpenditureNumbers.e_d.fe
                     },
-                    SuppliedAreaGeometry = this.CopyFromDIN18599CharacteristicGeometry(
+                    SuppliedAreaGeometry = this.GetCharacteristicGeometryOfMSR(
                             new CharacteristicGeometry(),
                             dist.Geometry),
                     TechnicalCharacteristic = new TechnicalCharacteristic()
@@ -437,7 +437,7 @@ namespace PelviTix
             foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
             {
                 // Energy of the cooling unit
-                this.PGeneretionUnitCoolingToEnergyBalanceAtBuildingLevel(u.ResultsEnergy.Annual.fQ_c, vvc_aebl.EnergyAbsolute);
+                this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c, vvc_aebl.EnergyAbsolute);
             }
         }
 
@@ -512,13 +512,13 @@ namespace PelviTix
                         {
                             EnergyCarrier = g.strEnergySource != null ? this.fsf.GetEnergySource(g.strEnergySource).strName : null,
                             Power = u.OperatingData.fQdot_c_x_max,
-                            TypeOfRecooling = this.GetRecoolingTypeEvaporativeSupplementPassive(g.Generator.enumRecooling)
+                            TypeOfRecooling = this.GetRecoolingTypeAsString(g.Generator.enumRecooling)
                         },
                         Specification = g.Generator != null ? new Specification()
                         {
                             ConstructionDate = g.Generator.sGeneratorAge.ToString() //Conversion from integer to string
                         } : null,
-                        SuppliedAreaGeometry = this.CopyFromDIN18599CharacteristicGeometry(
+                        SuppliedAreaGeometry = this.GetCharacteristicGeometryOfMSR(
                             new CharacteristicGeometry(),
                             u.Geometry)
                     });
@@ -528,7 +528,7 @@ namespace PelviTix
                 int u_stor = 1;
                 // A unit gets at most one storage entry, and only when its storage type is not
                 // none. u_stor therefore never exceeds 1 per unit.
-                if (u.enumCoolingStorageType != DIN18599DataModel.P0GeneralModel.P7Cooling.Generation.enumCoolingStorageType.none)
+                if (u.enumCoolingStorageType != (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdStorageType.NoStorage)
                     hvac_u.ListStorage.Add(new Storage()
                     {
                         Index = u_stor++,
@@ -580,7 +580,7 @@ namespace PelviTix
                         AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_c_aux.d_aux * this.fsg,
                         ExpenditureNumber = dist.ExpenditureNumbers.e_d.fe
                     },
-                    SuppliedAreaGeometry = this.CopyFromDIN18599CharacteristicGeometry(
+                    SuppliedAreaGeometry = this.GetCharacteristicGeometryOfMSR(
                             new CharacteristicGeometry(),
                             dist.Geometry),
                     TechnicalCharacteristic = new TechnicalCharacteristic()
@@ -669,7 +669,7 @@ namespace PelviTix
             foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
             {
                 // Energy of the cooling unit
-                this.PGeneretionUnitCoolingToEnergyBalanceAtBuildingLevel(u.ResultsEnergy.Annual.fQ_c_ac, hvac_aebl.EnergyAbsolute);
+                this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_ac, hvac_aebl.EnergyAbsolute);
             }
         }
 
@@ -701,7 +701,7 @@ namespace PelviTix
             foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
             {
                 // Energy of the cooling unit
-                this.PGeneretionUnitCoolingToEnergyBalanceAtBuildingLevel(u.ResultsEnergy.Annual.fQ_c_rc, hvac_aebl.EnergyAbsolute);
+                this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_rc, hvac_aebl.EnergyAbsolute);
             }
         }
 
@@ -733,7 +733,7 @@ namespace PelviTix
             foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
             {
                 // Energy of the cooling unit
-                this.PGeneretionUnitCoolingToEnergyBalanceAtBuildingLevel(u.ResultsEnergy.Annual.fQ_c_ac, hvac_aebl.EnergyAbsolute);
+                this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_ac, hvac_aebl.EnergyAbsolute);
             }
         }
 
@@ -765,10 +765,86 @@ namespace PelviTix
             foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
             {
                 // Energy of the cooling unit
-                this.PGeneretionUnitCoolingToEnergyBalanceAtBuildingLevel(u.ResultsEnergy.Annual.fQ_c_rc, hvac_aebl.EnergyAbsolute);
+                this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_rc, hvac_aebl.EnergyAbsolute);
             }
         }
 
         #endregion
+
+        /// <summary>
+        /// Loads pipe lengths, pump power, pipe location and insulation of the circuit's
+        /// distributions into d. circuitUnit is a cold water, AC cold water, heat water, AC heat
+        /// water or DHW circuit. Each sub-distribution that has pipes or pumps creates a new
+        /// TechnicalCharacteristic, so only the last such sub-distribution's lengths and pump power
+        /// survive. Cold water distributions have no pipes, so their Network stays null.
+        /// </summary>
+        private void LoadHeatDistributionCharacteristcs(object circuitUnit, Distribution d)
+        {
+            System.Collections.IList distributions =
+                circuitUnit is DIN18599DataModel.P7Cooling.P7Circuit ? (System.Collections.IList)(circuitUnit as DIN18599DataModel.P7Cooling.P7Circuit).Distributions
+                    : (circuitUnit as DIN18599DataModel.P58HeatingDHWSystems.P58Circuit).Distributions;
+
+            foreach (var distribution in distributions)
+            {
+                System.Collections.IList pipes = distribution is DIN18599DataModel.P58HeatingDHWSystems.P58Distribution ?
+                    (distribution as DIN18599DataModel.P58HeatingDHWSystems.P58Distribution).Pipes : new System.Collections.ArrayList();
+                System.Collections.IList pumps = distribution is DIN18599DataModel.P58HeatingDHWSystems.P58Distribution ?
+                    (distribution as DIN18599DataModel.P58HeatingDHWSystems.P58Distribution).Pumps : (System.Collections.IList)(distribution as DIN18599DataModel.P7Cooling.P7DistributionWithPump).Pumps;
+
+                if (pipes.Count > 0 || pumps.Count > 0)
+                {
+                    d.TechnicalCharacteristic = new TechnicalCharacteristic();
+                }
+                foreach (DIN18599DataModel.P58HeatingDHWSystems.P58CircuitPipeComponent pipe in pipes)
+                {
+                    // The Network is created on the first pipe, so lengths accumulate from 0
+                    // within one sub-distribution.
+                    if (d.TechnicalCharacteristic.Network == null)
+                    {
+                        d.TechnicalCharacteristic.Network = new Network();
+                    }
+                    switch (pipe.enumPipeType)
+                    {
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeType.DistributionPipe:
+                            d.TechnicalCharacteristic.Network.Distribution += pipe.fL;
+                            // Only the first distribution pipe sets Location and ConstructionDate.
+                            if (d.Specification == null)
+                            {
+                                d.Specification = new CyvaNo.Specification()
+                                    { Location = this.GetPositionOfMSR(pipe.AmbientTemperature.enumAmbientType), ConstructionDate = this.GetHdPipeInsulationAsString((DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeInsulation)pipe.Pipe.enumPipeInsulation) };
+                            }
+                            break;
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeType.RiserPipe:
+                            d.TechnicalCharacteristic.Network.Risers += pipe.fL;
+                            break;
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeType.ConnectionPipe:
+                            d.TechnicalCharacteristic.Network.Connection += pipe.fL;
+                            break;
+                    }
+                }
+                foreach (var pump in pumps)
+                {
+                    d.TechnicalCharacteristic.PumpPower += pump is DIN18599DataModel.P7Cooling.P7CircuitPumpComponent ? (pump as DIN18599DataModel.P7Cooling.P7CircuitPumpComponent).fP_Pump :
+                        pump is DIN18599DataModel.P58HeatingDHWSystems.P58CircuitPumpComponent ? (pump as DIN18599DataModel.P58HeatingDHWSystems.P58CircuitPumpComponent).fP_Pump : 0;
+                }
+                // Pump power below 0.01 is reported as exactly 0.
+                if (d.TechnicalCharacteristic != null && d.TechnicalCharacteristic.PumpPower < 0.01f)
+                {
+                    d.TechnicalCharacteristic.PumpPower = 0;
+                }
+                // Circulation is true unless enumCirculation equals 1.
+                if (distribution is DIN18599DataModel.P58HeatingDHWSystems.P8DHWDistribution)
+                {
+                    if (d.Specification == null)
+                    {
+                        d.Specification = new CyvaNo.Specification() { Circulation = !((distribution as DIN18599DataModel.P58HeatingDHWSystems.P8DHWDistribution).enumCirculation == 1) };
+                    }
+                    else
+                    {
+                        d.Specification.Circulation = !((distribution as DIN18599DataModel.P58HeatingDHWSystems.P8DHWDistribution).enumCirculation == 1);
+                    }
+                }
+            }
+        }
     }
 }

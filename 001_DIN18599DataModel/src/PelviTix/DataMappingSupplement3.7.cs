@@ -253,7 +253,7 @@ namespace PelviTix
 						AuxiliaryEnergy = value.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * fsg,
 						ExpenditureNumber = value.ExpenditureNumbers.e_d.fe
 					},
-					SuppliedAreaGeometry = ajAuxGetGeometry(new CharacteristicGeometry(), value.Geometry),
+					SuppliedAreaGeometry = GetCharacteristicGeometryOfMSR(new CharacteristicGeometry(), value.Geometry),
 					TechnicalCharacteristic = new TechnicalCharacteristic
 					{
 						Network = new Network(),
@@ -261,10 +261,10 @@ namespace PelviTix
 					},
 					Specification = new Specification()
 				});
-				// This is the distribution just added. ajAuxSetDistribution fills it in after
+				// This is the distribution just added. LoadHeatDistributionCharacteristcs fills it in after
 				// creation, and it may replace Network.
 				Distribution dis = hVACSystem.ListDistribution.LastOrDefault();
-				ajAuxSetDistribution(value, dis);
+				LoadHeatDistributionCharacteristcs(value, dis);
 				if (dis.TechnicalCharacteristic.Network != null)
 				{
 					// This is the summed pipe lengths per conditioned area. For example, 20 + 50 +
@@ -390,12 +390,12 @@ namespace PelviTix
 						cHPUnitInBuilding.TotalEfficiencyOfCHP = p9CombinedHeatPowerGeneration.fQ_h_outg_CHP_a;
 						cHPUnitInBuilding.ThermalPowerOfCHP = p9CombinedHeatPowerGeneration.fP_th_CHP;
 						cHPUnitInBuilding.TypeOfCHP = new TypesOfCHP();
-						cHPUnitInBuilding.TypeOfCHP.FuelCell = (p9CombinedHeatPowerGeneration.enumCHPType == enumTypeOfCHP.FuelCellHeating244);
+						cHPUnitInBuilding.TypeOfCHP.FuelCell = (p9CombinedHeatPowerGeneration.enumCHPType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgCHPType.FuelCell);
 						// MicroCHP becomes true for any of the three micro-CHP types.
-						cHPUnitInBuilding.TypeOfCHP.MicroCHP = (p9CombinedHeatPowerGeneration.enumCHPType == enumTypeOfCHP.MicroCHP221);
-						cHPUnitInBuilding.TypeOfCHP.MicroCHP |= (p9CombinedHeatPowerGeneration.enumCHPType == enumTypeOfCHP.MicroCHP222);
-						cHPUnitInBuilding.TypeOfCHP.MicroCHP |= (p9CombinedHeatPowerGeneration.enumCHPType == enumTypeOfCHP.MicroCHP223);
-						cHPUnitInBuilding.TypeOfCHP.OtherCHP = (p9CombinedHeatPowerGeneration.enumCHPType == enumTypeOfCHP.OtherCHP);
+						cHPUnitInBuilding.TypeOfCHP.MicroCHP = (p9CombinedHeatPowerGeneration.enumCHPType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgCHPType.MicroCHP);
+						cHPUnitInBuilding.TypeOfCHP.MicroCHP |= (p9CombinedHeatPowerGeneration.enumCHPType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgCHPType.MicroCHP_Engine);
+						cHPUnitInBuilding.TypeOfCHP.MicroCHP |= (p9CombinedHeatPowerGeneration.enumCHPType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgCHPType.MicroCHP_Stirling);
+						cHPUnitInBuilding.TypeOfCHP.OtherCHP = (p9CombinedHeatPowerGeneration.enumCHPType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgCHPType.OtherCHP);
 					}
 				}
 			}
@@ -551,9 +551,9 @@ namespace PelviTix
 			};
 			generation.TechnicalCharacteristic = new TechnicalCharacteristic
 			{
-				CombinedGenerationRLT = ajAuxGetHasHp(dw),
-				CombinedGenerationCooling = ajAuxGetHasCh(dw),
-				CombinedGenerationHeating = ajAuxGetHasRl(dw),
+				CombinedGenerationRLT = GenerationUnitDHWrelevant(dw),
+				CombinedGenerationCooling = GenerationUnitSystemRelevant(dw),
+				CombinedGenerationHeating = GenerationUnitAvailable(dw),
 				EnergyCarrier = ((fsf.GetEnergySource(hwg.strEnergySource) != null) ? fsf.GetEnergySource(hwg.strEnergySource).strName : null),
 				Power = hwg.fQdot_N,
 				CollectorArea = ((hwg is P58HeatGeneratorSolarComponent) ? (hwg as P58HeatGeneratorSolarComponent).fA_c : 0f)
@@ -563,7 +563,7 @@ namespace PelviTix
 			{
 				ConstructionDate = hwg.Generator.sGeneratorAge.ToString()
 			} : null);
-			generation.SuppliedAreaGeometry = ajAuxGetGeometry(new CharacteristicGeometry(), dw.Geometry);
+			generation.SuppliedAreaGeometry = GetCharacteristicGeometryOfMSR(new CharacteristicGeometry(), dw.Geometry);
 			return generation;
 		}
 

@@ -70,7 +70,6 @@ namespace PelviTix
                 case HdPipeInsulation.NoInsulationRunOuterWallWithUValue:
                     return "Ungedämmt";
                 // NA and any unlisted value share the text "Nicht vorhanden".
-                case HdPipeInsulation.NA:
                 default:
                     return "Nicht vorhanden";
             }

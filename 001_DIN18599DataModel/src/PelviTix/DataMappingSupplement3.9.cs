@@ -423,11 +423,11 @@ namespace PelviTix
                         bool flag46 = p4LightingDomain2.ArtificialLighting != null;
                         if (flag46)
                         {
-                            bool flag47 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.TabularAproach;
+                            bool flag47 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.Tabular;
                             if (flag47)
                             {
                                 building.Characteristics.IsLightingPowerCalculatedWithTabularApproach = true;
-                                switch (p4LightingDomain2.ArtificialLighting.enumLamp)
+                                switch ((DIN18599DataModel.DIN18599Enumerations.P4Enums.LampType)p4LightingDomain2.ArtificialLighting.enumLamp)
                                 {
                                     case DIN18599DataModel.DIN18599Enumerations.P4Enums.LampType.Incandescent:
                                         building.Characteristics.HasLampsIncandescent = true;
@@ -458,12 +458,12 @@ namespace PelviTix
                                         break;
                                 }
                             }
-                            bool flag53 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.SplitFluxMethod;
+                            bool flag53 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.SplitFlux;
                             if (flag53)
                             {
                                 building.Characteristics.IsLightingPowerCalculatedWithSplitFluxMethod = true;
                             }
-                            bool flag54 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.DetailedSimulation;
+                            bool flag54 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.Extern;
                             if (flag54)
                             {
                                 building.Characteristics.IsLightingPowerCalculatedWithDetailedSimulationValues = true;
@@ -482,11 +482,11 @@ namespace PelviTix
 					{
 						opaqueElement = new CyvaNo.EnvelopeElement();
 						opaqueElement.ReferenceID = p0ConstructionElement2.strObjectID;
-						opaqueElement.Prefix = eb.z(p0ConstructionElement2, null);
+						opaqueElement.Prefix = Lorrevio.GetPrefixByIfcType(p0ConstructionElement2, null);
 						opaqueElement.Name = p0ConstructionElement2.strName;
 						opaqueElement.Area = p0ConstructionElement2.fA;
-						opaqueElement.Orientiation = eb.x(p0ConstructionElement2.enOrientation);
-						opaqueElement.Inclination = eb.y(p0ConstructionElement2.enIncline);
+						opaqueElement.Orientiation = Lorrevio.GetOrientationAbbreviation(p0ConstructionElement2.enOrientation);
+						opaqueElement.Inclination = Lorrevio.GetInclineText(p0ConstructionElement2.enIncline);
 						opaqueElement.UValue = p0ConstructionElement2.ResultsParameter.fU;
 						opaqueElement.TemperatureCorrectionFactor = p0ConstructionElement2.ResultsParameter.fFx;
 						bool bCalculateCaseHeatingWithFx = p0ConstructionElement2.Fx.bCalculateCaseHeatingWithFx;
@@ -502,7 +502,7 @@ namespace PelviTix
 						bool flag64 = p0ConstructionElement2.fA > 0f;
 						if (flag64)
 						{
-							elementCollection = eb.aa(building, fsf, true, p0ConstructionElement2);
+							elementCollection = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, fsf, true, p0ConstructionElement2);
 							bool flag65 = elementCollection != null;
 							if (flag65)
 							{
@@ -530,7 +530,7 @@ namespace PelviTix
 						{
 							windowElement = new CyvaNo.EnvelopeElement();
 							windowElement.ReferenceID = p0FenestrationSystem.strObjectID;
-							windowElement.Prefix = eb.z(p0FenestrationSystem, p0ConstructionElement2);
+							windowElement.Prefix = Lorrevio.GetPrefixByIfcType(p0FenestrationSystem, p0ConstructionElement2);
 							windowElement.Name = p0FenestrationSystem.strName;
 							windowElement.Area = p0FenestrationSystem.fA;
 							// num13 collects the total window area of the zone for the window
@@ -568,7 +568,7 @@ namespace PelviTix
 							{
 								windowElement.TotalSolarTransmissionSummer = windowElement.TotalSolarTransmissionWinter;
 							}
-							elementCollection = eb.ab(building, fsf, true, p0ConstructionElement2, p0FenestrationSystem);
+							elementCollection = Lorrevio.GetFenestrationElementFromFenestrationType(building, fsf, true, p0ConstructionElement2, p0FenestrationSystem);
 							bool flag75 = elementCollection != null;
 							if (flag75)
 							{
@@ -607,11 +607,11 @@ namespace PelviTix
                             DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType enConstructionElementToGroundType2 = p0ConstructionElement3.DIN13370Ground.enConstructionElementToGroundType;
                             switch (enConstructionElementToGroundType2)
                             {
-                                case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.SlabOnGround:
+                                case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.FloorToGround:
                                     building.EnvelopeElements.SlabToGround.ListOfElements.Add(opaqueElement);
                                     break;
-                                case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementFloor:
-                                case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.ConstrainedBasement:
+                                case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementFloorToGround:
+                                case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementWallToGround:
                                     building.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(opaqueElement);
                                     break;
                             }
@@ -907,7 +907,7 @@ namespace PelviTix
                     DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource p1EnergySource = null;
                     float num14 = 0f;
                     float num15 = 0f;
-                    bv(zone.EnergyResults.EnergyNeed.Absolute, P0Zone.NetEnergy);
+                    WriteEnergyResultValues(zone.EnergyResults.EnergyNeed.Absolute, P0Zone.NetEnergy);
                     foreach (DIN18599DataModel.P1Navigator.P1EnergySummary P1EnergySummary in P0Zone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                     {
                         energyResultsWithSharesAndListOfEnergyCarriers = null;
@@ -947,16 +947,16 @@ namespace PelviTix
                                         energyResultsWithSharesAndListOfEnergyCarriers = zone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers = zone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers2 = zone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute;
-                                        eb.a(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
-                                        eb.b(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                                     }
                                     else
                                     {
                                         energyResultsWithSharesAndListOfEnergyCarriers = zone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers = zone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers2 = zone.EnergyResults.CO2.OtherEnergySources.Absolute;
-                                        eb.a(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
-                                        eb.b(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                                     }
                                     break;
                                 case DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfEnergySource.Produced:
@@ -968,24 +968,24 @@ namespace PelviTix
                                         energyResultsWithSharesAndListOfEnergyCarriers = zone.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers = zone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers2 = zone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute;
-                                        eb.a(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
-                                        eb.b(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                                     }
                                     else
                                     {
                                         energyResultsWithSharesAndListOfEnergyCarriers = zone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers = zone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute;
                                         energyResultConversionSharesAndListOfEnergyCarriers2 = zone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute;
-                                        eb.a(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
-                                        eb.b(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
+                                        Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                                     }
                                     break;
                             }
                             bool flag120 = energyResultsWithSharesAndListOfEnergyCarriers != null;
                             if (flag120)
                             {
-                                eb.a(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
-                                eb.b(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
+                                Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
+                                Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                             }
                         }
                     }
@@ -1006,15 +1006,15 @@ namespace PelviTix
                     };
                     zone.EnergyResults.CO2.ElectricalEnergyUsedProduced.Absolute.DeliveredEnergy = zone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy - ((zone.EnergyResults.CO2.ElectricalEnergyIn != null) ? zone.EnergyResults.CO2.ElectricalEnergyIn.Absolute.DeliveredEnergy : 0f);
                     zone.EnergyResults.CO2.ElectricalEnergyUsedProduced.Absolute.PrimaryEnergyOrCO2 = zone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - ((zone.EnergyResults.CO2.ElectricalEnergyIn != null) ? zone.EnergyResults.CO2.ElectricalEnergyIn.Absolute.PrimaryEnergyOrCO2 : 0f);
-                    eb.i(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, P0Zone.FinalEnergyHs.NonRenewableFinalEnergy);
-                    eb.j(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, P0Zone.FinalEnergyHs.NonRenewableFinalEnergy);
-                    eb.k(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, P0Zone.FinalEnergyHs.NonRenewableFinalEnergy);
-                    eb.i(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, P0Zone.FinalEnergyHs.TotalFinalEnergy);
-                    eb.j(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, P0Zone.FinalEnergyHs.TotalFinalEnergy);
-                    eb.k(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, P0Zone.FinalEnergyHs.TotalFinalEnergy);
-                    eb.i(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, P0Zone.PrimaryEnergyNonRenewable);
-                    eb.j(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, P0Zone.PrimaryEnergyNonRenewable);
-                    eb.k(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, P0Zone.PrimaryEnergyNonRenewable);
+                    Lorrevio.UpdateEnergyResultWithNameAndValues(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, P0Zone.FinalEnergyHs.NonRenewableFinalEnergy);
+                    Lorrevio.UpdateEnergyResultWithNameAndValuesForAuxEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, P0Zone.FinalEnergyHs.NonRenewableFinalEnergy);
+                    Lorrevio.UpdateEnergyResultWithNameAndValuesForTotalEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, P0Zone.FinalEnergyHs.NonRenewableFinalEnergy);
+                    Lorrevio.UpdateEnergyResultWithNameAndValues(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, P0Zone.FinalEnergyHs.TotalFinalEnergy);
+                    Lorrevio.UpdateEnergyResultWithNameAndValuesForAuxEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, P0Zone.FinalEnergyHs.TotalFinalEnergy);
+                    Lorrevio.UpdateEnergyResultWithNameAndValuesForTotalEnergyConversion(zone.Name, zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, P0Zone.FinalEnergyHs.TotalFinalEnergy);
+                    Lorrevio.UpdateEnergyResultWithNameAndValues(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, P0Zone.PrimaryEnergyNonRenewable);
+                    Lorrevio.UpdateEnergyResultWithNameAndValuesForAuxEnergyConversion(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, P0Zone.PrimaryEnergyNonRenewable);
+                    Lorrevio.UpdateEnergyResultWithNameAndValuesForTotalEnergyConversion(zone.Name, zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, P0Zone.PrimaryEnergyNonRenewable);
                 }
 			}
 			// Zones are sorted by name and then numbered again from 1 in that order, replacing the

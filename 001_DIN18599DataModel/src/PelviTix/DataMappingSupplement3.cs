@@ -16,6 +16,13 @@ namespace PelviTix
         Supplement3Project sfSupp3Project;
         DIN18599Building inbuilding;
         float auxValue;
+        /// <summary>
+        /// fse is the report model being filled and fsf the building calculation read from; fsg
+        /// holds the reciprocal of the conditioned net floor area the system results are scaled by.
+        /// </summary>
+        Supplement3Project fse;
+        DIN18599Building fsf;
+        float fsg;
         #region public access methods
 
         ///<summary>
@@ -38,6 +45,8 @@ namespace PelviTix
                 };
 
                 inbuilding = pBuilding;
+                fse = sfSupp3Project;
+                fsf = inbuilding;
                 // Returns null when no results exist or the calculation never iterated, so callers
                 // must treat null as "nothing calculated" rather than as a failure.
                 if (inbuilding.ResultsParameterBuilding == null ||
@@ -46,13 +55,15 @@ namespace PelviTix
 
 
                 sfSupp3Project.DoVisibilitiesCheck();
-                transfProjectData(sfSupp3Project.Building);
+                // For example, 500 m² gives 0.002.
+                fsg = 1f / fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+                MapBuilding(sfSupp3Project.Building);
                 transfBuildingData();
                 transfBuildingCalculatedData(sfSupp3Project.Building);
                 // This overload takes no argument and is a separate step from the one above; both
                 // must run before the zone data and the final validation.
                 transfBuildingCalculatedData();
-                transfZoneCalculatedData();
+                MapZones();
                 // Derived values are only computed once every transfer step has filled the model.
                 sfSupp3Project.CalculateValuesAndValidateValues(true);
 
@@ -66,5 +77,62 @@ namespace PelviTix
             }
         }
         #endregion
+
+        /// <summary>
+        /// Fills the characteristics of the building (heating, DHW, cooling, lighting and
+        /// ventilation, final energy and renewables flags).
+        /// </summary>
+        private void transfBuildingData()
+        {
+            MapHeatingBalanceCharacteristics();
+            MapDHWBalanceCharacteristics();
+            MapCoolingBalanceCharacteristics();
+            MapLightingVentilationBalanceCharacteristics();
+            MapFinalEnergyCharacteristics();
+            MapRenewableCharacteristics();
+        }
+
+        /// <summary>
+        /// Maps the building services of the calculated building into pBuilding (the building of
+        /// fse): heating by AC, static cooling and the AC cooling balances (F11 to F26; F11, F15
+        /// and F23 create their systems anew, so each runs first in its group and F23 before the
+        /// AC air and cold water lists), then air heating and cooling, cold generation and
+        /// distribution, moistening, PV, wind, CHP, electricity balance, battery and system
+        /// integration. MapCHPUnit runs before the electricity balance and battery steps, which
+        /// write into the ElectricalSystem it creates.
+        /// </summary>
+        private void transfBuildingCalculatedData(Building pBuilding)
+        {
+            F11_Output_Heating_AC_Water_Res();
+            F12_Output_Heating_AC_Air_Nonres();
+            F13_Output_Heating_AC_Air_Res();
+            F14_Output_Heating_AC_Water();
+            F15_Output_Cooling();
+            F16_Output_Cooling_Units();
+            F23_Output_AC_Cooling_Nonres();
+            F24_Output_AC_Cooling_Res();
+            F25_Output_AC_Water_Cooling_Nonres();
+            F26_Output_AC_Cooling_Water_Res();
+            MapAirCoolingNonResidential();
+            MapAirHeatingResidential();
+            MapCoolingGenerationAndDistribution();
+            MapMoistenerSystem();
+            MapPhotovoltaicFields();
+            MapMicroWindPower();
+            MapCHPUnit();
+            MapElectricityBalance();
+            MapBatteryStorage();
+            MapSystemIntegration();
+        }
+
+        /// <summary>
+        /// Maps the building-wide balances: lighting with its energy balance, ventilation and DHW.
+        /// </summary>
+        private void transfBuildingCalculatedData()
+        {
+            SetDaylightCharacteristics();
+            MapBalanceVentilationOverall();
+            MapDHWBalanceOverall();
+        }
     }
 }

@@ -1400,7 +1400,7 @@ namespace PelviTix
                         return enumCodePrefix.FD;
                 }
             }
-            else switch (((P0ConstructionElement)Element)?.enumTypeOfConstructionElement)
+            else switch ((TypeOfConstructionElement?)((P0ConstructionElement)Element)?.enumTypeOfConstructionElement)
             {
                 // ExternalWalls shares its branch with every TypeOfConstructionElement that is not
                 // listed.
@@ -1514,7 +1514,7 @@ namespace PelviTix
                 return NewBuilding.EnvelopeElements.RK_TA_PF_DoorsAndShutterBoxes;
             }
 
-            switch (CElement.enumTypeOfConstructionElement)
+            switch ((TypeOfConstructionElement)CElement.enumTypeOfConstructionElement)
             {
                 case TypeOfConstructionElement.ExternalWalls:
                 default:

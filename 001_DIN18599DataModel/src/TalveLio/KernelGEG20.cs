@@ -27,9 +27,9 @@ namespace TalveLio
 
         internal cw m_EnergeticCalculation;
 
-        internal UseOfRenewableEnergies.cr m_RenewableEnergies;
+        internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral m_RenewableEnergies;
 
-        internal cz m_ReferenceAdjustment = new cz();
+        internal ReferenceCoolingSystemSetup m_ReferenceAdjustment = new ReferenceCoolingSystemSetup();
 
         //!< Klasse für den allgemeinen Navigator
         internal  P1NavigatorCalulationControl d = new  P1NavigatorCalulationControl();
@@ -41,6 +41,26 @@ namespace TalveLio
         internal  CalculatorsInterfaces g = new  CalculatorsInterfaces();
 
         internal DIN13370ForEvdaNia.DIN13370ForKernel h = new DIN13370ForEvdaNia.DIN13370ForKernel();
+
+        // The derived kernels (KernelGEG23, KernelGEG24, KernelLCA) reach the members above under these names.
+        internal AdditionalInterfaces theAddInterfaces { get { return f; } set { f = value; } }
+        internal AdditionalInterfaces theAdditionalInterfaces { get { return f; } set { f = value; } }
+        internal CalculatorsInterfaces theCalculatorsInterfaces { get { return g; } set { g = value; } }
+        internal CalculatorsInterfaces theCalculators { get { return g; } set { g = value; } }
+        internal P1NavigatorCalulationControl myNavigator { get { return d; } set { d = value; } }
+        internal P1NavigatorCalulationControl theP1NavigatorCalulationControl { get { return d; } set { d = value; } }
+        internal DIN13370ForEvdaNia.DIN13370ForKernel theCalculatorP13370 { get { return h; } set { h = value; } }
+        internal DIN13370ForEvdaNia.DIN13370ForKernel theMethodParametersInterface { get { return h; } set { h = value; } }
+        internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theUseOfRenewableEnergiesCalculator { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
+        internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theResultsMisc3Calculator_Sham { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
+        internal cw theEnEVCalculators { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
+        internal cw OutputProvider { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
+        internal db theEnEVReferenceBuildingCalculator { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
+        internal db theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
+        internal cy theInitIndependentCalculators { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
+        internal cy thePVCalculatorGEG24 { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
+        internal ReferenceCoolingSystemSetup theMonthlyContributionsCalculator { get { return m_ReferenceAdjustment; } set { m_ReferenceAdjustment = value; } }
+        internal ReferenceCoolingSystemSetup theReferenceBuildingCreatorGEG20 { get { return m_ReferenceAdjustment; } set { m_ReferenceAdjustment = value; } }
 
         /// <summary>
         /// Konstruktor 
@@ -77,7 +97,7 @@ namespace TalveLio
             this.f.theMethodParameters.SetDataBaseobject(dataBase);
 
             //CalculatorClasses
-            g.CalculatorP1 = new dg(this.f, this.g);
+            g.CalculatorP1 = new P1CalcGEG20(this.f, this.g);
             g.CalculatorP2 = new DIN18599P2CalculatorGEG20.P2CalcGEG20(this.f, this.g);
             g.CalculatorP3 = new P3Calc2018(this.f);
             g.CalculatorP4 = new P4CalculatorGEG20.P4CalcGEG20(this.f);
@@ -95,7 +115,7 @@ namespace TalveLio
 
             // The helper objects are created last because they depend on the interfaces and
             // calculators set up above.
-            this.m_RenewableEnergies = new UseOfRenewableEnergies.cr(this);
+            this.m_RenewableEnergies = new UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral(this);
             this.m_EnergeticCalculation = new cw(this.f);
             this.m_ElementDistribution = new db(f);
             this.m_ZoneCalculation = new cy(g, f);
@@ -215,7 +235,7 @@ namespace TalveLio
             {
                 // Distribution must run before the full calculation of the original building; if
                 // it throws, its effect is undone with e before returning null.
-                this.m_ElementDistribution.a(pOriginalBuilding, pForBEGBuildAttribute);
+                this.m_ElementDistribution.DetermineServicesToConsider(pOriginalBuilding, pForBEGBuildAttribute);
             }
             catch (Exception exception3)
             {
@@ -223,7 +243,7 @@ namespace TalveLio
                 {
                     this.f.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
                 }
-                this.m_ElementDistribution.e(pOriginalBuilding);
+                this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
@@ -231,7 +251,7 @@ namespace TalveLio
             //untereinander auf.
             if (this.d.RunTheFullCalculation(pOriginalBuilding,true,true,false,pEnEVLIkeBezeichnung,pForBEGBuildAttribute) < 0)
             {
-                this.m_ElementDistribution.e(pOriginalBuilding);
+                this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
@@ -251,7 +271,7 @@ namespace TalveLio
                     this.f.theEvents.TriggerError(0x2a, "general_error_0001",
                         "Fehler beim Klonen des Gebäudes aufgetreten", false);
                 }
-                m_ElementDistribution.e(pOriginalBuilding);
+                m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
             
@@ -272,23 +292,23 @@ namespace TalveLio
                 // The order below is significant: elements are replaced from the original first,
                 // then the building and its zones are prepared, HVAC links are regenerated, and
                 // consistency is checked before zone results are adjusted.
-                this.m_ElementDistribution.k(pOriginalBuilding, reference, pForBEGBuildAttribute);
+                this.m_ElementDistribution.PrepareReferenceZones(pOriginalBuilding, reference, pForBEGBuildAttribute);
                 this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(reference, 10);
-                this.m_ElementDistribution.h(reference);
+                this.m_ElementDistribution.AdjustConditioningOfZones(reference);
                 //Generate Zone <-> HVAC "Links"
                 reference.GenerateZoneHVACConfig();
                 this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(reference);
 
-                this.m_ElementDistribution.i(pOriginalBuilding, reference);
+                this.m_ElementDistribution.MarkExtensionZones(pOriginalBuilding, reference);
 
                 this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(reference);
                 this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(reference);
 
                 // i is applied a second time, after the consistency and air-conditioning link
                 // checks, which may have changed the reference.
-                this.m_ElementDistribution.i(pOriginalBuilding, reference);
+                this.m_ElementDistribution.MarkExtensionZones(pOriginalBuilding, reference);
 
-                this.m_ElementDistribution.j(pOriginalBuilding, reference, pForBEGBuildAttribute);
+                this.m_ElementDistribution.PrepareReferenceBuilding(pOriginalBuilding, reference, pForBEGBuildAttribute);
 
                 #region for current GEG
                 this.g.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(reference);
@@ -304,10 +324,10 @@ namespace TalveLio
                     }
                 }
 
-                this.m_ReferenceAdjustment.a(reference);
+                this.m_ReferenceAdjustment.Apply(reference);
 
 
-                this.m_ZoneCalculation.a(reference, pOriginalBuilding);
+                this.m_ZoneCalculation.BeforeMainCalculaitionForReferenceBuilding(reference, pOriginalBuilding);
 
                 this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(reference, true);
 
@@ -319,7 +339,7 @@ namespace TalveLio
                     this.f.theEvents.TriggerError(0x2a, "general_error_0001",
                         exception2.Source + ": " + exception2.Message + "\r\n" + exception2.StackTrace, false);
                 }
-                this.m_ElementDistribution.e(pOriginalBuilding);
+                this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
 
                 return null;
             }
@@ -327,7 +347,7 @@ namespace TalveLio
             // The original building's element distribution is undone here, after the reference has
             // been derived from it and before the reference is calculated; every earlier exit path
             // makes the same call so the original is never left in its distributed state.
-            this.m_ElementDistribution.e(pOriginalBuilding);
+            this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
             //Now do final calculation
             if (this.d.RunTheFullCalculation(reference, true, true, false, pEnEVLIkeBezeichnung, pForBEGBuildAttribute) < 0)
             {
@@ -378,7 +398,7 @@ namespace TalveLio
                        pOriginalBuilding.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied,
                        pElectricalEnergySource,
                        pForBuilding);
-            this.m_EnergeticCalculation.q(pOriginalBuilding, pReferenceBuilding, pForBuilding);
+            this.m_EnergeticCalculation.CalculateValuesFor19Paragraph14And15KfWHouses(pOriginalBuilding, pReferenceBuilding, pForBuilding);
         }
 
         public  short CalculateHeatTransferToGroundDIN13370(DIN18599Building pBuilding)
@@ -428,7 +448,7 @@ namespace TalveLio
 
             try
             {
-                this.m_ElementDistribution.a(pOriginalBuilding, pWithOverrulingForKfW);
+                this.m_ElementDistribution.DetermineServicesToConsider(pOriginalBuilding, pWithOverrulingForKfW);
             }
             catch (Exception exception3)
             {
@@ -436,7 +456,7 @@ namespace TalveLio
                 {
                     this.f.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
                 }
-                this.m_ElementDistribution.e(pOriginalBuilding);
+                this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return false;
             }
 
@@ -444,14 +464,14 @@ namespace TalveLio
             // calculation, whatever pWithOverrulingForKfW is.
             if (this.d.RunTheFullCalculation(pOriginalBuilding,true,true,false,"GEG20",false) < 0)
             {
-                this.m_ElementDistribution.e(pOriginalBuilding);
+                this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return false;
             }
 
             #region Überschreiben des U-Wert Kriteriums bei Erweiterung
             // Runs only after a successful full calculation and replaces the U-value criterion for
             // a building extension.
-            this.m_EnergeticCalculation.r(pOriginalBuilding);
+            this.m_EnergeticCalculation.CalculateValuesFor19Paragraph14Und15ForExtensionKfWHouses(pOriginalBuilding);
             #endregion
 
             return true;
@@ -460,7 +480,7 @@ namespace TalveLio
         public ResultsEnEV09MeanUandA GetMaxMeanU(bool pAbove19Degrees, bool pIsExistingBuilding, bool pWithOverrulingByKfW)
         {
 
-            return this.m_EnergeticCalculation.u(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW,false);
+            return this.m_EnergeticCalculation.GetMeanUValueLimits(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW,false);
         }
 
         /// <summary>

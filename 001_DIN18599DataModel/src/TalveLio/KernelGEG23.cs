@@ -61,10 +61,10 @@ namespace TalveLio
           //Advises the method parameters
           theCalculatorP13370.AdviseMethodParameters(theAddInterfaces, theCalculatorsInterfaces);
           theUseOfRenewableEnergiesCalculator = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculator(this);
-          theEnEVCalculators = new EnEVCalculatorsGEG20(theAddInterfaces);
-          theEnEVReferenceBuildingCalculator = new EnEVReferenceBuildingCalculator(theAddInterfaces);
+          theEnEVCalculators = new ReducedReferenceEnergyBalance(theAddInterfaces);
+          theEnEVReferenceBuildingCalculator = new db(theAddInterfaces);
           theBuildingReferenceMutator = new BuildingReferenceMutator(theCalculatorsInterfaces, theAddInterfaces);
-          theInitIndependentCalculators = new IndependentCalculatorsInitializer(theCalculatorsInterfaces, theAddInterfaces);
+          theInitIndependentCalculators = new cy(theCalculatorsInterfaces, theAddInterfaces);
         }
 
         public DIN18599DataModel.P0GeneralModel.DIN18599Building CalculateForGEG23(DIN18599DataModel.P0GeneralModel.DIN18599Building pOriginalBuilding)
@@ -179,7 +179,7 @@ namespace TalveLio
           }
           try
           {
-            theEnEVReferenceBuildingCalculator.InitializeEnEVCalculation(pOriginalBuilding, pWithOverrulingForKfW);
+            theEnEVReferenceBuildingCalculator.DetermineServicesToConsider(pOriginalBuilding, pWithOverrulingForKfW);
           }
           catch (Exception generalException)
           {
@@ -189,13 +189,13 @@ namespace TalveLio
               theAddInterfaces.theEvents.TriggerError( 42, "general_error_0001", generalException.Source + ": " + generalException.Message + "\r\n"
                                     + generalException.StackTrace);
             }
-            theEnEVReferenceBuildingCalculator.RevertSettings( pOriginalBuilding );
+            theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles( pOriginalBuilding );
             return null;
           }
           //Performs the whole calculation process
           if ( myNavigator.RunTheFullCalculation( pOriginalBuilding, true, true, false, pVersionOfTypeOfCalulation, pWithOverrulingForKfW) < 0)
           {
-            theEnEVReferenceBuildingCalculator.RevertSettings( pOriginalBuilding );
+            theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles( pOriginalBuilding );
             return null;
           }
 
@@ -212,7 +212,7 @@ namespace TalveLio
           if ( newBuilding == null )
           {
             if ( theAddInterfaces.theEvents != null ) { theAddInterfaces.theEvents.TriggerError ( 42, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten" ); }
-            theEnEVReferenceBuildingCalculator.RevertSettings(pOriginalBuilding);
+            theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles(pOriginalBuilding);
             return null;
           }
           // The clone must point at this kernel's interfaces before method parameters are resolved
@@ -228,18 +228,18 @@ namespace TalveLio
           {
             // The reference building is modified from the original while the settings set by
             // InitializeEnEVCalculation are still in force.
-            theEnEVReferenceBuildingCalculator.ModifyReferenceBuilding(pOriginalBuilding, newBuilding, pWithOverrulingForKfW);
+            theEnEVReferenceBuildingCalculator.PrepareReferenceZones(pOriginalBuilding, newBuilding, pWithOverrulingForKfW);
 
             //Prepares the building parameters for the calculation
             theCalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding( newBuilding, 10);
 
             //set insulation, window and sun-shading levels to reference building specifications
-            theEnEVReferenceBuildingCalculator.SetThermalInsulationLevelsFromRefBuilding(newBuilding);
+            theEnEVReferenceBuildingCalculator.AdjustConditioningOfZones(newBuilding);
 
             theCalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles( newBuilding );
 
             //Sets the NEN properties
-            theEnEVReferenceBuildingCalculator.SetNENPropertiesOfRefBuilding(pOriginalBuilding, newBuilding);
+            theEnEVReferenceBuildingCalculator.MarkExtensionZones(pOriginalBuilding, newBuilding);
 
             //Generate HVAC Configuration
             newBuilding.GenerateZoneHVACConfig();
@@ -251,10 +251,10 @@ namespace TalveLio
             theCalculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit( newBuilding );
 
             //Sets the NEN properties
-            theEnEVReferenceBuildingCalculator.SetNENPropertiesOfRefBuilding(pOriginalBuilding, newBuilding);
+            theEnEVReferenceBuildingCalculator.MarkExtensionZones(pOriginalBuilding, newBuilding);
 
             //Sets the refrigeration properties
-            theEnEVReferenceBuildingCalculator.SetRefrigerationSystemOfRefBuilding(pOriginalBuilding, newBuilding, pWithOverrulingForKfW);
+            theEnEVReferenceBuildingCalculator.PrepareReferenceBuilding(pOriginalBuilding, newBuilding, pWithOverrulingForKfW);
 
             //Determines the net energy for domestic hot water of the reference building
             theCalculatorsInterfaces.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding( newBuilding );
@@ -270,11 +270,11 @@ namespace TalveLio
               }
             }
 
-            theMonthlyContributionsCalculator.DetermineMonthlyHuAndDHWContributionsGEG20( newBuilding );
+            theMonthlyContributionsCalculator.Apply( newBuilding );
 
 
             //Sets the extra efficiency of the technical systems
-            theInitIndependentCalculators.SetTechnicalSystemsExtraEfficiency(newBuilding, pOriginalBuilding);
+            theInitIndependentCalculators.BeforeMainCalculaitionForReferenceBuilding(newBuilding, pOriginalBuilding);
 
             //ReSets reference to the referenced PV system
             theBuildingReferenceMutator.SetReferencePVSystem(newBuilding, pOriginalBuilding);
@@ -290,13 +290,13 @@ namespace TalveLio
               theAddInterfaces.theEvents.TriggerError( 42, "general_error_0001", generalException.Source + ": " + generalException.Message + "\r\n"
                                     + generalException.StackTrace);
             }
-            theEnEVReferenceBuildingCalculator.RevertSettings(pOriginalBuilding);
+            theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles(pOriginalBuilding);
             return null;
           }
 
 
           //Performs the whole calculation process for the reference building
-          theEnEVReferenceBuildingCalculator.RevertSettings(pOriginalBuilding);
+          theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles(pOriginalBuilding);
           if ( myNavigator.RunTheFullCalculation( newBuilding, true, true, false, pVersionOfTypeOfCalulation, pWithOverrulingForKfW) < 0)
           {
             return null;
@@ -404,7 +404,7 @@ namespace TalveLio
           }
           try
           {
-            theEnEVReferenceBuildingCalculator.InitializeEnEVCalculation(pOriginalBuilding, pWithOverrulingForKfW);
+            theEnEVReferenceBuildingCalculator.DetermineServicesToConsider(pOriginalBuilding, pWithOverrulingForKfW);
           }
           catch (Exception generalException)
           {
@@ -414,30 +414,30 @@ namespace TalveLio
               theAddInterfaces.theEvents.TriggerError(42, "general_error_0001", generalException.Source + ": " + generalException.Message + "\r\n"
                                     + generalException.StackTrace);
             }
-            theEnEVReferenceBuildingCalculator.RevertSettings(pOriginalBuilding);
+            theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles(pOriginalBuilding);
             return false;
           }
           //Performs the whole calculation process
           if (myNavigator.RunTheFullCalculation(pOriginalBuilding, true, true, false, "GEG20", false) < 0)
           {
-            theEnEVReferenceBuildingCalculator.RevertSettings(pOriginalBuilding);
+            theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles(pOriginalBuilding);
             return false;
           }
 
 
-          theEnEVCalculators.CheckEnvelopeDIN2003(pOriginalBuilding);
+          theEnEVCalculators.CalculateValuesFor19Paragraph14Und15ForExtensionKfWHouses(pOriginalBuilding);
           return true;
         }
 
         private void GetPrimaryEnergyExistAndRef_EnEV(DIN18599Building pOriginalBuilding, DIN18599Building pRefBuilding, string pStrIDOfEnergySourceForElectricity, bool pWithOverrulingForKfW)
         {
           theEnEVCalculators.GetPrimaryEnergyExistAndRef_EnEV( pOriginalBuilding, pRefBuilding, pOriginalBuilding.InputEnEV.bIsExistingBuilding, pOriginalBuilding.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied, pStrIDOfEnergySourceForElectricity, pWithOverrulingForKfW );
-          theEnEVCalculators.CheckDuplicationOfEnergySourceWithOrWithoutPV( pOriginalBuilding, pRefBuilding, pWithOverrulingForKfW);
+          theEnEVCalculators.CalculateValuesFor19Paragraph14And15KfWHouses( pOriginalBuilding, pRefBuilding, pWithOverrulingForKfW);
         }
 
         public ResultsEnEV09MeanUandA GetMaxMeanU(bool pAbove19Degrees, bool pIsExistingBuilding, bool pWithOverrulingByKfW)
         {
-          return theEnEVCalculators.GetMaxMeanU(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW, false);
+          return theEnEVCalculators.GetMeanUValueLimits(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW, false);
         }
 
         public EventHandling GetEventHandling()

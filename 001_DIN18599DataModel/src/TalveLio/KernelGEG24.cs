@@ -30,7 +30,7 @@ namespace TalveLio
         /// <summary>
         /// Used only on the reference building, to point its PV system at the base building's one.
         /// </summary>
-        internal PVInputFromComponentDefaultsImporterGEG24 thePVImporterGEG24;
+        internal BuildingReferenceMutator thePVImporterGEG24;
 
         /// <summary>
         /// initializing constructor
@@ -112,14 +112,14 @@ namespace TalveLio
             theResultsMisc3Calculator_Sham = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculationEnEVGEG20(this);
             // GEG24 certificate output; GetMaxMeanU and the primary-energy results are read
             // through it.
-            OutputProvider = new EnergieCertificateCalculatorGEG24(theAdditionalInterfaces);
-            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new ThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20(theAdditionalInterfaces);
+            OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
+            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new db(theAdditionalInterfaces);
 
             // This constructor creates the GEG24 PV importer.
-            thePVImporterGEG24 = new PVInputFromComponentDefaultsImporterGEG24(theCalculators, theAdditionalInterfaces);
+            thePVImporterGEG24 = new BuildingReferenceMutator(theCalculators, theAdditionalInterfaces);
 
             // Used on the reference building before its full calculation.
-            thePVCalculatorGEG24 = new PVCalculatorGEG24(theCalculators, theAdditionalInterfaces);
+            thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
         }
 
         /// <summary>
@@ -260,7 +260,7 @@ namespace TalveLio
             {
                 // This modifies the base building for the heat-transfer calculation. Every failure
                 // path after it must call ResetBuildingForHTHeatTransferCoefficientCalculation.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForExtensionOfBuilding(pOriginalBuilding, overruleSims);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.DetermineServicesToConsider(pOriginalBuilding, overruleSims);
             }
             catch (System.Exception ex)
             {
@@ -272,7 +272,7 @@ namespace TalveLio
                     }
                 }
                 // Undoes the envelope changes on the base building before returning.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
@@ -281,7 +281,7 @@ namespace TalveLio
             //
             if (theP1NavigatorCalulationControl.RunTheFullCalculation(pOriginalBuilding, true, true, false, pNavigatorName, overruleSims) < 0)
             {
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
@@ -308,7 +308,7 @@ namespace TalveLio
                 {
                     theAdditionalInterfaces.theEvents.TriggerError(0X2a, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten");
                 }
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 
                 return null;
             }
@@ -335,7 +335,7 @@ namespace TalveLio
             {
                 // Derives the reference envelope from the base building. It has to run before the
                 // reference building is prepared.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForReferenceBuilding(pOriginalBuilding, referenceBuilding, overruleSims);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.PrepareReferenceZones(pOriginalBuilding, referenceBuilding, overruleSims);
 
                 //
                 // Prepare the reference building 
@@ -344,7 +344,7 @@ namespace TalveLio
 
                 // Runs after PrepareCalculationBuilding on the reference. The zone HVAC
                 // configuration is generated from its result.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CreateReferenceBuilding(referenceBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.AdjustConditioningOfZones(referenceBuilding);
 
                 //
                 // Generate zonal hvac configuration
@@ -358,7 +358,7 @@ namespace TalveLio
 
                 // Heat capacity is computed both before and after the consistency checks. Keep the
                 // second call at line 307 so the checked state is the one used.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalcNewHeatCapacityForReferenceBuilding(pOriginalBuilding, referenceBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.MarkExtensionZones(pOriginalBuilding, referenceBuilding);
 
                 //
                 // do the consistency checks
@@ -370,11 +370,11 @@ namespace TalveLio
                 //
                 theCalculators.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(referenceBuilding);
 
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalcNewHeatCapacityForReferenceBuilding(pOriginalBuilding, referenceBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.MarkExtensionZones(pOriginalBuilding, referenceBuilding);
 
                 // Extension heat transfer for the reference uses the base building's values. This
                 // is why the base is reset only after this block.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForExtensionOfReferenceBuilding(pOriginalBuilding, referenceBuilding, overruleSims);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.PrepareReferenceBuilding(pOriginalBuilding, referenceBuilding, overruleSims);
 
                 //
                 // Back calculate the net energy demand for DHW
@@ -382,7 +382,7 @@ namespace TalveLio
                 theCalculators.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(referenceBuilding);
 
                 // Only non-residential zones feed nominal air flows into the plant units.
-                foreach (var aZone in referenceBuilding.Zones.Values)
+                foreach (P0Zone aZone in referenceBuilding.Zones.Values)
                 {
                     if (aZone.ResultsParameterZone.bIsNonResidentialZone)
                     {
@@ -394,7 +394,7 @@ namespace TalveLio
                 //
                 // Perform some rekalculations on input after clone, e.g. mech cooling, humidifiation
                 //
-                theReferenceBuildingCreatorGEG20.ReCalcOtherSettingsAfterCloneGEG20(referenceBuilding);
+                theReferenceBuildingCreatorGEG20.Apply(referenceBuilding);
 
                 //
                 // add PV considerations to refbuilding
@@ -423,13 +423,13 @@ namespace TalveLio
                     }
                 }
                 // The reference is dropped on failure, so only the base needs resetting.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
             // The base building is reset once the reference is derived. The reference calculation
             // therefore does not see the temporary envelope state.
-            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 
             //
             // Repeat calculation for reference building and PV
@@ -482,7 +482,7 @@ namespace TalveLio
                 return;
             }
 
-            foreach(var aESSum in pOriginalBuilding.FinalEnergy.FinalEnergyByEnergySource.Values)
+            foreach(P1FinalEnergyValues aESSum in pOriginalBuilding.FinalEnergy.FinalEnergyByEnergySource.Values)
             {
                 if (aESSum.enCategoryOfEnergySource == P1Enums.CategoryEnergySource.Gas ||
                     aESSum.enCategoryOfEnergySource == P1Enums.CategoryEnergySource.Biogas)
@@ -569,7 +569,7 @@ namespace TalveLio
             try
             {
                 // Every failure after this call must reset the base building's envelope state.
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForExtensionOfBuilding(pOriginalBuilding, pWithOverrulingForKfW);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.DetermineServicesToConsider(pOriginalBuilding, pWithOverrulingForKfW);
                 
             }
             catch (System.Exception ex)
@@ -581,7 +581,7 @@ namespace TalveLio
                         theAdditionalInterfaces.theEvents.TriggerError(0X2a, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace);
                     }
                 }
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return false;
             }
 
@@ -591,12 +591,12 @@ namespace TalveLio
             //
             if (theP1NavigatorCalulationControl.RunTheFullCalculation(pOriginalBuilding, true, true, false, "GEG20", false) < 0)
             {
-                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+                theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return false;
             }
 
             // Transfer
-            OutputProvider.GetMaxMeanU(pOriginalBuilding);
+            OutputProvider.CalculateValuesFor19Paragraph14Und15ForExtensionKfWHouses(pOriginalBuilding);
 
             return true;
         }
@@ -608,7 +608,7 @@ namespace TalveLio
         private void GetPrimaryEnergyExistAndRef_EnEV(DIN18599Building pExistBuilding, DIN18599Building pRefBuilding, string pEnergySourceIDForElectricalEnergy, bool overruleSimsGEG2020)
         {
             OutputProvider.GetPrimaryEnergyExistAndRef_EnEV(pExistBuilding, pRefBuilding, pExistBuilding.InputEnEV.bIsExistingBuilding, pExistBuilding.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied, pEnergySourceIDForElectricalEnergy, overruleSimsGEG2020);
-            OutputProvider.GetHTCResultsGEG20(pExistBuilding, pRefBuilding, overruleSimsGEG2020);
+            OutputProvider.CalculateValuesFor19Paragraph14And15KfWHouses(pExistBuilding, pRefBuilding, overruleSimsGEG2020);
         }
 
 
@@ -619,7 +619,7 @@ namespace TalveLio
         public ResultsEnEV09MeanUandA GetMaxMeanU(bool pAbove19Degrees, bool pIsExistingBuilding, bool pWithOverrulingByKfW)
         {
             // The fourth argument is always false for callers of this interface.
-            return OutputProvider.GetMaxMeanU(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW, false);
+            return OutputProvider.GetMeanUValueLimits(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW, false);
         }
         #endregion ICCInterfaceForGEG20
 

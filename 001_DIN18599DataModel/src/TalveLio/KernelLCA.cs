@@ -82,10 +82,10 @@ namespace TalveLio
 			
 			// The LCA renewable-energy calculator is created, but CalculateForQNG does not invoke
 			// it.
-			theResultsMisc3Calculator_Sham = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculationLCA(this);
-			OutputProvider = new EnergieCertificateCalculatorGEG24(theAdditionalInterfaces);
-			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new ThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20(theAdditionalInterfaces);
-			thePVCalculatorGEG24 = new PVCalculatorGEG24(theCalculators, theAdditionalInterfaces);
+			theResultsMisc3Calculator_Sham = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculationEnEVGEG20(this);
+			OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
+			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new db(theAdditionalInterfaces);
+			thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
 			
 			thePVImporterLCA = new PVInputFromComponentDefaultsImporterLCA(theCalculators, theAdditionalInterfaces);
 			
@@ -185,7 +185,7 @@ namespace TalveLio
 			
 			try
 			{
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForExtensionOfBuilding(pOriginalBuilding, overruleSims);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.DetermineServicesToConsider(pOriginalBuilding, overruleSims);
 			}
 			catch (System.Exception ex)
 			{
@@ -196,7 +196,7 @@ namespace TalveLio
 						theAdditionalInterfaces.theEvents.TriggerError(0X2a, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace);
 					}
 				}
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 				return null;
 			}
 			
@@ -215,7 +215,7 @@ namespace TalveLio
 			theLCACalculatorGEG24.CalculateMaterialsList(pOriginalBuilding, pOriginalBuilding.EnergyResultsLCA.theResultsBuildingAsIs);
 			if (theP1NavigatorCalulationControl.RunTheFullCalculation(pOriginalBuilding, true, true, false, pNavigatorName, overruleSims) < 0)
 			{
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 				return null;
 			}
 			
@@ -231,7 +231,7 @@ namespace TalveLio
 				{
 					theAdditionalInterfaces.theEvents.TriggerError(0X2a, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten");
 				}
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 				
 				return null;
 			}
@@ -254,14 +254,14 @@ namespace TalveLio
 			//
 			try
 			{
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForReferenceBuilding(pOriginalBuilding, theReferenceBuilding, overruleSims);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.PrepareReferenceZones(pOriginalBuilding, theReferenceBuilding, overruleSims);
 				
 				//
 				// Prepare the reference building 
 				//
 				theCalculators.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(theReferenceBuilding, 10);
 				
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CreateReferenceBuilding(theReferenceBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.AdjustConditioningOfZones(theReferenceBuilding);
 				
 				//
 				// Generate zonal hvac configuration
@@ -273,7 +273,7 @@ namespace TalveLio
 				//
 				theCalculators.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(theReferenceBuilding);
 				
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalcNewHeatCapacityForReferenceBuilding(pOriginalBuilding, theReferenceBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.MarkExtensionZones(pOriginalBuilding, theReferenceBuilding);
 				
 				//
 				// do the consistency checks
@@ -285,16 +285,16 @@ namespace TalveLio
 				//
 				theCalculators.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(theReferenceBuilding);
 				
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalcNewHeatCapacityForReferenceBuilding(pOriginalBuilding, theReferenceBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.MarkExtensionZones(pOriginalBuilding, theReferenceBuilding);
 				
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.CalculateHeatTransferCoefficientForExtensionOfReferenceBuilding(pOriginalBuilding, theReferenceBuilding, overruleSims);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.PrepareReferenceBuilding(pOriginalBuilding, theReferenceBuilding, overruleSims);
 				
 				//
 				// Back calculate the net energy demand for DHW
 				//
 				theCalculators.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(theReferenceBuilding);
 				
-				foreach(var aZone in theReferenceBuilding.Zones.Values)
+				foreach(P0Zone aZone in theReferenceBuilding.Zones.Values)
 				{
 					if (aZone.ResultsParameterZone.bIsNonResidentialZone)
 					{
@@ -306,7 +306,7 @@ namespace TalveLio
 				//
 				// Perform some rekalculations on input after clone, e.g. mech cooling, humidifiation
 				//
-				theReferenceBuildingCreatorGEG20.ReCalcOtherSettingsAfterCloneGEG20(theReferenceBuilding);
+				theReferenceBuildingCreatorGEG20.Apply(theReferenceBuilding);
 				
 				//
 				// add PV considerations to refbuilding
@@ -332,13 +332,13 @@ namespace TalveLio
 						theAdditionalInterfaces.theEvents.TriggerError(0X2a, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace);
 					}
 				}
-				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+				theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 				return null;
 			}
 			
 			// The base is reset before the reference LCA input is computed, so any base values it
 			// reads are the restored ones.
-			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.ResetBuildingForHTHeatTransferCoefficientCalculation(pOriginalBuilding);
+			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
 			
 			// The reference gets its own result object rather than the cloned one.
 			theReferenceBuilding.EnergyResultsLCA = new DIN18599DataModel.LCA.ResultsLCABuilding();

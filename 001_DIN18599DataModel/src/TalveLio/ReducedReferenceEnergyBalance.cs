@@ -27,13 +27,13 @@ namespace TalveLio
                 {
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        this.f(pOriginalBuilding, false, pOriginalBuilding.ResultsGEG20, pOriginalBuilding.ResultsGEG20.Q_p_exist, pOriginalBuilding.ResultsGEG20.NonResidential, pOriginalBuilding.ResultsGEG20.NonResidential.Q_p_exist, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, bIsSimplifiedCalculation, pWithOverrulingByKfW);
-                        this.g(pOriginalBuilding, zone, pOriginalBuilding.ResultsGEG20.NonResidential);
+                        this.CalculatePrimaryEnergy(pOriginalBuilding, false, pOriginalBuilding.ResultsGEG20, pOriginalBuilding.ResultsGEG20.Q_p_exist, pOriginalBuilding.ResultsGEG20.NonResidential, pOriginalBuilding.ResultsGEG20.NonResidential.Q_p_exist, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, bIsSimplifiedCalculation, pWithOverrulingByKfW);
+                        this.fillResultsForFinalEnergyAndCo2_OriginalBuilding(pOriginalBuilding, zone, pOriginalBuilding.ResultsGEG20.NonResidential);
                     }
                     else
                     {
-                        this.k(pOriginalBuilding, false, pOriginalBuilding.ResultsGEG20, pOriginalBuilding.ResultsGEG20.Q_p_exist, pOriginalBuilding.ResultsGEG20.Residential, pOriginalBuilding.ResultsGEG20.Residential.Q_p_exist, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, pWithOverrulingByKfW);
-                        this.l(pOriginalBuilding, zone, pOriginalBuilding.ResultsGEG20.Residential);
+                        this.CalculatePrimaryEnergy_Residential(pOriginalBuilding, false, pOriginalBuilding.ResultsGEG20, pOriginalBuilding.ResultsGEG20.Q_p_exist, pOriginalBuilding.ResultsGEG20.Residential, pOriginalBuilding.ResultsGEG20.Residential.Q_p_exist, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, pWithOverrulingByKfW);
+                        this.fillResultsForFinalEnergyAndCo2_Residential_OriginalBuilding(pOriginalBuilding, zone, pOriginalBuilding.ResultsGEG20.Residential);
                     }
                 }
             }
@@ -46,15 +46,15 @@ namespace TalveLio
                 {
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        this.f(pReferenceBuilding, true, pReferenceBuilding.ResultsGEG20, pReferenceBuilding.ResultsGEG20.Q_p_max, pReferenceBuilding.ResultsGEG20.NonResidential, pReferenceBuilding.ResultsGEG20.NonResidential.Q_p_max, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, bIsSimplifiedCalculation, pWithOverrulingByKfW);
-                        this.h(pReferenceBuilding, zone, pReferenceBuilding.ResultsGEG20.NonResidential);
+                        this.CalculatePrimaryEnergy(pReferenceBuilding, true, pReferenceBuilding.ResultsGEG20, pReferenceBuilding.ResultsGEG20.Q_p_max, pReferenceBuilding.ResultsGEG20.NonResidential, pReferenceBuilding.ResultsGEG20.NonResidential.Q_p_max, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, bIsSimplifiedCalculation, pWithOverrulingByKfW);
+                        this.fillResultsForFinalEnergyAndCo2_ReferenceBuilding(pReferenceBuilding, zone, pReferenceBuilding.ResultsGEG20.NonResidential);
                     }
                     else
                     {
-                        this.k(pReferenceBuilding, true, pReferenceBuilding.ResultsGEG20, pReferenceBuilding.ResultsGEG20.Q_p_max, pReferenceBuilding.ResultsGEG20.Residential, pReferenceBuilding.ResultsGEG20.Residential.Q_p_max, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, pWithOverrulingByKfW);
+                        this.CalculatePrimaryEnergy_Residential(pReferenceBuilding, true, pReferenceBuilding.ResultsGEG20, pReferenceBuilding.ResultsGEG20.Q_p_max, pReferenceBuilding.ResultsGEG20.Residential, pReferenceBuilding.ResultsGEG20.Residential.Q_p_max, zone, zone.PrimaryEnergyNonRenewable, zone.ResultsEnEV13, pForExistingBuilding, pWithOverrulingByKfW);
                         // Residential reference zones write their results into the original
                         // building's residential results.
-                        this.m(pReferenceBuilding, zone, pOriginalBuilding.ResultsGEG20.Residential);
+                        this.fillResultsForFinalEnergyAndCo2_Residential_ReferenceBuilding(pReferenceBuilding, zone, pOriginalBuilding.ResultsGEG20.Residential);
                     }
                 }
             }
@@ -63,7 +63,7 @@ namespace TalveLio
             pReferenceBuilding.ResultsGEG20.Residential.Q_p_max.AddUp();
             pOriginalBuilding.ResultsGEG20.Residential.PVResults.bUseDetailedMethod = true;
             pOriginalBuilding.ResultsGEG20.NonResidential.PVResults.bUseDetailedMethod = true;
-            this.a(pOriginalBuilding);
+            this.CalculateQuartierParagraph45(pOriginalBuilding);
             // The overall primary energy value is taken from the residential total only.
             pOriginalBuilding.ResultsGEG20.fQ_p_exist = pOriginalBuilding.ResultsGEG20.Residential.Q_p_exist.fValue;
             // Overall CO2 is first set to the residential value and then increased by the
@@ -78,7 +78,7 @@ namespace TalveLio
             pOriginalBuilding.ResultsGEG20.fCO2_exist += pOriginalBuilding.ResultsGEG20.NonResidential.fCO2_exist;
             pReferenceBuilding.ResultsGEG20.NonResidential.fCO2_max += pReferenceBuilding.ResultsGEG20.NonResidential.CO2_Reference.fValue;
             pReferenceBuilding.ResultsGEG20.fCO2_max += pReferenceBuilding.ResultsGEG20.NonResidential.fCO2_max;
-            this.p(pOriginalBuilding.ResultsGEG20, pReferenceBuilding.ResultsGEG20, pOriginalBuilding.ResultsGEG20.Residential, pReferenceBuilding.ResultsGEG20.Residential, pOriginalBuilding.ResultsGEG20.NonResidential, pReferenceBuilding.ResultsGEG20.NonResidential);
+            this.CopyResultsGEG20(pOriginalBuilding.ResultsGEG20, pReferenceBuilding.ResultsGEG20, pOriginalBuilding.ResultsGEG20.Residential, pReferenceBuilding.ResultsGEG20.Residential, pOriginalBuilding.ResultsGEG20.NonResidential, pReferenceBuilding.ResultsGEG20.NonResidential);
         }
 
         private protected override float GetReductionFactorForNotionalBuilding()

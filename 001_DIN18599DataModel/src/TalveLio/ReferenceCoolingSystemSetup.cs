@@ -131,7 +131,7 @@ namespace TalveLio
             {
                 if (zone.ResultsParameterZone.bIsNonResidentialZone)
                 {
-                    if ((zone.enumConditioningByStaticSystems == ConditioningByStaticSystems.SimplifiedOnlyCooling) || (zone.enumConditioningByStaticSystems == ConditioningByStaticSystems.CoolingAndHeating))
+                    if ((zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Cooled) || (zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.HeatedAndCooled))
                     {
                         this.needsColdGeneration = true;
                         this.needsColdWaterCircuit = true;
@@ -264,7 +264,7 @@ namespace TalveLio
                 this.SetColdWaterEmissionParameters(coldWaterEmission);
                 foreach (P0Zone zone in building.Zones.Values)
                 {
-                    if (zone.ResultsParameterZone.bIsNonResidentialZone && ((zone.enumConditioningByStaticSystems == ConditioningByStaticSystems.SimplifiedOnlyCooling) || (zone.enumConditioningByStaticSystems == ConditioningByStaticSystems.CoolingAndHeating)))
+                    if (zone.ResultsParameterZone.bIsNonResidentialZone && ((zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Cooled) || (zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.HeatedAndCooled)))
                     {
                         P7EmissionComponent emissionComponent = coldWaterCircuit.NewEmission("GEG_ColdWaterCircuit_Emission " + zone.strObjectID, "GEG Referenzanlage - Kaltwasserkreis Übergabe Zone " + zone.strName);
                         this.SetEmissionComponentParameters(emissionComponent, coldWaterCircuit.enCircuitType);
@@ -301,7 +301,7 @@ namespace TalveLio
 
         internal void SetColdGenerationUnitParameters(P7ColdGenerationUnit coldUnit)
         {
-            coldUnit.enumCoolingSystem = CoolingSystem.WaterBased;
+            coldUnit.enumCoolingSystem = CoolingSystem.ColdWater;
             // Temperatures are chosen by id: only the high-temperature id gets 14/18 °C, every
             // other id gets 6/12 °C.
             if (coldUnit.strObjectID == this.idColdUnitHighTemperature)
@@ -318,11 +318,11 @@ namespace TalveLio
 
         internal void SetColdGeneratorParameters(P7ColdGenerator generatorType)
         {
-            generatorType.enumChiller = Chiller.WaterCooled;
-            generatorType.enumRefrigerantMedium = RefrigerantMedium.R134a;
-            generatorType.enumCompressor = Compressorr.Reciprocating;
-            generatorType.enumControlReciprocatingCompressor = ControlReciprocatingCompressor.Status;
-            generatorType.enumCompressionChiller = CompressionChiller.ManyStages;
+            generatorType.enumChiller = (short)Chiller.CompressionChiller;
+            generatorType.enumRefrigerantMedium = (short)ChillerRefrigerantMedium.R134a;
+            generatorType.enumCompressor = (short)ChillerCompressor.ReciprocatingScrollCompressor;
+            generatorType.enumControlReciprocatingCompressor = (short)ChillerCompressorControlAirCooled.MultistageOperation;
+            generatorType.enumCompressionChiller = (short)ChillerCompression.AirCooled;
             generatorType.sGeneratorAge = 0x7cb;
         }
 
@@ -335,9 +335,9 @@ namespace TalveLio
         {
             acUnit.bIntegratedFluidCirculationSystem = false;
             acUnit.btheta_h_ac_Standard = true;
-            if (acUnit.enumTypeHeatRecovery == TypeHeatRecovery.None)
+            if (acUnit.enumTypeHeatRecovery == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange)
             {
-                acUnit.enumTypeHeatRecovery = TypeHeatRecovery.CounterCurrent;
+                acUnit.enumTypeHeatRecovery = (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.Recovery_NoTransfer;
             }
             acUnit.fHeatRecoveryRate = 0.6f;
             if ((acUnit.P3ResultsForUnit.enAirConditioning == P2Enums.AirConditioning.ACTemperaturControlledWithHeatingFunction) || (acUnit.P3ResultsForUnit.enAirConditioning == P2Enums.AirConditioning.ACTemperaturControlledWithHeatingAndCoolingFunction))
@@ -400,7 +400,7 @@ namespace TalveLio
 
         internal void SetColdWaterEmissionParameters(P7ColdWaterEmission coldWaterEmission)
         {
-            coldWaterEmission.enumEmissionType = EmissionType.Ceiling;
+            coldWaterEmission.enumEmissionType = (short)EmissionType.Coldwater16_18_Ceiling;
         }
 
         internal void SetAirEmissionParameters(P7AirEmission airEmission)
@@ -428,14 +428,14 @@ namespace TalveLio
 
         internal void SetColdWaterForACDistributionParameters(P7ColdWaterForACDistribution distribution)
         {
-            distribution.enumPipePlacement = PipePlacement.InnerWall;
+            distribution.enumPipePlacement = (short)DistributionPipePlacement.InsideBuilding;
         }
 
         internal void SetPumpParameters(P7CircuitPump pumpType, P7CircuitPumpComponent pump, P0Enums.CircuitType circuitType)
         {
             pump.bHydraulicBalance = true;
             pump.bHydraulicDecoupling = true;
-            pump.enumOperationModePumps = OperationModePumps.MaintainingMultiplePumps;
+            pump.enumOperationModePumps = 2; // Drehzahl-Anpassung, as the P7 calculator reads it for the reference
             // Secondary chilled-water pumps are controlled with a 0.1 volume-flow ratio and 20
             // design value; primary and AC-circuit pumps are uncontrolled with 0.3 and 30. Other
             // circuit types get only the common settings above.

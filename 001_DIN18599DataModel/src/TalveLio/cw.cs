@@ -304,7 +304,7 @@ namespace TalveLio
 
                 foreach (P1FinalEnergyValues aktFinalEnergyValue in pOriginalBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
-                    if (aktFinalEnergyValue.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                    if (aktFinalEnergyValue.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                     {
                         fOtherHeatings += aktFinalEnergyValue.Q_f.Heating.fValue;
                         if (aktFinalEnergyValue.enCategoryOfEnergySource == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
@@ -371,7 +371,7 @@ namespace TalveLio
                     // credit methods, so the same set of sources is reduced here as is counted
                     // there.
                     if (aktSrc != null &&
-                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat &&
+                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.In &&
                         aktSrc.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                     {
                         finalEnergiesNonResidential.Add(aktEnergy);
@@ -386,7 +386,7 @@ namespace TalveLio
                 {
                     aktSrc = pInputBuilding.GetEnergySource(aktEnergy.strEnergySourceID);
                     if (aktSrc != null &&
-                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat &&
+                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.In &&
                         aktSrc.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                     {
                         co2EnergiesNonResidential.Add(aktEnergy);
@@ -414,7 +414,7 @@ namespace TalveLio
                 {
                     aktSrc = pInputBuilding.GetEnergySource(aktEnergy.strEnergySourceID);
                     if (aktSrc != null &&
-                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat &&
+                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.In &&
                         aktSrc.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                     {
                         finalEnergiesResidential.Add(aktEnergy);
@@ -429,7 +429,7 @@ namespace TalveLio
                 {
                     aktSrc = pInputBuilding.GetEnergySource(aktEnergy.strEnergySourceID);
                     if (aktSrc != null &&
-                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat &&
+                        aktSrc.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.In &&
                         aktSrc.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                     {
                         co2EnergiesResidential.Add(aktEnergy);
@@ -693,7 +693,7 @@ namespace TalveLio
                 // Building types not listed keep whatever fH_T_max they already had.
                 switch (pInputBuilding.InputEnEV.enumResidentialBuildingType)
                 {
-                    case (short)DIN18599Enumerations.P0ZoneDataNavigator.ResidentialBuildingType.SingleFamilyHouse:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.DetachedHouse:
 
                         if (pInputBuilding.ResultsGEG20.Residential.fA_N > 350)
                         {
@@ -705,17 +705,17 @@ namespace TalveLio
 
 
                         break;
-                    case (short)DIN18599Enumerations.P0ZoneDataNavigator.ResidentialBuildingType.MultiFamilyHouse:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.SemiDetachedHouse:
 
                         pInputBuilding.ResultsGEG20.Residential.fH_T_max = 0.45f * fEnEV2016IteratedMax;
 
                         break;
-                    case (short)DIN18599Enumerations.P0ZoneDataNavigator.ResidentialBuildingType.SheltergroupOrLargeHouseholdHome:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.OtherResidentialBuildings:
 
                         pInputBuilding.ResultsGEG20.Residential.fH_T_max = 0.65f * fEnEV2016IteratedMax;
 
                         break;
-                    case (short)DIN18599Enumerations.P0ZoneDataNavigator.ResidentialBuildingType.AnnexgroupOrSheltergroup:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.Extension:
 
                         pInputBuilding.ResultsGEG20.Residential.fH_T_max = 0.65f * fEnEV2016IteratedMax;
 
@@ -894,9 +894,9 @@ namespace TalveLio
                         case DIN18599Enumerations.P2Enums.AdjacentTo.ZoneUnconditionedZone:
                             switch (ce.Fx.enumConstructionElementType)
                             {
-                                case (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementType.CeilingOrRoofOrStockfloorceiling:
-                                case (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementType.WallUnderground:
-                                case (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementType.WallTowardsAdjacentBuilding:
+                                case (short)DIN18599Enumerations.P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic:
+                                case (short)DIN18599Enumerations.P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite:
+                                case (short)DIN18599Enumerations.P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
                                     fFactor = 1;
                                     break;
                                    
@@ -962,14 +962,14 @@ namespace TalveLio
                     resultsInformationItem.fFx_Umax_A = fUMax * fArea * fFactor;
                     // Zero patches and transparent doors in bearing walls keep their report line
                     // but contribute no area or U × A.
-                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.ZeroPatch)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     {
                         fArea = 0;
                         fAUValueMultInTheCurrentZone = 0;
                         resultsInformationItem.fU_A = 0;
                     }
 
-                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.BearingWallTransparentDoor)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fArea = 0;
                         fAUValueMultInTheCurrentZone = 0;
@@ -980,12 +980,12 @@ namespace TalveLio
                     // rooflight group.
                     if (pWithOverrulingByKfW == true)
                     {
-                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.OpaqueDoor &&
+                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.ExternalDoor &&
                             ce.bConsiderExternalDoorsOrGateAsRoofLightForBEG == true)
                         {
                             bIsRooflight = true;
                         }
-                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.IndustryOrGarageGate  &&
+                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU  &&
                             ce.bConsiderExternalDoorsOrGateAsRoofLightForBEG == true)
                         {
                             bIsRooflight = true;
@@ -1073,8 +1073,8 @@ namespace TalveLio
 
                         switch (fs.enumEnEV09FenestrationSystemType)
                         {
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.CurtainWallAllOthers:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.CurtainWallOpenable:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
 
                                 uMeanValues.CurtainWalls.fSumA += fArea;
                                 uMeanValues.CurtainWalls.fSumUmultA += fAUValueMultInTheCurrentZone;
@@ -1092,9 +1092,9 @@ namespace TalveLio
                                 uMeanValuesBuiildingCummulated.CurtainWalls.ElementsConsideredInThisGroup.Add(resultsInformationItem);
 
                                 break;
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.RooflightAllOrientations:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.RooflightNorth60To90DegreeInclination:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.RooflightOpenable0To60DegreeInclination:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.GlassRoof:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightBand:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightDome:
 
                                 uMeanValues.Rooflights.fSumA += fArea;
                                 uMeanValues.Rooflights.fSumUmultA += fAUValueMultInTheCurrentZone;
@@ -1112,10 +1112,10 @@ namespace TalveLio
                                 uMeanValuesBuiildingCummulated.Rooflights.ElementsConsideredInThisGroup.Add(resultsInformationItem);
 
                                 break;
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.TransparentBuildingComponentAllOrientations:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.TransparentBuildingComponentNorth60To90DegreeInclination:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.TransparentBuildingComponentOpenable0To60DegreeInclination:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.TransparentDoorOrGate:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
 
 
                                 uMeanValues.TransparentFenestrationSystems.fSumA += fArea;
@@ -1135,8 +1135,8 @@ namespace TalveLio
 
                                 break;
                             // These fenestration types are not counted in any group.
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.NonEffectiveValueOrNoSolarGTransparency:
-                            case (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.ZeroPatch:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined:
 
                                 break;
                         }
@@ -1455,8 +1455,8 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarDataHeatingBuildngLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.ZeroPatch ||
-                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.BearingWallTransparentDoor)
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         // With the DIN 13370 option the net H_T of the element is used as given,
                         // without the adjustment factor.
@@ -1475,8 +1475,8 @@ namespace TalveLio
                         tmpFsParameter = fs.ResultsParameter;
                         tmpFsTransAndSolarDataHeatingBuildingLevel = fs.GetResultsForFs(inputZone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.ZeroPatch &&
-                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.NonEffectiveValueOrNoSolarGTransparency)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
+                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             // Windows use the adjustment factor of the parent element.
                             fH_T_WithoutModifier += fFactor * tmpFsParameter.fU * fs.fA;
@@ -1530,8 +1530,8 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.ZeroPatch ||
-                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.BearingWallTransparentDoor)
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fH_T_WithoutModifier += tmpCeTransAndSolarHeatingBuildingLevel.Heating.fH_T_D;
                         fH_T_WithoutModifier += fFactor * tmpCeTransAndSolarHeatingBuildingLevel.Heating.fH_T_iu;
@@ -1547,8 +1547,8 @@ namespace TalveLio
                         tmpFsParameter = fs.ResultsParameter;
                         tmpFsTransAndSolarHeatingBuildingLevel = fs.GetResultsForFs(pAktZone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.ZeroPatch &&
-                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.NonEffectiveValueOrNoSolarGTransparency)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
+                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fH_T_WithoutModifier += tmpFsTransAndSolarHeatingBuildingLevel.Heating.fH_T_D;
                             fH_T_WithoutModifier += fFactor * tmpFsTransAndSolarHeatingBuildingLevel.Heating.fH_T_iu;
@@ -1597,14 +1597,14 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarDataHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.ZeroPatch ||
-                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.BearingWallTransparentDoor)
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fU = tmpCeParameter.fU;
                         fU_Ref = tmpCeParameter.fU_Ref;
                         // Opaque elements of type "other" have no reference value here, so the
                         // real U-value is used for both.
-                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.OpaqueOther)
+                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                         {
                             fU_Ref = tmpCeParameter.fU;
                         }
@@ -1627,11 +1627,11 @@ namespace TalveLio
                     {
                         tmpFsParameter = fs.ResultsParameter;
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.ZeroPatch &&
-                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.NonEffectiveValueOrNoSolarGTransparency)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
+                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fU = tmpFsParameter.fU;
-                            if (fs.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.TransparentOther)
+                            if (fs.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                                 fU_Ref = tmpFsParameter.fU;
                             else
                                 fU_Ref = tmpFsParameter.fU_Ref;
@@ -1681,17 +1681,17 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarDataHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.ZeroPatch ||
-                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.BearingWallTransparentDoor)
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         usedFRefForCES = tmpCeParameter.fU_Ref;
-                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.OpaqueOther)
+                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                         {
                             usedFRefForCES = tmpCeParameter.fU;
                         }
                         // Special opaque elements use the reference value only with KfW
                         // overruling; otherwise they keep the real U-value.
-                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.OpaqueSpecial)
+                        if (ce.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                         {
                             if (pWithOverrulingByKfW == true)
                                 usedFRefForCES = tmpCeParameter.fU_Ref;
@@ -1715,10 +1715,10 @@ namespace TalveLio
                     {
                         tmpFsParameter = fs.ResultsParameter;
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.ZeroPatch &&
-                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.NonEffectiveValueOrNoSolarGTransparency)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
+                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
-                            if (fs.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.TransparentOther)
+                            if (fs.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                                 usedFRefForFSs = tmpFsParameter.fU;
                             else
                                 usedFRefForFSs = tmpFsParameter.fU_Ref;
@@ -1766,8 +1766,8 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.ZeroPatch ||
-                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.P0ConstructionElDataNavigator.ConstructionElementTypeEnEV09.BearingWallTransparentDoor)
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                        ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fH_T_Ref += tmpCeTransAndSolarHeatingBuildingLevel.Heating.fH_T_D;
                         fH_T_Ref += fFactor * tmpCeTransAndSolarHeatingBuildingLevel.Heating.fH_T_iu;
@@ -1779,8 +1779,8 @@ namespace TalveLio
                     {
                         tmpFsTransAndSolarHeatingBuildingLevel = fs.GetResultsForFs(pAktZone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.ZeroPatch &&
-                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.P0FenSystemDataNavigator.FenestrationSystemTypeEnergy.NonEffectiveValueOrNoSolarGTransparency)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
+                            fs.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fH_T_Ref += tmpFsTransAndSolarHeatingBuildingLevel.Heating.fH_T_D;
                             fH_T_Ref += fFactor * tmpFsTransAndSolarHeatingBuildingLevel.Heating.fH_T_iu;
@@ -1869,7 +1869,7 @@ namespace TalveLio
                 // count as electrical demand. GetEnergySource is dereferenced without a null
                 // check, so every source ID in htQfByEnergySource must resolve.
                 if (pInputBuilding.GetEnergySource(aktValue.strEnergySourceID).enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical &&
-                    (short)pInputBuilding.GetEnergySource(aktValue.strEnergySourceID).enTypeOfEnergySource == (short)DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                    (short)pInputBuilding.GetEnergySource(aktValue.strEnergySourceID).enTypeOfEnergySource == (short)DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     ResultParagraph45.fQ_e_AT += aktValue.fValue;
                     TotalGasElectricSchemeHeaterNeedForDWHaufRezent += aktValue.Heating.fValue;
@@ -1975,7 +1975,7 @@ namespace TalveLio
             foreach (DIN18599DataModel.EnEV.ResultsEnEVEnergySummaryFinalEnergy aktValue in ResultsForNonResidential.htFinalEnergyByEnergySource_Exist.Values)
             {
                 if (pInputBuilding.GetEnergySource(aktValue.strEnergySourceID).enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical &&
-                    (short)pInputBuilding.GetEnergySource(aktValue.strEnergySourceID).enTypeOfEnergySource == (short)DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                    (short)pInputBuilding.GetEnergySource(aktValue.strEnergySourceID).enTypeOfEnergySource == (short)DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     ResultParagraph45.fQ_e_AT += aktValue.fValue;
                 }
@@ -2794,7 +2794,7 @@ namespace TalveLio
 
                 foreach (P1EnergySummary aktEnergySource in pZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
-                    if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                    if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                         continue;
 
                     // Final energy is converted from the gross to the net calorific value by
@@ -2919,7 +2919,7 @@ namespace TalveLio
 
                 foreach (P1EnergySummary aktEnergySource in pZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
-                    if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                    if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                         continue;
 
                     if (pZone.FinalEnergyHs.bShowFinalEnergyBasedOnLowerCalorficValue == false && aktEnergySource.ff_HS_HI > 0.01f)
@@ -3179,7 +3179,7 @@ namespace TalveLio
 
             foreach (P1EnergySummary aktEnergySource in pZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                     continue;
 
                 if (pZone.FinalEnergyHs.bShowFinalEnergyBasedOnLowerCalorficValue == false && aktEnergySource.ff_HS_HI > 0.01f)
@@ -3262,7 +3262,7 @@ namespace TalveLio
 
             foreach (P1EnergySummary aktEnergySource in pZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.DistrictHeat)
+                if (aktEnergySource.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                     continue;
 
                 if (pZone.FinalEnergyHs.bShowFinalEnergyBasedOnLowerCalorficValue == false && aktEnergySource.ff_HS_HI > 0.01f)

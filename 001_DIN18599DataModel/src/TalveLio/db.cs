@@ -150,7 +150,7 @@ namespace TalveLio
                     {
                         // This branch sets the flag but does not break, so the loop keeps going.
                         // That is harmless, because later entries can only set it to true again.
-                        if (tmpDHWDemand.enumBasedOn == DIN18599Enumerations.P10Enums.BasedOn.DIRECT_AT_POSITION) // the DHW-demand at the DHW-Outlet must be taken into account!
+                        if (tmpDHWDemand.enumBasedOn == (short)DIN18599Enumerations.P10Enums.DHWDemandBasedOn.Area) // the DHW-demand at the DHW-Outlet must be taken into account!
                         {
                             zone.ResultsEnEV13.bConsiderDHW = true;
                             building.ResultsGEG20.bConsiderDHW = true;
@@ -245,11 +245,11 @@ namespace TalveLio
                         // DHW checks.
                         switch (building.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
                         {
-                            case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b3_AgricultureAndBuildings:
-                            case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b4_Institutions:
-                            case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b5_Hotels:
-                            case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b8_WorkshopsFinePrecision:
-                            case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b13_GymsTheatersAndLectureHalls:
+                            case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant:
+                            case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.School:
+                            case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Hotel:
+                            case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.WorkshopUpTo1000sm:
+                            case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Gym:
                                 // because there is DHW always considered, we must say this due to the performed calculation above in this method:
                                 zone.ResultsEnEV13.bConsiderDHW = true;
                                 building.ResultsGEG20.bConsiderDHW = true;
@@ -271,21 +271,21 @@ namespace TalveLio
 
                 switch (building.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
                 {
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b1_OfficesAndAdministrationBuildings:
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b2_SchoolsAndCalssrooms:
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b3_AgricultureAndBuildings:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithBusiness:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant:
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u01_Single_Office;
                         break;
 
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b4_Institutions:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.School:
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u08_classroom_school;
                         break;
 
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b5_Hotels:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Hotel:
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u11_hotel_room;
                         break;
 
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b6_SalesAndExhibitionRooms:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.RetailStoreUpTo1000sm:
                         // Sales and fine-precision workshop zones above 1000 m² net floor area
                         // report an error, but they still get the standard profile.
                         if (zone.Geometry.fA_NGF > 1000f && this.theInterfaces.theEvents != null)
@@ -295,7 +295,7 @@ namespace TalveLio
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u06_retail_store_no_cooling;
                         break;
 
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b8_WorkshopsFinePrecision:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.WorkshopUpTo1000sm:
                         if (zone.Geometry.fA_NGF > 1000f && this.theInterfaces.theEvents != null)
                         {
                             this.theInterfaces.theEvents.TriggerError(building.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0009", "A_NGF = " + zone.Geometry.fA_NGF.ToString("n2") + "m²", true);
@@ -303,11 +303,11 @@ namespace TalveLio
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u22_3_CommercialAndIndustrialHall_FineWork;
                         break;
 
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b13_GymsTheatersAndLectureHalls:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Gym:
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u31_sports_hall;
                         break;
 
-                    case DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b15_LibrariesArchivesMuseums:
+                    case (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Library:
                         zone.BoundaryCondition.strUserProfileID = new DIN18599DataModel.DIN18599Enumerations.P10StandardUserProfileIDs().u28_library_reading_room;
                         break;
 
@@ -353,7 +353,7 @@ namespace TalveLio
 
             // This comparison depends on the order of the ConditioningStatic and AirConditioning
             // enums. Reordering them changes which zones qualify.
-            if (tmpZone.enumConditioningByStaticSystems > (short)DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Heated || tmpZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning > DIN18599Enumerations.P2Enums.AirConditioning.SimpleACWithHeatExchangersWithControls)
+            if (tmpZone.enumConditioningByStaticSystems > (short)DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Heated || tmpZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning > DIN18599Enumerations.P2Enums.AirConditioning.SimpleACWithHeatExchangersWithoutControls)
             {
                 if (this.theInterfaces.theEvents != null)
                 {
@@ -365,7 +365,7 @@ namespace TalveLio
 
             // A missing seat count only produces a warning and does not block the simplified
             // procedure.
-            if (building.InputEnEV.enumBuildingTypesForSimplifiedCalculation == DIN18599Enumerations.P13Enums.BuildingTypeForSimplifiedNRCalculation.b3_AgricultureAndBuildings)
+            if (building.InputEnEV.enumBuildingTypesForSimplifiedCalculation == (short)DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant)
             {
                 if (building.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant < 1)
                 {
@@ -461,11 +461,11 @@ namespace TalveLio
                     if (!tmpZone.BoundaryCondition.UserProfile.bIsNonResidential)
                     {
                         //letzter Check, falls eine der Bedingungen erfüllt ist, muss trotzdem eine NR-Zone erstellt werden.
-                        if (tmpZone.enumConditioningByStaticSystems != (short)DIN18599Enumerations.P2Enums.ConditioningStatic.NeitherHeatedNorCooled)
+                        if (tmpZone.enumConditioningByStaticSystems != (short)DIN18599Enumerations.P2Enums.ConditioningStatic.NotConditionioned)
                         {
                             blnRes = true;
                         }
-                        if (tmpZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599Enumerations.P2Enums.AirConditioning.NoAC)
+                        if (tmpZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599Enumerations.P2Enums.AirConditioning.NotAirConditionioned)
                         {
                             blnRes = true;
                         }
@@ -505,7 +505,7 @@ namespace TalveLio
                             // HeatedAndCooled.
                             if (f > 4)
                             {
-                                if (tmpZone.enumConditioningByStaticSystems == (short)DIN18599Enumerations.P2Enums.ConditioningStatic.NeitherHeatedNorCooled)
+                                if (tmpZone.enumConditioningByStaticSystems == (short)DIN18599Enumerations.P2Enums.ConditioningStatic.NotConditionioned)
                                 {
                                     tmpZone.enumConditioningByStaticSystems = (short)DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Heated;
                                 }
@@ -616,9 +616,9 @@ namespace TalveLio
                         tmpALExtension.strName = tmpALExisting.strName + "_Extension";
                         alLightngExtensionMustBeAdded.Add(tmpALExtension);
 
-                        tmpALExtension.enumArtificialLightingMode = DIN18599Enumerations.P4Enums.ArtificialLightingMode.SelfDefinded;
+                        tmpALExtension.enumArtificialLightingMode = (short)DIN18599Enumerations.P4Enums.ArtificialLightingMode.Tabular;
 						 //set the technology for the geometric extension area to LED:
-                        tmpALExtension.enumLamp = DIN18599Enumerations.P4Enums.DetailedLampPower.LED_Compact_New;
+                        tmpALExtension.enumLamp = (short)DIN18599Enumerations.P4Enums.LampType.LEDinLEDLuminairesOthers;
                     }
                 }
 
@@ -637,34 +637,34 @@ namespace TalveLio
             {/// das eigentliche RF bekommt nur noch LED's:
                 foreach (DIN18599DataModel.P4Lighting.P4ArtificialLighting tmpALExisting in referenceBuilding.ArtificialLightings.Values)
                 {
-                    tmpALExisting.enumArtificialLightingMode = DIN18599Enumerations.P4Enums.ArtificialLightingMode.SelfDefinded;
-                    tmpALExisting.enumLamp = DIN18599Enumerations.P4Enums.DetailedLampPower.LED_Compact_New;
+                    tmpALExisting.enumArtificialLightingMode = (short)DIN18599Enumerations.P4Enums.ArtificialLightingMode.Tabular;
+                    tmpALExisting.enumLamp = (short)DIN18599Enumerations.P4Enums.LampType.LEDinLEDLuminairesOthers;
                 }
             }
 
             // This shared LED system is assigned to every lighting domain of the non-residential
             // reference zones below.
             tmpAL = referenceBuilding.NewArtificialLighting("id_AL_Ref", "Referenz-Beleuchtungssystem gemäß EnEV 09");
-            tmpAL.enumArtificialLightingMode = DIN18599Enumerations.P4Enums.ArtificialLightingMode.SelfDefinded;
-            tmpAL.enumLamp = DIN18599Enumerations.P4Enums.DetailedLampPower.LED_Compact_New;
-            tmpAL.enumLigthingType = DIN18599Enumerations.P4Enums.LigthingType.DualCompactFluorescentLamps;
+            tmpAL.enumArtificialLightingMode = (short)DIN18599Enumerations.P4Enums.ArtificialLightingMode.Tabular;
+            tmpAL.enumLamp = (short)DIN18599Enumerations.P4Enums.LampType.LEDinLEDLuminairesOthers;
+            tmpAL.enumLigthingType = (short)DIN18599Enumerations.P4Enums.LightingType.DirectIndirect;
 
             //Create all possible lighting types, depending on the mode the control will be explicitly changed in each lighting domain depending on the alignment with the initial lighting domain
             pLightingControlWODP_WODLDC = referenceBuilding.NewLightingControl("id_LC_Ref_NoPresenceDetection_NoDLDependendControl", "Beleuchtungsregelung gemäß EnEV 13: ohne Präsenzdetektion, keine TL abhängige Steuerung");
-            pLightingControlWODP_WODLDC.enumC_prae_kon = DIN18599Enumerations.P4Enums.PresenceDetectionPossible.NotPossible;
-            pLightingControlWODP_WODLDC.enumDaylightDependingControl = DIN18599Enumerations.P4Enums.DaylightDependingControl.NotPossible;
+            pLightingControlWODP_WODLDC.enumC_prae_kon = (short)DIN18599Enumerations.P4Enums.PresenceControlType.Manual;
+            pLightingControlWODP_WODLDC.enumDaylightDependingControl = (short)DIN18599Enumerations.P4Enums.DaylightDependingControl.Manual;
 
             pLightingControlWODP_WLDC = referenceBuilding.NewLightingControl("id_LC_Ref_NoPresenceDetection_WithDLDependendControl", "Beleuchtungsregelung gemäß EnEV 13: ohne Präsenzdetektion, TL abhängige Steuerung");
-            pLightingControlWODP_WLDC.enumC_prae_kon = DIN18599Enumerations.P4Enums.PresenceDetectionPossible.NotPossible;
-            pLightingControlWODP_WLDC.enumDaylightDependingControl = DIN18599Enumerations.P4Enums.DaylightDependingControl.ContinuousControlPossible;
+            pLightingControlWODP_WLDC.enumC_prae_kon = (short)DIN18599Enumerations.P4Enums.PresenceControlType.Manual;
+            pLightingControlWODP_WLDC.enumDaylightDependingControl = (short)DIN18599Enumerations.P4Enums.DaylightDependingControl.DaylightDependingDimmed_NoSwitchOff_Restarting;
 
             pLightingControlWPD_WODLDC = referenceBuilding.NewLightingControl("id_LC_Ref_AutoPresenceDetection_NoDLDependendControl", "Beleuchtungsregelung gemäß EnEV 13: automatische Präsenzdetektion, keine TL abhängige Steuerung");
-            pLightingControlWPD_WODLDC.enumC_prae_kon = DIN18599Enumerations.P4Enums.PresenceDetectionPossible.OccupancyControllAutomatic;
-            pLightingControlWPD_WODLDC.enumDaylightDependingControl = DIN18599Enumerations.P4Enums.DaylightDependingControl.NotPossible;
+            pLightingControlWPD_WODLDC.enumC_prae_kon = (short)DIN18599Enumerations.P4Enums.PresenceControlType.Automatic;
+            pLightingControlWPD_WODLDC.enumDaylightDependingControl = (short)DIN18599Enumerations.P4Enums.DaylightDependingControl.Manual;
 
             pLightingControlWPD_WLDC = referenceBuilding.NewLightingControl("id_LC_Ref_AutoPresenceDetection_WithDLDependendControl", "Beleuchtungsregelung gemäß EnEV 13: automatische Präsenzdetektion, TL abhängige Steuerung");
-            pLightingControlWPD_WLDC.enumC_prae_kon = DIN18599Enumerations.P4Enums.PresenceDetectionPossible.OccupancyControllAutomatic;
-            pLightingControlWPD_WLDC.enumDaylightDependingControl = DIN18599Enumerations.P4Enums.DaylightDependingControl.ContinuousControlPossible;
+            pLightingControlWPD_WLDC.enumC_prae_kon = (short)DIN18599Enumerations.P4Enums.PresenceControlType.Automatic;
+            pLightingControlWPD_WLDC.enumDaylightDependingControl = (short)DIN18599Enumerations.P4Enums.DaylightDependingControl.DaylightDependingDimmed_NoSwitchOff_Restarting;
 
             ///Jede der LichtZonen wird geprüft, sollte die Zone im RF des Gebäudes also im Gebäude berechnet werden, so wird sie jetzt hier bearbeitet.
             foreach (DIN18599DataModel.P0GeneralModel.P0Zone tmpZone in building.Zones.Values)
@@ -784,7 +784,7 @@ namespace TalveLio
                     if (tmpRVDomain.enRVSystem == DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem)
                     {
                         tmpResultsRF.bConsiderHeating = true;
-                        if (referenceZone.enConditioningByStaticSystems == DIN18599Enumerations.P2Enums.ConditioningStatic.NeitherHeatedNorCooled)
+                        if (referenceZone.enConditioningByStaticSystems == DIN18599Enumerations.P2Enums.ConditioningStatic.NotConditionioned)
                         {
                             referenceZone.enConditioningByStaticSystems = DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Heated;
                         }
@@ -844,22 +844,22 @@ namespace TalveLio
             if (!zone.ResultsParameterZone.IsNeitherHeatedNorCooled)
             {
                 //Change to LTB and window construction 
-                referenceZone.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
+                referenceZone.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
                 foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement tmpConstructionElement in referenceZone.ConstructionElements.Values)
                 {
-                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
-                    tmpConstructionElement.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
+                    tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     // -1 clears any user-set Fx design value.
                     tmpConstructionElement.Fx.fRx_design = -1;
 
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
-                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
+                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                         tmpFenestrationSystem.enumTypeSolarProtection = DIN18599Enumerations.P0Enums.GlassHouseSolarProtection.Type1;
                         // This sets the construction element again, not the window. Unlike in the
                         // non-residential preparation, the window's own thermal bridge mode is
                         // left as it is.
-                        tmpConstructionElement.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                        tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     }
                 }
             }
@@ -904,7 +904,7 @@ namespace TalveLio
                     if (tmpRVDomain.enRVSystem == DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem)
                     {
                         tmpResultsRF.bConsiderHeating = true;
-                        if (referenceZone.enConditioningByStaticSystems == DIN18599Enumerations.P2Enums.ConditioningStatic.NeitherHeatedNorCooled)
+                        if (referenceZone.enConditioningByStaticSystems == DIN18599Enumerations.P2Enums.ConditioningStatic.NotConditionioned)
                         {
                             referenceZone.enConditioningByStaticSystems = DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Heated;
                         }
@@ -954,18 +954,18 @@ namespace TalveLio
             if (!zone.ResultsParameterZone.IsNeitherHeatedNorCooled)
             {
                 //Change to LTB and window construction 
-                referenceZone.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
+                referenceZone.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
                 foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement tmpConstructionElement in referenceZone.ConstructionElements.Values)
                 {
-                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
-                    tmpConstructionElement.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
+                    tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     tmpConstructionElement.Fx.fRx_design = -1;
 
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
-                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
+                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                         tmpFenestrationSystem.enumTypeSolarProtection = DIN18599Enumerations.P0Enums.GlassHouseSolarProtection.Type1;
-                        tmpConstructionElement.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                        tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     }
                 }
             }
@@ -1010,12 +1010,12 @@ namespace TalveLio
             {
                 foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement tmpConstructionElement in referenceZone.ConstructionElements.Values)
                 {
-                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
+                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                     tmpConstructionElement.Fx.fRx_design = -1;
 
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
-                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
+                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                     }
                 }
             }
@@ -1038,7 +1038,7 @@ namespace TalveLio
 
             // IDA-C4 occupancy control is applied only to supply-and-exhaust AC systems in the
             // listed dense-occupancy profiles.
-            if (referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599Enumerations.P2Enums.AirConditioning.NoAC && referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
+            if (referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599Enumerations.P2Enums.AirConditioning.NotAirConditionioned && referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
             {
                 switch (zone.BoundaryCondition.UserProfile.strObjectID)
                 {
@@ -1069,26 +1069,26 @@ namespace TalveLio
             //Temperature check in order to prevent collacps of utilization fraction calculation in method Core_L2
             if (zone.ResultsParameterZone.btheta_i_h_setpointIsBelow19)
             {
-                referenceZone.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.GeneralSurcharge;
+                referenceZone.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.GeneralSurcharge;
             }
             else
             {
-                referenceZone.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
+                referenceZone.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
             }
             foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement tmpConstructionElement in referenceZone.ConstructionElements.Values)
             {
-                tmpConstructionElement.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
-                tmpConstructionElement.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                tmpConstructionElement.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
+                tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                 foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                 {
-                    tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
-                    tmpFenestrationSystem.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                    tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
+                    tmpFenestrationSystem.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     if (tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWin ||
                         tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWinStandard)
                     {
                         // Always true right after the assignment above, so InnoWin windows always
                         // take the zone's previous mode.
-                        if (tmpFenestrationSystem.enumModeThermalBridge == DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211)
+                        if (tmpFenestrationSystem.enumModeThermalBridge == (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211)
                         {
                             tmpFenestrationSystem.enumModeThermalBridge = shMTB;
                         }
@@ -1205,9 +1205,9 @@ namespace TalveLio
                 }
 
                 //Sofern im Gebäude das Lichtlenkungssystem für Tageslicht als A_TL konstant eingetragen worden ist, so ist auch das Lichtlenkungssystem für A_TL im RF gleichermaßen anzunehmen:
-                if (tmpLightingDomain.enumMode == DIN18599Enumerations.P4Enums.LightingModeEnEV13.ConstantLightingControllForDLAreaAndOutSideLight)
+                if (tmpLightingDomain.enumMode == (short)DIN18599Enumerations.P4Enums.OperationMode.A_TLandF_TL_external)
                 {
-                    if (zone.InputForEnEV.enumLDModeForReferenceBuildingIfA_TLandF_TL_external == DIN18599Enumerations.P10Enums.LightingViewMode_EnEV13SetPoint.ConstantForDaylightAreaAndExtSoucres)
+                    if (zone.InputForEnEV.enumLDModeForReferenceBuildingIfA_TLandF_TL_external == (short)DIN18599Enumerations.P4Enums.OperationMode.A_TLandF_TL_external)
                     {
                         if (this.theInterfaces.theEvents != null)
                         {
@@ -1263,7 +1263,7 @@ namespace TalveLio
 
             //Sofern die Lüftungsanlage eine Anlage für NWG ist, so soll für Schull-/Nach geprüft werden ob IAQ zutrifft. Dazu wird an der
             //Stelle die Sensorklasse auf C-4 initiert:
-            if (referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599Enumerations.P2Enums.AirConditioning.NoAC && referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
+            if (referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning != DIN18599Enumerations.P2Enums.AirConditioning.NotAirConditionioned && referenceZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
             {
                 switch (zone.BoundaryCondition.UserProfile.strObjectID)
                 {
@@ -1293,26 +1293,26 @@ namespace TalveLio
             {
                 if (zone.ResultsParameterZone.btheta_i_h_setpointIsBelow19)
                 {
-                    referenceZone.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.GeneralSurcharge;
+                    referenceZone.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.GeneralSurcharge;
                 }
                 else
                 {
-                    referenceZone.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
+                    referenceZone.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.EncounteredLinearAndPointwise;
                 }
 
                 foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement tmpConstructionElement in referenceZone.ConstructionElements.Values)
                 {
-                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
+                    tmpConstructionElement.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                     tmpConstructionElement.Fx.fRx_design = -1;
-                    tmpConstructionElement.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                    tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
-                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = UsedHeatTransferCoefficient.UPW;
-                        tmpFenestrationSystem.enumModeThermalBridge = DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
+                        tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
+                        tmpFenestrationSystem.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                         if (tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWin ||
                             tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWinStandard)
                         {
-                            if (tmpFenestrationSystem.enumModeThermalBridge == DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211)
+                            if (tmpFenestrationSystem.enumModeThermalBridge == (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211)
                             {
                                 tmpFenestrationSystem.enumModeThermalBridge = shMTB;
                             }

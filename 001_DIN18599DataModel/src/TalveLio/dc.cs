@@ -9,14 +9,14 @@ namespace TalveLio
     /// and calculators.
     /// </summary>
     [ComVisible(false)]
-    internal class dc
+    internal class BuildingReferenceMutator
     {
         DIN18599Building m_Building;
         DIN18599Building m_OriginalBuilding;
         P0Zone m_Zone;
         internal AdditionalInterfaces d;
         internal CalculatorsInterfaces e = new CalculatorsInterfaces();
-        public dc(CalculatorsInterfaces pCalculators, AdditionalInterfaces pAdditionalInterfaces) 
+        public BuildingReferenceMutator(CalculatorsInterfaces pCalculators, AdditionalInterfaces pAdditionalInterfaces) 
         {
             // The calculator set created by the field initializer is replaced by the one passed
             // in.

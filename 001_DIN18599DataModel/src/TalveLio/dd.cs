@@ -9,11 +9,11 @@ using DIN18599DataModel.DIN18599MethodParameters.P1Navigator;
 
 namespace TalveLio
 {
-    internal class dd
+    internal class LCACalculatorGEG24
     {
         internal AdditionalInterfaces fpy;
 
-        internal dd(AdditionalInterfaces pAdditionalInterfaces)
+        internal LCACalculatorGEG24(AdditionalInterfaces pAdditionalInterfaces)
         {
             fpy = pAdditionalInterfaces;
         }
@@ -31,7 +31,7 @@ namespace TalveLio
         /// calculate and set electrical energy demand for additional requirements of lca and sustainable building
         /// NF - Nutzfläche
         /// </summary>
-        internal void a(DIN18599Building pBuilding, ResultSetLCA pResults)
+        internal void CalculateMaterialsList(DIN18599Building pBuilding, ResultSetLCA pResults)
         {
             if (pResults == null)
                 return;
@@ -76,7 +76,7 @@ namespace TalveLio
         /// <summary>
         /// calculate and set electrical energy demand for B6_2 (eg. elevator)
         /// </summary>
-        internal void b(AdditionalInputLCA pInput, ResultSetLCA pResults)
+        internal void CalculateAdjustedEnergyDemandForBaseBuilding(AdditionalInputLCA pInput, ResultSetLCA pResults)
         {
             float sum = 0;
 
@@ -107,7 +107,7 @@ namespace TalveLio
         /// <summary>
         /// calculate and set electrical energy demand for B6_2 (eg. elevator) according to lca for GEG namely QNG
         /// </summary>
-        internal void c(AdditionalInputLCA pInput, ResultSetLCA pResults)
+        internal void CalculateAdjustedEnergyDemandForReferenceBuilding(AdditionalInputLCA pInput, ResultSetLCA pResults)
         {
             float sum = 0;
 
@@ -310,7 +310,7 @@ namespace TalveLio
         /// <summary>
         /// complete B6 calculations for with and without PV to have B6 without PV (as in report) and B6 with PV (energy demand)
         /// </summary>
-        internal void g(DIN18599Building pBuilding, DIN18599Building pReferenceBuilding)
+        internal void CalculateLCABuilding(DIN18599Building pBuilding, DIN18599Building pReferenceBuilding)
         {
             foreach (P0Zone zone in pBuilding.Zones.Values)
             {
@@ -483,7 +483,7 @@ namespace TalveLio
 
                 // Produced energy is excluded here. It is handled as on-site production in the
                 // caller.
-                if (pP1EnergySummary.enTypeOfEnergySource != TypeOfEnergySource.Delivered)
+                if (pP1EnergySummary.enTypeOfEnergySource != TypeOfEnergySource.In)
                     continue;
 
                 pEnergySource = pBuilding.GetEnergySource(pP1EnergySummary.strEnergySourceID);
@@ -577,7 +577,7 @@ namespace TalveLio
         /// </summary>
         private float GetCoolingAuxFactor(string sID, EnEVEnums.VersionQNGDefinition versionQNG)
         {
-            if (versionQNG == EnEVEnums.VersionQNGDefinition.QNG2022 || versionQNG == EnEVEnums.VersionQNGDefinition.QNGVersion_1_3_1_2023_04_14)
+            if (versionQNG == EnEVEnums.VersionQNGDefinition.QNGVersion_1_2_2023_08_10 || versionQNG == EnEVEnums.VersionQNGDefinition.QNGVersion_1_3_1_2023_04_14)
             {
                 switch (sID)
                 {
@@ -627,7 +627,7 @@ namespace TalveLio
         /// </summary>
         private float GetVentilationAuxFactor(string sID, EnEVEnums.VersionQNGDefinition versionQNG)
         {
-            if (versionQNG == EnEVEnums.VersionQNGDefinition.QNG2022 || versionQNG == EnEVEnums.VersionQNGDefinition.QNGVersion_1_3_1_2023_04_14)
+            if (versionQNG == EnEVEnums.VersionQNGDefinition.QNGVersion_1_2_2023_08_10 || versionQNG == EnEVEnums.VersionQNGDefinition.QNGVersion_1_3_1_2023_04_14)
             {
                 switch (sID)
                 {

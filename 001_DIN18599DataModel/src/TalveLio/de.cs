@@ -8,9 +8,9 @@ using static DIN18599DataModel.DIN18599Enumerations.EnEVEnums;
 namespace TalveLio
 {
     [ComVisible(false)]
-    internal class de : dc
+    internal class PVInputFromComponentDefaultsImporterLCA : BuildingReferenceMutator
     {
-        public de(CalculatorsInterfaces pCalculatorsInterfaces, AdditionalInterfaces pAdditionalInterfaces) : base(pCalculatorsInterfaces, pAdditionalInterfaces)
+        public PVInputFromComponentDefaultsImporterLCA(CalculatorsInterfaces pCalculatorsInterfaces, AdditionalInterfaces pAdditionalInterfaces) : base(pCalculatorsInterfaces, pAdditionalInterfaces)
         {
         }
 
@@ -29,11 +29,11 @@ namespace TalveLio
             // laut QNG Bilanzierungskodex 20.12.2023: Die Fläche der installierten PV-Module im Neubau muss min. 50% der gesamten Dachfläche betragen (5.5m² pro kWp).
             PV.fP_pk_design = pOriginalBuilding.theAdditionalInputLCA.fA_RoofHorizontalArea * 0.5f / 5.5f;
             pBuild.InputEnEV.bUseLocalClimateForPVinKfWMode = true;
-            PV.enumOrientation = OrientationOfPhotovoltaic.SouthSoutheast_SouthSouthwest;
+            PV.enumOrientation = (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.Orientations.South;
             PV.fIncline = 0;
-            PV.enumVentilation = VentilationMode.WellVentilated1PercentMounting;
+            PV.enumVentilation = (short)DIN18599DataModel.DIN18599Enumerations.P9Enums.PVVentilation.HeavilyVentilated;
             PV.enumPVType = PvType.Invalid;
-            PV.enumTechnology = TypePV.X_Si_Module;
+            PV.enumTechnology = (short)DIN18599DataModel.DIN18599Enumerations.P9Enums.PVTechnology.Crystalline;
         }
     }
 }

@@ -92,11 +92,11 @@ namespace TorlaFen
 		{
 			string valErrors = "";
 			string valException = "";
-			// The schema is given by its public location and by a local copy. The local path is
+			// The schema is given by its namespace and by a local copy. The local path is
 			// the application base directory plus InputFiles, so antragsbestaetigung.xsd must be
 			// deployed there.
 			TorlaFen.Utilities.Utilities.ValidateXml(ref valErrors, ref valException,
-				"https://www.kfw.de/microsites/Microsite/static/EBS/antragsbestaetigung.xsd",
+				"http://www.kfw.de/bestaetigungkreditantrag/external",
 				string.Format("{0}{1}{2}",System.AppDomain.CurrentDomain.BaseDirectory,"InputFiles/","antragsbestaetigung.xsd"),
 				pFilename);
 			// This overwrites the previous detail text. GetDetailErrors therefore reports only the

@@ -37,6 +37,7 @@ namespace TorlaFen
 				{
 					return null;
 				}
+				this.b = pBuilding.AdditionalInterfaces;
 				// A building whose total final energy is below 0.1 is treated as not calculated,
 				// and null is returned instead of a partly filled object.
 				if(pBuilding.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue<0.1f)
@@ -90,10 +91,10 @@ namespace TorlaFen
 			string valErrors = "";
 			string valException = "";
 			// A local copy of the schema is expected at the application base directory plus
-			// InputFiles/antragsbestaetigung.xsd, next to the public schema location.
+			// InputFiles/BEG_KfW_bestaetigungskreditantrag_QNG_V0.8.xsd; the namespace is the KfW one.
 			TorlaFen.Utilities.Utilities.ValidateXml(ref valErrors, ref valException,
-				"https://www.kfw.de/microsites/Microsite/static/EBS/antragsbestaetigung.xsd",
-				string.Format("{0}{1}{2}",System.AppDomain.CurrentDomain.BaseDirectory,"InputFiles/","antragsbestaetigung.xsd"),
+				"http://www.kfw.de/bestaetigungkreditantrag/external",
+				string.Format("{0}{1}{2}",System.AppDomain.CurrentDomain.BaseDirectory,"InputFiles/","BEG_KfW_bestaetigungskreditantrag_QNG_V0.8.xsd"),
 				pFilename);
 			// Each call replaces the stored detail text, so GetDetailErrors reflects only the most
 			// recent validation.

@@ -36,6 +36,7 @@ namespace TorlaFen
                 {
                     return null;
                 }
+                this.b = pBuilding.AdditionalInterfaces;
                 // The same rule applies as for BEG: a total final energy below 0.1 means no usable
                 // calculation, and null is returned.
                 if (pBuilding.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue < 0.1f)
@@ -75,6 +76,7 @@ namespace TorlaFen
                 {
                     return null;
                 }
+                this.b = pBuilding.AdditionalInterfaces;
                 // A total final energy below 0.1 returns null before any object is created.
                 if (pBuilding.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue < 0.1f)
                 {

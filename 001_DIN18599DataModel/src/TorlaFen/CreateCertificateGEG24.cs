@@ -132,8 +132,8 @@ namespace TorlaFen
             // The schema is loaded from InputFiles under the application base directory, so that
             // file must ship with the assembly.
             Utilities.Utilities.ValidateXml(ref out_Errors, ref out_DetailErrors,
-                                            " https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2023_V0_1.xsd",
-                                            AppDomain.CurrentDomain.BaseDirectory + "InputFiles/" + "Kontrollsystem-GEG-2023_V0_1.xsd",
+                                            "https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2024_V1_0.xsd",
+                                            AppDomain.CurrentDomain.BaseDirectory + "InputFiles/" + "Kontrollsystem-GEG-2024_V0_1.xsd",
                                             pFilename);
             // Kept for the caller to read via GetDetailErrors after validation.
             _DetailErrors = out_DetailErrors;

@@ -46,10 +46,10 @@ namespace TorlaFen
             string out_Errors = "";
             string out_DetailErrors = "";
 
-            // The schema comes from the local TiSFPProjekt.xsd under InputFiles; the first
-            // argument names that schema.
+            // The schema comes from the local TiSFPProjekt.xsd under InputFiles; it has no
+            // target namespace, so the namespace argument is empty.
             Utilities.Utilities.ValidateXml(ref out_Errors, ref out_DetailErrors,
-                                        "TiSFPProjekt.xsd",
+                                        "",
                                         AppDomain.CurrentDomain.BaseDirectory + "InputFiles/" + "TiSFPProjekt.xsd",
                                         pFilename);
 

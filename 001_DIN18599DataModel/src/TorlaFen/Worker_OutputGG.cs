@@ -379,7 +379,7 @@ namespace TorlaFen
             wPara("V", pZone.ResultsParameterZone.fV);
 
             wComment("Fensterfläche [m²]");
-            wPara("Awin", pZone.ResultsParameterZone.f.fA_W);
+            wPara("Awin", pZone.ResultsParameterZone.EnEVWindowWallRatio.fA_W);
 
             wComment("Fläche der Außentüren [m²]");
             wPara("Adoor", 0);

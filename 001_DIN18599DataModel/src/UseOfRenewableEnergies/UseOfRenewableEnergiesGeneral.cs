@@ -149,7 +149,7 @@ namespace UseOfRenewableEnergies
             this.kernel.GetEventHandling().SwitchOffErrorsAndWarnings(true);
 
             if (this.building.ResultsGEG20.bIsForBEG21)
-                this.kernel.a(pBuilding);
+                this.kernel.s_m_CalculateForBeg21_Postprocessing(pBuilding);
             else
                 this.kernel.CalculateForGEG20(pBuilding);
 
@@ -236,7 +236,7 @@ namespace UseOfRenewableEnergies
 
                 foreach (P1FinalEnergyValues f in this.building.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
-                    if (f.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.CategoryRenewableEnergySource.OnSite)
+                    if (f.enTypeOfEnergySource == DIN18599Enumerations.P1Enums.TypeOfEnergySource.Produced)
                     {
                         P1EnergySource pEnergySource = this.building.GetEnergySource(f.strEnergySourceID);
                         if (!(pEnergySource == null))
@@ -524,11 +524,11 @@ namespace UseOfRenewableEnergies
                             m.strGeneratorID = g.strObjectID;
                             m.strGeneratorName = g.strName;
                             m.fZeta_AV = this.GetZetaAV(g, u);
-                            if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidBiomass)
+                            if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass)
                             {
                                 m.fQ_outg_Bio_fest = g.fQ_outg_g.fValue;
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidBiomass && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
                             {
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
                                 {
@@ -541,7 +541,7 @@ namespace UseOfRenewableEnergies
                                     //nicht mehr erfüllt
                                 }
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidMixed && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
                             {
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
                                 {
@@ -554,7 +554,7 @@ namespace UseOfRenewableEnergies
                                     //nicht mehr erfüllt
                                 }
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
                             {
                                 // Gas counts as fully biogenic unless a biogenic component source
                                 // is set and its fraction lies strictly between 0 and 1.
@@ -579,7 +579,7 @@ namespace UseOfRenewableEnergies
                                 }
 
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
                             {
 
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
@@ -612,12 +612,12 @@ namespace UseOfRenewableEnergies
                             m.strGeneratorName = g.strName;
 
 
-                            if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidBiomass)
+                            if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass)
                             {
                                 m.fQ_outg_Bio_fest = g.fQ_outg_g.fValue;
 
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidBiomass)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil)
                             {
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
                                 {
@@ -630,7 +630,7 @@ namespace UseOfRenewableEnergies
                                     //nicht mehr erfüllt
                                 }
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
                             {
                                 float fa_bio = 1;
                                 if (enSou.strIDofEnergySourceforBiogenicComponent != null && enSou.strIDofEnergySourceforBiogenicComponent != null && enSou.fa_bio > 0 && enSou.fa_bio < 1)
@@ -671,11 +671,11 @@ namespace UseOfRenewableEnergies
                             m.strGeneratorName = g.strName;
 
 
-                            if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidBiomass)
+                            if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass)
                             {
                                 m.fQ_outg_Bio_fest = g.fQ_outg_g.fValue;
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidBiomass && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
                             {
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
                                 {
@@ -688,7 +688,7 @@ namespace UseOfRenewableEnergies
                                     //nicht erfüllt
                                 }
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidMixed && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerLiquid)
                             {
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
                                 {
@@ -700,12 +700,12 @@ namespace UseOfRenewableEnergies
                                  //nicht mehr erfüllt
                                 }
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
                             {
                                 m.fQ_outg_Bio_gas = g.fQ_outg_g.fValue;
                                 m.fa_Bio = 1;
                             }
-                            else if (enSou.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
+                            else if (enSou.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas && enSou.fa_bio > 0 && (g as P58HeatGeneratorBoilerComponent).bCondensingBoilerGas)
                             {
                                 if (!this.building.ResultsGEG20.bIsForBEG21)
                                 {
@@ -749,7 +749,7 @@ namespace UseOfRenewableEnergies
                             if (this.building.ResultsGEG20.bIsForBEG21)
                             {
                                 fa_bio = 0;
-                                if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
+                                if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
                                 {
                                     fa_bio = 1;
                                     if (pFuel.strIDofEnergySourceforBiogenicComponent != null && pFuel.strIDofEnergySourceforBiogenicComponent != null && pFuel.fa_bio > 0 && pFuel.fa_bio < 1)
@@ -757,7 +757,7 @@ namespace UseOfRenewableEnergies
                                         fa_bio = pFuel.fa_bio;
                                     }
                                 }
-                                if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed && pFuel.strIDofEnergySourceforBiogenicComponent != null
+                                if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas && pFuel.strIDofEnergySourceforBiogenicComponent != null
                                 && pFuel.strIDofEnergySourceforBiogenicComponent != null && pFuel.fa_bio > 0 && pFuel.fa_bio < 1)
                                 {
                                     fa_bio = pFuel.fa_bio;
@@ -789,11 +789,11 @@ namespace UseOfRenewableEnergies
                             {
                                 //Hierzu gehören dann wohl auch gemischte Brennstoffe
                                 float fa_bioCHP = 0;
-                                if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
+                                if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
                                 {
                                     fa_bioCHP = 1;
                                 }
-                                if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed
+                                if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas
                                     && pFuel.fa_bio > 0)
                                 {
                                     fa_bioCHP = pFuel.fa_bio;
@@ -831,7 +831,7 @@ namespace UseOfRenewableEnergies
                         {
                             if (g is P9CombinedHeatPowerGeneration)
                             {
-                                if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas || pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed)
+                                if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas || pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas)
                                 {
                                     P9CombinedHeatPowerGeneration gKwk = (g as P9CombinedHeatPowerGeneration);
                                     Supplement2MeasureCoGenBiogas m = new Supplement2MeasureCoGenBiogas(this.supplement2Input.bIsExistingPublicBuilding);
@@ -859,7 +859,7 @@ namespace UseOfRenewableEnergies
                         {
                             if (g is P9CombinedHeatPowerGeneration)
                             {
-                                if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
+                                if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas)
                                 {
                                     P9CombinedHeatPowerGeneration gKwk = (g as P9CombinedHeatPowerGeneration);
                                     Supplement2MeasureCoGenBiogas m = new Supplement2MeasureCoGenBiogas(this.supplement2Input.bIsExistingPublicBuilding);
@@ -904,7 +904,7 @@ namespace UseOfRenewableEnergies
 
                         if (!(g is P9CombinedHeatPowerGeneration)) { continue; }
                         pFuel = this.building.GetEnergySource(g.strEnergySource);
-                        if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas) { continue; }
+                        if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas) { continue; }
 
                         fa_bio = 0;
                         if (pFuel.fa_bio > 0 && pFuel.fa_bio < 1) { fa_bio = pFuel.fa_bio; }
@@ -922,14 +922,14 @@ namespace UseOfRenewableEnergies
                             m.fRatioAbsorptionCooling = u.ResultsEnergy.Annual.fQ_h_r.outg / u.ResultsEnergy.Annual.fValue;
                         }
 
-                        if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidBiomass)
+                        if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass)
                         {
                             // Heat going to absorption cooling is scaled by zeta_AV, and the rest
                             // counts in full. Example: ratio 0.25 and zeta 0.8 gives 0.2 + 0.75 =
                             // 0.95.
                             m.fQ_outg_SolidKWK = gKwk.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidBiomass)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil)
                         {
                             if (!this.building.ResultsGEG20.bIsForBEG21) //SOLRETEC-698
                             {
@@ -941,11 +941,11 @@ namespace UseOfRenewableEnergies
                                 //Nicht mehr erfüllt
                             }
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidFossil)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Oil)
                         {
                             m.fQ_outg_OilKWK = gKwk.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidMixed)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel)
                         {
                             if (this.building.ResultsGEG20.bIsForBEG21)
                             {
@@ -959,7 +959,7 @@ namespace UseOfRenewableEnergies
                             else
                                 m.fQ_outg_OilKWK = gKwk.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas)
                         {
                             if (this.building.ResultsGEG20.bIsForBEG21)
                             {
@@ -970,7 +970,7 @@ namespace UseOfRenewableEnergies
                             else
                                 m.fQ_outg_GasKWK = gKwk.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidMixed)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidFossilFuel)
                         {
                             m.fQ_outg_SolidKWK = gKwk.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
                         }
@@ -984,7 +984,7 @@ namespace UseOfRenewableEnergies
                     {
                         if (!(g is P9CombinedHeatPowerGeneration)) { continue; }
                         pFuel = this.building.GetEnergySource(g.strEnergySource);
-                        if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas) { continue; }
+                        if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas) { continue; }
 
                         fa_bio = 0;
                         if (pFuel.fa_bio > 0 && pFuel.fa_bio < 1) { fa_bio = pFuel.fa_bio; }
@@ -995,11 +995,11 @@ namespace UseOfRenewableEnergies
                         m.strGeneratorName = g.strName;
                         m.IsForDHW = true;
 
-                        if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidBiomass)
+                        if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass)
                         {
                             m.fQ_outg_SolidKWK = gKwk.fQ_h_outg_CHP_a;
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidBiomass)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil)
                         {
                             if (!this.building.ResultsGEG20.bIsForBEG21) //SOLRETEC-698
                             {
@@ -1011,11 +1011,11 @@ namespace UseOfRenewableEnergies
                                 //Nicht mehr erfüllt
                             }
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidFossil)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Oil)
                         {
                             m.fQ_outg_OilKWK = gKwk.fQ_h_outg_CHP_a;
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.LiquidMixed)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel)
                         {
                             if (this.building.ResultsGEG20.bIsForBEG21)
                             {
@@ -1026,7 +1026,7 @@ namespace UseOfRenewableEnergies
                             else
                                 m.fQ_outg_OilKWK = gKwk.fQ_h_outg_CHP_a;
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Mixed)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas)
                         {
                             if (this.building.ResultsGEG20.bIsForBEG21)
                             {
@@ -1037,7 +1037,7 @@ namespace UseOfRenewableEnergies
                             else
                                 m.fQ_outg_GasKWK = gKwk.fQ_h_outg_CHP_a;
                         }
-                        else if (pFuel.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidMixed)
+                        else if (pFuel.enCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidFossilFuel)
                         {
                             m.fQ_outg_SolidKWK = gKwk.fQ_h_outg_CHP_a;
                         }
@@ -1666,10 +1666,10 @@ namespace UseOfRenewableEnergies
 
             foreach (P7Cooling.P7ACSystemUnit pAC in pBuilding.UnitAC.Values)
             {
-                if (pAC.enumTypeHeatRecovery != P7Cooling.P7Enums.HeatRecoveryType.NoRecoveryDevice)
+                if (pAC.enumTypeHeatRecovery != (short)DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange)
                 {
                     pAC.fHeatRecoveryRate = 0;
-                    pAC.enumTypeHeatRecovery = P7Cooling.P7Enums.HeatRecoveryType.NoRecoveryDevice;
+                    pAC.enumTypeHeatRecovery = (short)DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange;
                     bCanceled = true;
                 }
             }
@@ -1697,7 +1697,7 @@ namespace UseOfRenewableEnergies
 
             foreach (P7Cooling.P7ACSystemUnit pAC in this.building.UnitAC.Values)
             {
-                if (pAC.enumTypeHeatRecovery != P7Cooling.P7Enums.HeatRecoveryType.NoRecoveryDevice && pAC.fHeatRecoveryRate > 0.0001f)
+                if (pAC.enumTypeHeatRecovery != (short)DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange && pAC.fHeatRecoveryRate > 0.0001f)
                 {
                     return true;
                 }

@@ -3,9 +3,9 @@ using DIN18599DataModel.P0GeneralModel;
 
 namespace UseOfRenewableEnergies
 {
-    internal class cs : cr
+    internal class UseOfRenewableEnergiesCalculator : UseOfRenewableEnergiesGeneral
     {
-        protected internal cs(TalveLio.KernelGEG20 dbk) : base(dbk)
+        protected internal UseOfRenewableEnergiesCalculator(TalveLio.KernelGEG20 dbk) : base(dbk)
         {
         }
 
@@ -13,14 +13,14 @@ namespace UseOfRenewableEnergies
         {
             // Errors and warnings stay off for the whole recalculation and are switched back on
             // only after it, so a throw inside the calculation leaves them off.
-            fns.GetEventHandling().SwitchOffErrorsAndWarnings(true);
+            kernel.GetEventHandling().SwitchOffErrorsAndWarnings(true);
             // Subsidy mode uses its own calculation, otherwise the standard procedure runs.
-            if (fnl.ResultsGEG20.bIsForBEG21)
-                fnt.a(pBuilding);
+            if (building.ResultsGEG20.bIsForBEG21)
+                kernelGEG23.CalculateForBEG23WithoutUseOfRenewables(pBuilding);
             else
-                fnt.CalculateForGEG23(pBuilding);
+                kernelGEG23.CalculateForGEG23(pBuilding);
 
-            fns.GetEventHandling().SwitchOffErrorsAndWarnings(false);
+            kernel.GetEventHandling().SwitchOffErrorsAndWarnings(false);
         }
 
         protected override bool CanCalculateWRG()
@@ -31,20 +31,20 @@ namespace UseOfRenewableEnergies
         protected internal override void CollectDataKWKOther()
         {
             // In subsidy mode combined heat and power data is not collected.
-            if (!fnl.ResultsGEG20.bIsForBEG21)
+            if (!building.ResultsGEG20.bIsForBEG21)
                 base.CollectDataKWKOther();
         }
 
         protected override void CollectDataHeatRecovery()
         {
-            if (this.x())
+            if (this.HasHeatRecovery())
             {
-                Supplement2MeasureHeatRecovery ics = new Supplement2MeasureHeatRecovery(fnn.bIsExistingPublicBuilding);
-                ics.fQ_outg_mitWRG = this.y(fnl);
+                Supplement2MeasureHeatRecovery ics = new Supplement2MeasureHeatRecovery(supplement2Input.bIsExistingPublicBuilding);
+                ics.fQ_outg_mitWRG = this.GetHeatOutputWithHeatRecovery(building);
                 // A heat recovery measure is proposed only when it strictly lowers the generation
                 // output; an equal value adds nothing.
-                if (ics.fQ_outg_mitWRG < fno.fQ_outg)
-                    fno.Measures.Add(ics);
+                if (ics.fQ_outg_mitWRG < supplement2Result.fQ_outg)
+                    supplement2Result.Measures.Add(ics);
             }
         }
 

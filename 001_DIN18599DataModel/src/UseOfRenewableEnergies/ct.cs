@@ -13,12 +13,12 @@ using EnEV = DIN18599DataModel.EnEV;
 namespace UseOfRenewableEnergies
 {
     /// <summary>
-    /// Source Code for Algorithm of Use of Renewable Energies. This is class ct.
+    /// Source Code for Algorithm of Use of Renewable Energies. This is class UseOfRenewableEnergiesCalculationEnEVGEG20.
     /// </summary>
     /// <remarks>
     /// This class checks the use of renewable energies for heating and DHW according to GEG (65 percent rule)
     /// </remarks>
-    class ct : cr
+    class UseOfRenewableEnergiesCalculationEnEVGEG20 : UseOfRenewableEnergiesGeneral
     {
         // if the building is residential. This is used to select the appropriate GEG parameters in CalculateUseOfRenewableEnergies
         private bool bSummaryResourceEfficiency_IsResidential;
@@ -29,7 +29,7 @@ namespace UseOfRenewableEnergies
         // results of GEG according to §74 GEG
         private Supplement2ResultsForGEG24 m_ListSummaryResourceEfficiency_GEG74;
 
-        protected internal ct(TalveLio.KernelGEG20 PPPP)
+        protected internal UseOfRenewableEnergiesCalculationEnEVGEG20(TalveLio.KernelGEG20 PPPP)
             : base(PPPP)
         {
         }
@@ -45,22 +45,22 @@ namespace UseOfRenewableEnergies
 
             // The result container is chosen by building type and cleared, so every calculation
             // starts from an empty generator list and warning set.
-            m_ListSummaryResourceEfficiency = (this.bSummaryResourceEfficiency_IsResidential ? theBuilding.ResultsGEG20.Residential.UseOfRenewableEnergies : theBuilding.ResultsGEG20.NonResidential.UseOfRenewableEnergies);
-            m_ListSummaryResourceEfficiency.Clear();
+            supplement2Result = (this.bSummaryResourceEfficiency_IsResidential ? theBuilding.ResultsGEG20.Residential.UseOfRenewableEnergies : theBuilding.ResultsGEG20.NonResidential.UseOfRenewableEnergies);
+            supplement2Result.Clear();
 
-            m_Supplement2 = theBuilding.InputEnEV.Supplement2;
+            supplement2Input = theBuilding.InputEnEV.Supplement2;
             
             // results of GEG according to §74 GEG
-            m_ListSummaryResourceEfficiency_GEG74 = m_ListSummaryResourceEfficiency. ResultsGEG24;
+            m_ListSummaryResourceEfficiency_GEG74 = supplement2Result. ResultsGEG24;
             // Clearing the section 74 results also empties ListOfWarnings, which the generator
             // checks below append to.
             m_ListSummaryResourceEfficiency_GEG74.Clear();
 
 
             //--- check the heat generators
-            foreach (var generationUnit in theBuilding.UnitHeating.Values)
+            foreach (P58HeatingDHWSystems.P58GenerationUnit generationUnit in theBuilding.UnitHeating.Values)
             {
-                foreach (var generator in generationUnit.Generators)
+                foreach (P58HeatingDHWSystems.P58HeatGeneratorComponent generator in generationUnit.Generators)
                 {
                     // The last argument marks the heating pass. The same generator component can
                     // appear in both passes; each call adds its own result entry.
@@ -69,9 +69,9 @@ namespace UseOfRenewableEnergies
             }
 
             //--- check the heat generators for DHW
-            foreach (var generationUnit in theBuilding.UnitDHW.Values)
+            foreach (P58HeatingDHWSystems.P58GenerationUnit generationUnit in theBuilding.UnitDHW.Values)
             {
-                foreach (var generator in generationUnit.Generators)
+                foreach (P58HeatingDHWSystems.P58HeatGeneratorComponent generator in generationUnit.Generators)
                 {
                     CheckHeatGenerator(generator, generationUnit, theBuilding, false);
                 }
@@ -94,19 +94,19 @@ namespace UseOfRenewableEnergies
         {
             // Reset before summing because the summary object is reused and the loop below only
             // adds to these totals.
-            m_ListSummaryResourceEfficiency.fQ_outg = 0.0f;
-            m_ListSummaryResourceEfficiency.fQ_h_outg = 0.0f;
-            m_ListSummaryResourceEfficiency.fQ_w_outg = 0.0f;
-            m_ListSummaryResourceEfficiency.fQ_outg_Renewable = 0.0f;
+            supplement2Result.fQ_outg = 0.0f;
+            supplement2Result.fQ_h_outg = 0.0f;
+            supplement2Result.fQ_w_outg = 0.0f;
+            supplement2Result.fQ_outg_Renewable = 0.0f;
 
             //--- sum up the generated energy and check the 65% rule for all heat sources
             bool BoolAllGeneratorsOK = true;
-            foreach (var HeatGen in m_ListSummaryResourceEfficiency.ResultsGEG24HeatGeneration)
+            foreach (var HeatGen in supplement2Result.ResultsGEG24HeatGeneration)
             {
-                m_ListSummaryResourceEfficiency.fQ_outg            += HeatGen.fQ_outg_total;
-                m_ListSummaryResourceEfficiency.fQ_outg_Renewable  += HeatGen.fQ_outg_renewable;
-                m_ListSummaryResourceEfficiency.fQ_h_outg          += HeatGen.fQ_outg_h;
-                m_ListSummaryResourceEfficiency.fQ_w_outg          += HeatGen.fQ_outg_w;
+                supplement2Result.fQ_outg            += HeatGen.fQ_outg_total;
+                supplement2Result.fQ_outg_Renewable  += HeatGen.fQ_outg_renewable;
+                supplement2Result.fQ_h_outg          += HeatGen.fQ_outg_h;
+                supplement2Result.fQ_w_outg          += HeatGen.fQ_outg_w;
 
                 // A single generator that is only Partial or None forces the detailed path for the
                 // whole building; Excepted counts as fulfilled here. Generators skipped in
@@ -115,11 +115,11 @@ namespace UseOfRenewableEnergies
             }
 
             // check the exception flag
-            if (m_Supplement2.bGEG24ExceptionGeneric)
+            if (supplement2Input.bGEG24ExceptionGeneric)
             {
-                m_ListSummaryResourceEfficiency.bSupplement2Fulfilled           = true;
-                m_ListSummaryResourceEfficiency.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.Excepted;
-                m_ListSummaryResourceEfficiency.fRatio_Renewable                = 1.0f;
+                supplement2Result.bSupplement2Fulfilled           = true;
+                supplement2Result.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.Excepted;
+                supplement2Result.fRatio_Renewable                = 1.0f;
                 return;
             }
 
@@ -128,12 +128,12 @@ namespace UseOfRenewableEnergies
             // This is done, if there is any heat generator which only fulfills the requirement by applying the 65 rule (f.e. not biomass, district heating, heat pump, solar thermal
             if (BoolAllGeneratorsOK)
             {
-                m_ListSummaryResourceEfficiency.bSupplement2Fulfilled           = true;
-                m_ListSummaryResourceEfficiency.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.Complete;
+                supplement2Result.bSupplement2Fulfilled           = true;
+                supplement2Result.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.Complete;
                 // The simple result runs before fRatio_Renewable is set to 1.0; DoSimpleResults
                 // does not read the ratio, so the order does not matter.
                 DoSimpleResults();
-                m_ListSummaryResourceEfficiency.fRatio_Renewable = 1.0f;
+                supplement2Result.fRatio_Renewable = 1.0f;
                 return;
             }
 
@@ -141,22 +141,22 @@ namespace UseOfRenewableEnergies
             // allowance fDA_Kamin, e.g. 30 renewable of 100 generated plus 0.40 gives 0.70, which
             // passes the 0.65 threshold. If fQ_outg is zero the float division yields NaN or
             // infinity rather than throwing.
-            m_ListSummaryResourceEfficiency.fRatio_Renewable = (m_ListSummaryResourceEfficiency.fQ_outg_Renewable / m_ListSummaryResourceEfficiency.fQ_outg) + m_ListSummaryResourceEfficiency.fDA_Kamin;
+            supplement2Result.fRatio_Renewable = (supplement2Result.fQ_outg_Renewable / supplement2Result.fQ_outg) + supplement2Result.fDA_Kamin;
             // The stove allowance can push the share above one, so it is capped at 1.0; a NaN from
             // a zero total passes through Math.Min and then fails the 0.65 test below.
-            m_ListSummaryResourceEfficiency.fRatio_Renewable = Math.Min(m_ListSummaryResourceEfficiency.fRatio_Renewable, 1.0f);
+            supplement2Result.fRatio_Renewable = Math.Min(supplement2Result.fRatio_Renewable, 1.0f);
 
-            if (m_ListSummaryResourceEfficiency.fRatio_Renewable >= 0.65f)
+            if (supplement2Result.fRatio_Renewable >= 0.65f)
             {
-                m_ListSummaryResourceEfficiency.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.Partial;
-                m_ListSummaryResourceEfficiency.bSupplement2Fulfilled = true;
+                supplement2Result.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.Partial;
+                supplement2Result.bSupplement2Fulfilled = true;
                 DoDetailledResults();
             }
             else
             {
                 // Below 0.65 no certification fields are filled and bSupplement2Fulfilled keeps
                 // whatever value it had before, because nothing here resets it.
-                m_ListSummaryResourceEfficiency.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.None;
+                supplement2Result.enGEG65PercentFulfillmentResult = EnEVEnums.GEG65PercentFulfillmentResult.None;
             }
         }
 
@@ -174,16 +174,16 @@ namespace UseOfRenewableEnergies
             m_ListSummaryResourceEfficiency_GEG74.fDetailledPA      =  0.65f; // value is 0.5 if simplified calculation is applied for the reference building, but this is not used for GEG anyhow
 
             // now distribute the values as required by GEG
-            m_ListSummaryResourceEfficiency_GEG74.fDetailledQhoutg      = m_ListSummaryResourceEfficiency.fQ_h_outg;
-            m_ListSummaryResourceEfficiency_GEG74.fDetailledQwoutg      = m_ListSummaryResourceEfficiency.fQ_w_outg;
-            m_ListSummaryResourceEfficiency_GEG74.fDetailledQhoutg_RLT  = m_ListSummaryResourceEfficiency.fQ_h_ac_outg;
+            m_ListSummaryResourceEfficiency_GEG74.fDetailledQhoutg      = supplement2Result.fQ_h_outg;
+            m_ListSummaryResourceEfficiency_GEG74.fDetailledQwoutg      = supplement2Result.fQ_w_outg;
+            m_ListSummaryResourceEfficiency_GEG74.fDetailledQhoutg_RLT  = supplement2Result.fQ_h_ac_outg;
             // Total generated heat for the certificate is heating plus DHW plus the air-handling
             // part fQ_h_ac_outg.
             m_ListSummaryResourceEfficiency_GEG74.fDetailledQoutgTotal  = m_ListSummaryResourceEfficiency_GEG74.fDetailledQhoutg + m_ListSummaryResourceEfficiency_GEG74.fDetailledQwoutg + m_ListSummaryResourceEfficiency_GEG74.fDetailledQhoutg_RLT;
 
             // now distribute the individual values in the different system types
 
-            foreach (var HeatGen in m_ListSummaryResourceEfficiency.ResultsGEG24HeatGeneration)
+            foreach (var HeatGen in supplement2Result.ResultsGEG24HeatGeneration)
             {
 
 
@@ -249,8 +249,8 @@ namespace UseOfRenewableEnergies
                                                                              + m_ListSummaryResourceEfficiency_GEG74.fDetailledQoutg_EE_Brennstoff;
 
             // finally, add the fireplace to the total sum
-            m_ListSummaryResourceEfficiency_GEG74.fCalcDAstar_EE += m_ListSummaryResourceEfficiency.fDA_Kamin;
-            m_ListSummaryResourceEfficiency_GEG74.fCalcDA_EE_Brennstoff += m_ListSummaryResourceEfficiency.fDA_Kamin;
+            m_ListSummaryResourceEfficiency_GEG74.fCalcDAstar_EE += supplement2Result.fDA_Kamin;
+            m_ListSummaryResourceEfficiency_GEG74.fCalcDA_EE_Brennstoff += supplement2Result.fDA_Kamin;
         }
 
 
@@ -264,8 +264,8 @@ namespace UseOfRenewableEnergies
 
             // An output counts as present only when it is strictly positive; zero or negative
             // output leaves its certification flag unset.
-            bool bDHW  = (m_ListSummaryResourceEfficiency.fQ_w_outg > 0.0f);
-            bool bHeat = (m_ListSummaryResourceEfficiency.fQ_h_outg > 0.0f);
+            bool bDHW  = (supplement2Result.fQ_w_outg > 0.0f);
+            bool bHeat = (supplement2Result.fQ_h_outg > 0.0f);
 
 
             // When both outputs exist only the combined flag is set, and the separate heating and
@@ -281,7 +281,7 @@ namespace UseOfRenewableEnergies
                 m_ListSummaryResourceEfficiency_GEG74.bCertificationForDHW     = bDHW;
             }
 
-            foreach (var HeatGen in m_ListSummaryResourceEfficiency.ResultsGEG24HeatGeneration)
+            foreach (var HeatGen in supplement2Result.ResultsGEG24HeatGeneration)
             {
                 switch (HeatGen.enumFulfillsGEG65PercentType)
                 {
@@ -316,7 +316,7 @@ namespace UseOfRenewableEnergies
                             }
                             else
                             {
-                                if(m_Supplement2.bGEG24DirectElectricHeating_OldBuilingHadWaterBasedHeating)
+                                if(supplement2Input.bGEG24DirectElectricHeating_OldBuilingHadWaterBasedHeating)
                                 {
                                     m_ListSummaryResourceEfficiency_GEG74.bSimpleElectricityResExistingNewSystems   = true;
                                 }
@@ -334,7 +334,7 @@ namespace UseOfRenewableEnergies
                             }
                             else
                             {
-                                if (m_Supplement2.bGEG24DirectElectricHeating_OldBuilingHadWaterBasedHeating)
+                                if (supplement2Input.bGEG24DirectElectricHeating_OldBuilingHadWaterBasedHeating)
                                 {
                                     m_ListSummaryResourceEfficiency_GEG74.bSimpleElectricityResExistingNewSystems   = true;
                                 }
@@ -493,7 +493,7 @@ namespace UseOfRenewableEnergies
                 NewHeatGenerator.enumFulfillsGEG65PercentResult = EnEVEnums.GEG65PercentFulfillmentResult.Excepted;
             }
 
-            m_ListSummaryResourceEfficiency.ResultsGEG24HeatGeneration.Add(NewHeatGenerator);
+            supplement2Result.ResultsGEG24HeatGeneration.Add(NewHeatGenerator);
         }
 
         // wood
@@ -512,7 +512,7 @@ namespace UseOfRenewableEnergies
                 // Stove share = (direct + indirect alpha) weighted by the unit's floor area over
                 // the building's, e.g. alpha 0.5 + 0.3 on 40 of 200 square meters adds 0.16.
                 // fA_NGF of zero would divide by zero.
-                m_ListSummaryResourceEfficiency.fDA_Kamin += (((HeatGen.Generator as P58HeatingDHWSystems.P5HeatGeneratorFuelDecentral).falpha_h_gen_direct + (HeatGen.Generator as P58HeatingDHWSystems.P5HeatGeneratorFuelDecentral).falpha_h_gen_indirect) * Results.fA_Kamin / Results.fA_Total);
+                supplement2Result.fDA_Kamin += (((HeatGen.Generator as P58HeatingDHWSystems.P5HeatGeneratorFuelDecentral).falpha_h_gen_direct + (HeatGen.Generator as P58HeatingDHWSystems.P5HeatGeneratorFuelDecentral).falpha_h_gen_indirect) * Results.fA_Kamin / Results.fA_Total);
 
             }
             else
@@ -573,7 +573,7 @@ namespace UseOfRenewableEnergies
 
                 // The loop looks at every generator of the same unit, including this boiler
                 // itself, for a heat pump or solar partner.
-                foreach (var HGen in GenerationUnit.Generators)
+                foreach (P58HeatingDHWSystems.P58HeatGeneratorComponent HGen in GenerationUnit.Generators)
                 {
                     if (HGen.enumGenerationType == (int)P58Enums.HgHeatGenerationType.HeatPump)
                     {
@@ -590,7 +590,7 @@ namespace UseOfRenewableEnergies
                     if (HGen.enumGenerationType == (int)P58Enums.HgHeatGenerationType.Solar)
                     {
                         //must check if this is keymarked (GEG68:a)
-                        if (m_Supplement2.bSolarKeymark)
+                        if (supplement2Input.bSolarKeymark)
                         {
                             bSolarFound = true;
                             HGenSolarComponent = (HGen as P58HeatingDHWSystems.P58HeatGeneratorSolarComponent);
@@ -725,9 +725,9 @@ namespace UseOfRenewableEnergies
             // added to the list but with no verdict.
             if (EnergySource == null)
             {
-                if (this.m_PPPP.theEvents != null)
+                if (this.additionalInterfaces.theEvents != null)
                 {
-                    this.m_PPPP.theEvents.TriggerWarning(Building.strObjectID, HeatPumpComponent.strObjectID, HeatPumpComponent.strName, (short)30, "P58_DataModel_Warning_0006", "Ungültiger Energieträger");
+                    this.additionalInterfaces.theEvents.TriggerWarning(Building.strObjectID, HeatPumpComponent.strObjectID, HeatPumpComponent.strName, (short)30, "P58_DataModel_Warning_0006", "Ungültiger Energieträger");
                 }
                 return;
             }
@@ -873,7 +873,7 @@ namespace UseOfRenewableEnergies
             Results.enumFulfillsGEG65PercentType   = EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.DHWDecentralElectric;
             // Only modulating control is complete. The cast assumes the generator is a
             // P8DHWGeneratorElectric.
-            if((DHWComponent.Generator as P58HeatingDHWSystems.P8DHWGeneratorElectric).enumControlType == (short)P58Enums.P8DHWElectricState.Modulating)
+            if((DHWComponent.Generator as P58HeatingDHWSystems.P8DHWGeneratorElectric).enumControlType == 1)
             {
                 Results.enumFulfillsGEG65PercentResult = EnEVEnums.GEG65PercentFulfillmentResult.Complete;
                 Results.fQ_outg_renewable              = Results.fQ_outg_total;

@@ -28,9 +28,9 @@ namespace VelsaNex
     [ComVisible(true)]
     public class KernelGModG26 : IVelsaNex, BeldeRen.IBeldeRenBase
     {
-        internal ReferenceBuildingPreparationGModG26 theReferenceBuildingPreparation;
-        internal ReferenceBuildingPVGModG26 theReferenceBuildingPV;
-        internal EnEVGModG26 theEnEVCalc;
+        internal TalveLio.db theReferenceBuildingPreparation;
+        internal dq theReferenceBuildingPV;
+        internal EnvelopeEvaluation theEnEVCalc;
         internal GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26 theUseOfRenewableEnergies;
         internal BeldeRen.P1NavigatorCalulationControl theFullCalc = new BeldeRen.P1NavigatorCalulationControl();
         internal BeldeRen.AdditionalInterfaces theAdditionalInterfaces = new BeldeRen.AdditionalInterfaces();
@@ -55,7 +55,7 @@ namespace VelsaNex
             {
                 _theDataBase = theAdditionalInterfaces.theIIO.ReadObjectFromStream(_theStream, true) as DIN18599DataModel.DIN18599MethodParameters.DataTablesAndStructures;
             }
-            if (_theDataBase == null) theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.DataBase_Open_Error_0, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+            if (_theDataBase == null) theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.DataBase_Error_0002, "DataBase_Error_0002", "Could not read database object. Please check.", true);
             theAdditionalInterfaces.theMethodParameters.SetDataBaseobject(_theDataBase);
 
             theCalculatorsInterfaces.CalculatorP1 = new VelsaNex.GModG26.P1CalculatorGModG26.P1CalcGModG26(theAdditionalInterfaces, theCalculatorsInterfaces);
@@ -71,9 +71,9 @@ namespace VelsaNex
             theFullCalc = new BeldeRen.P1NavigatorCalulationControl(theAdditionalInterfaces, theCalculatorsInterfaces);
             theKernelDIN13370.AdviseMethodParameters(theAdditionalInterfaces, theCalculatorsInterfaces);
             theUseOfRenewableEnergies = new VelsaNex.GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26(this);
-            theEnEVCalc = new EnEVGModG26(theAdditionalInterfaces);
-            theReferenceBuildingPreparation = new ReferenceBuildingPreparationGModG26(theAdditionalInterfaces);
-            theReferenceBuildingPV = new ReferenceBuildingPVGModG26(theCalculatorsInterfaces, theAdditionalInterfaces);
+            theEnEVCalc = new EnvelopeEvaluation(theAdditionalInterfaces);
+            theReferenceBuildingPreparation = new TalveLio.db(theAdditionalInterfaces);
+            theReferenceBuildingPV = new dq(theCalculatorsInterfaces, theAdditionalInterfaces);
         }
 
         /// <summary>
@@ -93,7 +93,7 @@ namespace VelsaNex
         {
             if (pOriginalBuilding == null)
             {
-                if (theAdditionalInterfaces.theEvents != null) theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.P1_Navigator_Building_Is_NULL, "P1_Navigator_Error_0001", false);
+                if (theAdditionalInterfaces.theEvents != null) theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001", false);
                 return null;
             }
 
@@ -117,27 +117,27 @@ namespace VelsaNex
             {
                 // A DIN18599InternalException is not reported again here.
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.General_Error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+                    theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
                 return null;
             }
 
             // prepare the reference building
             try
             {
-                theReferenceBuildingPreparation.PreparationOriginalBuilding(pOriginalBuilding, workingOnACopy);
+                theReferenceBuildingPreparation.DetermineServicesToConsider(pOriginalBuilding, workingOnACopy);
             }
             catch (Exception ex) // do not wrap DIN18599InternalExceptions
             {
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.General_Error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding);
+                    theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+                theReferenceBuildingPreparation.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
             //start calculation (kWh)
             if (theFullCalc.RunTheFullCalculation(pOriginalBuilding, true, true, false, versionToCheck, workingOnACopy) < 0)
             {
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding);
+                theReferenceBuildingPreparation.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
@@ -155,8 +155,8 @@ namespace VelsaNex
             if (_theReferenceBuilding == null)// do not use pOriginalBuilding.CloneMe(); since this does not update the database!!!
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.General_Error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding);
+                    theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
+                theReferenceBuildingPreparation.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
@@ -170,26 +170,26 @@ namespace VelsaNex
 
             try
             {
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding, _theReferenceBuilding, workingOnACopy);
+                theReferenceBuildingPreparation.PrepareReferenceZones(pOriginalBuilding, _theReferenceBuilding, workingOnACopy);
                 theCalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(_theReferenceBuilding, 10); // referenz gebäude
                 //Determine reference profile for refBuilding
-                theReferenceBuildingPreparation.DetermineProfileForRefBuilding(_theReferenceBuilding);
+                theReferenceBuildingPreparation.AdjustConditioningOfZones(_theReferenceBuilding);
 
                 _theReferenceBuilding.GenerateZoneHVACConfig();
                 theCalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(_theReferenceBuilding);
                 // PreparationReferenceBuilding(original, reference) is called again after zones
                 // and user profiles are filled, and once more after the AC links are checked.
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding, _theReferenceBuilding);
+                theReferenceBuildingPreparation.MarkExtensionZones(pOriginalBuilding, _theReferenceBuilding);
                 theCalculatorsInterfaces.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(_theReferenceBuilding);
 
                 // Link to AC System Object
                 theCalculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(_theReferenceBuilding);
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding, _theReferenceBuilding);
-                theReferenceBuildingPreparation.PreparationReferenceBuildingZonesAndCheckConsistency(pOriginalBuilding, _theReferenceBuilding, workingOnACopy);
+                theReferenceBuildingPreparation.MarkExtensionZones(pOriginalBuilding, _theReferenceBuilding);
+                theReferenceBuildingPreparation.PrepareReferenceBuilding(pOriginalBuilding, _theReferenceBuilding, workingOnACopy);
                 theCalculatorsInterfaces.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(_theReferenceBuilding);
 
                 // AC information is gathered only for non-residential zones.
-                foreach (var zone in _theReferenceBuilding.Zones.Values)
+                foreach (P0Zone zone in _theReferenceBuilding.Zones.Values)
                 {
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
@@ -197,21 +197,21 @@ namespace VelsaNex
                     }
                 }
                 //added in ver 5.55
-                theReferenceBuildingPV.PreparationReferenceBuildingPV(_theReferenceBuilding, pOriginalBuilding);
+                theReferenceBuildingPV.CalculateGModG(_theReferenceBuilding, pOriginalBuilding);
 
                 theCalculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(_theReferenceBuilding, true);
             }
             catch (Exception ex) // do not wrap DIN18599InternalExceptions
             {
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.General_Error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
-                theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding); // needed after PreparationReferenceBuilding(Building pOriginalBuilding, Building _theReferenceBuilding); and in case of errors
+                    theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+                theReferenceBuildingPreparation.RestoreOriginalUserProfiles(pOriginalBuilding); // needed after PreparationReferenceBuilding(Building pOriginalBuilding, Building _theReferenceBuilding); and in case of errors
                 return null;
             }
 
             // Restores the original building after the reference preparation succeeds, as the
             // error paths do.
-            theReferenceBuildingPreparation.PreparationReferenceBuilding(pOriginalBuilding); // needed after PreparationReferenceBuilding(Building pOriginalBuilding, Building _theReferenceBuilding); and in case of errors
+            theReferenceBuildingPreparation.RestoreOriginalUserProfiles(pOriginalBuilding); // needed after PreparationReferenceBuilding(Building pOriginalBuilding, Building _theReferenceBuilding); and in case of errors
 
             //start calculation
             if (theFullCalc.RunTheFullCalculation(_theReferenceBuilding, true, true, false, versionToCheck, workingOnACopy) < 0) return null;
@@ -234,11 +234,11 @@ namespace VelsaNex
             theEnEVCalc.GetPrimaryEnergyExistAndRef_EnEV(pOriginalBuilding, _theReferenceBuilding, pOriginalBuilding.InputEnEV.bIsExistingBuilding, pOriginalBuilding.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied);
 
             // WP/Waermeverluste/prim.Energie
-            theEnEVCalc.DeterminePrimaryEnergyTotalCostResidentialPartNonResPart(pOriginalBuilding, _theReferenceBuilding, workingOnACopy);
+            theEnEVCalc.CalculateEnvelopeResults(pOriginalBuilding, _theReferenceBuilding, workingOnACopy);
         }
         public ResultsEnEV09MeanUandA GetMaxMeanU(bool pAbove19Degrees, bool pIsExistingBuilding, bool pWithOverrulingByKfW)
         {
-            return theEnEVCalc.GetMaxMeanU(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW, false);
+            return theEnEVCalc.CreateMeanUValueLimits(pAbove19Degrees, pIsExistingBuilding, pWithOverrulingByKfW, false);
         }
 
         public EventHandling GetEventHandling()
@@ -333,7 +333,7 @@ namespace VelsaNex
             catch (Exception ex)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(MethodParametersBase.eventHandleIds.General_Error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+                    theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
             }
         }
         public void SetLicence(string pLicenceString)

@@ -125,7 +125,7 @@ namespace VelvaFen
             {
                 if (zone.ResultsParameterZone.bIsNonResidentialZone)
                 {
-                    if (zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P0Enums.ConditioningByStaticSystems.StaticCooling || zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P0Enums.ConditioningByStaticSystems.StaticHeatingAndCooling)
+                    if (zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Cooled || zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.HeatedAndCooled)
                     {
                         bHasCooling = true;
                         bHasStaticCooling = true;
@@ -268,7 +268,7 @@ namespace VelvaFen
                 {
                     if (zone.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        if (zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P0Enums.ConditioningByStaticSystems.StaticCooling || zone.enumConditioningByStaticSystems == DIN18599DataModel.DIN18599Enumerations.P0Enums.ConditioningByStaticSystems.StaticHeatingAndCooling)
+                        if (zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.Only_Cooled || zone.enumConditioningByStaticSystems == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.HeatedAndCooled)
                         {
                             emission = circuit.NewEmission("EnEV_ColdWaterCircuit_Emission " + zone.strObjectID, "EnEV Referenzanlage - Kaltwasserkreis Übergabe Zone " + zone.strName);
                             SetEmissionComponent(emission, circuit.enCircuitType);
@@ -309,7 +309,7 @@ namespace VelvaFen
 
         internal void SetColdGenerationUnit(DIN18599DataModel.P7Cooling.P7ColdGenerationUnit pUnit)
         {
-            pUnit.enumCoolingSystem = DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolingSystem.Compression;
+            pUnit.enumCoolingSystem = DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolingSystem.ColdWater;
             // The unit is identified by its ID, so only the 14/18 ID gets 14/18 temperatures;
             // every other ID gets 6/12.
             if (pUnit.strObjectID == strColdUnitID_14_18)
@@ -324,11 +324,11 @@ namespace VelvaFen
 
         internal void SetColdGenerator(DIN18599DataModel.P7Cooling.P7ColdGenerator pGenerator)
         {
-            pGenerator.enumChiller = DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.Open;
-            pGenerator.enumRefrigerantMedium = DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeRefrigerantMedium.Ammonia;
-            pGenerator.enumCompressor = DIN18599DataModel.DIN18599Enumerations.P7Enums.Compressor.ReciprocatingWheel;
-            pGenerator.enumControlReciprocatingCompressor = DIN18599DataModel.DIN18599Enumerations.P7Enums.ControlReciprocatingCompressor.CylinderCutout;
-            pGenerator.enumCompressionChiller = DIN18599DataModel.DIN18599Enumerations.P7Enums.CompressionChiller.Sorption;
+            pGenerator.enumChiller = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.Chiller.CompressionChiller;
+            pGenerator.enumRefrigerantMedium = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerRefrigerantMedium.R134a;
+            pGenerator.enumCompressor = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressor.ReciprocatingScrollCompressor;
+            pGenerator.enumControlReciprocatingCompressor = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlAirCooled.MultistageOperation;
+            pGenerator.enumCompressionChiller = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.AirCooled;
         }
 
         internal void SetGeneratorEnergySource(DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding, DIN18599DataModel.P7Cooling.P7ColdGeneratorComponent pGeneratorComponent)
@@ -340,11 +340,11 @@ namespace VelvaFen
         {
             pACUnit.bIntegratedFluidCirculationSystem = false;
             pACUnit.btheta_h_ac_Standard = true;
-            if (pACUnit.enumTypeHeatRecovery == DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeHeatRecovery.None)
+            if (pACUnit.enumTypeHeatRecovery == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange)
             {
                 // Without heat recovery the type is changed so that the fixed rate of 0.6 below
                 // applies.
-                pACUnit.enumTypeHeatRecovery = DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeHeatRecovery.Megative;
+                pACUnit.enumTypeHeatRecovery = (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.Recovery_NoTransfer;
             }
             pACUnit.fHeatRecoveryRate = 0.6f;
             if (pACUnit.P3ResultsForUnit.enAirConditioning == DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.ACTemperaturControlledWithHeatingFunction || pACUnit.P3ResultsForUnit.enAirConditioning == DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.ACTemperaturControlledWithHeatingAndCoolingFunction)
@@ -354,7 +354,7 @@ namespace VelvaFen
             // Example: HEPA and gas filter on the supply side give 1.5 + 1 + 0.3 = 2.8 for
             // fP_sfp_ZUL.
             float fExtraPower = 0f;
-            if (pACUnit.P3ResultsForUnit.enAirConditioning != DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.None)
+            if (pACUnit.P3ResultsForUnit.enAirConditioning != DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.NotAirConditionioned)
             {
                 if (pACUnit.bHasExtendedPower13779_HEPAFilter)
                 {
@@ -405,7 +405,7 @@ namespace VelvaFen
 
         internal void SetColdWaterEmission(DIN18599DataModel.P7Cooling.P7ColdWaterEmission pEmission)
         {
-            pEmission.enumEmissionType = DIN18599DataModel.DIN18599Enumerations.P7Enums.EmissionType.CoolingCeiling;
+            pEmission.enumEmissionType = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.EmissionType.Coldwater16_18_Ceiling;
         }
 
         internal void SetAirEmission(DIN18599DataModel.P7Cooling.P7AirEmission pEmission)
@@ -433,7 +433,7 @@ namespace VelvaFen
 
         internal void SetColdWaterForACDistribution(DIN18599DataModel.P7Cooling.P7ColdWaterForACDistribution pDistribution)
         {
-            pDistribution.enumPipePlacement = DIN18599DataModel.DIN18599Enumerations.P7Enums.PipePlacement.OutdoorLaid;
+            pDistribution.enumPipePlacement = (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.DistributionPipePlacement.InsideBuilding;
         }
 
         internal void SetPump(DIN18599DataModel.P7Cooling.P7CircuitPump pPump)
@@ -445,7 +445,7 @@ namespace VelvaFen
         {
             pPumpComponent.bHydraulicBalance = true;
             pPumpComponent.bHydraulicDecoupling = true;
-            pPumpComponent.enumOperationModePumps = DIN18599DataModel.DIN18599Enumerations.P7Enums.OperationModePump.Constant;
+            pPumpComponent.enumOperationModePumps = 2; // Drehzahl-Anpassung, as the P7 calculator reads it for the reference
             // Cold water pumps are controlled with a ratio of 0.1; primary and AC circuit pumps
             // are uncontrolled with 0.3. Any other type keeps only the three settings above.
             if (pCircuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.ColdWater)

@@ -5,8 +5,6 @@ using P1 = DIN18599DataModel.P1Navigator;
 using P0Enums = DIN18599DataModel.DIN18599Enumerations.P0Enums;
 using P1Enums = DIN18599DataModel.DIN18599Enumerations.P1Enums;
 using P2Enums = DIN18599DataModel.DIN18599Enumerations.P2Enums;
-using P1Lists = DIN18599DataModel.DIN18599ListModel.ListDatasetP1_Navigator;
-using P0Lists = DIN18599DataModel.DIN18599ListModel.ListDatasetP0_GeneralModel;
 
 
 namespace VelvaFen
@@ -434,7 +432,7 @@ namespace VelvaFen
 
             foreach (P1.P1EnergySummary es in zone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (es.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.Fwae)
+                if (es.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.In)
                 {
                     // When final energy is not shown on the lower calorific basis, values are
                     // divided by ff_HS_HI to convert them. For example, 1100 with ff_HS_HI of 1.1
@@ -513,7 +511,7 @@ namespace VelvaFen
 
             foreach (P1.P1EnergySummary es in zone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (es.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.Fwae)
+                if (es.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.In)
                 {
                     if (zone.FinalEnergyHs.bShowFinalEnergyBasedOnLowerCalorficValue == false
                         && es.ff_HS_HI > 0.01f)
@@ -755,7 +753,7 @@ namespace VelvaFen
 
             foreach (P1.P1EnergySummary es in zone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (es.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.Fwae)
+                if (es.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.In)
                 {
                     if (zone.FinalEnergyHs.bShowFinalEnergyBasedOnLowerCalorficValue == false
                         && es.ff_HS_HI > 0.01f)
@@ -1074,7 +1072,7 @@ namespace VelvaFen
             // Building types that are not listed leave fH_T_max unchanged.
             switch (existingBuilding.InputEnEV.enumResidentialBuildingType)
             {
-                case (short)P0Enums.enumResidentialBuildingType.EFH: 
+                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.DetachedHouse: 
                     {
                         if (existingBuilding.ResultsEnEV13.Residential.fA_N > 350.0f)
                         {
@@ -1087,17 +1085,17 @@ namespace VelvaFen
 
                         break;
                     }
-                case (short)P0Enums.enumResidentialBuildingType.MFH: 
+                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.SemiDetachedHouse: 
                     {
                         existingBuilding.ResultsEnEV13.Residential.fH_T_max = 0.45f * fFactorUMaxExistingBuilding;
                         break;
                     }
-                case (short)P0Enums.enumResidentialBuildingType.MFH3: 
+                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.OtherResidentialBuildings: 
                     {
                         existingBuilding.ResultsEnEV13.Residential.fH_T_max = 0.65f * fFactorUMaxExistingBuilding;
                         break;
                     }
-                case (short)P0Enums.enumResidentialBuildingType.MFH4:
+                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.Extension:
                     {
                         existingBuilding.ResultsEnEV13.Residential.fH_T_max = 0.65f * fFactorUMaxExistingBuilding;
                         break;
@@ -1188,9 +1186,9 @@ namespace VelvaFen
                             {
                                 switch (ce.Fx.enumConstructionElementType)
                                 {
-                                    case (short)P0Enums.enumConstructionElementType.OuterWall:
-                                    case (short)P0Enums.enumConstructionElementType.Roof:
-                                    case (short)P0Enums.enumConstructionElementType.WallToAttic:
+                                    case (short)P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic:
+                                    case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite:
+                                    case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
                                         { fXFactor = 1.0f; break; }
                                     default:
                                         { fXFactor = 0.5f; break; }
@@ -1239,31 +1237,31 @@ namespace VelvaFen
                     #region Resolve 
                     // These element types contribute neither opaque area nor U*A. Their windows
                     // below are still counted.
-                    if (ce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.doesNotExist)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     {
                         temp = 0.0f;
                         fUmultAOpaqueCESum = 0.0f;
                     }
 
-                    if (ce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.WallCurtainWall)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         temp = 0.0f;
                         fUmultAOpaqueCESum = 0.0f;
                     }
 
-                    if (ce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.InterfaceThermalZone)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU)
                     {
                         temp = 0.0f;
                         fUmultAOpaqueCESum = 0.0f;
                     }
 
-                    if (ce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.RelatedToCurtainWallGlazedBalcony)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                     {
                         temp = 0.0f;
                         fUmultAOpaqueCESum = 0.0f;
                     }
 
-                    if (ce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.RoofLightShell)
+                    if (ce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                     {
                         temp = 0.0f;
                         fUmultAOpaqueCESum = 0.0f;
@@ -1295,10 +1293,10 @@ namespace VelvaFen
 
                         switch (fs.enumEnEV09FenestrationSystemType)
                         {
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.Window:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.Door:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.TransparentFenestrationSystem:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.FenestrationSystemGlassBlind:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
                                 {
                                     MeanU_Ms_Exist.TransparentFenestrationSystems.fSumA += temp;
                                     MeanU_Ms_Exist.TransparentFenestrationSystems.fSumUmultA += fUmultAOpaqueCESum;
@@ -1306,8 +1304,8 @@ namespace VelvaFen
                                     MeanU_Ms_Max.TransparentFenestrationSystems.fSumUmultA += fUmultAOpaqueCESum;
                                     break;
                                 }
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.CurtainWall:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.CurtainWallGlassBlind:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
                                 {
                                     MeanU_Ms_Exist.CurtainWalls.fSumA += temp;
                                     MeanU_Ms_Exist.CurtainWalls.fSumUmultA += fUmultAOpaqueCESum;
@@ -1315,9 +1313,9 @@ namespace VelvaFen
                                     MeanU_Ms_Max.CurtainWalls.fSumUmultA += fUmultAOpaqueCESum;
                                     break;
                                 }
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.RoofWindow:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.RoofLight:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.DaylightSystem:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.GlassRoof:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightBand:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightDome:
                                 {
                                     MeanU_Ms_Exist.Rooflights.fSumA += temp;
                                     MeanU_Ms_Exist.Rooflights.fSumUmultA += fUmultAOpaqueCESum;
@@ -1325,8 +1323,8 @@ namespace VelvaFen
                                     MeanU_Ms_Max.Rooflights.fSumUmultA += fUmultAOpaqueCESum;
                                     break;
                                 }
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.doesNotExist:
-                            case (short)P0Enums.enumEnEV09FenestrationSystemType.AreaNeitherHeatedNorCooled:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV:
                             default:
                                 break;
                         }
@@ -1661,10 +1659,10 @@ namespace VelvaFen
                 ceTransAndSolarResults = pce.GetResultsForCe(zone.strObjectID);
 
                 if (ceTransAndSolarResults.enAdjacentToCaseHeating != P2Enums.AdjacentTo.Internal
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.doesNotExist
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.WallCurtainWall
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.RoofLightShell
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.RelatedToCurtainWallGlazedBalcony)
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                 {
                     fFXFactor = CeResultsParameter.fFx;
                     fSumHT += fFXFactor * CeResultsParameter.fU * pce.fA;
@@ -1677,8 +1675,8 @@ namespace VelvaFen
                         FsResultsParameter = fs.ResultsParameter;
                         fsTransAndSolarResults = fs.GetResultsForFs(zone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.doesNotExist
-                            && fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.AreaNeitherHeatedNorCooled)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined
+                            && fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             // Windows use the parent element's Fx.
                             fSumHT += fFXFactor * FsResultsParameter.fU * fs.fA;
@@ -1722,10 +1720,10 @@ namespace VelvaFen
                 ceTransAndSolarResults = pce.GetResultsForCe(zone.strObjectID);
 
                 if (ceTransAndSolarResults.enAdjacentToCaseHeating != P2Enums.AdjacentTo.Internal
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.doesNotExist
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.WallCurtainWall
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.RoofLightShell
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.RelatedToCurtainWallGlazedBalcony)
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                 {
                     fFXFactor = CeResultsParameter.fFx;
                     fSumHT += ceTransAndSolarResults.Heating.fH_T_D;
@@ -1738,8 +1736,8 @@ namespace VelvaFen
                     {
                         DIN18599DataModel.P2HeatingCooling.P2ResultsTransmissionAndSolar fsTransAndSolarResults = fs.GetResultsForFs(zone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.doesNotExist
-                            && fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.AreaNeitherHeatedNorCooled)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined
+                            && fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fSumHT += fsTransAndSolarResults.Heating.fH_T_D;
                             fSumHT += fFXFactor * fsTransAndSolarResults.Heating.fH_T_iu;
@@ -1786,19 +1784,19 @@ namespace VelvaFen
                 ceTransAndSolarResults = pce.GetResultsForCe(zone.strObjectID);
 
                 if (ceTransAndSolarResults.enAdjacentToCaseHeating != P2Enums.AdjacentTo.Internal
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.WallCurtainWall
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.doesNotExist
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.RoofLightShell)
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                 {
                     fFXFactor = CeResultsParameter.fFx;
 
                     fU_Ref = CeResultsParameter.fU_Ref;
-                    if (pce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.RelatedToCurtainWallExistingArea)
+                    if (pce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                     {
                         fU_Ref = CeResultsParameter.fU;
                     }
 
-                    if (pce.enumEnEV09ConstructionElementType == (short)P0Enums.enumEnEV09ConstructionElementType.RelatedToCurtainWallGlazedBalcony)
+                    if (pce.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                     {
                         if (bSummerBonusUsageOfUmaxValues == true)
                         {
@@ -1820,13 +1818,13 @@ namespace VelvaFen
                         FsResultsParameter = fs.ResultsParameter;
                         fsTransAndSolarResults = fs.GetResultsForFs(zone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.doesNotExist
-                            && fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.AreaNeitherHeatedNorCooled)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined
+                            && fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fU_Ref = FsResultsParameter.fU_Ref;
                             // Windows tied to the existing curtain-wall area keep their actual U
                             // in the reference.
-                            if (fs.enumEnEV09FenestrationSystemType == (short)P0Enums.enumEnEV09FenestrationSystemType.FenestrationSystemWithRelatedToCurtainWallArea)
+                            if (fs.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                             {
                                 fU_Ref = FsResultsParameter.fU;
                             }
@@ -1869,9 +1867,9 @@ namespace VelvaFen
                 ceTransAndSolarResults = pce.GetResultsForCe(zone.strObjectID);
 
                 if (ceTransAndSolarResults.enAdjacentToCaseHeating != P2Enums.AdjacentTo.Internal
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.WallCurtainWall
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.doesNotExist
-                    && pce.enumEnEV09ConstructionElementType != (short)P0Enums.enumEnEV09ConstructionElementType.RoofLightShell)
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined
+                    && pce.enumEnEV09ConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
                 {
                     fFXFactor = CeResultsParameter.fFx;
 
@@ -1884,8 +1882,8 @@ namespace VelvaFen
                     {
                         fsTransAndSolarResults = fs.GetResultsForFs(zone.strObjectID);
 
-                        if (fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.doesNotExist
-                            && fs.enumEnEV09FenestrationSystemType != (short)P0Enums.enumEnEV09FenestrationSystemType.AreaNeitherHeatedNorCooled)
+                        if (fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined
+                            && fs.enumEnEV09FenestrationSystemType != (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fSumHT += fsTransAndSolarResults.Heating.fH_T_D;
                             fSumHT += fFXFactor * fsTransAndSolarResults.Heating.fH_T_iu;

@@ -37,10 +37,10 @@ namespace VelvaFen
 		#endregion
 
 		#region Methods and Variables for Internal Steps
-        private BuildingComparison theBuildingComparison;
+        private FinalEnergyAndPrimaryEnergyCalculator theBuildingComparison;
 		private WPFiveResultsCopying theBuildingCopying;
-		private PrimaryEnergyHHandler thePrimaryEnergyHHandler;
-		private PrimaryEnergyPCalculation thePrimaryEnergyPCalculation = new PrimaryEnergyPCalculation();
+		private TalveLio.cy thePrimaryEnergyHHandler;
+		private EnEV13ReferenceCoolingAdjustment thePrimaryEnergyPCalculation = new EnEV13ReferenceCoolingAdjustment();
 		#endregion
 
 		public KernelEnEV13()
@@ -61,7 +61,7 @@ namespace VelvaFen
 			// calculations run without data.
 			if (theDatTabKM == null)
 			{
-				theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.ErrorOccurredDuringUnmanagedCalculation, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+				theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.DataBase_Error_0002, "DataBase_Error_0002", "Could not read database object. Please check.", true);
 			}
 			theAddedInterfaces.theMethodParameters.SetDataBaseobject(theDatTabKM);
 
@@ -79,9 +79,9 @@ namespace VelvaFen
 			theCalcControl = new P1NavigatorCalulationControl(this.theAddedInterfaces, this.theCalcs);
 			theHeatTransferToGroundDIN13370.AdviseMethodParameters( theAddedInterfaces, theCalcs );
 			theSupplement2Calc.InitFenraRio(theAddedInterfaces, theCalcs, this);
-			theBuildingComparison = new BuildingComparison(this.theAddedInterfaces);
+			theBuildingComparison = new FinalEnergyAndPrimaryEnergyCalculator(this.theAddedInterfaces);
 			theBuildingCopying = new WPFiveResultsCopying(this.theAddedInterfaces);
-			thePrimaryEnergyHHandler = new PrimaryEnergyHHandler(this.theCalcs, this.theAddedInterfaces);
+			thePrimaryEnergyHHandler = new TalveLio.cy(this.theCalcs, this.theAddedInterfaces);
 		}
 
         #region Normal functions. Entry point for Normal routines
@@ -124,7 +124,7 @@ namespace VelvaFen
 			{
                 if (theAddedInterfaces.theEvents != null) 
 				{
-                    theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.InputNameMapNameNotSet, "P1_Navigator_Error_0001", false);
+                    theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001", false);
                 }
                 return null;
             }
@@ -152,7 +152,7 @@ namespace VelvaFen
                 // its stack trace. Either way the caller gets null.
                 if (!(e is DIN18599InternalException) && theAddedInterfaces.theEvents != null)
                 {
-                    theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.UnknownInternalError, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
+                    theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
                 }
                 return null;
             }
@@ -165,16 +165,16 @@ namespace VelvaFen
             {
                 if (!(e is DIN18599InternalException) && theAddedInterfaces.theEvents != null)
                 {
-                    theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.UnknownInternalError, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
+                    theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
                 }
-                this.theBuildingCopying.CleanUpResultsForCopying(pOriginalBuilding);
+                this.theBuildingCopying.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
 			//Calculation
 			if (this.theCalcControl.RunTheFullCalculation(pOriginalBuilding, true, true, false, pstrYear, pbKfW70) < 0) 
 			{
-                this.theBuildingCopying.CleanUpResultsForCopying(pOriginalBuilding);
+                this.theBuildingCopying.RestoreOriginalUserProfiles(pOriginalBuilding);
 				return null;
 			}
 
@@ -186,9 +186,9 @@ namespace VelvaFen
             {
                 if (theAddedInterfaces.theEvents != null)
                 {
-                    theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.UnknownInternalError, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
+                    theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
                 }
-                this.theBuildingCopying.CleanUpResultsForCopying(pOriginalBuilding);
+                this.theBuildingCopying.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
             // The clone is re-attached to this kernel's shared interfaces, and parameter objects
@@ -205,16 +205,16 @@ namespace VelvaFen
                 // Order matters: original results are copied before the reference is prepared, and
                 // profile values are loaded before zone results are copied, so later steps work on
                 // values taken over from the original.
-                this.theBuildingCopying.CopyResultsFromOriginalToReferenceBuilding(pOriginalBuilding, theRefBuilding, pbKfW70);
+                this.theBuildingCopying.PrepareReferenceZones(pOriginalBuilding, theRefBuilding, pbKfW70);
 
                 this.theCalcs.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(theRefBuilding, 10);
 
-                this.theBuildingCopying.PrepareReferenceBuilding(theRefBuilding);
+                this.theBuildingCopying.AdjustConditioningOfZones(theRefBuilding);
                 theRefBuilding.GenerateZoneHVACConfig();
 
                 this.theCalcs.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(theRefBuilding);
 
-                this.theBuildingCopying.CopyZoneResultsToReferenceBuilding(pOriginalBuilding, theRefBuilding);
+                this.theBuildingCopying.MarkExtensionZones(pOriginalBuilding, theRefBuilding);
                 
                 this.theCalcs.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(theRefBuilding);
                 this.theCalcs.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(theRefBuilding);
@@ -222,7 +222,7 @@ namespace VelvaFen
                 // Zone results are copied a second time after the consistency and AC link checks,
                 // since those checks run on the reference building after the first copy and the
                 // copied values must stand when ApplyResultsToReferenceBuilding runs.
-                this.theBuildingCopying.CopyZoneResultsToReferenceBuilding(pOriginalBuilding, theRefBuilding);
+                this.theBuildingCopying.MarkExtensionZones(pOriginalBuilding, theRefBuilding);
                 this.theBuildingCopying.ApplyResultsToReferenceBuilding(pOriginalBuilding, theRefBuilding, pbKfW70);
 
 				this.theCalcs.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(theRefBuilding);
@@ -237,11 +237,11 @@ namespace VelvaFen
 					}
 				}
 
-				thePrimaryEnergyPCalculation.CalculatePrimaryEnergyFactorForEnergySourcesInABuilding(theRefBuilding);
+				thePrimaryEnergyPCalculation.AdjustCooling(theRefBuilding);
 
 				// Reads both buildings; the original must still hold its results, which is why
 				// clean-up of the original runs only after this block.
-				thePrimaryEnergyHHandler.CalculatePrimaryEnergyForARefBuilding(theRefBuilding, pOriginalBuilding);
+				thePrimaryEnergyHHandler.BeforeMainCalculaitionForReferenceBuilding(theRefBuilding, pOriginalBuilding);
 
 				this.theCalcs.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(theRefBuilding, true);
             }
@@ -249,16 +249,16 @@ namespace VelvaFen
             {
                 if (!(e is DIN18599InternalException) && theAddedInterfaces.theEvents != null)
                 {
-                    theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.UnknownInternalError, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
+                    theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
                 }
-                this.theBuildingCopying.CleanUpResultsForCopying(pOriginalBuilding);
+                this.theBuildingCopying.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
             }
 
             // Copy buffers prepared on the original are released here on success; every earlier
             // failure path after PrepareResultsForCopying also releases them before returning
             // null, so the original never keeps that intermediate state.
-            this.theBuildingCopying.CleanUpResultsForCopying(pOriginalBuilding);
+            this.theBuildingCopying.RestoreOriginalUserProfiles(pOriginalBuilding);
 
             //Calculation
             if (this.theCalcControl.RunTheFullCalculation(theRefBuilding, true, true, false, pstrYear, pbKfW70) < 0)
@@ -280,8 +280,8 @@ namespace VelvaFen
 
 		private void BaseFinalEnergyHandling(DIN18599DataModel.P0GeneralModel.DIN18599Building pOriginalBuilding, DIN18599DataModel.P0GeneralModel.DIN18599Building pRefBuilding, string strEnergySourceIDForElectricalEnergy, bool pbKfW)
 		{
-			this.theBuildingComparison.CleanUpMetalicFinalEnergyForCoolingAndECfromLighting(pOriginalBuilding, pRefBuilding, pOriginalBuilding.InputEnEV.bIsExistingBuilding, pOriginalBuilding.ResultsEnEV13.bSimplifiedCalculationForNRBuildingsIsApplied, strEnergySourceIDForElectricalEnergy, pbKfW);
-			this.theBuildingComparison.CleanUpNonMetalicFinalEnergyForCoolingAndECfromLighting(pOriginalBuilding, pRefBuilding, pbKfW);
+			this.theBuildingComparison.CalculateFinalAndPrimaryEnergy(pOriginalBuilding, pRefBuilding, pOriginalBuilding.InputEnEV.bIsExistingBuilding, pOriginalBuilding.ResultsEnEV13.bSimplifiedCalculationForNRBuildingsIsApplied, strEnergySourceIDForElectricalEnergy, pbKfW);
+			this.theBuildingComparison.CalculateTransmissionAndMeanUValues(pOriginalBuilding, pRefBuilding, pbKfW);
 		}
 
         #endregion
@@ -434,7 +434,7 @@ namespace VelvaFen
 				// distributed.
 				if (theAddedInterfaces.theEvents != null)
 				{
-					theAddedInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CalculationExceptionsOrErrors.UnknownInternalError, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
+					theAddedInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", e.Source + ": " + e.Message + "\r\n" + e.StackTrace, false);
 				}
 			}
 		}

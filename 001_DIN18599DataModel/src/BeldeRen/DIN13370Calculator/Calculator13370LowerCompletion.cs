@@ -378,13 +378,13 @@ namespace BeldeRen.DIN13370Calculator
             // the clay value of 2.0.
             switch (pGroundType)
             {
-                case (short)Enums.EnumTypeOfGround.CCEG01_Sand:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.ClaySilt:
                     return 1.50f;
-                case (short)Enums.EnumTypeOfGround.CCEG02_Clay:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.SandGravel:
                     return 2.00f;
-                case (short)Enums.EnumTypeOfGround.CCEG03_Rock:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.HomogeneousRock:
                     return 3.50f;
-                case (short)Enums.EnumTypeOfGround.Freedom:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.UserDefined:
                     return pInput;
             }
             // bad hard coded standard value
@@ -399,11 +399,11 @@ namespace BeldeRen.DIN13370Calculator
         {
             switch (pGroundType)
             {
-                case (short)Enums.EnumTypeOfGround.CCEG01_Sand:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.ClaySilt:
                     return 2.2f;
-                case (short)Enums.EnumTypeOfGround.CCEG02_Clay:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.SandGravel:
                     return 3.2f;
-                case (short)Enums.EnumTypeOfGround.CCEG03_Rock:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.HomogeneousRock:
                     return 4.2f;
                 default:
                     break;
@@ -421,13 +421,13 @@ namespace BeldeRen.DIN13370Calculator
         {
             switch (pGroundType)
             {
-                case (short)Enums.EnumTypeOfGround.CCEG01_Sand:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.ClaySilt:
                     return 3.0E6f;
-                case (short)Enums.EnumTypeOfGround.CCEG02_Clay:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.SandGravel:
                     return 2.0E6f;
-                case (short)Enums.EnumTypeOfGround.CCEG03_Rock:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.HomogeneousRock:
                     return 2.0E6f;
-                case (short)Enums.EnumTypeOfGround.Freedom:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.UserDefined:
                     return pInput;
             }
             // bad hard coded standard value
@@ -444,13 +444,13 @@ namespace BeldeRen.DIN13370Calculator
             // Location types not listed here get 0.05, the same value as Flat.
             switch (pLocationType)
             {
-                case (short)Enums.EnumLocationType.FlatSpacious:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundLocation.Sheltered:
                     return 0.02f;
-                case (short)Enums.EnumLocationType.Flat:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundLocation.Average:
                     return 0.05f;
-                case (short)Enums.EnumLocationType.Exposed:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundLocation.Exposed:
                     return 0.1f;
-                case (short)Enums.EnumLocationType.Freedom:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundLocation.UserDefined:
                     return pInput;
             }
             // bad hard coded standard value
@@ -468,13 +468,13 @@ namespace BeldeRen.DIN13370Calculator
             // rather than to a user value.
             switch (pGroundType)
             {
-                case (short)Enums.EnumTypeOfGround.CCEG01_Sand:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.ClaySilt:
                     return 2.2f;
-                case (short)Enums.EnumTypeOfGround.CCEG02_Clay:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.SandGravel:
                     return 3.2f;
-                case (short)Enums.EnumTypeOfGround.CCEG03_Rock:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.HomogeneousRock:
                     return 4.2f;
-                case (short)Enums.EnumTypeOfGround.Freedom:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.GroundType.UserDefined:
                     return 3.2f;
             }
             // bad hard coded standard value

@@ -35,8 +35,7 @@ namespace BeldeRen.Properties {
         
         internal static byte[] DataBase2007DAT {
             get {
-                object obj = ResourceManager.GetObject("DataBase2007DAT", resourceCulture);
-                return ((byte[])(obj));
+                return global::DIN18599DataModel.DIN18599MethodParameters.StandardDataBase.GetSerialized(global::DIN18599DataModel.DIN18599MethodParameters.StandardDataBaseEdition.DIN18599_2007);
             }
         }
         

@@ -13,7 +13,7 @@ namespace BrivaLio.P1CalculatorEnEV09
             : base( pAdditionalInterfaces, pCalculatorsInterfaces )
         {
             // create the consistency checker
-            CheckConsistency = new EnEV09ConsistencyChecker(pAdditionalInterfaces, pCalculatorsInterfaces);
+            CheckConsistency = new P1CheckConsistencyEnEV09(pAdditionalInterfaces, pCalculatorsInterfaces);
         }
 
         protected internal override

@@ -758,16 +758,16 @@ namespace BrivaLio.P1CalculatorEnEV09
 
                 switch (pBuild.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
                 {
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.BuildingTypesForSimplifiedCalculation.OfficeBuildings:
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.BuildingTypesForSimplifiedCalculation.OfficeBuildingsWithSalesFacilities:
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.BuildingTypesForSimplifiedCalculation.OfficeBuildingsWithRestaurant:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithBusiness:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant:
                         // Office types use the number of restaurant seats, so with zero seats
                         // their demand is zero. Building types not listed here leave the demand at
                         // zero.
                         fq_w_b_Local = 1.5f * pBuild.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant;// 1,5 kWh/d pro Sitzplatz nach DIN18599-8:2007-02, Abschnitt 4.2.1
                         break;
 
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.BuildingTypesForSimplifiedCalculation.SchoolBuildings:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.School:
                         if (pBuild.InputEnEV.bSchoolBuildingWithShowers)
                         {
                             fq_w_b_Local = 0.25f * pZone.ResultsParameterZone.fA_NGF;
@@ -778,11 +778,11 @@ namespace BrivaLio.P1CalculatorEnEV09
                         }
                         break;
 
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.BuildingTypesForSimplifiedCalculation.HotelBuildings:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Hotel:
                         fq_w_b_Local = 0.25f * pZone.ResultsParameterZone.fA_NGF;
                         break;
 
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.BuildingTypesForSimplifiedCalculation.SportFacilitiesWithoutWarmWater:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Gym:
                         fq_w_b_Local = 0.03f * pZone.ResultsParameterZone.fA_NGF;
                         break;
                 }

@@ -14,7 +14,7 @@ namespace BrivaLio.P2CalculatorEnEV09
         public P2CalcEnEV09(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
             : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
-            this.CheckConsistency = new P2CheckConsistencyEnEV09(pAdditionalInterfaces, this.theCalculator13370Ground);
+            this.CheckConsistency = new P2CheckConsistency(pAdditionalInterfaces, this.theCalculator13370Ground);
         }
     }
 }

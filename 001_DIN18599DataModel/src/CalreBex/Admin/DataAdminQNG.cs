@@ -118,8 +118,8 @@ namespace CalreBex.Admin
         {
             switch(version)
             {
-                case EnEVEnums.VersionQNGDefinition.REGULAR:
-                case EnEVEnums.VersionQNGDefinition.EARLYBIRD:
+                case EnEVEnums.VersionQNGDefinition.QNGVersion_1_2_2023_08_10:
+                case EnEVEnums.VersionQNGDefinition.QNGVersion_1_2_2023_08_10_AdditionKFWInfoletter:
                     this.activeRechenwerte = this.rechenwerte;
                     this.activePValueTable = this.pValueTable;
                     break;

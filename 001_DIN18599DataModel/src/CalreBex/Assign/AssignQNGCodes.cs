@@ -128,7 +128,7 @@ namespace CalreBex.Assign
                         SetQNGForHeatGenerationHeatPump(component as P58HeatGeneratorHeatPumpComponent, pBuilding, pDataAdminQNG);
                         break;
                     case HgHeatGenerationType.Solar:
-                        if(((component.Generator as P58HeatGeneratorSolar).enumCollectorType == HeatingSolarColletorType.FlatPlateCollector))
+                        if(((component.Generator as P58HeatGeneratorSolar).enumCollectorType == (short)HgCollectorType.FlatPlateCollector))
                         {
                             SetQNGForHeatGenerationDistrictHeating(component, "10.24", pDataAdminQNG);
                         } 
@@ -186,7 +186,7 @@ namespace CalreBex.Assign
                             SetQNGForHeatGenerationDistrictHeating(hp, "10.26", pDataAdminQNG);
                         break;
                     case HpHeatPumpType.BrineToWater:
-                        if ((hp.Generator as P58HeatGeneratorHeatPump).enumBrineSourceType == HeatPumpBrineSourceType.Brine)// Sole-Wasser WP 
+                        if ((hp.Generator as P58HeatGeneratorHeatPump).enumBrineSourceType == (short)HpHeatPumpBrineSourceType.Downhole)// Sole-Wasser WP 
                         {
                             if (hp.fQdot_N < 10)
                                 SetQNGForHeatGenerationDistrictHeating(hp, "10.31", pDataAdminQNG);
@@ -222,7 +222,7 @@ namespace CalreBex.Assign
                 switch ((HpHeatPumpType)(hp.Generator as P58HeatGeneratorHeatPump).enumHeatPumpType)
                 {
                     case HpHeatPumpType.BrineToWater:
-                        if((hp.Generator as P58HeatGeneratorHeatPump).enumBrineSourceType == HeatPumpBrineSourceType.Brine )
+                        if((hp.Generator as P58HeatGeneratorHeatPump).enumBrineSourceType == (short)HpHeatPumpBrineSourceType.Downhole )
                         {
                             if (hp.fQdot_N < 10)
                                 CalculateLCAPipes(hp, "10.17");
@@ -306,10 +306,10 @@ namespace CalreBex.Assign
             // Biomass is split by burner type. Pellets, chips and wood gas burners use the
             // automatic biomass codes, while log burners use the solid fuel codes. Any other
             // burner type gets nothing.
-            bool isBiomass = ((energySource.enCategory == CategoryEnergySource.Biomass) && (boilerIn.enumBiomassBurnerType == HgHPBBiomassBurnerType.Pellets
-                            || boilerIn.enumBiomassBurnerType == HgHPBBiomassBurnerType.Chips || boilerIn.enumBiomassBurnerType == HgHPBBiomassBurnerType.WoodgasBurner));
-            bool isSolid = ((energySource.enCategory == CategoryEnergySource.Biomass) && (boilerIn.enumBiomassBurnerType == HgHPBBiomassBurnerType.Logs ||
-                            boilerIn.enumBiomassBurnerType == HgHPBBiomassBurnerType.Log_multiple));
+            bool isBiomass = ((energySource.enCategory == CategoryEnergySource.Biomass) && (boilerIn.enumBiomassBurnerType == (short)BiomassBurnerType.PelletBoiler
+                            || boilerIn.enumBiomassBurnerType == (short)BiomassBurnerType.ChipBoiler || boilerIn.enumBiomassBurnerType == (short)BiomassBurnerType.WoodGasBurner));
+            bool isSolid = ((energySource.enCategory == CategoryEnergySource.Biomass) && (boilerIn.enumBiomassBurnerType == (short)BiomassBurnerType.Standard ||
+                            boilerIn.enumBiomassBurnerType == (short)BiomassBurnerType.LogMultiple));
             switch ((HgBoilerType)(heater.Generator as P58HeatGeneratorBoiler).enumBoilerType)
             {
                 case HgBoilerType.CondensingBoiler:
@@ -394,13 +394,13 @@ namespace CalreBex.Assign
                 }
                 // The lifetime from the reference data is truncated to whole years. For example,
                 // 17.9 becomes 17.
-                fernwaerme.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(strQNG).lifecycle.a;
+                fernwaerme.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(strQNG).lifecycle.Threshold;
             }
             else
             {
                 fernwaerme.theLCACalculationData.strQNGCode = fernwaerme.theLCACalculationData.strQNGCode_design;
                 fernwaerme.theLCACalculationData.fAmount = 1;
-                fernwaerme.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(fernwaerme.theLCACalculationData.strQNGCode).lifecycle.a;
+                fernwaerme.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(fernwaerme.theLCACalculationData.strQNGCode).lifecycle.Threshold;
             }
         }
 
@@ -414,7 +414,7 @@ namespace CalreBex.Assign
             {
                 foreach(P7ColdGeneratorComponent coolComponet in coolGen.Generators)
                 {
-                    if(coolGen.enumCoolingSystem == CoolingSystemType.Chilled && coolComponet.Generator.enumCompressionChiller == CompressionChillerType.AdsorptionChiller)
+                    if(coolGen.enumCoolingSystem == P7Enums.CoolingSystem.ColdWater && coolComponet.Generator.enumChiller == (short)P7Enums.Chiller.AbsorptionChiller)
                     {
                         if (coolComponet.theLCACalculationData == null)
                         {
@@ -436,13 +436,13 @@ namespace CalreBex.Assign
                         {
                             coolComponet.theLCACalculationData.strQNGCode = "10.47";
                             coolComponet.theLCACalculationData.fAmount = 1; //adaption for one generator
-                            coolComponet.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(coolComponet.theLCACalculationData.strQNGCode).lifecycle.a;
+                            coolComponet.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(coolComponet.theLCACalculationData.strQNGCode).lifecycle.Threshold;
                         }
                         else
                         {
                             coolComponet.theLCACalculationData.strQNGCode = coolComponet.theLCACalculationData.strQNGCode_design;
                             coolComponet.theLCACalculationData.fAmount = 1;
-                            coolComponet.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(coolComponet.theLCACalculationData.strQNGCode).lifecycle.a;
+                            coolComponet.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(coolComponet.theLCACalculationData.strQNGCode).lifecycle.Threshold;
                         }
                     }
 
@@ -474,18 +474,18 @@ namespace CalreBex.Assign
                 else if (acSystemUnit.theLCACalculationData.strQNGCode_design == "")// if generated code zero
                 {
                     bool bNoAirDistributionDischarge = checkAirsidePropertiesAC(acSystemUnit, pBuilding);
-                    bool bHeatRecovery = (acSystemUnit.enTypeHeatRecovery != TypeHeatRecovery.NONE);
+                    bool bHeatRecovery = (acSystemUnit.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange);
                     float fVolumeFlow = acSystemUnit.P3ResultsForUnit.fVdot_ac_ZUL;
                     acSystemUnit.theLCACalculationData.strQNGCode = generateAssignAirAC(bNoAirDistributionDischarge,bHeatRecovery, fVolumeFlow);
                     acSystemUnit.theLCACalculationData.fAmount = 1;
-                    acSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQng.GetRechenwertByCode(acSystemUnit.theLCACalculationData.strQNGCode).lifecycle.a;
+                    acSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQng.GetRechenwertByCode(acSystemUnit.theLCACalculationData.strQNGCode).lifecycle.Threshold;
                     
                 }
                 else// previously set code for design not zero
                 {
                     acSystemUnit.theLCACalculationData.strQNGCode = acSystemUnit.theLCACalculationData.strQNGCode_design;
                     acSystemUnit.theLCACalculationData.fAmount = 1;
-                    acSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQng.GetRechenwertByCode(acSystemUnit.theLCACalculationData.strQNGCode).lifecycle.a;
+                    acSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQng.GetRechenwertByCode(acSystemUnit.theLCACalculationData.strQNGCode).lifecycle.Threshold;
                 }
             }
         }
@@ -515,7 +515,7 @@ namespace CalreBex.Assign
                     float fVolumeFlow = rvSystemUnit.OperatingData.fVdot_mech_mth;
                     rvSystemUnit.theLCACalculationData.strQNGCode = generateAssignAirAC(bNoAirDistributionDischarge, bHeatRecovery, fVolumeFlow);
                     rvSystemUnit.theLCACalculationData.fAmount = 1;
-                    rvSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQng.GetRechenwertByCode(rvSystemUnit.theLCACalculationData.strQNGCode).lifecycle.a;
+                    rvSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQng.GetRechenwertByCode(rvSystemUnit.theLCACalculationData.strQNGCode).lifecycle.Threshold;
 
                 }
                 else// previously set code for design not zero
@@ -524,7 +524,7 @@ namespace CalreBex.Assign
                     rvSystemUnit.theLCACalculationData.fAmount = 1;
                     // Only this lookup tolerates a code missing from the reference data: the
                     // lifetime becomes 0 instead of the run aborting.
-                    rvSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)(pDataAdminQng.GetRechenwertByCode(rvSystemUnit.theLCACalculationData.strQNGCode)?.lifecycle.a ?? 0f);
+                    rvSystemUnit.theLCACalculationData.iTechnicalLifetime = (int)(pDataAdminQng.GetRechenwertByCode(rvSystemUnit.theLCACalculationData.strQNGCode)?.lifecycle.Threshold ?? 0f);
                 }
             }
         }
@@ -640,13 +640,13 @@ namespace CalreBex.Assign
                 {
                     pvGen.theLCACalculationData.strQNGCode = "10.48";
                     pvGen.theLCACalculationData.fAmount = pvGen.fA;
-                    pvGen.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(pvGen.theLCACalculationData.strQNGCode).lifecycle.a;
+                    pvGen.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(pvGen.theLCACalculationData.strQNGCode).lifecycle.Threshold;
                 }
                 else
                 {
                     pvGen.theLCACalculationData.strQNGCode = pvGen.theLCACalculationData.strQNGCode_design;
                     pvGen.theLCACalculationData.fAmount = pvGen.fA;
-                    pvGen.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(pvGen.theLCACalculationData.strQNGCode).lifecycle.a;
+                    pvGen.theLCACalculationData.iTechnicalLifetime = (int)pDataAdminQNG.GetRechenwertByCode(pvGen.theLCACalculationData.strQNGCode).lifecycle.Threshold;
                 }
             }
         }

@@ -49,7 +49,7 @@ namespace CalreBex.Parser
             {
                 // A failure in any step aborts the steps after it. Lists that were already filled
                 // are kept and the error is reported.
-                additionalInterfaces?.theEvents?.TriggerError(Global_Things.Global_GUI.EventTypes.ErrorType.ERROR, "QNG", "Fehler bei ParseQNG: " + ex.Message, false);
+                additionalInterfaces?.theEvents?.TriggerError((short)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.general_error_0001, "QNG", "Fehler bei ParseQNG: " + ex.Message, false);
             }
         }
 
@@ -117,7 +117,7 @@ namespace CalreBex.Parser
             // run more than once, and it relies on no energy source being given the ID
             // "id_Electrical". The name is null when the table has no entry for the electricity
             // dataset ID.
-            this.dicEnergySources.Add("id_Electrical", this.dataAdminQNG.GetRechenwertByCode(this.dataAdminQNG.g.DatasetID_Electrical)?.name);
+            this.dicEnergySources.Add("id_Electrical", this.dataAdminQNG.GetRechenwertByCode(this.dataAdminQNG.activePValueTable.DatasetID_Electrical)?.name);
 
             if (fResultingElectricP_W > 0)
             {
@@ -190,11 +190,11 @@ namespace CalreBex.Parser
 
 
                         //Wood
-                        if (b.enumBoilerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BoilerType.DIN18599BiomassBoiler)
+                        if (b.enumBoilerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler)
                         {
-                            if (b.enumBiomassBurnerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BiomassBurnerType.Firewood0to30
-                                || b.enumBiomassBurnerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BiomassBurnerType.Firewood0to30_50to350
-                                || b.enumBiomassBurnerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BiomassBurnerType.PelletsNoBackupBurnerManualMinMax)
+                            if (b.enumBiomassBurnerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.Standard
+                                || b.enumBiomassBurnerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.LogMultiple
+                                || b.enumBiomassBurnerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.PelletManualFeed)
                             {
                                 // Same transfer as for condensing boilers, but onto "b 4" for
                                 // firewood and manually fed pellet burners. The carrier key has to
@@ -239,11 +239,11 @@ namespace CalreBex.Parser
 
 
                         //Wood
-                        if (b.enumBoilerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BoilerType.DIN18599BiomassBoiler)
+                        if (b.enumBoilerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler)
                         {
-                            if (b.enumBiomassBurnerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BiomassBurnerType.Firewood0to30
-                                || b.enumBiomassBurnerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BiomassBurnerType.Firewood0to30_50to350
-                                || b.enumBiomassBurnerType == DIN18599DataModel.DIN18599MethodParameters.P5HeatingCooling.BiomassBurnerType.PelletsNoBackupBurnerManualMinMax)
+                            if (b.enumBiomassBurnerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.Standard
+                                || b.enumBiomassBurnerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.LogMultiple
+                                || b.enumBiomassBurnerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.PelletManualFeed)
                             {
                                 float fReduced = gc.fQ_outg_g.fValue / es.ff_HS_HI;
 
@@ -274,8 +274,8 @@ namespace CalreBex.Parser
             // "b 8" in the first table and "b 18" in the second.
             switch (enumVersion)
             {
-                case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.VersionQNGDefinition.v2_1_0_22_11_08:
-                case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.VersionQNGDefinition.v2_1_1:
+                case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.VersionQNGDefinition.QNGVersion_1_2_2023_08_10:
+                case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.VersionQNGDefinition.QNGVersion_1_2_2023_08_10_AdditionKFWInfoletter:
                     // Keys that are already codes pass through unchanged. Model IDs and the
                     // synthetic electricity keys are translated. Anything unknown gives an empty
                     // code.
@@ -326,7 +326,7 @@ namespace CalreBex.Parser
                         default:
                             return "";
                     }
-                case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.VersionQNGDefinition.v_2_0_9_May_Draft_2022:
+                case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.VersionQNGDefinition.QNGVersion_1_3_1_2023_04_14:
                 default:
                     // "b 17" and "b 19" to "b 24" are not listed here, so they map to an empty
                     // code.

@@ -41,31 +41,31 @@ namespace CalreBex.Properties {
             }
         }
         
-        internal static string LifeCycle {
+        internal static string DB_QNG_Lifecycle {
             get {
                 return ResourceManager.GetString("LifeCycle", resourceCulture);
             }
         }
         
-        internal static string Rechenwerttabelle12 {
+        internal static string DB_QNG_Rechenwert {
             get {
                 return ResourceManager.GetString("Rechenwerttabelle_1_2", resourceCulture);
             }
         }
         
-        internal static string Rechenwerttabelle13 {
+        internal static string DB_QNG_REGULAR_Rechenwert {
             get {
                 return ResourceManager.GetString("Rechenwerttabelle_1_3", resourceCulture);
             }
         }
         
-        internal static string RechenwerttabelleWithAnnotations12 {
+        internal static string pVALUE_TABLE {
             get {
                 return ResourceManager.GetString("RechenwerttabelleWithAnnotations_1_2", resourceCulture);
             }
         }
         
-        internal static string RechenwerttabelleWithAnnotations13 {
+        internal static string pVALUE_TABLE_REGULAR {
             get {
                 return ResourceManager.GetString("RechenwerttabelleWithAnnotations_1_3", resourceCulture);
             }

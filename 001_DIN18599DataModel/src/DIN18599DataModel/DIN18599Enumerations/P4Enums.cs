@@ -164,7 +164,11 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			MetalHalide,
 			SodiumHighPressure,
 			MercuryHighPressure,
-			NoBallast
+			NoBallast,
+			/// <summary>
+			/// Ballast of a high intensity discharge lamp (P4MethodParameters.fk_BG: factor 1, no table entry).
+			/// </summary>
+			HIDBallast
 		}
 
 		/// <summary>

@@ -1031,6 +1031,9 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			Standard = 0,
 			PelletBoiler = 1,
 			ChipBoiler = 2,
+			WoodGasBurner = 3,
+			LogMultiple = 4,
+			PelletManualFeed = 5,
 		}
 
 		/// <summary>

@@ -621,5 +621,29 @@ namespace DIN18599DataModel.DIN18599Enumerations
         {
             CoolingTower = (short)ChillerRecooling.Evaporation,
         }
+
+        /// <summary>
+        /// Heat exchanger of the exhaust air heat recovery (P7MethodParameters: fan power factor and
+        /// PLV_AV rows). Codes 0 to 2 are those of P3Enums.HeatRecovery that the AC units carry.
+        /// </summary>
+        [ComVisible(true)]
+        public enum P7_type_heat_thermal_recovery : short
+        {
+            None = 0,
+            Plates = 1,
+            Counter = 2,
+            Rotary = 3
+        }
+
+        /// <summary>
+        /// Operation of a thermal chiller for p_el_C_therm (P7MethodParameters.Get_p_el_C_therm).
+        /// </summary>
+        [ComVisible(true)]
+        public enum P7_type_of_refrigerantcooling : short
+        {
+            LowTemperature = 0,
+            LowTemperatureContinuous = 1,
+            ConstantFlow = 2
+        }
     }
 }

@@ -47,6 +47,8 @@ namespace DIN18599DataModel.DIN18599Enumerations
 		{
 			public const short IsolatedHeatedRoomLoessThanOneMeterFromBuildingShell = 0;
 			public const short UnsulatedHeatedRoomWithMoreThanOneMeterDistanceFromBuildingShell = 1;
+			/// <summary>storage in a colder room or the basement (default of P58StorageComponent)</summary>
+			public const short ColderRoom_Basement = 2;
 		}
 
 		[ComVisible(true)]

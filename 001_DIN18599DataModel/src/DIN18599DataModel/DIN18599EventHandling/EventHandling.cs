@@ -88,6 +88,11 @@ namespace DIN18599DataModel.DIN18599EventHandling
             Trigger(true, "", "", "", pEventWasTriggeredBy, pEventCode, pAdditionalInfo, bmustshowmessagehere);
         }
 
+        public void TriggerError(short pEventWasTriggeredBy, string pEventCode, string pAdditionalInfo)
+        {
+            Trigger(true, "", "", "", pEventWasTriggeredBy, pEventCode, pAdditionalInfo, false);
+        }
+
         public void TriggerError(string pBuildingID, short pEventWasTriggeredBy, string pEventCode, bool pThrowException)
         {
             Trigger(true, pBuildingID, "", "", pEventWasTriggeredBy, pEventCode, "", pThrowException);
@@ -116,6 +121,21 @@ namespace DIN18599DataModel.DIN18599EventHandling
         public void TriggerError(string pBuildingID, string pElementID, string PElementName, short pEventWasTriggeredBy, string pEventCode, string pAdditionalInfo, bool pThrowException)
         {
             Trigger(true, pBuildingID, pElementID, PElementName, pEventWasTriggeredBy, pEventCode, pAdditionalInfo, pThrowException);
+        }
+
+        public void TriggerError(string pElementID, string PElementName, short pEventWasTriggeredBy, string pEventCode, string pAdditionalInfo)
+        {
+            Trigger(true, "", pElementID, PElementName, pEventWasTriggeredBy, pEventCode, pAdditionalInfo, false);
+        }
+
+        public void TriggerError(string pBuildingID, string pElementID, string PElementName, short pEventWasTriggeredBy, string pEventCode)
+        {
+            Trigger(true, pBuildingID, pElementID, PElementName, pEventWasTriggeredBy, pEventCode, "", false);
+        }
+
+        public void TriggerError(string pBuildingID, string pElementID, string PElementName, short pEventWasTriggeredBy, string pEventCode, string pAdditionalInfo)
+        {
+            Trigger(true, pBuildingID, pElementID, PElementName, pEventWasTriggeredBy, pEventCode, pAdditionalInfo, false);
         }
         /// <summary>
         /// Triggers the error and returns its description (the text of the event code).

@@ -18,7 +18,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
         {
 
             // Methodenparameter fuer die Nutzungsrandbedingungen
-            this.theAdditionalInterfaces.theP10MethodParameters = new P10MethodParameters2011(this.theAdditionalInterfaces);
+            this.theCalculatorsAndAdditionalInterfaces.theP10MethodParameters = new P10MethodParameters2011(this.theCalculatorsAndAdditionalInterfaces);
         }
 
     }

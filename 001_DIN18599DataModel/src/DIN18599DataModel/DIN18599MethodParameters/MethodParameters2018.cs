@@ -18,9 +18,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             : base(theAdditionalInterfaces)
         {
             // The 2018 P2 and P10 parameter sets are installed here, so any code that reaches them
-            // through frm_Base sees the 2018 rules, not the base versions.
-            frm_Base.theP2MethodParameters = new P2HeatingCooling.P2MethodParameters2018(frm_Base);
-            frm_Base.theP10MethodParameters = new P10BoundaryConditions.P10MethodParameters2018(frm_Base);
+            // through theCalculatorsAndAdditionalInterfaces sees the 2018 rules, not the base versions.
+            theCalculatorsAndAdditionalInterfaces.theP2MethodParameters = new P2HeatingCooling.P2MethodParameters2018(theCalculatorsAndAdditionalInterfaces);
+            theCalculatorsAndAdditionalInterfaces.theP10MethodParameters = new P10BoundaryConditions.P10MethodParameters2018(theCalculatorsAndAdditionalInterfaces);
         }
 
         /// <summary>

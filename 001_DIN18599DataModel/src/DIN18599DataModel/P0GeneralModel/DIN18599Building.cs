@@ -377,6 +377,14 @@ namespace DIN18599DataModel.P0GeneralModel
 			set { m_bIsReferenceBuilding = value; }
 		}
 
+		/// <summary>
+		/// true when the zone counts as living area, i.e. its calculation marked it as a residential zone
+		/// </summary>
+		public bool IsLivingArea(P0Zone pZone)
+		{
+			return !pZone.ResultsParameterZone.bIsNonResidentialZone;
+		}
+
 		public string strCurrentVersion
 		{
 			get { return m_strCurrentVersion; }
@@ -612,7 +620,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 						this.strObjectID,
 						pID, "", 
-						(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 						"P0_DataModel_Error_0063",
 						"called by parent object with ID: " + this.strObjectID,
 						false);
@@ -954,7 +962,7 @@ namespace DIN18599DataModel.P0GeneralModel
 			// which names the property, and the table is never replaced. The call dereferences
 			// theAddInterfaces.
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UnitHeating",
 						false);
@@ -964,7 +972,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_UnitCooling; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UnitCooling",
 						false);
@@ -974,7 +982,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_UnitAC; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UnitAC",
 						false);
@@ -984,7 +992,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_UnitDHW; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UnitDHW",
 						false);
@@ -994,7 +1002,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_UnitRV; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UnitRV",
 						false);
@@ -1004,7 +1012,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_UnitRenewable; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UnitRenewable",
 						false);
@@ -1015,7 +1023,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitHeatWater; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitHeatWater",
 						false);
@@ -1025,7 +1033,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitHeatWaterAC; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitHeatWaterAC",
 						false);
@@ -1035,7 +1043,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitHeatWaterChiller; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 					"general_error_0008",
 					"DIN18599Building.CircuitHeatWaterChiller",
 					false);
@@ -1045,7 +1053,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitHeatWaterRV; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitHeatWaterRV",
 						false);
@@ -1055,7 +1063,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitColdWater; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitColdWater",
 						false);
@@ -1065,7 +1073,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitColdWaterAC; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitColdWaterAC",
 						false);
@@ -1075,7 +1083,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitAir; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitAir",
 						false);
@@ -1086,7 +1094,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitDHW; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitDHW",
 						false);
@@ -1097,7 +1105,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitHeatAirRV; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitHeatAirRV",
 						false);
@@ -1108,7 +1116,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_CircuitCoolingRV; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.CircuitCoolingRV",
 						false);
@@ -1129,7 +1137,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit)m_UnitHeating[pID];
@@ -1149,7 +1157,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit)m_UnitDHW[pID];
@@ -1170,7 +1178,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P6ResidentialVentilation.P6RVSystemUnit)m_UnitRV[pID];
@@ -1191,7 +1199,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit)m_UnitCooling[pID];
@@ -1211,7 +1219,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P7Cooling.P7ACSystemUnit)m_UnitAC[pID];
@@ -1231,7 +1239,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterCircuit)m_CircuitHeatWater[pID];
@@ -1250,7 +1258,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterForACCircuit)m_CircuitHeatWaterAC[pID];
@@ -1269,7 +1277,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterForChillerCircuit)m_CircuitHeatWaterChiller[pID];
@@ -1288,7 +1296,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterForRVCircuit)m_CircuitHeatWaterRV[pID];
@@ -1307,7 +1315,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P58HeatingDHWSystems.P8DHWCircuit)m_CircuitDHW[pID];
@@ -1327,7 +1335,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P7Cooling.P7ColdWaterCircuit)m_CircuitColdWater[pID];
@@ -1346,7 +1354,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P7Cooling.P7ColdWaterForACCircuit)m_CircuitColdWaterAC[pID];
@@ -1366,7 +1374,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P7Cooling.P7AirCircuit)m_CircuitAir[pID];
@@ -1386,7 +1394,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P6ResidentialVentilation.P6HeatAirCircuit)m_CircuitHeatAirRV[pID];
@@ -1405,7 +1413,7 @@ namespace DIN18599DataModel.P0GeneralModel
 						strObjectID,
 						pID,
 						pName,
-						(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+						(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0005");
 
 				return (DIN18599DataModel.P6ResidentialVentilation.P6CoolingCircuit)m_CircuitCoolingRV[pID];
@@ -1464,7 +1472,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pUnit.strObjectID,
 							pUnit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0010",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1504,7 +1512,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pUnit.strObjectID,
 							pUnit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0011",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1540,7 +1548,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pUnit.strObjectID,
 							pUnit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0012",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1577,7 +1585,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pUnit.strObjectID,
 							pUnit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0013",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1613,7 +1621,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pUnit.strObjectID,
 							pUnit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0014",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1649,7 +1657,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0015",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1689,7 +1697,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0016",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1725,7 +1733,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0017",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1761,7 +1769,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0018",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1797,7 +1805,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0019",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1833,7 +1841,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0020",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1869,7 +1877,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0021",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1905,7 +1913,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0022",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1941,7 +1949,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0024",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -1977,7 +1985,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pCircuit.strObjectID,
 							pCircuit.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0024",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -2026,7 +2034,7 @@ namespace DIN18599DataModel.P0GeneralModel
 								this.strObjectID,
 								pID,
 								"", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0009",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2109,7 +2117,7 @@ namespace DIN18599DataModel.P0GeneralModel
 								this.strObjectID,
 								pID, 
 								"", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0009",
 								"called by parent object with ID: " + this.strObjectID,
 								false );
@@ -2185,7 +2193,7 @@ namespace DIN18599DataModel.P0GeneralModel
 								this.strObjectID,
 								pID, 
 								"", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0015",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2204,7 +2212,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 								this.strObjectID,
 								pID, "", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0016",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2224,7 +2232,7 @@ namespace DIN18599DataModel.P0GeneralModel
 								this.strObjectID,
 								pID, 
 								"", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0017",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2243,7 +2251,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 								this.strObjectID,
 								pID, "", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0018",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2262,7 +2270,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 								this.strObjectID,
 								pID, "", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0019",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2281,7 +2289,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 								this.strObjectID,
 								pID, "", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0020",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2300,7 +2308,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 								this.strObjectID,
 								pID, "", 
-								(Int16)(Int16)DIN18599_ErrorTypeClass.DataModel,
+								(Int16)(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 								"P0_DataModel_Error_0021",
 								"called by parent object with ID: " + this.strObjectID,
 								false);
@@ -2333,7 +2341,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 						this.strObjectID,
 						pID, "", 
-						(Int16)DIN18599_ErrorTypeClass.DataModel,
+						(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 						"P0_DataModel_Error_0024",
 						"called by parent object with ID: " + this.strObjectID,
 						false);
@@ -2352,7 +2360,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 						this.strObjectID,
 						pID, "", 
-						(Int16)DIN18599_ErrorTypeClass.DataModel,
+						(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 						"P0_DataModel_Error_0024",
 						"called by parent object with ID: " + this.strObjectID,
 						false);
@@ -3180,7 +3188,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0025",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3215,7 +3223,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0026",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3251,7 +3259,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0044",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3287,7 +3295,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0045",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3322,7 +3330,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0046",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3357,7 +3365,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0047",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3393,7 +3401,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0027",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3428,7 +3436,7 @@ namespace DIN18599DataModel.P0GeneralModel
 							this.strObjectID,
 							pElem.strObjectID,
 							pElem.strName,
-							(Int16)DIN18599_ErrorTypeClass.DataModel,
+							(Int16)DIN18599EventHandling.ErrorCodes.DataModel,
 							"P0_DataModel_Error_0059",
 							"called by parent object with ID: " + this.strObjectID,
 							false);
@@ -3593,7 +3601,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_UserProfiles; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.UserProfiles",
 						false);
@@ -3631,7 +3639,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 					strObjectID, strIDUP, 
 					((DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions.P10UserProfile)m_UserProfiles[strIDUP]).strName,
-					(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 					"general_error_0005",
 					false);
 
@@ -3707,7 +3715,7 @@ namespace DIN18599DataModel.P0GeneralModel
 				if(this.theAddInterfaces.theEvents != null)
 					this.theAddInterfaces.theEvents.TriggerError(
 					strObjectID, pUP.strObjectID, pUP.strName,
-					(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 					"general_error_0003",
 					"Der Referenzzähler ist größer null",
 					false);
@@ -3742,7 +3750,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		{
 			get { return m_ApproxDHWDemand; }
 			set { if(this.theAddInterfaces.theEvents != null)
-					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					this.theAddInterfaces.theEvents.TriggerError((Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 						"general_error_0008",
 						"DIN18599Building.ApproxDHWDemand",
 						false);
@@ -3764,7 +3772,7 @@ namespace DIN18599DataModel.P0GeneralModel
 				if(this.theAddInterfaces.theEvents != null)
 					this.theAddInterfaces.theEvents.TriggerError(
 					strObjectID, pDHW.strObjectID, pDHW.strName,
-					(Int16)DIN18599_ErrorTypeClass.General,
+					(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 					"general_error_0005",
 					false);
 			}
@@ -3789,7 +3797,7 @@ namespace DIN18599DataModel.P0GeneralModel
 					this.theAddInterfaces.theEvents.TriggerError(
 					strObjectID, strIDUP, 
 					((DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions.P10ApproximateDHWDemandParameter)m_ApproxDHWDemand[strIDUP]).strName,
-					(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 					"general_error_0005",
 					false);
 
@@ -3858,7 +3866,7 @@ namespace DIN18599DataModel.P0GeneralModel
 				if(this.theAddInterfaces.theEvents != null)
 					this.theAddInterfaces.theEvents.TriggerError(
 					pID,
-					(Int16)DIN18599_ErrorTypeClass.MethodParameters,
+					(Int16)DIN18599EventHandling.ErrorCodes.MethodParameters,
 					"MethodParameters_Error_0006",
 					pID + " ist nicht im DIN18599Building vorhanden.",
 					false);
@@ -3874,7 +3882,7 @@ namespace DIN18599DataModel.P0GeneralModel
 				if(this.theAddInterfaces.theEvents != null)
 					this.theAddInterfaces.theEvents.TriggerError(
 					strObjectID, pDHW.strObjectID, pDHW.strName,
-					(Int16)(Int16)DIN18599_ErrorTypeClass.General,
+					(Int16)(Int16)DIN18599EventHandling.ErrorCodes.generalError,
 					"general_error_0003",
 					"Der Referenzzähler ist größer null",
 					false);
@@ -3954,14 +3962,14 @@ namespace DIN18599DataModel.P0GeneralModel
 			{ 
 				if(this.ResultsParameterBuilding != null)
 				{
-					if(this.ResultsParameterBuilding.enTypeOfPrimaryEnergyFactor == DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfPrimaryEnergyFactor.Nonrenewable)
+					if(this.ResultsParameterBuilding.enTypeOfPrimaryEnergyFactor == DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfPrimaryEnergyFactor.NonRenewable)
 						return m_PrimaryEnergyNonRenewable;
 					else
 						return m_PrimaryEnergyTotal;
 				}
 				else
 				{
-					if(this.BuildingParameters.enTypeOfPrimaryEnergyFactor == DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfPrimaryEnergyFactor.Nonrenewable)
+					if(this.BuildingParameters.enTypeOfPrimaryEnergyFactor == DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfPrimaryEnergyFactor.NonRenewable)
 						return m_PrimaryEnergyNonRenewable;
 					else
 						return m_PrimaryEnergyTotal;

@@ -212,17 +212,17 @@ namespace DIN18599DataModel.P10BoundaryConditions
             {
             // Without a building the ID is stored as given, with no check that the entry exists
             // and no change to any reference count.
-            if(m_parentBuilding == null)
+            if(m_Building == null)
                {
                // This is just a safeguard in case the call to this property is in error
-               // before m_parentBuilding is initialised.
+               // before m_Building is initialised.
                m_strApproxDHWDemandID = value;
                return;
                }
             // With a building, the assignment goes through ApproxDHWDemand so reference counts
             // stay right. If no entry exists for the ID, GetDHWDemand's result is passed on, and a
             // null result leaves the old ID in place.
-            ApproxDHWDemand = m_parentBuilding.GetDHWDemand(value);
+            ApproxDHWDemand = m_Building.GetDHWDemand(value);
             }
          }
 
@@ -237,12 +237,12 @@ namespace DIN18599DataModel.P10BoundaryConditions
                return null;
             if(m_strApproxDHWDemandID == "")
                return null;
-            if(m_parentBuilding == null)
+            if(m_Building == null)
                // This is just a safeguard in case the call to this property is in error
-               // before m_parentBuilding is initialised.
+               // before m_Building is initialised.
                return null;
 
-            return m_parentBuilding.GetDHWDemand(m_strApproxDHWDemandID);
+            return m_Building.GetDHWDemand(m_strApproxDHWDemandID);
             }
          // Keeps each demand entry's iReferenceCount equal to the number of holders: the old entry
          // loses one, the new one gains one, and the new one is added to the building if it is
@@ -253,10 +253,10 @@ namespace DIN18599DataModel.P10BoundaryConditions
             if(value == null)
                return;
 
-            if(m_parentBuilding == null)
+            if(m_Building == null)
                {
                // This is just a safeguard in case the call to this property is in error
-               // before m_parentBuilding is initialised.
+               // before m_Building is initialised.
                this.m_strApproxDHWDemandID = value.strObjectID;
                return;
                }
@@ -265,16 +265,16 @@ namespace DIN18599DataModel.P10BoundaryConditions
                {
                // Check if there was formerly a user profile assigned to this zone.
                // If yes, we need to decrement the reference counter.
-               P10ApproximateDHWDemandParameter pOldProfile = m_parentBuilding.GetDHWDemand(this.m_strApproxDHWDemandID);
+               P10ApproximateDHWDemandParameter pOldProfile = m_Building.GetDHWDemand(this.m_strApproxDHWDemandID);
                if(pOldProfile != null)
                   {
                   pOldProfile.iReferenceCount--;
                   }
                }
-            if(m_parentBuilding.IsDHWDemandAvailable(value.strObjectID) == false)
+            if(m_Building.IsDHWDemandAvailable(value.strObjectID) == false)
                {
                // add the new object to the building if it is not already there.
-               m_parentBuilding.AddDHWDemand(value);
+               m_Building.AddDHWDemand(value);
                }
             m_strApproxDHWDemandID = value.strObjectID;
             // The increment comes after the decrement of the old entry, so reassigning the same
@@ -322,9 +322,9 @@ namespace DIN18599DataModel.P10BoundaryConditions
             m_strZoneIDWhereDemandIsCovered = value;
 
             // Access the object referenced between p10 demand and its actual handling zone.
-            if(m_parentBuilding.Zones.ContainsKey(strZoneIDWhereDemandIsCovered))
+            if(m_Building.Zones.ContainsKey(strZoneIDWhereDemandIsCovered))
                {
-               P0Zone pZone = (P0Zone)m_parentBuilding.Zones[strZoneIDWhereDemandIsCovered];
+               P0Zone pZone = (P0Zone)m_Building.Zones[strZoneIDWhereDemandIsCovered];
                // Registers this demand on the covering zone's boundary condition, which
                // SetDHWDemandIsCoveredInThisZone later removes using the same parent zone ID and
                // this object's ID.
@@ -346,9 +346,9 @@ namespace DIN18599DataModel.P10BoundaryConditions
 
          // When there is a zone ID where heating is combined with this stuff to be delegated, we must remove the entry listed
          // in this zone because this combination is now being cancelled.
-         if(m_parentBuilding.Zones.ContainsKey(strZoneIDWhereDemandIsCovered))
+         if(m_Building.Zones.ContainsKey(strZoneIDWhereDemandIsCovered))
             {
-            P0Zone pZone = (P0Zone)m_parentBuilding.Zones[strZoneIDWhereDemandIsCovered];
+            P0Zone pZone = (P0Zone)m_Building.Zones[strZoneIDWhereDemandIsCovered];
             pZone.BoundaryCondition.RemoveIDOfZoneToWhichHeatingDemandIsDelegated(m_ParentZone.strObjectID, strObjectID);
             }
 

@@ -94,7 +94,7 @@ namespace DIN18599DataModel.P10BoundaryConditions
 			{
          // The base constructor receives the building as well; it is assigned again here so that
          // the strUserProfileID setter below goes through the reference-counting path.
-         this.m_parentBuilding = pParentBuilding;
+         this.m_Building = pParentBuilding;
 			m_fArea = pfArea;
 			// Goes through the property, so the profile is looked up in the building and its
 			// reference count is raised.
@@ -137,14 +137,14 @@ namespace DIN18599DataModel.P10BoundaryConditions
             }
          set
             {
-            if(m_parentBuilding == null)
+            if(m_Building == null)
                {
                // This is just a safeguard in case the call to this property is in error
-               // before m_parentBuilding is initialised.
+               // before m_Building is initialised.
                m_strUserProfileID = value;
                return;
                }
-            UserProfile = m_parentBuilding.GetUserProfile(value);
+            UserProfile = m_Building.GetUserProfile(value);
             }
          }
 
@@ -156,8 +156,8 @@ namespace DIN18599DataModel.P10BoundaryConditions
          {
          get
             {
-            // Throws if m_parentBuilding is null, unlike the setter, which allows for that case.
-            return m_parentBuilding.GetUserProfile(m_strUserProfileID);
+            // Throws if m_Building is null, unlike the setter, which allows for that case.
+            return m_Building.GetUserProfile(m_strUserProfileID);
 			}
 			set
 				{
@@ -167,10 +167,10 @@ namespace DIN18599DataModel.P10BoundaryConditions
                return;
                }
 
-            if(m_parentBuilding == null)
+            if(m_Building == null)
                {
                // This is just a safeguard in case the call to this property is in error
-               // before m_parentBuilding is initialised.
+               // before m_Building is initialised.
                this.m_strUserProfileID = value.strObjectID;
                return;
                }
@@ -179,7 +179,7 @@ namespace DIN18599DataModel.P10BoundaryConditions
                {
                // Check if there was formerly a user profile assigned to this zone.
                // If yes, we need to decrement the reference counter.
-               P10UserProfile pOldProfile = m_parentBuilding.GetUserProfile(this.m_strUserProfileID);
+               P10UserProfile pOldProfile = m_Building.GetUserProfile(this.m_strUserProfileID);
                if(pOldProfile != null)
                   {
                   pOldProfile.iReferenceCount--;
@@ -187,10 +187,10 @@ namespace DIN18599DataModel.P10BoundaryConditions
                }
             // The profile is added to the building if missing before it is counted, so the
             // building holds every profile whose count is above zero.
-            if(m_parentBuilding.IsUserProfileAvailable(value) == false)
+            if(m_Building.IsUserProfileAvailable(value) == false)
                {
                // add the new object to the building if it is not already there.
-               m_parentBuilding.AddUserProfile(value);
+               m_Building.AddUserProfile(value);
                }
             this.m_strUserProfileID = value.strObjectID;
             // Incremented after the old profile's decrement, so assigning the same profile again

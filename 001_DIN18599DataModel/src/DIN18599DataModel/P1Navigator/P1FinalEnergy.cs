@@ -143,7 +143,7 @@ namespace DIN18599DataModel.P1Navigator
 				pFE_new += pFEByEnergySrc;
 
 				// Nicht-erneuerbarer-Endenergiebedarf je Monat
-				if(pFEByEnergySrc.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.CONSTANT)
+				if(pFEByEnergySrc.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.In)
 				{
 					pFE_non_new += pFEByEnergySrc;
 				}

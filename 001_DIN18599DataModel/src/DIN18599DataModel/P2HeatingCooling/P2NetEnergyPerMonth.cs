@@ -124,10 +124,9 @@ namespace DIN18599DataModel.P2HeatingCooling
             this.m_sMonth		= pMonth;
             this.m_enumTypeNetEnergy = pTypeNetEnergy;
 			// Both result objects take the same month and energy type, and differ only in the
-			// result-item description: useful energy is tagged as the source and heat input as the
-			// sink.
-			this.m_Q_b_nutz			= new P2ResultsSinksAndSources(pMonth,  pTypeNetEnergy, (short)P2Enums.P2ResultItemDescription.FinalEnergySource); 
-			this.m_Q_b_we			= new P2ResultsSinksAndSources(pMonth,  pTypeNetEnergy, (short)P2Enums.P2ResultItemDescription.FinalEnergySink); 
+			// operating case: Q_b_nutz holds the operating days, Q_b_we the non-operating days.
+			this.m_Q_b_nutz			= new P2ResultsSinksAndSources(pMonth,  pTypeNetEnergy, (short)P2Enums.Operating.Operating); 
+			this.m_Q_b_we			= new P2ResultsSinksAndSources(pMonth,  pTypeNetEnergy, (short)P2Enums.Operating.NonOperating); 
 		}
 
 

@@ -166,7 +166,7 @@ namespace DIN18599DataModel.P2HeatingCooling
 		{
 			// The building reference and object ID are set directly on base-class members here.
 			// The copy constructor leaves them to base(pExistingObject).
-			this.m_DIN18599Building = pBuilding;
+			this.m_Building = pBuilding;
 
 			this.strObjectID = pObjectID;
 
@@ -196,7 +196,7 @@ namespace DIN18599DataModel.P2HeatingCooling
 		/// <param name="pExhaustAirVolumeFlowZ1toZ2"></param>
 		public P2ZoneInterrelationElement (P0GeneralModel.DIN18599Building pBuilding, string pObjectID, string pIDZone1, string pIDZone2,float pSupplyAirVolumeFlowZ1FromZ2,float pExhaustAirVolumeFlowZ1toZ2) 
 		{
-			this.m_DIN18599Building = pBuilding;
+			this.m_Building = pBuilding;
 			this.strObjectID	= pObjectID;
 			this.m_strID1		= pIDZone1;
 			this.m_strID2		= pIDZone2;

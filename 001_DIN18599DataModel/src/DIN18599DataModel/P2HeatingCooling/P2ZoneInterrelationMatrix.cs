@@ -696,12 +696,8 @@ namespace DIN18599DataModel.P2HeatingCooling
         {
             m_fValue = 0.0f;
 
-            m_fH_T = 0.0f;
-            m_fH_T_WE = 0.0f;
-            m_fH_T_OP = 0.0f;
-
-
-            m_fSum_0= 0.0f;
+            // the transmission parts of the base (H_T_D, H_T_iu, H_T_iz, H_T_s, H_T_WB)
+            base.Reset();
         }
         #endregion
 

@@ -775,12 +775,12 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 // heater and heating-linked components keep their values.
                 foreach (P58HeatGeneratorComponent tleh_GEComp in this.m_Generators)
                     {
-                    if (tleh_GEComp.enumGenerationType == (short)HeatGeneratorType.Electric)
+                    if (tleh_GEComp.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DHWElectric)
                         {
                         tleh_GEComp.Reset();
                         }
 
-                    if (tleh_GEComp.enumGenerationType == (short)HeatGeneratorType.HeatedStorage)
+                    if (tleh_GEComp.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DHWHeatedStorage)
                         {
                         // Cast through object because P58HeatGeneratorComponent and the storage
                         // component are not related by a direct conversion the compiler accepts;
@@ -1003,7 +1003,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 {
                 base.strObjectID = pID;
                 base.strName = pName;
-                enumGenerationType = (short)HeatGeneratorType.Electric;
+                enumGenerationType = (short)P58Enums.HgHeatGenerationType.DHWElectric;
                 }
             //***********************
             #endregion
@@ -1090,7 +1090,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 {
                 base.strObjectID = pID;
                 base.strName = pName;
-                enumGenerationType = (short)HeatGeneratorType.GasFlowHeater;
+                enumGenerationType = (short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater;
                 }
 
 
@@ -1190,7 +1190,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 {
                 base.strObjectID = pID;
                 base.strName = pName;
-                enumGenerationType = (short)HeatGeneratorType.GasFlowHeater;
+                enumGenerationType = (short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater;
                 base.Building = pParentBuilding;
 
                 SetDefaults();
@@ -1303,7 +1303,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 {
                 base.strObjectID = pID;
                 base.strName = pName;
-                enumGenerationType = (short)HeatGeneratorType.HeatedStorage;
+                enumGenerationType = (short)P58Enums.HgHeatGenerationType.DHWHeatedStorage;
                 }
 
             /// used for calculated from BKI 2017 database parameters

@@ -29,6 +29,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         protected bool m_bAdoptGeometry = true;
         protected P58Enums.HeatingDHW m_enUnitType = P58Enums.HeatingDHW.NotDefined;
         protected short m_enumMultiGeneratorPrinciple;
+        protected string m_enumGeneratorType;
+        protected string m_enumHeatSourceType;
 
         public override P0BaseClass CloneLeaf()
         {
@@ -67,6 +69,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             m_bAdoptGeometry = pExistingObject.m_bAdoptGeometry;
             m_enUnitType = pExistingObject.m_enUnitType;
             m_enumMultiGeneratorPrinciple = pExistingObject.m_enumMultiGeneratorPrinciple;
+            m_enumGeneratorType = pExistingObject.m_enumGeneratorType;
+            m_enumHeatSourceType = pExistingObject.m_enumHeatSourceType;
         }
 
         public P58GenerationUnit()
@@ -225,6 +229,26 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             set { m_enumMultiGeneratorPrinciple = value; }
         }
 
+        /// <summary>
+        /// Kind of the main generator of the unit as its name ("HeatPump", "SolarFlat", ...) for
+        /// the life cycle data; null when not given.
+        /// </summary>
+        public string enumGeneratorType
+        {
+            get { return m_enumGeneratorType; }
+            set { m_enumGeneratorType = value; }
+        }
+
+        /// <summary>
+        /// Heat source of a heat pump as its name ("Exhaust", "Both", ...) for the life cycle
+        /// data; null when not given.
+        /// </summary>
+        public string enumHeatSourceType
+        {
+            get { return m_enumHeatSourceType; }
+            set { m_enumHeatSourceType = value; }
+        }
+
         #endregion //Properties
 
         #region Serialization
@@ -239,6 +263,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             m_bAdoptGeometry = info.GetBoolean("m_bAdoptGeometry");
             m_enUnitType = (P58Enums.HeatingDHW)info.GetValue("m_enUnitType", typeof(P58Enums.HeatingDHW));
             m_enumMultiGeneratorPrinciple = info.GetInt16("m_enumMultiGeneratorPrinciple");
+            m_enumGeneratorType = info.GetString("m_enumGeneratorType");
+            m_enumHeatSourceType = info.GetString("m_enumHeatSourceType");
             m_SerVersionP58GenerationUnit = 10702;
         }
 
@@ -253,6 +279,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             info.AddValue("m_bAdoptGeometry", m_bAdoptGeometry);
             info.AddValue("m_enUnitType", m_enUnitType);
             info.AddValue("m_enumMultiGeneratorPrinciple", m_enumMultiGeneratorPrinciple);
+            info.AddValue("m_enumGeneratorType", m_enumGeneratorType);
+            info.AddValue("m_enumHeatSourceType", m_enumHeatSourceType);
         }
 
         #endregion //Serialization

@@ -24,6 +24,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         protected float m_fp_el_x_WP_i;
         protected float m_fCOP_t_x_i;
         protected float m_fepsilon_el_h_WP_i;
+        protected float m_fCOP_w_t_i;
+        protected float m_fPhi_g_rel_i;
         protected P58Enums.HpHeatPumpDataClassType m_enDataType;
         protected float m_fVdotAtDatapoint;
 
@@ -54,6 +56,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             m_fp_el_x_WP_i = pExistingObject.m_fp_el_x_WP_i;
             m_fCOP_t_x_i = pExistingObject.m_fCOP_t_x_i;
             m_fepsilon_el_h_WP_i = pExistingObject.m_fepsilon_el_h_WP_i;
+            m_fCOP_w_t_i = pExistingObject.m_fCOP_w_t_i;
+            m_fPhi_g_rel_i = pExistingObject.m_fPhi_g_rel_i;
             m_enDataType = pExistingObject.m_enDataType;
             m_fVdotAtDatapoint = pExistingObject.m_fVdotAtDatapoint;
         }
@@ -114,6 +118,20 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             set { m_fepsilon_el_h_WP_i = value; }
         }
 
+        /// <summary>Coefficient of performance for DHW at the point.</summary>
+        public float fCOP_w_t_i
+        {
+            get { return m_fCOP_w_t_i; }
+            set { m_fCOP_w_t_i = value; }
+        }
+
+        /// <summary>Heating capacity relative to the nominal capacity at the point.</summary>
+        public float fPhi_g_rel_i
+        {
+            get { return m_fPhi_g_rel_i; }
+            set { m_fPhi_g_rel_i = value; }
+        }
+
         public P58Enums.HpHeatPumpDataClassType enDataType
         {
             get { return m_enDataType; }
@@ -138,6 +156,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             m_fp_el_x_WP_i = info.GetSingle("m_fp_el_x_WP_i");
             m_fCOP_t_x_i = info.GetSingle("m_fCOP_t_x_i");
             m_fepsilon_el_h_WP_i = info.GetSingle("m_fepsilon_el_h_WP_i");
+            m_fCOP_w_t_i = info.GetSingle("m_fCOP_w_t_i");
+            m_fPhi_g_rel_i = info.GetSingle("m_fPhi_g_rel_i");
             m_enDataType = (P58Enums.HpHeatPumpDataClassType)info.GetValue("m_enDataType", typeof(P58Enums.HpHeatPumpDataClassType));
             m_fVdotAtDatapoint = info.GetSingle("m_fVdotAtDatapoint");
             m_SerVersionP58HeatGeneratorHeatPumpDataPerBin = 10702;
@@ -152,6 +172,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             info.AddValue("m_fp_el_x_WP_i", m_fp_el_x_WP_i);
             info.AddValue("m_fCOP_t_x_i", m_fCOP_t_x_i);
             info.AddValue("m_fepsilon_el_h_WP_i", m_fepsilon_el_h_WP_i);
+            info.AddValue("m_fCOP_w_t_i", m_fCOP_w_t_i);
+            info.AddValue("m_fPhi_g_rel_i", m_fPhi_g_rel_i);
             info.AddValue("m_enDataType", m_enDataType);
             info.AddValue("m_fVdotAtDatapoint", m_fVdotAtDatapoint);
         }

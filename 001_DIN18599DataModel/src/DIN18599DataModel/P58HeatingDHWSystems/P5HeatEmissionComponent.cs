@@ -72,14 +72,14 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         #region Methods
 
         /// <summary>
-        /// Clears the results and operating data of a previous calculation, including the heat
-        /// left over from a ventilation heat pump.
+        /// Clears the results and operating data of a previous calculation. The heat left over
+        /// from a ventilation heat pump stays: the pre-calculation sets it for the following pass
+        /// (P58Calculator.CheckForRVHeatPumps clears it before).
         /// </summary>
         public new void Reset()
         {
             base.Reset();
             m_OperatingData.Reset();
-            m_fQ_h_outg_remaining.Reset();
             m_fP_h_ce_aux.Reset();
             m_fP_h_aux.Reset();
             m_fTemperatureRise = 0.0f;

@@ -12,6 +12,17 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 	[System.Runtime.InteropServices.ComVisible(true)]
 	public class P5HeatGeneratorElectric : P58Generator, ISerializable, ICloneable
 	{
+        /// <summary>
+        /// Kinds of electric heating for enumElectricType; direct and storage heating have the
+        /// numbers of P58Enums.HceElectricType, resistance heating the next free one.
+        /// </summary>
+        public static class ElectricType
+        {
+            public const short DirectElectricHeating = (short)DIN18599Enumerations.P58Enums.HceElectricType.DirectHeating;
+            public const short ElectricStorageHeaters = (short)DIN18599Enumerations.P58Enums.HceElectricType.StorageHeating;
+            public const short ElectricResistanceHeating = 2;
+        }
+
         #region "Fields"
 
         private short m_enumElectricType;

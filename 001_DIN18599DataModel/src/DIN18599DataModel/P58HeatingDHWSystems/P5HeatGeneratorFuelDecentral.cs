@@ -12,6 +12,19 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 	[System.Runtime.InteropServices.ComVisible(true)]
 	public class P5HeatGeneratorFuelDecentral: P58Generator, ISerializable, ICloneable
 	{
+        /// <summary>
+        /// Decentral boilers and water heaters for enumFuelDecentralType; they follow the stoves
+        /// of P58Enums.HgFuelDecentralType (0 to 7) with the next free numbers.
+        /// </summary>
+        public static class FuelType
+        {
+            public const short HeatingBoilerOilCondensing = 8;
+            public const short HeatingBoilerGasCondensing = 9;
+            public const short HeatingBoilerBaseLoadOption = 10;
+            public const short HeatingBoilerAntifreezeOperation = 11;
+            public const short InstantWaterHeater = 12;
+        }
+
         #region "Fields"
 
         private short m_enumFuelDecentralType;

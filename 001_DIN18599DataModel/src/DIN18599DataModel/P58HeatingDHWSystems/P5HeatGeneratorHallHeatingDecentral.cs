@@ -14,6 +14,17 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
     public class P5HeatGeneratorHallHeatingDecentral : P58Generator, ISerializable, ICloneable
 
     {
+        /// <summary>
+        /// Gas-fired decentral hall heaters for enumHallDecentralType; direct gas heating is the
+        /// warm air heater of P58Enums.HgHallDecentralType, the others take the next free numbers.
+        /// </summary>
+        public static class HallHeatingDecType
+        {
+            public const short DirectGasHeating = (short)DIN18599Enumerations.P58Enums.HgHallDecentralType.WarmAir;
+            public const short GasCombiBoiler = 3;
+            public const short DirectErdgasHeizungWaermerueckgewinnung = 4;
+        }
+
         #region "Fields"
 
         private short m_enumHallDecentralType;

@@ -45,6 +45,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		private float m_fd_h_rB;
 		private float m_fd_nutz_a;
 		private float m_fd_x_op_a;
+		private float m_ft_x_op_d;
 		private float m_fV;
 		private float m_fh_R;
 		private short m_enumOperationModeNonOperatingTimes;
@@ -88,6 +89,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fd_h_rB = pSource.m_fd_h_rB;
 			m_fd_nutz_a = pSource.m_fd_nutz_a;
 			m_fd_x_op_a = pSource.m_fd_x_op_a;
+			m_ft_x_op_d = pSource.m_ft_x_op_d;
 			m_fV = pSource.m_fV;
 			m_fh_R = pSource.m_fh_R;
 			m_enumOperationModeNonOperatingTimes = pSource.m_enumOperationModeNonOperatingTimes;
@@ -145,6 +147,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fd_h_rB = 0.0f;
 			m_fd_nutz_a = 0.0f;
 			m_fd_x_op_a = 0.0f;
+			m_ft_x_op_d = 0.0f;
 			m_fV = 0.0f;
 			m_fh_R = 0.0f;
 			m_bGasCondensingOrLowTempBoiler = false;
@@ -318,6 +321,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		{
 			get {return m_fd_x_op_a;}
 			set {m_fd_x_op_a = value;}
+		}
+
+		/// <summary>Daily operating hours of the system in h/d (24 = no intermittent operation).</summary>
+		public float ft_x_op_d
+		{
+			get {return m_ft_x_op_d;}
+			set {m_ft_x_op_d = value;}
 		}
 
 		/// <summary>Air volume served in m³.</summary>

@@ -122,7 +122,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <summary>
 		/// internal heat gains by auxiliary energy for heating
 		/// </summary>
-		float m_fQ_I_h	= 0.0F;      
+		float m_fQ_I_h	= 0.0F;
+		float m_fQ_I_w	= 0.0F;      
 		#endregion
 
 		#region methods
@@ -162,6 +163,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fQ_rv_aux.Reset();
 			m_fQ_w_aux.Reset();
 			m_fQ_I_h = 0.0f;
+			m_fQ_I_w = 0.0f;
 			// fValue is reset together with the components so a later accumulation starts from
 			// zero.
 			fValue = 0.0f;
@@ -242,6 +244,15 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		{
 			set {m_fQ_I_h = value;}
 			get {return m_fQ_I_h;}
+		}
+
+		/// <summary>
+		/// Heat released into the zone by the DHW system.
+		/// </summary>
+		public float fQ_I_w
+		{
+			set {m_fQ_I_w = value;}
+			get {return m_fQ_I_w;}
 		}
 		#endregion
   

@@ -7,7 +7,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 	/// <summary>
 	/// Monthly operating data of DIN V 18599-8 (DHW): demand, heat to be delivered by the
 	/// generation, the part of it covered by a backup or by solar regeneration, the heat
-	/// recovered from drain water, and the days of use of the month.
+	/// recovered from drain water, the days of use and operating hours of the month, and the
+	/// outside and ventilation values a DHW heat pump needs.
 	/// </summary>
 	[System.Serializable()]
 	[ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
@@ -27,6 +28,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		private float m_fQ_w_DWHR;
 		private float m_fd_nutz;
 		private float m_ft_x;
+		private float m_ftheta_e;
+		private float m_fd_h_rB;
+		private float m_ft_rv_mech_mth;
+		private float m_fVdot_mech_ABL_mth;
 		#endregion
 
 		public P8OperatingDataMonth()
@@ -44,6 +49,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fQ_w_DWHR = pSource.m_fQ_w_DWHR;
 			m_fd_nutz = pSource.m_fd_nutz;
 			m_ft_x = pSource.m_ft_x;
+			m_ftheta_e = pSource.m_ftheta_e;
+			m_fd_h_rB = pSource.m_fd_h_rB;
+			m_ft_rv_mech_mth = pSource.m_ft_rv_mech_mth;
+			m_fVdot_mech_ABL_mth = pSource.m_fVdot_mech_ABL_mth;
 		}
 
 		#region Interface ICloneable
@@ -70,6 +79,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fQ_w_DWHR = 0.0f;
 			m_fd_nutz = 0.0f;
 			m_ft_x = 0.0f;
+			m_ftheta_e = 0.0f;
+			m_fd_h_rB = 0.0f;
+			m_ft_rv_mech_mth = 0.0f;
+			m_fVdot_mech_ABL_mth = 0.0f;
 		}
 
 		#region Properties
@@ -121,6 +134,33 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			get {return m_ft_x;}
 			set {m_ft_x = value;}
 		}
+		/// <summary>Mean outside temperature of the month in °C.</summary>
+		public float ftheta_e
+		{
+			get {return m_ftheta_e;}
+			set {m_ftheta_e = value;}
+		}
+
+		/// <summary>Heating days of the linked heating in the month.</summary>
+		public float fd_h_rB
+		{
+			get {return m_fd_h_rB;}
+			set {m_fd_h_rB = value;}
+		}
+
+		/// <summary>Operating hours of the mechanical ventilation in the month.</summary>
+		public float ft_rv_mech_mth
+		{
+			get {return m_ft_rv_mech_mth;}
+			set {m_ft_rv_mech_mth = value;}
+		}
+
+		/// <summary>Mean exhaust air flow of the mechanical ventilation in the month in m³/h.</summary>
+		public float fVdot_mech_ABL_mth
+		{
+			get {return m_fVdot_mech_ABL_mth;}
+			set {m_fVdot_mech_ABL_mth = value;}
+		}
 		#endregion
 
 		#region Serialization
@@ -133,6 +173,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fQ_w_DWHR = pSource.GetSingle("m_fQ_w_DWHR");
 			m_fd_nutz = pSource.GetSingle("m_fd_nutz");
 			m_ft_x = pSource.GetSingle("m_ft_x");
+			m_ftheta_e = pSource.GetSingle("m_ftheta_e");
+			m_fd_h_rB = pSource.GetSingle("m_fd_h_rB");
+			m_ft_rv_mech_mth = pSource.GetSingle("m_ft_rv_mech_mth");
+			m_fVdot_mech_ABL_mth = pSource.GetSingle("m_fVdot_mech_ABL_mth");
 			m_SerVersion = 10702;
 		}
 
@@ -147,6 +191,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			info.AddValue("m_fQ_w_DWHR", m_fQ_w_DWHR);
 			info.AddValue("m_fd_nutz", m_fd_nutz);
 			info.AddValue("m_ft_x", m_ft_x);
+			info.AddValue("m_ftheta_e", m_ftheta_e);
+			info.AddValue("m_fd_h_rB", m_fd_h_rB);
+			info.AddValue("m_ft_rv_mech_mth", m_ft_rv_mech_mth);
+			info.AddValue("m_fVdot_mech_ABL_mth", m_fVdot_mech_ABL_mth);
 		}
 		#endregion
 	}

@@ -66,6 +66,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			{
 				AddEnergy(m_Annual.fQ_w, m_Monthly[i].fQ_w);
 				AddAux(m_Annual.fQ_w_aux, m_Monthly[i].fQ_w_aux);
+				m_Annual.fQ_I_w += m_Monthly[i].fQ_I_w;
 				m_Annual.fValue += m_Monthly[i].fValue;
 			}
 		}

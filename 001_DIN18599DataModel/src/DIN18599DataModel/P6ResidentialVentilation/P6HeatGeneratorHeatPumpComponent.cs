@@ -423,7 +423,7 @@ namespace DIN18599DataModel.P6ResidentialVentilation
         /// <param name="strKey">The key of the component (name, description, unique ID...)</param>
         internal P6HeatGeneratorHeatPumpComponent (string strKey, string strID, DIN18599Building pBuilding, string parentID)
         {
-            m_strKey = strKey;
+            m_strName = strKey;
             m_strObjectID = strID;
             // Fixed generation type code for this heat pump component, set before SetDefaults so
             // that defaults can depend on it.
@@ -431,15 +431,16 @@ namespace DIN18599DataModel.P6ResidentialVentilation
 
             // Stored directly because the public strParentUnitID setter ignores assignments.
             m_strParentUnitID = parentID;
-            // Explicitly calls the base implementation. The private method of the same name in
-            // this class only copies the building's produced-heat energy source.
-            base.InitialiseBuildingReference(pBuilding);
+            // Binds the component to the building through the base class (SetBuilding); the
+            // private InitialiseBuildingReference of this class only copies the building's
+            // produced-heat energy source.
+            base.SetBuilding(pBuilding);
             // Defaults are applied after the building reference exists, since they may read
             // building data.
             SetDefaults();
 
             // Created last so it uses the building and object id that are already set.
-            m_pAmbientTemperature = new P0AmbientTemperature(m_pBuilding, strObjectID, false);
+            m_AmbientTemperature = new P0AmbientTemperature(m_Building, strObjectID, false);
         }
 
         #region Functions

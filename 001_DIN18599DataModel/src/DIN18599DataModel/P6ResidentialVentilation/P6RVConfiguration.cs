@@ -102,12 +102,12 @@ namespace DIN18599DataModel.P6ResidentialVentilation
         }
 
 		/// <summary>
-		/// Links the configuration to its building through the base member "building".
+		/// Links the configuration to its building through the base member m_Building.
 		/// </summary>
 		public P6RVConfiguration(string pID, string pName, DIN18599Building pLinkedBuilding)
 			: base(pID, pName)
 		{
-			building = pLinkedBuilding;
+			m_Building = pLinkedBuilding;
         }
 
         /// <summary>

@@ -283,7 +283,7 @@ namespace DIN18599DataModel.P7Cooling
         /// </summary>
         public static class EnumTypeHeatRecovery
         {
-            public const short Null = (short)HeatRecovery.NoHeatExchange;
+            public const short Null = (short)DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange;
         }
 
         private float m_fHeatRecoveryRate;

@@ -54,7 +54,7 @@ namespace DIN18599DataModel.P7Cooling
         [NonSerialized]
         private P0ResultsExpenditureNumbersHVAC m_ExpenditureNumbers = new P0ResultsExpenditureNumbersHVAC();
         [NonSerialized]
-        private P1FinalEnergy m_FinalEnergy = new P1FinalEnergy();
+        private P1FinalEnergyBuilding m_FinalEnergy = new P1FinalEnergyBuilding();
         [NonSerialized]
         private P0MonthlyValue m_fQ_d_aux_PRI = new P0MonthlyValue();
         [NonSerialized]
@@ -178,6 +178,23 @@ namespace DIN18599DataModel.P7Cooling
         #endregion
 
         #region properties
+        /// <summary>
+        /// True when at least one generator of the unit uses free cooling or free recooling
+        /// (enumFreeCooling or enumFreeReCooling not 0; the 2018 generation calculator treats
+        /// both 0 as "no free cooling").
+        /// </summary>
+        public bool IsFreeCoolingActive
+        {
+            get
+            {
+                foreach (P7ColdGeneratorComponent pGenerator in m_Generators)
+                {
+                    if (pGenerator.enumFreeCooling != 0 || pGenerator.enumFreeReCooling != 0)
+                        return true;
+                }
+                return false;
+            }
+        }
         /// <summary>P7ColdGeneratorComponent objects of the unit</summary>
         public SOLRETECArrayList Generators { get { return m_Generators; } }
         /// <summary>P7CircuitPumpComponent objects of the primary circuit</summary>
@@ -198,7 +215,8 @@ namespace DIN18599DataModel.P7Cooling
         public P0AmbientZone AmbientStorage { get { return m_AmbientStorage; } set { m_AmbientStorage = value; } }
         public P7ResultsEnergyCold ResultsEnergy { get { return m_ResultsEnergy; } set { m_ResultsEnergy = value; } }
         public P0ResultsExpenditureNumbersHVAC ExpenditureNumbers { get { return m_ExpenditureNumbers; } set { m_ExpenditureNumbers = value; } }
-        public P1FinalEnergy FinalEnergy { get { return m_FinalEnergy; } set { m_FinalEnergy = value; } }
+        /// <summary>Final energy of the unit per energy source (P7Calculator.TransferResultsFromCoolingGeneratorToUnit reads P1FinalEnergyValues per source).</summary>
+        public P1FinalEnergyBuilding FinalEnergy { get { return m_FinalEnergy; } set { m_FinalEnergy = value; } }
         /// <summary>Hilfsenergie der Pumpen des Primärkreises</summary>
         public P0MonthlyValue fQ_d_aux_PRI { get { return m_fQ_d_aux_PRI; } set { m_fQ_d_aux_PRI = value; } }
         public float fQ_d_aux_PRI_a { get { return m_fQ_d_aux_PRI_a; } set { m_fQ_d_aux_PRI_a = value; } }
@@ -227,7 +245,7 @@ namespace DIN18599DataModel.P7Cooling
             // results are not saved; field initializers do not run here
             m_ResultsEnergy = new P7ResultsEnergyCold();
             m_ExpenditureNumbers = new P0ResultsExpenditureNumbersHVAC();
-            m_FinalEnergy = new P1FinalEnergy();
+            m_FinalEnergy = new P1FinalEnergyBuilding();
             m_fQ_d_aux_PRI = new P0MonthlyValue();
             m_fQ_d_aux_RKK = new P0MonthlyValue();
         }

@@ -7,6 +7,7 @@ using DIN18599DataModel.EnEV.Supplement2;
 using DIN18599DataModel.EnEV.Supplement2.Measures;
 using DIN18599DataModel.P0GeneralModel;
 using static DIN18599DataModel.P0GeneralModel.DIN18599Building;
+using CategoryEnergySource = DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource;
 using DIN18599DataModel.P7Cooling;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
@@ -318,18 +319,18 @@ namespace FenraRio.Calculation
 
 							// Zeta is 0 when no absorption chiller is fed by this unit.
 							m.fZeta_AV = GetZetaFromAttachedAbsorptionMachine(genComp, unit);
-							if (energySource.enumCategory == CarrierCategory.S10)	//	non fossil solid fuel
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biomass)	//	non fossil solid fuel
 							{
 								m.fQ_outg_Bio_fest = genComp.fQ_outg_g.fValue;
 							}
 							else
-							if (energySource.enumCategory == CarrierCategory.S9)
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biooil)
 							{
 								m.fQ_outg_Bio_Oel = genComp.fQ_outg_g.fValue;
 								m.fa_Bio = energySource.fa_bio;
 							}
 							else
-							if (energySource.enumCategory == CarrierCategory.S8 &&
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biogas &&
 								(m_Input.bIsExistingPublicBuilding || m_Input.bIsNewPublicBuilding) && energySource.fa_bio > 0)
 							{
 								m.fQ_outg_Bio_gas = genComp.fQ_outg_g.fValue;
@@ -351,18 +352,18 @@ namespace FenraRio.Calculation
 							m.strGeneratorID = genComp.strObjectID;
 							m.strGeneratorName = genComp.strName;
 
-							if (energySource.enumCategory == CarrierCategory.S10)
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biomass)
 							{
 								m.fQ_outg_Bio_fest = genComp.fQ_outg_g.fValue;
 							}
 							else
-							if (energySource.enumCategory == CarrierCategory.S9)
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biooil)
 							{
 								m.fQ_outg_Bio_Oel = genComp.fQ_outg_g.fValue;
 								m.fa_Bio = energySource.fa_bio;
 							}
 							else
-							if (energySource.enumCategory == CarrierCategory.S8)
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biogas)
 							{
 								// Unlike the boiler branch, a manually fed burner still gets a
 								// measure here, even when the gas case does not apply. All its
@@ -390,18 +391,18 @@ namespace FenraRio.Calculation
 							m.strGeneratorID = genComp.strObjectID;
 							m.strGeneratorName = genComp.strName;
 
-							if (energySource.enumCategory == CarrierCategory.S10)
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biomass)
 							{
 								m.fQ_outg_Bio_fest = genComp.fQ_outg_g.fValue;
 							}
 							else
-							if (energySource.enumCategory == CarrierCategory.S9)
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biooil)
 							{
 								m.fQ_outg_Bio_Oel = genComp.fQ_outg_g.fValue;
 								m.fa_Bio = energySource.fa_bio;
 							}
 							else
-							if (energySource.enumCategory == CarrierCategory.S8
+							if (energySource.enumCategory == (short)CategoryEnergySource.Biogas
 								&& 
 								(m_Input.bIsExistingPublicBuilding || m_Input.bIsNewPublicBuilding) && energySource.fa_bio > 0)
 							{
@@ -427,7 +428,7 @@ namespace FenraRio.Calculation
 						if (genComp is P9CombinedHeatPowerGeneration)
 						{
 							P1EnergySource ES = m_BuildingOriginal.GetEnergySource(genComp.strEnergySource);
-							if (ES.enumCategory == CarrierCategory.S8)
+							if (ES.enumCategory == (short)CategoryEnergySource.Biogas)
 							{
 								P9CombinedHeatPowerGeneration genCompCHP = genComp as P9CombinedHeatPowerGeneration;
 								Supplement2MeasureCoGenBiogas m = new Supplement2MeasureCoGenBiogas(m_Input.bIsExistingPublicBuilding);
@@ -453,7 +454,7 @@ namespace FenraRio.Calculation
 					foreach (P58HeatGeneratorComponent genComp in unit.Generators)
 					{
 						P1EnergySource ES = m_BuildingOriginal.GetEnergySource(genComp.strEnergySource);
-						if (genComp is P9CombinedHeatPowerGeneration && ES.enumCategory == CarrierCategory.S8)
+						if (genComp is P9CombinedHeatPowerGeneration && ES.enumCategory == (short)CategoryEnergySource.Biogas)
 						{
 							P9CombinedHeatPowerGeneration genCompCHP = genComp as P9CombinedHeatPowerGeneration;
 							Supplement2MeasureCoGenBiogas m = new Supplement2MeasureCoGenBiogas(m_Input.bIsExistingPublicBuilding);
@@ -480,7 +481,7 @@ namespace FenraRio.Calculation
 							P1EnergySource ES = m_BuildingOriginal.GetEnergySource(genComp.strEnergySource);
 							// Biogas CHP is handled in CollectDataKWKBiogas. This collector takes
 							// every other carrier, so a CHP is never counted twice.
-							if (ES.enumCategory != CarrierCategory.S8)
+							if (ES.enumCategory != (short)CategoryEnergySource.Biogas)
 							{
 								P9CombinedHeatPowerGeneration genCompCHP = genComp as P9CombinedHeatPowerGeneration;
 								Supplement2MeasureCoGenOther m = new Supplement2MeasureCoGenOther(m_Input.bIsExistingPublicBuilding, false);
@@ -489,22 +490,22 @@ namespace FenraRio.Calculation
 								m.fZeta_AV = GetZetaFromAttachedAbsorptionMachine(genComp, unit);
 								m.fRatioAbsorptionCooling = unit.ResultsEnergy.Annual.fQ_h_r.outg / unit.ResultsEnergy.Annual.fValue;
 
-								if (ES.enumCategory == CarrierCategory.S10)
+								if (ES.enumCategory == (short)CategoryEnergySource.Biomass)
 									m.fQ_outg_SolidKWK = genCompCHP.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
 								else
-								if (ES.enumCategory == CarrierCategory.S9)
+								if (ES.enumCategory == (short)CategoryEnergySource.Biooil)
 									m.fQ_outg_OilKWK = genCompCHP.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
 								else
-								if (ES.enumCategory == CarrierCategory.S0)
+								if (ES.enumCategory == (short)CategoryEnergySource.Fuel)
 									m.fQ_outg_OilKWK = genCompCHP.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
 								else
-								if (ES.enumCategory == CarrierCategory.S5)
+								if (ES.enumCategory == (short)CategoryEnergySource.Gas)
 									m.fQ_outg_GasKWK = genCompCHP.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
 								else
-								if (ES.enumCategory == CarrierCategory.S6)
+								if (ES.enumCategory == (short)CategoryEnergySource.Oil)
 									m.fQ_outg_OilKWK = genCompCHP.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
 								else
-								if (ES.enumCategory == CarrierCategory.S7)
+								if (ES.enumCategory == (short)CategoryEnergySource.SolidFossilFuel)
 									m.fQ_outg_SolidKWK = genCompCHP.fQ_h_outg_CHP_a * (m.fRatioAbsorptionCooling * m.fZeta_AV + (1 - m.fRatioAbsorptionCooling));
 
 								m_Result.Measures.Add(m);
@@ -518,29 +519,29 @@ namespace FenraRio.Calculation
 						if (genComp is P9CombinedHeatPowerGeneration)
 						{
 							P1EnergySource ES = m_BuildingOriginal.GetEnergySource(genComp.strEnergySource);
-							if (ES.enumCategory != CarrierCategory.S8)
+							if (ES.enumCategory != (short)CategoryEnergySource.Biogas)
 							{
 								P9CombinedHeatPowerGeneration genCompCHP = genComp as P9CombinedHeatPowerGeneration;
 								Supplement2MeasureCoGenOther m = new Supplement2MeasureCoGenOther(m_Input.bIsExistingPublicBuilding, false);
 								m.strGeneratorID = genComp.strObjectID;
 								m.strGeneratorName = genComp.strName;
 
-								if (ES.enumCategory == CarrierCategory.S10)
+								if (ES.enumCategory == (short)CategoryEnergySource.Biomass)
 									m.fQ_outg_SolidKWK = genCompCHP.fQ_h_outg_CHP_a;
 								else
-								if (ES.enumCategory == CarrierCategory.S9)
+								if (ES.enumCategory == (short)CategoryEnergySource.Biooil)
 									m.fQ_outg_OilKWK = genCompCHP.fQ_h_outg_CHP_a;
 								else
-								if (ES.enumCategory == CarrierCategory.S0)
+								if (ES.enumCategory == (short)CategoryEnergySource.Fuel)
 									m.fQ_outg_OilKWK = genCompCHP.fQ_h_outg_CHP_a;
 								else
-								if (ES.enumCategory == CarrierCategory.S5)
+								if (ES.enumCategory == (short)CategoryEnergySource.Gas)
 									m.fQ_outg_GasKWK = genCompCHP.fQ_h_outg_CHP_a;
 								else
-								if (ES.enumCategory == CarrierCategory.S6)
+								if (ES.enumCategory == (short)CategoryEnergySource.Oil)
 									m.fQ_outg_OilKWK = genCompCHP.fQ_h_outg_CHP_a;
 								else
-								if (ES.enumCategory == CarrierCategory.S7)
+								if (ES.enumCategory == (short)CategoryEnergySource.SolidFossilFuel)
 									m.fQ_outg_SolidKWK = genCompCHP.fQ_h_outg_CHP_a;
 
 								m.fa_Bio = ES.fa_bio;

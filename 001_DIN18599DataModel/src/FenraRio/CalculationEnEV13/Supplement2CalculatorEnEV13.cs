@@ -41,15 +41,15 @@ internal class Supplement2CalculationEnEV13 : Supplement2Calculation
 		{
 			// Warnings are silenced only for the calculation call; an exception there leaves them
 			// switched off.
-			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(bSwitchOff: true);
+			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(SwitchOff: true);
 			m_Kernel.CalculateForEnEV16(pBuilding);
-			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(bSwitchOff: false);
+			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(SwitchOff: false);
 		}
 		else
 		{
-			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(bSwitchOff: true);
+			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(SwitchOff: true);
 			m_Kernel.CalculateForEnEV13(pBuilding);
-			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(bSwitchOff: false);
+			m_Kernel.GetEventHandling().SwitchOffErrorsAndWarnings(SwitchOff: false);
 		}
 	}
 
@@ -158,7 +158,7 @@ public class Supplement2CalculatorEnEV13 : Supplement2Calculator
 			theAdditionalInterfaces.theEvents.TriggerError(42, "general_error_0001", "Calculator EnEV 09 not set", true);
 			return false;
 		}
-		return m_Calculator.CalculateSupplement2(pBuilding, bCalculateAccordingToEnEV2016: false);
+		return m_Calculator.CalculateSupplement2(pBuilding, pCalculateAccordingToEnEV16: false);
 	}
 
 	public bool CalculateSupplement2EnEV16(DIN18599Building pBuilding)
@@ -173,6 +173,6 @@ public class Supplement2CalculatorEnEV13 : Supplement2Calculator
 			theAdditionalInterfaces.theEvents.TriggerError(42, "general_error_0001", "Calculator EnEV 09 not set", true);
 			return false;
 		}
-		return m_Calculator.CalculateSupplement2(pBuilding, bCalculateAccordingToEnEV2016: true);
+		return m_Calculator.CalculateSupplement2(pBuilding, pCalculateAccordingToEnEV16: true);
 	}
 }

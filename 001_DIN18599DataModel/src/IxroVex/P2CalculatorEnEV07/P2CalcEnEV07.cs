@@ -12,8 +12,8 @@ namespace IxroVex.P2CalculatorEnEV07
         public P2CalcEnEV07(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
             : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
-            // Replaces the base class consistency check with bw, passing in the ground calculator.
-            this.CheckConsistency = new bw(pAdditionalInterfaces,this.theCalculator13370Ground);
+            // Replaces the base class consistency check with P2CheckConsistencyEnEV07, passing in the ground calculator.
+            this.CheckConsistency = new P2CheckConsistencyEnEV07(pAdditionalInterfaces,this.theCalculator13370Ground);
 
         }
 

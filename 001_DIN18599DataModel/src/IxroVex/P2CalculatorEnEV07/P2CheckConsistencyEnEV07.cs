@@ -45,7 +45,7 @@ namespace IxroVex.P2CalculatorEnEV07
             // windows, so this loop must run first.
             foreach (P0ConstructionElement pce in cbo.ConstructionElements.Values)
             {
-                if (pce.enumAdjacentTo != (short)List_AdjacentTo.Internal)
+                if (pce.enumAdjacentTo != (short)AdjacentTo.Internal)
                 {
                     CheckConsistencyOfCE(cbn, cbo, pce, cbn.IsReferenceBuilding, fl_BenutzerFv);
                 }
@@ -102,7 +102,7 @@ namespace IxroVex.P2CalculatorEnEV07
             rPaCE.fA_tot = rPaCE.fA_net = cpto.fA;
             switch (cpto.enumAdjacentTo)
             {
-                case (short)List_AdjacentTo.Zone:
+                case (short)AdjacentTo.ZoneZone:
                     P0Zone p0z1 = cpto.GetAdjacentZone(cbo.strObjectID);
                     // An adjacent zone that cannot be resolved is handled as outside air with
                     // solar gains, after a warning.
@@ -110,7 +110,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0024");
                         }
                         rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                         rPaCE.bHasSolarGains = true;
@@ -155,12 +155,12 @@ namespace IxroVex.P2CalculatorEnEV07
                         }
                     }
                     break;
-                case (short)List_AdjacentTo.Outside:
+                case (short)AdjacentTo.ZoneOutside:
                     rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                     rPaCE.bHasSolarGains = true;
                     bHasCeFxZone = true;
                     break;
-                case (short)List_AdjacentTo.Ground:
+                case (short)AdjacentTo.ZoneGround:
                     rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                     rPaCE.bHasSolarGains = false;
                     bHasCeFxZone = true;
@@ -170,7 +170,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     bDoExtraCalculateFx = true;
                     rPaCEAndZone.bUseValueOfDIN13370 = true;
                     break;
-                case (short)List_AdjacentTo.Internal:
+                case (short)AdjacentTo.Internal:
                     rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.Internal;
                     break;
             }
@@ -188,7 +188,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             case (short)ConstructionElementType.Dach_Oben_B_Reserve:
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0017");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0017");
                                 }
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                                 rPaCE.bHasSolarGains = true;
@@ -361,14 +361,14 @@ namespace IxroVex.P2CalculatorEnEV07
                 {
                     switch (cpto.enumAdjacentTo)
                     {
-                        case (short)List_AdjacentTo.Zone:
+                        case (short)AdjacentTo.ZoneZone:
                             P0Zone p0z2 = cpto.GetAdjacentZone(cbo.strObjectID);
                             if (p0z2 == null)
                             {
                                 //only warning, stays since it is only cooling and adjacent to reference building
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0024");
                                 }
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;
                             }
@@ -406,15 +406,15 @@ namespace IxroVex.P2CalculatorEnEV07
                                 }
                             }
                             break;
-                        case (short)List_AdjacentTo.Outside:
+                        case (short)AdjacentTo.ZoneOutside:
                             rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;
                             break;
-                        case (short)List_AdjacentTo.Ground:
+                        case (short)AdjacentTo.ZoneGround:
                             rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneGround;
                             bDoExtraCalculateFx = true;
                             rPaCEAndZone.bUseValueOfDIN13370 = true;
                             break;
-                        case (short)List_AdjacentTo.Internal:
+                        case (short)AdjacentTo.Internal:
                             rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.Internal;
                             break;
                     }
@@ -438,14 +438,14 @@ namespace IxroVex.P2CalculatorEnEV07
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Error_0001, "P2_Calculator_Error_0001", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)25, "P2_Calculator_Error_0001", true);
                     }
                 }
                 if ((p2htd.fL_s < 0.0001F) && (!cpto.DIN13370Ground.bNotNecessaryToBeConsidered))
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0001", "Bauteil: " + cpto.strName + " (" + cpto.strObjectID + ")");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)24, "P2_Calculator_Warning_0001", "Bauteil: " + cpto.strName + " (" + cpto.strObjectID + ")");
                     }
                 }
             }
@@ -453,12 +453,12 @@ namespace IxroVex.P2CalculatorEnEV07
             // construction, Uroof uses the design value, and Req uses the reference value.
             switch (cpto.enumUseWhichHeatTransferCoefficient)
             {
-                case (short)List_UseHeatTransferCoefficients.SummerWinterU:
+                case (short)UseWhichHeatTransferCoefficient.Construction:
                     if (cpto.Construction == null)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0001", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0001", true);
                         }
                     }
                     // The two out values are stored as reference U and maximum U. The names of the
@@ -495,7 +495,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0007", "R_e");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0007", "R_e");
                                 }
                                 rPaCE.fR_e = 0.04F;
                             }
@@ -508,7 +508,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "F_f");
                                 }
                                 rPaCE.fF_F = 1.0F;
                             }
@@ -520,7 +520,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
                                 }
                                 rPaCE.fg_TI = 0.35F;
                             }
@@ -541,7 +541,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 {
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
                                     }
                                     rPaCE.fF_w = 0.9F;
                                 }
@@ -566,7 +566,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     }
 
                     break;
-                case (short)List_UseHeatTransferCoefficients.Uroof:
+                case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(cpto.enumEnEV09ConstructionElementType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
 
                     rPaCE.fU_Ref = l_infiltrationSet;
@@ -577,7 +577,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0064", true);
                         }
                     }
                     rPaCE.fU = cpto.fU_design;
@@ -596,7 +596,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         rPaCE.fR_se = 0.04F;
                     }
                     break;
-                case (short)List_UseHeatTransferCoefficients.Req:
+                case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(cpto.enumEnEV09ConstructionElementType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
 
                     // In Req mode the reference U-value also becomes the calculated U-value.
@@ -626,7 +626,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "R_e");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "R_e");
                                 }
                                 rPaCE.fR_e = 0.04F;
                             }
@@ -639,7 +639,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "F_f");
                                 }
                                 rPaCE.fF_F = 1.0F;
                             }
@@ -651,7 +651,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
                                 }
                                 rPaCE.fg_TI = 0.35F;
                             }
@@ -670,7 +670,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 {
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
                                     }
                                     rPaCE.fF_w = 0.9F;
                                 }
@@ -703,7 +703,7 @@ namespace IxroVex.P2CalculatorEnEV07
 
             // In FreeCalculation mode the element takes its thermal bridge mode and calculated
             // value from the zone.
-            if (enDeltaUWBType == (short)List_ModeThermalBridges.FreeCalculation)
+            if (enDeltaUWBType == (short)ConsiderationOfThermalBridges.Use_Default)
             {
                 ///determine now from the zone, since it cannot be set in construction element level
                 enDeltaUWBType = cbo.enumModeThermalBridge;
@@ -711,38 +711,38 @@ namespace IxroVex.P2CalculatorEnEV07
             }
             switch (enDeltaUWBType)
             {
-                case (short)List_ModeThermalBridges.NoBridge:
+                case (short)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                     rPaCE.fDeltaU_wb = 0.0F;
                     rPaCEAndZone.fH_T_wb = 0.0F;
                     break;
                 // The flat surcharges are 0.10, 0.15 and 0.05 W/(m²K), applied to the net area.
                 // Example: 20 m² × 0.1 = 2 W/K.
-                case (short)List_ModeThermalBridges.SimplifiedApproch:
+                case (short)ConsiderationOfThermalBridges.Delta_U_wb_010:
                     rPaCE.fDeltaU_wb = 0.1F;
                     rPaCEAndZone.fH_T_wb = rPaCE.fA_net * rPaCE.fDeltaU_wb;
                     break;
-                case (short)List_ModeThermalBridges.Bonus_Plus_10Per:
+                case (short)ConsiderationOfThermalBridges.Delta_U_wb_015:
                     rPaCE.fDeltaU_wb = 0.15F;
                     rPaCEAndZone.fH_T_wb = rPaCE.fA_net * rPaCE.fDeltaU_wb;
                     break;
-                case (short)List_ModeThermalBridges.Bonus_Plus_5Per:
+                case (short)ConsiderationOfThermalBridges.Delta_U_wb_005:
                     rPaCE.fDeltaU_wb = 0.05F;
                     rPaCEAndZone.fH_T_wb = rPaCE.fA_net * rPaCE.fDeltaU_wb;
                     break;
-                case (short)List_ModeThermalBridges.CalculatedValue:
+                case (short)ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                     rPaCE.fDeltaU_wb = fDeltaUWBCalculated;
                     rPaCEAndZone.fH_T_wb = rPaCE.fA_net * fDeltaUWBCalculated;
                     break;
                 // Catalogue mode sums length times psi over the linear bridges. Without any
                 // bridges the result is zero and a warning is raised.
-                case (short)List_ModeThermalBridges.GermanCatalogSheets:
+                case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                     rPaCE.fDeltaU_wb = 0.0F;
                     rPaCEAndZone.fH_T_wb = 0.0F;
                     if ((cpto.LinearThermalBridges == null) || (cpto.LinearThermalBridges.Count < 1))
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0003");
                         }
                     }
                     else
@@ -869,13 +869,13 @@ namespace IxroVex.P2CalculatorEnEV07
                 // to InputOwnValue after a warning, and this changes the input object itself.
                 if (!cbo.ResultsParameterZone.bIsNonResidentialZone)
                 {
-                    if (cpd.enumTypeSolarProtection == (short)List_TypeSolarProtection.Constant)
+                    if (cpd.enumTypeSolarProtection == (short)P0FenestrationSystem.enumFenestrationSolarProtection.DIN18599_Sonnenschutz)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0022");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0022");
                         }
-                        cpd.enumTypeSolarProtection = (short)List_TypeSolarProtection.InputOwnValue;
+                        cpd.enumTypeSolarProtection = (short)P0FenestrationSystem.enumFenestrationSolarProtection.None;
                     }
                 }
                 // An fF_V at or below 0.01 falls back to the value passed in from the user
@@ -893,12 +893,12 @@ namespace IxroVex.P2CalculatorEnEV07
 
             switch (cpd.enumUseWhichHeatTransferCoefficient)
             {
-                case (short)List_UseHeatTransferCoefficients.SummerWinterU:
+                case (short)UseWhichHeatTransferCoefficient.Construction:
                     if (cpd.Window == null)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0008", true);
                         }
                     }
                     // The reference values for U, g, tau and maximum U come from the EnEV window
@@ -914,7 +914,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "U");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "U");
                         }
                         cpd.Window.fU = l_fU_Ref;
                     }
@@ -933,7 +933,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "f_F");
                             }
                             // When the frame factor is missing, 0.7 is used.
                             rPaFS.fF_F = 0.7F;
@@ -943,7 +943,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_senkrecht");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_senkrecht");
                             }
                             rPaFS.fg = l_g_senkrecht_Ref;
                         }
@@ -956,7 +956,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "tau_D65_SNA");
                             }
                             rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                         }
@@ -979,7 +979,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
@@ -995,7 +995,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0010", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0010", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1031,28 +1031,28 @@ namespace IxroVex.P2CalculatorEnEV07
                     // g_tot is derived from tau times the three reduction factors of the window.
                     rPaFS.fg_tot = rPaFS.ftau_D_65_SNA * cpd.Window.fk_1 * cpd.Window.fk_2 * cpd.Window.fk_3;
                     break;
-                case (short)List_UseHeatTransferCoefficients.Uroof:
+                case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     // Uroof requires design U, g and tau values. A missing value raises an error,
                     // and the zero design value is still used.
                     if (cpd.fU_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0064", true);
                         }
                     }
                     if (cpd.fg_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0066", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0066", true);
                         }
                     }
                     if (cpd.ftau_d_65_SNA_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0067", true);
                         }
                     }
                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(cpd.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
@@ -1084,7 +1084,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
@@ -1100,7 +1100,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1131,7 +1131,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         }
                     }
                     break;
-                case (short)List_UseHeatTransferCoefficients.Req:
+                case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(cpd.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
                                                                                 out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
                     // For Req, the glazing type replaces the table reference g and tau with fixed
@@ -1183,7 +1183,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "f_F");
                             }
                             rPaFS.fF_F = 0.7F;
                         }
@@ -1199,7 +1199,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
@@ -1215,7 +1215,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1252,7 +1252,7 @@ namespace IxroVex.P2CalculatorEnEV07
             rPaFSAndZone.fH_T_net = cpd.fA * rPaFS.fU;
             // In FreeCalculation mode the window uses the thermal bridge surcharge per area of its
             // element.
-            if (cpd.enumModeThermalBridge == (short)List_ModeThermalBridges.FreeCalculation)
+            if (cpd.enumModeThermalBridge == (short)ConsiderationOfThermalBridges.Use_Default)
             {
                 rPaFS.fDeltaU_wb = rPaCE.fDeltaU_wb;
                 rPaFSAndZone.fH_T_wb = rPaFS.fA_net * rPaFS.fDeltaU_wb;
@@ -1261,27 +1261,27 @@ namespace IxroVex.P2CalculatorEnEV07
             {
                 switch (cpd.enumModeThermalBridge)
                 {
-                    case (short)List_ModeThermalBridges.NoBridge:
+                    case (short)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         rPaFS.fDeltaU_wb = 0.0F;
                         rPaFSAndZone.fH_T_wb = 0.0F;
                         break;
-                    case (short)List_ModeThermalBridges.SimplifiedApproch:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_010:
                         rPaFS.fDeltaU_wb = 0.1F;
                         rPaFSAndZone.fH_T_wb = rPaFS.fA_net * rPaFS.fDeltaU_wb;
                         break;
-                    case (short)List_ModeThermalBridges.Bonus_Plus_10Per:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_015:
                         rPaFS.fDeltaU_wb = 0.15F;
                         rPaFSAndZone.fH_T_wb = rPaFS.fA_net * rPaFS.fDeltaU_wb;
                         break;
-                    case (short)List_ModeThermalBridges.Bonus_Plus_5Per:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_005:
                         rPaFS.fDeltaU_wb = 0.05F;
                         rPaFSAndZone.fH_T_wb = rPaFS.fA_net * rPaFS.fDeltaU_wb;
                         break;
-                    case (short)List_ModeThermalBridges.CalculatedValue:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                         rPaFS.fDeltaU_wb = cpd.fdelta_U_wb_calculated;
                         rPaFSAndZone.fH_T_wb = rPaFS.fA_net* rPaFS.fDeltaU_wb;
                         break;
-                    case (short)List_ModeThermalBridges.GermanCatalogSheets:
+                    case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                         rPaFS.fDeltaU_wb = 0.0F;
                         rPaFSAndZone.fH_T_wb = 0.0F;
                         // Catalogue bridges are read from the element's list, so the same lengths
@@ -1290,7 +1290,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0003");
                             }
                         }
                         else
@@ -1541,7 +1541,7 @@ namespace IxroVex.P2CalculatorEnEV07
                 // here.
                 if (bIstReferenzGebaeude)
                 {
-                    enModeUseHeatTransferCoefficient = (short)List_UseHeatTransferCoefficients.Req;
+                    enModeUseHeatTransferCoefficient = (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                 }
                 {
                     float l_fU_Ref = 0.0F;
@@ -1576,12 +1576,12 @@ namespace IxroVex.P2CalculatorEnEV07
 
                             switch (enModeUseHeatTransferCoefficient)
                             {
-                                case (short)List_UseHeatTransferCoefficients.SummerWinterU:
+                                case (short)UseWhichHeatTransferCoefficient.Construction:
                                     if (fct.Window == null)
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
+                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)1, "P0_DataModel_Error_0008", true);
                                         }
                                     }
                                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
@@ -1595,7 +1595,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, fct.strObjectID, fct.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
+                                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, fct.strObjectID, fct.strName, (short)24, "P2_Calculator_Warning_0025", "tau_D65_SNA");
                                         }
                                         rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                                     }
@@ -1608,13 +1608,13 @@ namespace IxroVex.P2CalculatorEnEV07
                                     rPaFS.fg_tot = rPaFS.ftau_D_65_SNA * fct.Window.fk_1 * fct.Window.fk_2 * fct.Window.fk_3;
 
                                     break;
-                                case (short)List_UseHeatTransferCoefficients.Uroof:
+                                case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
 
                                     if (fct.ftau_d_65_SNA_design < 0.0001F)
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
+                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)1, "P0_DataModel_Error_0067", true);
                                         }
                                     }
                                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
@@ -1633,7 +1633,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     rPaFS.fg_tot = rPaFS.ftau_D_65_SNA * 0.7F * 0.9F * 0.85F;
 
                                     break;
-                                case (short)List_UseHeatTransferCoefficients.Req:
+                                case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
 
                                     if (fct.Window != null)

@@ -67,7 +67,7 @@ namespace QuavoNix.P1Calculator2011
                 foreach (P1EnergySummary fs in zn.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
                     P1EnergySource es = pBuilding.GetEnergySource(fs.strEnergySourceID);
-                    if (es != null && es.enumCategory == CategoryEnergySource.Renewable)
+                    if (es != null && es.enumCategory == (short)CategoryEnergySource.Renewable)
                     {
                         for (short i = 0; i < 12; i++)
                         {
@@ -216,7 +216,7 @@ namespace QuavoNix.P1Calculator2011
                 {
                     // A stratified tank books its generator losses plus delivered heat as DHW
                     // final energy.
-                    if (g.enumGenerationType == GenerationTypeEnum.GeneralWatertank) //Schichtenspeicher
+                    if (g.enumGenerationType == (short)HgHeatGenerationType.DHWHeatedStorage) //Schichtenspeicher
                     {
                         Qw_t[j] = g.ResultsEnergy.fQ_x[j]
                     + g.fQ_outg_g[j];
@@ -225,24 +225,24 @@ namespace QuavoNix.P1Calculator2011
                     {
                         switch (g.enumGenerationType)
                         {
-                            case GenerationTypeEnum.CombinedHeatPower:
+                            case (short)HgHeatGenerationType.CombinedHeatPowerGeneration:
                                 Qw_t[j] = ((P9CombinedHeatPowerGeneration)g).fQ_w_f[j];
                                 break;
-                            case GenerationTypeEnum.HeatPump:
+                            case (short)HgHeatGenerationType.HeatPump:
                                 Qw_t[j] = ((P58HeatGeneratorHeatPumpComponent)g).fQ_w_f[j];
                                 break;
-                            case GenerationTypeEnum.Heating_HeatPump_Outside:
+                            case (short)HgHeatGenerationType.HeatPumpRV:
                                 Qw_t[j] = ((P6HeatGeneratorHeatPumpComponent)g).fQ_rv_w_f_WP[j];
                                 break;
-                            case GenerationTypeEnum.ZeroHeatGenerator:
+                            case (short)HgHeatGenerationType.DHWLinkedToHeating:
                                 Qw_t[j] = 0;
                                 therm[j] = 0;
                                 extra[j] = 0;
                                 break;
-                            case GenerationTypeEnum.Heating_Electrical:
+                            case (short)HgHeatGenerationType.DHWElectric:
                                 Qw_t[j] = g.fQ_outg_g[j] + g.ResultsEnergy.fQ_x[j];
                                 break;
-                            case GenerationTypeEnum.DHW_OutsidePump:
+                            case (short)HgHeatGenerationType.SorptionGasHeatPump:
                                 Qw_t[j] = ((P58HeatGeneratorSorptionHeatPumpComponent)g).Qw_f[j];
                                 break;
                             default:
@@ -277,7 +277,7 @@ namespace QuavoNix.P1Calculator2011
                     {
                         if (g != null)
                         {
-                            if (g.enumGenerationType == GenerationTypeEnum.CombinedHeatPower)
+                            if (g.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                             {
                                 P9CombinedHeatPowerGeneration chp = (P9CombinedHeatPowerGeneration)g;
                                 if (chp.bCombinedHeatingDHW == true)
@@ -294,7 +294,7 @@ namespace QuavoNix.P1Calculator2011
                                     }
                                 }
                             }
-                            else if (g.enumGenerationType == GenerationTypeEnum.HeatPump)
+                            else if (g.enumGenerationType == (short)HgHeatGenerationType.HeatPump)
                             {
                                 P58HeatGeneratorHeatPumpComponent hp = (P58HeatGeneratorHeatPumpComponent)g;
                                 if (hp.bCombinedHeatPump == true)
@@ -308,7 +308,7 @@ namespace QuavoNix.P1Calculator2011
                                     }
                                 }
                             }
-                            else if (g.enumGenerationType == GenerationTypeEnum.Heating_HeatPump_Outside)
+                            else if (g.enumGenerationType == (short)HgHeatGenerationType.HeatPumpRV)
                             {
                                 P6HeatGeneratorHeatPumpComponent hp
                                     = (P6HeatGeneratorHeatPumpComponent)g;
@@ -324,7 +324,7 @@ namespace QuavoNix.P1Calculator2011
                                     }
                                 }
                             }
-                            else if (g.enumGenerationType == GenerationTypeEnum.DHW_OutsidePump)
+                            else if (g.enumGenerationType == (short)HgHeatGenerationType.SorptionGasHeatPump)
                             {
                                 P58HeatGeneratorSorptionHeatPumpComponent hp
                                     = (P58HeatGeneratorSorptionHeatPumpComponent)g;
@@ -371,7 +371,7 @@ namespace QuavoNix.P1Calculator2011
                         // so changes to chp.ff_p take effect on later runs.
                         es = pBuilding.NewEnergySource("CoGen_" + gen.strObjectID,
                             "Primärenergiefaktor " + gen.strName,
-                            CategoryEnergySource.NotRenewable, TypeOfEnergySource.Neutral,
+                            CategoryEnergySource.NotRenewable, TypeOfEnergySource.In,
                             chp.ff_p, chp.ff_p, 1f);
                     }
                     else

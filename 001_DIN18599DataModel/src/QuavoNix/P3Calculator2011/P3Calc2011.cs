@@ -8,9 +8,9 @@ namespace QuavoNix.P3Calculator2011
 		{
 			// Replaces the base net energy, consistency and temperature parts with the 2011
 			// variants.
-			this.m_P3NetEnergies = new aj(pAdditionalInterfaces);
+			this.m_P3NetEnergies = new P3CalculatorNetEnergies2011(pAdditionalInterfaces);
 			this.P3Consistency = new P3CheckConsistency2011(pAdditionalInterfaces);
-			this.m_P3CalcTemperature = new ak(pAdditionalInterfaces);
+			this.m_P3CalcTemperature = new P3CalculatorTemperature2011(pAdditionalInterfaces);
 		}
 	}
 }

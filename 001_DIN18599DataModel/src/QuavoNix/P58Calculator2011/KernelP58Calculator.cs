@@ -7,21 +7,22 @@ using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P6ResidentialVentilation;
 using static DIN18599DataModel.DIN18599Enumerations.P0Enums;
 using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
+using DIN18599DataModel.DIN18599Enumerations;
 
 namespace QuavoNix.P58Calculator2011
 {
-    internal class KernelP58Calculator : P58Calculator
+    internal class P58Calc2011 : P58Calculator
     {
-        protected internal KernelP58Calculator(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        protected internal P58Calc2011(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {
             // Each part of the calculation gets its own kernel calculator, all sharing the same
             // additional interfaces.
-            m_CalculatorEmission = new KernelEmissionCalculator(pAdditionalInterfaces);
-            m_CalculatorDistribution = new KernelDistributionCalculator(pAdditionalInterfaces);
-            m_CheckConsistency = new KernelConsistencyCheck(pAdditionalInterfaces);
-            m_CalculatorStorage = new KernelStorageCalculator(pAdditionalInterfaces);
-            m_CalculatorGeneration = new KernelGenerationCalculator(pAdditionalInterfaces);
-            m_CalculatorOperatingData = new KernelOperatingDataCalculator(pAdditionalInterfaces);
+            m_CalculatorEmission = new P58CalculatorEmission2011(pAdditionalInterfaces);
+            m_CalculatorDistribution = new P58CalculatorDistribution(pAdditionalInterfaces);
+            m_CheckConsistency = new P58CheckConsistency2011(pAdditionalInterfaces);
+            m_CalculatorStorage = new P58CalculatorStorage(pAdditionalInterfaces);
+            m_CalculatorGeneration = new P58CalculatorGeneration(pAdditionalInterfaces);
+            m_CalculatorOperatingData = new P58CalculatorOperatingData(pAdditionalInterfaces);
         }
 
         #region Generation Unit methods, which are higher level than the p5 or p8 routines
@@ -74,10 +75,10 @@ namespace QuavoNix.P58Calculator2011
                             {
                                 foreach (P58HeatGeneratorComponent varGenerator in varP5HeatGenerationUnit.Generators)
                                 {
-                                    if (varGenerator.enumGenerationType == HeatGeneratorType.Solar)
+                                    if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.Solar)
                                     {
                                         P58HeatGeneratorSolarComponent varSolar = (P58HeatGeneratorSolarComponent) varGenerator;
-                                        if (varSolar.enumStorageType == SolarStorageType.Water)
+                                        if (varSolar.enumStorageType == P58HeatGeneratorSolarComponent.StorageType.Single)
                                         {
                                             for (short shI = 0; shI < 12; shI++)
                                             {
@@ -218,7 +219,7 @@ namespace QuavoNix.P58Calculator2011
                             }
 
                             CalcAmbientTemperature(pBuilding, varGenerator.AmbientTemperature, false);
-                            if (varGenerator.enumGenerationType == HeatGeneratorType.Solar)
+                            if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.Solar)
                             {
                                 P58HeatGeneratorSolarComponent varGeneratorSolar = ((P58HeatGeneratorSolarComponent)varGenerator);
                                 m_CalculatorGeneration.CalculateGeneratorSolar(varGenerator, varP5HeatGenerationUnit.OperatingData, varP5HeatGenerationUnit.enUnitType, pBuilding);
@@ -277,7 +278,7 @@ namespace QuavoNix.P58Calculator2011
 
                         foreach (P58HeatGeneratorComponent varGenerator in varP5HeatGenerationUnit.Generators)
                         {
-                            if (varGenerator.enumGenerationType == HeatGeneratorType.HeatPump)
+                            if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.HeatPump)
                             {
                                 P58HeatGeneratorHeatPumpComponent varGeneratorHP = ((P58HeatGeneratorHeatPumpComponent)varGenerator);
 
@@ -312,7 +313,7 @@ namespace QuavoNix.P58Calculator2011
                                 }
                                 varP5HeatGenerationUnit.OperatingData.AddUpMonth();
                             }
-                            else if(varGenerator.enumGenerationType == HeatGeneratorType.ResidentialVentilationHeatPump)
+                            else if(varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.HeatPumpRV)
                             {
                                 #region P7 check set DHW
                                 // The unit takes the highest ventilation system value among all
@@ -381,7 +382,7 @@ namespace QuavoNix.P58Calculator2011
                         varP5HeatGenerationUnit.ResultsEnergy.AddUpMonth();
                         foreach (P58HeatGeneratorComponent varGenerator in varP5HeatGenerationUnit.Generators)
                         {
-                            if (varGenerator.enumGenerationType == HeatGeneratorType.CHP)
+                            if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration)
                             {
                                 #region CHP Heating + DHW generation
                                 // CHP
@@ -536,7 +537,7 @@ namespace QuavoNix.P58Calculator2011
 
                 foreach (P58HeatGeneratorComponent varGenerator in varP8DHWGenerationUnit.Generators)
                 {
-                    if (varGenerator.enumGenerationType == HeatGeneratorType.Solar)
+                    if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.Solar)
                     {
                         m_CalculatorGeneration.CalculateGeneratorSolar(varGenerator, varP8DHWGenerationUnit.OperatingData, varP8DHWGenerationUnit.enUnitType, pBuilding);
 
@@ -556,7 +557,7 @@ namespace QuavoNix.P58Calculator2011
 
                 foreach (P58HeatGeneratorComponent varGenerator in varP8DHWGenerationUnit.Generators)
                 {
-                    if (varGenerator.enumGenerationType == HeatGeneratorType.HeatPump)
+                    if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.HeatPump)
                     {
                         // The heat-pump flag tells later steps that this DHW unit has a heat pump.
                         varP8DHWGenerationUnit.OperatingData.bHeatPump = true;
@@ -584,7 +585,7 @@ namespace QuavoNix.P58Calculator2011
                         varP8DHWGenerationUnit.OperatingData.AddUpMonth();
 
                     }
-                    else if (varGenerator.enumGenerationType == HeatGeneratorType.ResidentialVentilationHeatPump)
+                    else if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.HeatPumpRV)
                     {
                         varP8DHWGenerationUnit.OperatingData.bHeatPump = true;
 
@@ -615,7 +616,7 @@ namespace QuavoNix.P58Calculator2011
 
                 foreach (P58HeatGeneratorComponent varGenerator in varP8DHWGenerationUnit.Generators)
                 {
-                    if (varGenerator.enumGenerationType == HeatGeneratorType.CHP)
+                    if (varGenerator.enumGenerationType == (short)P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration)
                     {
                         P9CombinedHeatPowerGeneration varGenHPCHP = (P9CombinedHeatPowerGeneration)varGenerator;
 
@@ -648,7 +649,7 @@ namespace QuavoNix.P58Calculator2011
         {
             switch (pAmbient.enumAmbientType)
             {
-                case TypeAmbientTemperature.Zone:
+                case (short)P58Enums.HAmbientType.WithinZoneOrZones:
                     // eine oder mehrere Zonen werden abgefragt und der Wert Temperatur wird interpoliert
                     // Wird für Leitungen von trinkwarmwasser gebraucht
                     // wird für statische Übertragungen in der Zone benutzt
@@ -658,7 +659,7 @@ namespace QuavoNix.P58Calculator2011
                     // the divisor below.
                     float fSumFactors = 0F;
 
-                    foreach (string strZoneID in pAmbient.AmbientZone)
+                    foreach (string strZoneID in pAmbient.AmbientZone.Values)
                     {
                         P0Zone varZone = pBuilding.GetZone(strZoneID);
                         fSumFactors += varZone.ResultsParameterZone.fA_NGF;
@@ -703,7 +704,7 @@ namespace QuavoNix.P58Calculator2011
                     }
 
                     break;
-                case TypeAmbientTemperature.External:
+                case (short)P58Enums.HAmbientType.StandardBoundaryUnheated:
                     for (short shMonth = 0; shMonth < 12; shMonth++)
                     {
                         // Pipes placed outside always use 13.
@@ -723,9 +724,9 @@ namespace QuavoNix.P58Calculator2011
                         }
                     }
                     break;
-                // Undefined placement is treated as conditioned space at 20.
-                case TypeAmbientTemperature.Undefined:
-                case TypeAmbientTemperature.Conditioned:
+                // Placements inside the heated envelope are treated as conditioned space at 20.
+                case (short)P58Enums.HAmbientType.StandardBoundaryHeatedWithDistributionOfInternalGainsWithinBuilding:
+                case (short)P58Enums.HAmbientType.StandardBoundaryHeated:
                     for (short shMonth = 0; shMonth < 12; shMonth++)
                     {
                         pAmbient.ftheta_i[shMonth] = 20.0F;
@@ -868,7 +869,7 @@ namespace QuavoNix.P58Calculator2011
                             else if (theAdditionalInterfaces.theEvents != null)
                             {
                                 theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, varHeatPump.strObjectID, varHeatPump.strName,
-                                    EventType.Warning, "P58_Calculator_Warning_0003", "Wärmepumpe: monovalenter Betrieb reicht nicht aus, es ist eine Nachheizung vorzusehen, oder eine Verknüpfung mit einer statischen Übergabe.");
+                                    30, "P58_Calculator_Warning_0003", "Wärmepumpe: monovalenter Betrieb reicht nicht aus, es ist eine Nachheizung vorzusehen, oder eine Verknüpfung mit einer statischen Übergabe.");
                             }
                         }
                     }

@@ -49,7 +49,7 @@ namespace QuavoNix.P58Calculator2011 {
             if (pEmission.enCircuitType == CircuitType.HeatWater) {
 
                 // fn is 1.1 for radiant panels and 1.3 for all other water emitters.
-                if (pEmission.Emission.enumEmissionType == (short)DistributionEmitterType.EmitterType.emiterRadiantPanel) p5EmissionComponent.OperatingData.fn = 1.1f;
+                if (pEmission.Emission.enumEmissionType == (short)P58Enums.HceEmissionType.PanelHeating) p5EmissionComponent.OperatingData.fn = 1.1f;
                 else p5EmissionComponent.OperatingData.fn = 1.3f;
 
                 // The hydraulic balance factor only applies when the distribution is a heating
@@ -63,20 +63,20 @@ namespace QuavoNix.P58Calculator2011 {
                 // ff_int is left unchanged.
                 if (p5Emission.bIntermittent) {
                     switch (pEmission.Emission.enumEmissionType) {
-                        case (short)DistributionEmitterType.EmitterType.emiterRadiatorOA:
-                        case (short)DistributionEmitterType.EmitterType.emiterElectricHeater:
+                        case (short)P58Enums.HceEmissionType.Radiator:
+                        case (short)P58Enums.HceEmissionType.ElectricHeating:
                             p5Emission.ff_int = 0.97f;
                             break;
-                        case (short)DistributionEmitterType.EmitterType.emiterRadiantPanel:
+                        case (short)P58Enums.HceEmissionType.PanelHeating:
                             p5Emission.ff_int = 0.98f;
                             break;
-                        case (short)DistributionEmitterType.EmitterType.emiterHall:
+                        case (short)P58Enums.HceEmissionType.HallHeating:
                             p5Emission.ff_int = 1.00f;
                             break;
-                        case (short)DistributionEmitterType.EmitterType.emiterAir:
+                        case (short)P58Enums.HceEmissionType.AirHeating:
                             p5Emission.ff_int = 1.00f;
                             break;
-                        case (short)DistributionEmitterType.EmitterType.emiterTABSPipes:
+                        case (short)P58Enums.HceEmissionType.TABS:
                             p5Emission.ff_int = 0.98f;
                             break;
                         default:
@@ -86,7 +86,7 @@ namespace QuavoNix.P58Calculator2011 {
                 else p5Emission.ff_int = 1.0f;
 
                 switch (pEmission.Emission.enumEmissionType) {
-                    case (short)DistributionEmitterType.EmitterType.emiterRadiatorOA:
+                    case (short)P58Enums.HceEmissionType.Radiator:
                         p5Radiator = (P5HeatEmissionWaterRadiator)pEmission.Emission;
                         // This is the mean of flow and return temperature, relative to a room
                         // temperature of 20 °C. Example: (55 + 45) / 2 - 20 = 30 K.
@@ -94,7 +94,7 @@ namespace QuavoNix.P58Calculator2011 {
 
                         // Single-pipe parallel networks that have not been renewed take their own
                         // temperature-based eta_L1.
-                        if ((p58Distribution != null) && (short)((P5HeatDistribution)p58Distribution).enNetworkType == (short)DistributionNetworkType.NetworkType.parallel && p5Radiator.bSinglePipeIsNotRenewed) {
+                        if ((p58Distribution != null) && (short)((P5HeatDistribution)p58Distribution).enNetworkType == (short)P58Enums.HdNetworkType.SinglePipeNetwork && p5Radiator.bSinglePipeIsNotRenewed) {
                             p5Radiator.feta_L = (theAdditionalInterfaces.theP58MethodParameters.Get_eta_L1_Radiator_SinglePipeSystems(p5EmissionComponent.fTemperatureRise) + theAdditionalInterfaces.theP58MethodParameters.Get_eta_L2_Radiator(p5Radiator.enumPositionCircuit)) / 2;
                         }
 
@@ -107,31 +107,31 @@ namespace QuavoNix.P58Calculator2011 {
                         // 0.847. If all three are 1, the result is also 1.
                         p5Radiator.feta_h_ce = 1 / (4 - (p5Radiator.feta_L + p5Radiator.feta_C + p5Radiator.feta_B));
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterRadiantPanel:
+                    case (short)P58Enums.HceEmissionType.PanelHeating:
                         p5Panel = (P5HeatEmissionWaterPanel)pEmission.Emission;
                         p5Panel.feta_L = theAdditionalInterfaces.theP58MethodParameters.Get_eta_L_PanelHeating(p5Panel.enumConstructionSystem);
                         p5Panel.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_PanelHeating(p5Panel.enumMediumType, p5Panel.enumControlType);
                         p5Panel.feta_B = (theAdditionalInterfaces.theP58MethodParameters.Get_eta_B1_PanelHeating(p5Panel.enumConstructionSystem) + theAdditionalInterfaces.theP58MethodParameters.Get_eta_B2_PanelHeating(p5Panel.enumInsulationLevel)) / 2;
                         p5Panel.feta_h_ce = 1 / (4 - (p5Panel.feta_L + p5Panel.feta_C + p5Panel.feta_B));
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterElectricHeater:
+                    case (short)P58Enums.HceEmissionType.ElectricHeating:
                         p5Electric = (P5HeatEmissionElectric)pEmission.Emission;
                         p5Electric.feta_h_ce = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_ce_ElectricHeating(p5Electric.enumPositionCircuit, p5Electric.enumElectricType, p5Electric.enumControlType);
                         // Electric emitters have no hydraulic circuit, so their hydraulic factor
                         // is always 1.
                         p5Electric.ff_hydr = 1.0f;
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterAir:
+                    case (short)P58Enums.HceEmissionType.AirHeating:
                         p5Air = (P5HeatEmissionAir)pEmission.Emission;
                         p5Air.feta_h_ce = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_ce_Air(p5Air.enumHeaterType, p5Air.enumControlVariable, p5Air.enumPerformance);
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterHall:
+                    case (short)P58Enums.HceEmissionType.HallHeating:
                         p5Hall = (P5HeatEmissionHall)pEmission.Emission;
 
                         // For hall types not listed here, fTheta_L, feta_C and feta_B keep their
                         // previous values. They still enter the eta_L and eta formulas below.
                         switch (p5Hall.enumHallEmissionType) {
-                            case (short)DistributionEmitterType.HallEmitterType.emiterHallWarmAir:
+                            case (short)P58Enums.HceHallEmissionType.WarmAirHeating:
                                 p5WarmAir = (P5HeatEmissionHallWarmAirHeating)pEmission.Emission;
                                 p5WarmAir.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_HallHeating(p5WarmAir.enumControlType);
                                 p5WarmAir.feta_B = 1.0f;//set to 1.0 according to defined default value
@@ -140,14 +140,14 @@ namespace QuavoNix.P58Calculator2011 {
                                 // neutral.
                                 p5Hall.ff_Radiant = 1.0f;
                                 break;
-                            case (short)DistributionEmitterType.HallEmitterType.emiterHallFloor:
+                            case (short)P58Enums.HceHallEmissionType.FloorHeating:
                                 p5Floor = (P5HeatEmissionHallFloorHeating)pEmission.Emission;
                                 p5Floor.fTheta_L = 0.1f;
                                 p5Floor.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_HallHeating(p5Floor.enumControlType);
                                 p5Floor.feta_B = theAdditionalInterfaces.theP58MethodParameters.Get_eta_b_HallHeating_Floor(p5Floor.enumFloorHeatingInsulationLevel, p5Floor.enumFloorHeatingCoverType);
                                 p5Hall.ff_Radiant = 1.0f;
                                 break;
-                            case (short)DistributionEmitterType.HallEmitterType.emiterHallRadiant:
+                            case (short)P58Enums.HceHallEmissionType.RadiantHeating:
                                 p5Radiant = (P5HeatEmissionHallRadiantHeating)pEmission.Emission;
                                 p5Radiant.fTheta_L = theAdditionalInterfaces.theP58MethodParameters.Get_Theta_L_HallHeating_Radiation(p5Radiant.enumRadiantType, p5Radiant.enumCeilingRadiationEmissionType);
                                 p5Radiant.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_HallHeating(p5Radiant.enumControlType);
@@ -168,7 +168,7 @@ namespace QuavoNix.P58Calculator2011 {
                         p5Hall.feta_L = 1 - p5Hall.fTheta_L * (0.5f * fRoomHeightTemp - 1.1f) / 16.0f;
                         p5Hall.feta_h_ce = 1 / (4 - (p5Hall.feta_L + p5Hall.feta_C + p5Hall.feta_B));
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterTABSPipes:
+                    case (short)P58Enums.HceEmissionType.TABS:
                         P5HeatEmissionTABS p5Tabs = (P5HeatEmissionTABS)pEmission.Emission;
                         p5Tabs.feta_h_ce = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_ce_TABS(p5Tabs.enumControlType);
                         break;
@@ -192,10 +192,10 @@ namespace QuavoNix.P58Calculator2011 {
                 DaysPerMonth = DIN18599DataModel.DIN18599Utilities.Utilities.GetDaysPerMonth();
 
                 switch (pEmission.Emission.enumEmissionType) {
-                    case (short)DistributionEmitterType.EmitterType.emiterAir:
-                    case (short)DistributionEmitterType.EmitterType.emiterElectricHeater:
-                    case (short)DistributionEmitterType.EmitterType.emiterRadiantPanel:
-                    case (short)DistributionEmitterType.EmitterType.emiterRadiatorOA:
+                    case (short)P58Enums.HceEmissionType.AirHeating:
+                    case (short)P58Enums.HceEmissionType.ElectricHeating:
+                    case (short)P58Enums.HceEmissionType.PanelHeating:
+                    case (short)P58Enums.HceEmissionType.Radiator:
                         p5Auxiliary = (P5HeatEmissionAuxiliary)pEmission.Emission;
                         p5Auxiliary.fP_C = Standard_P_C(p5Auxiliary.bP_C_Standard, p5Auxiliary.fP_C, p5Auxiliary.enumActuatorType);
                         p5Auxiliary.fP_V = Standard_P_V(p5Auxiliary.bP_V_Standard, p5Auxiliary.fP_V, p5Auxiliary.enumFanSystemType);
@@ -213,7 +213,7 @@ namespace QuavoNix.P58Calculator2011 {
                             pEmission.ResultsEnergy.fQ_x_aux[im] = p5Auxiliary.fQ_C[im] + p5Auxiliary.fQ_VP[im];
                         }
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterHall:
+                    case (short)P58Enums.HceEmissionType.HallHeating:
                         p5Hall = (P5HeatEmissionHall)pEmission.Emission;
                         if (p5Hall.enumHallEmissionTypeDetailed != (short)DistributionEmitterMatching.HallEmitterDetail.IRHW) {
                             // Decentral and central hall heating use different auxiliary energy
@@ -243,7 +243,7 @@ namespace QuavoNix.P58Calculator2011 {
                             }
                         }
                         break;
-                    case (short)DistributionEmitterType.EmitterType.emiterTABSPipes:
+                    case (short)P58Enums.HceEmissionType.TABS:
                         // TABS emitters have no auxiliary power. The zero values are then summed.
                         p5EmissionComponent.fP_h_ce_aux.SetConstantValues(0.0f);
                         p5EmissionComponent.fP_h_ce_aux.AddUp();

@@ -150,7 +150,7 @@ namespace QuavoNix.P58Calculator2011
             {
                 switch (gen.enumGenerationType)
                 {
-                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.Boiler: //Kessel
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Boiler: //Kessel
                         // The pump-management factor comes from the boiler. Any generator that is
                         // not a boiler resets it to 1 below, so generator order decides the value
                         // that is kept.
@@ -159,9 +159,7 @@ namespace QuavoNix.P58Calculator2011
 
                         switch (((DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoiler)gen.Generator).enumBoilerType)
                         {
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.ConstantTemperatureBoiler55:
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.ConstantTemperatureBoiler70:
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.ConstantTemperatureBoiler90:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.StandardBoiler: // constant temperature boilers (55, 70, 90 °C)
 
                                 if (((DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoilerComponent)gen).bConstantTemperatureBoilerWithBlender)
                                     conf.bConstantTemperatureBoilerBlender = true;
@@ -169,10 +167,10 @@ namespace QuavoNix.P58Calculator2011
                                     conf.bConstantTemperatureBoiler = true;
                                 break;
 
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.CondensingBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingBoiler:
                                 conf.bCondensingBoiler = true;
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.BiomassBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler:
                                 DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoilerComponent BiomassBoiler = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoilerComponent)gen;
                                 // Clears a constant-temperature flag that an earlier boiler in the
                                 // list may have set.
@@ -186,25 +184,25 @@ namespace QuavoNix.P58Calculator2011
                                 else
                                     BiomassBoiler.bBiomassBoilerAutomaticNoBufferStorage = true;
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.CombinationBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
                                 conf.bCombinationBoiler = true;
                                 break;
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.CondensingCombinationBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingCirculatoryCombinationBoiler:
                                 conf.bCombinationBoiler = true;
                                 conf.bCondensingBoiler = true;
                                 break;
                         }
                         break;
-                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.SolarGeneration: //SolarAnlage
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar: //SolarAnlage
                         conf.bSolarGeneration = true;
                         break;
-                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatPump: //Heizung Wärmepumpe
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump: //Heizung Wärmepumpe
                         conf.bHeatPump = true;
                         break;
-                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatPumpRV: //RLT Wärmepumpe
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV: //RLT Wärmepumpe
                         pUnit.OperatingData.RVConfiguration.bHeatPump = true;
                         break;
-                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.CHP: //Blockheizkraftwerk
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration: //Blockheizkraftwerk
                         conf.bCHP = true;
                         break;
                 }
@@ -212,7 +210,7 @@ namespace QuavoNix.P58Calculator2011
                 //This is necessary in 8-1 for calculation of DHW Distribution Ring Loss
                 //as there different values for ff_d_PM have to be used depending on the generation type
                 //and general temperature will result in temperature sections in 8-1
-                if (gen.enumGenerationType != DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.Boiler)
+                if (gen.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Boiler)
                     conf.ff_d_PM = 1.000F;
             }
 
@@ -221,7 +219,7 @@ namespace QuavoNix.P58Calculator2011
             {
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gen in pUnit.Generators)
                 {
-                    if (gen.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatPump)
+                    if (gen.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump)
                     {
                         var hp = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent)gen;
                         // A heat pump linked to a DHW unit marks that unit as heat-pump driven,
@@ -233,7 +231,7 @@ namespace QuavoNix.P58Calculator2011
                             DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit unit = pBuilding.GetUnitDHW(hp.strLinkedDHWUnitID);
                             foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gend in unit.Generators)
                             {
-                                if (gend.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatGeneratorAdditioalHeat)
+                                if (gend.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWLinkedToHeating)
                                 {
                                     unit.OperatingData.bHeatPump = true;
                                 }
@@ -242,7 +240,7 @@ namespace QuavoNix.P58Calculator2011
                         }
                     }
 
-                    if (gen.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatPumpRV)
+                    if (gen.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV)
                     {
                         var hp = (DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPumpComponent)gen;
                         if (hp.strLinkedDHWUnitID != null && hp.strLinkedDHWUnitID != "")
@@ -250,7 +248,7 @@ namespace QuavoNix.P58Calculator2011
                             DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit unit = pBuilding.GetUnitDHW(hp.strLinkedDHWUnitID);
                             foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gend in unit.Generators)
                             {
-                                if (gend.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatGeneratorAdditioalHeat)
+                                if (gend.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWLinkedToHeating)
                                 {
                                     unit.OperatingData.bHeatPumpRV = true;
                                 }
@@ -271,7 +269,7 @@ namespace QuavoNix.P58Calculator2011
                 // zunächst aus Anlage die Rohr-Angaben ziehen
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gen in pUnit.Generators)
                 {
-                    if (gen.enumGenerationType != DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.SolarGeneration)
+                    if (gen.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar)
                     {
                         theta_VA_other = gen.ftheta_VA;
                         theta_RA_other = gen.ftheta_RA;
@@ -280,7 +278,7 @@ namespace QuavoNix.P58Calculator2011
                 // und den solar eintragen
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gen in pUnit.Generators)
                 {
-                    if (gen.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.SolarGeneration)
+                    if (gen.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar)
                     {
                         gen.ftheta_VA = theta_VA_other;
                         gen.ftheta_RA = theta_RA_other;
@@ -295,12 +293,12 @@ namespace QuavoNix.P58Calculator2011
             foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gen in pUnit.Generators)
             {
                 //bei WP gilt nicht die größte RV sondern nur die vom Gerät selber
-                if ((conf.bHeatPump && gen.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatPump) || !conf.bHeatPump)
+                if ((conf.bHeatPump && gen.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump) || !conf.bHeatPump)
                 {
                     conf.ftheta_VA = Math.Max(conf.ftheta_VA, gen.ftheta_VA);
                     conf.ftheta_RA = Math.Max(conf.ftheta_RA, gen.ftheta_RA);
                 }
-                if (gen.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGenerationTypes.HeatPumpRV)
+                if (gen.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV)
                 {
                     if (gen.Generator != null)
                     {

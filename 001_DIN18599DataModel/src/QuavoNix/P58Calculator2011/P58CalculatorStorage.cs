@@ -120,7 +120,7 @@ namespace QuavoNix.P58Calculator2011
 
                     // A combined tank used only for solar contributes no heating loss and no pump
                     // energy.
-                    if (pStorage.Storage.enumDHWStorageType == DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.CombinedStorage && pStorage.bCombinedStorageUsedForSolarOnly)
+                    if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage && pStorage.bCombinedStorageUsedForSolarOnly)
                     {
                         pStorage.ResultsEnergy.fQ_I_x.SetConstantValues(0);
                         pStorage.ResultsEnergy.fQ_x.SetConstantValues(0);
@@ -164,16 +164,16 @@ namespace QuavoNix.P58Calculator2011
                     // Other placement types leave feta_s at the value it had before this call.
                     switch (pStorage.enumPositioningType)
                     {
-                        case DIN18599DataModel.DIN18599Enumerations.P58Enums.LocationType.IS_B:
+                        case DIN18599DataModel.DIN18599Enumerations.P8Enums.PositioningType.IsolatedHeatedRoomLoessThanOneMeterFromBuildingShell:
                             pStorage.feta_s = 0.95F;
                             break;
-                        case DIN18599DataModel.DIN18599Enumerations.P58Enums.LocationType.IU_EG_H_W_B:
+                        case DIN18599DataModel.DIN18599Enumerations.P8Enums.PositioningType.UnsulatedHeatedRoomWithMoreThanOneMeterDistanceFromBuildingShell:
                             pStorage.feta_s = 0.9F;
                             break;
 
                     }
 
-                    if (pStorage.Storage.enumDHWStorageType == DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.CombinedStorage)
+                    if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage)
                     {
                         pStorage.fV_s_sol = Standard_V_s_sol(pStorage.bV_s_sol_Standard, pStorage.Storage.fV_s_sol, pStorage.Geometry, opW.bIsNonResidential, opW.fQ_w_b_d, opW.fd_op_a);
                         pStorage.fV_s_aux = Standard_V_s_DHW(pStorage.bV_s_Standard, pStorage.Storage.fV_s_aux, pStorage.Storage.enumDHWStorageType, pStorage.Storage.enumDHWElectricStorageType, opW.fQ_w_b_d, pStorage.ff_N, pStorage.ftheta_w_m, pStorage.ftheta_k, pStorage.feta_s);
@@ -187,7 +187,7 @@ namespace QuavoNix.P58Calculator2011
 
                     pStorage.fV_s_max = Standard_V_s_max(pStorage.Storage.enumDHWStorageType);
 
-                    if (pStorage.Storage.enumDHWStorageType == DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.NoStorage)
+                    if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated)
                     {
                         pStorage.sn_s = 1;
                     }
@@ -208,7 +208,7 @@ namespace QuavoNix.P58Calculator2011
                     {
                         switch (pStorage.Storage.enumDHWStorageType)
                         {
-                            case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.CombinedStorage:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                 if (i == pStorage.sn_s)
                                 {
                                     // The last combined tank takes what is left of each share. The
@@ -262,14 +262,14 @@ namespace QuavoNix.P58Calculator2011
 
                             switch (pStorage.Storage.enumDHWStorageType)
                             {
-                                case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.NoStorage:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                                     //Wärmeverlust im Heizfall weil nicht im beheizten Volumen
                                     pStorage.ResultsEnergy.fQ_x[j] += pStorage.ff_Verbindung * (50 - pStorage.AmbientTemperature.ftheta_i[j]) / 45 * opW.Monthly[j].fd_nutz * fq_Bs;
                                     break;
-                                case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.CombinedStorage:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                     pStorage.ResultsEnergy.fQ_x[j] += pStorage.ff_Verbindung * (50 - pStorage.AmbientTemperature.ftheta_i[j]) / 45 * opW.Monthly[j].fd_nutz * fq_Bs;
                                     break;
-                                case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.ElectricStorage:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
                                     pStorage.ResultsEnergy.fQ_x[j] += (55 - pStorage.AmbientTemperature.ftheta_i[j]) / 45 * opW.Monthly[j].fd_nutz * fq_Bs;
                                     break;
                                 case 3:
@@ -285,8 +285,8 @@ namespace QuavoNix.P58Calculator2011
                     //Hilfsstrombedarf ergibt sich aus Laufzeit der Umwälzpumpe
                     switch (pStorage.Storage.enumDHWStorageType)
                     {
-                        case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.NoStorage:
-                        case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.CombinedStorage:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                             // Combined storage sizes the pump from the aux volume. Runtime is the
                             // monthly heat delivered plus storage loss, with a 10 % margin,
                             // divided by the nominal power; a nominal power of zero skips this
@@ -295,10 +295,10 @@ namespace QuavoNix.P58Calculator2011
                             {
                                 switch (pStorage.Storage.enumDHWStorageType)
                                 {
-                                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.NoStorage:
+                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                                         pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s);
                                         break;
-                                    case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.CombinedStorage:
+                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                         pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s_aux);
                                         break;
                                 }
@@ -311,7 +311,7 @@ namespace QuavoNix.P58Calculator2011
                                 }
                             }
                             break;
-                        case DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWStorageType.ElectricStorage:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
                         case 3:
                             for (short j = 0; j < 12; j++)
                                 pStorage.ResultsEnergy.fQ_x_aux[j] = 0;

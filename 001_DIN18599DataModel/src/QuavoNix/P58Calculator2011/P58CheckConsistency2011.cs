@@ -22,7 +22,7 @@ namespace QuavoNix.P58Calculator2011
 			if (lEmission.Emission is P5EmissionData)
 			{
 				P5EmissionData p5EmissionData = (P5EmissionData)lEmission.Emission;
-				if (p5EmissionData.enumEmissionType == (short)DIN18599Enumerations.P58Enums.EmissionType.Radiators)
+				if (p5EmissionData.enumEmissionType == (short)DIN18599Enumerations.P58Enums.HceEmissionType.Radiator)
 				{
 					if (p5EmissionData.enumControlType == (short)DIN18599Enumerations.P58Enums.ControlType.ThermostaticValves)
 					{
@@ -34,7 +34,7 @@ namespace QuavoNix.P58Calculator2011
 							return;
 						}
 					}
-					else if (p5EmissionData.enumControlType == (short)DIN18599Enumerations.P58Enums.ControlType.RoomteperatureControl && theAdditionalInterfaces.theEvents != null)
+					else if (p5EmissionData.enumControlType == (short)DIN18599Enumerations.P58Enums.HceControlTypeRadiator.RoomtemperatureControl && theAdditionalInterfaces.theEvents != null)
 					{
 						theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lEmission.strObjectID, lEmission.strName, 31, "P58_Calculator_Error_0040", "enumControlType: RoomteperatureControl", true);
 						return;
@@ -101,7 +101,7 @@ namespace QuavoNix.P58Calculator2011
 
 		private void CheckBoiler(P58HeatGeneratorBoiler boiler, DIN18599Building building)
 		{
-			if (boiler.enumBoilerType == (short)DIN18599Enumerations.P58Enums.HgBoilerType.Biomass && boiler.enumBoilerTypeAdditional == (short)DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CondensingBoiler)
+			if (boiler.enumBoilerType == (short)DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler && boiler.enumBoilerTypeAdditional == (short)DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CondensingBoiler)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
 				{
@@ -152,7 +152,7 @@ namespace QuavoNix.P58Calculator2011
 			{
 				component.bCombinedHeatPump = true;
 			}
-			if (p58HeatGeneratorHeatPump.enumHeatPumpDrive == (short)DIN18599Enumerations.P58Enums.DriveType.ActiveAdsorptionHeatPump && p58HeatGeneratorHeatPump.enumControlTypeHeatPump != (short)DIN18599Enumerations.P58Enums.HeatPumpSteeringType.OnOff && theAdditionalInterfaces.theEvents != null)
+			if (p58HeatGeneratorHeatPump.enumHeatPumpDrive == (short)DIN18599Enumerations.P58Enums.HpHeatPumpDrive.GasEngineDriven && p58HeatGeneratorHeatPump.enumControlTypeHeatPump != (short)DIN18599Enumerations.P58Enums.HpHeatPumpExternalDataType.SingleStage && theAdditionalInterfaces.theEvents != null)
 			{
 				theAdditionalInterfaces.theEvents.TriggerError(component.strObjectID, component.strName, 11, "P58_DataModel_Error_0017", "Für Gasmotorwärmepumpen kann kein Teillastverhalten berechnet werden.", true);
 			}
@@ -162,11 +162,11 @@ namespace QuavoNix.P58Calculator2011
 			{
 				if (!isDHW)
 				{
-					if (p58HeatGeneratorHeatPump.enumControlTypeHeatPump != (short)DIN18599Enumerations.P58Enums.HeatPumpSteeringType.OnOff && theAdditionalInterfaces.theEvents != null)
+					if (p58HeatGeneratorHeatPump.enumControlTypeHeatPump != (short)DIN18599Enumerations.P58Enums.HpHeatPumpExternalDataType.SingleStage && theAdditionalInterfaces.theEvents != null)
 					{
 						theAdditionalInterfaces.theEvents.TriggerError(component.strObjectID, component.strName, 11, "P58_DataModel_Error_0017", "Standardwerte sind nur für einstufige/taktende Wärmepumpen verfügbar.", true);
 					}
-					if (component.bCombinedHeatPump && component.enumCombinedOperation == (short)DIN18599Enumerations.P58Enums.CombinedOperation.CombinedOperationMode && theAdditionalInterfaces.theEvents != null)
+					if (component.bCombinedHeatPump && component.enumCombinedOperation == (short)DIN18599Enumerations.P58Enums.HpCombinedOperation.Simultaneous && theAdditionalInterfaces.theEvents != null)
 					{
 						theAdditionalInterfaces.theEvents.TriggerError(component.strObjectID, component.strName, 11, "P58_DataModel_Error_0017", "Standardwerte sind nur für alternativen Betrieb (Heizung und Trinkwarmwasser) verfügbar. Für den Kombibetrieb müssen Kenngrößen nach DIN EN 15316 vorhanden sein.", true);
 					}
@@ -192,7 +192,7 @@ namespace QuavoNix.P58Calculator2011
 						this.CheckHeatPumpDataClass(component, p58HeatGeneratorHeatPump, DIN18599Enumerations.P58Enums.HpHeatPumpDataClassType.MultiStageOptimal_HeatingOnly);
 						break;
 					}
-					if (component.bCombinedHeatPump && component.enumCombinedOperation == (short)DIN18599Enumerations.P58Enums.CombinedOperation.CombinedOperationMode)
+					if (component.bCombinedHeatPump && component.enumCombinedOperation == (short)DIN18599Enumerations.P58Enums.HpCombinedOperation.Simultaneous)
 					{
 						this.CheckHeatPumpDataClass(component, p58HeatGeneratorHeatPump, DIN18599Enumerations.P58Enums.HpHeatPumpDataClassType.CombinedMode);
 					}
@@ -234,7 +234,7 @@ namespace QuavoNix.P58Calculator2011
 					}
 					// The sink temperature rule applies only to electric water, brine and
 					// water-ice heat pumps.
-					if (heatPump.enumHeatPumpDrive == (short)DIN18599Enumerations.P58Enums.DriveType.Electricity && (heatPump.enumHeatPumpType == (short)DIN18599Enumerations.P58Enums.HeatPumpType.WaterWater || heatPump.enumHeatPumpType == (short)DIN18599Enumerations.P58Enums.HeatPumpType.BrineWater || heatPump.enumHeatPumpType == (short)DIN18599Enumerations.P58Enums.HeatPumpType.Waterice_melting_is_by_air))
+					if (heatPump.enumHeatPumpDrive == (short)DIN18599Enumerations.P58Enums.HpHeatPumpDrive.ElectricDriven && (heatPump.enumHeatPumpType == (short)DIN18599Enumerations.P58Enums.HeatPumpType.WaterWater || heatPump.enumHeatPumpType == (short)DIN18599Enumerations.P58Enums.HeatPumpType.BrineWater || heatPump.enumHeatPumpType == (short)DIN18599Enumerations.P58Enums.HeatPumpType.Waterice_melting_is_by_air))
 					{
 						if (!hasSinkTemperature35 && theAdditionalInterfaces.theEvents != null)
 						{

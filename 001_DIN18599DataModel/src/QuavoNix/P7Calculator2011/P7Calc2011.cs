@@ -7,6 +7,7 @@ using DIN18599DataModel;
 using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P7Cooling;
+using DIN18599DataModel.P6ResidentialVentilation;
 
 #endregion
 
@@ -33,11 +34,11 @@ namespace QuavoNix.P7Calculator2011
         {
             // The 2011 sub-calculators replace the base ones. AC system calculation uses the
             // unversioned class.
-            m_CalculatorOperatingData = new P7CalculatorOperatingData2011(pAdditionalInterfaces);
+            m_CalculatorOperatingData = new P7CalculatorOperatingData(pAdditionalInterfaces);
             m_CalculatorCircuits = new P7CalculatorCircuits2011(pAdditionalInterfaces);
             m_CalculatorGeneration = new P7CalculatorGeneration2011(pAdditionalInterfaces);
             m_CalculatorACSystem = new P7CalculatorACSystem(pAdditionalInterfaces);
-            m_CheckConsistency = new P7CalculatorCheckConsistency2011(pAdditionalInterfaces);
+            m_CheckConsistency = new P7CheckConsistency(pAdditionalInterfaces);
         }
         #endregion
 
@@ -179,11 +180,11 @@ namespace QuavoNix.P7Calculator2011
                     {
                         float QGeneratorElectricity = 0f;
                         float QGeneratorElectricityForCooling = 0f;
-                        if (coldGenerationUnit.OperatingData.Configuration.enumChiller == DIN18599Enumerations.P7Enums.enumChiller.Compression)
+                        if (coldGenerationUnit.OperatingData.Configuration.enumChiller == (short)DIN18599Enumerations.P7Enums.Chiller.CompressionChiller)
                         {
                             QGeneratorElectricity = coldGenerator.fQ_C_f_elektr[i];
                         }
-                        else if (coldGenerationUnit.OperatingData.Configuration.enumChiller == DIN18599Enumerations.P7Enums.enumChiller.Absorption)
+                        else if (coldGenerationUnit.OperatingData.Configuration.enumChiller == (short)DIN18599Enumerations.P7Enums.Chiller.AbsorptionChiller)
                         {
                             // For absorption chillers the thermal driving energy is booked as
                             // generator energy. Their auxiliary electricity is added to the
@@ -373,7 +374,7 @@ namespace QuavoNix.P7Calculator2011
         {
             // Only the simplified speed-controlled mode is handled here. Every other case goes to
             // the base calculation, which ends this method.
-            if (pPump.enumCalculationModePump == DIN18599Enumerations.P7Enums.enumCalculationModePump.Complex)
+            if (pPump.enumCalculationModePump == (short)DIN18599Enumerations.P7Enums.CalculationModePump.DetailedCalculation)
             {
                 base.CalculatePump(pPump, pOP, pBuilding);
                 return;
@@ -390,7 +391,7 @@ namespace QuavoNix.P7Calculator2011
                     pPump.fQdot_Z = pOP.fQdot_c_x_max;
                     // do nothing if this circuit does not have a pump
                     if (pPump.enCircuitType == DIN18599Enumerations.P0Enums.CircuitType.ColdWater &&
-                        pOP.Configuration.enumCoolingSystem == DIN18599Enumerations.P7Enums.enumCoolingSystem.Circuitless)
+                        pOP.Configuration.enumCoolingSystem == (short)DIN18599Enumerations.P7Enums.CoolingSystem.DirectEvaporation)
                         return;
 
                     // Indices 0, 2, 3 and 4 select the simplified-calculation factor for primary,
@@ -469,7 +470,7 @@ namespace QuavoNix.P7Calculator2011
                     pEmission.feta_z_ce_sens = eCOL.feta_rc_ce_sens; // set the efficiency so it is not overwritten
                     // Water emission maps to system type 0 and every other type maps to 1. This
                     // overrides the passed-in system type.
-                    pSystemType = eCOL.enumCoolingEmissionType == DIN18599Enumerations.P7Enums.enumCoolingEmissionType.water ? (short)0 : (short)1;
+                    pSystemType = eCOL.enumCoolingEmissionType == (short)DIN18599Enumerations.P6Enums.CoolingEmissionType.WaterCooled ? (short)0 : (short)1;
                     // H.4c)
                     eCOL.ff_c_ce_w = theAdditionalInterfaces.theP7MethodParameters.Get_f_c_ce_aux(pSystemType, eCOL.enumCoolingEmissionSystem,
                         pEmission.OperatingData.ftheta_VL);

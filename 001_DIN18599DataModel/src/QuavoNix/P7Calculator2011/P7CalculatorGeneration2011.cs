@@ -122,7 +122,7 @@ namespace QuavoNix.P7Calculator2011
             P7ColdGenerator tGenerator = pGenerator.Generator;
 
             // Nur bei Absorptions-KM und wassergekühlten Kompressions-KM wird auch q_R_elektr berücksichtigt.
-            if ((pGenerator is P7ColdGeneratorComponentAbsorptionChiller) || (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.Water))
+            if ((pGenerator is P7ColdGeneratorComponentAbsorptionChiller) || (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.WaterCooled))
             {
                 // Leistungszahl f_R_av
                 pGenerator.ff_R_av = pGenerator.ff_R_av_design > -0.0001f ? pGenerator.ff_R_av_design : pOD.ff_R_AV;
@@ -386,7 +386,7 @@ namespace QuavoNix.P7Calculator2011
                 }
 
                 // Berücksichtigung Installation im Fortluftkanal bzw. Split-Klimageräte bei Luft-Kälteerzeugung
-                if (pEG.enumCompressionChiller == (short)ChillerCompression.Air)
+                if (pEG.enumCompressionChiller == (short)ChillerCompression.AirCooled)
                 {
                     // Both reductions can apply together. Example: 0.83 * 0.95 = 0.7885 of the
                     // EER. They are not applied when the EER was entered externally.
@@ -510,8 +510,6 @@ namespace QuavoNix.P7Calculator2011
             
             switch ((ChillerRV)pGen.enumChillerRV)
             {
-                case ChillerRV.Undefined:
-                    break;
                 case ChillerRV.CompressionChiller:
                     if (!pGen.bEER_ExternalData)
                     {
@@ -660,16 +658,16 @@ namespace QuavoNix.P7Calculator2011
 
                 EER_RV[0] = new s21DPoint();
                 EER_RV[0].fx = 6;
-                EER_RV[0].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, (short)ModeCoolingPanel.MetallicCover);
+                EER_RV[0].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, 0);
 
                 EER_RV[1] = new s21DPoint();
                 EER_RV[1].fx = 16;
-                EER_RV[1].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, (short)ModeCoolingPanel.Plaster);
+                EER_RV[1].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, 1);
                 result = Interpolation.InterpolateNonAequidistantArray(EER_RV, pOD.ftheta_VL);
             }
             else
             {
-                result = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, (short)ModeCoolingPanel.MetallicCover);
+                result = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, 0);
             }
 
             return result;
@@ -1237,7 +1235,7 @@ namespace QuavoNix.P7Calculator2011
         {
             // Without storage the factor is 1. Otherwise the system type is mapped to one of three
             // groups, 0 to 2, for the f_SP table.
-            if (pUnit.enumCoolingStorageType == (short)CoolingStorageType.NoStorage)
+            if (pUnit.enumCoolingStorageType == (short)ColdStorageType.NoStorage)
                 return 1;
 
             short tChillerGroup = 0;
@@ -1344,9 +1342,6 @@ namespace QuavoNix.P7Calculator2011
 
             switch ((MultiProcessingSystemTypes)pGenerator.enumMultiProcessingSystemType)
             {
-                // For Undefined, ff_Par and ff_Seq keep their previous values.
-                case MultiProcessingSystemTypes.Undefined:
-                    break;
                 case MultiProcessingSystemTypes.NoMultiProcessing:
                     pGenerator.ff_Par = 1;
                     pGenerator.ff_Seq = 1;
@@ -1396,13 +1391,13 @@ namespace QuavoNix.P7Calculator2011
 
             // The free-cooling factor is 1 only when both free cooling and free recooling are No.
             // Either one being active is enough to look up a table value.
-            if (pGenerator.enumFreeCooling == (short)CoolingFreeCooling.No && pGenerator.enumFreeReCooling == (short)CoolingFreeCooling.No)
+            if (pGenerator.enumFreeCooling == (short)FreecoolingType.NoFreecooling && pGenerator.enumFreeReCooling == (short)FreeRecoolingType.NoFreeRecooling)
             {
                 return 1;
             }
 
             // 5.10 Theoretisch müssten die Gruppen bezüglich der Kühlmittelart unterschieden werden.die Beschreibung endet aber an dieser stelle mit Tab.21, was aber nicht bedeutet, dass der Gültigkeitsbereich auf die direkte Kühlung erweitert werden kann
-            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.Water)
+            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.WaterCooled)
             {
                 return theAdditionalInterfaces.theP7MethodParameters.Get_f_FC_Water(fC_wirk, pEG.enumRecooling,
                                                    pZone.BoundaryCondition.strUserProfileID,
@@ -1410,7 +1405,7 @@ namespace QuavoNix.P7Calculator2011
             }
 
             // Funktion Kaltwasser bzw. Kaltluft auf Kälteerzeuger umgestellt
-            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.Air)
+            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.AirCooled)
             {
                 return theAdditionalInterfaces.theP7MethodParameters.Get_f_FC_Air(fC_wirk, pEG.enumChiller, pZone.BoundaryCondition.strUserProfileID, pTheta_VL, pGenerator.bFreeCoolingServerRoomHighLoad);
             }
@@ -1424,20 +1419,20 @@ namespace QuavoNix.P7Calculator2011
             float fC_wirk = Get_fC_wirk(pZone);
 
             // Only free recooling counts here. Air-cooled and other machines always return 1.
-            if (pGenerator.enumFreeReCooling == (short)CoolingFreeCooling.No)
+            if (pGenerator.enumFreeReCooling == (short)FreeRecoolingType.NoFreeRecooling)
             {
                 return 1;
             }
 
             // 5.10 Theoretisch müssten die Gruppen bezüglich der Kühlmittelart unterschieden werden. Die Beschreibung endet aber an dieser Stelle mit Tab.21, was aber nicht bedeutet, dass der Gültigkeitsbereich auf die direkte Kühlung erweitert werden kann
-            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.Water)
+            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.WaterCooled)
             {
                 return theAdditionalInterfaces.theP7MethodParameters.Get_f_R_FC_Water(fC_wirk, pEG.enumRecooling,
                                                      pZone.BoundaryCondition.strUserProfileID,
                                                      pTheta_VL, pGenerator.bFreeCoolingServerRoomHighLoad, 1);
             }
 
-            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.Air)
+            if (pGenerator.Generator.enumCompressionChiller == (short)ChillerCompression.AirCooled)
             {
                 return 1;
             }

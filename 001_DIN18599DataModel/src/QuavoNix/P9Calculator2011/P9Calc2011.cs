@@ -142,7 +142,7 @@ namespace QuavoNix.P9Calculator2011
       // Annual generator output including distribution losses, for example 9000 / 0.9 = 10000;
       // everything after this is scaled from this value.
       float fQ_outg_a = fQ_soll_a / pGenerator.feta_HN;
-      if (pGenerator.enumCHPType == DIN18599Enumerations.P9Enums.CHPType.ResidentialBuilding_1)
+      if (pGenerator.enumCHPType == (short)DIN18599Enumerations.P58Enums.HgCHPType.OtherCHP)
       {
         pGenerator.fbeta = this.Standard_beta_CombinedHeatPowerGeneration(pGenerator.bbeta_Standard, pGenerator.fbeta);
         pGenerator.fC = this.Standard_C_CombinedHeatPowerGeneration(pGenerator.bC_Standard, pGenerator.fC);
@@ -163,7 +163,7 @@ namespace QuavoNix.P9Calculator2011
           this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0035", "VPS", true);
         if (pGenerator.fP_th_CHP > 20.0f && this.theAdditionalInterfaces.theEvents != null)
           this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0035", "Pth,CHP", true);
-        if (pGenerator.enumCHPType == DIN18599Enumerations.P9Enums.CHPType.ResidentialBuilding_2)
+        if (pGenerator.enumCHPType == (short)DIN18599Enumerations.P58Enums.HgCHPType.MicroCHP)
         {
           if (fQ_outg_a > 50000.0f || fQ_outg_a < 4000.0f)
           {
@@ -196,9 +196,9 @@ namespace QuavoNix.P9Calculator2011
           // Table-based micro CHP types take beta, C and the thermal efficiency from the method
           // parameters and overwrite any entered values; the efficiency is turned from a lower to
           // an upper heating value basis through f_HsHi.
-          pGenerator.fbeta = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, DIN18599Enumerations.P58Enums.MicroCHPIndex.beta);
-          pGenerator.fC = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, DIN18599Enumerations.P58Enums.MicroCHPIndex.C);
-          pGenerator.feta_CHP = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, DIN18599Enumerations.P58Enums.MicroCHPIndex.eta_therm) / pGenerator.ff_HsHi;
+          pGenerator.fbeta = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, 0);
+          pGenerator.fC = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, 1);
+          pGenerator.feta_CHP = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, 2) / pGenerator.ff_HsHi;
         }
       }
       if (pGenerator.fbeta > 1.0f && this.theAdditionalInterfaces.theEvents != null)
@@ -286,7 +286,7 @@ namespace QuavoNix.P9Calculator2011
       pGenerator.AddUp();
     }
 
-    protected internal override void CalculatePV(
+    protected internal virtual void CalculatePV(
       P9RenewableGeneratorPV pGen,
       P10ClimaticZone pClimate)
     {
@@ -331,7 +331,7 @@ namespace QuavoNix.P9Calculator2011
       pGen.ResultsEnergy.AddUp();
     }
 
-    protected internal override void CalculateWind(
+    protected internal virtual void CalculateWind(
       P9RenewableGeneratorWind pGen,
       P10ClimaticZone pClimate)
     {

@@ -42,7 +42,7 @@ namespace QuavoNix.Properties
     /// </summary>
     public static byte[] DataBase2011DAT
     {
-      get => (byte[]) Properties.Resources.ResourceManager.GetObject(nameof (DataBase2011DAT), Properties.Resources.resourceCulture);
+      get => DIN18599DataModel.DIN18599MethodParameters.StandardDataBase.GetSerialized(DIN18599DataModel.DIN18599MethodParameters.StandardDataBaseEdition.DIN18599_2011);
     }
 
     /// <summary>

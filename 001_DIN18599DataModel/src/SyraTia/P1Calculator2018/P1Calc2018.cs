@@ -63,7 +63,7 @@ namespace SyraTia.P1Calculator2018
 
                     if(theEnergySourceElectric == null) continue;
 
-                    if (theEnergySourceElectric.enumCategory == CategoryEnergySource.ElectricicalEnergyStandard)
+                    if (theEnergySourceElectric.enumCategory == (short)CategoryEnergySource.Electrical)
                     {
                         for (short iM = 0; iM < 12; iM++)
                         {
@@ -325,8 +325,8 @@ namespace SyraTia.P1Calculator2018
 
                     // Only delivered standard electrical sources with at least 0.1 kWh per year
                     // get a grid share.
-                    if (theEnergySourceElectric.enumCategory == CategoryEnergySource.ElectricicalEnergyStandard &&
-                        theEnergySourceElectric.enTypeOfEnergySource == TypeOfEnergySource.Delivered &&
+                    if (theEnergySourceElectric.enumCategory == (short)CategoryEnergySource.Electrical &&
+                        theEnergySourceElectric.enTypeOfEnergySource == TypeOfEnergySource.In &&
                         item.Q_f.fValue >= 0.1f)
                     {
                         for (short iM = 0; iM < 12; iM++)
@@ -453,7 +453,7 @@ namespace SyraTia.P1Calculator2018
 
             foreach (P1FinalEnergyValues item in pBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                if (item.enTypeOfEnergySource == TypeOfEnergySource.Delivered)
+                if (item.enTypeOfEnergySource == TypeOfEnergySource.In)
                 {
                     item.Q_f_in.TransferEnergiesFrom_Q_f(item.Q_f);
 
@@ -461,8 +461,8 @@ namespace SyraTia.P1Calculator2018
 
                     if (theEnergySource != null)
                     {
-                        if (theEnergySource.enumCategory == CategoryEnergySource.ElectricicalEnergyStandard &&
-                            theEnergySource.enTypeOfEnergySource == TypeOfEnergySource.Delivered)
+                        if (theEnergySource.enumCategory == (short)CategoryEnergySource.Electrical &&
+                            theEnergySource.enTypeOfEnergySource == TypeOfEnergySource.In)
                         {
                             item.Q_f_in.MultiplyWithMonthlyFactor(item.alpha_f_in.fValues);
                         }
@@ -754,7 +754,7 @@ namespace SyraTia.P1Calculator2018
                         // carry a heat pump generator.
                         HeatingDHW.P58HeatGeneratorHeatPump theGen = generator.Generator as HeatingDHW.P58HeatGeneratorHeatPump;
 
-                        if (theGen.enumHeatPumpDrive == HpHeatPumpDrive.Electric)
+                        if (theGen.enumHeatPumpDrive == (short)HpHeatPumpDrive.ElectricDriven)
                         {
                             value += ((generator as HeatingDHW.P58HeatGeneratorHeatPumpComponent).fQ_h_f +
                                 (generator as HeatingDHW.P58HeatGeneratorHeatPumpComponent).fQ_w_f);
@@ -772,7 +772,7 @@ namespace SyraTia.P1Calculator2018
                     {
                         HeatingDHW.P58HeatGeneratorHeatPump theGen = generator.Generator as HeatingDHW.P58HeatGeneratorHeatPump;
 
-                        if (theGen.enumHeatPumpDrive == HpHeatPumpDrive.Electric)
+                        if (theGen.enumHeatPumpDrive == (short)HpHeatPumpDrive.ElectricDriven)
                         {
                             value += (generator as HeatingDHW.P58HeatGeneratorHeatPumpComponent).fQ_w_f;
                         }
@@ -809,7 +809,7 @@ namespace SyraTia.P1Calculator2018
 
             foreach (HeatingDHW.P8DHWGenerationUnit item in pBuilding.UnitDHW.Values)
             {
-                if (item.Storage.Count != 0 && (item.Storage[0] as HeatingDHW.P58StorageComponent).Storage.enumDHWStorageType == DHWStorageType.Buffer)
+                if (item.Storage.Count != 0 && (item.Storage[0] as HeatingDHW.P58StorageComponent).Storage.enumDHWStorageType == (short)HsDHWStorageType.ElectricHeated)
                 {
                     foreach (HeatingDHW.P58HeatGeneratorComponent generator in item.Generators)
                     {
@@ -838,7 +838,7 @@ namespace SyraTia.P1Calculator2018
 
             foreach (HeatingDHW.P8DHWGenerationUnit item in pBuilding.UnitDHW.Values)
             {
-                if (item.Storage.Count == 0 || (item.Storage[0] as HeatingDHW.P58StorageComponent).Storage.enumDHWStorageType != DHWStorageType.Buffer)
+                if (item.Storage.Count == 0 || (item.Storage[0] as HeatingDHW.P58StorageComponent).Storage.enumDHWStorageType != (short)HsDHWStorageType.ElectricHeated)
                 {
                     foreach (HeatingDHW.P58HeatGeneratorComponent generator in item.Generators)
                     {
@@ -889,38 +889,38 @@ namespace SyraTia.P1Calculator2018
                     // Qf_el holds the energy obtained from fuel (or electrical energy in some cases)
                     // Qe_el holds the energy obtained from the environment, solar irradiation or heat recovery
                     // Qx_g and Qg_outg_w sum up the losses and the output of the generators without own final energy
-                    if (itemGen.enumGenerationType == DHWGeneratorType.ElectricHeat)
+                    if (itemGen.enumGenerationType == (short)HgHeatGenerationType.DHWElectric)
                     {
                         Qf_el[iM] = itemGen.fQ_outg_g[iM] + itemGen.ResultsEnergy.fQ_x[iM];
                         Qe_el[iM] = 0.0f;
                     }
-                    else if (itemGen.enumGenerationType == DHWGeneratorType.CombinedHeatAndPowerGeneration)
+                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                     {
                         Qf_el[iM] = (itemGen as HeatingDHW.P9CombinedHeatPowerGeneration).fQ_w_f[iM];
                         Qe_el[iM] = 0.0f;
                     }
-                    else if (itemGen.enumGenerationType == DHWGeneratorType.HeatPump)
+                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.HeatPump)
                     {
                         Qf_el[iM] = (itemGen as HeatingDHW.P58HeatGeneratorHeatPumpComponent).fQ_w_f[iM];
                         Qe_el[iM] = (itemGen as HeatingDHW.P58HeatGeneratorHeatPumpComponent).fQ_w_in[iM];
                     }
-                    else if (itemGen.enumGenerationType == DHWGeneratorType.VentilationUsingHeatPump)
+                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.HeatPumpRV)
                     {   
                         Qf_el[iM] = (itemGen as P6HeatGeneratorHeatPumpComponent).fQ_rv_w_f_WP[iM];
                         Qe_el[iM] = (itemGen as P6HeatGeneratorHeatPumpComponent).fQ_rv_w_reg[iM];
-                    }else if (itemGen.enumGenerationType == DHWGeneratorType.Solar)
+                    }else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.Solar)
                     {
                         Qf_el[iM] = 0.0f;
                         Qx_g[iM] = 0.0f;
                         Qg_outg_w[iM] = 0.0f;
                         Qe_el[iM] =(itemGen as HeatingDHW.P58HeatGeneratorSolarComponent).fQ_w_sol[iM];
                     }
-                    else if (itemGen.enumGenerationType == DHWGeneratorType.DHWGenerator)
+                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.DHWHeatedStorage)
                     {
                         Qf_el[iM] = itemGen.fQ_outg_g[iM] + itemGen.ResultsEnergy.fQ_x[iM];
                         Qe_el[iM] = 0.0f;
                     }
-                    else if (itemGen.enumGenerationType == DHWGeneratorType.SorptionHeatPump)
+                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.SorptionGasHeatPump)
                     {
                         Qf_el[iM] = (itemGen as HeatingDHW.P58HeatGeneratorSorptionHeatPumpComponent).Qw_f[iM];
                         Qe_el[iM] = 0.0f;
@@ -993,7 +993,7 @@ namespace SyraTia.P1Calculator2018
                             theEnergySourceWaste = pZone.FinalEnergyHs.GetFinalEnergyByEnergySource(
                                                         pBuilding.GetEnergySourceOrDefault(itemGen.strEnergySourceProd, pBuilding.ResultsParameterBuilding.EnergySourceIDForProducedThermalHeatingEnergy));
 
-                            if (itemGen.enumGenerationType == DHWGeneratorType.CombinedHeatAndPowerGeneration)
+                            if (itemGen.enumGenerationType == (short)HgHeatGenerationType.CombinedHeatPowerGeneration)
                             {
                                 HeatingDHW.P9CombinedHeatPowerGeneration theGenerator = (HeatingDHW.P9CombinedHeatPowerGeneration)itemGen;
 
@@ -1012,7 +1012,7 @@ namespace SyraTia.P1Calculator2018
                                     }
                                 }
                             }
-                            else if (itemGen.enumGenerationType == DHWGeneratorType.HeatPump)
+                            else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.HeatPump)
                             {
                                 HeatingDHW.P58HeatGeneratorHeatPumpComponent theGenerator = (HeatingDHW.P58HeatGeneratorHeatPumpComponent)itemGen;
 
@@ -1036,7 +1036,7 @@ namespace SyraTia.P1Calculator2018
                                     }
                                 }
                             }
-                            else if (itemGen.enumGenerationType == DHWGeneratorType.VentilationUsingHeatPump)
+                            else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.HeatPumpRV)
                             {
                                 P6HeatGeneratorHeatPumpComponent theGenerator = (P6HeatGeneratorHeatPumpComponent)itemGen;
 
@@ -1064,7 +1064,7 @@ namespace SyraTia.P1Calculator2018
                                     }
                                 }
                             }
-                            else if (itemGen.enumGenerationType == DHWGeneratorType.SorptionHeatPump)
+                            else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.SorptionGasHeatPump)
                             {
                                 HeatingDHW.P58HeatGeneratorSorptionHeatPumpComponent theGenerator = (HeatingDHW.P58HeatGeneratorSorptionHeatPumpComponent)itemGen;
                                 
@@ -1162,7 +1162,7 @@ namespace SyraTia.P1Calculator2018
 
                             "Primärenergiefaktor " + gen.strName, 
                             CategoryEnergySource.ElectricicalEnergyCHP,
-                            TypeOfEnergySource.Delivered, theGen.ff_p, theGen.ff_p, 1.0f);
+                            TypeOfEnergySource.In, theGen.ff_p, theGen.ff_p, 1.0f);
                     }
                     else
                     {

@@ -89,7 +89,7 @@ namespace SyraTia.P1Calculator2018
 				// Above class C with adaptive setback in a non-residential zone, the table value
 				// is replaced by a fixed factor: 1.35 when reheating is linked to return
 				// temperature, else 1.2.
-				if(pZone.ResultsParameterZone.bIsNonResidentialZone == true && pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating > EMOAutomationClass.uk_Class_C_MinimumAutomation && pZone.bHasAdaptiveTemperatureSetback == true)
+				if(pZone.ResultsParameterZone.bIsNonResidentialZone == true && pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating > (short)P0Enums.AutomationClass.ClassC && pZone.bHasAdaptiveTemperatureSetback == true)
 				{
 					if (pZone.bHasReheatingInformationLinkToReturnTemperature)
 					{
@@ -423,7 +423,7 @@ namespace SyraTia.P1Calculator2018
 			switch (pZone.ZoneVentilation.enumSensorClassDemandControlledVentilation)
 			{
 
-				case enumSensorClassDemandControlledVentilation.Room_CO2:
+				case (short)P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C4_OccupancyControl:
 					fF_RLT = pZone.BoundaryCondition.UserProfile.fF_RLT;
 
 					if (pZone.ZoneVentilation.fV_dot_a_Geb_design > 0.0001f)
@@ -449,8 +449,8 @@ namespace SyraTia.P1Calculator2018
 
 					break;
 
-				case enumSensorClassDemandControlledVentilation.Room_Total_VOC:
-				case enumSensorClassDemandControlledVentilation.Room_Humidity:
+				case (short)P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C5_DemandControl_NumberOfPeople:
+				case (short)P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C6_Demand_ControlGasSensors:
 
 					fF_RLT = pZone.BoundaryCondition.UserProfile.fF_RLT;
 					if (pZone.ZoneVentilation.fV_dot_a_Geb_design > 0.0001f)
@@ -479,9 +479,9 @@ namespace SyraTia.P1Calculator2018
 
 					break;
 
-				case enumSensorClassDemandControlledVentilation.BooleanPranRoomPresence:
-				case enumSensorClassDemandControlledVentilation.BuildingManagementSystem:
-				case enumSensorClassDemandControlledVentilation.BooleanPranBuildingPresence:
+				case (short)P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C1_Constant:
+				case (short)P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C2_ManualControl:
+				case (short)P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C3_TimeControl:
 
 					break;
 			}

@@ -37,7 +37,7 @@ namespace SyraTia.P2Calculator2018
 
             switch ((DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo)pCE.enumAdjacentTo)
             {
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.Zone:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneZone:
                     DIN18599DataModel.P0GeneralModel.P0Zone adjacentZone = pCE.GetAdjacentZone(pZone.strObjectID);
 
                     // An adjacent zone that cannot be resolved is treated like outside air, with
@@ -82,14 +82,14 @@ namespace SyraTia.P2Calculator2018
                     }
                     break;
 
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.Ambiance:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside:
                     respZone.enAdjacentToCaseHeating = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside;
                     resp.bHasSolarGains = true;
                     isHeatingCase = true;
 
                     break;
 
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.Ground:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround:
                     respZone.enAdjacentToCaseHeating = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround;
                     resp.bHasSolarGains = false;
                     isHeatingCase = true;
@@ -265,7 +265,7 @@ namespace SyraTia.P2Calculator2018
             {
                 switch ((DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo)pCE.enumAdjacentTo)
                 {
-                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.Zone:
+                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneZone:
                         DIN18599DataModel.P0GeneralModel.P0Zone adjacentZone = pCE.GetAdjacentZone(pZone.strObjectID);
 
                         if (adjacentZone == null)
@@ -301,11 +301,11 @@ namespace SyraTia.P2Calculator2018
                         }
                         break;
 
-                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.Ambiance:
+                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside:
                         respZone.enAdjacentToCaseCooling = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside;
                         break;
 
-                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.Ground:
+                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround:
                         respZone.enAdjacentToCaseCooling = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround;
                         isCalculateWithFXCase = true;
                         respZone.bUseValueOfDIN13370 = true;

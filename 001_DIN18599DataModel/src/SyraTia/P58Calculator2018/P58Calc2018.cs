@@ -17,12 +17,12 @@ namespace SyraTia.P58Calculator2018
         public P58Calc2018(AdditionalInterfaces pAdditionalInterfaces)
             : base(pAdditionalInterfaces)
         {
-            m_CalculatorEmission = new P58CalculatorEmission2018(pAdditionalInterfaces);
-            m_CalculatorDistribution = new P58CalculatorDistribution2018(pAdditionalInterfaces);
-            m_CheckConsistency = new P58CalculatorCheckConsistency2018(pAdditionalInterfaces);
+            m_CalculatorEmission = new QuavoNix.P58Calculator2011.P58CalculatorEmission2011(pAdditionalInterfaces);
+            m_CalculatorDistribution = new P58CalculatorDistribution(pAdditionalInterfaces);
+            m_CheckConsistency = new QuavoNix.P58Calculator2011.P58CheckConsistency2011(pAdditionalInterfaces);
             m_CalculatorStorage = new P58CalculatorStorage(pAdditionalInterfaces);
             m_CalculatorGeneration = new P58CalculatorGeneration(pAdditionalInterfaces);
-            m_CalculatorOperatingData = new P58CalculatorOperation(pAdditionalInterfaces);
+            m_CalculatorOperatingData = new QuavoNix.P58Calculator2011.P58CalculatorOperatingData(pAdditionalInterfaces);
             m_CalculatorP9 = new P9Calc2018(pAdditionalInterfaces);
 
         }
@@ -63,10 +63,10 @@ namespace SyraTia.P58Calculator2018
                     {
                         foreach (P58HeatGeneratorComponent g in unit.Generators)
                         {
-                            if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eSolar)
+                            if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar)
                             {
                                 P58HeatGeneratorSolarComponent solar = (P58HeatGeneratorSolarComponent)g;
-                                if (solar.enumStorageType == DIN18599Enumerations.P58Enums.StorageType.DHW)
+                                if (solar.enumStorageType == P58HeatGeneratorSolarComponent.StorageType.Single)
                                 {
                                     for (Int16 cn = 0; cn < 12; cn++)
                                     {
@@ -206,7 +206,7 @@ namespace SyraTia.P58Calculator2018
                         g.AmbientTemperature.ft_h[cn] = unit.OperatingData.Monthly[cn].ft_x;
                     }
                     CalcAmbientTemperature(pBuilding, g.AmbientTemperature, false);
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eSolar)
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar)
                     {
                         P58HeatGeneratorSolarComponent s = (P58HeatGeneratorSolarComponent)g;
                         m_CalculatorGeneration.CalculateGeneratorSolar(g, unit.OperatingData, unit.enUnitType, pBuilding);
@@ -262,7 +262,7 @@ namespace SyraTia.P58Calculator2018
                 unit.ResultsEnergy.AddUpMonth();
                 foreach (P58HeatGeneratorComponent g in unit.Generators)
                 {
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eHeatPump)
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump)
                     {
                         P58HeatGeneratorHeatPumpComponent heatpump = (P58HeatGeneratorHeatPumpComponent)g;
 
@@ -298,7 +298,7 @@ namespace SyraTia.P58Calculator2018
                         }
                         unit.OperatingData.AddUpMonth();
                     }
-                    else if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eResidentialVentHP)
+                    else if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV)
                     {
                         // The ventilation system type of the unit is raised to the highest type of
                         // any ventilation unit fed through its related circuits; the enum order is
@@ -364,7 +364,7 @@ namespace SyraTia.P58Calculator2018
                 {
                     // An empty link ID means the stove serves heating only and the DHW path is
                     // skipped.
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eDecentralfueled &&
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.DecentralFuelSystem &&
                         g.strLinkedDHWUnitID != "")
                     {
                         P8DHWGenerationUnit unitDHW = pBuilding.GetUnitDHW(g.strLinkedDHWUnitID);
@@ -374,7 +374,7 @@ namespace SyraTia.P58Calculator2018
                             m_CalculatorGeneration.Calculate_FuelDecentral_heating(g, unitDHW.OperatingData);
                         }
                     }
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eCombinedHeatPower)
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration)
                     {
 
                         P9CombinedHeatPowerGeneration cogen = (P9CombinedHeatPowerGeneration)g;
@@ -542,7 +542,7 @@ namespace SyraTia.P58Calculator2018
 
                 foreach (P58HeatGeneratorComponent g in unit.Generators)
                 {
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eSolar)
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar)
                     {
                         m_CalculatorGeneration.CalculateGeneratorSolar(g, unit.OperatingData, unit.enUnitType, pBuilding);
                         P58HeatGeneratorSolarComponent solar = (P58HeatGeneratorSolarComponent)g;
@@ -561,7 +561,7 @@ namespace SyraTia.P58Calculator2018
 
                 foreach (P58HeatGeneratorComponent g in unit.Generators)
                 {
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eHeatPump)
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump)
                     {
                         // The flag tells later steps that this DHW unit is heat-pump supplied.
                         unit.OperatingData.bHeatPump = true;
@@ -586,7 +586,7 @@ namespace SyraTia.P58Calculator2018
                         }
                         unit.OperatingData.AddUpMonth();
                     }
-                    else if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eResidentialVentHP)
+                    else if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV)
                     {
                         unit.OperatingData.bHeatPump = true;
                         P6HeatGeneratorHeatPumpComponent heatpump = (P6HeatGeneratorHeatPumpComponent)g;
@@ -613,7 +613,7 @@ namespace SyraTia.P58Calculator2018
                 }
                 foreach (P58HeatGeneratorComponent g in unit.Generators)
                 {
-                    if (g.enumGenerationType == DIN18599Enumerations.P58Enums.GeneratorType.eCombinedHeatPower)
+                    if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration)
                     {
                         P9CombinedHeatPowerGeneration cogen = (P9CombinedHeatPowerGeneration)g;
                         m_CalculatorP9.CalculateCombinedHeatPowerGeneration(cogen, unit.OperatingData, pBuilding, unit.enUnitType, unit);
@@ -655,7 +655,7 @@ namespace SyraTia.P58Calculator2018
                     {
                         Single NGFtot = 0;
                         Single actualTheta;
-                        foreach (String zoneID in pAmbient.AmbientZone)
+                        foreach (String zoneID in pAmbient.AmbientZone.Values)
                         {
                             P0Zone zone = pBuilding.GetZone(zoneID);
                             if (zone != null)

@@ -15,16 +15,16 @@ using DIN18599DataModel.P6ResidentialVentilation;
 
 namespace SyraTia.P58Calculator2025
 {
-	internal class Calculator2025 : am
+	internal class p58_generation_calc_2025 : am
 	{
-		protected internal Calculator2025( AdditionalInterfaces pAdditionalInterfaces ) : base( pAdditionalInterfaces ) { }
+		protected internal p58_generation_calc_2025( AdditionalInterfaces pAdditionalInterfaces ) : base( pAdditionalInterfaces ) { }
 
-		~Calculator2025()
+		~p58_generation_calc_2025()
 		{}
 
 		protected internal override void Calculate_Boiler_DHW( P58HeatGeneratorBoilerComponent pBoiler , P8OperatingData pOP )
 		{
-			l( pBoiler , pOP );
+			ParameterBoilerDHW( pBoiler , pOP );
 
 			if ( pBoiler.bCombinedBoiler || pOP.fz <= 0 )
 			{
@@ -476,11 +476,11 @@ namespace SyraTia.P58Calculator2025
 			{
 				switch ( Type.enumHeatPumpDrive )
 				{
-					case (short)P58Enums.HpHeatPumpDrive.Electric:
+					case (short)P58Enums.HpHeatPumpDrive.ElectricDriven:
 						pHeatPump.fQ_w_f_1[ i ] = ( pHeatPump.binDHW.Phi_gen_sng_corr[ i ] * pHeatPump.binDHW.t_w_gen_op_sng[ i ] / pHeatPump.binDHW.fCOP_sin_i[ i ] + pHeatPump.binDHW.P_gen_combi[ i ] * pHeatPump.binDHW.t_w_gen_op_combi[ i ] / pHeatPump.binDHW.fCOP_combi_i[ i ] );
 						break;
 
-					case (short)P58Enums.HpHeatPumpDrive.Gas:
+					case (short)P58Enums.HpHeatPumpDrive.GasEngineDriven:
 						// The gas-driven branch removes recovered motor heat and recoverable
 						// auxiliary energy from the demand before dividing by the COP, then
 						// converts to gross calorific value.
@@ -728,7 +728,7 @@ namespace SyraTia.P58Calculator2025
 
 			// Nichtstromgebundene Gasenergie
 
-			if ( Type.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.Gas )
+			if ( Type.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.GasEngineDriven )
 			{
 				P1EnergySource lEnergySource = pBuilding.GetEnergySourceOrDefault( pHeatPump.strEnergySource , pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating );
 				pHeatPump.ff_HsHi = lEnergySource.ff_HS_HI;
@@ -769,7 +769,7 @@ namespace SyraTia.P58Calculator2025
 						binRes.fQ_h_f_1_i[ imon ] = 0;
 					}
 
-					if ( Type.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.Gas || Type.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.WasteHeat )
+					if ( Type.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.GasEngineDriven || Type.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.AbsorptionHeatPump )
 					{
 						// Fuel-driven heat pumps convert to gross calorific value and split out
 						// motor heat share fp_rd_mot.
@@ -1382,8 +1382,8 @@ namespace SyraTia.P58Calculator2025
 
 				result.HDH_theta_oG.ImportFloatArray( theAdditionalInterfaces.theP58MethodParameters.Get_HDH_theta_x_2025( result.ftheta_oG , pHeatPump.ftheta_HG , pHeatPump.ftheta_i , i == 2 ) );
 
-				result.fm = m( pHeatPump , i );
-				result.fn = n( pHeatPump , i );
+				result.fm = Get_m( pHeatPump , i );
+				result.fn = Get_n( pHeatPump , i );
 
 				result.DH_theta_uG.ImportFloatArray( theAdditionalInterfaces.theP58MethodParameters.Get_HP2018_DH( result.ftheta_uG , pHeatPump.ftheta_HG , 20 ) );
 				result.H_bin.ImportFloatArray( theAdditionalInterfaces.theP58MethodParameters.Get_HP2025_Hbin( result.ftheta_uG , result.ftheta_oG , pHeatPump.ftheta_HG , i ) );
@@ -1410,7 +1410,7 @@ namespace SyraTia.P58Calculator2025
 				{
 					switch ( pHeatPump.enumBackupHeatingMode )
 					{
-						case (short)P58Enums.HpBackupHeatingMode.Parallel: //bivalent parallel
+						case (short)P58Enums.HpBackupHeatingMode.ParallelOperation: //bivalent parallel
 							for ( short j = 0 ; j < 12 ; j++ )
 							{
 								// WTOL ist die Max VL-Temperatur des Wärmeerzeugers
@@ -1453,8 +1453,8 @@ namespace SyraTia.P58Calculator2025
 								}
 							}
 							break;
-						case (short)P58Enums.HpBackupHeatingMode.Alternative: //bivalent alternativ
-						case (short)P58Enums.HpBackupHeatingMode.FixBivalentPoint:
+						case (short)P58Enums.HpBackupHeatingMode.AlternativeOperation: //bivalent alternativ
+						case (short)P58Enums.HpBackupHeatingMode.PartlyParallelOperation:
 							{
 								P0MonthlyValue fhTime1 = new P0MonthlyValue( );
 								P0MonthlyValue fhTime2 = new P0MonthlyValue( );
@@ -1503,7 +1503,7 @@ namespace SyraTia.P58Calculator2025
 
 								// A fixed bivalent point adds the backup share below the
 								// low-temperature cut-off.
-								if ( pHeatPump.enumBackupHeatingMode == (short)P58Enums.HpBackupHeatingMode.FixBivalentPoint )
+								if ( pHeatPump.enumBackupHeatingMode == (short)P58Enums.HpBackupHeatingMode.PartlyParallelOperation )
 								{
 									for ( short windex = 0 ; windex < 12 ; windex++ )
 									{
@@ -1527,7 +1527,7 @@ namespace SyraTia.P58Calculator2025
 
 					for ( short j = 0 ; j < 12 ; j++ )
 					{
-						if ( pHeatPump.enumBackupHeatingMode == (short)P58Enums.HpBackupHeatingMode.Alternative )
+						if ( pHeatPump.enumBackupHeatingMode == (short)P58Enums.HpBackupHeatingMode.AlternativeOperation )
 						{
 							result.H_bin_bu[ j ] = 0;
 						}

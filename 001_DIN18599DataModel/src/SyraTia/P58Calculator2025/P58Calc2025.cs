@@ -11,21 +11,21 @@ namespace SyraTia.P58Calculator2025
 	/// </summary>
 	public class P58Calc2025 : P58Calc2018
 	{
-        private p58_emssion_calc_2025 _p58_Emission_Calculator_2025;
+        private QuavoNix.P58Calculator2011.P58CalculatorEmission2011 _p58_Emission_Calculator_2025;
         private p58_distribution_calc_2025 _p58_Distribution_Calculator_2025;
         private p58_generation_calc_2025 _p58_Generation_Calculator_2025;
 
 		public P58Calc2025(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
 		{
-            _p58_Emission_Calculator_2025 = new p58_emssion_calc_2025(pAdditionalInterfaces);
+            _p58_Emission_Calculator_2025 = new QuavoNix.P58Calculator2011.P58CalculatorEmission2011(pAdditionalInterfaces);
             m_CalculatorEmission = _p58_Emission_Calculator_2025;
             _p58_Distribution_Calculator_2025 = new p58_distribution_calc_2025(pAdditionalInterfaces);
             m_CalculatorDistribution = _p58_Distribution_Calculator_2025;
-            m_CheckConsistency = new p58_check_consistency_2025(pAdditionalInterfaces);
+            m_CheckConsistency = new QuavoNix.P58Calculator2011.P58CheckConsistency2011(pAdditionalInterfaces);
             m_CalculatorStorage = new DIN18599P58Calculator.p58_storage_calc_2025(pAdditionalInterfaces);
             _p58_Generation_Calculator_2025 = new p58_generation_calc_2025(pAdditionalInterfaces);
             m_CalculatorGeneration = _p58_Generation_Calculator_2025;
-			m_CalculatorOperatingData = new DIN18599P58Calculator.p58_operatingdata_2018_calc(pAdditionalInterfaces);
+			m_CalculatorOperatingData = new QuavoNix.P58Calculator2011.P58CalculatorOperatingData(pAdditionalInterfaces);
             m_CalculatorP9 = new VelteVo.P9Calculator2025.P9Calc2025(pAdditionalInterfaces);
 		}
 

@@ -10,7 +10,7 @@ using RVSystem = DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem;
 
 namespace SyraTia.P58Calculator2025
 {
-    internal class p58_distribution_calc_2025 : p58_distribution_calc_2018_2024
+    internal class p58_distribution_calc_2025 : DIN18599P58Calculator.P58CalculatorDistribution
     {
         protected internal p58_distribution_calc_2025(AdditionalInterfaces additionalInterfaces)
             : base(additionalInterfaces)

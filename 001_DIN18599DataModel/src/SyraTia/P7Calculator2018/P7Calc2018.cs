@@ -20,7 +20,7 @@ namespace SyraTia.P7Calculator2018
         /// </summary>
         public P7Calc2018(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {
-            m_CalculatorOperatingData = new P7CalculatorOperatingData2018(pAdditionalInterfaces);
+            m_CalculatorOperatingData = new DIN18599P7Calculator.P7CalculatorOperatingData(pAdditionalInterfaces);
             m_CalculatorCircuits = new P7CalculatorCircuits2018(pAdditionalInterfaces);
             m_CalculatorGeneration = new P7CalculatorGeneration2018(pAdditionalInterfaces);
             m_CalculatorACSystem = new DIN18599P7Calculator.P7CalculatorACSystem(pAdditionalInterfaces);

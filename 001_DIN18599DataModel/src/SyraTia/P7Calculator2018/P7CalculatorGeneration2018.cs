@@ -11,7 +11,7 @@ namespace SyraTia.P7Calculator2018
     /// <summary>
     /// Summary description for P7CalculatorGeneration2018.
     /// </summary>
-    internal class P7CalculatorGeneration2018 : P7CalculatorGeneration
+    internal partial class P7CalculatorGeneration2018 : P7CalculatorGeneration
     {
         //--------------------------------------------------------------
         /// <summary>

@@ -166,13 +166,13 @@ namespace SyraTia.P9Calculator2018
             // heat with feta_HN = 0.9 gives 11111 kWh that the generator has to deliver.
             fHeatValueSum /= pGenerator.feta_HN;
 
-            if (pGenerator.enumCHPType == P9Enums.enumBHKW.MicroPESOFC)
+            if (pGenerator.enumCHPType == (short)P58Enums.HgCHPType.FuelCell)
             {
                 Calculate_Stack(pGenerator, pBuilding, DHWValueMonthly, fHeatValueSum, fHeatingValueAnnual, bAccountElectricalEnergyCHPInP1);
             }
             else
             {
-                if (pGenerator.enumCHPType == P9Enums.enumBHKW.GasEngine)
+                if (pGenerator.enumCHPType == (short)P58Enums.HgCHPType.OtherCHP)
                 {
                     pGenerator.fbeta = Standard_beta_CombinedHeatPowerGeneration(pGenerator.bbeta_Standard, pGenerator.fbeta);
                     pGenerator.fC = Standard_C_CombinedHeatPowerGeneration_2018(pGenerator.bC_Standard, pGenerator.fC, pGenerator.fP_el_CHP);
@@ -199,7 +199,7 @@ namespace SyraTia.P9Calculator2018
                     if (pGenerator.fP_th_CHP > 20.0f && theAdditionalInterfaces.theEvents != null)
                     { theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0035", "Pth,CHP"); }
 
-                    if (pGenerator.enumCHPType == P9Enums.enumBHKW.uKwk_Holz_FuelCell)
+                    if (pGenerator.enumCHPType == (short)P58Enums.HgCHPType.MicroCHP)
                     {
                         // For wood-fired micro-CHP, each parameter outside its valid range for the
                         // empirical beta fit raises an error, but the calculation still continues
@@ -700,7 +700,7 @@ namespace SyraTia.P9Calculator2018
             return pC;
         }
 
-        protected internal override void CalculatePV(P9Renewable.P9RenewableGeneratorPV pGen, P10BoundaryConditions.P10ClimaticZone pClimate)
+        protected internal virtual void CalculatePV(P9Renewable.P9RenewableGeneratorPV pGen, P10BoundaryConditions.P10ClimaticZone pClimate)
         {
             // Monthly design yields, when given, replace the whole calculation; only the peak
             // power is copied from the design input.
@@ -782,7 +782,7 @@ namespace SyraTia.P9Calculator2018
             pGen.ResultsEnergy.AddUp();
         }
 
-        protected internal override void CalculateWind(P9Renewable.P9RenewableGeneratorWind pGen, P10BoundaryConditions.P10ClimaticZone pClimate)
+        protected internal virtual void CalculateWind(P9Renewable.P9RenewableGeneratorWind pGen, P10BoundaryConditions.P10ClimaticZone pClimate)
         {
             if (pGen.Q_f_prod_WEA_design == null)
             {

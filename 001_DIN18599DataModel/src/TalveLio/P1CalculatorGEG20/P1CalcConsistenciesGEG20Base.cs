@@ -4,7 +4,7 @@ using DIN18599DataModel.P10BoundaryConditions;
 
 namespace TalveLio.P1CalculatorGEG20
 {
-    class P1CalcConsistenciesGEG20Base : P1CalcConsistencies
+    class P1CalcConsistenciesGEG20Base : P1CheckConsistencyGEG20
     {
         protected internal P1CalcConsistenciesGEG20Base(BeldeRen.AdditionalInterfaces pAdditionalInterfaces, BeldeRen.CalculatorsInterfaces pCalculatorsInterfaces) : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {

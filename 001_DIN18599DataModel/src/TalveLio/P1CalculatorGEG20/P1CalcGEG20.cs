@@ -65,7 +65,7 @@ namespace TalveLio.P1CalculatorGEG20
                 }
             }
             // if biomethan is mixed in with natural gas...
-            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.NaturalGas && pESrc.fa_bio > 0.01f &&
+            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.In && pESrc.fa_bio > 0.01f &&
                 pESrc.strIDofEnergySourceforBiogenicComponent != null && pESrc.strIDofEnergySourceforBiogenicComponent != "" && pESrc.strObjectID != pESrc.strIDofEnergySourceforBiogenicComponent)
             {
                 P1EnergySource pESrc_bio = pBuilding.GetEnergySource(pESrc.strIDofEnergySourceforBiogenicComponent);
@@ -188,7 +188,7 @@ namespace TalveLio.P1CalculatorGEG20
             }
 
             // if biomethan is mixed in with natural gas...
-            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.NaturalGas && pESrc.fa_bio > 0.01f &&
+            if (pESrc.enTypeOfEnergySource == TypeOfEnergySource.In && pESrc.fa_bio > 0.01f &&
                 pESrc.strIDofEnergySourceforBiogenicComponent != null && pESrc.strIDofEnergySourceforBiogenicComponent != "" && pESrc.strObjectID != pESrc.strIDofEnergySourceforBiogenicComponent)
             {
                 DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource pESrc_bio =

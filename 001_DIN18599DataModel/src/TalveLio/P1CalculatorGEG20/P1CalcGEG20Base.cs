@@ -6,7 +6,7 @@ namespace TalveLio.P1CalculatorGEG20
     /// Calculator base for this standard: additional electricity demand and self-use are switched
     /// off here, and subclasses turn them on.
     /// </summary>
-    class P1CalcGEG20Base : P1CalcGeneral
+    class P1CalcGEG20Base : P1CalcGEG20
     {
         internal P1CalcGEG20Base(BeldeRen.AdditionalInterfaces pAdditionalInterfaces, BeldeRen.CalculatorsInterfaces pCalculatorsInterfaces) : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {

@@ -8,6 +8,7 @@ using DIN18599MethodParameters = DIN18599DataModel.DIN18599MethodParameters;
 using P0GeneralModel = DIN18599DataModel.P0GeneralModel;
 using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
 using P6ResidentialVentilation = DIN18599DataModel.P6ResidentialVentilation;
+using P10BoundaryConditions = DIN18599DataModel.P10BoundaryConditions;
 
 namespace TalveLio.P1CalculatorGEG20
 {
@@ -93,7 +94,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                            (short)DINEventReferences.ErrorReferences.DataModel,
+                                                                            (short)23,
                                                                             "P1_Calculator_Error_0002", true);
                 }
 
@@ -106,7 +107,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                              (short)DINEventReferences.WarningReferences.EnEV,
+                                                                              (short)43,
                                                                               "EnEV_Warning_0006");
                 }
 
@@ -132,13 +133,13 @@ namespace TalveLio.P1CalculatorGEG20
 
                     if (fRoomHeight > 4.0f)
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
                     }
                     else
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
                     }
                 }
                 else
@@ -147,14 +148,14 @@ namespace TalveLio.P1CalculatorGEG20
                     // residential profile keeps the modes copied from the zone above.
                     if (pZone.BoundaryCondition.strUserProfileID == "w01_ResidentialBuilding_EFH")
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
                     }
 
                     if (pZone.BoundaryCondition.strUserProfileID == "w02_ResidentialBuilding_MFH")
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
                     }
                 }
                 //---------------------------
@@ -310,7 +311,7 @@ namespace TalveLio.P1CalculatorGEG20
             {
                 if(this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                        (short)DINEventReferences.ErrorReferences.DIN18599Building,
+                                                                        (short)19,
                                                                         "P10_DataModel_Error_0003", strErrorParameters, true);
 
                 return 0f;
@@ -405,7 +406,7 @@ namespace TalveLio.P1CalculatorGEG20
             {
                 if(this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                        (short)DINEventReferences.ErrorReferences.Geometry,
+                                                                        (short)0,
                                                                         "P0_DataModel_Warning_0013", strMissingElements, bTriggerMessages);
             }
 
@@ -490,7 +491,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                              (short)DINEventReferences.WarningReferences.DataModel,
+                                                                              (short)22,
                                                                               "P1_Calculator_Warning_0008");
                 }
             }
@@ -547,7 +548,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                            (short)DINEventReferences.ErrorReferences.DataModel,
+                                                                            (short)23,
                                                                             "P1_Calculator_Error_0002", true);
                 }
                 else
@@ -735,7 +736,7 @@ namespace TalveLio.P1CalculatorGEG20
                     // table f_adapt is replaced by a fixed factor: 1.35 when reheating is linked
                     // to the return temperature, and 1.2 otherwise.
                     if (pZone.ResultsParameterZone.bIsNonResidentialZone == true &&
-                        pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating > DIN18599Enumerations.P3Enums.AutomationClassHeating.ClassC &&
+                        pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating > (short)DIN18599Enumerations.P0Enums.AutomationClass.ClassC &&
                         pZone.bHasAdaptiveTemperatureSetback == true)
                     {
                         if (pZone.bHasReheatingInformationLinkToReturnTemperature == true)
@@ -753,8 +754,8 @@ namespace TalveLio.P1CalculatorGEG20
             {
                 // Residential zones always use the class A entries, whatever automation class was
                 // entered.
-                pZone.ResultsParameterZone.fDeltaTheta_EMS = pZone.BoundaryCondition.UserProfile.DeltaTheta_EMS[(short)DIN18599Enumerations.P3Enums.AutomationClassHeating.ClassA];
-                pZone.ResultsParameterZone.ff_adapt = pZone.BoundaryCondition.UserProfile.f_adapt[(short)DIN18599Enumerations.P3Enums.AutomationClassHeating.ClassA];
+                pZone.ResultsParameterZone.fDeltaTheta_EMS = pZone.BoundaryCondition.UserProfile.DeltaTheta_EMS[(short)DIN18599Enumerations.P0Enums.AutomationClass.ClassA];
+                pZone.ResultsParameterZone.ff_adapt = pZone.BoundaryCondition.UserProfile.f_adapt[(short)DIN18599Enumerations.P0Enums.AutomationClass.ClassA];
             }
         }
 
@@ -850,17 +851,17 @@ namespace TalveLio.P1CalculatorGEG20
                     fQ_w_b_m[i] = 0f;
                 }
 
-                DIN18599Enumerations.P2Enums.BuildingTypesForSimplifiedCalculation enumType = pBuild.InputEnEV.enumBuildingTypesForSimplifiedCalculation;
+                DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation enumType = (DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation)pBuild.InputEnEV.enumBuildingTypesForSimplifiedCalculation;
                 switch (enumType)
                 {
-                    case DIN18599Enumerations.P2Enums.BuildingTypesForSimplifiedCalculation.OB01_Office_NonPublic:
-                    case DIN18599Enumerations.P2Enums.BuildingTypesForSimplifiedCalculation.OB03_BusinessBuilding:
-                    case DIN18599Enumerations.P2Enums.BuildingTypesForSimplifiedCalculation.OB04_AdministrativeBuilding_Public:
+                    case DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding:
+                    case DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithBusiness:
+                    case DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant:
                         // For offices, the demand is 1.5 per restaurant seat. With no seats
                         // entered, the result is 0.
                         fQ_w_b = 1.5f * pBuild.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant;
                         break;
-                    case DIN18599Enumerations.P2Enums.BuildingTypesForSimplifiedCalculation.GOB03_SchoolBuilding:
+                    case DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.School:
                         if (pBuild.InputEnEV.bSchoolBuildingWithShowers == true)
                         {
                             fQ_w_b = 0.065f * pZone.ResultsParameterZone.fA_NGF;
@@ -870,7 +871,7 @@ namespace TalveLio.P1CalculatorGEG20
                             fQ_w_b = 0f;
                         }
                         break;
-                    case DIN18599Enumerations.P2Enums.BuildingTypesForSimplifiedCalculation.GOB04_UniversityExibitionHall:
+                    case DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Hotel:
                         fQ_w_b = 0.25f * pZone.ResultsParameterZone.fA_NGF;
                         break;
                     default:
@@ -957,7 +958,7 @@ namespace TalveLio.P1CalculatorGEG20
                             {
                                 if(this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pDHW.strObjectID, pDHW.strName,
-                                                                                         (short)DINEventReferences.WarningReferences.MethodParameters,
+                                                                                         (short)40,
                                                                                          "MethodParameters_Error_0005", pDHW.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
                                 continue;
                             }
@@ -995,7 +996,7 @@ namespace TalveLio.P1CalculatorGEG20
                                 {
                                     if(this.theAdditionalInterfaces.theEvents != null)
                                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                            (short)DINEventReferences.ErrorReferences.DataModel,
+                                                                                            (short)23,
                                                                                             "P1_Calculator_Error_0004", pDHW.strObjectID, true);
                                     continue;
                                 }
@@ -1027,7 +1028,7 @@ namespace TalveLio.P1CalculatorGEG20
                     {
                         if(this.theAdditionalInterfaces.theEvents != null)
                             this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                (short)DINEventReferences.ErrorReferences.DataModel,
+                                                                                (short)23,
                                                                                 "P1_Calculator_Error_0005", p10DHWDemandFromOtherZone.strDHWDemandID, true);
                         continue;
                     }
@@ -1066,7 +1067,7 @@ namespace TalveLio.P1CalculatorGEG20
                         {
                             if(this.theAdditionalInterfaces.theEvents != null)
                                 this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pDHW.strObjectID, pDHW.strName,
-                                                                                     (short)DINEventReferences.WarningReferences.MethodParameters,
+                                                                                     (short)40,
                                                                                      "MethodParameters_Error_0005", pDHW.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
                             continue;
                         }
@@ -1100,7 +1101,7 @@ namespace TalveLio.P1CalculatorGEG20
                             {
                                 if(this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                        (short)DINEventReferences.ErrorReferences.DataModel,
+                                                                                        (short)23,
                                                                                         "P1_Calculator_Error_0004", pDHW.strObjectID, true);
                                 continue;
                             }
@@ -1234,7 +1235,7 @@ namespace TalveLio.P1CalculatorGEG20
                     {
                         if(this.theAdditionalInterfaces.theEvents != null)
                             this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                  (short)DINEventReferences.WarningReferences.DataModelDefaultValueUsed,
+                                                                                  (short)24,
                                                                                   "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
                         pZone.ResultsParameterZone.bPartialHeatingForSingleZoneBuildingsIsUsed = false;
                         return;
@@ -1256,7 +1257,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                              (short)DINEventReferences.WarningReferences.DataModelDefaultValueUsed,
+                                                                              (short)24,
                                                                               "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
                     fa_tb = 0.5f;
                 }

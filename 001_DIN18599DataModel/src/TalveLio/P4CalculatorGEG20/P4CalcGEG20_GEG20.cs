@@ -16,7 +16,7 @@ namespace TalveLio.P4CalculatorGEG20
         }
     }
 
-    class P4CheckConsistencyGEG20 : P4CheckConsistency2018
+    class P4CheckConsistencyGEG20 : P4CheckConsistency
     {
         protected internal P4CheckConsistencyGEG20(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {

@@ -380,7 +380,7 @@ namespace TorlaFen.Utilities
 
                         // The collector type is overwritten per component, so the last solar
                         // component found sets the type for the whole record.
-                        if (aSolar.enumCollectorType == Solarkollektortyp.Flat)
+                        if (aSolar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector)
                             efq.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                         else
                             efq.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
@@ -410,7 +410,7 @@ namespace TorlaFen.Utilities
                         // heat.
                         efq.waermeabgabe += Utilities.dec(aSolarComponent.fQ_h_sol.fValue + aSolarComponent.fQ_w_sol.fValue, 0);
 
-                        if (aSolar.enumCollectorType == Solarkollektortyp.Flat)
+                        if (aSolar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector)
                             efq.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                         else
                             efq.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;

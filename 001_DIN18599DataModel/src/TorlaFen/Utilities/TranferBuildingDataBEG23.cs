@@ -89,10 +89,10 @@ namespace TorlaFen.Utilities
             // Each heated residential zone overwrites the previous one, so the last match in the
             // zone collection's enumeration order is used. That zone alone supplies the door and
             // window areas and the thermal bridge mode.
-            foreach (var zone in pBuilding.Zones)
+            foreach (P0Zone zone in pBuilding.Zones.Values)
             {
-                if (zone.Value.ResultsParameterZone.bIsNonResidentialZone == false && zone.Value.ResultsParameterZone.IsHeated)
-                    pZone = zone.Value;
+                if (zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsHeated)
+                    pZone = zone;
             }
             // Without a heated residential zone the form keeps the zero defaults set by
             // InitDatenObject. Only berechnungsart has been written at that point.
@@ -264,12 +264,12 @@ namespace TorlaFen.Utilities
             float fdoorAreas = 0;
             float fdoorWindows = 0;
 
-            foreach (var building in pZone.ConstructionElements)
+            foreach (P0ConstructionElement building in pZone.ConstructionElements.Values)
             {
-                if (building.Value.enEnEV09ConstructionElementType == EnEV09ConstructionElementType.ExternalDoor)
-                    fdoorAreas += building.Value.fA;
+                if (building.enEnEV09ConstructionElementType == EnEV09ConstructionElementType.ExternalDoor)
+                    fdoorAreas += building.fA;
 
-                foreach (var unit in building.Value.FenestrationSystems)
+                foreach (P0FenestrationSystem unit in building.FenestrationSystems)
                     fdoorWindows += unit.fA;
             }
 
@@ -287,9 +287,9 @@ namespace TorlaFen.Utilities
         /// </summary>
         private static HeizkreistemperaturType CalculateHeizkreistemperatur(DIN18599Building egc)
         {
-            foreach (var unit in egc.CircuitHeatWater)
+            foreach (P5HeatWaterCircuit unit in egc.CircuitHeatWater.Values)
             {
-                foreach (DIN18599DataModel.P58HeatingDHWSystems.P58EmissionComponent electricUnit in unit.Value.Emissions)
+                foreach (DIN18599DataModel.P58HeatingDHWSystems.P58EmissionComponent electricUnit in unit.Emissions)
                 {
                     if (electricUnit.Emission is P5HeatEmissionWaterPanel)
                     {
@@ -301,7 +301,7 @@ namespace TorlaFen.Utilities
                     }
                     else if (electricUnit.Emission is P5HeatEmissionWaterRadiator)
                     {
-                        if (unit.Value.OperatingData.Configuration.ftheta_VA > 62)
+                        if (unit.OperatingData.Configuration.ftheta_VA > 62)
                             return HeizkreistemperaturType.HEIZKOERPER_70;
                         else
                             return HeizkreistemperaturType.HEIZKOERPER_55;
@@ -326,9 +326,9 @@ namespace TorlaFen.Utilities
             float fQHGn = 0;
             float fQWSOLn = 0;
             float fQHSOLn = 0;
-            foreach (var dhw in egd.UnitDHW)
+            foreach (P8DHWGenerationUnit dhw in egd.UnitDHW.Values)
             {
-                foreach (var gen in dhw.Value.Generators)
+                foreach (P58HeatGeneratorComponent gen in dhw.Generators)
                 {
                     if (gen is DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolarComponent)
                     {
@@ -338,7 +338,7 @@ namespace TorlaFen.Utilities
                         DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolar solarD = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolar)gen.Generator;
 
                         ege.waermeabgabe += Utilities.dec(solar.fQ_w_sol.fValue, 0);
-                        if (solarD.enumCollectorType == DIN18599Solar.enCollectorType.cFlatCollector) { ege.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
+                        if (solarD.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector) { ege.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
                         else { ege.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN; }
                         ege.kollektoren.kollektorengroesse += Utilities.dec(solar.fA_c, 1);
 
@@ -347,9 +347,9 @@ namespace TorlaFen.Utilities
                     }
                 }
             }
-            foreach (var h in egd.UnitHeating)
+            foreach (P5HeatGenerationUnit h in egd.UnitHeating.Values)
             {
-                foreach (var g in h.Value.Generators)
+                foreach (P58HeatGeneratorComponent g in h.Generators)
                 {
                     if (g is DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolarComponent)
                     {
@@ -358,7 +358,7 @@ namespace TorlaFen.Utilities
                         // For heating units the heat output includes both space heating and DHW
                         // solar heat. DHW units contribute only the DHW part.
                         ege.waermeabgabe += Utilities.dec(solarD.fQ_h_sol.fValue + solarD.fQ_w_sol.fValue, 0);
-                        if (solar.enumCollectorType == DIN18599Solar.enCollectorType.cFlatCollector) { ege.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
+                        if (solar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector) { ege.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
                         else { ege.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN; }
 
                         // The last heating solar generator decides the simulation flag.

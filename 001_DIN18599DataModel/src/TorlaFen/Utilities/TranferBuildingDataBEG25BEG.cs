@@ -385,7 +385,7 @@ namespace TorlaFen.Utilities
                         var solar24 = (ger.Generator as P58HeatGeneratorSolar);
 
                         pSTA.waermeabgabe += Utilities.dec(solar7.fQ_w_sol.fValue, 0);
-                        if (solar24.enumCollectorType == P58enumCollectorType.Flat_plate)
+                        if (solar24.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector)
                             pSTA.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                         else
                             pSTA.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
@@ -409,7 +409,7 @@ namespace TorlaFen.Utilities
                         // For heating units both the heating and the DHW solar heat count toward
                         // the output.
                         pSTA.waermeabgabe += Utilities.dec(solar7.fQ_h_sol.fValue + solar7.fQ_w_sol.fValue, 0);
-                        if (solar24.enumCollectorType == P58enumCollectorType.Flat_plate)
+                        if (solar24.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector)
                             pSTA.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                         else
                             pSTA.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;

@@ -370,7 +370,7 @@ namespace TorlaFen.Utilities
                         pSolarGeneration.waermeabgabe += Utilities.dec(solar.fQ_w_sol.fValue, 0);
                         // Every solar generator overwrites the collector type, so the last one
                         // visited determines it. Any type other than flat counts as tube.
-                        if (genSolar.enumCollectorType == EnEVEnums.EnEV09CollectorType.FLAT)
+                        if (genSolar.enumCollectorType == (short)DIN18599Enumerations.P58Enums.HgCollectorType.FlatPlateCollector)
                         {
                             pSolarGeneration.kollektoren.kollektorenart = KfWMarch2025KFN.KollektorenArtType.FLACHKOLLEKTOREN;
                         }
@@ -394,7 +394,7 @@ namespace TorlaFen.Utilities
                         // Generators in heating units contribute both their heating and their
                         // water solar yield to the heat output.
                         pSolarGeneration.waermeabgabe += Utilities.dec(solar.fQ_h_sol.fValue + solar.fQ_w_sol.fValue, 0);
-                        if (genSolar.enumCollectorType == EnEVEnums.EnEV09CollectorType.FLAT)
+                        if (genSolar.enumCollectorType == (short)DIN18599Enumerations.P58Enums.HgCollectorType.FlatPlateCollector)
                         {
                             pSolarGeneration.kollektoren.kollektorenart = KfWMarch2025KFN.KollektorenArtType.FLACHKOLLEKTOREN;
                         }

@@ -494,9 +494,9 @@ namespace TorlaFen.Utilities
 						{
 							switch (pRVZ.enRVSystem)
 							{
-								case P6Enums.RVSystem.SystemZuAbluft_Her:
-								case P6Enums.RVSystem.SystemZuAbluft_MEV:
-								case P6Enums.RVSystem.SystemZuAbluft_MeV_Zentral:
+								case P6Enums.RVSystem.ExhaustSystem:
+								case P6Enums.RVSystem.SupplyAndExhaustVentilationSystem:
+								case P6Enums.RVSystem.AirHeatingSystem:
 									return true;
 								default:
 									//Muss nicht behandlet werden
@@ -534,7 +534,7 @@ namespace TorlaFen.Utilities
 				{
 					if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone != null)
 					{
-						if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == P2Enums.MechanicalVentilationInZone.NaturalVentilation ||
+						if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == P2Enums.MechanicalVentilationInZone.ProvidingOnlySupplyAir ||
 							pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
 						{
 							return true;
@@ -550,9 +550,9 @@ namespace TorlaFen.Utilities
 						{
 							switch (pRVZ.enRVSystem)
 							{
-								case P6Enums.RVSystem.SystemZuAbluft_MEV:
-								case P6Enums.RVSystem.SystemZuAbluft_Her:
-								case P6Enums.RVSystem.System_WRG_Her:
+								case P6Enums.RVSystem.SupplyAndExhaustVentilationSystem:
+								case P6Enums.RVSystem.AirHeatingSystem:
+								case P6Enums.RVSystem.SupplySystem:
 									return true;
 								default:
 									//Muss nicht behandlet werden
@@ -663,7 +663,7 @@ namespace TorlaFen.Utilities
 
 					// RoofStructuredType0 elements are left out here and reported by
 					// AddBauteileRoof instead.
-					if ((Pearl2UI.Enumerations.ConstructionElementType)pearlCE.Fx.enumConstructionElementType != Pearl2UI.Enumerations.ConstructionElementType.RoofStructuredType0)
+					if (pearlCE.Fx.enumConstructionElementType != (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Roof_SystemBoundary)
 					{
 						pOpak.Ausrichtung = GetOrientationEnum((DIN18599DataModel.DIN18599Enumerations.P0Enums.Orientations)pearlCE.enumOrientation);
 						pOpak.Flaeche = (int)Math.Round(pearlCE.fA);
@@ -691,7 +691,7 @@ namespace TorlaFen.Utilities
 					// Only outside-facing elements of the roof type are counted as roof.
 					if (pearlCE.GetResultsForCe(pearlZone.strObjectID).enAdjacentToCaseHeating == DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside)
 					{
-						if ((Pearl2UI.Enumerations.ConstructionElementType)pearlCE.Fx.enumConstructionElementType == Pearl2UI.Enumerations.ConstructionElementType.RoofStructuredType0)
+						if (pearlCE.Fx.enumConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Roof_SystemBoundary)
 						{
 							DataModel.EnEV.BauteilDachDaten pOpak = new DataModel.EnEV.BauteilDachDaten();
 							pOpak.Flaeche = (int)Math.Round(pearlCE.fA);
@@ -780,7 +780,7 @@ namespace TorlaFen.Utilities
 				DIN18599MethodParameters.P1Navigator.P1EnergySource pEnergySource = pBuilding.GetEnergySource(pl.strObjectID);
 				// Energiequellen dienen teilweise auch anderen Kategorien (z.B. KWK ist RTLRV und optional HZG direkt)
 				P1Navigator.P1EnergyIn pEnIn = null;
-				if ((DIN18599Enumerations.P1Enums.EnergySourceCategory)pEnergySource.enumCategory == DIN18599Enumerations.P1Enums.EnergySourceCategory.Electrical)
+				if ((DIN18599Enumerations.P1Enums.CategoryEnergySource)pEnergySource.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
 				{
 					P1Navigator.P1FinalEnergyValues pFinalEnergyValues = pBuilding.FinalEnergyHi.FinalEnergyByEnergySource[pl.strObjectID] as P1Navigator.P1FinalEnergyValues;
 					pEnIn = pFinalEnergyValues.Q_f_in;
@@ -1500,31 +1500,31 @@ namespace TorlaFen.Utilities
 			else
 			{
 				// A user-defined carrier is classed by its category only. Its ID is not used.
-				switch ((DIN18599Enumerations.P1Enums.EnergySourceCategory)pES.enumCategory)
+				switch ((DIN18599Enumerations.P1Enums.CategoryEnergySource)pES.enumCategory)
 				{
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.BiogasUNICO:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas:
 						return Energietraegerenum.Biogas;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.BiomassLiquid:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass:
 						return Energietraegerenum.Biogas;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.BiomassNonSustainable:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil:
 						return Energietraegerenum.Biooel;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.CoGen:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration:
 						return Energietraegerenum.NahFernwaermeausKWKfossilerBrennstoff;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.DistrictHeating:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_HeatPlant:
 						return Energietraegerenum.NahFernwaermeausHeizwerkenfossilerBrennstoff;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.Electrical:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical:
 						return Energietraegerenum.allgemeinerStrommix;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.EnvironmentalEnergy:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Environmental:
 						return Energietraegerenum.Umgebungswaerme;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.FossilLiquid:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Oil:
 						return Energietraegerenum.HeizoelEL;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.Gaseous:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas:
 						return Energietraegerenum.ErdgasH;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.GroundHeatingSystemCoal:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel:
 						return Energietraegerenum.HeizoelEL;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.Hydrogen:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Renewable:
 						return Energietraegerenum.allgemeinerStrommix;
-					case DIN18599Enumerations.P1Enums.EnergySourceCategory.Solid:
+					case DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidFossilFuel:
 						return Energietraegerenum.Steinkohle;
 					default:
 						break;
@@ -2069,7 +2069,7 @@ namespace TorlaFen.Utilities
 			{
 				if ((P7Enums.ChillerType)pCG.Generator.enumCompressionChiller == P7Enums.ChillerType.WaterCooled)
 				{
-					if ((P7Enums.RecoolingType)pCG.Generator.enumRecooling == P7Enums.RecoolingType.CoolingTower)
+					if ((P7Enums.ChillerRecooling)pCG.Generator.enumRecooling == P7Enums.ChillerRecooling.Dry)
 					{
 						return Rueckkuehlungenum.WassergekuehltTrockenkuehler;
 					}

@@ -322,7 +322,7 @@ namespace TorlaFen.Utilities
             //1.Gebaeudeteil
 
 
-            oWohngebaeudeDaten.Gebaeudetyp = ((pBuilding.BuildingGeometry.sn_we > 2) ? Gebaeudetypenum.Item3WohngebaeudemitmehralsWohnungen : Gebaeudetypenum.Item2EinundZweifamilienhaus);
+            oWohngebaeudeDaten.Gebaeudetyp = ((pBuilding.BuildingGeometry.sn_we > 2) ? Gebaeudetypenum.Mehrfamilienhaus : Gebaeudetypenum.Einfamilienhaus);
             oWohngebaeudeDaten.Gebaeudenutzflaeche = (int)Math.Round(pGEGResults.Residential.fA_N);
             // The unit count, in contrast, is read from the zone geometry. It can therefore differ
             // from the value that decided the building type.
@@ -658,9 +658,9 @@ namespace TorlaFen.Utilities
                     if (!(oGenerator is P8DHWGeneratorLinkedToHeating))
                     {
                         if (oGenerator.strGeneratorID != "" && oGenerator.strGeneratorID != null)
-                            oDaten.TrinkwassererzeugerBaujahr = oGenerator.Generator.sGeneratorAge.ToString();
+                            oDaten.TrinkwarmwassererzeugerBaujahr = oGenerator.Generator.sGeneratorAge.ToString();
                         else
-                            oDaten.TrinkwassererzeugerBaujahr = "2017"; //one modern DHW System
+                            oDaten.TrinkwarmwassererzeugerBaujahr = "2017"; //one modern DHW System
                         oDaten.Item = GetDHWGeneratorType(oGenerator);
 
                         lstOut.Add(oDaten);
@@ -681,9 +681,9 @@ namespace TorlaFen.Utilities
                         oDaten.Anzahlbaugleiche = 1;
                         oDaten.Item = GetDHWGeneratorType(oGenerator);
                         if (oGenerator.strGeneratorID != "" && oGenerator.strGeneratorID != null)
-                            oDaten.TrinkwassererzeugerBaujahr = oGenerator.Generator.sGeneratorAge.ToString();
+                            oDaten.TrinkwarmwassererzeugerBaujahr = oGenerator.Generator.sGeneratorAge.ToString();
                         else
-                            oDaten.TrinkwassererzeugerBaujahr = "2017"; //one modern DHW System
+                            oDaten.TrinkwarmwassererzeugerBaujahr = "2017"; //one modern DHW System
                         lstOut.Add(oDaten);
                     }
                 }
@@ -834,7 +834,7 @@ namespace TorlaFen.Utilities
         /// </summary>
         private static int GetRLTWRGRueckwaermzahl(DIN18599Building pBuilding, P7ACSystemUnit oUnit)
         {
-            if(oUnit.enumTypeHeatRecovery != TypeOfHeatRecovery.Without)
+            if(oUnit.enumTypeHeatRecovery != (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange)
             {
                 return (int) (oUnit.fHeatRecoveryRate * 100);
             }
@@ -853,7 +853,7 @@ namespace TorlaFen.Utilities
                 {
                     if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone != null)
                     {
-                        if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == MechanicalVentilationInZone.SupplyOnly ||
+                        if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == MechanicalVentilationInZone.ProvidingOnlySupplyAir ||
                             pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
                         {
                             return true;
@@ -895,14 +895,14 @@ namespace TorlaFen.Utilities
                     BauteilOpakDaten oDaten = new BauteilOpakDaten();
                     // Adjacency is read from the perspective of the current zone, using the
                     // heating case.
-                    AdjacentTo enAdjacentTo = oCE.GetResultsForCe(oZone.strObjectID).enAdjacentToCaseHeating;
+                    DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo enAdjacentTo = oCE.GetResultsForCe(oZone.strObjectID).enAdjacentToCaseHeating;
 
                     switch (enAdjacentTo)
                     {
-                        case AdjacentTo.ZoneOutside:
-                        case AdjacentTo.ZoneUnconditionedZone:
-                        case AdjacentTo.ZoneGround:
-                            if (oCE.Fx.enumConstructionElementType != TypeOfConstructionElement.Roof)
+                        case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside:
+                        case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneUnconditionedZone:
+                        case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround:
+                            if (oCE.Fx.enumConstructionElementType != (short)ConstructionElementType.Roof_SystemBoundary)
                             {
                                 // The orientation enum is cast across models by value, so both
                                 // enums must keep matching numbers.
@@ -930,8 +930,8 @@ namespace TorlaFen.Utilities
             {
                 foreach (P0ConstructionElement oCE in oZone.ConstructionElements.Values)
                 {
-                    if (oCE.GetResultsForCe(oZone.strObjectID).enAdjacentToCaseHeating == AdjacentTo.ZoneOutside &&
-                        oCE.Fx.enumConstructionElementType == TypeOfConstructionElement.Roof)
+                    if (oCE.GetResultsForCe(oZone.strObjectID).enAdjacentToCaseHeating == DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside &&
+                        oCE.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
                     {
                         BauteilDachDaten oDaten = new BauteilDachDaten();
                         oDaten.Flaeche = (int)Math.Round(oCE.fA);
@@ -1023,7 +1023,7 @@ namespace TorlaFen.Utilities
             {
                 P1EnergySource pES = pBuilding.GetEnergySource(data.strEnergySourceID);
                 P1EnergyTotalValues oEnergies = null;
-                if (pES.enumCategory == Type_EnergyCarrier.Electricity)
+                if (pES.enumCategory == (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                 {
                     // The electric carrier must also exist in the building's per-carrier final
                     // energy table, otherwise the lookup fails.
@@ -1153,23 +1153,23 @@ namespace TorlaFen.Utilities
             {
                 switch (pZone.enumModeThermalBridge)
                 {
-                    case TypeOfThermalBridgePuttingUpFormula.NotAccount:
+                    case (short)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         return 0.0m;
-                    case TypeOfThermalBridgePuttingUpFormula.StandardBalance:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_010:
                         return 0.1m;
-                    case TypeOfThermalBridgePuttingUpFormula.PassiveHouseBalance:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_015:
                         return 0.15m;
-                    case TypeOfThermalBridgePuttingUpFormula.LittleThermalBridgingBalance:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_005:
                         return 0.05m;
-                    case TypeOfThermalBridgePuttingUpFormula.NoMineralInsulationBalance:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_003:
                         return 0.03m;
-                    case TypeOfThermalBridgePuttingUpFormula.Calculated:
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                         float f = pZone.fdelta_U_wb_calculated;
                         // Formatting with "n3" and parsing again both use the current culture, so
                         // the pair reads back consistently. The group separator for values of 1000
                         // or more is accepted by decimal.Parse.
                         return decimal.Parse(f.ToString("n3"));
-                    case TypeOfThermalBridgePuttingUpFormula.CalculatedPhysicalUnit:
+                    case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                         return 0.0m;
                 }
             }
@@ -1343,31 +1343,31 @@ namespace TorlaFen.Utilities
             {
                 switch (pES.enumCategory)
                 {
-                    case Type_EnergyCarrier.BiogasExtraction:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas:
                         return Energietraegerenum.Biogas;
-                    case Type_EnergyCarrier.BiogasPlant:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass:
                         return Energietraegerenum.Biogas;
-                    case Type_EnergyCarrier.Bioliquids:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil:
                         return Energietraegerenum.Biooel;
-                    case Type_EnergyCarrier.CHP:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration:
                         return Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoffbzwEnergietraeger;
-                    case Type_EnergyCarrier.DistrictHeating:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_HeatPlant:
                         return Energietraegerenum.NahFernwaermeausHeizwerkenerneuerbarerBrennstoffbzwEnergietraeger;
-                    case Type_EnergyCarrier.Electricity:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical:
                         return Energietraegerenum.Stromnetzbezogen;
-                    case Type_EnergyCarrier.Environment:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Environmental:
                         return Energietraegerenum.WaermeErdwaermeGeothermieSolarthermieUmgebungswaerme;
-                    case Type_EnergyCarrier.FuelOil:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Oil:
                         return Energietraegerenum.Heizoel;
-                    case Type_EnergyCarrier.NaturalGas:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas:
                         return Energietraegerenum.Erdgas;
-                    case Type_EnergyCarrier.Others:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel:
                         return Energietraegerenum.Heizoel;
-                    case Type_EnergyCarrier.PVWind:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Renewable:
                         return Energietraegerenum.StromgebaeudenaherzeugtausPhotovoltaikWindkraft;
-                    case Type_EnergyCarrier.SolidFuel:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidFossilFuel:
                         return Energietraegerenum.Steinkohle;
-                    case Type_EnergyCarrier.Steam:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictCooling:
                         return Energietraegerenum.KaelteErdkaelteUmgebungskaelte;
                 }
             }
@@ -1423,15 +1423,15 @@ namespace TorlaFen.Utilities
                     case HgBoilerType.CondensingBoiler:
                     case HgBoilerType.CondensingCirculatoryCombinationBoiler:
                         {
-                            if (oBoilerGen.enumCondensingBurnerType == CondensingBurnerType.OilGas || oBoilerGen.enumCondensingBurnerType == CondensingBurnerType.OilGasLowNOXBurner)
+                            if (oBoilerGen.enumCondensingBurnerType == (short)CondensingBurnerType.EnhancedCondensingBoiler || oBoilerGen.enumCondensingBurnerType == (short)CondensingBurnerType.HTC)
                                 return HeizwaermeerzeugerTyp18599enum.BrennwertkesselOelGasverbessert;
                             return HeizwaermeerzeugerTyp18599enum.BrennwertkesselOelGas;
                         }
                     case HgBoilerType.BiomassBoiler:
                         {
-                            if (oBoilerGen.enumBiomassBurnerType == BiomassBurnerType.BiomassBoilerWithPelletContinuousLoading)
+                            if (oBoilerGen.enumBiomassBurnerType == (short)BiomassBurnerType.PelletBoiler)
                                 return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsPelletkessel;
-                            if (oBoilerGen.enumBiomassBurnerType == BiomassBurnerType.BiomassBoilerWithWoodContinuousLoading)
+                            if (oBoilerGen.enumBiomassBurnerType == (short)BiomassBurnerType.ChipBoiler)
                                 return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsHackschnitzelkessel;
                             return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselfossilerundbiogenerBrennstoff;
                         }
@@ -1441,23 +1441,23 @@ namespace TorlaFen.Utilities
                         return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsFeststoffkesselfossilerundbiogenerBrennstoff;
                     case HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
                         {
-                            if(oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.CompactBoilerWithoutIntegratedStorage)
+                            if(oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.Standard)
                                 return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsUmlaufwasserheizer;
-                            if (oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.CombinedBoilerWithIntegratedFastDHW)
+                            if (oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.NoChimney)
                                 return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselDL;
                             return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselKSp;
                         }
                     case HgBoilerType.LowTemperatureBoiler:
                         {
-                            if(oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.AirFuelRatioControlledBurner)
+                            if(oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.NoChimney)
                                 return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekessel;
-                            if(oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.AirFuelRatioControlledBurnerWithBurnerChange)
+                            if(oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.Exchange)
                                 return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekesselmitBrennertausch;
                             return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGasSpezialHeizkessel;
                         }
                     case HgBoilerType.StandardBoiler:
                         {
-                            if(oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.AirFuelRatioControlledBurnerWithBurnerChange)
+                            if(oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.Exchange)
                                 return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselmitBrennertausch;
                             return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsGasSpezialHeizkessel;
                         }
@@ -1476,9 +1476,9 @@ namespace TorlaFen.Utilities
             if (pGen is P58HeatGeneratorHallHeatingComponent)
             {
                 P5HeatGeneratorHallHeatingDecentral oHallHeat =  pGen.Generator as P5HeatGeneratorHallHeatingDecentral;
-                if(oHallHeat.enumHallDecentralType == HallDecentralType.DarkRadiator)
+                if(oHallHeat.enumHallDecentralType == (short)HallDecentralType.DunkelstrahlerZU)
                     return HeizwaermeerzeugerTyp18599enum.DezentraleHallenheizungdirekteAbgasabfuhrDunkelstrahler;
-                if(oHallHeat.enumHallDecentralType == HallDecentralType.WarmAirHeater)
+                if(oHallHeat.enumHallDecentralType == (short)HallDecentralType.WarmluftZU)
                     return HeizwaermeerzeugerTyp18599enum.DezentraleHallenheizungdirekteAbgasabfuhrWarmlufterzeuger;
 
                 return HeizwaermeerzeugerTyp18599enum.DezentraleHallenheizungdirekteAbgasabfuhrHellstrahler;
@@ -1494,23 +1494,23 @@ namespace TorlaFen.Utilities
             {
                 P58HeatGeneratorHeatPumpComponent oHP = pGen as P58HeatGeneratorHeatPumpComponent;
                 P58HeatGeneratorHeatPump oHPGenerator = pGen.Generator as P58HeatGeneratorHeatPump;
-                if(oHPGenerator.enumHeatPumpDrive == HeatPumpDrive.Gasmotor)
+                if(oHPGenerator.enumHeatPumpDrive == (short)HeatPumpDrive.Gas)
                 {
                     return HeizwaermeerzeugerTyp18599enum.GasmotorischangetriebeneLuftWasserHeizungswaermepumpe;
                 }
-                if(oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Air_Room)
+                if(oHPGenerator.enumHeatPumpType == (short)HeatPumpType.AirAir)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAussenluftRaumluftHeizungswaermepumpe;
                 }
-                if (oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Air_Water)
+                if (oHPGenerator.enumHeatPumpType == (short)HeatPumpType.AirWater)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneLuftWasserHeizungswaermepumpe;
                 }
-                if (oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Brine_Water)
+                if (oHPGenerator.enumHeatPumpType == (short)HeatPumpType.BrineWater)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneSoleWasserHeizungswaermepumpe;
                 }
-                if(oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Water_Water)
+                if(oHPGenerator.enumHeatPumpType == (short)HeatPumpType.WaterWater)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneWasserWasserHeizungswaermepumpe;
                 }
@@ -1526,26 +1526,26 @@ namespace TorlaFen.Utilities
             }
             if (pGen != null)
             {
-                if (pGen.enumGenerationType == Type_GenerationUnitType.Control58_FuelHeatGenerator)
+                if (pGen.enumGenerationType == (short)P5HeatGenerationUnit.GenerationType.DecentralHeatingDevice)
                 {
                     // The direct cast throws when the generator data is of another type. Unlisted
                     // decentral fuel types fall through to condensing boiler.
                     P5HeatGeneratorFuelDecentral oFuel = (P5HeatGeneratorFuelDecentral) pGen.Generator;
-                    switch (oFuel.enumFuelDecentralType)
+                    switch ((FuelDecentralType)oFuel.enumFuelDecentralType)
                     {
-                        case FuelDecentralType.GasCentralHeatOven:
+                        case FuelDecentralType.GAS_WALL_CHIMNEY:
                             return HeizwaermeerzeugerTyp18599enum.Gasraumheizerschornsteingebunden;
-                        case FuelDecentralType.OilVaporisingOven:
+                        case FuelDecentralType.OIL_VAPORIZER:
                             return HeizwaermeerzeugerTyp18599enum.OelbefeuerterEinzelofenmitVerdampfungsbrenner;
-                        case FuelDecentralType.SolidFuelCentralHeatOven:
+                        case FuelDecentralType.IRON_OVEN:
                             return HeizwaermeerzeugerTyp18599enum.KohlebefeuertereisenerOfen;
-                        case FuelDecentralType.TileOven:
+                        case FuelDecentralType.TILE_OVEN:
                             return HeizwaermeerzeugerTyp18599enum.Kachelofen;
-                        case FuelDecentralType.WallGasDevice:
+                        case FuelDecentralType.GAS_WALL_NO_CHIMNEY:
                             return HeizwaermeerzeugerTyp18599enum.GasraumheizerAussenwandGeraet;
                     }
                 }
-                else if (pGen.enumGenerationType == Type_GenerationUnitType.Control58_ElectricHeatGenerator)
+                else if (pGen.enumGenerationType == (short)P5HeatGenerationUnit.GenerationType.ElectricHeating)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ZentralelektrischbeheizteWaermeerzeuger;
 
@@ -1596,15 +1596,15 @@ namespace TorlaFen.Utilities
                     case HgBoilerType.CondensingBoiler:
                     case HgBoilerType.CondensingCirculatoryCombinationBoiler:
                         {
-                            if (oBoilerGen.enumCondensingBurnerType == CondensingBurnerType.OilGas || oBoilerGen.enumCondensingBurnerType == CondensingBurnerType.OilGasLowNOXBurner)
+                            if (oBoilerGen.enumCondensingBurnerType == (short)CondensingBurnerType.EnhancedCondensingBoiler || oBoilerGen.enumCondensingBurnerType == (short)CondensingBurnerType.HTC)
                                 return TrinkwarmwassererzeugerTyp18599enum.BrennwertkesselOelGasverbessert;
                             return TrinkwarmwassererzeugerTyp18599enum.BrennwertkesselOelGas;
                         }
                     case HgBoilerType.BiomassBoiler:
                         {
-                            if (oBoilerGen.enumBiomassBurnerType == BiomassBurnerType.BiomassBoilerWithPelletContinuousLoading)
+                            if (oBoilerGen.enumBiomassBurnerType == (short)BiomassBurnerType.PelletBoiler)
                                 return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsPelletkessel;
-                            if (oBoilerGen.enumBiomassBurnerType == BiomassBurnerType.BiomassBoilerWithWoodContinuousLoading)
+                            if (oBoilerGen.enumBiomassBurnerType == (short)BiomassBurnerType.ChipBoiler)
                                 return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsHackschnitzelkessel;
                             return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselfossilerundbiogenerBrennstoff;
                         }
@@ -1614,23 +1614,23 @@ namespace TorlaFen.Utilities
                         return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsFeststoffkesselfossilerundbiogenerBrennstoff;
                     case HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
                         {
-                            if (oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.CompactBoilerWithoutIntegratedStorage)
+                            if (oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.Standard)
                                 return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsUmlaufwasserheizer;
-                            if (oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.CombinedBoilerWithIntegratedFastDHW)
+                            if (oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.NoChimney)
                                 return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselDL;
                             return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselKSp;
                         }
                     case HgBoilerType.LowTemperatureBoiler:
                         {
-                            if (oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.AirFuelRatioControlledBurner)
+                            if (oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.NoChimney)
                                 return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekessel;
-                            if (oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.AirFuelRatioControlledBurnerWithBurnerChange)
+                            if (oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.Exchange)
                                 return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekesselmitBrennertausch;
                             return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGasSpezialHeizkessel;
                         }
                     case HgBoilerType.StandardBoiler:
                         {
-                            if (oBoilerGen.enumBoilerTypeAdditional == BoilerTypeAdditional.AirFuelRatioControlledBurnerWithBurnerChange)
+                            if (oBoilerGen.enumBoilerTypeAdditional == (short)BoilerTypeAdditional.Exchange)
                                 return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselmitBrennertausch;
                             return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsGasSpezialHeizkessel;
                         }
@@ -1656,23 +1656,23 @@ namespace TorlaFen.Utilities
             {
                 P58HeatGeneratorHeatPumpComponent oHP = pGen as P58HeatGeneratorHeatPumpComponent;
                 P58HeatGeneratorHeatPump oHPGenerator = pGen.Generator as P58HeatGeneratorHeatPump;
-                if (oHPGenerator.enumHeatPumpDrive == HeatPumpDrive.Gasmotor)
+                if (oHPGenerator.enumHeatPumpDrive == (short)HeatPumpDrive.Gas)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.GasmotorischangetriebeneLuftWasserWaermepumpe;
                 }
-                if (oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Air_Room)
+                if (oHPGenerator.enumHeatPumpType == (short)HeatPumpType.AirAir)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneAbluftWasserWaermepumpe;
                 }
-                if (oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Air_Water)
+                if (oHPGenerator.enumHeatPumpType == (short)HeatPumpType.AirWater)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneLuftWasserWaermepumpe;
                 }
-                if (oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Brine_Water)
+                if (oHPGenerator.enumHeatPumpType == (short)HeatPumpType.BrineWater)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneSoleWasserWaermepumpe;
                 }
-                if (oHPGenerator.enumHeatPumpType == Type_HeatPumpNormal.Water_Water)
+                if (oHPGenerator.enumHeatPumpType == (short)HeatPumpType.WaterWater)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneWasserWasserWaermepumpe;
                 }
@@ -1708,13 +1708,13 @@ namespace TorlaFen.Utilities
         {
             switch (pZone.ZoneVentilation.enumAirTightness)
             {
-                case TypeOfAirTightness.I:
+                case (short)AirTightness.Category_I:
                     return Luftdichtheit18599enum.GebaeudekategorieI;
-                case TypeOfAirTightness.II:
+                case (short)AirTightness.Category_II:
                     return Luftdichtheit18599enum.GebaeudekategorieII;
-                case TypeOfAirTightness.III:
+                case (short)AirTightness.Category_III:
                     return Luftdichtheit18599enum.GebaeudekategorieIII;
-                case TypeOfAirTightness.IV:
+                case (short)AirTightness.Category_IV:
                     return Luftdichtheit18599enum.GebaeudekategorieIV;
                 default:
                     return Luftdichtheit18599enum.GebaeudekategorieIV;
@@ -2012,8 +2012,8 @@ namespace TorlaFen.Utilities
             {
                 foreach (P58HeatGeneratorComponent oGenComp in oUnitHeat.Generators)
                 {
-                    bAllInside = bAllInside && (oGenComp.AmbientTemperature.enumAmbientType == Type_AmbientTemperature.InheatedZone ||
-                                                oGenComp.AmbientTemperature.enumAmbientType == Type_AmbientTemperature.InUnheatedZone);
+                    bAllInside = bAllInside && (oGenComp.AmbientTemperature.enumAmbientType == (short)HAmbientType.StandardBoundaryHeated ||
+                                                oGenComp.AmbientTemperature.enumAmbientType == (short)HAmbientType.WithinZoneOrZones);
                 }
             }
             return bAllInside;
@@ -2060,7 +2060,7 @@ namespace TorlaFen.Utilities
                 if (oDWHCircuit.Distributions.Count > 0)
                 {
                     P8DHWDistribution pDist = oDWHCircuit.Distributions[0] as P8DHWDistribution;
-                    bRes = bRes || (pDist.enumCirculation != DHWCirculation.WithoutCirculation);
+                    bRes = bRes || (pDist.enumCirculation != (short)HdCirculationType.WithoutCirculation);
                 }
             }
             return bRes;
@@ -2187,11 +2187,11 @@ namespace TorlaFen.Utilities
 
             P4LightingDomain pLightingDomain = getLargestLightingDomain(pZone);
 
-            if (pLightingDomain.ArtificialLighting.enumLigthingType == Type_LightingType.DirectLight)
+            if (pLightingDomain.ArtificialLighting.enumLigthingType == (short)LightingType.Direct)
                 return Beleuchtungsartenum.direkt;
-            if (pLightingDomain.ArtificialLighting.enumLigthingType == Type_LightingType.DirectAndIndirectLight)
+            if (pLightingDomain.ArtificialLighting.enumLigthingType == (short)LightingType.DirectIndirect)
                 return Beleuchtungsartenum.direktindirekt;
-            if (pLightingDomain.ArtificialLighting.enumLigthingType == Type_LightingType.IndirectLight)
+            if (pLightingDomain.ArtificialLighting.enumLigthingType == (short)LightingType.Indirect)
                 return Beleuchtungsartenum.indirekt;
             return Beleuchtungsartenum.keineBewertungderBeleuchtungvorhandenZoneWohnen;
         }
@@ -2264,7 +2264,7 @@ namespace TorlaFen.Utilities
 
             // Presence control is reported only for the time-dependent ceiling setting of the
             // largest domain.
-            return (pLightingDomain.LightingControl.enumC_prae_kon == Type_C_prae_kon.TimeDependentLightingControl_Ceiling);
+            return (pLightingDomain.LightingControl.enumC_prae_kon == (short)PresenceControlType.Automatic);
         }
 
         private static bool getBewegungsmelderAmFenster(P0Zone pZone, DIN18599Building pBuilding)
@@ -2274,7 +2274,7 @@ namespace TorlaFen.Utilities
 
             P4LightingDomain pLightingDomain = getLargestLightingDomain(pZone);
 
-            return (pLightingDomain.LightingControl.enumDaylightDependingControl != Type_DaylightDependingControl.DaylightDependingcONTROLogue);
+            return (pLightingDomain.LightingControl.enumDaylightDependingControl != (short)DaylightDependingControl.Manual);
         }
 
 
@@ -2369,14 +2369,14 @@ namespace TorlaFen.Utilities
         {
             if (pGen is P7ColdGeneratorComponentCompressionChiller)
             {
-                if (pGen.Generator.enumCompressionChiller == Type_CompressionChiller.WaterCooled)
+                if (pGen.Generator.enumCompressionChiller == (short)ChillerCompression.WaterCooled)
                 {
-                    if (pGen.Generator.enumRecooling == Type_Decompose.AdiabaticDryCooler)
+                    if (pGen.Generator.enumRecooling == (short)ChillerRecooling.Dry)
                         return Rueckkuehlungenum.WassergekuehltTrockenkuehler;
                     else
                         return Rueckkuehlungenum.WassergekuehltVerdunstungskuehler;
                 }
-                if (pGen.Generator.enumRoomSystem == Type_CompressionChillerRoomSystem.CompactAirCooled || pGen.Generator.enumRoomSystem == Type_CompressionChillerRoomSystem.CompactWaterCooled)
+                if (pGen.Generator.enumRoomSystem == (short)RoomSystemType.Compact || pGen.Generator.enumRoomSystem == (short)RoomSystemType.CompactPlusRecoolingSolar)
                     return Rueckkuehlungenum.LuftgekuehltKompaktbauweise;
                 else
                     return Rueckkuehlungenum.LuftgekuehltSplitbauweise;
@@ -2387,7 +2387,7 @@ namespace TorlaFen.Utilities
 
         private static KaelteTemperaturniveauenum GetKaelteTemperaturniveau(P7ColdGenerationUnit pGenUnit, P7ColdGeneratorComponent pGen)
         {
-            if (pGen.Generator.enumCompressionChiller == Type_CompressionChiller.DirectExpansion)
+            if (pGen.Generator.enumCompressionChiller == (short)ChillerCompression.RoomACSystem)
                 return KaelteTemperaturniveauenum.direktverdampfend;
 
             if (pGenUnit.ftheta_VL > 8.0f)
@@ -2408,7 +2408,7 @@ namespace TorlaFen.Utilities
             if (pGen is P7ColdGeneratorComponentCompressionChiller)
             {
                 P7ColdGeneratorComponentCompressionChiller oComp = pGen as P7ColdGeneratorComponentCompressionChiller;
-                if (oComp.Generator.enumCompressionChiller == Type_CompressionChiller.WaterCooled)
+                if (oComp.Generator.enumCompressionChiller == (short)ChillerCompression.WaterCooled)
                 {
                     switch ((ChillerCompressorControlWaterCooled)pGenUnit.OperatingData.Configuration.enumControlReciprocatingCompressor)
                     {
@@ -2422,11 +2422,11 @@ namespace TorlaFen.Utilities
                             return KaelteerzeugerRegelungenum.einaus;
                     }
                 }
-                else if (oComp.Generator.enumCompressionChiller == Type_CompressionChiller.AirCooled)
+                else if (oComp.Generator.enumCompressionChiller == (short)ChillerCompression.AirCooled)
                 {
                     switch ((ChillerCompressorControlAirCooled)pGenUnit.OperatingData.Configuration.enumControlReciprocatingCompressor)
                     {
-                        case ChillerCompressorControlAirCooled.TwoStepSychronizedOneZone_orMultZone:
+                        case ChillerCompressorControlAirCooled.TwoStepSychronized:
                             return KaelteerzeugerRegelungenum.einaus;
                         case ChillerCompressorControlAirCooled.MultistageOperation:
                             return KaelteerzeugerRegelungenum.mehrstufigschaltend;

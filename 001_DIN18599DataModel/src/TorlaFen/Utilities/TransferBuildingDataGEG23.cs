@@ -344,7 +344,7 @@ namespace TorlaFen.Utilities
             {
                 // Only carriers flagged as consumption output contribute to the list of main heat
                 // and hot-water carriers. A carrier can appear in both lists.
-                if (pFV.enTypeOfEnergySource == DIN18599DataModel.P1Navigator.P1PrimaryEnergyByEnergySource.enOutputFlow.enAmongConsumptionOutput)
+                if (pFV.enTypeOfEnergySource == DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     if (pFV.Q_f_in.DHWWithoutAux.fValue > 0)
                     {
@@ -710,9 +710,9 @@ namespace TorlaFen.Utilities
                         foreach (DIN18599DataModel.P6ResidentialVentilation.P6RVDomain pDomain in pZone.ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones)
                             switch (pDomain.enRVSystem)
                             {
-                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.ExhaustAirOnly:
-                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.ExhaustAirWithHeatPump:
-                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.ExhaustAirWithRecycling:
+                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.ExhaustSystem:
+                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.SupplyAndExhaustVentilationSystem:
+                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem:
                                     return true;
                             }
                 }
@@ -722,7 +722,7 @@ namespace TorlaFen.Utilities
 
         private static int GetHeatRecoveryPercentage(DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding, DIN18599DataModel.P7Cooling.P7ACSystemUnit pAC)
         {
-            if (pAC.enumTypeHeatRecovery != (int)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVHeatRecovery.None)
+            if (pAC.enumTypeHeatRecovery != (int)DIN18599DataModel.DIN18599Enumerations.P3Enums.HeatRecovery.NoHeatExchange)
                 return (int)(pAC.fHeatRecoveryRate * 100);
             return 0;
         }
@@ -736,7 +736,7 @@ namespace TorlaFen.Utilities
                 if (pZone.ResultsParameterZone.bIsNonResidentialZone &&
                     pZone.ZoneVentilation.MechanicalVentilationForNonResZone != null)
                     if (pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone ==
-                        DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAir ||
+                        DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.ProvidingOnlySupplyAir ||
                         pZone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone ==
                         DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
                         return true;
@@ -746,9 +746,9 @@ namespace TorlaFen.Utilities
                         foreach (DIN18599DataModel.P6ResidentialVentilation.P6RVDomain pDomain in pZone.ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones)
                             switch (pDomain.enRVSystem)
                             {
-                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.SupplyAirOnlyDecentral:
-                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.DemandControlledSupplyAirAndExhaustAir:
-                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.SupplyAirAndExhaustAir:
+                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.SupplySystem:
+                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.SupplyAndExhaustVentilationSystem:
+                                case DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem:
                                     return true;
                             }
                 }
@@ -776,7 +776,7 @@ namespace TorlaFen.Utilities
                             case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside:
                             case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneUnconditionedZone:
                             case DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround:
-                                if(pCE.Fx.enumConstructionElementType!=(int)DIN18599DataModel.DIN18599Enumerations.P3Enums.ConstructionElementType.Roof)
+                                if(pCE.Fx.enumConstructionElementType!=(int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Roof_SystemBoundary)
                                 {
                                     oBauteil.Ausrichtung = GetOrientationEnum((DIN18599DataModel.DIN18599Enumerations.P0Enums.Orientations)pCE.enumOrientation);
                                     oBauteil.Flaeche = (int)Math.Round(pCE.fA);
@@ -803,7 +803,7 @@ namespace TorlaFen.Utilities
                     // Only roofs bordering outside air are listed. A roof next to an unconditioned
                     // zone falls into neither list.
                     if (pCE.GetResultsForCe(pZ.strObjectID).enAdjacentToCaseHeating == DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside &&
-                        pCE.Fx.enumConstructionElementType == (int)DIN18599DataModel.DIN18599Enumerations.P3Enums.ConstructionElementType.Roof)
+                        pCE.Fx.enumConstructionElementType == (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Roof_SystemBoundary)
                     {
                         Kontrollsystem_GEG_2023.BauteilDachDaten oBauteil = new Kontrollsystem_GEG_2023.BauteilDachDaten();
                         oBauteil.Flaeche = (int)Math.Round(pCE.fA);
@@ -898,7 +898,7 @@ namespace TorlaFen.Utilities
                 // Only renewable electrical carriers are split between heat and electricity. Every
                 // other carrier's whole final energy counts as heat, and nStrom gets nothing from
                 // it.
-                if (pES.enumCategory == (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.ElectricalRenewable)
+                if (pES.enumCategory == (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                 {
                     // The carrier ID from the GEG result table is used as a key into the
                     // building-wide final energy table. The cast with "as" yields null if the
@@ -1371,11 +1371,11 @@ namespace TorlaFen.Utilities
             if (pZone.LightingDomains.Count == 0)
                 return Kontrollsystem_GEG_2023.Beleuchtungsartenum.keineBewertungderBeleuchtungvorhandenZoneWohnen;  //only for residential; but there also only if none is existing...!
             DIN18599DataModel.P4Lighting.P4LightingDomain pLD = GetMainLightingDomain(pZone);
-            if (pLD.ArtificialLighting.enumLigthingType == (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.LightingLuminaireType.Direct)
+            if (pLD.ArtificialLighting.enumLigthingType == (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.LightingType.Direct)
                 return Kontrollsystem_GEG_2023.Beleuchtungsartenum.direkt;
-            if (pLD.ArtificialLighting.enumLigthingType == (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.LightingLuminaireType.DirectIndirect)
+            if (pLD.ArtificialLighting.enumLigthingType == (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.LightingType.DirectIndirect)
                 return Kontrollsystem_GEG_2023.Beleuchtungsartenum.direktindirekt;
-            if (pLD.ArtificialLighting.enumLigthingType == (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.LightingLuminaireType.InDirect)
+            if (pLD.ArtificialLighting.enumLigthingType == (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.LightingType.Indirect)
                 return Kontrollsystem_GEG_2023.Beleuchtungsartenum.indirekt;
 
             return Kontrollsystem_GEG_2023.Beleuchtungsartenum.keineBewertungderBeleuchtungvorhandenZoneWohnen;
@@ -1397,7 +1397,7 @@ namespace TorlaFen.Utilities
             if (pZone.LightingDomains.Count == 0)
                 return false;  //only for residential; but there also only if none is existing...!
             DIN18599DataModel.P4Lighting.P4LightingDomain pLD = GetMainLightingDomain(pZone);
-            return pLD.LightingControl.enumDaylightDependingControl != (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.DaylightDependingControl.NoDaylightDependingControl;
+            return pLD.LightingControl.enumDaylightDependingControl != (int)DIN18599DataModel.DIN18599Enumerations.P4Enums.DaylightDependingControl.Manual;
         }
 
 
@@ -1445,22 +1445,22 @@ namespace TorlaFen.Utilities
             {
                 switch (pZone.enumModeThermalBridge)
                 {
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.AllBridgesExceptPointBridgesUnchecked:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         return 0;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.AllBridgesExceptPointBridgesCecked:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_010:
                         return 0.1m;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.SimplifiedWithUdelta006:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_015:
                         return 0.15m;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.WithoutConsideration:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_005:
                         return 0.05m;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.SimplifiedWithUdelta010:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_003:
                         return 0.03m;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.WithUdelta:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                         // The value is formatted with "n3" in the current culture and parsed back
                         // in the same culture. Because both steps use the same culture, the
                         // decimal separator matches, and the result is rounded to 3 places.
                         return decimal.Parse(pZone.fdelta_U_wb_calculated.ToString("n3"));
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModesThermalBridges.GoodValue:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                         return 0;
                 }
             }
@@ -1641,31 +1641,31 @@ namespace TorlaFen.Utilities
             {
                 switch (pES.enumCategory)
                 {
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.BiogasEnEV2009:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Biogas;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.BiomassPellets:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Holz;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.BiomassOilEnEV2009:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Biooel;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.CHPDistrict:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoffbzwEnergietraeger;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.HeaterDistrict:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_HeatPlant:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.NahFernwaermeausHeizwerkenerneuerbarerBrennstoffbzwEnergietraeger;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.ElectricalRenewable:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Stromnetzbezogen;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.RenewableEnvironmental:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Environmental:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.WaermeErdwaermeGeothermieSolarthermieUmgebungswaerme;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.HeatingOilEL:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Oil:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Heizoel;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.NaturalGasHL:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Gas:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Erdgas;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.BiomassOil:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Fuel:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Heizoel;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.LocalRenewable:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Renewable:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.StromgebaeudenaherzeugtausPhotovoltaikWindkraft;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.OtherCarbon:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.SolidFossilFuel:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Steinkohle;
-                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.EnergySourceCategory.EnvironmentalEnthalpy:
+                    case (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictCooling:
                         return Kontrollsystem_GEG_2023.Energietraegerenum.KaelteErdkaelteUmgebungskaelte;
                 }
             }
@@ -1718,18 +1718,18 @@ namespace TorlaFen.Utilities
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingCirculatoryCombinationBoiler:
                         // Gas-fired condensing boilers map to the improved condensing type. Any
                         // other burner maps to the plain condensing type.
-                        if (pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerCondensingBurnerType.GasFired ||
-                            pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerCondensingBurnerType.GasFiredModulating)
+                        if (pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.CondensingBurnerType.EnhancedCondensingBoiler ||
+                            pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.CondensingBurnerType.HTC)
                         {
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.BrennwertkesselOelGasverbessert;
                         }
                         return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.BrennwertkesselOelGas;
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler:
-                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerBiomassBurnerType.Pellet)
+                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.PelletBoiler)
                         {
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsPelletkessel;
                         }
-                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerBiomassBurnerType.Chip)
+                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.ChipBoiler)
                         {
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsHackschnitzelkessel;
                         }
@@ -1740,19 +1740,19 @@ namespace TorlaFen.Utilities
                         return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsFeststoffkesselfossilerundbiogenerBrennstoff;
 
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CirculatoryHotswaterHeater)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.Standard)
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsUmlaufwasserheizer;
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.LowEmissionBoilerInSwitchingProgram)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.NoChimney)
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselDL;
                         return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselKSp;
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureBoiler:
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.AdjustableFan)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.NoChimney)
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekessel;
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CombinationBoilerAdjustableFandChangeBurner)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.Exchange)
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekesselmitBrennertausch;
                         return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGasSpezialHeizkessel;
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.StandardBoiler:
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CombinationBoilerAdjustableFandChangeBurner)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.Exchange)
                             return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselmitBrennertausch;
                         return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsGasSpezialHeizkessel;
                 }
@@ -1778,15 +1778,15 @@ namespace TorlaFen.Utilities
                 DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump pHPGen = pGen.Generator as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump;
                 // The drive type is checked before the source type, so any engine-driven pump
                 // becomes the gas-engine air–water type.
-                if (pHPGen.enumHeatPumpDrive == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HooHeatPumpDrive.CombustionEngine)
+                if (pHPGen.enumHeatPumpDrive == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpDrive.Gas)
                     return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.GasmotorischangetriebeneLuftWasserHeizungswaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.OutdoorIndoor)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.AirAir)
                     return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAussenluftRaumluftHeizungswaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.AirWater)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.AirWater)
                     return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneLuftWasserHeizungswaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.BrineWater)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.BrineWater)
                     return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneSoleWasserHeizungswaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.WaterWater)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.WaterWater)
                     return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneWasserWasserHeizungswaermepumpe;
                 return Kontrollsystem_GEG_2023.HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAbluftWasserHeizungswaermepumpe;
             }
@@ -1866,18 +1866,18 @@ namespace TorlaFen.Utilities
                 {
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingBoiler:
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingCirculatoryCombinationBoiler:
-                        if (pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerCondensingBurnerType.GasFired ||
-                            pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerCondensingBurnerType.GasFiredModulating)
+                        if (pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.CondensingBurnerType.EnhancedCondensingBoiler ||
+                            pBoiler.enumCondensingBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.CondensingBurnerType.HTC)
                         {
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.BrennwertkesselOelGasverbessert;
                         }
                         return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.BrennwertkesselOelGas;
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler:
-                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerBiomassBurnerType.Pellet)
+                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.PelletBoiler)
                         {
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsPelletkessel;
                         }
-                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerBiomassBurnerType.Chip)
+                        if (pBoiler.enumBiomassBurnerType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BiomassBurnerType.ChipBoiler)
                         {
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsHackschnitzelkessel;
                         }
@@ -1889,19 +1889,19 @@ namespace TorlaFen.Utilities
                         return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsFeststoffkesselfossilerundbiogenerBrennstoff;
 
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CirculatoryHotswaterHeater)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.Standard)
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsUmlaufwasserheizer;
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.LowEmissionBoilerInSwitchingProgram)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.NoChimney)
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselDL;
                         return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselKSp;
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureBoiler:
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.AdjustableFan)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.NoChimney)
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekessel;
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CombinationBoilerAdjustableFandChangeBurner)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.Exchange)
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekesselmitBrennertausch;
                         return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGasSpezialHeizkessel;
                     case DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.StandardBoiler:
-                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CombinationBoilerAdjustableFandChangeBurner)
+                        if (pBoiler.enumBoilerTypeAdditional == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerTypeAdditional.Exchange)
                             return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselmitBrennertausch;
                         return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsGasSpezialHeizkessel;
                 }
@@ -1916,15 +1916,15 @@ namespace TorlaFen.Utilities
             {
                 DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent pHP = pGen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent;
                 DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump pHPGen = pGen.Generator as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump;
-                if (pHPGen.enumHeatPumpDrive == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HooHeatPumpDrive.CombustionEngine)
+                if (pHPGen.enumHeatPumpDrive == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpDrive.Gas)
                     return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.GasmotorischangetriebeneLuftWasserWaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.OutdoorIndoor)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.AirAir)
                     return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneAbluftWasserWaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.AirWater)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.AirWater)
                     return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneLuftWasserWaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.BrineWater)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.BrineWater)
                     return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneSoleWasserWaermepumpe;
-                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HomeHeatPumpType.WaterWater)
+                if (pHPGen.enumHeatPumpType == (int)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatPumpType.WaterWater)
                     return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneWasserWasserWaermepumpe;
                 return Kontrollsystem_GEG_2023.TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneAbluftWasserWaermepumpe;
             }
@@ -1946,13 +1946,13 @@ namespace TorlaFen.Utilities
             // Unknown air tightness values fall back to category IV, the same as category 4.
             switch (pZone.ZoneVentilation.enumAirTightness)
             {
-                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category1:
+                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_I:
                     return Kontrollsystem_GEG_2023.Luftdichtheit18599enum.GebaeudekategorieI;
-                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category2:
+                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_II:
                     return Kontrollsystem_GEG_2023.Luftdichtheit18599enum.GebaeudekategorieII;
-                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category3:
+                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_III:
                     return Kontrollsystem_GEG_2023.Luftdichtheit18599enum.GebaeudekategorieIII;
-                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category4:
+                case (int)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_IV:
                     return Kontrollsystem_GEG_2023.Luftdichtheit18599enum.GebaeudekategorieIV;
             }
             return Kontrollsystem_GEG_2023.Luftdichtheit18599enum.GebaeudekategorieIV;
@@ -2065,19 +2065,19 @@ namespace TorlaFen.Utilities
             if (pGComp is DIN18599DataModel.P7Cooling.P7ColdGeneratorComponentCompressionChiller)
             {
                 if (pGComp.Generator.enumCompressionChiller ==
-                    (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeOfCompressionChiller.WaterCooledCompressionChiller)
+                    (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.WaterCooled)
                 {
                     if (pGComp.Generator.enumRecooling ==
-                        (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerRecooling.CoolingTower)
+                        (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerRecooling.Dry)
                         return Kontrollsystem_GEG_2023.Rueckkuehlungenum.WassergekuehltTrockenkuehler;
                     return Kontrollsystem_GEG_2023.Rueckkuehlungenum.WassergekuehltVerdunstungskuehler;
                 }
                 else
                 {
                     if (pGComp.Generator.enumRoomSystem ==
-                        (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerRoomSystem.Compact ||
+                        (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.RoomSystemType.Compact ||
                          pGComp.Generator.enumRoomSystem ==
-                        (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerRoomSystem.Reversible)
+                        (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.RoomSystemType.CompactPlusRecoolingSolar)
                         return Kontrollsystem_GEG_2023.Rueckkuehlungenum.LuftgekuehltKompaktbauweise;
                     return Kontrollsystem_GEG_2023.Rueckkuehlungenum.LuftgekuehltSplitbauweise;
                 }
@@ -2089,7 +2089,7 @@ namespace TorlaFen.Utilities
         {
             // Direct-evaporation chillers are identified before the flow temperature is looked at.
             if (pGComp.Generator.enumCompressionChiller ==
-                (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeOfCompressionChiller.DirectEvaporatorCompressionChiller )
+                (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.RoomACSystem )
                 return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.direktverdampfend;
             if (pUnit.ftheta_VL > 8f) return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.ueber612;
             if (pUnit.ftheta_VL > 6f) return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.direktverdampfend;
@@ -2103,7 +2103,7 @@ namespace TorlaFen.Utilities
             if (pGComp is DIN18599DataModel.P7Cooling.P7ColdGeneratorComponentCompressionChiller)
             {
                 DIN18599DataModel.P7Cooling.P7ColdGeneratorComponentCompressionChiller pReciprocatingChiller = pGComp as DIN18599DataModel.P7Cooling.P7ColdGeneratorComponentCompressionChiller;
-                if (pReciprocatingChiller.Generator.enumCompressionChiller == (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeOfCompressionChiller.WaterCooledCompressionChiller)
+                if (pReciprocatingChiller.Generator.enumCompressionChiller == (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.WaterCooled)
                 {
                     switch ((DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlWaterCooled)pUnit.OperatingData.Configuration.enumControlReciprocatingCompressor)
                     {
@@ -2117,11 +2117,11 @@ namespace TorlaFen.Utilities
                             return Kontrollsystem_GEG_2023.KaelteerzeugerRegelungenum.einaus;
                     }
                 }
-                else if (pReciprocatingChiller.Generator.enumCompressionChiller == (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.TypeOfCompressionChiller.AirCooledCompressionChiller)
+                else if (pReciprocatingChiller.Generator.enumCompressionChiller == (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.AirCooled)
                 {
                     switch ((DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlAirCooled)pUnit.OperatingData.Configuration.enumControlReciprocatingCompressor)
                     {
-                        case DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlAirCooled.OnOff:
+                        case DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlAirCooled.TwoStepSychronized:
                             return Kontrollsystem_GEG_2023.KaelteerzeugerRegelungenum.einaus;
                         case DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompressorControlAirCooled.MultistageOperation:
                             return Kontrollsystem_GEG_2023.KaelteerzeugerRegelungenum.mehrstufigschaltend;

@@ -235,7 +235,7 @@ namespace TorlaFen.Utilities
                 // listed, in the order of the source table.
                 foreach (P1FinalEnergyValues value in pBuilding.FinalEnergyHi.FinalEnergyByEnergySource.Values)
                 {
-                    if (value.enTypeOfEnergySource == TypeOfEnergySource.Standard)
+                    if (value.enTypeOfEnergySource == TypeOfEnergySource.In)
                     {
                         if (value.Q_f_in.DHWWithoutAux.fValue > 0)
                         {
@@ -827,9 +827,9 @@ namespace TorlaFen.Utilities
                     {
                         switch (subZone.enRVSystem)
                         {
-                            case P6Enums.RVSystem.DecentralExtractionHeatRecovery:
-                            case P6Enums.RVSystem.Supply_and_extraction_plus_heat_recovery:
-                            case P6Enums.RVSystem.Supply_and_extraction_plus_moisture_recovery:
+                            case P6Enums.RVSystem.ExhaustSystem:
+                            case P6Enums.RVSystem.SupplyAndExhaustVentilationSystem:
+                            case P6Enums.RVSystem.AirHeatingSystem:
                                 return true;
                             default:
                                 break;
@@ -864,7 +864,7 @@ namespace TorlaFen.Utilities
                 if (zone.ResultsParameterZone.bIsNonResidentialZone && 
                     zone.ZoneVentilation.MechanicalVentilationForNonResZone != null)
                 {
-                    if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == P2Enums.MechanicalVentilationInZone.SupplyAirOnly 
+                    if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == P2Enums.MechanicalVentilationInZone.ProvidingOnlySupplyAir 
                         || zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
                     {
                         return true;
@@ -877,9 +877,9 @@ namespace TorlaFen.Utilities
                     {
                         switch (subZone.enRVSystem)
                         {
-                            case P6Enums.RVSystem.Supply_and_extraction_plus_heat_recovery:
-                            case P6Enums.RVSystem.Supply_and_extraction_plus_moisture_recovery:
-                            case P6Enums.RVSystem.Supply_and_extraction_plus_heat_and_moisture_recovery:
+                            case P6Enums.RVSystem.SupplyAndExhaustVentilationSystem:
+                            case P6Enums.RVSystem.AirHeatingSystem:
+                            case P6Enums.RVSystem.SupplySystem:
                                 return true;
                             default:
                                 break;
@@ -929,7 +929,7 @@ namespace TorlaFen.Utilities
                     // Roofs are left out here and go to AddBauteileRoof instead. Every other type,
                     // including unknown ones, is reported as opaque. A roof adjoining ground or an
                     // unconditioned zone therefore appears in neither list.
-                    if (ce.Fx.enumConstructionElementType != ConstructionElementType.NonTransparent_Roof) //Also for UnknownConstructionElement
+                    if (ce.Fx.enumConstructionElementType != (short)ConstructionElementType.Roof_SystemBoundary) //Also for UnknownConstructionElement
                     {
                         bauteilOpakDaten.Ausrichtung = GetOrientationEnum((P0Enums.Orientations)ce.enumOrientation);
                         bauteilOpakDaten.Flaeche = (int)Math.Round(ce.fA);
@@ -961,7 +961,7 @@ namespace TorlaFen.Utilities
 
                     // Only roofs facing outside air are reported as roof elements.
                     if (ce.GetResultsForCe(zone.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneOutside ||
-                        ce.Fx.enumConstructionElementType != ConstructionElementType.NonTransparent_Roof)
+                        ce.Fx.enumConstructionElementType != (short)ConstructionElementType.Roof_SystemBoundary)
                         continue;
 
                     BauteilDachDaten bauteilDachDaten = new BauteilDachDaten();
@@ -1066,7 +1066,7 @@ namespace TorlaFen.Utilities
 
                 // Strom
                 P1EnergyTotalValues totalEnergy = null;
-                if (energySource.enumCategory == DIN18599EnergySourceCategory.Electricity)
+                if (energySource.enumCategory == (short)CategoryEnergySource.Electrical)
                 {
                     P1FinalEnergyValues finalEnergyValue = (pBuilding.FinalEnergyHi.FinalEnergyByEnergySource[value.strEnergySourceID] as P1FinalEnergyValues);
 
@@ -1254,17 +1254,17 @@ namespace TorlaFen.Utilities
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.ElectricHeatPump:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
-                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAusserluftRaumluftHeizungswaermepumpe;
+                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAussenluftRaumluftHeizungswaermepumpe;
                         dictHeatGenFulfills[Items1ChoiceType.Waermepumpe] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.DirectElectricHeating:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
-                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.Stromwaermepumpe;
+                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.DezentraleelektrischeDirektheizung;
                         dictHeatGenFulfills[Items1ChoiceType.DezentralelektrischeWarmwasserbereitung] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarThermal:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
-                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.Stromdirektheizung_Infrarot;
+                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.SolarthermischeAnlage;
                         dictHeatGenFulfills[Items1ChoiceType.SolarthermischeAnlage] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biomass:
@@ -1279,17 +1279,17 @@ namespace TorlaFen.Utilities
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.HeatpumpHybrid:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
-                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAusserluftRaumluftWasserHeizungswaermepumpeHybridheizung;
+                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.WaermepumpenHybridheizungauselektrischangetriebenenWaermepumpeinKombinationmiteinerGasbrennstofffeuerung;
                         dictHeatGenFulfills[Items1ChoiceType.WaermepumpenHybridheizung] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarthermalHybrid:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
-                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAusserluftRaumluftSolarHeizungswaermepumpeHybridheizung;
+                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.SolarthermieHybridheizungaussolarthermischenAnlageinKombinationmiteinerGasbrennstofffeuerung;
                         dictHeatGenFulfills[Items1ChoiceType.SolarthermieHybridheizung] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.DHWDecentralElectric:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.StromauserneuerbarenEnergien;
-                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.Stromwaermepumpe;
+                        angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.DezentraleelektrischeDirektheizung;
                         dictHeatGenFulfills[Items1ChoiceType.DezentralelektrischeWarmwasserbereitung] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.None:
@@ -1370,9 +1370,9 @@ namespace TorlaFen.Utilities
                 {
                     // True only if every heat generator stands in a heated, air-heated or
                     // room-air-temperature space. With no generators the result stays true.
-                    result = result && (gen.AmbientTemperature.enumAmbientType == P0Enums.AmbientTemperature.HeatedSpace ||
-                               gen.AmbientTemperature.enumAmbientType == P0Enums.AmbientTemperature.AirHeatedSpace ||
-                               gen.AmbientTemperature.enumAmbientType == P0Enums.AmbientTemperature.RoomAirTemp);
+                    result = result && (gen.AmbientTemperature.enumAmbientType == (short)P58Enums.HAmbientType.StandardBoundaryHeated ||
+                               gen.AmbientTemperature.enumAmbientType == (short)P58Enums.HAmbientType.StandardBoundaryHeatedWithDistributionOfInternalGainsWithinBuilding ||
+                               gen.AmbientTemperature.enumAmbientType == (short)P58Enums.HAmbientType.WithinZoneOrZones);
                 }
             }
             return result;
@@ -1571,15 +1571,15 @@ namespace TorlaFen.Utilities
 
             var lightingDomain = GetMainLightingDomain(pZone);
 
-            if (lightingDomain.ArtificialLighting.enumLigthingType == P4Enums.TypeOfLighting.DirectLighting)
+            if (lightingDomain.ArtificialLighting.enumLigthingType == (short)P4Enums.LightingType.Direct)
             {
                 return Kontrollsystem_GEG_2024.Beleuchtungsartenum.direkt;
             }
-            else if (lightingDomain.ArtificialLighting.enumLigthingType == P4Enums.TypeOfLighting.DirectIndirectLighting)
+            else if (lightingDomain.ArtificialLighting.enumLigthingType == (short)P4Enums.LightingType.DirectIndirect)
             {
                 return Kontrollsystem_GEG_2024.Beleuchtungsartenum.direktindirekt;
             }
-            else if (lightingDomain.ArtificialLighting.enumLigthingType == P4Enums.TypeOfLighting.IndirectLighting)
+            else if (lightingDomain.ArtificialLighting.enumLigthingType == (short)P4Enums.LightingType.Indirect)
             {
                 return Kontrollsystem_GEG_2024.Beleuchtungsartenum.indirekt;
             }
@@ -1595,7 +1595,7 @@ namespace TorlaFen.Utilities
             }
 
             var lightingDomain = GetMainLightingDomain(pZone);
-            return (lightingDomain.LightingControl.enumC_prae_kon == P4Enums.C_prae_kon.BuiltInDetector);
+            return (lightingDomain.LightingControl.enumC_prae_kon == (short)P4Enums.PresenceControlType.Automatic);
         }
 
         private static bool GetTageslichtabhaengigeKontrollsysteme(P0Zone pZone, DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding)
@@ -1606,7 +1606,7 @@ namespace TorlaFen.Utilities
             }
 
             var lightingDomain = GetMainLightingDomain(pZone);
-            return (lightingDomain.LightingControl.enumDaylightDependingControl != P4Enums.C_tageslicht.NoFunction);
+            return (lightingDomain.LightingControl.enumDaylightDependingControl != (short)P4Enums.DaylightDependingControl.Manual);
         }
 
         private static Kontrollsystem_GEG_2024.Sonnenschutzenum[] GetSonnenschutzSystem(P0Zone pZone, DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding)
@@ -1739,23 +1739,23 @@ namespace TorlaFen.Utilities
             {
                 switch (pZone.enumModeThermalBridge)
                 {
-                    case P0ThermalBridgeType.ExistingBuilding:
+                    case (short)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         return decimal.Zero;
-                    case P0ThermalBridgeType.DIN4108_2_BeiSpiel_1: // Beiblatt 1
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_010: // Beiblatt 1
                         return new decimal(1, 0, 0, false, 1);
-                    case P0ThermalBridgeType.DIN4108_2_BeiSpiel_2: // Beiblatt 2
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_015: // Beiblatt 2
                         return new decimal(15, 0, 0, false, 2);
-                    case P0ThermalBridgeType.DIN4108_2_BeiSpiel_3: // Beiblatt 3
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_005: // Beiblatt 3
                         return new decimal(5, 0, 0, false, 2);
-                    case P0ThermalBridgeType.DIN4108_2_BeiSpiel_8: // Beiblatt 8
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_003: // Beiblatt 8
                         return new decimal(3, 0, 0, false, 2);
-                    case P0ThermalBridgeType.Equal_18599: 
+                    case (short)ConsiderationOfThermalBridges.Delta_U_wb_Calculated: 
                         fHeatBridgeSurcharge = pZone.fdelta_U_wb_calculated;
                         // A calculated surcharge is formatted with three decimals and parsed back.
                         // "n3" and decimal.Parse both use the current culture, so the group and
                         // decimal separators round-trip consistently.
                         return decimal.Parse(fHeatBridgeSurcharge.ToString("n3"));
-                    case P0ThermalBridgeType.HighPerformanceHull: // Huellkonzept
+                    case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients: // Huellkonzept
                         return 0;
                     default:
                         return decimal.Zero;
@@ -1880,34 +1880,34 @@ namespace TorlaFen.Utilities
             }
             switch ( pES.enumCategory ) 
             {
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.NaturalGas:
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Biogas:
+                case (short)CategoryEnergySource.Gas:
+                case (short)CategoryEnergySource.Biogas:
                     if (pES.fa_bio > 0)
                         return Kontrollsystem_GEG_2024.Energietraegerenum.Biogas;
                     else
                         return Kontrollsystem_GEG_2024.Energietraegerenum.Erdgas;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Wood:
+                case (short)CategoryEnergySource.Biomass:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.Holz;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.FuelOil:
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Biogas_or_Biofuel:
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.FuelOil_or_Biofuel:
+                case (short)CategoryEnergySource.Oil:
+                case (short)CategoryEnergySource.Biooil:
+                case (short)CategoryEnergySource.Fuel:
                     if (pES.fa_bio > 0)
                         return Kontrollsystem_GEG_2024.Energietraegerenum.Biooel;
                     else
                         return Kontrollsystem_GEG_2024.Energietraegerenum.Heizoel;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.HeatFromCogeneration:
+                case (short)CategoryEnergySource.DistrictHeating_Cogeneration:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoffbzwEnergietraeger;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.HeatFromPlant:
+                case (short)CategoryEnergySource.DistrictHeating_HeatPlant:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.NahFernwaermeausHeizwerkenerneuerbarerBrennstoffbzwEnergietraeger;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Electricity:
+                case (short)CategoryEnergySource.Electrical:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.Stromnetzbezogen;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Environment:
+                case (short)CategoryEnergySource.Environmental:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.WaermeErdwaermeGeothermieSolarthermieUmgebungswaerme;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.ElectricityPV:
+                case (short)CategoryEnergySource.Renewable:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.StromgebaeudenaherzeugtausPhotovoltaikWindkraft;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Coal:
+                case (short)CategoryEnergySource.SolidFossilFuel:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.Steinkohle;
-                case DIN18599DataModel.DIN18599Enumerations.DIN18599EnergySourceCategory.Cooling:
+                case (short)CategoryEnergySource.DistrictCooling:
                     return Kontrollsystem_GEG_2024.Energietraegerenum.KaelteErdkaelteUmgebungskaelte;
                 default:
                     break;
@@ -1959,18 +1959,18 @@ namespace TorlaFen.Utilities
                 {
                     case P58Enums.HgBoilerType.CondensingBoiler:
                     case P58Enums.HgBoilerType.CondensingCirculatoryCombinationBoiler:
-                        if (pBoilder.enumCondensingBurnerType == P58Enums.HgBoilerCondensingBurnerType.OilBurner ||
-                            pBoilder.enumCondensingBurnerType == P58Enums.HgBoilerCondensingBurnerType.BiFuelBurner)
+                        if (pBoilder.enumCondensingBurnerType == (short)P58Enums.CondensingBurnerType.EnhancedCondensingBoiler ||
+                            pBoilder.enumCondensingBurnerType == (short)P58Enums.CondensingBurnerType.HTC)
                         {
                             return HeizwaermeerzeugerTyp18599enum.BrennwertkesselOelGasverbessert;
                         }
                         return HeizwaermeerzeugerTyp18599enum.BrennwertkesselOelGas;
                     case P58Enums.HgBoilerType.BiomassBoiler:
-                        if (pBoilder.enumBiomassBurnerType == P58Enums.HgBoilerBiomassBurnerType.PelletBoiler)
+                        if (pBoilder.enumBiomassBurnerType == (short)P58Enums.BiomassBurnerType.PelletBoiler)
                         {
                             return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsPelletkessel;
                         }
-                        if (pBoilder.enumBiomassBurnerType == P58Enums.HgBoilerBiomassBurnerType.WoodChipBoiler)
+                        if (pBoilder.enumBiomassBurnerType == (short)P58Enums.BiomassBurnerType.ChipBoiler)
                         {
                             return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsHackschnitzelkessel;
                         }
@@ -1983,29 +1983,29 @@ namespace TorlaFen.Utilities
                         return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsFeststoffkesselfossilerundbiogenerBrennstoff;
 
                     case P58Enums.HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.CirculatoryWaterHeater)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.Standard)
                         {
                             return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsUmlaufwasserheizer;
                         }
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.CombinationBoilerForDLH)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.NoChimney)
                         {
                             return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselDL;
                         }
                         return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselKSp;
 
                     case P58Enums.HgBoilerType.LowTemperatureBoiler:
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.FullModulatingFanBoiler)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.NoChimney)
                         {
                             return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekessel;
                         }
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.FanBoilerSwitchableBurner)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.Exchange)
                         {
                             return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekesselmitBrennertausch;
                         }
                         return HeizwaermeerzeugerTyp18599enum.NiedertemperaturHeizkesselalsGasSpezialHeizkessel;
 
                     case P58Enums.HgBoilerType.StandardBoiler:
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.FanBoilerSwitchableBurner)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.Exchange)
                         {
                             return HeizwaermeerzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselmitBrennertausch;
                         }
@@ -2041,24 +2041,24 @@ namespace TorlaFen.Utilities
             else if (pGen is DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent)
             {
                 var pHeatPump = pGen.Generator as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump;
-                if (pHeatPump.enumHeatPumpDrive == P58Enums.HeatPump.Drive_Engine)
+                if (pHeatPump.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.GasEngineDriven)
                 {
                     return HeizwaermeerzeugerTyp18599enum.GasmotorischangetriebeneLuftWasserHeizungswaermepumpe;
                 }
 
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Air_Outside_Air)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.AirToAir)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneAussenluftRaumluftHeizungswaermepumpe;
                 }
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Aqua_Water)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.AirToWater)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneLuftWasserHeizungswaermepumpe;
                 }
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Brine_Water)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.BrineToWater)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneSoleWasserHeizungswaermepumpe;
                 }
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Water_Water)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.WaterToWater)
                 {
                     return HeizwaermeerzeugerTyp18599enum.ElektrischangetriebeneWasserWasserHeizungswaermepumpe;
                 }
@@ -2133,18 +2133,18 @@ namespace TorlaFen.Utilities
                 {
                     case P58Enums.HgBoilerType.CondensingBoiler:
                     case P58Enums.HgBoilerType.CondensingCirculatoryCombinationBoiler:
-                        if (pBoilder.enumCondensingBurnerType == P58Enums.HgBoilerCondensingBurnerType.OilBurner ||
-                            pBoilder.enumCondensingBurnerType == P58Enums.HgBoilerCondensingBurnerType.BiFuelBurner)
+                        if (pBoilder.enumCondensingBurnerType == (short)P58Enums.CondensingBurnerType.EnhancedCondensingBoiler ||
+                            pBoilder.enumCondensingBurnerType == (short)P58Enums.CondensingBurnerType.HTC)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.BrennwertkesselOelGasverbessert;
                         }
                         return TrinkwarmwassererzeugerTyp18599enum.BrennwertkesselOelGas;
                     case P58Enums.HgBoilerType.BiomassBoiler:
-                        if (pBoilder.enumBiomassBurnerType == P58Enums.HgBoilerBiomassBurnerType.PelletBoiler)
+                        if (pBoilder.enumBiomassBurnerType == (short)P58Enums.BiomassBurnerType.PelletBoiler)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsPelletkessel;
                         }
-                        if (pBoilder.enumBiomassBurnerType == P58Enums.HgBoilerBiomassBurnerType.WoodChipBoiler)
+                        if (pBoilder.enumBiomassBurnerType == (short)P58Enums.BiomassBurnerType.ChipBoiler)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsHackschnitzelkessel;
                         }
@@ -2157,29 +2157,29 @@ namespace TorlaFen.Utilities
                         return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsFeststoffkesselfossilerundbiogenerBrennstoff;
 
                     case P58Enums.HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.CirculatoryWaterHeater)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.Standard)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsUmlaufwasserheizer;
                         }
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.CombinationBoilerForDLH)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.NoChimney)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselDL;
                         }
                         return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsKombikesselKSp;
 
                     case P58Enums.HgBoilerType.LowTemperatureBoiler:
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.FullModulatingFanBoiler)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.NoChimney)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekessel;
                         }
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.FanBoilerSwitchableBurner)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.Exchange)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGeblaesekesselmitBrennertausch;
                         }
                         return TrinkwarmwassererzeugerTyp18599enum.NiedertemperaturHeizkesselalsGasSpezialHeizkessel;
 
                     case P58Enums.HgBoilerType.StandardBoiler:
-                        if (pBoilder.enumBoilerTypeAdditional == P58Enums.HgBoilerTypeAdditional.FanBoilerSwitchableBurner)
+                        if (pBoilder.enumBoilerTypeAdditional == (short)P58Enums.BoilerTypeAdditional.Exchange)
                         {
                             return TrinkwarmwassererzeugerTyp18599enum.StandardHeizkesselalsGeblaesekesselmitBrennertausch;
                         }
@@ -2202,24 +2202,24 @@ namespace TorlaFen.Utilities
             {
                 var pHeatPump = pGen.Generator as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump;
                 
-                if (pHeatPump.enumHeatPumpDrive == P58Enums.HeatPump.Drive_Engine)
+                if (pHeatPump.enumHeatPumpDrive == (short)P58Enums.HpHeatPumpDrive.GasEngineDriven)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.GasmotorischangetriebeneLuftWasserWaermepumpe;
                 }
 
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Air_Outside_Air)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.AirToAir)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneAbluftWasserWaermepumpe;
                 }
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Aqua_Water)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.AirToWater)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneLuftWasserWaermepumpe;
                 }
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Brine_Water)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.BrineToWater)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneSoleWasserWaermepumpe;
                 }
-                if (pHeatPump.enumHeatPumpType == P58Enums.HeatPumpType.Water_Water)
+                if (pHeatPump.enumHeatPumpType == (short)P58Enums.HpHeatPumpType.WaterToWater)
                 {
                     return TrinkwarmwassererzeugerTyp18599enum.ElektrischangetriebeneWasserWasserWaermepumpe;
                 }
@@ -2365,9 +2365,9 @@ namespace TorlaFen.Utilities
             {
                 // Water-cooled chillers are classed by recooler type. Air-cooled chillers are
                 // compact when they are one- or multi-zone room systems, and split otherwise.
-                if (pGenComp.Generator.enumCompressionChiller == P7Enums.CompressionChillerType.WaterCooled)
+                if (pGenComp.Generator.enumCompressionChiller == (short)P7Enums.ChillerCompression.WaterCooled)
                 {
-                    if (pGenComp.Generator.enumRecooling == P7Enums.Recooling.DryCooler)
+                    if (pGenComp.Generator.enumRecooling == (short)P7Enums.ChillerRecooling.Dry)
                     {
                         return Kontrollsystem_GEG_2024.Rueckkuehlungenum.WassergekuehltTrockenkuehler;
                     }
@@ -2375,8 +2375,8 @@ namespace TorlaFen.Utilities
                 }
                 else
                 {
-                    if (pGenComp.Generator.enumRoomSystem == P7Enums.RoomACSystemType.MultiZone
-                        || pGenComp.Generator.enumRoomSystem == P7Enums.RoomACSystemType.OneZone)
+                    if (pGenComp.Generator.enumRoomSystem == (short)P7Enums.RoomSystemType.Compact
+                        || pGenComp.Generator.enumRoomSystem == (short)P7Enums.RoomSystemType.CompactPlusRecoolingSolar)
                     {
                         return Kontrollsystem_GEG_2024.Rueckkuehlungenum.LuftgekuehltKompaktbauweise;
                     }
@@ -2394,7 +2394,7 @@ namespace TorlaFen.Utilities
             // DX units are always reported as direct evaporating. Otherwise a flow temperature
             // above 8 °C gives "above 6/12", above 6 °C gives direct evaporating, and anything
             // else gives "6/12 or colder".
-            if (pGenComp.Generator.enumCompressionChiller == P7Enums.CompressionChillerType.DXUnit)
+            if (pGenComp.Generator.enumCompressionChiller == (short)P7Enums.ChillerCompression.RoomACSystem)
             {
                 return Kontrollsystem_GEG_2024.KaelteTemperaturniveauenum.direktverdampfend;
             }
@@ -2423,7 +2423,7 @@ namespace TorlaFen.Utilities
                 var compChiller = (DIN18599DataModel.P7Cooling.P7ColdGeneratorComponentCompressionChiller)pGenComp;
 
                 // water cooled chillers
-                if (compChiller.Generator.enumCompressionChiller == P7Enums.CompressionChillerType.WaterCooled)
+                if (compChiller.Generator.enumCompressionChiller == (short)P7Enums.ChillerCompression.WaterCooled)
                 {
                     switch ((P7Enums.ChillerCompressorControlWaterCooled)pUnit.OperatingData.Configuration.enumControlReciprocatingCompressor)
                     {
@@ -2440,7 +2440,7 @@ namespace TorlaFen.Utilities
                     }
                 }
                 // air cooled chillers
-                else if (compChiller.Generator.enumCompressionChiller == P7Enums.CompressionChillerType.AirCooled)
+                else if (compChiller.Generator.enumCompressionChiller == (short)P7Enums.ChillerCompression.AirCooled)
                 {
                     switch ((P7Enums.ChillerCompressorControlAirCooled)pUnit.OperatingData.Configuration.enumControlReciprocatingCompressor)
                     {

@@ -35,8 +35,8 @@ namespace TorlaFen.Utilities
             // part of the data object is written.
             switch (pBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo)
             {
-                case P0GeneralEnums.CalculationStandard18599.GEG20:
-                case P0GeneralEnums.CalculationStandard18599.GEG23:
+                case "GEG20":
+                case "GEG23":
                     pEnEVResults = pBuilding.ResultsGEG20;
                     break;
 
@@ -62,8 +62,8 @@ namespace TorlaFen.Utilities
             ResultsGEG20Building pEnEVResults = null;
             switch (pModBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo)
             {
-                case P0GeneralEnums.CalculationStandard18599.GEG20:
-                case P0GeneralEnums.CalculationStandard18599.GEG23:
+                case "GEG20":
+                case "GEG23":
                     pEnEVResults = pModBuilding.ResultsGEG20;
                     break;
 
@@ -850,12 +850,12 @@ namespace TorlaFen.Utilities
                 // one. Every element that is neither a flat one matching the first branch nor
                 // internal_vert goes to the wall branch, so the window and DFF branches below are
                 // never reached and those areas stay at 0.
-                if (pCe.Fx.enumConstructionElementType == P2Enums.CEType.flat && (pCe.GetResultsForCe(eql.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneOutside))
+                if (pCe.Fx.enumConstructionElementType == (short)P2Enums.ConstructionElementType.Roof_SystemBoundary && (pCe.GetResultsForCe(eql.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneOutside))
                 {
                     core.A_dach += pCe.fA;
                     core.U_dach += pCe.ResultsParameter.fU * pCe.fA;
                 }
-                else if (pCe.Fx.enumConstructionElementType != P2Enums.CEType.internal_vert)
+                else if (pCe.Fx.enumConstructionElementType != (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedSpace)
                 {
                     core.A_wand += pCe.fA;
                     core.U_wand += pCe.ResultsParameter.fU * pCe.fA;
@@ -865,7 +865,7 @@ namespace TorlaFen.Utilities
                     core.A_boden += pCe.fA;
                     core.U_boden += pCe.ResultsParameter.fU * pCe.fA;
                 }
-                else if (pCe.Fx.enumConstructionElementType != P2Enums.CEType.internal_vert)
+                else if (pCe.Fx.enumConstructionElementType != (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedSpace)
                 {
                     foreach (P0FenestrationSystem pFs in pCe.FenestrationSystems)
                     {
@@ -873,7 +873,7 @@ namespace TorlaFen.Utilities
                         core.U_fenster += pFs.ResultsParameter.fU * pCe.fA;
                     }
                 }
-                else if (pCe.Fx.enumConstructionElementType != P2Enums.CEType.internal_vert)
+                else if (pCe.Fx.enumConstructionElementType != (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedSpace)
                 {
                     core.A_DFF += pCe.fA;
                     core.U_DFF += pCe.ResultsParameter.fU * pCe.fA;
@@ -951,7 +951,7 @@ namespace TorlaFen.Utilities
             // The new-build transmission reference is only set for EnEV16 new buildings; otherwise
             // it keeps its default. The entry methods accept only GEG20 and GEG23, so this branch
             // is not reached through them.
-            if (eqp.ResultsParameterBuilding.enumCalculationDoneAccordingTo == P0GeneralEnums.CalculationStandard18599.EnEV16 && !(eqp.InputEnEV.bIsExistingBuilding))  //wir wollen nur bei Neubauten die Werte von der anderen weg.
+            if (eqp.ResultsParameterBuilding.enumCalculationDoneAccordingTo == "EnEV16" && !(eqp.InputEnEV.bIsExistingBuilding))  //wir wollen nur bei Neubauten die Werte von der anderen weg.
             {
                 enevref.HT_spez_neubau = Math.Min(eqr.Residential.fH_T_max, eqr.Residential.fH_T_Ref_KfW);
             }
@@ -1088,22 +1088,22 @@ namespace TorlaFen.Utilities
             {
                 switch (pZone.enumModeThermalBridge)
                 {
-                    case P2Enums.ThermalBridgeMode.preDetermined0_00Calculated:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         return 0.0f;
-                    case P2Enums.ThermalBridgeMode.preDetermined0_10Calculated:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_010:
                         return 0.1f;
-                    case P2Enums.ThermalBridgeMode.preDetermined0_15:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_015:
                         return 0.15f;
-                    case P2Enums.ThermalBridgeMode.preDetermined0_05:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_005:
                         return 0.05f;
-                    case P2Enums.ThermalBridgeMode.preDetermined0_03:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_003:
                         return 0.03f;
-                    case P2Enums.ThermalBridgeMode.calculated:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
                         // Rounds the calculated surcharge to three decimals by formatting it and
                         // parsing it back. Both steps use the current culture, so the "n3" group
                         // separator is part of what gets parsed.
                         return float.Parse(pZone.fdelta_U_wb_calculated.ToString("n3"));
-                    case P2Enums.ThermalBridgeMode.ventilationConform:
+                    case (short)P2Enums.ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                     default:
                         return 0.0f;
                 }

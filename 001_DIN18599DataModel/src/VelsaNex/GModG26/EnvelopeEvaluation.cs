@@ -171,7 +171,7 @@ namespace VelsaNex.GModG26
                 float fFactorExisting = 1.4f;
                 switch (building.InputEnEV.enumResidentialBuildingType)
                 {
-                    case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EResidentialBuildingType.MultiFamilyHouse:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.DetachedHouse:
                         // A multi-family house above 350 m² of fA_N gets 0.5 × 1.4 = 0.7; up to
                         // 350 m² it gets 0.4 × 1.4 = 0.56.
                         if (building.ResultsGEG20.Residential.fA_N > 350f)
@@ -181,14 +181,14 @@ namespace VelsaNex.GModG26
                         }
                         building.ResultsGEG20.Residential.fH_T_max = 0.4f * fFactorExisting;
                         break;
-                    case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EResidentialBuildingType.TerracedHouse:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.SemiDetachedHouse:
                         building.ResultsGEG20.Residential.fH_T_max = 0.45f * fFactorExisting;
                         break;
-                    case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EResidentialBuildingType.SemiDetachedHouse:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.OtherResidentialBuildings:
                         building.ResultsGEG20.Residential.fH_T_max = 0.65f * fFactorExisting;
                         break;
                     // A building type not listed in this switch leaves fH_T_max unchanged.
-                    case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EResidentialBuildingType.DetachedHouse:
+                    case (short)DIN18599Enumerations.EnEVEnums.ResidentialBuildingType.Extension:
                         building.ResultsGEG20.Residential.fH_T_max = 0.65f * fFactorExisting;
                         break;
                                         
@@ -413,14 +413,14 @@ namespace VelsaNex.GModG26
                     // Undefined and excluded element types still pass through the grouping below,
                     // but they add zero area and zero U·A. With fU_A at zero, they are also kept
                     // out of the element lists.
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Undefined)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined)
                     {
                         fArea = 0f;
                         fFxUA = 0f;
                         fUMaxA = 0f;
                         p0LineOfResultsHTorUQuer.fU_A = 0f;
                     }
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.AnsExcludedCE)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fArea = 0f;
                         fFxUA = 0f;
@@ -432,11 +432,11 @@ namespace VelsaNex.GModG26
                     // element falls in the opaque group.
                     if (bForBEG)
                     {
-                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.ExternalDoorOrGate && p0ConstructionElement.bConsiderExternalDoorsOrGateAsRoofLightForBEG)
+                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.ExternalDoor && p0ConstructionElement.bConsiderExternalDoorsOrGateAsRoofLightForBEG)
                         {
                             bCountAsRooflight = true;
                         }
-                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.SkyLight && p0ConstructionElement.bConsiderExternalDoorsOrGateAsRoofLightForBEG)
+                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU && p0ConstructionElement.bConsiderExternalDoorsOrGateAsRoofLightForBEG)
                         {
                             bCountAsRooflight = true;
                         }
@@ -515,8 +515,8 @@ namespace VelsaNex.GModG26
                         // listed even when their U·A is zero.
                         switch (fenestration.enumEnEV09FenestrationSystemType)
                         {
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.BuildingEnvelopeIsUninsulated:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.FixedCurtainWallGlazing:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall:
                                 zoneMeanUValues.CurtainWalls.fSumA += fArea;
                                 zoneMeanUValues.CurtainWalls.fSumUmultA += fFxUA;
                                 buildingMeanUValues.CurtainWalls.fSumA += fArea;
@@ -529,9 +529,9 @@ namespace VelsaNex.GModG26
                                 zoneMeanUValues.CurtainWalls.ElementsConsideredInThisGroup.Add(p0LineOfResultsHTorUQuer);
                                 buildingMeanUValues.CurtainWalls.ElementsConsideredInThisGroup.Add(p0LineOfResultsHTorUQuer);
                                 break;
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.RooflightReference:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.RooflightSingleGlazing:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.RooflightDoubleGlazingOrMore:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.GlassRoof:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightBand:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightDome:
                                 zoneMeanUValues.Rooflights.fSumA += fArea;
                                 zoneMeanUValues.Rooflights.fSumUmultA += fFxUA;
                                 buildingMeanUValues.Rooflights.fSumA += fArea;
@@ -544,10 +544,10 @@ namespace VelsaNex.GModG26
                                 zoneMeanUValues.Rooflights.ElementsConsideredInThisGroup.Add(p0LineOfResultsHTorUQuer);
                                 buildingMeanUValues.Rooflights.ElementsConsideredInThisGroup.Add(p0LineOfResultsHTorUQuer);
                                 break;
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.WindoSingleGlazed:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.WindowBerDoubleGlaze:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.BuildingEnveloperNotInsulEn13187:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.BuildingEnveloperNotInsulEn13947:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
                                 zoneMeanUValues.TransparentFenestrationSystems.fSumA += fArea;
                                 zoneMeanUValues.TransparentFenestrationSystems.fSumUmultA += fFxUA;
                                 buildingMeanUValues.TransparentFenestrationSystems.fSumA += fArea;
@@ -562,8 +562,8 @@ namespace VelsaNex.GModG26
                                 break;
                             // Undefined and excluded fenestration types are left out of every sum.
                             // Any type not named in this switch is left out too.
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.Undefined:
-                            case DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.AnsExcludedFS:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined:
+                            case (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV:
                                 break;
                         }
                     }
@@ -867,7 +867,7 @@ namespace VelsaNex.GModG26
                 fFx = p2ResultsParameterConstructionElement.fFx;
                 if (p2ResultsTransmissionAndSolar.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Undefined && p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.AnsExcludedCE)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         // With the DIN 13370 option, the precomputed net H_T of the element is
                         // used instead of Fx·U·A.
@@ -887,7 +887,7 @@ namespace VelsaNex.GModG26
                     {
                         p2ResultsParameterFenestrationSystem = p0FenestrationSystem.ResultsParameter;
                         p2ResultsTransmissionAndSolarFs = p0FenestrationSystem.GetResultsForFs(zone.strObjectID);
-                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.Undefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.AnsExcludedFS)
+                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             // Windows use the Fx of the element that holds them.
                             fH_T += fFx * p2ResultsParameterFenestrationSystem.fU * p0FenestrationSystem.fA;
@@ -930,7 +930,7 @@ namespace VelsaNex.GModG26
                 fFx = p2ResultsParameterConstructionElement.fFx;
                 if (p2ResultsTransmissionAndSolar.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Undefined && p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.AnsExcludedCE)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fH_T += p2ResultsTransmissionAndSolar.Heating.fH_T_D;
                         fH_T += fFx * p2ResultsTransmissionAndSolar.Heating.fH_T_iu;
@@ -951,7 +951,7 @@ namespace VelsaNex.GModG26
                     {
                         p2ResultsParameterFenestrationSystem = p0FenestrationSystem.ResultsParameter;
                         p2ResultsTransmissionAndSolarFs = p0FenestrationSystem.GetResultsForFs(zone.strObjectID);
-                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.Undefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.AnsExcludedFS)
+                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fH_T += p2ResultsTransmissionAndSolarFs.Heating.fH_T_D;
                             fH_T += fFx * p2ResultsTransmissionAndSolarFs.Heating.fH_T_iu;
@@ -995,13 +995,13 @@ namespace VelsaNex.GModG26
                 p2ResultsTransmissionAndSolar = p0ConstructionElement.GetResultsForCe(zone.strObjectID);
                 if (p2ResultsTransmissionAndSolar.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Undefined && p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.AnsExcludedCE)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fU = p2ResultsParameterConstructionElement.fU;
                         fU_Ref = p2ResultsParameterConstructionElement.fU_Ref;
                         // Roofs use their actual U on the reference side as well, so they add the
                         // same amount to both sums.
-                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Roof)
+                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                         {
                             fU_Ref = p2ResultsParameterConstructionElement.fU;
                         }
@@ -1023,11 +1023,11 @@ namespace VelsaNex.GModG26
                     {
                         p2ResultsParameterFenestrationSystem = p0FenestrationSystem.ResultsParameter;
                         p2ResultsTransmissionAndSolarFs = p0FenestrationSystem.GetResultsForFs(zone.strObjectID);
-                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.Undefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.AnsExcludedFS)
+                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             fU = p2ResultsParameterFenestrationSystem.fU;
                             // Skylights also use their actual U on the reference side.
-                            if (p0FenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.SkyLight)
+                            if (p0FenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                             {
                                 fU_Ref = p2ResultsParameterFenestrationSystem.fU;
                             }
@@ -1075,16 +1075,16 @@ namespace VelsaNex.GModG26
                 p2ResultsTransmissionAndSolar = p0ConstructionElement.GetResultsForCe(zone.strObjectID);
                 if (p2ResultsTransmissionAndSolar.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Undefined && p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.AnsExcludedCE)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fU_Ref = p2ResultsParameterConstructionElement.fU_Ref;
-                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Roof)
+                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                         {
                             fU_Ref = p2ResultsParameterConstructionElement.fU;
                         }
                         // A basement uses the reference U only for BEG. Otherwise it uses its
                         // actual U, which overrides the roof rule above for this type.
-                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Basement)
+                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms)
                         {
                             if (bForBEG)
                             {
@@ -1109,10 +1109,10 @@ namespace VelsaNex.GModG26
                     {
                         p2ResultsParameterFenestrationSystem = p0FenestrationSystem.ResultsParameter;
                         p2ResultsTransmissionAndSolarFs = p0FenestrationSystem.GetResultsForFs(zone.strObjectID);
-                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.Undefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.AnsExcludedFS)
+                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             // Skylights keep their actual U on the reference side.
-                            if (p0FenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.SkyLight)
+                            if (p0FenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                             {
                                 fU_Ref = p2ResultsParameterFenestrationSystem.fU;
                             }
@@ -1155,10 +1155,10 @@ namespace VelsaNex.GModG26
                 p2ResultsTransmissionAndSolar = p0ConstructionElement.GetResultsForCe(zone.strObjectID);
                 if (p2ResultsTransmissionAndSolar.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Undefined && p0ConstructionElement.enumEnEV09ConstructionElementType != DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.AnsExcludedCE)
+                    if (p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && p0ConstructionElement.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fU_Ref = p2ResultsParameterConstructionElement.fU_Ref;
-                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == DIN18599Enumerations.EnEV.EEnEV0913ConstructionElementType.Roof)
+                        if (p0ConstructionElement.enumEnEV09ConstructionElementType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite)
                         {
                             fU_Ref = p2ResultsParameterConstructionElement.fU;
                         }
@@ -1171,9 +1171,9 @@ namespace VelsaNex.GModG26
                     {
                         p2ResultsParameterFenestrationSystem = p0FenestrationSystem.ResultsParameter;
                         p2ResultsTransmissionAndSolarFs = p0FenestrationSystem.GetResultsForFs(zone.strObjectID);
-                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.Undefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.AnsExcludedFS)
+                        if (p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined && p0FenestrationSystem.enumEnEV09FenestrationSystemType != (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
-                            if (p0FenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.EnEV.EEnEV0913FenestrationSystemType.SkyLight)
+                            if (p0FenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                             {
                                 fU_Ref = p2ResultsParameterFenestrationSystem.fU;
                             }

@@ -751,7 +751,7 @@ namespace VelsaNex.GModG26
                 bool bUseStandardPipes = false;
                 foreach (P8DHWCircuit sourceCircuit in m_SourceBuilding.CircuitDHW.Values)
                 {
-                    foreach (P8DHWDistribution sourceDistribution in sourceCircuit.Distributions.Values)
+                    foreach (P8DHWDistribution sourceDistribution in sourceCircuit.Distributions)
                     {
                         if (sourceDistribution.enumDistributionType == 1)
                         {

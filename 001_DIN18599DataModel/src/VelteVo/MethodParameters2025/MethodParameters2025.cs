@@ -23,12 +23,12 @@ namespace VelteVo.MethodParameters2025
         {
             // Swaps in the 2025 parameter sets for P2 and P10 in place of those set up by the base
             // constructor.
-            P2HeatingCooling.P2MethodParameters2025 p2m = new P2HeatingCooling.P2MethodParameters2025(m_Method_Par);
+            P2HeatingCooling.P2MethodParameters2025 p2m = new P2HeatingCooling.P2MethodParameters2025(theCalculatorsAndAdditionalInterfaces);
 
-            m_Method_Par.theP2MethodParameters = p2m;
+            theCalculatorsAndAdditionalInterfaces.theP2MethodParameters = p2m;
             // Later lookups through theP10MethodParameters, such as the standard hot-water demand
             // values, use this 2025 set.
-            m_Method_Par.theP10MethodParameters = new P10BoundaryConditions.P10MethodParameters2025(m_Method_Par);
+            theCalculatorsAndAdditionalInterfaces.theP10MethodParameters = new P10BoundaryConditions.P10MethodParameters2025(theCalculatorsAndAdditionalInterfaces);
         }
 
         /// <summary>
@@ -269,21 +269,21 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
 
             // These warnings do not stop the lookup. Missing values of 0 fall into the lowest
             // band.
-            if (bVerticalUpDown && pBuilding.ResultsParameterBuilding.f_B < 0.0001f && m_Method_Par.theEvents != null)
-                m_Method_Par.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
+            if (bVerticalUpDown && pBuilding.ResultsParameterBuilding.f_B < 0.0001f && fha.theEvents != null)
+                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: B charakteristisches Bodenplattenmaß, mit B = Ag / (0, 5⋅P)");
 
 
-            if (bHorizontal && fqf < 0.0001f && m_Method_Par.theEvents != null)
-                m_Method_Par.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
+            if (bHorizontal && fqf < 0.0001f && fha.theEvents != null)
+                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: Rf Wärmedurchlasswiderstand erdberührter Bodenflächen (ohne Randdämmung) des Gebäudes bzw. des bilanzierten Gebäudeteils");
 
-            if (bDirtLayer && fByn < 0.0001f && m_Method_Par.theEvents != null)
-                m_Method_Par.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
+            if (bDirtLayer && fByn < 0.0001f && fha.theEvents != null)
+                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: RWD,RD Wärmedurchlasswiderstand der zusätzlichen Randdämmung(zusätzlich zu Rf)");
 
-            if (bTwoFixedLayers && fByn < 0.0001f && m_Method_Par.theEvents != null)
-                m_Method_Par.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
+            if (bTwoFixedLayers && fByn < 0.0001f && fha.theEvents != null)
+                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: Rub Wärmedurchlasswiderstand der Trenndecke und Trennwände zum unbeheizten Kellerraum (flächengewichtetes Mittel der Wärmedurchlasswiderstände von Trenndecken und Trennwänden).");
 
 

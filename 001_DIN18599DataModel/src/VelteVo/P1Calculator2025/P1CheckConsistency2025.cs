@@ -401,7 +401,7 @@ namespace VelteVo.P1Calculator2025
                                 fValue = AD.fValueBasedOnUse * dhw.fMultiplier;
                             else if (theAdditionalInterfaces.theEvents != null)
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                (Int16)SOLRETEC18599error_navigator_codes.E_input,
+                                                                (Int16)23,
                                                                 "P1_Calculator_Error_0004", dhw.strObjectID, true);
                         }
 
@@ -431,7 +431,7 @@ namespace VelteVo.P1Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                             theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                            (Int16)SOLRETEC18599error_navigator_codes.E_input,
+                                                            (Int16)23,
                                                             "P1_Calculator_Error_0005", DHWZN.strDHWDemandID, true);
                         continue;  //--- avoid that the program crashed
                     }
@@ -499,7 +499,7 @@ namespace VelteVo.P1Calculator2025
                                 fValue = AD.fValueBasedOnUse * dhw.fMultiplier;
                             else if (theAdditionalInterfaces.theEvents != null)
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                (Int16)SOLRETEC18599error_navigator_codes.E_input,
+                                                                (Int16)23,
                                                                 "P1_Calculator_Error_0004", dhw.strObjectID, true);
                         }
 

@@ -586,7 +586,7 @@ namespace VelteVo.P2Calculator2025
             {
                 // Each fenestration system is checked with the same reduction factor and
                 // reference-building flag as its element.
-                CheckFenestrationSystemAndGetFs(pBuilding, pZone, pCE, tpFS, pBuilding.IsReferenceBuilding, pF_v_UP);
+                CheckFenestrationSystem(pBuilding, pZone, pCE, tpFS, pBuilding.IsReferenceBuilding, pF_v_UP);
             }
             #endregion
         }

@@ -18,11 +18,11 @@ namespace VelteVo.P7Calculator2025
         {
             // These assignments run after the base constructor, so they replace whatever helpers
             // the base set up.
-            m_CalculatorOperatingData = new P7Calc2018Or2025OperatingData(pAdditionalInterfaces);
+            m_CalculatorOperatingData = new DIN18599P7Calculator.P7CalculatorOperatingData(pAdditionalInterfaces);
             m_CalculatorCircuits = new P7Calc2025Circuit(pAdditionalInterfaces);
-            m_CalculatorGeneration = new P7Calc2018Or2025Generation(pAdditionalInterfaces);
+            m_CalculatorGeneration = new P7Calc2025Generation(pAdditionalInterfaces);
             m_CalculatorACSystem = new DIN18599P7Calculator.P7CalculatorACSystem(pAdditionalInterfaces);
-            m_CheckConsistency = new P7Calc2018Or2025CheckConsistency(pAdditionalInterfaces);
+            m_CheckConsistency = new P7CheckConsistency2018(pAdditionalInterfaces);
         }
     }
 

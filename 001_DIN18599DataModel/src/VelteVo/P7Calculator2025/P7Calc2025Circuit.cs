@@ -15,7 +15,7 @@ namespace VelteVo.P7Calculator2025
     /// Circuit calculator for the 2025 rules: monthly distribution losses per circuit type and pump
     /// auxiliary energy.
     /// </summary>
-    class P7Calc2025Circuit : P7Calc2018Or2025Circuit
+    class P7Calc2025Circuit : P7CalculatorCircuits2018
     {
         public P7Calc2025Circuit(AdditionalInterfaces pAdditionalInterfaces)
             : base(pAdditionalInterfaces)

@@ -13,7 +13,7 @@ namespace VelteVo.P7Calculator2025
     /// <summary>
     /// Generation calculator for the 2025 rules; it replaces only the compression chiller method.
     /// </summary>
-    class P7Calc2025Generation : P7Calc2018Or2025Generation
+    class P7Calc2025Generation : P7CalculatorGeneration2018
     {
         internal P7Calc2025Generation(AdditionalInterfaces pAdditionalInterfaces)
             : base(pAdditionalInterfaces)

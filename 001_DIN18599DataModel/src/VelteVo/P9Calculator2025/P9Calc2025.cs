@@ -10,6 +10,7 @@ using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions;
 using DIN18599DataModel.DIN18599Utilities;
 using BeldeRen;
+using static DIN18599DataModel.DIN18599Globals;
 
 namespace VelteVo.P9Calculator2025
 {
@@ -144,7 +145,7 @@ namespace VelteVo.P9Calculator2025
                 opH.AddUpMonth();
                 opH.Configuration.bCHP = true;
 
-                for (short i = 0; i < P0BaseClass.iMonths; i++)
+                for (short i = 0; i < Constants.cnTwelve; i++)
                 {
                     Q_need_h[i] = opH.Monthly[i].fQ_x_outg;
                 }
@@ -157,7 +158,7 @@ namespace VelteVo.P9Calculator2025
                     opW = pGenerator.LinkedDHWUnit.OperatingData;
                     opW.AddUpMonth();
                     opW.bCHP = true;
-                    for (short i = 0; i < P0BaseClass.iMonths; i++)
+                    for (short i = 0; i < Constants.cnTwelve; i++)
                     {
                         Q_need_w[i] = opW.Monthly[i].fQ_w_outg;
                     }
@@ -172,7 +173,7 @@ namespace VelteVo.P9Calculator2025
                 opW = (P8OperatingData)pOP;
                 opW.AddUpMonth();
                 opW.bCHP = true;
-                for (short i = 0; i < P0BaseClass.iMonths; i++)
+                for (short i = 0; i < Constants.cnTwelve; i++)
                 {
                     Q_need_w[i] = opW.Monthly[i].fQ_w_outg;
                 }
@@ -187,7 +188,7 @@ namespace VelteVo.P9Calculator2025
             fQ_outg_g = Q_need_h.fValue + Q_need_w.fValue;
             if(fQ_outg_g > 0)
             { 
-                for (short i = 0; i < P0BaseClass.iMonths; i++)
+                for (short i = 0; i < Constants.cnTwelve; i++)
                 {
                     // Each month's share of the annual heat, used later to spread the CHP
                     // electricity. The shares stay all zero when there is no demand, so no month
@@ -212,7 +213,7 @@ namespace VelteVo.P9Calculator2025
             // demand.
             fQ_outg_g /= pGenerator.feta_HN;
                        
-            if (pGenerator.enumCHPType == P9CogenerationTyp.FuelCell)
+            if (pGenerator.enumCHPType == (short)HgCHPType.FuelCell)
             {
                 CalculateFuelCell(pGenerator, pBuilding, Q_need_w, fQ_outg_g, fd_h_rB, bEnergyFromCHP);
             }
@@ -220,7 +221,7 @@ namespace VelteVo.P9Calculator2025
             {
                 float fvk;
 
-                if (pGenerator.enumCHPType == P9CogenerationTyp.ICE)
+                if (pGenerator.enumCHPType == (short)HgCHPType.OtherCHP)
                 {
                     pGenerator.fbeta = Standard_beta_CombinedHeatPowerGeneration(pGenerator.bbeta_Standard, pGenerator.fbeta);
                     pGenerator.fC = Standard_C_CombinedHeatPowerGeneration_2018(pGenerator.bC_Standard, pGenerator.fC, pGenerator.fP_el_CHP);
@@ -244,7 +245,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0035", "VPS");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0035", "VPS");
                         }
                     }
 
@@ -252,17 +253,17 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0035", "Pth,CHP");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0035", "Pth,CHP");
                         }
                     }
 
-                    if (pGenerator.enumCHPType == P9CogenerationTyp.SE)
+                    if (pGenerator.enumCHPType == (short)HgCHPType.MicroCHP)
                     {
                         if (fQ_outg_g > 50000 || fQ_outg_g < 4000)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Qoutg,a");
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "Qoutg,a");
                             }
                         }
 
@@ -272,7 +273,7 @@ namespace VelteVo.P9Calculator2025
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Qw,outg,a");
+                                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "Qw,outg,a");
                                 }
                             }
                         }
@@ -281,7 +282,7 @@ namespace VelteVo.P9Calculator2025
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "VPS");
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "VPS");
                             }
                         }
 
@@ -289,7 +290,7 @@ namespace VelteVo.P9Calculator2025
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Pth,CHP");
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "Pth,CHP");
                             }
                         }
 
@@ -319,7 +320,7 @@ namespace VelteVo.P9Calculator2025
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_WarningEvent_SingleError, "P58_Calculator_Warning_0007", "BHKW: der Nutzungsgrad ist zu hoch angegeben, d.h. es ergibt sich ein Belastungsgrad KWK-Anlage > 1.");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 30, "P58_Calculator_Warning_0007", "BHKW: der Nutzungsgrad ist zu hoch angegeben, d.h. es ergibt sich ein Belastungsgrad KWK-Anlage > 1.");
                     }
                 }
 
@@ -338,7 +339,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0021", "BHKW: die Feuerungsleistung ist zu niedrig angegeben, d.h. es ergibt sich ein Nutzungsgrad KWK-Anlage > 1.");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0021", "BHKW: die Feuerungsleistung ist zu niedrig angegeben, d.h. es ergibt sich ein Nutzungsgrad KWK-Anlage > 1.");
                         }
                     }
                 }
@@ -356,7 +357,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0004", "BHKW: die Feuerungsleistung ist zu niedrig angegeben bzw. passt nicht zum angegebenen Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta).");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0004", "BHKW: die Feuerungsleistung ist zu niedrig angegeben bzw. passt nicht zum angegebenen Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta).");
                         }
                     }
                 }
@@ -367,7 +368,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0005", "BHKW: der Nutzungsgrad (eta_CHP) ist nicht angegeben.");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0005", "BHKW: der Nutzungsgrad (eta_CHP) ist nicht angegeben.");
                         }
                     }
                 }
@@ -379,7 +380,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0006", "BHKW: die Feuerungsleistung (Q_h_f_CHP) ist nicht angegeben.");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0006", "BHKW: die Feuerungsleistung (Q_h_f_CHP) ist nicht angegeben.");
                         }
                     }
                 }
@@ -388,7 +389,7 @@ namespace VelteVo.P9Calculator2025
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_WarningEvent_SingleError, "P58_Calculator_Warning_0005", "BHKW: der Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta) ist größer 100%.");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 30, "P58_Calculator_Warning_0005", "BHKW: der Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta) ist größer 100%.");
                     }
                 }
 
@@ -469,7 +470,7 @@ namespace VelteVo.P9Calculator2025
 
             if (fQ_outg_g > 0)
             { 
-                for (short i = 0; i < P0BaseClass.iMonths; i++)
+                for (short i = 0; i < Constants.cnTwelve; i++)
                 {
                     pGenerator.fQ_f_Bonus[i] = 0;
 

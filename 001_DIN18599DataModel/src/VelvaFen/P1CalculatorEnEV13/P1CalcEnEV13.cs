@@ -18,7 +18,7 @@ namespace VelvaFen.P1CalculatorEnEV13
 
         protected internal override float GetPrimaryEnergyFactor(DIN18599Building pBuilding, P1EnergySource pESrc, P1Enums.TypeOfPrimaryEnergyFactor pTypeOfPrimaryEnergyFactor)
         {
-            if (pESrc.enumCategory == P1Enums.EnergySourceCategory.Electricity)
+            if (pESrc.enumCategory == (short)P1Enums.CategoryEnergySource.Electrical)
             {
                 // Under EnEV16 electricity always uses 1.8; otherwise the source's non-renewable
                 // factor is used as it is.

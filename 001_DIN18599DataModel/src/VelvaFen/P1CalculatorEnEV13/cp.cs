@@ -541,25 +541,25 @@ namespace VelvaFen.P1CalculatorEnEV13
 
         switch (pBuild.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
         {
-          case TypesOfNonResBuildingTypesForSimplifiedCalculation.OfficeAndAdministrationAndRestaurants:
-          case TypesOfNonResBuildingTypesForSimplifiedCalculation.OfficeAndAdministrationAndRestaurantsAndCanteens:
-          case TypesOfNonResBuildingTypesForSimplifiedCalculation.OfficeAndAdministrationAndWithoutShowers:
+          case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding:
+          case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithBusiness:
+          case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant:
             // 1.5 per seat; only the seat count is used here, not the zone area.
             fQ_w_d = 1.5f * pBuild.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant;
             break;
 
-          case TypesOfNonResBuildingTypesForSimplifiedCalculation.SchoolBuilding:
+          case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.School:
             if (pBuild.InputEnEV.bSchoolBuildingWithShowers)
               fQ_w_d = 0.25f * pZone.ResultsParameterZone.fA_NGF;
             else
               fQ_w_d = 0.085f * pZone.ResultsParameterZone.fA_NGF;
             break;
 
-          case TypesOfNonResBuildingTypesForSimplifiedCalculation.HotelsAndHostels:
+          case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Hotel:
             fQ_w_d = 0.25f * pZone.ResultsParameterZone.fA_NGF;
             break;
 
-          case TypesOfNonResBuildingTypesForSimplifiedCalculation.CanteenAndRestaurant:
+          case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.BuildingTypesForSimplifiedCalculation.Gym:
             fQ_w_d = 0.03f * pZone.ResultsParameterZone.fA_NGF;
             break;
         }

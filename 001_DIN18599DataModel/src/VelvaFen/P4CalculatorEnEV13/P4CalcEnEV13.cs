@@ -15,7 +15,7 @@ namespace VelvaFen.P4CalculatorEnEV13
         }
     }
 
-    internal class P4CheckConsistencyEnEV13 : ag
+    internal class P4CheckConsistencyEnEV13 : P4CheckConsistency2011
     {
         protected internal P4CheckConsistencyEnEV13(AdditionalInterfaces pAdditionalInterfaces)
           : base(pAdditionalInterfaces)

@@ -54,25 +54,25 @@ namespace DIN18599DataModel.DIN18599MethodParameters.EnEV09
             {
                 return true; // keine Wand vorhanden
             }
-            if (pCeFsType == (short)CeFsUsagetype.ua_IntBetweenZonesOfDifferntTypes)
+            if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
             {
                 return true; // Wand liegt zwischen Zonen unterschiedlichen Typs
             }
-            if (pCeFsType == (short)CeFsUsagetype.ua_FullHeightGlassFacade)
+            if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.ToBeConsideredButNoReferenceValueAvailable)
             {
                 return true; // raumhohe Glaswand
             }
-            if (pCeFsType == (short)CeFsUsagetype.ua_HorizontalShadingOrLightele)
+            if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU)
             {
                 return true; // horizontaler Sonnenschutz oder Lichtkuppel
             }
             // KfW Definition der Glasdächer mit/ohne Sonnenschutz
             // Da es in EnEV 2014 bei der Referenzberechnung keine Differenzierung gibt
-            if (pCeFsType == (short)CeFsUsagetype.ua_GlassRoofWithSun)
+            if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW)
             {
                 if (pCalculateEnEV09ForKfW == true)
                 {
-                    pCeFsType = (short)CeFsUsagetype.ua_SkylightOrControlledVentilationOutdoorOrAirShadingTogether;
+                    pCeFsType = (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.ExternalDoor;
                 }
                 else
                 {
@@ -144,21 +144,21 @@ namespace DIN18599DataModel.DIN18599MethodParameters.EnEV09
             {
                 return true; // kein Fenster vorhanden
             }
-            if (pCeFsType == (short)FsUsagetype.uf_IntBetweenZonesOfDifferntTypes)
+            if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
             {
                 return true;   // FSM liegt zwischen zohnen unterschiedlichen Typs
             }
-            if (pCeFsType == (short)FsUsagetype.uf_DoorWithExceptionalRequirements)
+            if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.ToBeConsideredButNoReferenceValueAvailable)
             {
                 return true; // Tür mit Sonderanforderung
             }
             if (pForNonResidential == false)
             {
-                if (pCeFsType == (short)FsUsagetype.uf_RoofWindowOnly)
+                if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight)
                 {
                     return true; // es wird kein Durchschnitsswert für Haus gebildet
                 }
-                if (pCeFsType == (short)FsUsagetype.uf_OTWindowOnly)
+                if (pCeFsType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightDome)
                 {
                     return true; // es wird kein Durchschnitsswert für Haus gebildet
                 }

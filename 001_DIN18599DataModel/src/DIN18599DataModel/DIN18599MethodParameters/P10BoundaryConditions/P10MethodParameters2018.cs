@@ -72,7 +72,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 
                 // Each lighting domain is looked up again by ID so it holds the new profile
                 // object. When no profile is found, the old reference stays.
-                foreach (P4Lighting.P4LightingDomain LightingDomain in P0Zone.LightingDomains.Values)
+                foreach (DIN18599DataModel.P4Lighting.P4LightingDomain LightingDomain in P0Zone.LightingDomains.Values)
                 {
                     NewUserProfile = pBuilding.GetUserProfile(LightingDomain.strIDUserProfile);
                     if (NewUserProfile != null) LightingDomain.SetUserProfile(NewUserProfile);

@@ -106,18 +106,18 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
 
                 return 0;
             }
-            if (pLeakTightness == (short)P2Enums.LeakTightness.low)
+            if (pLeakTightness == (short)P2Enums.AirTightness.Category_I)
             {
                 if (pHasRLT)
                     return m_Data.m_arfn_50[1];
                 else
                     return m_Data.m_arfn_50[0];
             }
-            else if (pLeakTightness == (short)P2Enums.LeakTightness.mid)
+            else if (pLeakTightness == (short)P2Enums.AirTightness.Category_II)
                 return m_Data.m_arfn_50[2];
-            else if (pLeakTightness == (short)P2Enums.LeakTightness.high)
+            else if (pLeakTightness == (short)P2Enums.AirTightness.Category_III)
                 return m_Data.m_arfn_50[3];
-            else if (pLeakTightness == (short)P2Enums.LeakTightness.passive)
+            else if (pLeakTightness == (short)P2Enums.AirTightness.Category_IV)
                 return m_Data.m_arfn_50[4];
             else
                 return -1;
@@ -138,18 +138,18 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
 
                 return 0;
             }
-            if (pLeakTightness == (short)P2Enums.LeakTightness.low)
+            if (pLeakTightness == (short)P2Enums.AirTightness.Category_I)
             {
                 if (pHasRLT)
                     return m_Data.m_arfq_50[1];
                 else
                     return m_Data.m_arfq_50[0];
             }
-            else if (pLeakTightness == (short)P2Enums.LeakTightness.mid)
+            else if (pLeakTightness == (short)P2Enums.AirTightness.Category_II)
                 return m_Data.m_arfq_50[2];
-            else if (pLeakTightness == (short)P2Enums.LeakTightness.high)
+            else if (pLeakTightness == (short)P2Enums.AirTightness.Category_III)
                 return m_Data.m_arfq_50[3];
-            else if (pLeakTightness == (short)P2Enums.LeakTightness.passive)
+            else if (pLeakTightness == (short)P2Enums.AirTightness.Category_IV)
                 return m_Data.m_arfq_50[4];
             else
                 return 0;
@@ -453,8 +453,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         public void Get_fa(P0FenestrationSystem pFS, short pIncline, short pOrientation, out float pValSummer, out float pValWinter)
         {
             // With no shading system both seasons count as uncontrolled and read table A4.
-            short control_summer = (short)P2Enums.ShadingControl.uncontrolled;
-            short control_winter = (short)P2Enums.ShadingControl.uncontrolled;
+            short control_summer = (short)P2Enums.ShadingDeviceControl.ManualOrTimerControlled;
+            short control_winter = (short)P2Enums.ShadingDeviceControl.ManualOrTimerControlled;
 
             // A separate summer system only counts when the flag is set and the summer object
             // exists. In that case ShadingSystem is also dereferenced for winter without a null
@@ -485,7 +485,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
             P2Structures.P2TablesAppendix pTableHZuordnung;
             // The controlled winter control chooses table A5 and anything else chooses A4. Summer
             // is chosen on its own below, so one call may mix both tables.
-            if (control_winter == (short)P2Enums.ShadingControl.controlled)
+            if (control_winter == (short)P2Enums.ShadingDeviceControl.Automatically)
             {
                 pTableHZuordnung = Get_P2TablesAppendix(m_Data.m_P2TableA5, pIncline);
             }
@@ -495,7 +495,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
             }
 
             P2Structures.P2TablesAppendix pTableHZuordnung2;
-            if (control_summer == (short)P2Enums.ShadingControl.controlled)
+            if (control_summer == (short)P2Enums.ShadingDeviceControl.Automatically)
             {
                 pTableHZuordnung2 = Get_P2TablesAppendix(m_Data.m_P2TableA5, pIncline);
             }
@@ -552,46 +552,41 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         /// <summary>
         /// Maps a compass orientation to a table column. Opposite directions such as NE/NW, E/W and
         /// SE/SW share one column. Winter comes from the first row and summer from the second. An
-        /// orientation not listed, including NorthWest_WD-style variants missing here, yields 1 for
-        /// both.
+        /// orientation not listed (P0Enums.Orientations Horizontal, NotDefined) yields 1 for both.
         /// </summary>
         private void Get_TableA4_5(P2Structures.P2TablesAppendix pTableHZuordnung, P2Structures.P2TablesAppendix pTableHZuordnung2, short pOrientation, out float pValWinter, out float pValSummer)
         {
             switch (pOrientation)
             {
-                case (short)P2Enums.Orientation.North_WD:
+                case (short)P0Enums.Orientations.North:
                     pValWinter = pTableHZuordnung.pValNorth_winter;
                     pValSummer = pTableHZuordnung2.pValNorth_summer;
                     break;
-                case (short)P2Enums.Orientation.North_AZ:
-                    pValWinter = pTableHZuordnung.pValNorth_winter;
-                    pValSummer = pTableHZuordnung2.pValNorth_summer;
-                    break;
-                case (short)P2Enums.Orientation.NorthWest_AZ:
+                case (short)P0Enums.Orientations.NorthWest:
                     pValWinter = pTableHZuordnung.pValNE_NW_winter;
                     pValSummer = pTableHZuordnung2.pValNE_NW_summer;
                     break;
-                case (short)P2Enums.Orientation.West_WD:
+                case (short)P0Enums.Orientations.West:
                     pValWinter = pTableHZuordnung.pValE_W_winter;
                     pValSummer = pTableHZuordnung2.pValE_W_summer;
                     break;
-                case (short)P2Enums.Orientation.SouthWest_AZ:
+                case (short)P0Enums.Orientations.SouthWest:
                     pValWinter = pTableHZuordnung.pValSE_SW_winter;
                     pValSummer = pTableHZuordnung2.pValSE_SW_summer;
                     break;
-                case (short)P2Enums.Orientation.South_WD:
+                case (short)P0Enums.Orientations.South:
                     pValWinter = pTableHZuordnung.pValSouth_winter;
                     pValSummer = pTableHZuordnung2.pValSouth_summer;
                     break;
-                case (short)P2Enums.Orientation.SouthEast_AZ:
+                case (short)P0Enums.Orientations.SouthEast:
                     pValWinter = pTableHZuordnung.pValSE_SW_winter;
                     pValSummer = pTableHZuordnung2.pValSE_SW_summer;
                     break;
-                case (short)P2Enums.Orientation.East_WD:
+                case (short)P0Enums.Orientations.East:
                     pValWinter = pTableHZuordnung.pValE_W_winter;
                     pValSummer = pTableHZuordnung2.pValE_W_summer;
                     break;
-                case (short)P2Enums.Orientation.NorthEast_WD:
+                case (short)P0Enums.Orientations.NorthEast:
                     pValWinter = pTableHZuordnung.pValNE_NW_winter;
                     pValSummer = pTableHZuordnung2.pValNE_NW_summer;
                     break;

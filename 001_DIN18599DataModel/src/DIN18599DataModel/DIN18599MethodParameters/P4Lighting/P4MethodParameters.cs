@@ -851,7 +851,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P4Lighting
             // needs at least two entries.
             switch (pPresenceControlType)
             {
-                case (short)P4StaticDefinitions.PresenceDetectorType.NoLightControl:
+                case (short)DIN18599Enumerations.P4Enums.PresenceControlType.Manual:
                     // pUserProfileID must not be null. Profiles starting with "u16_" never get the
                     // presence value here, even when pC_A is 0.9 or more.
                     if (pC_A >= 0.9f && !pUserProfileID.StartsWith("u16_"))
@@ -864,7 +864,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P4Lighting
                         //Keine Präsenzkontrolle vorhanden (ohne Zeitvallotment < 0.9)
                         return (m_Data.m_Part4_fC_Prae_kon[0]);
                     }
-                case (short)P4StaticDefinitions.PresenceDetectorType.ManualLightControl:
+                case (short)DIN18599Enumerations.P4Enums.PresenceControlType.Automatic:
                     //Mit Präsenzkontrolle
                     return (m_Data.m_Part4_fC_Prae_kon[1]);
                 default:                    
@@ -891,7 +891,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P4Lighting
         {
             // HID ballasts always return 1 without touching the table, so the table does not need
             // an entry at that index.
-            if (pEnumLampReadingBallastType == (short)P4StaticDefinitions.LampReadingBallastType.HIDBallast)
+            if (pEnumLampReadingBallastType == (short)DIN18599Enumerations.P4Enums.LampReadingBallastType.HIDBallast)
             {
                 return (1);
             }

@@ -1195,7 +1195,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             // Low-temperature and other boilers have only the non-condensing subtype row, so the
             // subtype the caller passed is replaced.
             if (pBoilerType == (short)HgBoilerType.LowTemperatureBoiler
-                    || pBoilerType == (short)HgBoilerType.OtherBoiler)
+                    || pBoilerType == (short)HgBoilerType.StandardBoiler)
             {
                 pBoilerTypeAdditional = (short)HgBoilerCondensingTypeTechnology.Boiler_NonCondensing;
             }

@@ -49,7 +49,7 @@ namespace DIN18599DataModel.P0GeneralModel.Results
 		/// </summary>
 		public TypeOfPrimaryEnergyFactor enTypeOfPrimaryEnergyFactor { get; set; }
 		public P10UserProfile MainUseUserProfile { get; set; }
-		public P0HeatTransferringArea HeatTransferringArea { get; set; } = new P0HeatTransferringArea();
+		public P0HeatTransferringArea A { get; set; } = new P0HeatTransferringArea();
 
 		/// <summary>
 		/// e_f and e_p are single expenditure numbers, while e_f_h, e_f_w and e_f_c hold one number

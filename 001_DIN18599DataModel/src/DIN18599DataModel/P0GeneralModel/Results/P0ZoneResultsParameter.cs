@@ -66,9 +66,9 @@ namespace DIN18599DataModel.P0GeneralModel.Results
 		public bool bPartialHeatingForSingleZoneBuildingsIsUsed { get; set; } = false;
 
 		public float fa_tb { get; set; } = 0.0F;
-		public P0HeatTransferringArea HeatTransferringArea { get; set; } = new P0HeatTransferringArea();
+		public P0HeatTransferringArea A { get; set; } = new P0HeatTransferringArea();
 
-		public ResultsEnEVWindowWallRatio WindowWallRatio { get; set; } = new ResultsEnEVWindowWallRatio();
+		public ResultsEnEVWindowWallRatio EnEVWindowWallRatio { get; set; } = new ResultsEnEVWindowWallRatio();
 
 		public P1CalculationStatus StatusOfCalculation { get; set; } = new P1CalculationStatus();
 
@@ -222,7 +222,7 @@ namespace DIN18599DataModel.P0GeneralModel.Results
 			this.fA_Wfl = -1.0F;
 			// Object-valued members get fresh instances instead of being cleared, so objects read
 			// from this zone earlier keep their old values.
-			this.HeatTransferringArea = new P0HeatTransferringArea();
+			this.A = new P0HeatTransferringArea();
 			this.fV = 0.0F;
 			this.bIsNonResidentialZone = true;
 			// btheta_i_h_setpointIsBelow19 is not updated to match this setpoint.
@@ -253,7 +253,7 @@ namespace DIN18599DataModel.P0GeneralModel.Results
 			this.ff_ADT = 1.0F;
 			this.bPartialHeatingForSingleZoneBuildingsIsUsed = false;
 			this.fa_tb = 0.0F;
-			this.WindowWallRatio = new ResultsEnEVWindowWallRatio();
+			this.EnEVWindowWallRatio = new ResultsEnEVWindowWallRatio();
 			this.StatusOfCalculation = new P1CalculationStatus();
 			this.fDeltaTheta_EMS = 0.0F;
 			this.ff_adapt = 1.0F;

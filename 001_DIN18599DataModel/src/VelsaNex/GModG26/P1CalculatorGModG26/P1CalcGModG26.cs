@@ -74,7 +74,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
 
             // Fuel with a biogenic share blends its factor with the linked source. Example: own
             // factor 1.1, bio factor 0.5, share 0.2 gives 1.1 * 0.8 + 0.5 * 0.2 = 0.98.
-            if (pESrc.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.Fuel)
+            if (pESrc.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.In)
             {
                 if ((pESrc.fa_bio > 0.01f)
                      && (pESrc.strIDofEnergySourceforBiogenicComponent != null)
@@ -178,7 +178,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
 
 
             // Same biogenic blending as for primary energy, applied to CO2 factors.
-            if (pESrc.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.Fuel)
+            if (pESrc.enTypeOfEnergySource == P1Enums.TypeOfEnergySource.In)
             {
                 if ((pESrc.fa_bio > 0.01f)
                      && (pESrc.strIDofEnergySourceforBiogenicComponent != null)
@@ -239,7 +239,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                         {
                             // Adiabatic surfaces and ground slabs add neither loss nor area, but
                             // their openings are still counted below.
-                            if ((ce.enumEnEV09ConstructionElementType != P2Enums.P2_EnEV09ConstructionElementType.AdiabaticSurface) && (ce.enumEnEV09ConstructionElementType != P2Enums.P2_EnEV09ConstructionElementType.GroundSlab)) // not for adiabatic surfaces
+                            if ((ce.enumEnEV09ConstructionElementType != (short)EnEVEnums.EnEV09ConstructionElementType.NotYetDefined) && (ce.enumEnEV09ConstructionElementType != (short)EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)) // not for adiabatic surfaces
                             {
                                 tmpHt18599 += pRTS.Heating.fH_T_D;
                                 tmpHtFX += pRTS.Heating.fH_T_D;
@@ -268,7 +268,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                 pRTSfs = fs.GetResultsForFs(pZone.strObjectID);
                                 // Openings other than "no opening" and doors add loss and area,
                                 // weighted with the Fx of their parent element.
-                                if ((fs.enumEnEV09FenestrationSystemType != P2Enums.P2_EnEV09FenestrationSystemType.NoOpening) && (fs.enumEnEV09FenestrationSystemType != P2Enums.P2_EnEV09FenestrationSystemType.Door))
+                                if ((fs.enumEnEV09FenestrationSystemType != (short)EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined) && (fs.enumEnEV09FenestrationSystemType != (short)EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV))
                                 {
                                     tmpHt18599 += pRTSfs.Heating.fH_T_D;
                                     tmpHtFX += pRTSfs.Heating.fH_T_D;

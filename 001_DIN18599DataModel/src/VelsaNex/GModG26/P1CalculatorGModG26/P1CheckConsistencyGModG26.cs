@@ -160,13 +160,13 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     // height of exactly 4 m takes the maintain branch.
                     if (_fRoomHeightToDetermineReferenceHeatingSystem > 4)
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
                     }
                     else
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
                     }
                 }
                 else
@@ -175,13 +175,13 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     // with any other ID keeps the modes copied from the zone input above.
                     if (oZone.BoundaryCondition.strUserProfileID == "w01_ResidentialBuilding_EFH")
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
                     }
                     if (oZone.BoundaryCondition.strUserProfileID == "w02_ResidentialBuilding_MFH")
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
                     }
                 }
 
@@ -202,7 +202,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                 {
                     // The reference building overwrites the zone's input air tightness class with
                     // Best, so the reference result does not depend on what the user entered.
-                    oZone.ZoneVentilation.enumAirTightness = AirTightness.Best;
+                    oZone.ZoneVentilation.enumAirTightness = (short)AirTightness.Category_I;
                 }
                 
                 // Profile values are read only after the operating mode and air tightness are
@@ -245,7 +245,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
             // With InputValue, the design n50 is taken as entered. Every other class is looked up
             // from method parameters, and that lookup also depends on whether the zone is
             // ventilated.
-            if (pZone.ZoneVentilation.enumAirTightness == AirTightness.InputValue)
+            if (pZone.ZoneVentilation.enumAirTightness == (short)AirTightness.Measured)
             {
                 pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
             }
@@ -289,7 +289,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     // bypass to at least the reference values. Only then are they checked for
                     // being missing.
                     if (pZone.BoundaryCondition.UserProfile.enumPossibleModeDemandControlledVentilation ==
-                                                                    PossibleModeDemandControlledVentilation.BypassToAtLeastReferenceValues)
+                                                                    (short)PossibleModeDemandControlledVentilation.Applicable_DesignValues)
                     {
                         _bSetFRLT = true;
                         _bSetVdotAGeb = true;
@@ -303,7 +303,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     _fFRLT = pZone.BoundaryCondition.UserProfile.fF_RLT;
                     _fFC = pZone.BoundaryCondition.UserProfile.fC_RLT;
                     if (pZone.BoundaryCondition.UserProfile.enumPossibleModeDemandControlledVentilation ==
-                                                                    PossibleModeDemandControlledVentilation.BypassToAtLeastReferenceValues)
+                                                                    (short)PossibleModeDemandControlledVentilation.Applicable_DesignValues)
                     {
                         _bSetFC = true;
                         _bSetFRLT = true;
@@ -810,7 +810,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
 					// reheating tied to return temperature, otherwise 1.20. The non-residential
 					// check inside is always true here.
 					if ((pZone.ResultsParameterZone.bIsNonResidentialZone) &&
-						(pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating > AutomationClass.EMS_Advanced) &&
+						(pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating > (short)AutomationClass.ClassB) &&
 						(pZone.bHasAdaptiveTemperatureSetback == true))
 					{
 						if (pZone.bHasReheatingInformationLinkToReturnTemperature)
@@ -827,10 +827,10 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
 			else
 			{
 				//--- Selbst EnEV nutzt hier die Abgesenkt-Werte für Bürogebäude
-				pZone.ResultsParameterZone.fDeltaTheta_EMS = pZone.BoundaryCondition.UserProfile.DeltaTheta_EMS[(int)AutomationClass.EMS_Basis];
+				pZone.ResultsParameterZone.fDeltaTheta_EMS = pZone.BoundaryCondition.UserProfile.DeltaTheta_EMS[(int)AutomationClass.ClassC];
 				// Residential zones always use the EMS_Basis entries, whatever automation class
 				// they have.
-				pZone.ResultsParameterZone.ff_adapt = pZone.BoundaryCondition.UserProfile.f_adapt[(int)AutomationClass.EMS_Basis];
+				pZone.ResultsParameterZone.ff_adapt = pZone.BoundaryCondition.UserProfile.f_adapt[(int)AutomationClass.ClassC];
 			}
 		}
 

@@ -22,7 +22,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
     /// <summary>
     /// This class calculates the share of renewable energies to fulfill the GEG65% rule.
     /// </summary>
-    internal class ds
+    internal class UseOfRenewableEnergiesGModG26
     {
         
         protected AdditionalInterfaces tools;
@@ -55,7 +55,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
 
         private Supplement2ResultsForGEG24 localResultsGEG24;
 
-        protected internal ds(KernelGModG26 kernel)
+        protected internal UseOfRenewableEnergiesGModG26(KernelGModG26 kernel)
         {
             kernelGModG26 = kernel;
             tools = kernelGModG26.GetAdditionalInterfaces();

@@ -8,14 +8,14 @@ using BeldeRen;
 using VelteVo.MethodParameters2025;
 
 
-namespace VelsaNex.IxbeLor26.MethodParameters
+namespace VelsaNex.GModG26.MethodParameters
 {
     /// <summary>
     /// Method parameters for this edition, taken over unchanged from the 2025 set.
     /// </summary>
-    public class MethodParametersIxbeLor26 : MethodParameters2025
+    public class MethodParametersGModG26 : MethodParameters2025
     {
-        public MethodParametersIxbeLor26(AdditionalInterfaces theAdditionalInterfaces) : base(theAdditionalInterfaces)
+        public MethodParametersGModG26(AdditionalInterfaces theAdditionalInterfaces) : base(theAdditionalInterfaces)
         {
         }
     }

@@ -4,11 +4,11 @@ using BeldeRen;
 using SyraTia.P58Calculator2018;
 using SyraTia.P58Calculator2025;
 
-namespace VelsaNex.IxbeLor26.P58CalculatorIxbeLor26
+namespace VelsaNex.GModG26.P58CalculatorGModG26
 {
-    public class P58CalcIxbeLor26 : P58Calc2025
+    public class P58CalcGModG26 : P58Calc2025
     {
-        public P58CalcIxbeLor26(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        public P58CalcGModG26(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {
         }
 

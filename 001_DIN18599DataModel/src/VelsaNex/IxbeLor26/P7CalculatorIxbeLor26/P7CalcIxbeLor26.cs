@@ -12,23 +12,23 @@ using VelteVo.MethodParameters2025;
 
 
 
-namespace VelsaNex.IxbeLor26.P7CalculatorIxbeLor26
+namespace VelsaNex.GModG26.P7CalculatorGModG26
 {
     /// <summary>
     /// Calculator for the newer edition that keeps the 2025 behaviour except for the
     /// sub-calculators replaced in the constructor.
     /// </summary>
-    public class P7CalcIxbeLor26 : P7Calc2025
+    public class P7CalcGModG26 : P7Calc2025
     {
-        public P7CalcIxbeLor26(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        public P7CalcGModG26(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {
             // These assignments run after the base constructor, so they overwrite whatever
             // sub-calculators it created; every one receives the same additional interfaces.
-            m_CalculatorOperatingData = new @as(pAdditionalInterfaces);
-            m_CalculatorCircuits = new bo(pAdditionalInterfaces);
-            m_CalculatorGeneration = new ar(pAdditionalInterfaces);
+            m_CalculatorOperatingData = new P7CalculatorOperatingData(pAdditionalInterfaces);
+            m_CalculatorCircuits = new P7Calc2025Circuit(pAdditionalInterfaces);
+            m_CalculatorGeneration = new P7Calc2025Generation(pAdditionalInterfaces);
             m_CalculatorACSystem = new P7CalculatorACSystem(pAdditionalInterfaces);
-            m_CheckConsistency = new at(pAdditionalInterfaces);
+            m_CheckConsistency = new P7CheckConsistency2018(pAdditionalInterfaces);
         }
 
     }

@@ -1,0 +1,32 @@
+using BeldeRen;
+using DIN18599DataModel.P0GeneralModel;
+
+namespace BrivaLio
+{
+    /// <summary>
+    /// Reference technology of the EnEV 2009 reference building: the heat generation of the GEG
+    /// reference (TalveLio.cy), which the EnEV 2009 reference technology of Anlage 1 and 2 shares.
+    /// In the KfW mode the decentral electric DHW heaters of the building are replaced by the
+    /// reference technology as well.
+    /// </summary>
+    [System.Runtime.InteropServices.ComVisible(false)]
+    internal class cc : TalveLio.cy
+    {
+        internal cc(AdditionalInterfaces pAdditionalInterfaces) : base(new CalculatorsInterfaces(), pAdditionalInterfaces)
+        {
+        }
+
+        /// <summary>
+        /// Set before every calculation, so the rules always match the latest call.
+        /// </summary>
+        internal void a(bool pWithOverrulingForKfW)
+        {
+            bKeepDecentralElectricDHW = !pWithOverrulingForKfW;
+        }
+
+        internal void b(DIN18599Building pReferenceBuilding, DIN18599Building pOriginalBuilding)
+        {
+            BeforeMainCalculaitionForReferenceBuilding(pReferenceBuilding, pOriginalBuilding);
+        }
+    }
+}

@@ -1,0 +1,154 @@
+using System;
+using DIN18599DataModel.DIN18599Utilities;
+using DIN18599DataModel.P58HeatingDHWSystems;
+using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+
+namespace DIN18599DataModel.DIN18599MethodParameters
+{
+    internal static partial class StandardDataBase
+    {
+        /// <summary>
+        /// Parts 5 and 8 (heating and DHW systems): heat emission by radiators, circulation pumps and
+        /// the test conditions of boilers.
+        /// </summary>
+        private static void FillP5(DataTablesAndStructures db, StandardDataBaseEdition pEdition)
+        {
+            // DIN V 18599-5 (2007/2011), free heating surfaces (radiators), partial efficiency of the
+            // room temperature control eta_C per P58EnumHeatingFluidHydronicCtrl; the getter takes
+            // the "not applicable" entry for every 0 (no room control: as central flow control).
+            db.m_Part5_eta_C_Radiator = ByEnum<P58EnumHeatingFluidHydronicCtrl>(
+                (P58EnumHeatingFluidHydronicCtrl.Hy_CentralFlowControl, 0.80f),
+                (P58EnumHeatingFluidHydronicCtrl.Hy_ReferenceRoom, 0.88f),
+                (P58EnumHeatingFluidHydronicCtrl.Hy_PControl2K, 0.93f),
+                (P58EnumHeatingFluidHydronicCtrl.Hy_PControl1K, 0.95f),
+                (P58EnumHeatingFluidHydronicCtrl.Hy_PIControl, 0.97f),
+                (P58EnumHeatingFluidHydronicCtrl.Hy_PIControlOptim, 0.99f),
+                (P58EnumHeatingFluidHydronicCtrl.Hy_CtrlNotApplicable, 0.80f));
+
+            // DIN V 18599-5 (2007/2011), free heating surfaces, partial efficiency of the vertical
+            // air temperature profile eta_L1 over the excess temperature [K] (30, 42.5 and 60 K).
+            // The emission calculation of every edition (P58CalculatorEmission) reads these
+            // efficiencies, so the 2018 and later editions carry them too.
+            db.m_Part5_eta_L1_Radiator = Points(30f, 0.95f, 42.5f, 0.93f, 60f, 0.88f);
+            // DIN V 18599-5 (2007/2011), free heating surfaces, partial efficiency of the position
+            // of the heating surface eta_L2 per HcePositionCircuit.
+            db.m_Part5_eta_L2_Radiator = ByEnum<HcePositionCircuit>(
+                (HcePositionCircuit.InteriorWall, 0.87f),
+                (HcePositionCircuit.ExteriorWall, 0.95f),
+                (HcePositionCircuit.ExteriorWalllWithGlasing, 0.83f),
+                (HcePositionCircuit.ExteriorWalllWithGlasingCovered, 0.88f));
+
+            // DIN V 18599-5 / -8, distribution, constants C_P1 and C_P2 of the
+            // pump power by the pump control (uncontrolled, constant and variable pressure).
+            float[][] pumpConstants = new float[Enum.GetValues(typeof(HdPumpControl)).Length][];
+            pumpConstants[(int)HdPumpControl.NoControl] = new float[] { 0.25f, 0.75f };
+            pumpConstants[(int)HdPumpControl.delta_pConstant] = new float[] { 0.75f, 0.25f };
+            pumpConstants[(int)HdPumpControl.delta_pVariable] = new float[] { 0.90f, 0.10f };
+            db.m_Part5_C_P_P5 = pumpConstants;
+            // DHW circulation pumps: uncontrolled, controlled (HdPumpControlDHW).
+            db.m_Part5_C_P_P8 = new float[][] { new float[] { 0.25f, 0.75f }, new float[] { 0.75f, 0.25f } };
+
+            // DIN V 18599-5, boilers, mean boiler temperature at the tests at nominal load
+            // (70 °C) and at intermediate load (standard 50 °C, low temperature 40 °C, condensing
+            // 30 °C) per HgBoilerType.
+            db.m_Part5_theta_g_test_100 = ByEnum<HgBoilerType>(
+                (HgBoilerType.VariableBoiler, 70f), (HgBoilerType.SolidFuelBoiler, 70f), (HgBoilerType.StandardBoiler, 70f),
+                (HgBoilerType.LowTemperatureBoiler, 70f), (HgBoilerType.CondensingBoiler, 70f), (HgBoilerType.BiomassBoiler, 70f),
+                (HgBoilerType.LowTemperatureCirculatoryCombinationBoiler, 70f), (HgBoilerType.CondensingCirculatoryCombinationBoiler, 70f));
+            db.m_Part5_theta_g_test_pl = ByEnum<HgBoilerType>(
+                (HgBoilerType.VariableBoiler, 50f), (HgBoilerType.SolidFuelBoiler, 50f), (HgBoilerType.StandardBoiler, 50f),
+                (HgBoilerType.LowTemperatureBoiler, 40f), (HgBoilerType.CondensingBoiler, 30f), (HgBoilerType.BiomassBoiler, 50f),
+                (HgBoilerType.LowTemperatureCirculatoryCombinationBoiler, 40f), (HgBoilerType.CondensingCirculatoryCombinationBoiler, 30f));
+
+            // DIN V 18599-5, boilers, correction of the efficiency for the boiler temperature
+            // [% per K] at nominal load (G) and intermediate load (H) per HgBoilerType, taken as
+            // the factors of DIN EN 15316-4-1 (standard/low temperature 0.04/0.05, condensing gas
+            // 0.20, oil 0.10); column 0 gas, column 1 oil.
+            float[][] factorG = new float[Enum.GetValues(typeof(HgBoilerType)).Length][];
+            float[][] factorH = new float[factorG.Length][];
+            foreach (HgBoilerType type in Enum.GetValues(typeof(HgBoilerType)))
+            {
+                bool condensing = type == HgBoilerType.CondensingBoiler || type == HgBoilerType.CondensingCirculatoryCombinationBoiler;
+                factorG[(int)type] = condensing ? new float[] { 0.20f, 0.10f } : new float[] { 0.04f, 0.04f };
+                factorH[(int)type] = condensing ? new float[] { 0.20f, 0.10f } : new float[] { 0.05f, 0.05f };
+            }
+            db.m_Part5_Factor_G = factorG;
+            db.m_Part5_Factor_H = factorH;
+
+            // DIN V 18599-5, boilers, standard characteristics eta_k,100 = A + B log(Pn) and
+            // eta_k,pl = C + D log(Pn) [%] per HgBoilerType and condensing technique (as DIN V
+            // 4701-10 and DIN EN 15316-4-1): standard boiler 84 + 2 log / 80 + 3 log, low
+            // temperature boiler 87.5 + 1.5 log / 87.5 + 1.5 log, condensing boiler 91 + 1 log /
+            // 97 + 1 log. These are the values of boilers built from 1995; they are given for every
+            // age (upper age limit 2999). The stand-by loss parameters E, F, K and L are not filled:
+            // the getters then return null and the entered values of the boiler are used.
+            s21DPoint[][][][] boilers = new s21DPoint[Enum.GetValues(typeof(HgBoilerType)).Length][][][];
+            foreach (HgBoilerType type in Enum.GetValues(typeof(HgBoilerType)))
+            {
+                boilers[(int)type] = new s21DPoint[Enum.GetValues(typeof(HgBoilerCondensingTypeTechnology)).Length][][];
+                for (int technique = 0; technique < boilers[(int)type].Length; technique++)
+                {
+                    boilers[(int)type][technique] = new s21DPoint[4][];
+                    for (int age = 0; age < 4; age++)
+                        boilers[(int)type][technique][age] = new s21DPoint[8];
+                }
+            }
+            SetBoiler(boilers, HgBoilerType.StandardBoiler, HgBoilerCondensingTypeTechnology.Boiler_NonCondensing, 84f, 2f, 80f, 3f);
+            SetBoiler(boilers, HgBoilerType.LowTemperatureBoiler, HgBoilerCondensingTypeTechnology.Boiler_NonCondensing, 87.5f, 1.5f, 87.5f, 1.5f);
+            SetBoiler(boilers, HgBoilerType.LowTemperatureCirculatoryCombinationBoiler, HgBoilerCondensingTypeTechnology.Boiler_NonCondensing, 87.5f, 1.5f, 87.5f, 1.5f);
+            foreach (HgBoilerCondensingTypeTechnology technique in Enum.GetValues(typeof(HgBoilerCondensingTypeTechnology)))
+            {
+                SetBoiler(boilers, HgBoilerType.CondensingBoiler, technique, 91f, 1f, 97f, 1f);
+                SetBoiler(boilers, HgBoilerType.CondensingCirculatoryCombinationBoiler, technique, 91f, 1f, 97f, 1f);
+            }
+            db.m_Part5_BoilerStandardBoundary = boilers;
+
+            // DIN V 18599-5, distribution, length related heat transfer coefficient of insulated
+            // pipes [W/(mK)] per HdPipeType, HdPipeRunning and insulation class: from 1995 0.200,
+            // 1980 to 1995 0.400; the class before 1980 is not filled (0).
+            float[][][] pipes = new float[Enum.GetValues(typeof(HdPipeType)).Length][][];
+            for (int type = 0; type < pipes.Length; type++)
+            {
+                pipes[type] = new float[Enum.GetValues(typeof(HdPipeRunning)).Length][];
+                for (int running = 0; running < pipes[type].Length; running++)
+                {
+                    pipes[type][running] = new float[3];
+                    pipes[type][running][(int)HdPipeInsulation.ClassAfter1995] = 0.200f;
+                    pipes[type][running][(int)HdPipeInsulation.Class1980to1995] = 0.400f;
+                }
+            }
+            db.m_Part5_U_Pipe_Insulated = pipes;
+        }
+
+        /// <summary>One boiler row: A, B, C, D for every age (upper age limit 2999).</summary>
+        private static void SetBoiler(s21DPoint[][][][] pBoilers, HgBoilerType pType, HgBoilerCondensingTypeTechnology pTechnique, float pA, float pB, float pC, float pD)
+        {
+            s21DPoint[] row = pBoilers[(int)pType][(int)pTechnique][0];
+            row[0] = new s21DPoint(2999f, pA);
+            row[1] = new s21DPoint(2999f, pB);
+            row[2] = new s21DPoint(2999f, pC);
+            row[3] = new s21DPoint(2999f, pD);
+        }
+
+        /// <summary>A table indexed by the values of an enumeration; values not given stay 0.</summary>
+        private static float[] ByEnum<TEnum>(params (TEnum key, float value)[] pEntries) where TEnum : struct, IConvertible
+        {
+            int length = 0;
+            foreach (object value in Enum.GetValues(typeof(TEnum)))
+                length = Math.Max(length, Convert.ToInt32(value) + 1);
+            float[] table = new float[length];
+            foreach ((TEnum key, float value) entry in pEntries)
+                table[Convert.ToInt32(entry.key)] = entry.value;
+            return table;
+        }
+
+        /// <summary>An interpolation table of (x, y) pairs.</summary>
+        private static s21DPoint[] Points(params float[] pXY)
+        {
+            s21DPoint[] points = new s21DPoint[pXY.Length / 2];
+            for (int i = 0; i < points.Length; i++)
+                points[i] = new s21DPoint(pXY[2 * i], pXY[2 * i + 1]);
+            return points;
+        }
+    }
+}
