@@ -30,5 +30,15 @@ namespace DIN18599DataModel.Tests
             }
             finally { File.Delete(file); }
         }
+
+        [Fact]
+        public void MappingsWriteNoResultFileForAnUncalculatedBuilding()
+        {
+            var building = new DIN18599DataModel.P0GeneralModel.DIN18599Building();
+            building.NewZone("Z1", "Büro").Geometry.fA_NGF = 100f;
+
+            Assert.Null(new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building(building));
+            Assert.Null(new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(building));
+        }
     }
 }

@@ -1,10 +1,8 @@
 using System.Runtime.InteropServices;
-using BrivaLio;
 using DIN18599DataModel;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.DIN18599IO;
 using CyvaNo;
-using VelvaFen;
 
 namespace PelviTix
 {
