@@ -277,7 +277,7 @@ namespace DIN18599P2Calculator
         /// </summary>
         protected internal virtual void DetermineN50(DIN18599Building pBuilding, P0Zone pZone)
         {
-            if (pZone.ZoneVentilation.enumAirTightness == P2MechanicalVentilationNonResidentialZonesAirTightness.ArbitraryValue)
+            if (pZone.ZoneVentilation.enumAirTightness == (short)AirTightness.Measured)
             {
                 pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
             }

@@ -855,7 +855,7 @@ namespace TalveLio
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
                         tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
-                        tmpFenestrationSystem.enumTypeSolarProtection = DIN18599Enumerations.P0Enums.GlassHouseSolarProtection.Type1;
+                        tmpFenestrationSystem.enumTypeSolarProtection = (short)DIN18599DataModel.P0GeneralModel.P0FenestrationSystem.enumFenestrationSolarProtection.None;
                         // This sets the construction element again, not the window. Unlike in the
                         // non-residential preparation, the window's own thermal bridge mode is
                         // left as it is.
@@ -871,7 +871,7 @@ namespace TalveLio
                 {
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
-                        tmpFenestrationSystem.enumCalculationShadingByBuildings = DIN18599Enumerations.P0Enums.CalculationOfSolarGainsBuildingOutCandidates.BuildingOut25;
+                        tmpFenestrationSystem.enumCalculationShadingByBuildings = (short)DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings.Simplified;
                     }
                 }
             }
@@ -964,7 +964,7 @@ namespace TalveLio
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
                         tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
-                        tmpFenestrationSystem.enumTypeSolarProtection = DIN18599Enumerations.P0Enums.GlassHouseSolarProtection.Type1;
+                        tmpFenestrationSystem.enumTypeSolarProtection = (short)DIN18599DataModel.P0GeneralModel.P0FenestrationSystem.enumFenestrationSolarProtection.None;
                         tmpConstructionElement.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
                     }
                 }
@@ -977,7 +977,7 @@ namespace TalveLio
                 {
                     foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem tmpFenestrationSystem in tmpConstructionElement.FenestrationSystems)
                     {
-                        tmpFenestrationSystem.enumCalculationShadingByBuildings = DIN18599Enumerations.P0Enums.CalculationOfSolarGainsBuildingOutCandidates.BuildingOut25;
+                        tmpFenestrationSystem.enumCalculationShadingByBuildings = (short)DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings.Simplified;
                     }
                 }
             }
@@ -1083,8 +1083,8 @@ namespace TalveLio
                 {
                     tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                     tmpFenestrationSystem.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
-                    if (tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWin ||
-                        tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWinStandard)
+                    if (tmpFenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall ||
+                        tmpFenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing)
                     {
                         // Always true right after the assignment above, so InnoWin windows always
                         // take the zone's previous mode.
@@ -1309,8 +1309,8 @@ namespace TalveLio
                     {
                         tmpFenestrationSystem.enumUseWhichHeatTransferCoefficient = (short)DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09;
                         tmpFenestrationSystem.enumModeThermalBridge = (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211;
-                        if (tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWin ||
-                            tmpFenestrationSystem.enumEnEV09FenestrationSystemType == DIN18599Enumerations.P13Enums.EnEV09FenestrationSystemType.Gw_InnoWinStandard)
+                        if (tmpFenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall ||
+                            tmpFenestrationSystem.enumEnEV09FenestrationSystemType == (short)DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing)
                         {
                             if (tmpFenestrationSystem.enumModeThermalBridge == (short)DIN18599Enumerations.P0Enums.ThermalBridge.CalculatingAccordingEN10211)
                             {

@@ -89,24 +89,24 @@ namespace IxroVex.P1CalculatorEnEV07
 				{
                     if (pZone.Geometry.fh_G > 4.0f)
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.IntermittedPartlyHeatedEnvelopeHeating;  //2.
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.IntermittedPartlyHeatedEnvelopeHeating;  //2.
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;  //2.
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;  //2.
                     }
                     else
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.ContinuousEnvelopHeating;  //1.;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.ContinuousEnvelopHeating;  //1.;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;  //1.;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;  //1.;
                     }
 				}
                 if (pBuilding.IsReferenceBuilding)
                 {
 					if (pZone.ResultsParameterZone.bIsNonResidentialZone)
 					{
-						pZone.ZoneVentilation.enumAirTightness = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.AirTightness.High; //Dichtheitsklasse II
+						pZone.ZoneVentilation.enumAirTightness = (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_II; //Dichtheitsklasse II
 					}
 					else
 					{
-						pZone.ZoneVentilation.enumAirTightness = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.AirTightness.High; //Dichtheitsklasse II
+						pZone.ZoneVentilation.enumAirTightness = (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_II; //Dichtheitsklasse II
 					}
                 }
 
@@ -236,7 +236,7 @@ namespace IxroVex.P1CalculatorEnEV07
 		/// </summary>
 		internal void SetDefaultNaturalVentilationParameter(DIN18599Building pBuilding, P0Zone pZone)
 		{
-			if (pZone.ZoneVentilation.enumAirTightness == (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.AirTightness.DesignInput)
+			if (pZone.ZoneVentilation.enumAirTightness == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Measured)
 			{
 				pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
 			}

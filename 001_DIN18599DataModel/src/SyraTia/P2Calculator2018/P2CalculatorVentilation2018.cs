@@ -222,7 +222,7 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected internal override void DetermineN50(DIN18599Building pBuilding, P0Zone pZone)
     {
-      if (pZone.ZoneVentilation.enumAirTightness == P2_Enums.AirTightness.AirTightness_Unknown)
+      if (pZone.ZoneVentilation.enumAirTightness == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Measured)
       {
         if ((double) pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
         {

@@ -648,7 +648,7 @@ namespace SyraTia.P58Calculator2018
         {
             switch (pAmbient.enumAmbientType)
             {
-                case DIN18599Enumerations.P0Enums.AmbientType.eZone:
+                case (short)DIN18599Enumerations.P58Enums.HAmbientType.WithinZoneOrZones:
                     // Temperatures are accumulated below, so the previous values must be cleared
                     // first.
                     pAmbient.Reset_theta_i();
@@ -698,7 +698,7 @@ namespace SyraTia.P58Calculator2018
                         }
                     }
                     break;
-                case DIN18599Enumerations.P0Enums.AmbientType.eExternal:
+                case (short)DIN18599Enumerations.P58Enums.HAmbientType.StandardBoundaryUnheated:
                     for (Int16 cn = 0; cn < 12; cn++)
                     {
                         if (bPipesDHW) pAmbient.ftheta_i[cn] = 13;
@@ -714,9 +714,9 @@ namespace SyraTia.P58Calculator2018
                         }
                     }
                     break;
-                case DIN18599Enumerations.P0Enums.AmbientType.eUnheatedBasement:
-                case DIN18599Enumerations.P0Enums.AmbientType.ePlantOtherBuilding:
-                    // Unheated basements and plant rooms in other buildings use a fixed 20
+                case (short)DIN18599Enumerations.P58Enums.HAmbientType.StandardBoundaryHeated:
+                case (short)DIN18599Enumerations.P58Enums.HAmbientType.StandardBoundaryHeatedWithDistributionOfInternalGainsWithinBuilding:
+                    // Placements inside the heated envelope use a fixed 20
                     // degrees.
                     for (Int16 cn = 0; cn < 12; cn++) pAmbient.ftheta_i[cn] = 20;
                     break;

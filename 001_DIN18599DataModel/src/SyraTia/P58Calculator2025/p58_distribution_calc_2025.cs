@@ -89,11 +89,11 @@ namespace SyraTia.P58Calculator2025
                     pPump.fdelta_p_Stranga = pPump.bdelta_p_Stranga ? 1f : pPump.fdelta_p_Stranga;
                     switch (lP5HeatDistribution.enumNetworkType)
                     {
-                        case (short)DistributionNetwork.Group:
+                        case (short)P58Enums.HdNetworkType.SinglePipeNetwork:
                             pPump.ff_Sch = pPump.fMassFlowRateRatio * 8.6f + 0.7f;
                             pPump.fl_d = (pPump.Geometry.fL + pPump.Geometry.fB);
                             break;
-                        case (short)DistributionNetwork.Central:
+                        case (short)P58Enums.HdNetworkType.DoublePipeNetwork:
                             pPump.ff_Sch = 1;
                             pPump.fl_d = 10;
                             break;
@@ -108,10 +108,10 @@ namespace SyraTia.P58Calculator2025
 
                     switch (pPump.Pump.enumDimensioningPump)
                     {
-                        case (short)DimensioningPump.Dynamic:
+                        case (short)P58Enums.HdDimensioningPump.Optimized:
                             pPump.Pump.fb = 1;
                             break;
-                        case (short)DimensioningPump.Static:
+                        case (short)P58Enums.HdDimensioningPump.Oversized:
                             pPump.Pump.fb = 2;
                             break;
                     }
@@ -140,7 +140,7 @@ namespace SyraTia.P58Calculator2025
                         // Group networks count the full ratio. Central networks with an overflow
                         // valve count the load ratio plus a minimum-flow share for the rest of the
                         // time.
-                        if (((P5HeatDistribution)pDistribution).enumNetworkType == (short)DistributionNetwork.Group)
+                        if (((P5HeatDistribution)pDistribution).enumNetworkType == (short)P58Enums.HdNetworkType.SinglePipeNetwork)
                         {
                             my_Pump_ratio = 1;
                         }
@@ -245,10 +245,10 @@ namespace SyraTia.P58Calculator2025
 
                     switch (pPump.Pump.enumDimensioningPump)
                     {
-                        case (short)DimensioningPump.Dynamic:
+                        case (short)P58Enums.HdDimensioningPump.Optimized:
                             pPump.Pump.fb = 1;
                             break;
-                        case (short)DimensioningPump.Static:
+                        case (short)P58Enums.HdDimensioningPump.Oversized:
                             pPump.Pump.fb = 2;
                             break;
                     }

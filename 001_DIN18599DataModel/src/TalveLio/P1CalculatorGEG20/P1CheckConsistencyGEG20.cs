@@ -175,7 +175,7 @@ namespace TalveLio.P1CalculatorGEG20
                 if ((pBuilding.IsReferenceBuilding == true) &
                     (bUsingAirTigthnessFromReferenceBuildingForAllZones == true))
                 {
-                    pZone.ZoneVentilation.enumAirTightness = DIN18599Enumerations.P6Enums.AirTightness.Tight;
+                    pZone.ZoneVentilation.enumAirTightness = (short)DIN18599Enumerations.P2Enums.AirTightness.Category_I;
                 }
 
                 this.GetValuesFromUserProfile(pBuilding, pZone);
@@ -202,7 +202,7 @@ namespace TalveLio.P1CalculatorGEG20
         {
             // Only the Registered category uses the measured design n50. Every other category
             // takes a tabulated value that also depends on whether the zone is ventilated.
-            if (pZone.ZoneVentilation.enumAirTightness == DIN18599Enumerations.P6Enums.AirTightness.Registered)
+            if (pZone.ZoneVentilation.enumAirTightness == (short)DIN18599Enumerations.P2Enums.AirTightness.Measured)
             {
                 pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
             }

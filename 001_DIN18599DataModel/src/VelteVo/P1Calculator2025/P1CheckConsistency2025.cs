@@ -65,7 +65,7 @@ namespace VelteVo.P1Calculator2025
                 btotreat = true;  // wir behandeln das Ergebnis gemäß Vorgabe des Users, 
                 //--- wir belasssen es immer beim Warning falls es sie gibt
                 if (zm > 1 && theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.p2_HeatingCooling,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)24,
                         "P2_Calculator_Warning_0029");
 
             }
@@ -97,7 +97,7 @@ namespace VelteVo.P1Calculator2025
             if (afactor > 0.5f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.p2_HeatingCooling,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)24,
                                                      "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
 
                 afactor = 0.5f;
@@ -370,7 +370,7 @@ namespace VelteVo.P1Calculator2025
                         if (AD == null)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)40,
                                                                 "MethodParameters_Error_0005", dhw.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 
 
@@ -475,7 +475,7 @@ namespace VelteVo.P1Calculator2025
                         if (AD == null)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)40,
                                                                 "MethodParameters_Error_0005", dhw.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 
                             continue;  //--- avoid that the program crashed
