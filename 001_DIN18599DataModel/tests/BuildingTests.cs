@@ -1,3 +1,5 @@
+using System.Collections.Generic;
+using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
 using DIN18599DataModel.P0GeneralModel;
 using Xunit;
@@ -34,6 +36,24 @@ namespace DIN18599DataModel.Tests
 
             clonedZone.Geometry.fA_NGF = 100f;
             Assert.Equal(250f, zone.Geometry.fA_NGF);
+        }
+
+        [Fact]
+        public void AnErrorOfTheBuildingReachesTheReplacedEventHandlerOnly()
+        {
+            var interfaces = new BeldeRen.AdditionalInterfaces { theEvents = new EventHandling() };
+            var building = new DIN18599Building("B1", "Haus", interfaces);
+            var original = interfaces.theEvents;
+            var replaced = new EventHandling();
+            var received = new List<DIN18599KernelEventArgument>();
+            replaced.OnDIN18599KernelError += received.Add;
+            interfaces.theEvents = replaced;
+
+            Assert.False(building.DeleteDHWDemand("fehlt"));
+
+            Assert.Equal("MethodParameters_Error_0006", Assert.Single(received).strEventCode);
+            Assert.Single(replaced.GetArrayErrors());
+            Assert.Empty(original.GetArrayErrors());
         }
     }
 }
