@@ -41,7 +41,7 @@ namespace DIN18599P2Calculator
             }
 
             fn_inf = fn_inf0 = (pZone.ResultsParameterZone.fn_50 * pZone.ResultsParameterZone.fe_wind * pZone.ResultsParameterZone.ff_ADT);
-            if (pZone.ZoneVentilation.enumLocatedInBuilding == DIN18599DataModel.DIN18599Enumerations.P0Enums.LocationInBuilding.ZoneIsLocatedInsideThermalEnvelope_singleZone)//Einzonengebäude nach DIN 4701-10 BBR, Tabelle 2 für Gesamtgebäude -> kein Luftwechsel
+            if (pZone.ZoneVentilation.enumLocatedInBuilding == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.LocatedInBuilding.Inside)//Einzonengebäude nach DIN 4701-10 BBR, Tabelle 2 für Gesamtgebäude -> kein Luftwechsel
             {
                 // A zone inside the envelope of a single-zone building gets no infiltration at
                 // all.
@@ -427,7 +427,7 @@ namespace DIN18599P2Calculator
                 return;//zone is fully conditioned, no unconditioned zone tables to fill
             int i = 0;
             DIN18599DataModel.P0GeneralModel.P0MonthlyValue pfn_ue = new DIN18599DataModel.P0GeneralModel.P0MonthlyValue();
-            if (pZone.ZoneVentilation.enumLocatedInBuilding != DIN18599DataModel.DIN18599Enumerations.P0Enums.LocationInBuilding.ZoneIsLocatedInsideThermalEnvelope_singleZone)
+            if (pZone.ZoneVentilation.enumLocatedInBuilding != (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.LocatedInBuilding.Inside)
             {
                 pZone.ZoneVentilation.n_ue_design.AddUp();
                 if (pZone.ZoneVentilation.n_ue_design.fValue > 0.1f)

@@ -260,7 +260,7 @@ namespace DIN18599P2Calculator
 
             }
 
-            if (pSinksAndSources.enumTypeNetEnergy == DIN18599DataModel.DIN18599Enumerations.P2Enums.NetEnergy.Heating)
+            if (pSinksAndSources.enumTypeNetEnergy == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.NetEnergyType.Heating)
             {
                 // For heating, the used gains eta*gamma may not come within 0.01 of the whole
                 // sink. When they do, eta is set to 1/gamma, so eta*Q_source equals Q_sink exactly

@@ -50,7 +50,7 @@ namespace DIN18599P2Calculator
 
             P2ZoneInterrelationElement[] theVentilationElements = pBuild.ZoneInterrelation.GetAllZoneInterrelationElementsForVentilation(sMyID);
 
-            bool bHeat = (pQ_b_a.enumTypeNetEnergy == RequiredOrAvailablePower.Required);
+            bool bHeat = (pQ_b_a.enumTypeNetEnergy == (short)NetEnergyType.Heating);
 
             // Air exchange with neighbouring zones is only considered for conditioned zones that
             // have ventilation interrelations.
@@ -1443,7 +1443,7 @@ namespace DIN18599P2Calculator
 
             // Zones of this location type get no infiltration. The constant writer still runs, so
             // the results are overwritten with zero and no earlier value is left behind.
-            if (pZone.ZoneVentilation.enumLocatedInBuilding == P2UnconditionedZoneLocatedInBuildingEnclosure.InBuilding)
+            if (pZone.ZoneVentilation.enumLocatedInBuilding == (short)LocatedInBuilding.Inside)
             {
                 fn_inf = 0f;
 
@@ -1785,7 +1785,7 @@ namespace DIN18599P2Calculator
         protected internal void CalculateSpecificHeatTransferVentilationForNaturalVentilation(DIN18599Building pBuild, P0Zone pZone)
         {
 
-            if ((pZone.ZoneVentilation.enumLocatedInBuilding == P2UnconditionedZoneLocatedInBuildingEnclosure.InBuilding) || (pZone.ZoneVentilation.enumLocatedInBuilding == P2UnconditionedZoneLocatedInBuildingEnclosure.Corridor))
+            if ((pZone.ZoneVentilation.enumLocatedInBuilding == (short)LocatedInBuilding.Inside) || (pZone.ZoneVentilation.enumLocatedInBuilding == P2UnconditionedZoneLocatedInBuildingEnclosure.Corridor))
             {
                 return;
             }

@@ -176,14 +176,14 @@ namespace DIN18599P2Calculator
             // unchanged, so it keeps whatever value it already held.
             switch (pFS.enumCalculationShadingByBuildings)
             {
-                case (short)Enums.Enum18599CalculationType.PreselectedSimplifiedCalculation: // default
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings.NoSolarProtection: // default
                     res_S.F_s.fValue = 1.0f; // mechanical and no shading
                     res_W.F_s.fValue = 1.0f;
                     res_C.F_s.fValue = 1.0f;
                     res_S2.F_s.fValue = 1.0f;
                     break;
 
-                case (short)Enums.Enum18599CalculationType.SimplifiedCalculationByTables:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings.Simplified:
                     // DIN4108 4.3.5.2: reduction factor for total transmission is always equal to or less than 0.9 (DIN 18599 p2 6.2.10.4)
                     res_S.F_s.fValue = 0.9f; // mechanical and no shading
                     res_W.F_s.fValue = 0.9f;
@@ -191,7 +191,7 @@ namespace DIN18599P2Calculator
                     res_S2.F_s.fValue = 0.9f;
                     break;
 
-                case (short)Enums.Enum18599CalculationType.DetailedCalculation:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings.DetailedCaluclation:
                     if (pFS.Obstruction == null)
                     {
                         res_S.F_s.fValue = 0.9f; // 4.3.5.2
@@ -339,7 +339,7 @@ namespace DIN18599P2Calculator
                     if (theAdditionalInterfaces.theEvents != null)
                     {
                         theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                            (short)Enums.EnumErrorCode.GeometryParametersCheck, "P2_Calculator_Warning_0031");
+                            (short)24, "P2_Calculator_Warning_0031");
                     }
                 }
             }
@@ -349,15 +349,15 @@ namespace DIN18599P2Calculator
             // Only the two heating-case types are reset. SDW2_S and SDW2_W keep
             // TemporarilyOperated, so the cooling cases still use the averaged reduction.
             if (pZone.ResultsParameterZone.bIsNonResidentialZone == false // if residential
-                && SDW1_S == (short)Enums.Enum18599SolarProtection.TemporarilyOperated) // residential zone with temporarily operated solar protection: reset and warn
+                && SDW1_S == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.VariableSolarProtectionDevice) // residential zone with temporarily operated solar protection: reset and warn
             {
-                SDW1_S = (short)Enums.Enum18599SolarProtection.Sun_BlindClosed;
-                SDW1_W = (short)Enums.Enum18599SolarProtection.Sun_BlindClosed;
+                SDW1_S = (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.NoSolarProtection;
+                SDW1_W = (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.NoSolarProtection;
 
                 if (theAdditionalInterfaces.theEvents != null)
                 {
                     theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                        (short)Enums.EnumErrorCode.GeometryParametersCheck, "P2_Calculator_Warning_0030");
+                        (short)24, "P2_Calculator_Warning_0030");
                 }
             }
             #endregion
@@ -366,15 +366,15 @@ namespace DIN18599P2Calculator
             // A protection type other than the three cases below leaves res_W.fValue unchanged.
             switch (SDW1_S)
             {
-                case (short)Enums.Enum18599SolarProtection.Sun_BlindClosed:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.NoSolarProtection:
                     res_W.fValue = res_W.F_s.fValue * pFS.fF_w * pResFS.fF_V * pResFS.fg;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.PermanentlyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.FixedSolarProtectionDevice:
                     res_W.fValue = res_W.F_s.fValue * pFS.fF_w * pResFS.fF_V * res_W.fg_tot;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.TemporarilyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.VariableSolarProtectionDevice:
                     // Abminderung mit durchschnittlichem Abminderungsfaktor wegen vorgesetztem beweglichem Sonnenschutz
                     float fa_S, fa_W;
                     theAdditionalInterfaces.theP2MethodParameters.Get_fa(pFS, pFS.ContainedIn.enumIncline, pFS.ContainedIn.enumOrientation, out fa_S, out fa_W);
@@ -391,15 +391,15 @@ namespace DIN18599P2Calculator
             #region version-SDW1_W = summer use in the heating case
             switch (SDW1_W)
             {
-                case (short)Enums.Enum18599SolarProtection.Sun_BlindClosed:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.NoSolarProtection:
                     res_S.fValue = res_S.F_s.fValue * pFS.fF_w * pResFS.fF_V * pResFS.fg;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.PermanentlyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.FixedSolarProtectionDevice:
                     res_S.fValue = res_S.F_s.fValue * pFS.fF_w * pResFS.fF_V * res_S.fg_tot;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.TemporarilyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.VariableSolarProtectionDevice:
                     // Abminderung mit durchschnittlichem Abminderungsfaktor wegen vorgesetztem beweglichem Sonnenschutz
                     float fa_S, fa_W;
                     theAdditionalInterfaces.theP2MethodParameters.Get_fa(pFS, pFS.ContainedIn.enumIncline, pFS.ContainedIn.enumOrientation, out fa_S, out fa_W);
@@ -413,15 +413,15 @@ namespace DIN18599P2Calculator
             #region version-SDW2_S = winter use in the cooling case
             switch (SDW2_S)
             {
-                case (short)Enums.Enum18599SolarProtection.Sun_BlindClosed:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.NoSolarProtection:
                     res_S2.fValue = res_S2.F_s.fValue * pFS.fF_w * pResFS.fF_V * pResFS.fg;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.PermanentlyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.FixedSolarProtectionDevice:
                     res_S2.fValue = res_S2.F_s.fValue * pFS.fF_w * pResFS.fF_V * res_S2.fg_tot;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.TemporarilyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.VariableSolarProtectionDevice:
                     // Abminderung mit durchschnittlichem Abminderungsfaktor wegen vorgesetztem beweglichem Sonnenschutz
                     float fa_S, fa_W;
                     theAdditionalInterfaces.theP2MethodParameters.Get_fa(pFS, pFS.ContainedIn.enumIncline, pFS.ContainedIn.enumOrientation, out fa_S, out fa_W);
@@ -436,15 +436,15 @@ namespace DIN18599P2Calculator
             #region version-SDW2_W = summer use in the cooling case
             switch (SDW2_W)
             {
-                case (short)Enums.Enum18599SolarProtection.Sun_BlindClosed:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.NoSolarProtection:
                     res_C.fValue = res_C.F_s.fValue * pFS.fF_w * pResFS.fF_V * pResFS.fg;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.PermanentlyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.FixedSolarProtectionDevice:
                     res_C.fValue = res_C.F_s.fValue * pFS.fF_w * pResFS.fF_V * res_C.fg_tot;
                     break;
 
-                case (short)Enums.Enum18599SolarProtection.TemporarilyOperated:
+                case (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.SolarProtection.VariableSolarProtectionDevice:
                     // Abminderung mit durchschnittlichem Abminderungsfaktor wegen vorgesetztem beweglichem Sonnenschutz
                     float fa_S, fa_W;
                     theAdditionalInterfaces.theP2MethodParameters.Get_fa(pFS, pFS.ContainedIn.enumIncline, pFS.ContainedIn.enumOrientation, out fa_S, out fa_W);

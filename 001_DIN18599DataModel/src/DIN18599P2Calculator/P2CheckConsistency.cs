@@ -148,7 +148,7 @@ namespace DIN18599P2Calculator {
 								// Solar gains through the element are counted unless the
 								// neighbouring unconditioned zone is of the outside-air-volume
 								// type.
-								theResParam.bHasSolarGains = (ZoneAdjacent.enumTypeUnconditionedZone != P0Zone.enumEnumTypeUnconditionedZone.Draussenluftvolumen);//Solargewinne wenn nicht Draussenluftvolumen
+								theResParam.bHasSolarGains = (ZoneAdjacent.enumTypeUnconditionedZone != (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.TypeUnconditionedZone.Internal);//Solargewinne wenn nicht Draussenluftvolumen
 							}
 							IamHeatedToUnconditionedOrOutside = true;
 						}

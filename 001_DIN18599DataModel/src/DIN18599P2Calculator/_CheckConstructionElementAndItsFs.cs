@@ -31,7 +31,7 @@ namespace DIN18599P2Calculator
             // that are heated or cooled. The reference building and unconditioned zones are not
             // checked.
             if ((!pBuilding.IsReferenceBuilding) && (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled) 
-                && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.e_NotFoundInList && theAdditionalInterfaces.theEvents != null)
+                && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.NotYetDefined && theAdditionalInterfaces.theEvents != null)
             {
 
                 theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
@@ -97,7 +97,7 @@ namespace DIN18599P2Calculator
                         // except when that zone is a stairwell.
                         if (adjacentZone.ResultsParameterZone.IsNeitherHeatedNorCooled)
                         {
-                            PAConstrPara.bHasSolarGains = (adjacentZone.enumTypeUnconditionedZone != (Int16)TypeOfUnconditionedZone.e_Stairwell);
+                            PAConstrPara.bHasSolarGains = (adjacentZone.enumTypeUnconditionedZone != (Int16)TypeUnconditionedZone.Internal);
                         }
                         needSummerHeatProtectionConsideration = true;//Zulaessig	
                     }
@@ -403,7 +403,7 @@ namespace DIN18599P2Calculator
                 // reference U for their type.
                 case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
 
-                    if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.e_NotFoundInList
+                    if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.NotYetDefined
                         && theAdditionalInterfaces.theEvents != null)
                     {
                         theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
@@ -412,7 +412,7 @@ namespace DIN18599P2Calculator
                     bool CalculatewithU = false;
                     switch (pCE.enumEnEV09ConstructionElementType)
                     {
-                        case (Int16)EnEV09ConstructionElementType.e_NotFoundInList:
+                        case (Int16)EnEV09ConstructionElementType.NotYetDefined:
                         case (Int16)EnEV09ConstructionElementType.e_InternalWall:
                         case (Int16)EnEV09ConstructionElementType.e_InternalCeiling:
                         case (Int16)EnEV09ConstructionElementType.e_InternalDoor:
@@ -879,7 +879,7 @@ namespace DIN18599P2Calculator
 
             // The fenestration system is checked against the catalogue like the element: only for
             // the real building and only for conditioned zones.
-            if (!pIsReferenceBuilding && !pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)FSType.e_NotFoundInList
+            if (!pIsReferenceBuilding && !pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)EnEV09FenestrationSystemType.NotYetDefined
                 && theAdditionalInterfaces.theEvents != null)
             {
                 theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
@@ -937,7 +937,7 @@ namespace DIN18599P2Calculator
                     _V_DesignMethodFs(pBuilding, pZone, pCE, pFS, fsPara, pF_v_UP);
                     break;
                 case (Int16)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
-                    if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)FSType.e_NotFoundInList
+                    if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)EnEV09FenestrationSystemType.NotYetDefined
                          && theAdditionalInterfaces.theEvents != null)
                     {
                         theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,

@@ -242,8 +242,8 @@ namespace DIN18599P58Calculator
                     #region GenerationType Boiler
                     // Both heat supply types are cast to boiler classes below, so their Generator
                     // and component must be boiler types or the casts throw.
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatSupply:
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatSupplyDecentralized:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Boiler:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWGasFlowHeater:
                         // The pump management factor is set from the generator's setting; a later
                         // non-heat-supply generator resets it to 1 (see the check after the
                         // switch), so the value depends on generator order.
@@ -252,9 +252,9 @@ namespace DIN18599P58Calculator
 
                         switch (((DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoiler)headGC.Generator).enumBoilerType)
                         {
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.NTBoiler:
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.LTBoiler:
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.NTBoilerDuringCoolingPeriod:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.StandardBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.SolidFuelBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.VariableBoiler:
                                 {
                                     // NT and LT boilers are flagged as constant temperature
                                     // boilers, which makes CalcMediumTemperature use fixed design
@@ -269,12 +269,12 @@ namespace DIN18599P58Calculator
                                     }
                                     break;
                                 }
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.CondensingBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingBoiler:
                                 {
                                     config.bCondensingBoiler = true;
                                     break;
                                 }
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.BiomassBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler:
                                 {
                                     DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoilerComponent headGC_boiler = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorBoilerComponent)headGC;
                                     // A biomass boiler clears the constant temperature flag, but
@@ -300,12 +300,12 @@ namespace DIN18599P58Calculator
                                     }
                                     break;
                                 }
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.CombinationBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
                                 {
                                     config.bCombinationBoiler = true;
                                     break;
                                 }
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.BoilerType.CombinationBoilerAndCondensingBoiler:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingCirculatoryCombinationBoiler:
                                 {
                                     // A combination condensing boiler sets both flags, so checks
                                     // on either type include it.
@@ -318,7 +318,7 @@ namespace DIN18599P58Calculator
                     #endregion
 
                     #region GenerationType Solar
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.Solar:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar:
                         {
                             config.bSolarGeneration = true;
                             break;
@@ -326,12 +326,12 @@ namespace DIN18599P58Calculator
                     #endregion
 
                     #region GenerationType Heat pump
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatPump:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump:
                         {
                             config.bHeatPump = true;
                             break;
                         }
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatPumpRV:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV:
                         {
                             // A ventilation heat pump is flagged on the unit's RV configuration,
                             // not on the returned config.
@@ -341,7 +341,7 @@ namespace DIN18599P58Calculator
                     #endregion
 
                     #region GenerationType CHP
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.CHPUnit:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration:
                         {
                             config.bCHP = true;
                             break;
@@ -350,7 +350,7 @@ namespace DIN18599P58Calculator
                 }
                 // Each non-heat-supply generator sets the pump management factor to 1, overriding
                 // any earlier heat supply value.
-                if (headGC.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatSupply && headGC.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatSupplyDecentralized)
+                if (headGC.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Boiler && headGC.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
                 {
                     config.ff_d_PM = 1;
                 }
@@ -363,7 +363,7 @@ namespace DIN18599P58Calculator
                 // has a heat pump generator of its own.
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent headGC in pUnit.Generators)
                 {
-                    if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatPump))
+                    if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump))
                     {
                         DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent hpGenComp = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent)headGC;
                         // An empty or null link ID skips the lookup; GetUnitDHW's result is used
@@ -373,14 +373,14 @@ namespace DIN18599P58Calculator
                             DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit DHWUnit = pBuilding.GetUnitDHW(hpGenComp.strLinkedDHWUnitID);
                             foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent headGC_DHW in DHWUnit.Generators)
                             {
-                                if ((bool)(headGC_DHW.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWGeneration.Heatpump))
+                                if ((bool)(headGC_DHW.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWLinkedToHeating))
                                 {
                                     DHWUnit.OperatingData.bHeatPump = true;
                                 }
                             }
                         }
                     }
-                    if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatPumpRV))
+                    if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV))
                     {
                         // HeatPumpRV components are cast to the ventilation heat pump class, so
                         // their component must be of that type.
@@ -390,7 +390,7 @@ namespace DIN18599P58Calculator
                             DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit DHWUnit = pBuilding.GetUnitDHW(hpGenRVComp.strLinkedDHWUnitID);
                             foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent headGC_DHW in DHWUnit.Generators)
                             {
-                                if ((bool)(headGC_DHW.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.DHWGeneration.Heatpump))
+                                if ((bool)(headGC_DHW.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.DHWLinkedToHeating))
                                 {
                                     DHWUnit.OperatingData.bHeatPumpRV = true;
                                 }
@@ -414,7 +414,7 @@ namespace DIN18599P58Calculator
                     {
                         // Each match overwrites the last one, so the solar generators take the
                         // last non-solar generator in list order, not the highest values.
-                        if ((bool)(headGC.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.Solar))
+                        if ((bool)(headGC.enumGenerationType != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar))
                         {
                             ftheta_VA = headGC.ftheta_VA;
                             ftheta_RA = headGC.ftheta_RA;
@@ -423,7 +423,7 @@ namespace DIN18599P58Calculator
                 }
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent headGC in pUnit.Generators)
                 {
-                    if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.Solar))
+                    if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar))
                     {
                         headGC.ftheta_VA = ftheta_VA;
                         headGC.ftheta_RA = ftheta_RA;
@@ -436,7 +436,7 @@ namespace DIN18599P58Calculator
             {
                 // If any heat pump is present, only heat pumps set the design temperatures;
                 // otherwise every generator does, and the highest flow and return win separately.
-                if ((bool)(config.bHeatPump && headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatPump)
+                if ((bool)(config.bHeatPump && headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump)
                     || (!(bool)config.bHeatPump))
                 {
                     config.ftheta_VA = (float)Math.Max(config.ftheta_VA, headGC.ftheta_VA);
@@ -444,14 +444,14 @@ namespace DIN18599P58Calculator
                 }
                 // The cast runs before the null check, so a Generator of another type throws
                 // rather than being skipped.
-                if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatGeneration.HeatPumpRV)
+                if ((bool)(headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPumpRV)
                     && (DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPump)headGC.Generator != null)
                 {
                     pUnit.OperatingData.RVConfiguration.enumHeatPumpRV = ((DIN18599DataModel.P6ResidentialVentilation.P6HeatGeneratorHeatPump)(headGC.Generator)).enumHeatPumpRV;
                     // Set HK-Berechnung parameter
                     #region sink air
-                    if ((bool)(pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.HeatPumpRV.OA)
-                        || (bool)(pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.HeatPumpRV.ARF))
+                    if ((bool)(pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVHeatPump.AirToAir)
+                        || (bool)(pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVHeatPump.AirToAirToWater))
                     {
                         // An outdoor air or exhaust air (OA/ARF) sink heat pump marks this unit
                         // and every ventilation unit fed by its heat water circuits as heating

@@ -149,7 +149,7 @@ namespace DIN18599P58Calculator
 
                             // A combined storage used only for solar contributes no heating loss,
                             // gain or pump energy; all three arrays are zeroed.
-                            if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined
+                            if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage
                                 && pStorage.bCombinedStorageUsedForSolarOnly)
                             {
                                 pStorage.ResultsEnergy.fQ_I_x.SetConstantValues(0);
@@ -214,7 +214,7 @@ namespace DIN18599P58Calculator
                         // low temperature + 10%
                         opDHW.Q_w_outg_d = opDHW.fQ_w_outg * 1.1f / 365.0f;
 
-                        if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined)
+                        if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage)
                         {
                             // Monthly totals must be summed before the daily heating demand
                             // Q_h_outg_d is read for the combined volumes.
@@ -236,7 +236,7 @@ namespace DIN18599P58Calculator
                         }
                         pStorage.fV_s_max = Standard_V_s_max(pStorage.Storage.enumDHWStorageType);
                         // Small storage never splits, whatever its volume.
-                        if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess)
+                        if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated)
                         {
                             pStorage.sn_s = 1;
                         }
@@ -256,7 +256,7 @@ namespace DIN18599P58Calculator
 
                         for (short nn = 1; nn <= pStorage.sn_s; nn++)
                         {
-                            if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined)
+                            if (pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage)
                             {
                                 if (nn == pStorage.sn_s)
                                 {
@@ -282,7 +282,7 @@ namespace DIN18599P58Calculator
                                 }
                                 else
                                 {
-                                    loss = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.fUA_sb_s, (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess, aux_storageVolume, pStorage.Storage.sAgeStorage, 0f, 0f);
+                                    loss = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.fUA_sb_s, (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated, aux_storageVolume, pStorage.Storage.sAgeStorage, 0f, 0f);
                                 }
                                 pStorage.fq_B_s += loss;
                                 // Only combined storage builds UA from the loss; other types leave
@@ -309,7 +309,7 @@ namespace DIN18599P58Calculator
                             {
                                 switch (pStorage.Storage.enumDHWStorageType)
                                 {
-                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined:
+                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                         {
                                             // Combined and small storage use the mean storage
                                             // temperature against 45 K and the connection factor;
@@ -318,13 +318,13 @@ namespace DIN18599P58Calculator
                                                                                          / 45 * opDHW.Monthly[mm].fd_nutz * loss;
                                             break;
                                         }
-                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess:
+                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                                         {
                                             pStorage.ResultsEnergy.fQ_x[mm] += pStorage.ff_Verbindung * (pStorage.ftheta_w_m - pStorage.AmbientTemperature.ftheta_i[mm])
                                                                                          / 45 * opDHW.Monthly[mm].fd_nutz * loss;
                                             break;
                                         }
-                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.InSeries:
+                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
                                         {
                                             // In-series storage uses a fixed 55 °C against 45 K
                                             // without the connection factor, e.g. 55 °C in a 20 °C
@@ -332,7 +332,7 @@ namespace DIN18599P58Calculator
                                             pStorage.ResultsEnergy.fQ_x[mm] += (55 - pStorage.AmbientTemperature.ftheta_i[mm]) / 45 * opDHW.Monthly[mm].fd_nutz * loss;
                                             break;
                                         }
-                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith300LitersOrMore:
+                                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.GasHeated:
                                         {
                                             // Storage of 300 l or more uses 55 °C against 50 K,
                                             // also without the connection factor.
@@ -349,8 +349,8 @@ namespace DIN18599P58Calculator
                         // DIN_V_18599_8-2018 4 to 8
                         switch (pStorage.Storage.enumDHWStorageType)
                         {
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess:
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                 {
                                     if(pStorage.Storage.bCirculationPumpDHW)
                                     {
@@ -361,12 +361,12 @@ namespace DIN18599P58Calculator
                                         {
                                             switch (pStorage.Storage.enumDHWStorageType)
                                             {
-                                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess:
+                                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                                                     {
                                                         pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s);
                                                         break;
                                                     }
-                                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined:
+                                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                                     {
                                                         pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s_aux);
                                                         break;
@@ -392,8 +392,8 @@ namespace DIN18599P58Calculator
                                     }
                                     break;
                                 }
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.InSeries:
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith300LitersOrMore:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.GasHeated:
                                 {
                                     for (short mm = 0; mm < 12; mm++)
                                     {
@@ -448,7 +448,7 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                         {
                             // Example: 200 l after 1994 gives 0.8 + 0.02 * 200^0.77 ≈ 1.39.
                             if (pAge > 1994 && pV <= 1000)
@@ -476,7 +476,7 @@ namespace DIN18599P58Calculator
                                 return 0;
                             }
                         }
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         {
                             if (pV_s_aux + pV_s_sol > 0)
                             {
@@ -489,7 +489,7 @@ namespace DIN18599P58Calculator
                                 return 0;
                             }
                         }
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.InSeries:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
                         {
                             if (pAge > 1994)
                             {
@@ -508,7 +508,7 @@ namespace DIN18599P58Calculator
                                 return 0;
                             }
                         }
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith300LitersOrMore:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.GasHeated:
                         {
                             if (pAge > 1994)
                             {
@@ -539,13 +539,13 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith200LitersOrLess:
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.InSeries:
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.StorageWith300LitersOrMore:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.GasHeated:
                         {
                             return pq_B_s;
                         }
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingSupplyDHWStorageType.Combined:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         {
                             // A given combined value is taken as W/K and turned back into kWh per
                             // day, the reverse of the 1000/1080 step in CalculateStorage.

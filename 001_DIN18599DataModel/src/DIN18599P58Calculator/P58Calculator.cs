@@ -583,7 +583,7 @@ namespace DIN18599P58Calculator
                 case (short)P58Enums.HAmbientType.WithinZoneOrZones:
                     pAmbient.Reset_theta_i();
                     float fSumArea = 0F;
-                    foreach (string strZoneID in pAmbient.AmbientZone)
+                    foreach (string strZoneID in pAmbient.AmbientZone.Values)
                     {
                         P0Zone oZone = pBuilding.GetZone(strZoneID);
                         if (oZone == null)
@@ -628,7 +628,7 @@ namespace DIN18599P58Calculator
         protected internal virtual void AddUpSinksAndSourcesZone(DIN18599Building pBuilding, P0AmbientTemperature pAmbient, P58ResultsComponent pResults, P58Enums.HeatingDHW pType)
         {
             float fSumArea = 0;
-            foreach (string strZoneID in pAmbient.AmbientZone)
+            foreach (string strZoneID in pAmbient.AmbientZone.Values)
             {
                 P0Zone oZone = pBuilding.GetZone(strZoneID);
                 if (oZone != null)
@@ -636,7 +636,7 @@ namespace DIN18599P58Calculator
             }
             if (fSumArea <= 0)
                 return;
-            foreach (string strZoneID in pAmbient.AmbientZone)
+            foreach (string strZoneID in pAmbient.AmbientZone.Values)
             {
                 P0Zone oZone = pBuilding.GetZone(strZoneID);
                 if (oZone == null)

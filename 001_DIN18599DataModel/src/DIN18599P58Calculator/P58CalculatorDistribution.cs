@@ -88,11 +88,11 @@ namespace DIN18599P58Calculator
             {
                 foreach (P58HeatGeneratorComponent aComponent in aUnit.Generators)
                 {
-                    if (aComponent.enumGenerationType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingGeneration.Boiler
+                    if (aComponent.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.Boiler
                         && aComponent is P58HeatGeneratorBoilerComponent)
                     {
-                        if ((aComponent.Generator as P58HeatGeneratorBoiler).enumBoilerType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingBoilerType.GasCondensingBoiler
-                        || (aComponent.Generator as P58HeatGeneratorBoiler).enumBoilerType == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingBoilerType.LowTemperatureBoiler)
+                        if ((aComponent.Generator as P58HeatGeneratorBoiler).enumBoilerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.CondensingBoiler
+                        || (aComponent.Generator as P58HeatGeneratorBoiler).enumBoilerType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBoilerType.LowTemperatureBoiler)
                         {
                             if (aComponent.strEnergySource != null
                             && pBuilding.GetEnergySource(aComponent.strEnergySource) != null
@@ -144,7 +144,7 @@ namespace DIN18599P58Calculator
                             // Pipes pressed into the outer wall use their own coefficient for the
                             // share that reaches the building. Every other pipe passes its full
                             // emission loss on.
-                            if (pPipe.Pipe.enumPipeInsulation == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingPipeInsulation.Type_PressedOuterWall)
+                            if (pPipe.Pipe.enumPipeInsulation == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeInsulation.NoInsulationRunOuterWallUninsulated)
                             {
                                 double fRIO = theAdditionalInterfaces.theP58MethodParameters.Get_U_Pipe_OuterWall_Usable(pPipe.Pipe.enumPipeInsulation);
                                 pPipe.ResultsEnergy.fQ_I_x[nMonth] = (float)fRIO * pPipe.fL * (float)Math.Max(0, aP5OperatingData.Monthly[nMonth].ftheta_HK - pPipe.AmbientTemperature.ftheta_i[nMonth])
@@ -232,7 +232,7 @@ namespace DIN18599P58Calculator
                             }
 
                             //if the pipe has a special isulation which works for the building
-                            if (pPipe.Pipe.enumPipeInsulation == DIN18599DataModel.DIN18599Enumerations.P58Enums.HeatingPipeInsulation.Type_PressedOuterWall)
+                            if (pPipe.Pipe.enumPipeInsulation == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeInsulation.NoInsulationRunOuterWallUninsulated)
                             {
                                 float RIO = (float)theAdditionalInterfaces.theP58MethodParameters.Get_U_Pipe_OuterWall_Usable(pPipe.Pipe.enumPipeInsulation);
 
@@ -286,23 +286,23 @@ namespace DIN18599P58Calculator
                         bool bPipeInsideEnvelope = false;
 
                         //2 heat transfer coefficient 
-                        if (pPipe.AmbientTemperature.enumAmbientType == ComponentAmbientType.AmbientTemperatureConstant)
+                        if (pPipe.AmbientTemperature.enumAmbientType == (short)HAmbientType.UserDefinedAnnual)
                         {
                             //3.1.1 Temperatures outside or constant
                             bPipeInsideEnvelope = false;
                         }
-                        else if (pPipe.AmbientTemperature.enumAmbientType == ComponentAmbientType.AmbientTemperatureMonthly)
+                        else if (pPipe.AmbientTemperature.enumAmbientType == (short)HAmbientType.UserDefinedMonthly)
                         {
                             bPipeInsideEnvelope = true;
                         }
-                        else if (pPipe.AmbientTemperature.enumAmbientType == ComponentAmbientType.AmbientTemperatureInsideEnvelope)
+                        else if (pPipe.AmbientTemperature.enumAmbientType == (short)HAmbientType.StandardBoundaryHeated)
                         {
                             //Temperature inside the envelope 
                             bPipeInsideEnvelope = true;
                         }
-                        else if (pPipe.AmbientTemperature.enumAmbientType == ComponentAmbientType.AmbientTemperatureUnheatedZoneInsideUsableEnvelope
-                                || pPipe.AmbientTemperature.enumAmbientType == ComponentAmbientType.AmbientTemperatureUnheatedZoneOutsideUsableEnvelope
-                                || pPipe.AmbientTemperature.enumAmbientType == ComponentAmbientType.AmbientTemperatureAdjacentBuilding
+                        else if (pPipe.AmbientTemperature.enumAmbientType == (short)HAmbientType.WithinZoneOrZones
+                                || pPipe.AmbientTemperature.enumAmbientType == (short)HAmbientType.StandardBoundaryUnheated
+                                || pPipe.AmbientTemperature.enumAmbientType == (short)HAmbientType.StandardBoundaryHeatedWithDistributionOfInternalGainsWithinBuilding
                             )
                         {
                             //monthly temperatrues in unheated zones or adjacent building
@@ -342,7 +342,7 @@ namespace DIN18599P58Calculator
 
                             // Outside ducts are assigned the supply air temperature, and all other
                             // ducts the extract air temperature.
-                            if (aP6P6CircuitPipeComponent.enumDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVDuctType.Outside)
+                            if (aP6P6CircuitPipeComponent.enumDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVAirDuct.SupplyAirDuct)
                             {
                                 ftemperatureduct = aP5OperatingData.RVConfiguration.ftheta_L_m_Zuluft[nMonth];
                             }
@@ -432,11 +432,11 @@ namespace DIN18599P58Calculator
                         pPump.fC2 = theAdditionalInterfaces.theP58MethodParameters.Get_C_P2_P5(pPump.enumPumpControl);
 
                         //18. correction factor fb, ratio of the power consumption of constant heating water circulation pump
-                        if (pPump.Pump.enumDimensioningPump == DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPumpDimensioning.Full)
+                        if (pPump.Pump.enumDimensioningPump == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdDimensioningPump.Oversized)
                         {
                             pPump.Pump.fb = 2;
                         }
-                        else if (pPump.Pump.enumDimensioningPump == DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPumpDimensioning.Part)
+                        else if (pPump.Pump.enumDimensioningPump == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdDimensioningPump.Optimized)
                         {
                             pPump.Pump.fb = 1;
                         }
@@ -545,11 +545,11 @@ namespace DIN18599P58Calculator
                         pPump.fC2 = theAdditionalInterfaces.theP58MethodParameters.Get_C_P2_P8(pPump.enumPumpControl);
 
                         //15. correction factor fb, ratio of the power consumption of constant heating water circulation pump
-                        if (pPump.Pump.enumDimensioningPump == DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPumpDimensioning.Full)
+                        if (pPump.Pump.enumDimensioningPump == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdDimensioningPump.Oversized)
                         {
                             pPump.Pump.fb = 2;
                         }
-                        else if (pPump.Pump.enumDimensioningPump == DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPumpDimensioning.Part)
+                        else if (pPump.Pump.enumDimensioningPump == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdDimensioningPump.Optimized)
                         {
                             pPump.Pump.fb = 1;
                         }
@@ -623,7 +623,7 @@ namespace DIN18599P58Calculator
             if (pStandard)
             {
                 value = 0;
-                if (pOperationMode == DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPumpBreak.Comfort)
+                if (pOperationMode == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ModeOperation.Full)
                 {	//breaks happen in comfort mode 
                     // Only comfort mode breaks give an idle factor of 0.6. All other modes count
                     // no idle time.
@@ -886,13 +886,13 @@ namespace DIN18599P58Calculator
         {
             if (pStandard)
             {
-                if (pPipeType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.RVPipeType.SupplyReturn)
+                if (pPipeType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeType.DistributionPipe)
                 {
-                    if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVDuctType.Outside)
+                    if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVAirDuct.SupplyAirDuct)
                     {
                         return 10 + 0.01f * pV;
                     }
-                    if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVDuctType.Incide)
+                    if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVAirDuct.ExhaustAirDuct)
                     {
                         if (pPipeInsideEnvelope == false)
                         {
@@ -907,14 +907,14 @@ namespace DIN18599P58Calculator
                     }
                     return 10 + 0.01f * pV;
                 }
-                else if (pPipeType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.RVPipeType.Colonnade)
+                else if (pPipeType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeType.RiserPipe)
                 {
-                    if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVDuctType.Outside)
+                    if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVAirDuct.SupplyAirDuct)
                     {
                         // One storey height per extra floor plus 2 m. A single storey gives 2 m.
                         return 2 + pGeometry.fh_G * (pGeometry.sn_G - 1);
                     }
-                    else if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVDuctType.Incide)
+                    else if (pDuctType == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVAirDuct.ExhaustAirDuct)
                     {
                         if (pPipeInsideEnvelope == false)
                         {
@@ -927,7 +927,7 @@ namespace DIN18599P58Calculator
                     }
                     return 2 + pGeometry.fh_G * (pGeometry.sn_G - 1);
                 }
-                else if (pPipeType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.RVPipeType.Riser)
+                else if (pPipeType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HdPipeType.ConnectionPipe)
                 {
                     return 0.04f * pV;
                 }

@@ -65,7 +65,7 @@ namespace DIN18599P58Calculator
             if (pEmission.enCircuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.HeatWater)
             {
                 // Definition of the exponent for the power equation
-                if (pEmission.Emission.enumEmissionType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.PANEL)
+                if (pEmission.Emission.enumEmissionType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.PanelHeating)
                 {
                     // Exponent n of the heat output equation; panel heating uses 1.1 and all other
                     // emitters 1.33.
@@ -87,15 +87,15 @@ namespace DIN18599P58Calculator
                 { // für langsam reagierende Systeme ist eine Regelung nicht wirksam und fint damit 1,0
                     switch (pEmission.Emission.enumEmissionType)
                     {
-                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.RADIATOR:
-                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.ELECTRIC:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.Radiator:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.ElectricHeating:
                             theDINemissionData.ff_int = 0.97f;
                             break;
-                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.PANEL:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.PanelHeating:
                             theDINemissionData.ff_int = 0.98f;
                             break;
-                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.AIR:
-                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.HALL:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.AirHeating:
+                        case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.HallHeating:
                             theDINemissionData.ff_int = 1.0f;
                             break;
                         default:
@@ -110,7 +110,7 @@ namespace DIN18599P58Calculator
                 // Calculation of the efficiency (for the months)
                 switch (pEmission.Emission.enumEmissionType)
                 {
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.RADIATOR:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.Radiator:
                         theDINemissionRadiator = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionWaterRadiator)pEmission.Emission;
                         // Temperature rise of the heating fluid in the radiator depends on the system temperature.
                         theDINemissionComponent.fTemperatureRise = (theDINemissionComponent.OperatingData.Configuration.ftheta_VA + theDINemissionComponent.OperatingData.Configuration.ftheta_RA) / 2.0f - 20.0f; 
@@ -128,7 +128,7 @@ namespace DIN18599P58Calculator
 
                         break;
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.PANEL:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.PanelHeating:
                         theDINemissionPanel = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionWaterPanel)pEmission.Emission;
 
                         theDINemissionPanel.feta_L = theAdditionalInterfaces.theP58MethodParameters.Get_eta_L_PanelHeating(theDINemissionPanel.enumConstructionSystem);
@@ -139,30 +139,30 @@ namespace DIN18599P58Calculator
                         theDINemissionPanel.feta_h_ce = 1.0f / (4.0f - (theDINemissionPanel.feta_L + theDINemissionPanel.feta_C + theDINemissionPanel.feta_B));
                         break;
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.ELECTRIC:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.ElectricHeating:
                         theDINemissionElectric = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionElectric)pEmission.Emission;
 
                         theDINemissionElectric.feta_h_ce = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_ce_ElectricHeating(theDINemissionElectric.enumPositionCircuit, theDINemissionElectric.enumElectricType, theDINemissionElectric.enumControlType);
                         break;
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.AIR: // Sonderfall nach DIN 18599-5 Kap 6.9
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.AirHeating: // Sonderfall nach DIN 18599-5 Kap 6.9
                         theDINemissionAir = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionAir)pEmission.Emission;
                         theDINemissionAir.feta_h_ce = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_ce_Air(theDINemissionAir.enumHeaterType, theDINemissionAir.enumControlVariable, theDINemissionAir.enumPerformance);
 
                         break;
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.HALL:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.HallHeating:
                         theDINemissionHall = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHall)pEmission.Emission;
                         
                         switch (theDINemissionHall.enumHallEmissionType)
                         {
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatHallEmissionType.WARMAIRHEATING:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceHallEmissionType.WarmAirHeating:
                                 theDINemissionHallWarmAirHeating = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHallWarmAirHeating)pEmission.Emission;
                                 theDINemissionHallWarmAirHeating.feta_L = theAdditionalInterfaces.theP58MethodParameters.Get_eta_L_HallHeating(theDINemissionHallWarmAirHeating.enumHallEmissionType, theDINemissionHallWarmAirHeating.enumAirDistributionType, theDINemissionHallWarmAirHeating.enumPositionAirOutlet, theDINemissionHallWarmAirHeating.fRoomHeight);
                                 theDINemissionHallWarmAirHeating.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_HallHeating(theDINemissionHallWarmAirHeating.enumControlType);
                                 theDINemissionHallWarmAirHeating.feta_B = theAdditionalInterfaces.theP58MethodParameters.Get_eta_B_HallHeating(theDINemissionHallWarmAirHeating.enumHallEmissionType,0);
                                 break;
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatHallEmissionType.RADIANTHEATING:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceHallEmissionType.RadiantHeating:
                                 theDINemissionHallRadiantHeating = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHallRadiantHeating)pEmission.Emission;
                                 theDINemissionHallRadiantHeating.feta_L = theAdditionalInterfaces.theP58MethodParameters.Get_eta_L_HallHeating(theDINemissionHallRadiantHeating.enumHallEmissionType, 0, 0, theDINemissionHallRadiantHeating.fRoomHeight);
                                 theDINemissionHallRadiantHeating.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_HallHeating(theDINemissionHallRadiantHeating.enumControlType);
@@ -170,7 +170,7 @@ namespace DIN18599P58Calculator
                                 // Bright radiant heaters in rooms lower than 4 m keep a radiant
                                 // factor of 1.0; every other radiant configuration is reduced to
                                 // 0.85.
-                                if (theDINemissionHallRadiantHeating.enumRadiantType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5RadiantType.BRIGHT && theDINemissionHallRadiantHeating.fRoomHeight < 4.0)
+                                if (theDINemissionHallRadiantHeating.enumRadiantType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceRadiantType.LightRadiation && theDINemissionHallRadiantHeating.fRoomHeight < 4.0)
                                 {
                                     theDINemissionData.ff_Radiant = 1.0f;
                                 }
@@ -179,7 +179,7 @@ namespace DIN18599P58Calculator
                                     theDINemissionData.ff_Radiant = 0.85f;
                                 }
                                 break;
-                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatHallEmissionType.FLOORHEATING:
+                            case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceHallEmissionType.FloorHeating:
                                 theDINemissionHallFloorHeating = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHallFloorHeating)pEmission.Emission;
                                 theDINemissionHallFloorHeating.feta_L = theAdditionalInterfaces.theP58MethodParameters.Get_eta_L_HallHeating(theDINemissionHallFloorHeating.enumHallEmissionType, 0, 0, theDINemissionHallFloorHeating.fRoomHeight);
                                 theDINemissionHallFloorHeating.feta_C = theAdditionalInterfaces.theP58MethodParameters.Get_eta_C_HallHeating(theDINemissionHallFloorHeating.enumControlType);
@@ -196,9 +196,9 @@ namespace DIN18599P58Calculator
 
                     // Mixed and error types compute no efficiency, so feta_h_ce keeps whatever
                     // value it already had.
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.MIXED: // noch nicht vorhanden
+                    // case MIXED: noch nicht vorhanden (HceEmissionType has no mixed emission)
                     
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.ERROR: // Fehler
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.NotDefined: // Fehler
                         break;
                 } // end switch Emission.enumEmissionType
 
@@ -225,10 +225,10 @@ namespace DIN18599P58Calculator
 
                 switch (pEmission.Emission.enumEmissionType)
                 {
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.RADIATOR:
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.PANEL:
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.ELECTRIC:
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.AIR:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.Radiator:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.PanelHeating:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.ElectricHeating:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.AirHeating:
                         theDINemissionAuxiliary = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionAuxiliary)pEmission.Emission;
 
                         // Standardperformance 
@@ -250,7 +250,7 @@ namespace DIN18599P58Calculator
                         }
                         break;
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.HALL:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.HallHeating:
                         theDINemissionHall = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHall)pEmission.Emission;
 
                         // For direct-fired halls, only warm-air and radiant subtypes produce
@@ -259,7 +259,7 @@ namespace DIN18599P58Calculator
                         {
                             switch (theDINemissionHall.enumHallEmissionType)
                             {
-                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatHallEmissionType.WARMAIRHEATING:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceHallEmissionType.WarmAirHeating:
                                     theDINemissionHallWarmAirHeating = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHallWarmAirHeating)pEmission.Emission;
 
                                     for (iter = 0; iter < 12; iter++)
@@ -270,7 +270,7 @@ namespace DIN18599P58Calculator
                                         pEmission.ResultsEnergy.fQ_x_aux[iter] = theDINemissionComponent.fP_h_aux[iter] * theDINemissionComponent.OperatingData.Monthly[iter].ft_h_rL / 1000.0f;
                                     }
                                     break;
-                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatHallEmissionType.RADIANTHEATING:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceHallEmissionType.RadiantHeating:
                                     theDINemissionHallRadiantHeating = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHallRadiantHeating)pEmission.Emission;
 
                                     // The radiant power already includes the number of units and
@@ -291,7 +291,7 @@ namespace DIN18599P58Calculator
                             // auxiliary energy here.
                             switch (theDINemissionHall.enumHallEmissionType)
                             {
-                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatHallEmissionType.WARMAIRHEATING:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceHallEmissionType.WarmAirHeating:
                                     theDINemissionHallWarmAirHeating = (DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionHallWarmAirHeating)pEmission.Emission;
 
                                     for (iter = 0; iter < 12; iter++)
@@ -325,9 +325,9 @@ namespace DIN18599P58Calculator
 
                         break;
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.MIXED:
+                    // case MIXED: noch nicht vorhanden (HceEmissionType has no mixed emission)
 
-                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.P5HeatEmissionType.ERROR:
+                    case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HceEmissionType.NotDefined:
                         break;
                 } // end switch Emission.enumEmissionType
             }

@@ -99,7 +99,7 @@ namespace DIN18599P58Calculator
                     #region 7.4.3.4.5.1. // Hilfsenergie ausschließlich bei automatisch beschickten Biomasseerzeugern(nicht bei handbeschickten)
                     // With manual control, the auxiliary energy for the month is left untouched
                     // rather than set to zero.
-                    if (pGenerator.enumBiomassControl != BiomassControl.Manually)
+                    if (pGenerator.enumBiomassControl != (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgBiomassControl.NoControl)
                     {
                         // The first term covers the heat-up phases per operating day. The second
                         // applies the electric operating factor to the heat not delivered by the

@@ -231,24 +231,24 @@ namespace DIN18599P58Calculator
 
             // check system:
             // and generation of heat
-            if (enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.ExhaustSystem && oGen.enumHeatPumpRV == DIN18599Enumerations.P6Enums.HeatPumpRV.Water)
+            if (enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.ExhaustSystem && oGen.enumHeatPumpRV == (short)DIN18599Enumerations.P6Enums.RVHeatPump.AirToWater)
             {
                 bWater = true;
             }
             else if ((enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.SupplyAndExhaustVentilationSystem ||
                 enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem) &&
-                oGen.enumHeatPumpRV == DIN18599Enumerations.P6Enums.HeatPumpRV.HeatingWaterPumpMechanical)
+                oGen.enumHeatPumpRV == (short)DIN18599Enumerations.P6Enums.RVHeatPump.AirToAirToWater)
             {
                 bHeatingPumpMech_Elec = true;
             }
             else if (enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.SupplyAndExhaustVentilationSystem &&
-                oGen.enumHeatPumpRV == DIN18599Enumerations.P6Enums.HeatPumpRV.Water
+                oGen.enumHeatPumpRV == (short)DIN18599Enumerations.P6Enums.RVHeatPump.AirToWater
                 || enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem &&
-                oGen.enumHeatPumpRV == DIN18599Enumerations.P6Enums.HeatPumpRV.HeatingWaterPumpMechanical)
+                oGen.enumHeatPumpRV == (short)DIN18599Enumerations.P6Enums.RVHeatPump.AirToAirToWater)
             {
                 bHeatingWater_PumpMech = true;
             }
-            else if (oGen.enumHeatPumpRV == DIN18599Enumerations.P6Enums.HeatPumpRV.ElectricReheating)
+            else if (oGen.enumHeatPumpRV == (short)DIN18599Enumerations.P6Enums.RVHeatPump.AirToDHW)
             {
                 bHeatingElec = true;
             }

@@ -42,7 +42,7 @@ namespace DIN18599P58Calculator
 					lop3.OperatingData.fQdot_N=0;
 					foreach(P58HeatGeneratorComponent lopHGC in lop3.Generators)
 					{
-						if(lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent || lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent)
+						if(lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Boiler || lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
 						{
 							P58HeatGeneratorBoilerComponent lopHGBC = (P58HeatGeneratorBoilerComponent)lopHGC;
 							// Overwritten by every boiler, so the value from the last boiler seen
@@ -71,9 +71,9 @@ namespace DIN18599P58Calculator
 
 						// CHP, ventilation heat pump and solar components keep their own fQdot_N
 						// and do not add to the unit's nominal power here.
-						if(lopHGC.enumGenerationType != P58Enums.ComponentTypesHeat.HeatGeneratorCHPComponent 
-							&& lopHGC.enumGenerationType != P58Enums.ComponentTypesHeat.HeatGeneratorRVHeatPumpComponent
-							&& lopHGC.enumGenerationType != P58Enums.ComponentTypesHeat.HeatGeneratorSolarComponent)
+						if(lopHGC.enumGenerationType != (short)P58Enums.HgHeatGenerationType.CombinedHeatPowerGeneration 
+							&& lopHGC.enumGenerationType != (short)P58Enums.HgHeatGenerationType.HeatPumpRV
+							&& lopHGC.enumGenerationType != (short)P58Enums.HgHeatGenerationType.Solar)
 						{
 							lopHGC.fQdot_N = Standard_Qdot_N(lopHGC.bQdot_N_Standard, lopHGC.Generator.fQdot_N, 
 								lop3.enUnitType, lop3.OperatingData.fQdot_x_max, lopHGC.Generator.sGeneratorAge, fQ_DHW, bCombinedHeatingDHW, lopHGC.enumMultiProcessPrinciple, bCombinedBoiler);
@@ -105,7 +105,7 @@ namespace DIN18599P58Calculator
 					lop8.OperatingData.fQdot_N=0;
 					foreach(P58HeatGeneratorComponent lopHGC in lop8.Generators)
 					{
-						if(lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent || lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent)
+						if(lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Boiler || lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
 						{
 							P58HeatGeneratorBoilerComponent lopHGBC = (P58HeatGeneratorBoilerComponent)lopHGC;
 							bCombinedBoiler = lopHGBC.bCombinedBoiler;
@@ -121,7 +121,7 @@ namespace DIN18599P58Calculator
 							        lopHGC.strName, (short)31, 
 							        "P58_Calculator_Error_0002", "Qdot_N darf nicht null sein", true);
 						}
-						else if(lopHGC.enumGenerationType == P58Enums.ComponentTypesHeat.HeatGeneratorDistrictComponent)
+						else if(lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DistrictHeating)
 						{
 							fQ_DHW = lop8.OperatingData.fQ_w_b_d;
 
@@ -133,7 +133,7 @@ namespace DIN18599P58Calculator
 							        lopHGC.strName, (short)31, 
 							        "P58_Calculator_Error_0002", "Qdot_N darf nicht null sein", true);
 						}
-						else if(lopHGC.enumGenerationType == P58Enums.ComponentTypesHeat.HeatGeneratorDHWAndHeatingComponent)
+						else if(lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DHWLinkedToHeating)
 						{
 							// A generator linked to heating takes over the nominal power already
 							// set on its heating generator. That generator must therefore be sized
@@ -178,21 +178,21 @@ namespace DIN18599P58Calculator
 				comps=0;
 				// number of boilers within heating unit
 				foreach(P58HeatGeneratorComponent lopHGC in lopP5.Generators)
-					if(lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent || lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent)
+					if(lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Boiler || lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
 						comps++;
 				// A single boiler must have sequence 0, because the month loop looks generators up
 				// starting at key "0".
 				foreach(P58HeatGeneratorComponent lopHGC in lopP5.Generators)
-					if(lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent || lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent)
+					if(lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Boiler || lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
 						if(comps==1)
 							lopHGC.sMultiGeneratorSequence=0;
 
 				index=0;
 				foreach(P58HeatGeneratorComponent lopHGC in lopP5.Generators)
 				{
-					if(lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent || lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent)
+					if(lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Boiler || lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
 					{
-						if(lopP5.enumMultiGeneratorPrinciple == P58Enums.MultiGeneratorTypes.Priority)
+						if(lopP5.enumMultiGeneratorPrinciple == (short)P58Enums.HgMultiGeneratorPrinciple.Serial)
 						{
 							// A duplicate priority number is reported and that boiler is left out
 							// of the sequence, so it receives no share of the load.
@@ -219,7 +219,7 @@ namespace DIN18599P58Calculator
 					// be reset for each unit. The reset at the top of the outer loop does this.
 					if(lopP5.OperatingData.Configuration.bCombinedHeatingDHW)
 					{
-						if(lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent || lopHGC.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent)
+						if(lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Boiler || lopHGC.enumGenerationType==(short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
 						{
 							P58HeatGeneratorBoilerComponent lopHGBC = (P58HeatGeneratorBoilerComponent)lopHGC;
 							if(lopHGBC.strLinkedUnitDHWID!=null && lopHGBC.strLinkedUnitDHWID!="")
@@ -280,7 +280,7 @@ namespace DIN18599P58Calculator
 								lopHGC.fQ_outg_h_g[i] = lopP5.OperatingData.Monthly[i].fQ_x_outg;
 								lopHGC.fbeta_h[i] =lopP5.fQdot_d_in[i]/lopHGC.fQdot_N;
 							}
-							else if(lopP5.enumMultiGeneratorPrinciple == P58Enums.MultiGeneratorTypes.Parallel)
+							else if(lopP5.enumMultiGeneratorPrinciple == (short)P58Enums.HgMultiGeneratorPrinciple.Parallel)
 							{
 								fQreq = lopHGC.fQdot_N*lopP5.OperatingData.Monthly[i].ft_h_rL_d*lopP5.OperatingData.Monthly[i].fd_h_rB;
 								// In parallel mode the load is split in proportion to nominal
@@ -289,7 +289,7 @@ namespace DIN18599P58Calculator
 								lopHGC.fQ_outg_h_g[i] = lopP5.OperatingData.Monthly[i].fQ_x_outg*lopHGC.Kappa_Multigenerator[i];
 								lopHGC.fbeta_h[i] = lopHGC.fQ_outg_h_g[i]/fQreq;
 							}
-							else if(lopP5.enumMultiGeneratorPrinciple == P58Enums.MultiGeneratorTypes.Priority)
+							else if(lopP5.enumMultiGeneratorPrinciple == (short)P58Enums.HgMultiGeneratorPrinciple.Serial)
 							{
 								fQreq = lopHGC.fQdot_N*lopP5.OperatingData.Monthly[i].ft_h_rL_d*lopP5.OperatingData.Monthly[i].fd_h_rB;
 								// Generators whose monthly capacity is effectively zero are
@@ -344,7 +344,7 @@ namespace DIN18599P58Calculator
 			P58Enums.HeatingDHW pType,
 			DIN18599Building pBuilding)
 		{
-			if(pGenerator.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorSolarComponent)
+			if(pGenerator.enumGenerationType==(short)P58Enums.HgHeatGenerationType.Solar)
 			{
 				if(pType == P58Enums.HeatingDHW.Heating)
 				{
@@ -362,7 +362,7 @@ namespace DIN18599P58Calculator
 
 		protected internal virtual void CalculateGeneratorHeatPump(P58HeatGeneratorHeatPumpComponent pGenerator, P58OperatingData pOperatingData, P58Enums.HeatingDHW pType, DIN18599Building pBuilding)
 		{
-			if(pGenerator.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorHeatPumpComponent)
+			if(pGenerator.enumGenerationType==(short)P58Enums.HgHeatGenerationType.HeatPump)
 			{
 				if(pGenerator.strEnergySource == null)
 					if(theAdditionalInterfaces.theEvents!=null)
@@ -405,7 +405,7 @@ namespace DIN18599P58Calculator
 			// the unit's own data is passed twice instead.
 			P58OperatingData lop8 = new P8OperatingData();
 
-			if(pGenerator.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorRVHeatPumpComponent)
+			if(pGenerator.enumGenerationType==(short)P58Enums.HgHeatGenerationType.HeatPumpRV)
 			{
 				if(pType == P58Enums.HeatingDHW.Heating)
 				{						
@@ -432,7 +432,7 @@ namespace DIN18599P58Calculator
 		{
 			P58OperatingData lop8 = new P58OperatingData();
 
-			if(pGenerator.enumGenerationType==P58Enums.ComponentTypesHeat.HeatGeneratorSorptionHeatPumpComponent)
+			if(pGenerator.enumGenerationType==(short)P58Enums.HgHeatGenerationType.SorptionGasHeatPump)
 			{
 				P1EnergySource lopES = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy);
 				pGenerator.ff_HsHi = lopES.ff_HS_HI;
@@ -497,8 +497,8 @@ namespace DIN18599P58Calculator
 					P5OperatingData lop3 = (P5OperatingData)pOperatingData;
 					switch(pGenerator.enumGenerationType)
 					{
-						case P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent:
-						case P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent:
+						case (short)P58Enums.HgHeatGenerationType.Boiler:
+						case (short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater:
 							P1EnergySource lopES1 = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 							pGenerator.ff_HsHi = lopES1.ff_HS_HI;
 							P58HeatGeneratorBoilerComponent lopBoil = (P58HeatGeneratorBoilerComponent)pGenerator;
@@ -511,27 +511,27 @@ namespace DIN18599P58Calculator
 							}
 							Calculate_Boiler_heating(lopBoil, lop3, pUnit);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorDistrictComponent:
+						case (short)P58Enums.HgHeatGenerationType.DistrictHeating:
 							Calculate_District_heating_DHW((P58HeatGeneratorDistrictComponent)pGenerator, lop3, pType);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorBiomassManuallyComponent:
+						case (short)P58Enums.HgHeatGenerationType.BiomassManuallyLoaded:
 							P1EnergySource lopES2 = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 							pGenerator.ff_HsHi = lopES2.ff_HS_HI;
 							P5HeatGeneratorBiomassManuallyComponent lopBM = (P5HeatGeneratorBiomassManuallyComponent)pGenerator;
 							Calculate_BiomassManually_heating(lopBM, lop3, pBuilding);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorElectricalDirectComponent:
+						case (short)P58Enums.HgHeatGenerationType.ElectricHeating:
 							Calculate_Electric_heating(pGenerator, lop3);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorFuelDecentralGasComponent:
+						case (short)P58Enums.HgHeatGenerationType.DecentralFuelSystem:
 							Calculate_FuelDecentral_heating(pGenerator, lop3);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorHallDecentralComponent:
+						case (short)P58Enums.HgHeatGenerationType.HallHeatingDecentral:
 							P1EnergySource lopES3 = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 							pGenerator.ff_HsHi = lopES3.ff_HS_HI;
 							Calculate_HallDecentral_heating(pGenerator, lop3);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorSorptionHeatPumpComponent:
+						case (short)P58Enums.HgHeatGenerationType.SorptionGasHeatPump:
 							CalculateGeneratorSorptionGasHeatPump(pGenerator as P58HeatGeneratorSorptionHeatPumpComponent, lop3, P58Enums.HeatingDHW.Heating, pUnit, pBuilding);
 							break;
 						default:
@@ -542,26 +542,26 @@ namespace DIN18599P58Calculator
 					P8OperatingData lop8 = (P8OperatingData)pOperatingData;
 					switch(pGenerator.enumGenerationType)
 					{
-						case P58Enums.ComponentTypesHeat.HeatGeneratorBoilerComponent:
+						case (short)P58Enums.HgHeatGenerationType.Boiler:
 							P1EnergySource lopES4 = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 							pGenerator.ff_HsHi = lopES4.ff_HS_HI;
 							Calculate_Boiler_DHW((P58HeatGeneratorBoilerComponent)pGenerator, lop8);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorDistrictComponent:
+						case (short)P58Enums.HgHeatGenerationType.DistrictHeating:
 							Calculate_District_heating_DHW((P58HeatGeneratorDistrictComponent)pGenerator, lop8, pType);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorElectricalDHWComponent:
+						case (short)P58Enums.HgHeatGenerationType.DHWElectric:
 							Calculate_Electric_DHW(pGenerator, lop8);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorHeatedStorageComponent:
+						case (short)P58Enums.HgHeatGenerationType.DHWHeatedStorage:
 							P1EnergySource lopES5 = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 							pGenerator.ff_HsHi = lopES5.ff_HS_HI;
 							Calculate_HeatedStorage_DHW((P8DHWGeneratorHeatedStorageComponent)pGenerator, lop8, pBuilding);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorSorptionHeatPumpComponent:
+						case (short)P58Enums.HgHeatGenerationType.SorptionGasHeatPump:
 							CalculateGeneratorSorptionGasHeatPump(pGenerator as P58HeatGeneratorSorptionHeatPumpComponent, lop8, P58Enums.HeatingDHW.DHW, pUnit, pBuilding);
 							break;
-						case P58Enums.ComponentTypesHeat.HeatGeneratorCombiBoilerComponent:
+						case (short)P58Enums.HgHeatGenerationType.DHWGasFlowHeater:
 							P1EnergySource lopES6 = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 							pGenerator.ff_HsHi = lopES6.ff_HS_HI;
 							Calculate_Boiler_DHW((P58HeatGeneratorBoilerComponent)pGenerator, lop8);

@@ -68,7 +68,8 @@ namespace DIN18599P58Calculator
             if (pUnit.bCalculateAuxiliaryEnergyFans)
             {
                 //Es wird nur der EWUET Zuschlaf zu den mech RV-AUnden hinzugefügt.
-                if (pUnit.enumDefrostingOperation == (short)DIN18599Globals.DefrostingOperation.energetic && vlOP.enRVSystem != RVsystem.none)
+                // (every P6Enums.RVSystem kind is a mechanical system, so the former "!= RVsystem.none" test always held)
+                if (pUnit.enumDefrostingOperation == (short)DIN18599Globals.DefrostingOperation.energetic)
                 {
                     pUnit.ff_EWUET = 0.2f;
                 }
@@ -525,32 +526,35 @@ namespace DIN18599P58Calculator
             #region Report: '2.2.2.4.11.1 Berechnungstyp|34|'
             switch (vlBoiler.enumBoilerType)
             {
-                case Generator_Production_Boiler_Type.Standard:
+                case (short)HgBoilerType.StandardBoiler:
                     {
                         break;
                     }
-                case Generator_Production_Boiler_Type.GasAtmospheric:
-                    {
-                        // Fan-assisted gas boilers are flagged atmospheric as well, which gives
-                        // them the 0.5 room-heat share.
-                        pBoiler.bAtmosphericGasBoiler = true;
-                        break;
-                    }
-                case Generator_Production_Boiler_Type.GasFanAssisted:
-                    {
-                        pBoiler.bAtmosphericGasBoiler = true;
-                        break;
-                    }
-                case Generator_Production_Boiler_Type.Condensing:
+                // GasAtmospheric / GasFanAssisted are no boiler types of the model (HgBoilerType); the
+                // model keeps them as subtypes (HgStandardLowTemperatureBoilerType GasBoiler /
+                // BellowBoiler in enumBoilerTypeAdditional), so these two labels cannot occur here:
+                //case Generator_Production_Boiler_Type.GasAtmospheric:
+                //    {
+                //        // Fan-assisted gas boilers are flagged atmospheric as well, which gives
+                //        // them the 0.5 room-heat share.
+                //        pBoiler.bAtmosphericGasBoiler = true;
+                //        break;
+                //    }
+                //case Generator_Production_Boiler_Type.GasFanAssisted:
+                //    {
+                //        pBoiler.bAtmosphericGasBoiler = true;
+                //        break;
+                //    }
+                case (short)HgBoilerType.CondensingBoiler:
                     {
                         // Other burner subtypes leave both condensing flags unchanged.
-                        if (vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Gas || vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Gas_LowTemperature)
+                        if (vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.Gas || vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.GasImproved)
 
                         {
                             pBoiler.bCondensingBoilerGas = true;
                             pBoiler.bCondensingBoilerLiquid = false;
                         }
-                        else if (vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Liquid || vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Liquid_LowTemperature)
+                        else if (vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.Oil || vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.OilImproved)
                         {
                             pBoiler.bCondensingBoilerGas = false;
                             pBoiler.bCondensingBoilerLiquid = true;
@@ -558,20 +562,20 @@ namespace DIN18599P58Calculator
                         }
                         break;
                     }
-                case Generator_Production_Boiler_Type.Combined:
+                case (short)HgBoilerType.LowTemperatureCirculatoryCombinationBoiler:
                     {
                         pBoiler.bCombinedBoiler = true;
                         break;
                     }
-                case Generator_Production_Boiler_Type.CombinedCondensing:
+                case (short)HgBoilerType.CondensingCirculatoryCombinationBoiler:
                     {
                         pBoiler.bCombinedBoiler = true;
-                        if (vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Gas || vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Gas_LowTemperature)
+                        if (vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.Gas || vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.GasImproved)
                         {
                             pBoiler.bCondensingBoilerGas = true;
                             pBoiler.bCondensingBoilerLiquid = false;
                         }
-                        else if (vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Liquid || vlBoiler.enumBoilerTypeAdditional == Boiler_Condensing_Burner_Type.Liquid_LowTemperature)
+                        else if (vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.Oil || vlBoiler.enumBoilerTypeAdditional == (short)HgCondensingBoilerType.OilImproved)
 
                         {
                             pBoiler.bCondensingBoilerGas = false;
@@ -579,7 +583,7 @@ namespace DIN18599P58Calculator
                         }
                         break;
                     }
-                case Generator_Production_Boiler_Type.Biomass:
+                case (short)HgBoilerType.BiomassBoiler:
                     {
                         pBoiler.bBiomassBoilerAutomatic = true;
                         break;

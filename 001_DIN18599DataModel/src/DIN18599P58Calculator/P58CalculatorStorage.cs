@@ -180,7 +180,7 @@ namespace DIN18599P58Calculator
                     }
 
                     //Stroage size
-                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf) //Sonderfall Kombispeicher-Solar
+                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage) //Sonderfall Kombispeicher-Solar
                     {
                         //Solar volume
                         pStorage.fV_s_sol = Standard_V_s_sol(pStorage.bV_s_sol_Standard, pStorage.Storage.fV_s_sol, pStorage.Geometry);
@@ -202,7 +202,7 @@ namespace DIN18599P58Calculator
                     //Maximum stroage size
                     pStorage.fV_s_max = Standard_V_s_max(pStorage.Storage.enumDHWStorageType);
                     //Number of storages
-                    if(pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher)
+                    if(pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.IndirectHeated)
                     {
                         // Standard_V_s_max returns 0 for this type, so the tank count is fixed at
                         // one instead of dividing by it.
@@ -225,7 +225,7 @@ namespace DIN18599P58Calculator
                     //Storage heat loss and auxiliary energy
                     for (short n = 1; n <= pStorage.sn_s; n++)
                     {
-                        if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf)
+                        if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage)
                         {
                             //Calculate storage volume 
                             if (n == pStorage.sn_s)
@@ -277,22 +277,22 @@ namespace DIN18599P58Calculator
                         {
                             switch (pStorage.Storage.enumDHWStorageType)
                             {
-                                case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
+                                case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                                     pStorage.ResultsEnergy.fQ_x[i] += pStorage.ff_Verbindung * (50.0f - pStorage.AmbientTemperature.ftheta_i[i]) / 45.0f * theP8OperatingData.Monthly[i].fd_nutz * fq_B_s_ind;
                                     break;
 
-                                case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                                case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                     // Only the auxiliary share of the tank's loss is counted here.
                                     // For example, UA 500, 30 days and half aux volume give 500 *
                                     // 47 / 24000 * 30 * 0.5 ≈ 14.7.
                                     pStorage.ResultsEnergy.fQ_x[i] += pStorage.ff_Verbindung * fUA_sb_s_ind * 47 / 24000 * theP8OperatingData.Monthly[i].fd_nutz * fV_s_aux_ind / (fV_s_aux_ind + fV_s_sol_ind);
                                     break;
 
-                                case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
+                                case (short)P58Enums.HsDHWStorageType.ElectricHeated:
                                     pStorage.ResultsEnergy.fQ_x[i] += (55.0f - pStorage.AmbientTemperature.ftheta_i[i]) / 45.0f * theP8OperatingData.Monthly[i].fd_nutz * fq_B_s_ind;
                                     break;
 
-                                case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                                case (short)P58Enums.HsDHWStorageType.GasHeated:
                                     pStorage.ResultsEnergy.fQ_x[i] += (55.0f - pStorage.AmbientTemperature.ftheta_i[i]) / 50.0f * theP8OperatingData.Monthly[i].fd_nutz * fq_B_s_ind;
                                     break;
                             }
@@ -306,8 +306,8 @@ namespace DIN18599P58Calculator
 
                     switch (pStorage.Storage.enumDHWStorageType)
                     {
-                        case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
-                        case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                        case (short)P58Enums.HsDHWStorageType.IndirectHeated:
+                        case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                             // Without a positive rated power, the runtime below cannot be
                             // computed. In that case fP_Pumpe and fQ_x_aux keep their earlier
                             // values.
@@ -317,11 +317,11 @@ namespace DIN18599P58Calculator
 
                                 switch (pStorage.Storage.enumDHWStorageType)
                                 {
-                                    case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher: //different volume for the correlation 
+                                    case (short)P58Enums.HsDHWStorageType.IndirectHeated: //different volume for the correlation 
                                         pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s);
                                         break;
 
-                                    case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                                    case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                         pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s_aux);
                                         break;
                                 }
@@ -340,8 +340,8 @@ namespace DIN18599P58Calculator
                             }
                             break;
 
-                        case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
-                        case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                        case (short)P58Enums.HsDHWStorageType.ElectricHeated:
+                        case (short)P58Enums.HsDHWStorageType.GasHeated:
                             for (int i = 0; i < 12; i++)
                             {
                                 pStorage.ResultsEnergy.fQ_x_aux[i] = 0.0f;
@@ -376,7 +376,7 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
+                    case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                         // The age bands are checked from newest to oldest. Ages that fall into no
                         // band get 0.
                         if (pAge > 1994 && pV <= 1000)
@@ -404,7 +404,7 @@ namespace DIN18599P58Calculator
                             return 0.0f;
                         }
 
-                    case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                    case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         if (pV_s_aux + pV_s_sol > 0)
                         {
                             // Only the auxiliary fraction of the loss for the whole combined
@@ -417,7 +417,7 @@ namespace DIN18599P58Calculator
                             return 0.0f;
                         }
 
-                    case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
+                    case (short)P58Enums.HsDHWStorageType.ElectricHeated:
                         if (pAge > 1994)
                         {
                             return 0.29f + 0.019f * (float)Math.Pow(pV, 0.8);
@@ -435,7 +435,7 @@ namespace DIN18599P58Calculator
                             return 0.0f;
                         }
 
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                    case (short)P58Enums.HsDHWStorageType.GasHeated:
                         if (pAge > 1994)
                         {
                             return 2.0f + 0.033f * (float)Math.Pow(pV, 1.1);
@@ -462,12 +462,12 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
-                    case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                    case (short)P58Enums.HsDHWStorageType.IndirectHeated:
+                    case (short)P58Enums.HsDHWStorageType.ElectricHeated:
+                    case (short)P58Enums.HsDHWStorageType.GasHeated:
                         return pq_B_s;
 
-                    case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                    case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         // A user UA value is turned into a daily loss with the 1080 / 1000 factor.
                         // Line 215 reverses this.
                         return (pq_B_s / 1000) * 1080;
@@ -513,28 +513,28 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
-                    case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                    case (short)P58Enums.HsDHWStorageType.IndirectHeated:
+                    case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         // ptheta_w_m must differ from ptheta_k and peta_s must be nonzero.
                         // Otherwise this divides by zero.
                         return pQ_w_b_d * pf_N * 860 / ((ptheta_w_m - ptheta_k) * peta_s);
 
-                    case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
+                    case (short)P58Enums.HsDHWStorageType.ElectricHeated:
                         switch (pElectricType)
                         {
-                            case (short)P58Enums.EnumDHWElectricStorageType.DIN58:
+                            case (short)P58Enums.HsDHWElectricStorageType.NightStorage:
                                 // The electric subtype picks the volume multiplier. Any other
                                 // subtype gives 0.
                                 return 1.42f * pQ_w_b_d * pf_N * 860 / ((ptheta_w_m - ptheta_k) * peta_s);
 
-                            case (short)P58Enums.EnumDHWElectricStorageType.Standard:
+                            case (short)P58Enums.HsDHWElectricStorageType.DayStorage:
                                 return 0.67f * pQ_w_b_d * pf_N * 860 / ((ptheta_w_m - ptheta_k) * peta_s);
 
                             default:
                                 return 0.0f;
                         }
 
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                    case (short)P58Enums.HsDHWStorageType.GasHeated:
                         return 0.67f * pQ_w_b_d * pf_N * 860 / ((ptheta_w_m - ptheta_k) * peta_s);
 
                     default:
@@ -553,16 +553,16 @@ namespace DIN18599P58Calculator
             {
                 // A value of 0 means no split. CalculateStorage fixes the count at one for this
                 // type rather than dividing by this value.
-                case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
+                case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                     return 0.0f;
 
-                case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                     return 1000.0f;
 
-                case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
+                case (short)P58Enums.HsDHWStorageType.ElectricHeated:
                     return 1000.0f;
 
-                case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                case (short)P58Enums.HsDHWStorageType.GasHeated:
                     return 500.0f;
 
                 default:

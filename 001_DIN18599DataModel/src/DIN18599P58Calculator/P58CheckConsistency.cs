@@ -140,9 +140,9 @@ namespace DIN18599P58Calculator
             P58Enums.HgCHPType lType = (P58Enums.HgCHPType)pGen.enumCHPType;
             switch (lType)
             {
-                case P58Enums.HgCHPType.Combustion:
-                case P58Enums.HgCHPType.Stirling:
-                case P58Enums.HgCHPType.Turbine:
+                case P58Enums.HgCHPType.MicroCHP_Engine:
+                case P58Enums.HgCHPType.MicroCHP_Stirling:
+                case P58Enums.HgCHPType.MicroCHP:
                 case P58Enums.HgCHPType.FuelCell:
                     if (theAdditionalInterfaces.theEvents != null)
                     {
@@ -158,14 +158,14 @@ namespace DIN18599P58Calculator
         /// </summary>
         protected internal virtual void CheckConsistencyGeneratorDHW(P58HeatGeneratorComponent pGen, P8DHWGenerationUnit pUnit, DIN18599Building pBuilding)
         {
-            if (pGen.enumGenerationType == (int)P58Enums.DHWGenerationType.P8DHWGeneratorStation)
+            if (pGen.enumGenerationType == (int)P58Enums.HgHeatGenerationType.DHWStation)
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
                     theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGen.strObjectID, pGen.strName, 31, "P58_Calculator_Error_0040", "DHWGenerationType: P8DHWGeneratorStation", true);
                 }
             }
-            if (pGen.enumGenerationType == (int)P58Enums.DHWGenerationType.P8DHWGeneratorGasFlowHeater)
+            if (pGen.enumGenerationType == (int)P58Enums.HgHeatGenerationType.DHWGasFlowHeater)
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
@@ -176,7 +176,7 @@ namespace DIN18599P58Calculator
             // unit, and Error_0046 is raised when the lookup finds none. The cast and the unit
             // lookup are used without a null check, so the generator must be of this class and its
             // parent unit ID must resolve.
-            if (pGen.enumGenerationType == (int)P58Enums.DHWGenerationType.P8DHWGeneratorHeatedStorageComponent)
+            if (pGen.enumGenerationType == (int)P58Enums.HgHeatGenerationType.DHWHeatedStorage)
             {
                 P8DHWGeneratorHeatedStorageComponent lGen = pGen as P8DHWGeneratorHeatedStorageComponent;
                 P0BaseClass lStor = pBuilding.GetUnitDHW(lGen.strParentUnitID).GetStorage(lGen.strLinkedStorageID);
@@ -203,17 +203,17 @@ namespace DIN18599P58Calculator
                 P5EmissionData lEmissionData = lP58Emission as P5EmissionData;
                 switch (lP58Emission.enumEmissionType)
                 {
-                    case (int)P58Enums.EmissionType.P5Radiator:
+                    case (int)P58Enums.HceEmissionType.Radiator:
                         // Radiator control types are tested one by one, so each matching type
                         // raises its own message.
-                        if (lEmissionData.enumControlType == (int)P58Enums.ControlType.P5ControlPre1988)
+                        if (lEmissionData.enumControlType == (int)P58Enums.HceControlTypeRadiator.PControlPre1988)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lEmission.strObjectID, lEmission.strName, 31, "P58_Calculator_Error_0026", "enumControlType: PControlPre1988", true);
                             }
                         }
-                        if (lEmissionData.enumControlType == (int)P58Enums.ControlType.P5RoomTemperatureControl)
+                        if (lEmissionData.enumControlType == (int)P58Enums.HceControlTypeRadiator.RoomtemperatureControl)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
@@ -221,28 +221,28 @@ namespace DIN18599P58Calculator
                             }
                         }
                         break;
-                    case (int)P58Enums.EmissionType.P5TABS:
+                    case (int)P58Enums.HceEmissionType.TABS:
                         if (theAdditionalInterfaces.theEvents != null)
                         {
                             theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lEmission.strObjectID, lEmission.strName, 31, "P58_Calculator_Error_0026", "enumEmissionType: TABS", true);
                         }
                         break;
-                    case (int)P58Enums.EmissionType.P5RadiatorFloor:
-                        if (lEmissionData.enumControlType == (int)P58Enums.ControlType.P5PIControl_optimized)
+                    case (int)P58Enums.HceEmissionType.PanelHeating:
+                        if (lEmissionData.enumControlType == (int)P58Enums.HceControlTypePanelWater.PIControlOptimized)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lEmission.strObjectID, lEmission.strName, 31, "P58_Calculator_Error_0026", "enumControlType: PIControlOptimized", true);
                             }
                         }
-                        if (lEmissionData.enumControlType == (int)P58Enums.ControlType.P5PControlOptimized)
+                        if (lEmissionData.enumControlType == (int)P58Enums.HceControlTypePanelWater.PControlOptimized)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lEmission.strObjectID, lEmission.strName, 31, "P58_Calculator_Error_0026", "enumControlType: PControlOptimized", true);
                             }
                         }
-                        if (lEmissionData.enumControlType == (int)P58Enums.ControlType.P5RoomTemperatureControl)
+                        if (lEmissionData.enumControlType == (int)P58Enums.HceControlTypePanelWater.RoomtemperatureControl)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
@@ -317,7 +317,7 @@ namespace DIN18599P58Calculator
                         lDomain.ResultsParameterRVDomain.LinkedRVUnit = FindRVUnit(lDomain.strObjectID, lZone);
                         if (lDomain.ResultsParameterRVDomain.LinkedRVUnit != null)
                         {
-                            lDomain.ResultsParameterRVDomain.bOperatedOnlyInHeatingPeriod = (lDomain.ResultsParameterRVDomain.LinkedRVUnit.enumRVOperatingMode == (int)P6Enums.RVOperatingMode.Continuous) ? false : true;
+                            lDomain.ResultsParameterRVDomain.bOperatedOnlyInHeatingPeriod = (lDomain.ResultsParameterRVDomain.LinkedRVUnit.enumRVOperatingMode == (int)P6Enums.RVOperatingMode.YearRound) ? false : true;
                         }
                         else
                         {
@@ -367,7 +367,7 @@ namespace DIN18599P58Calculator
                     // they exceed the zone area, and an error is reported.
                     if (ldDcase1122 > 1.0f && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError((short)P6Enums.broCalculatorP6IdentifierReference.IdentSeldomResidentialVentilationError1, "FactorAreaOver1", true);
+                        theAdditionalInterfaces.theEvents.TriggerError((short)31, "FactorAreaOver1", true);
                     }
 
                     //Schritt 2: Aggregierung

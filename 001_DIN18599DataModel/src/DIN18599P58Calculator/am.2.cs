@@ -170,8 +170,8 @@ namespace DIN18599P58Calculator
                 {
                     switch (gen.enumFuelDecentralType)
                     {
-                        case (short)HgFuelDecentralType.Gas:
-                        case (short)HgFuelDecentralType.Oil:
+                        case P5HeatGeneratorFuelDecentral.FuelType.HeatingBoilerGasCondensing:
+                        case P5HeatGeneratorFuelDecentral.FuelType.HeatingBoilerOilCondensing:
                             // A generator age above 1985 selects the lower loss factor: 0.34
                             // instead of 0.4 for gas and oil, and 0.4 instead of 0.47 for
                             // electric.
@@ -180,20 +180,28 @@ namespace DIN18599P58Calculator
                             else
                                 pGenerator.ResultsEnergy.fQ_x[i] = 0.4f * pOP.Monthly[i].fQ_x_b;
                             break;
-                        case (short)HgFuelDecentralType.Electric:
+                        case P5HeatGeneratorFuelDecentral.FuelType.HeatingBoilerBaseLoadOption:
                             if (gen.sGeneratorAge > 1985)
                                 pGenerator.ResultsEnergy.fQ_x[i] = 0.4f * pOP.Monthly[i].fQ_x_b;
                             else
                                 pGenerator.ResultsEnergy.fQ_x[i] = 0.47f * pOP.Monthly[i].fQ_x_b;
                             break;
-                        case (short)HgFuelDecentralType.LocalHeat:
+                        case P5HeatGeneratorFuelDecentral.FuelType.HeatingBoilerAntifreezeOperation:
                             pGenerator.ResultsEnergy.fQ_x[i] = 0.55f * pOP.Monthly[i].fQ_x_b;
                             break;
-                        case (short)HgFuelDecentralType.Electricity_PV_BWS:
+                        case P5HeatGeneratorFuelDecentral.FuelType.InstantWaterHeater:
                             pGenerator.ResultsEnergy.fQ_x[i] = 0.6f * pOP.Monthly[i].fQ_x_b;
                             break;
 
-                        case (short)HgFuelDecentralType.Stove:
+                        // the stoves of the model: HgFuelDecentralType 0 to 7
+                        case (short)HgFuelDecentralType.GasHeaterChimney:
+                        case (short)HgFuelDecentralType.GasHeaterOuterWall:
+                        case (short)HgFuelDecentralType.OilStove:
+                        case (short)HgFuelDecentralType.TiledStove:
+                        case (short)HgFuelDecentralType.CoalStove:
+                        case (short)HgFuelDecentralType.WoodStove:
+                        case (short)HgFuelDecentralType.PelletStove:
+                        case (short)HgFuelDecentralType.BiomassStove:
                             // The stove value is resolved again each month, and the result is the
                             // same every month. The annual value is spread by days: 8.5/365*31 =
                             // 0.722 for a 31-day month. It is then scaled by floor area and by the
@@ -214,22 +222,25 @@ namespace DIN18599P58Calculator
 
                             break;
 
-                        case (short)HgFuelDecentralType.Stove_FA:
-                        case (short)HgFuelDecentralType.Stove_KA:
+                        // Stoves with an indirect (water-bearing) share, Stove_FA / Stove_KA, have no code in
+                        // the model (enumFuelDecentralType knows the stoves 0 to 7 and FuelType 8 to 12) and
+                        // nothing fills StoveIndirectQoutg, so this branch stays out:
+                        //case (short)HgFuelDecentralType.Stove_FA:
+                        //case (short)HgFuelDecentralType.Stove_KA:
 
-                            gen.fq_h_ce_direct = EZ_Stove(pGenerator.Building, gen.fq_h_ce_direct_design);
-                            float fInpDayMonth2 = gen.fq_h_ce_direct / 365.0f * Utilities.GetDaysPerMonth(i);
-                            pGenerator.ResultsEnergy.fQ_x[i] = 0.55f * pOP.Monthly[i].StoveIndirectQoutg + 0.55f * pOP.Monthly[i].StoveDirectNetEnergy + 1.55f * fInpDayMonth2 * pOP.fA_NGF;
-                            pGenerator.fQ_outg_h_g[i] = pOP.Monthly[i].StoveIndirectQoutg + pOP.Monthly[i].StoveDirectNetEnergy;
-                            pGenerator.fQ_outg_g[i] = pGenerator.fQ_outg_h_g[i];
-                            pGenerator.ResultsEnergy.fQ_I_x[i] = 0f; //hguForDHW
-                            pGenerator.ResultsEnergy.fQ_x_aux[i] = 0f;
+                        //    gen.fq_h_ce_direct = EZ_Stove(pGenerator.Building, gen.fq_h_ce_direct_design);
+                        //    float fInpDayMonth2 = gen.fq_h_ce_direct / 365.0f * Utilities.GetDaysPerMonth(i);
+                        //    pGenerator.ResultsEnergy.fQ_x[i] = 0.55f * pOP.Monthly[i].StoveIndirectQoutg + 0.55f * pOP.Monthly[i].StoveDirectNetEnergy + 1.55f * fInpDayMonth2 * pOP.fA_NGF;
+                        //    pGenerator.fQ_outg_h_g[i] = pOP.Monthly[i].StoveIndirectQoutg + pOP.Monthly[i].StoveDirectNetEnergy;
+                        //    pGenerator.fQ_outg_g[i] = pGenerator.fQ_outg_h_g[i];
+                        //    pGenerator.ResultsEnergy.fQ_I_x[i] = 0f; //hguForDHW
+                        //    pGenerator.ResultsEnergy.fQ_x_aux[i] = 0f;
 
-                            pOP.Monthly[i].StoveDirectQoutg = pOP.Monthly[i].StoveDirectNetEnergy;
+                        //    pOP.Monthly[i].StoveDirectQoutg = pOP.Monthly[i].StoveDirectNetEnergy;
 
-                            stove = true;
+                        //    stove = true;
 
-                            break;
+                        //    break;
                         default:
                             break;
                     }

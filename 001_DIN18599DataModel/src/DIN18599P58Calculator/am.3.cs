@@ -2,11 +2,17 @@ namespace DIN18599P58Calculator
 {
     using DIN18599DataModel.DIN18599Utilities;
     using System;
+    using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
     /// <summary>
     /// Summary description for am.
     /// </summary>
     internal partial class am : P58CalculatorGeneration
     {
+        protected internal am(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
+            : base(pAdditionalInterfaces)
+        {
+        }
+
         /// <summary>
         /// Standard Werte fuer P_Aux_pl
         /// </summary>
@@ -778,5 +784,35 @@ namespace DIN18599P58Calculator
             }
         }
         #endregion
+
+        /// <summary>
+        /// Divisor m of the lower class limit of a bin in the bin method: a limit temperature that
+        /// is also the upper limit of another bin counts half in each of them (m = 2); an outer
+        /// limit counts fully (m = 1). Example 2025 bins: the lower limit 4 of [4, 15] is the upper
+        /// limit of [-2, 4], so m = 2; the lower limit -2 of [-2, 4] gives m = 1.
+        /// </summary>
+        protected internal float Get_m(P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent pHeatPump, short pBin)
+        {
+            for (short i = 0; i < pHeatPump.sn_bin; i++)
+            {
+                if (i != pBin && pHeatPump.bin[i].ftheta_oG == pHeatPump.bin[pBin].ftheta_uG)
+                    return 2.0f;
+            }
+            return 1.0f;
+        }
+
+        /// <summary>
+        /// Divisor n of the upper class limit of a bin, the counterpart of Get_m: 2 when the limit
+        /// is also the lower limit of another bin, else 1.
+        /// </summary>
+        protected internal float Get_n(P58HeatingDHWSystems.P58HeatGeneratorHeatPumpComponent pHeatPump, short pBin)
+        {
+            for (short i = 0; i < pHeatPump.sn_bin; i++)
+            {
+                if (i != pBin && pHeatPump.bin[i].ftheta_uG == pHeatPump.bin[pBin].ftheta_oG)
+                    return 2.0f;
+            }
+            return 1.0f;
+        }
     }
 }

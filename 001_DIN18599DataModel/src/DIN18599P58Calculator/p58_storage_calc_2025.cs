@@ -126,7 +126,7 @@ namespace DIN18599P58Calculator
                     }
 
                     // Speicher nur für's Solar
-                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf && pStorage.bCombinedStorageUsedForSolarOnly)
+                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage && pStorage.bCombinedStorageUsedForSolarOnly)
                     {
                         pStorage.ResultsEnergy.fQ_I_x.SetConstantValues(0);
                         pStorage.ResultsEnergy.fQ_x.SetConstantValues(0);
@@ -178,7 +178,7 @@ namespace DIN18599P58Calculator
                     // Indirect storage is handled as parallel solar and auxiliary parts.
                     // AddUpMonth must run first so that the daily heating output Q_h_outg_d is
                     // available. Only the auxiliary part becomes fV_s.
-                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf)
+                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage)
                     {
                         P8OperatingData.AddUpMonth();
                         pStorage.fV_s_sol = Standard_V_s_sol(pStorage.bV_s_sol_Standard, pStorage.Storage.fV_s_sol, P8OperatingData.Q_w_outg_d, P8OperatingData.Q_h_outg_d);
@@ -195,7 +195,7 @@ namespace DIN18599P58Calculator
 
                     // Direct electric storage is always one tank, whatever its volume relative to
                     // fV_s_max.
-                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher)
+                    if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.IndirectHeated)
                     {
                         pStorage.sn_s = 1;
                     }
@@ -214,7 +214,7 @@ namespace DIN18599P58Calculator
 
                     for (short i = 1; i <= pStorage.sn_s; i++)
                     {
-                        if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf)
+                        if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage)
                         {
                             if (i == pStorage.sn_s)
                             {
@@ -266,16 +266,16 @@ namespace DIN18599P58Calculator
                         {
                             switch (pStorage.Storage.enumDHWStorageType)
                             {
-                                case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                                case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                     pStorage.ResultsEnergy.fQ_x[j] += pStorage.ff_Verbindung * (pStorage.ftheta_w_m - pStorage.AmbientTemperature.ftheta_i[j]) / 45 * P8OperatingData.Monthly[j].fd_nutz * lq_B_s;
                                     break;
-                                case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
+                                case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                                     pStorage.ResultsEnergy.fQ_x[j] += pStorage.ff_Verbindung * (pStorage.ftheta_w_m - pStorage.AmbientTemperature.ftheta_i[j]) / 45 * P8OperatingData.Monthly[j].fd_nutz * lq_B_s;
                                     break;
-                                case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
+                                case (short)P58Enums.HsDHWStorageType.ElectricHeated:
                                     pStorage.ResultsEnergy.fQ_x[j] += (55 - pStorage.AmbientTemperature.ftheta_i[j]) / 45 * P8OperatingData.Monthly[j].fd_nutz * lq_B_s;
                                     break;
-                                case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                                case (short)P58Enums.HsDHWStorageType.GasHeated:
                                     pStorage.ResultsEnergy.fQ_x[j] += (55 - pStorage.AmbientTemperature.ftheta_i[j]) / 50 * P8OperatingData.Monthly[j].fd_nutz * lq_B_s;
                                     break;
                             }
@@ -286,8 +286,8 @@ namespace DIN18599P58Calculator
 
                     switch (pStorage.Storage.enumDHWStorageType)
                     {
-                        case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
-                        case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                        case (short)P58Enums.HsDHWStorageType.IndirectHeated:
+                        case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                             if (pStorage.Storage.bCirculationPumpDHW == true)
                             {
                                 // Pump energy is computed only when a nominal power is set,
@@ -297,10 +297,10 @@ namespace DIN18599P58Calculator
                                 {
                                     switch (pStorage.Storage.enumDHWStorageType)
                                     {
-                                        case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
+                                        case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                                             pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s);
                                             break;
-                                        case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                                        case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                             pStorage.fP_Pumpe = Standard_P_Pump_DHW(pStorage.bP_Pumpe_Standard, pStorage.Storage.fP_Pumpe, pStorage.fV_s_aux);
                                             break;
                                     }
@@ -318,8 +318,8 @@ namespace DIN18599P58Calculator
                                 pStorage.ResultsEnergy.AddUp();
                             }
                             break;
-                        case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
-                        case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                        case (short)P58Enums.HsDHWStorageType.ElectricHeated:
+                        case (short)P58Enums.HsDHWStorageType.GasHeated:
                             for (short j = 0; j < 12; j++)
                             {
                                 pStorage.ResultsEnergy.fQ_x_aux[j] = 0;
@@ -354,7 +354,7 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
+                    case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                         if (pAge > 1994 && pV <= 1000)
                         {
                             return 0.8f + 0.02f * (float)Math.Pow(pV, 0.77);
@@ -376,7 +376,7 @@ namespace DIN18599P58Calculator
                             return 0.4f + 0.27f * (float)Math.Pow(pV, 0.50);
                         }
                         else return 0;
-                    case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                    case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         // calculation for parallel storages
                         if (pV_s_aux + pV_s_sol > 0)
                         {
@@ -385,7 +385,7 @@ namespace DIN18599P58Calculator
                             return ((0.4f + 0.2f * (float)Math.Pow(pV_s_aux + pV_s_sol, 0.4f)) * pV_s_aux) / (pV_s_aux + pV_s_sol);
                         }
                         else return 0;
-                    case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
+                    case (short)P58Enums.HsDHWStorageType.ElectricHeated:
                         if (pAge > 1994)
                         {
                             return 0.29f + 0.019f * (float)Math.Pow(pV, 0.80);
@@ -399,7 +399,7 @@ namespace DIN18599P58Calculator
                             return 1.25f * (0.29f + 0.019f * (float)Math.Pow(pV, 0.80));
                         }
                         else return 0;
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                    case (short)P58Enums.HsDHWStorageType.GasHeated:
                         if (pAge > 1994)
                         {
                             return 2 + 0.033f * (float)Math.Pow(pV, 1.1);
@@ -421,11 +421,11 @@ namespace DIN18599P58Calculator
             {
                 switch (pType)
                 {
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwarmwasserspeicher:
-                    case (short)P58Enums.EnumDHWStorageType.Durchlauferhitzer:
-                    case (short)P58Enums.EnumDHWStorageType.Trinkwassererwaermer:
+                    case (short)P58Enums.HsDHWStorageType.IndirectHeated:
+                    case (short)P58Enums.HsDHWStorageType.ElectricHeated:
+                    case (short)P58Enums.HsDHWStorageType.GasHeated:
                         return pq_B_s;
-                    case (short)P58Enums.EnumDHWStorageType.KS_SolarUeberlauf:
+                    case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                         return pq_B_s / 1000 * 1080;
                     default:
                         return 0;

@@ -25,9 +25,7 @@ namespace BrivaLio.P1CalculatorEnEV09
                                 DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfPrimaryEnergyFactor
                                 pTypeOfPrimaryEnergyFactor)
         {
-            if (pESrc.enumCategory == (int)DIN18599DataModel.
-                                         DIN18599Enumerations.
-                                         P1Enums.E_EnergySourceCategory.EC_ELECTRICITY)
+            if (pESrc.enumCategory == (int)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
             {
                 // Electricity always uses this fixed factor here, whichever factor type is
                 // requested and whatever the building, so pBuilding and pTypeOfPrimaryEnergyFactor

@@ -149,7 +149,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                             if (p0z1.ResultsParameterZone.IsNeitherHeatedNorCooled)
                             {
-                                rPaCE.bHasSolarGains = (p0z1.enumTypeUnconditionedZone != (short)TypeUnheatedAdjacentRoom.Unheated);
+                                rPaCE.bHasSolarGains = (p0z1.enumTypeUnconditionedZone != (short)TypeUnconditionedZone.Internal);
                             }
                             bHasCeFxZone = true;
                         }
@@ -1494,7 +1494,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 else
                                 {
                                     //only for unheated unconditioned zones
-                                    if (p0z.enumTypeUnconditionedZone != (short)TypeUnheatedAdjacentRoom.Unheated)
+                                    if (p0z.enumTypeUnconditionedZone != (short)TypeUnconditionedZone.Internal)
                                     {
                                         if (pce.fIncline > 61.0F)
                                         {

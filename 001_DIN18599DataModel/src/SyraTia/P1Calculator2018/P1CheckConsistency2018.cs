@@ -358,9 +358,9 @@ namespace SyraTia.P1Calculator2018
 
 			switch (pUP.enumMinimumExternalAirFlowCouldBeBasedOn)
 			{
-				case enumMinimumExternalAirFlowCouldBeBasedOn.Both:
+				case (short)P10Enums.MinimumExternalAirFlowPossiblyBasedOn.Occupancy_Area:
 
-					if (pBC.enumMinimumExternalAirFlowBasedOn == enumMinimumExternalAirFlowBasedOn.Area)
+					if (pBC.enumMinimumExternalAirFlowBasedOn == (short)P10Enums.MinimumExternalAirFlowBasedOn.Area)
 					{
 						if (pBC.bUseAlternativeValueForMinimalExternalAirFlowBasedOnArea == true)
 						{
@@ -377,11 +377,11 @@ namespace SyraTia.P1Calculator2018
 					return pUP.fV_dot_a_people / pUP.GetOccupancyDensity(pBC.enumOccupancyDensity).fOccupancyDensity;
 
 
-				case enumMinimumExternalAirFlowCouldBeBasedOn.OnlyOnPeople:
+				case (short)P10Enums.MinimumExternalAirFlowPossiblyBasedOn.Occupancy:
 					return pUP.fV_dot_a_people / pUP.GetOccupancyDensity(pBC.enumOccupancyDensity).fOccupancyDensity;
 
 
-				case enumMinimumExternalAirFlowCouldBeBasedOn.OnlyOnArea:
+				case (short)P10Enums.MinimumExternalAirFlowPossiblyBasedOn.Area:
 					if (pBC.bUseAlternativeValueForMinimalExternalAirFlowBasedOnArea == true)
 					{
 						if (pUP.fV_dot_a_area_Alternative > 0.0001f)

@@ -348,11 +348,11 @@ namespace SyraTia.P2Calculator2018
                     GetCEValues_Construction(pBuilding, pZone, pCE, pF_v_UP, resp, WithOverrulingForKfW, pBuilding.ClimaticZone?.strObjectID);
                     break;
 
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.Defaults:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     GetCEValues_Defaults(pBuilding, pZone, pCE, pF_v_UP, resp, WithOverrulingForKfW, pBuilding.ClimaticZone?.strObjectID);
                     break;
 
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.EnEV:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                     if (pZone.ResultsParameterZone.IsNeitherHeatedNorCooled == false &&
                         pCE.enumEnEV09ConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined &&
                         theAdditionalInterfaces.theEvents != null)
@@ -743,11 +743,11 @@ namespace SyraTia.P2Calculator2018
                     GetFSValues_Window(pBuilding, pZone, pCE, pFS, pRespFS, pF_v_UP);
                     break;
 
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.Defaults:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     GetFSValues_DirectEntry(pBuilding, pZone, pCE, pFS, pRespFS, pF_v_UP);
                     break;
 
-                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.EnEV:
+                case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                     if (pZone.ResultsParameterZone.IsNeitherHeatedNorCooled == false &&
                         pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Generic &&
                         theAdditionalInterfaces.theEvents != null)

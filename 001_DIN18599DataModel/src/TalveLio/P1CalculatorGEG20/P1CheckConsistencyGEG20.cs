@@ -9,6 +9,8 @@ using P0GeneralModel = DIN18599DataModel.P0GeneralModel;
 using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
 using P6ResidentialVentilation = DIN18599DataModel.P6ResidentialVentilation;
 using P10BoundaryConditions = DIN18599DataModel.P10BoundaryConditions;
+using EnEV = DIN18599DataModel.EnEV;
+using P3AirConditioning = DIN18599DataModel.P3AirConditioning;
 
 namespace TalveLio.P1CalculatorGEG20
 {
@@ -237,7 +239,7 @@ namespace TalveLio.P1CalculatorGEG20
                 case DIN18599Enumerations.P7Enums.SensorCategoryDemandControlIndoorAirQuality.IDA_C4_OccupancyControl:
                     ff_RLT = pZone.BoundaryCondition.UserProfile.fF_RLT;
                     // Check if the ventiation system was dimensioned for demand control (using the design parameters)
-                    if (pZone.BoundaryCondition.UserProfile.enumPossibleModeDemandControlledVentilation == DIN18599Enumerations.P3Enums.PossibleModeDemandControlledVentilation.DemandControlledVentilationModeIsPossible)
+                    if (pZone.BoundaryCondition.UserProfile.enumPossibleModeDemandControlledVentilation == (short)DIN18599Enumerations.P10Enums.PossibleModeDemandControlledVentilation.Applicable_DesignValues)
                     {
                         bIsDimensionedForConstantOrDemandControlled = true;
                         bConsiderDesignParameters = true;
@@ -251,7 +253,7 @@ namespace TalveLio.P1CalculatorGEG20
                     ff_RLT = pZone.BoundaryCondition.UserProfile.fF_RLT;
                     ff_C02 = pZone.BoundaryCondition.UserProfile.fC_RLT;
                     // Check if the ventiation system was dimensioned for demand control (using the design parameters)
-                    if (pZone.BoundaryCondition.UserProfile.enumPossibleModeDemandControlledVentilation == DIN18599Enumerations.P3Enums.PossibleModeDemandControlledVentilation.DemandControlledVentilationModeIsPossible)
+                    if (pZone.BoundaryCondition.UserProfile.enumPossibleModeDemandControlledVentilation == (short)DIN18599Enumerations.P10Enums.PossibleModeDemandControlledVentilation.Applicable_DesignValues)
                     {
                         bIsDimensionedForConstantOrDemandControlled = true;
                         bIsDimensionedForDemandControlled = true;

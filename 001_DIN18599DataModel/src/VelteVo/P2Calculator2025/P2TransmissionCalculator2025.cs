@@ -28,7 +28,7 @@ namespace VelteVo.P2Calculator2025
             #region EnEV09-Column must be given
             // Reference buildings and zones that are neither heated nor cooled are exempt from the
             // EnEV09 column check; the error is only raised when an event sink exists.
-            if (!pBuilding.IsReferenceBuilding && !pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (short)EnEVEnums.EnEV09ConstructionElementType.EMPTY && this.theAdditionalInterfaces.theEvents != null)
+            if (!pBuilding.IsReferenceBuilding && !pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (short)EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && this.theAdditionalInterfaces.theEvents != null)
             {
                 this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065", true);
             }
@@ -94,7 +94,7 @@ namespace VelteVo.P2Calculator2025
                         // Solar gains depend on the adjacent zone only if it is neither heated nor
                         // cooled; type P0_508 switches them off, otherwise the earlier value
                         // stays.
-                        if (pAdjacentZone.ResultsParameterZone.IsNeitherHeatedNorCooled) tpResCE.bHasSolarGains = pAdjacentZone.enumTypeUnconditionedZone != (short)P0Enums.TypeUnconditionedZone.P0_508;  
+                        if (pAdjacentZone.ResultsParameterZone.IsNeitherHeatedNorCooled) tpResCE.bHasSolarGains = pAdjacentZone.enumTypeUnconditionedZone != (short)P2Enums.TypeUnconditionedZone.Internal;  
                         bIsAdjacentConstructionElement = true;
                     }
                     break;
@@ -463,7 +463,7 @@ namespace VelteVo.P2Calculator2025
                 case P0Enums.UseWhichHeatTransferCoefficient.USE_EnEV09:
                     {
                         #region EnEV09 - Fehler wenn EnEV Spalte nicht angegeben ist
-                        if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (short)EnEVEnums.EnEV09ConstructionElementType.EMPTY && this.theAdditionalInterfaces.theEvents != null)
+                        if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (short)EnEVEnums.EnEV09ConstructionElementType.NotYetDefined && this.theAdditionalInterfaces.theEvents != null)
                         {
                             this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065", true);
                         }
@@ -477,7 +477,7 @@ namespace VelteVo.P2Calculator2025
                         bool tbApplyApplicationRule = false;
                         switch (pCE.enEnEV09ConstructionElementType)
                         {
-                            case EnEVEnums.EnEV09ConstructionElementType.EMPTY:
+                            case EnEVEnums.EnEV09ConstructionElementType.NotYetDefined:
                             case EnEVEnums.EnEV09ConstructionElementType.Roof:
                             case EnEVEnums.EnEV09ConstructionElementType.Wall:
                                 tbApplyApplicationRule = true;
@@ -601,7 +601,7 @@ namespace VelteVo.P2Calculator2025
             // Stays false, so only the unblocked values are used.
             bool blocked = false;
             // North-facing elements get the horizontal value 1.25 whatever their incline.
-            if (pCE.enOrientation == P0Enums.Orientations.NORTH)
+            if (pCE.enOrientation == P0Enums.Orientations.North)
             {
                 if (blocked)
                 {

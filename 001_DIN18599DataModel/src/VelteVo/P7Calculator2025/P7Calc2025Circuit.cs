@@ -262,7 +262,7 @@ namespace VelteVo.P7Calculator2025
                     // set operation time
                     switch (pPump.enumOperationModePumps)
                     {
-                        case P0Enums.PumpControlTypeDistribution.ChargeDependent:
+                        case 0: // charge dependent (as DIN18599P7Calculator)
                             switch (pPump.enCircuitType)
                             {
                                 case P0Enums.CircuitType.ColdWater:
@@ -281,7 +281,7 @@ namespace VelteVo.P7Calculator2025
 
                             }
                             break;
-                        case P0Enums.PumpControlTypeDistribution.ChargeDependentOnlyDuringUtilisation:
+                        case 1: // charge dependent, only during utilisation
                             // This default is overwritten for the listed circuit types; other
                             // types keep the operating hours of the ventilation system.
                             pPump.ft_d[lMonth] = pOP.Monthly[lMonth].ft_RLT_Betrieb;
@@ -302,7 +302,7 @@ namespace VelteVo.P7Calculator2025
                                     break;
                             }
                             break;
-                        case P0Enums.PumpControlTypeDistribution.ConstantOperation:
+                        case 2: // constant operation while the circuit runs
                             // Continuous operation runs all hours of the month, but a circuit
                             // whose own operating time is near zero gets no hours. Example: 31
                             // days give 744 h.
@@ -339,7 +339,7 @@ namespace VelteVo.P7Calculator2025
                                     break;
                             }
                             break;
-                        case P0Enums.PumpControlTypeDistribution.OptimizedWithSTOff:
+                        case 3: // continuous operation
                             pPump.ft_d[lMonth] = lDaysPerMonth[lMonth] * 24;
                             break;
                         default:

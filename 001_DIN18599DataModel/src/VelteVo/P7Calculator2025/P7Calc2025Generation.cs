@@ -85,7 +85,7 @@ namespace VelteVo.P7Calculator2025
                     {
                         pGenerator.fEER_B = lEER;
                     }
-                    if (lType.enumCompressionChiller == P7Enums.CompressionChillerType.Air)
+                    if (lType.enumCompressionChiller == (short)P7Enums.ChillerCompression.AirCooled)
                     {
                         if (pGenerator.bAirCooledCompressionChillerInExhaustAir)
                         {

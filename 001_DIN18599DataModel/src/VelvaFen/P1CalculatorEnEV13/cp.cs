@@ -115,7 +115,7 @@ namespace VelvaFen.P1CalculatorEnEV13
           bApplyReferenceBuildingAirTightnessForReferenceBuilding = !pBuilding.InputEnEV.bUseAirTightnesOfBuildingForReferenceBuildingOfExtension;
         if (pBuilding.IsReferenceBuilding & bApplyReferenceBuildingAirTightnessForReferenceBuilding)
         {
-          iZone.ZoneVentilation.enumAirTightness = D2A.Reference_Building;
+          iZone.ZoneVentilation.enumAirTightness = (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_I;
         }
 
         GetValuesFromUserProfile(pBuilding, iZone);
@@ -137,7 +137,7 @@ namespace VelvaFen.P1CalculatorEnEV13
 
     protected internal void Get_fn_50(DIN18599Building pBuilding, P0Zone pZone)
     {
-      if (pZone.ZoneVentilation.enumAirTightness == D2A.Building_Info)
+      if (pZone.ZoneVentilation.enumAirTightness == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Measured)
       {
         pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
       }
