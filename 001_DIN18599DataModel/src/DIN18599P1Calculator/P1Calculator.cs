@@ -1742,7 +1742,7 @@ namespace DIN18599P1Calculator
                     lvChpZoneByESrc = pZone.FinalEnergyHs.GetFinalEnergyByEnergySource(pBuilding.GetEnergySourceOrDefault(lvGen.strEnergySourceProd, pBuilding.ResultsParameterBuilding.EnergySourceIDForProducedThermalHeatingEnergy));
                     for (short month = 0; month < 12; month++)
                     {
-                        if (lvGen.enumGenerationType == (short)HgHeatGenerationType.CombinedDHW)
+                        if (lvGen.enumGenerationType == (short)HgHeatGenerationType.DHWElectric)
                         {
                             lvFinalEnergyZone[month] = lvGen.ResultsEnergy.fQ_x[month] + lvGen.fQ_outg_g[month];
                             lvChpZone[month] = 0;
@@ -1966,7 +1966,7 @@ namespace DIN18599P1Calculator
                               + pUnit.ResultsEnergy.Monthly[month].fQ_w.outg
                               + pUnit.ResultsEnergy.Monthly[month].fQ_rv.outg;
 
-                        if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.Combined)
+                        if (lvHeatGen.enumGenerationType == (short)HgHeatGenerationType.ElectricHeating)
                         {
                             lvFinalEnergyZone[month] = lvHeatGen.ResultsEnergy.fQ_x[month] + lvHeatGen.fQ_outg_g[month];
                         }
@@ -3224,14 +3224,14 @@ namespace DIN18599P1Calculator
 
                             // Elements flagged as having no exterior element contribute zero area
                             // and zero U×A.
-                            if (lvCE.enumEnEV09ConstructionElementType == (short)ConstructionElementSystemType.OhneAussenbauelementZone)
+                            if (lvCE.enumEnEV09ConstructionElementType == (short)EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                             {
                                 lvArea = 0;
                                 lvAU = 0;
                                 lvSumAUNot = 0.0f;
                             }
 
-                            if (lvCE.enumEnEV09ConstructionElementType == (short)ConstructionElementSystemType.OhneAussenbauelementBuilding)
+                            if (lvCE.enumEnEV09ConstructionElementType == (short)EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                             {
                                 lvArea = 0;
                                 lvAU = 0;

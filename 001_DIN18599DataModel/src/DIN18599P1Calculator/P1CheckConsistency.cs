@@ -461,12 +461,12 @@ namespace DIN18599P1Calculator
                 // is used as a table index.
                 if (ze_gr_h == -1)
                 {
-                    ze_gr_h = (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.BuildingGroup.Default;
+                    ze_gr_h = (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.BuildingGroup.Group1;
                 }
 
                 if (ze_gr_tw == -1)
                 {
-                    ze_gr_tw = (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.BuildingGroup.Default;
+                    ze_gr_tw = (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.BuildingGroup.Group1;
                 }
 				
 				float sum_a_ngf = 0;

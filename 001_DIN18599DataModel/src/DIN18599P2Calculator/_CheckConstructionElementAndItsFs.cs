@@ -413,12 +413,11 @@ namespace DIN18599P2Calculator
                     switch (pCE.enumEnEV09ConstructionElementType)
                     {
                         case (Int16)EnEV09ConstructionElementType.NotYetDefined:
-                        case (Int16)EnEV09ConstructionElementType.e_InternalWall:
-                        case (Int16)EnEV09ConstructionElementType.e_InternalCeiling:
-                        case (Int16)EnEV09ConstructionElementType.e_InternalDoor:
+                        case (Int16)EnEV09ConstructionElementType.NotToBeConsideredForEnEV: // internal walls and ceilings
+                        case (Int16)EnEV09ConstructionElementType.InternalDoor_NotToBeConsideredForEnEV09_ExternalDoorForKfW:
                             CalculatewithU = true;
                             break;
-                        case (Int16)EnEV09ConstructionElementType.e_ExternalDoor:
+                        case (Int16)EnEV09ConstructionElementType.ExternalDoor:
                             if (!WithOverrulingForKfW)
                                 CalculatewithU = true;
                             break;

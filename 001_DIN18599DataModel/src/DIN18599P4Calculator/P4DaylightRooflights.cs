@@ -131,30 +131,30 @@ namespace DIN18599P4Calculator
 
 					if (pForEnEV && pBuild.IsReferenceBuilding)
 					{
-						// Plain, thermal insulating and warm edge glazing only raise a warning and
-						// keep the window's transmittance. The 2- and 3-fold types get fixed
-						// reference values that depend on pForEnEV07.
+						// Window glazings (two-pane, triple-pane, sun protection) only raise a warning
+						// and keep the window's transmittance. Light bands and light domes get the
+						// fixed reference values of EnEV 2007 or EnEV 2009 (pForEnEV07).
 						switch (p_FS.Window.enumEnEVGlazingType)
 						{
-							case EnEVGlazingType.Plain:
+							case (short)EnEVGlazingType.TwoPaneGlazing:
 								if (theAdditionalInterfaces.theEvents != null)
 								{
 									theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_FS.strObjectID, p_FS.strName, 43, "EnEV_Warning_0005");
 								}
 								break;
-							case EnEVGlazingType.ThermalInsulating:
+							case (short)EnEVGlazingType.TripplePaneGlazing:
 								if (theAdditionalInterfaces.theEvents != null)
 								{
 									theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_FS.strObjectID, p_FS.strName, 43, "EnEV_Warning_0005");
 								}
 								break;
-							case EnEVGlazingType.WarmEdge:
+							case (short)EnEVGlazingType.SunProtectionGlazing:
 								if (theAdditionalInterfaces.theEvents != null)
 								{
 									theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_FS.strObjectID, p_FS.strName, 43, "EnEV_Warning_0005");
 								}
 								break;
-							case EnEVGlazingType.ThermalInsulating_2Fold:
+							case (short)EnEVGlazingType.LightBand:
 								if (pForEnEV07)
 								{
 									p_ftau_D_65_SNA = 0.62f;
@@ -164,7 +164,7 @@ namespace DIN18599P4Calculator
 									p_ftau_D_65_SNA = 0.48f;
 								}
 								break;
-							case EnEVGlazingType.ThermalInsulating_3Fold:
+							case (short)EnEVGlazingType.LightDome:
 								if (pForEnEV07)
 								{
 									p_ftau_D_65_SNA = 0.73f;

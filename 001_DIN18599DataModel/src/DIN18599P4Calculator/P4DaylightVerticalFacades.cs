@@ -284,25 +284,26 @@ namespace DIN18599P4Calculator
                         {
                             // set to default value
                             fTauD65 = (float)0.78;
-                            // Standard reference transmission for double-skin facades. Triple
-                            // glazing and undefined types only raise a warning and keep the 0.78
-                            // set above.
+                            // Standard reference transmission for double-skin facades by the
+                            // glazing code of its window (the values of the EnEV 2007 reference
+                            // glazings); light band and light dome codes only raise a warning and
+                            // keep the 0.78 set above.
                             switch (p_FS.Obstruction.WindowDoubleSkinFacade.enumEnEVGlazingType)
                             {
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_WithOutGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.TwoPaneGlazing:
                                   fTauD65 = (float)0.78;
                                   break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_SingleGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.TripplePaneGlazing:
                                      fTauD65 = (float)0.72;
                                      break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_DoubleGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.SunProtectionGlazing:
                                      fTauD65 = (float)0.62;
                                      break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_TripleGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.LightBand:
                                      if (theAdditionalInterfaces.theEvents != null)
                                          theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_FS.strObjectID, p_FS.strName, 43, "EnEV_Warning_0004");
                                      break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_undefined:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.LightDome:
                                      if (theAdditionalInterfaces.theEvents != null)
                                          theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_FS.strObjectID, p_FS.strName, 43, "EnEV_Warning_0004");
                                      break;
@@ -612,20 +613,20 @@ namespace DIN18599P4Calculator
                             fTau_Eff = (float)0.78;
                             switch (p_Subst.Obstruction.WindowDoubleSkinFacade.enumEnEVGlazingType)
                             {
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_WithOutGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.TwoPaneGlazing:
                                     fTau_Eff = (float)0.78;
                                     break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_SingleGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.TripplePaneGlazing:
                                     fTau_Eff = (float)0.72;
                                     break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_DoubleGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.SunProtectionGlazing:
                                     fTau_Eff = (float)0.62;
                                     break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_TripleGlas:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.LightBand:
                                     if (theAdditionalInterfaces.theEvents != null)
                                         theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_Subst.strObjectID, p_Subst.strName, 43, "EnEV_Warning_0004");
                                     break;
-                                case WindowDoubleSkinFacadeEnEVGlazingType.Type_undefined:
+                                case (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEVGlazingType.LightDome:
                                     if (theAdditionalInterfaces.theEvents != null)
                                         theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, p_Subst.strObjectID, p_Subst.strName, 43, "EnEV_Warning_0004");
                                     break;

@@ -196,5 +196,15 @@ namespace DIN18599P58Calculator
         }
 
         #endregion
+
+        /// <summary>
+        /// Splits the load of a unit between its bivalent stoves and the other generators
+        /// (DIN V 18599-5:2018). The standard shares of the stoves are not held by this library,
+        /// so the request is reported as an error and the generators keep the whole load.
+        /// </summary>
+        protected internal virtual void PrecalculateDecentralFuelSystem(DIN18599Building pBuilding, P5HeatGenerationUnit pUnit)
+        {
+            StandardValueNotAvailable("Anteile bivalenter Einzelöfen", "DIN V 18599-5:2018");
+        }
     }
 }

@@ -1,4 +1,5 @@
 using System;
+using System.Collections;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using DIN18599DataModel.P7Cooling;
@@ -75,7 +76,30 @@ namespace DIN18599P58Calculator
                 foreach (P8DHWGenerationUnit oUnitDHW in pBuilding.UnitDHW.Values)
                 {
                     if (oUnitDHW.OperatingData.strLinkingHeatUnitID == oUnit.strObjectID)
+                    {
                         oUnit.OperatingData.Configuration.bCombinedHeatingDHW = true;
+                        // The zones supplied by the DHW unit's circuits take their share of the heat for DHW.
+                        foreach (P8DHWCircuit oCircuitDHW in pBuilding.UnitCircuitInterrelation.GetAllRelatedCircuitsDHW(oUnitDHW.strObjectID))
+                            foreach (P8DHWEmissionComponent oEmissionDHW in oCircuitDHW.Emissions)
+                                if (pBuilding.GetZone(oEmissionDHW.strIDLink) != null)
+                                    oUnit.OperatingData.ZoneRelationHeatForDHW.Add(new P0ZoneRelation(oEmissionDHW.strIDLink,
+                                        oEmissionDHW.fContribution * GetShare(pBuilding, oUnitDHW.strObjectID, oCircuitDHW.strObjectID)));
+                    }
+                }
+            }
+
+            // The ventilation units are not reset with the heating: their relations to the heat air
+            // circuits and to the zones heated by those (filled with the emissions) start new here.
+            foreach (P6RVSystemUnit oUnitRV in pBuilding.UnitRV.Values)
+            {
+                oUnitRV.OperatingData.ZoneRelationHeatAirRV.Clear();
+                oUnitRV.OperatingData.CircuitRelationHeatAirRV.Clear();
+                foreach (P6HeatAirCircuit oCircuit in pBuilding.UnitCircuitInterrelation.GetAllRelatedCircuitsHeatAirRV(oUnitRV.strObjectID))
+                {
+                    P0CircuitRelation oRelation = new P0CircuitRelation();
+                    oRelation.strCircuitID = oCircuit.strObjectID;
+                    oRelation.fContribution = GetShare(pBuilding, oUnitRV.strObjectID, oCircuit.strObjectID);
+                    oUnitRV.OperatingData.CircuitRelationHeatAirRV.Add(oRelation);
                 }
             }
         }
@@ -103,10 +127,12 @@ namespace DIN18599P58Calculator
                 op.fd_nutz_a = oZone.ResultsParameterZone.fd_nutz_a;
                 op.fQdot_x_max = oZone.P2Results.Qdot_h_max.fQdot_h_max * fShare;
                 op.fh_R = oZone.Geometry.fh_G;
+                P0ZoneRelation oRelation = new P0ZoneRelation(oZone.strObjectID, fShare);
                 for (short i = 0; i < 12; i++)
                 {
                     float fQ = oZone.P2Results.Q_h_b_a.Q_b_mth[i].fValue * fShare;
                     float ft = oZone.P2Results.Q_h_b_a.t_x[i];
+                    oRelation.fEnergyUse_h[i] = fQ;
                     op.Monthly[i].fQ_h_b = fQ;
                     op.Monthly[i].fQ_x_b = fQ;
                     op.Monthly[i].ft_x = ft;
@@ -116,6 +142,15 @@ namespace DIN18599P58Calculator
                     op.Monthly[i].ftheta_i = oZone.ResultsParameterZone.ftheta_i_h_setpoint;
                     op.Monthly[i].ftheta_e = pBuilding.ResultsParameterBuilding.ClimaticZone.OutsideTemperatures[i];
                 }
+                if (pCircuit.enCircuitType == P0Enums.CircuitType.HeatAirRV)
+                {
+                    // A heat air circuit heats the zone for the ventilation units it belongs to.
+                    op.ZoneRelationHeatAirRV.Add(oRelation);
+                    foreach (P6RVSystemUnit oUnitRV in pBuilding.UnitCircuitInterrelation.GetAllRelatedRVUnits(pCircuit.strObjectID))
+                        oUnitRV.OperatingData.ZoneRelationHeatAirRV.Add(CopyZoneRelation(oRelation, GetShare(pBuilding, oUnitRV.strObjectID, pCircuit.strObjectID)));
+                }
+                else
+                    op.ZoneRelationHeatWater.Add(oRelation);
             }
             else if (pBuilding.GetUnitAC(pEmission.strIDLink) != null)
             {
@@ -129,6 +164,14 @@ namespace DIN18599P58Calculator
                     op.Monthly[i].ft_x = oUnitAC.OperatingData.Monthly[i].ft_h_ac_op;
                 }
                 op.fA_NGF_ac = oUnitAC.OperatingData.fA_NGF * fShare;
+                // The zones of the AC unit, with their heating demand of the air (P7 ZoneRelationAir).
+                foreach (P0ZoneRelation oZoneAir in oUnitAC.OperatingData.ZoneRelationAir)
+                {
+                    P0ZoneRelation oRelation = new P0ZoneRelation(oZoneAir.strZoneID, oZoneAir.fContribution * fShare);
+                    for (short i = 0; i < 12; i++)
+                        oRelation.fEnergyUse_h_ac[i] = oZoneAir.fEnergyUse_h[i] * fShare;
+                    op.ZoneRelationHeatWaterAC.Add(oRelation);
+                }
             }
             else if (pBuilding.GetUnitRV(pEmission.strIDLink) != null)
             {
@@ -143,6 +186,8 @@ namespace DIN18599P58Calculator
                 op.fA_NGF_rv = oUnitRV.OperatingData.fA_NGF * fShare;
                 op.enRVSystem = oUnitRV.OperatingData.enRVSystem;
                 op.bHeatRecovery = oUnitRV.OperatingData.bHeatRecovery;
+                foreach (P0ZoneRelation oZoneRV in oUnitRV.OperatingData.ZoneRelationHeatAirRV)
+                    op.ZoneRelationHeatWaterRV.Add(CopyZoneRelation(oZoneRV, fShare));
             }
 
             // Load degree of the emission: demand over maximum load times heating hours.
@@ -218,7 +263,42 @@ namespace DIN18599P58Calculator
                 oTarget.ftheta_i = Math.Max(oTarget.ftheta_i, oSource.ftheta_i);
                 oTarget.ftheta_e = oSource.ftheta_e;
             }
+            AddZoneRelations(pTarget.ZoneRelationHeatWater, pSource.ZoneRelationHeatWater, pWeight);
+            AddZoneRelations(pTarget.ZoneRelationHeatWaterAC, pSource.ZoneRelationHeatWaterAC, pWeight);
+            AddZoneRelations(pTarget.ZoneRelationHeatWaterChiller, pSource.ZoneRelationHeatWaterChiller, pWeight);
+            AddZoneRelations(pTarget.ZoneRelationHeatWaterRV, pSource.ZoneRelationHeatWaterRV, pWeight);
+            AddZoneRelations(pTarget.ZoneRelationHeatAirRV, pSource.ZoneRelationHeatAirRV, pWeight);
             pTarget.AddUpMonth();
+        }
+
+        private void AddZoneRelations(ArrayList pTarget, ArrayList pSource, float pWeight)
+        {
+            foreach (P0ZoneRelation oRelation in pSource)
+                pTarget.Add(CopyZoneRelation(oRelation, pWeight));
+        }
+
+        /// <summary>
+        /// A zone relation passed on to a circuit or unit: contribution and energies with the weight.
+        /// </summary>
+        private P0ZoneRelation CopyZoneRelation(P0ZoneRelation pSource, float pWeight)
+        {
+            P0ZoneRelation oCopy = new P0ZoneRelation(pSource.strZoneID, pSource.fContribution * pWeight);
+            for (short i = 0; i < 12; i++)
+            {
+                oCopy.fEnergyUse_h[i] = pSource.fEnergyUse_h[i] * pWeight;
+                oCopy.fEnergyUse_h_ac[i] = pSource.fEnergyUse_h_ac[i] * pWeight;
+            }
+            return oCopy;
+        }
+
+        /// <summary>
+        /// Share of a unit in a circuit from the unit-circuit relation (1 without one), as
+        /// P58Calculator takes it when it hands a circuit to its units.
+        /// </summary>
+        private static float GetShare(DIN18599Building pBuilding, string pUnitID, string pCircuitID)
+        {
+            P0UnitCircuitInterrelationElement oRelation = pBuilding.UnitCircuitInterrelation.GetRelation(pUnitID, pCircuitID);
+            return (oRelation == null || oRelation.fContribution <= 0) ? 1.0f : oRelation.fContribution;
         }
 
         /// <summary>

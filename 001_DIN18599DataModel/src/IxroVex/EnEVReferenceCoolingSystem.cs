@@ -345,7 +345,7 @@ namespace IxroVex
 
         internal void SetHeatRecoveryParameters (P7ACHeatRecovery heatRecovery)
         {
-            heatRecovery.enumHeatRecovery = Enum_TypeOfHeatRecovery.HighEfficHeatRecoveryWithFrostControl;
+            heatRecovery.enumHeatRecovery = (short)ACHeatRecovery.CirculatingHeatExchange; // high-efficiency circulating system with frost control
         }
 
         internal void SetSteamMoistenerParameters (DIN18599Building building, P7ACSteamMoistener steamMoistener)
@@ -356,7 +356,7 @@ namespace IxroVex
 
         internal void SetWaterMoistenerParameters (P7ACWaterMoistener waterMoistener, P7ACSystemUnit acUnit)
         {
-            waterMoistener.enumTypeWaterMoistener = Enum_TypeWaterMoistener.AdiabaticMoistening;
+            waterMoistener.enumTypeWaterMoistener = (short)ACWaterMoisturisation.RecirculatingAirSpray; // adiabatic spray humidifier
             // Only SimpleHumidification and AdvancedHumidification set a moisture setpoint. Any
             // other value, including the initial -1, leaves the setpoint untouched.
             if (sHumidificationRequirement == (short)DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationRequirement.WithTolerance)

@@ -32,7 +32,7 @@ namespace TalveLio
             PV.enumOrientation = (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.Orientations.South;
             PV.fIncline = 0;
             PV.enumVentilation = (short)DIN18599DataModel.DIN18599Enumerations.P9Enums.PVVentilation.HeavilyVentilated;
-            PV.enumPVType = PvType.Invalid;
+            PV.enumPVType = (short)(DIN18599DataModel.DIN18599Enumerations.P9Enums.PVType.Organic + 1); // no PV type: outside the K_pk table, whose lookup then gives -1
             PV.enumTechnology = (short)DIN18599DataModel.DIN18599Enumerations.P9Enums.PVTechnology.Crystalline;
         }
     }

@@ -449,7 +449,12 @@ namespace DIN18599DataModel.DIN18599Enumerations
 		public enum HgSolarSize : short
 		{
 			SmallSolarSystems = 0,
-			LargeSolarSystems = 1
+			LargeSolarSystems = 1,
+			/// <summary>
+			/// Yields given from a simulation (ExternalDataFromSimulation_DHW/_Heating); neither regression
+			/// of the small or large systems applies.
+			/// </summary>
+			UserDefinedData = 2
 		}
 		[ComVisible(true)]
 		public enum HgSolarStorageType : short

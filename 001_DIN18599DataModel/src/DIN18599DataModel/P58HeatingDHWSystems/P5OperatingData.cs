@@ -27,6 +27,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		private P5OperatingConfiguration m_Configuration = new P5OperatingConfiguration();
 		private P6OperatingConfiguration m_RVConfiguration = new P6OperatingConfiguration();
 		private ArrayList m_CircuitRelationHeatWaterForRV = new ArrayList();
+		private ArrayList m_CircuitRelationHeatAirRV = new ArrayList();
+		private ArrayList m_ZoneRelationHeatWater = new ArrayList();
+		private ArrayList m_ZoneRelationHeatWaterAC = new ArrayList();
+		private ArrayList m_ZoneRelationHeatWaterChiller = new ArrayList();
+		private ArrayList m_ZoneRelationHeatWaterRV = new ArrayList();
+		private ArrayList m_ZoneRelationHeatForDHW = new ArrayList();
+		private ArrayList m_ZoneRelationHeatAirRV = new ArrayList();
 
 		private float m_fn;
 		private float m_fdeltatheta_HK;
@@ -130,6 +137,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_Configuration.Reset();
 			m_RVConfiguration.Reset();
 			m_CircuitRelationHeatWaterForRV.Clear();
+			m_CircuitRelationHeatAirRV.Clear();
+			m_ZoneRelationHeatWater.Clear();
+			m_ZoneRelationHeatWaterAC.Clear();
+			m_ZoneRelationHeatWaterChiller.Clear();
+			m_ZoneRelationHeatWaterRV.Clear();
+			m_ZoneRelationHeatForDHW.Clear();
+			m_ZoneRelationHeatAirRV.Clear();
 			m_fn = 0.0f;
 			m_fdeltatheta_HK = 0.0f;
 			m_fdeltatheta_A = 0.0f;
@@ -205,6 +219,70 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		{
 			get {return m_CircuitRelationHeatWaterForRV;}
 			set {m_CircuitRelationHeatWaterForRV = value;}
+		}
+
+		/// <summary>Relations (P0CircuitRelation) of a ventilation unit to its heat air circuits.</summary>
+		public ArrayList CircuitRelationHeatAirRV
+		{
+			get {return m_CircuitRelationHeatAirRV;}
+			set {m_CircuitRelationHeatAirRV = value;}
+		}
+
+		/// <summary>Zones (P0ZoneRelation) heated by the heat water circuits.</summary>
+		public ArrayList ZoneRelationHeatWater
+		{
+			get {return m_ZoneRelationHeatWater;}
+			set {m_ZoneRelationHeatWater = value;}
+		}
+
+		/// <summary>Zones (P0ZoneRelation) of the AC units supplied by the heat water circuits for AC.</summary>
+		public ArrayList ZoneRelationHeatWaterAC
+		{
+			get {return m_ZoneRelationHeatWaterAC;}
+			set {m_ZoneRelationHeatWaterAC = value;}
+		}
+
+		/// <summary>Zones (P0ZoneRelation) of the chillers supplied by the heat water circuits for chillers.</summary>
+		public ArrayList ZoneRelationHeatWaterChiller
+		{
+			get {return m_ZoneRelationHeatWaterChiller;}
+			set {m_ZoneRelationHeatWaterChiller = value;}
+		}
+
+		/// <summary>Zones (P0ZoneRelation) of the ventilation units supplied by the heat water circuits for RV.</summary>
+		public ArrayList ZoneRelationHeatWaterRV
+		{
+			get {return m_ZoneRelationHeatWaterRV;}
+			set {m_ZoneRelationHeatWaterRV = value;}
+		}
+
+		/// <summary>Zones (P0ZoneRelation) of the DHW units heated by this heating unit.</summary>
+		public ArrayList ZoneRelationHeatForDHW
+		{
+			get {return m_ZoneRelationHeatForDHW;}
+			set {m_ZoneRelationHeatForDHW = value;}
+		}
+
+		/// <summary>Zones (P0ZoneRelation) heated by the heat air circuits of a ventilation unit.</summary>
+		public ArrayList ZoneRelationHeatAirRV
+		{
+			get {return m_ZoneRelationHeatAirRV;}
+			set {m_ZoneRelationHeatAirRV = value;}
+		}
+
+		/// <summary>
+		/// Mechanical air volume flow of a ventilation unit in m³/h as one value: the largest of
+		/// the monthly values (Monthly[i].fVdot_mech_mth), i.e. the flow the unit is built for.
+		/// </summary>
+		public float fVdot_mech_mth
+		{
+			get
+			{
+				float fMax = 0.0f;
+				for (short i = 0; i < 12; i++)
+					fMax = Math.Max(fMax, m_Monthly[i].fVdot_mech_mth);
+				return fMax;
+			}
 		}
 
 		/// <summary>Exponent of the heat output equation of the emitters (1.1 panel, 1.33 radiator, 1.3 air).</summary>

@@ -22,6 +22,8 @@ namespace DIN18599DataModel.P6ResidentialVentilation
         private int m_SerVersionP6CoolingEmission = 10702;
 
         protected short m_enumCoolingEmissionType;
+        /// <summary>Emission system within the cooling system (row of the f_c_ce_aux table, P7_emission_typecooling).</summary>
+        protected short m_enumCoolingEmissionSystem;
         /// <summary>Negative: no design value given.</summary>
         protected float m_ff_c_ce_w_design = -1.0f;
 
@@ -56,6 +58,7 @@ namespace DIN18599DataModel.P6ResidentialVentilation
             if (pExistingObject == null)
                 return;
             m_enumCoolingEmissionType = pExistingObject.m_enumCoolingEmissionType;
+            m_enumCoolingEmissionSystem = pExistingObject.m_enumCoolingEmissionSystem;
             m_ff_c_ce_w_design = pExistingObject.m_ff_c_ce_w_design;
         }
 
@@ -82,6 +85,12 @@ namespace DIN18599DataModel.P6ResidentialVentilation
         {
             get { return m_enumCoolingEmissionType; }
             set { m_enumCoolingEmissionType = value; }
+        }
+
+        public short enumCoolingEmissionSystem
+        {
+            get { return m_enumCoolingEmissionSystem; }
+            set { m_enumCoolingEmissionSystem = value; }
         }
 
         /// <summary>Efficiency of the emission (total).</summary>
@@ -119,6 +128,7 @@ namespace DIN18599DataModel.P6ResidentialVentilation
             : base(info, context)
         {
             m_enumCoolingEmissionType = info.GetInt16("m_enumCoolingEmissionType");
+            m_enumCoolingEmissionSystem = info.GetInt16("m_enumCoolingEmissionSystem");
             m_ff_c_ce_w_design = info.GetSingle("m_ff_c_ce_w_design");
             m_feta_rc_ce = 1.0f;
             m_feta_rc_ce_sens = 1.0f;
@@ -130,6 +140,7 @@ namespace DIN18599DataModel.P6ResidentialVentilation
             info.AddValue("m_SerVersionP6CoolingEmission", m_SerVersionP6CoolingEmission);
             base.GetObjectData(info, context);
             info.AddValue("m_enumCoolingEmissionType", m_enumCoolingEmissionType);
+            info.AddValue("m_enumCoolingEmissionSystem", m_enumCoolingEmissionSystem);
             info.AddValue("m_ff_c_ce_w_design", m_ff_c_ce_w_design);
         }
 

@@ -371,7 +371,7 @@ namespace QuavoNix.P1Calculator2011
                         // so changes to chp.ff_p take effect on later runs.
                         es = pBuilding.NewEnergySource("CoGen_" + gen.strObjectID,
                             "Primärenergiefaktor " + gen.strName,
-                            CategoryEnergySource.NotRenewable, TypeOfEnergySource.In,
+                            CategoryEnergySource.Fuel, TypeOfEnergySource.In,
                             chp.ff_p, chp.ff_p, 1f);
                     }
                     else

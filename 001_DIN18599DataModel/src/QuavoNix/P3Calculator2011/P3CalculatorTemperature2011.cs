@@ -49,7 +49,7 @@ namespace QuavoNix.P3Calculator2011
                     // systems that bring air in through an exchanger count as heat recovery.
                     bHasWRGSystem = domain.ResultsParameterRVDomain.LinkedRVUnit.bRVHeatExchanger;
 
-                    if (domain.enRVSystem == DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.None)
+                    if (domain.enRVSystem == DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.ExhaustSystem)
                     {
                         bHasWRGSystem = false;
                     }
@@ -194,7 +194,7 @@ namespace QuavoNix.P3Calculator2011
                 {
                     bHasWRGSystem = domain.ResultsParameterRVDomain.LinkedRVUnit.bRVHeatExchanger;
 
-                    if (domain.enRVSystem == DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.None)
+                    if (domain.enRVSystem == DIN18599DataModel.DIN18599Enumerations.P6Enums.RVSystem.ExhaustSystem)
                     {
                         bHasWRGSystem = false;
                     }

@@ -204,7 +204,7 @@ namespace QuavoNix.P58Calculator2011 {
                             // Thermal actuators are counted per unit, and other actuators per
                             // control. Both draw power all day, every day, and the result is
                             // converted from Wh to kWh.
-                            if (p5Auxiliary.enumActuatorType == (short)DistributionService.ActuatorType.ThermalActuator) p5Auxiliary.fQ_C[im] = p5Auxiliary.fP_C * p5Auxiliary.sNumUnits * DaysPerMonth[im] * 24f / 1000f;
+                            if (p5Auxiliary.enumActuatorType == (short)P58Enums.HceActuator.Electrothermic) p5Auxiliary.fQ_C[im] = p5Auxiliary.fP_C * p5Auxiliary.sNumUnits * DaysPerMonth[im] * 24f / 1000f;
                             else p5Auxiliary.fQ_C[im] = p5Auxiliary.fP_C * p5Auxiliary.sNumControls * DaysPerMonth[im] * 24f / 1000f;
                             // Fans and pumps only run during the monthly heating operating time
                             // ft_h_rL. The result is in kWh.
@@ -215,7 +215,7 @@ namespace QuavoNix.P58Calculator2011 {
                         break;
                     case (short)P58Enums.HceEmissionType.HallHeating:
                         p5Hall = (P5HeatEmissionHall)pEmission.Emission;
-                        if (p5Hall.enumHallEmissionTypeDetailed != (short)DistributionEmitterMatching.HallEmitterDetail.IRHW) {
+                        if (p5Hall.enumHallEmissionTypeDetailed != (short)P58Enums.HceDecentralHallHeatingSystems.NoAuxEnergy) {
                             // Decentral and central hall heating use different auxiliary energy
                             // tables. The monthly result is a fraction of the heat demand.
                             if (p5Hall.bHeatingDirect) { //Decentral heating

@@ -306,8 +306,8 @@ namespace QuavoNix.P58Calculator2011
                         // An air-source ventilation heat pump marks this unit and every
                         // ventilation unit reached through the linked heat-water circuits as
                         // having an air sink. Circuits and units that do not resolve are skipped.
-                        if (pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == DIN18599DataModel.DIN18599Enumerations.P6Enums.HeatPumpRV.HeatPumpIdealOperationAirAir
-                            || pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == DIN18599DataModel.DIN18599Enumerations.P6Enums.HeatPumpRV.HeatPumpIdealOperationAirWater)
+                        if (pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVHeatPump.AirToAir
+                            || pUnit.OperatingData.RVConfiguration.enumHeatPumpRV == (short)DIN18599DataModel.DIN18599Enumerations.P6Enums.RVHeatPump.AirToAirToWater)
                         {
                             //bei Luft als Quelle  muss RV wissen, dass es heiße Luft rausschmeißt
                             pUnit.OperatingData.RVConfiguration.bHeatPumpSinkAir = true;

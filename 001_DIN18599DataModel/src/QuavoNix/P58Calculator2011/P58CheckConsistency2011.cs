@@ -24,7 +24,7 @@ namespace QuavoNix.P58Calculator2011
 				P5EmissionData p5EmissionData = (P5EmissionData)lEmission.Emission;
 				if (p5EmissionData.enumEmissionType == (short)DIN18599Enumerations.P58Enums.HceEmissionType.Radiator)
 				{
-					if (p5EmissionData.enumControlType == (short)DIN18599Enumerations.P58Enums.ControlType.ThermostaticValves)
+					if (p5EmissionData.enumControlType == (short)DIN18599Enumerations.P58Enums.HceControlTypeRadiator.PControlPre1988)
 					{
 						// Without an event sink this falls out of the if-chain and the method ends
 						// without reporting anything.
@@ -40,7 +40,7 @@ namespace QuavoNix.P58Calculator2011
 						return;
 					}
 				}
-				else if (p5EmissionData.enumEmissionType == (short)DIN18599Enumerations.P58Enums.EmissionType.ConvectionHeatersWithAirhandling && p5EmissionData.enumControlType == 8 && theAdditionalInterfaces.theEvents != null)
+				else if (p5EmissionData.enumEmissionType == (short)DIN18599Enumerations.P58Enums.HceEmissionType.PanelHeating && p5EmissionData.enumControlType == 8 && theAdditionalInterfaces.theEvents != null)
 				{
 					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lEmission.strObjectID, lEmission.strName, 31, "P58_Calculator_Error_0040", "enumControlType: RoomtemperatureControl", true);
 				}
@@ -49,11 +49,11 @@ namespace QuavoNix.P58Calculator2011
 
 		protected internal override void CheckConsistencyDistribution(P5HeatDistribution pDist, DIN18599Building pBuilding)
 		{
-			if (pDist.enumHydraulicBalance >= (short)DIN18599Enumerations.P58Enums.HydraulicBalance.NoHydraulicBalanceFirstLikeThat && theAdditionalInterfaces.theEvents != null)
+			if (pDist.enumHydraulicBalance >= (short)DIN18599Enumerations.P58Enums.HdHydraulicBalance.Option4 && theAdditionalInterfaces.theEvents != null)
 			{
 				theAdditionalInterfaces.theEvents.TriggerError(pDist.strObjectID, pDist.strName, 31, "P58_Calculator_Error_0040", "", true);
 			}
-			if (pDist.enumNetworkTypeHeating > (short)DIN18599Enumerations.P58Enums.NetworkType.ThreePipe && theAdditionalInterfaces.theEvents != null)
+			if (pDist.enumNetworkTypeHeating > (short)DIN18599Enumerations.P58Enums.HdNetTypeHeating.Riserpipes && theAdditionalInterfaces.theEvents != null)
 			{
 				theAdditionalInterfaces.theEvents.TriggerError(pDist.strObjectID, pDist.strName, 31, "P58_Calculator_Error_0040", "", true);
 			}
@@ -73,7 +73,7 @@ namespace QuavoNix.P58Calculator2011
 			}
 			// A user-defined solar size needs external simulation data for at least one of hot
 			// water or heating; having either one is enough.
-			if (pGen is P58HeatGeneratorSolarComponent && (pGen as P58HeatGeneratorSolarComponent).enumSolarSize == (short)DIN18599Enumerations.P58Enums.SolarSize.UserDefinedData && (pGen as P58HeatGeneratorSolarComponent).ExternalDataFromSimulation_DHW == null && (pGen as P58HeatGeneratorSolarComponent).ExternalDataFromSimulation_Heating == null && theAdditionalInterfaces.theEvents != null)
+			if (pGen is P58HeatGeneratorSolarComponent && (pGen as P58HeatGeneratorSolarComponent).enumSolarSize == (short)DIN18599Enumerations.P58Enums.HgSolarSize.UserDefinedData && (pGen as P58HeatGeneratorSolarComponent).ExternalDataFromSimulation_DHW == null && (pGen as P58HeatGeneratorSolarComponent).ExternalDataFromSimulation_Heating == null && theAdditionalInterfaces.theEvents != null)
 			{
 				theAdditionalInterfaces.theEvents.TriggerError(pGen.strObjectID, pGen.strName, 31, "P58_Calculator_Error_0028", "", true);
 			}
@@ -101,7 +101,7 @@ namespace QuavoNix.P58Calculator2011
 
 		private void CheckBoiler(P58HeatGeneratorBoiler boiler, DIN18599Building building)
 		{
-			if (boiler.enumBoilerType == (short)DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler && boiler.enumBoilerTypeAdditional == (short)DIN18599Enumerations.P58Enums.HgBoilerTypeAdditional.CondensingBoiler)
+			if (boiler.enumBoilerType == (short)DIN18599Enumerations.P58Enums.HgBoilerType.BiomassBoiler && boiler.enumBoilerTypeAdditional == (short)DIN18599Enumerations.P58Enums.HgBiomassBlowerType.PelletCondensingBoiler)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
 				{

@@ -915,7 +915,7 @@ namespace SyraTia.P1Calculator2018
                         Qg_outg_w[iM] = 0.0f;
                         Qe_el[iM] =(itemGen as HeatingDHW.P58HeatGeneratorSolarComponent).fQ_w_sol[iM];
                     }
-                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.DHWHeatedStorage)
+                    else if (itemGen.enumGenerationType == (short)HgHeatGenerationType.Boiler)
                     {
                         Qf_el[iM] = itemGen.fQ_outg_g[iM] + itemGen.ResultsEnergy.fQ_x[iM];
                         Qe_el[iM] = 0.0f;
@@ -1161,7 +1161,7 @@ namespace SyraTia.P1Calculator2018
                         theEnSource = pBuilding.NewEnergySource("CoGen_" + gen.strObjectID,
 
                             "Primärenergiefaktor " + gen.strName, 
-                            CategoryEnergySource.ElectricicalEnergyCHP,
+                            CategoryEnergySource.Fuel,
                             TypeOfEnergySource.In, theGen.ff_p, theGen.ff_p, 1.0f);
                     }
                     else

@@ -590,7 +590,7 @@ namespace SyraTia.P58Calculator2018
                     {
                         unit.OperatingData.bHeatPump = true;
                         P6HeatGeneratorHeatPumpComponent heatpump = (P6HeatGeneratorHeatPumpComponent)g;
-                        m_CalculatorGeneration.CalculateGeneratorHeatPump(heatpump, unit.OperatingData, unit.enUnitType, pBuilding);
+                        m_CalculatorGeneration.CalculateGeneratorHeatPump(heatpump, unit.OperatingData, unit.enUnitType, pBuilding, null);
 
                         unit.ResultsEnergy.AddUp();
 

@@ -108,7 +108,7 @@ namespace SyraTia.P58Calculator2025
 
 			if ( pUnit.bCalculateAuxiliaryEnergyFans )
 			{
-				if ( pUnit.enumDefrostingOperation == (short)P6Enums.RVDefrostingOperation.GroundCoupled ) 
+				if ( pUnit.enumDefrostingOperation == (short)P6Enums.RVDefrostingOperation.PreheatingWithHeatExchanger ) 
 				{
 					// A ground-coupled defrost setting raises the fan factor to 0.2; every other
 					// setting leaves it at zero.

@@ -29,7 +29,7 @@ namespace SyraTia.P7Calculator2018
         {
             // The normal mode uses the base pump calculation. Everything below applies only to the
             // simplified modes.
-            if (pPump.enumCalculationModePump == P7CalculationModesPump2018.normal)
+            if (pPump.enumCalculationModePump == (short)P7Enums.CalculationModePump.DetailedCalculation)
             {
                 base.CalculatePump(pPump, pOP, pBuilding);
                 return;
@@ -46,7 +46,7 @@ namespace SyraTia.P7Calculator2018
                     pPump.fQdot_Z = pOP.fQdot_c_x_max;
                     // For TABS, only the design load is set. The monthly auxiliary energy is left
                     // as it is.
-                    if (pPump.enCircuitType == P0Enums.CircuitType.ColdWater && pOP.Configuration.enumCoolingSystem == CoolingSystemTypes.TABS)
+                    if (pPump.enCircuitType == P0Enums.CircuitType.ColdWater && pOP.Configuration.enumCoolingSystem == (short)P7Enums.CoolingSystem.DirectEvaporation)
                     {
                         return;
                     }
@@ -74,12 +74,12 @@ namespace SyraTia.P7Calculator2018
             }
 
             // verwende konstantes f_Nutz
-            if (pPump.enumCalculationModePump == P7CalculationModesPump2018.simplified_e_free)
+            if (pPump.enumCalculationModePump == (short)P7Enums.CalculationModePump.SimplifiedCalculationCase1)
             {
                 pPump.ff_Nutz = 5100f;
             }
                 // verwende kleines f_Nutz für elektronisch geregelte Pumpen
-            else if (pPump.enumCalculationModePump == P7CalculationModesPump2018.simplified_e)
+            else if (pPump.enumCalculationModePump == (short)P7Enums.CalculationModePump.SimplifiedCalculationCase2)
             {
                 pPump.ff_Nutz = 2200f;
             }
@@ -133,7 +133,7 @@ namespace SyraTia.P7Calculator2018
                     // calculation.
                     pEmission.feta_z_ce = Emi.feta_rc_ce;
                     pEmission.feta_z_ce_sens = Emi.feta_rc_ce_sens;
-                    pSystemType = (Emi.enumCoolingEmissionType == CoolingEmissionTypes.hydraulicCoolingCeiling) ? (short)0 : (short)1;
+                    pSystemType = (Emi.enumCoolingEmissionType == (short)P6Enums.CoolingEmissionType.WaterCooled) ? (short)0 : (short)1;
                     // A negative design value means none was entered, so the standard factor is
                     // used.
                     if (Emi.ff_c_ce_w_design < 0)

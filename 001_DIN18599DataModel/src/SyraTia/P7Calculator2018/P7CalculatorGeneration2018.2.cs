@@ -17,6 +17,10 @@ namespace SyraTia.P7Calculator2018
 	/// </summary>
 	internal partial class P7CalculatorGeneration2018 : P7CalculatorGeneration
 	{
+		internal P7CalculatorGeneration2018(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+		{
+		}
+
 		protected internal override void CalculateGeneration(P7ColdGeneratorComponent pGenerator, P7OperatingData pOP, P7ColdGenerationUnit pcUnit)
 		{
 			// Room-cooling units follow their own method and skip the storage, multi-unit and PLV

@@ -252,9 +252,9 @@ namespace TalveLio.P1CalculatorGEG20
                         continue;
                     }
 
-                    //18599:2018 Table 24 1. Row
-                    if (pCe.enumEnEV09ConstructionElementType != DIN18599DataModel.DIN18599Enumerations.P2Enums.EnEV09ConstructionElementType.OpaqueCoolingCeiling
-                        && pCe.enumEnEV09ConstructionElementType != DIN18599DataModel.DIN18599Enumerations.P2Enums.EnEV09ConstructionElementType.LightDome)
+                    //18599:2018 Table 24 1. Row (the model's element typology marks the elements left out as not yet defined / not to be considered, as in GetHt of EnEV 2013)
+                    if (pCe.enumEnEV09ConstructionElementType != (short)EnEVEnums.EnEV09ConstructionElementType.NotYetDefined
+                        && pCe.enumEnEV09ConstructionElementType != (short)EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fHTD += pCeRes.Heating.fH_T_D;
                         fHTD_WF += pCeRes.Heating.fH_T_D; //no fx is taken into account
@@ -287,9 +287,9 @@ namespace TalveLio.P1CalculatorGEG20
 
                         pFsRes = pFS.GetResultsForFs(Zone.strObjectID);
 
-                        //18599:2018 Table 24 2. Row
-                        if (pFS.enumEnEV09FenestrationSystemType == DIN18599DataModel.DIN18599Enumerations.P2Enums.EnEV09FenestrationSystemType.OpaqueRooflight
-                            || pFS.enumEnEV09FenestrationSystemType == DIN18599DataModel.DIN18599Enumerations.P2Enums.EnEV09FenestrationSystemType.DoorNotLightsGateOrSectionalDoor)
+                        //18599:2018 Table 24 2. Row (likewise for the fenestration typology)
+                        if (pFS.enumEnEV09FenestrationSystemType == (short)EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined
+                            || pFS.enumEnEV09FenestrationSystemType == (short)EnEVEnums.EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                         {
                             continue;
                         }

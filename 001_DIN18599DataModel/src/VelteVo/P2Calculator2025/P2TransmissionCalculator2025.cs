@@ -478,8 +478,8 @@ namespace VelteVo.P2Calculator2025
                         switch (pCE.enEnEV09ConstructionElementType)
                         {
                             case EnEVEnums.EnEV09ConstructionElementType.NotYetDefined:
-                            case EnEVEnums.EnEV09ConstructionElementType.Roof:
-                            case EnEVEnums.EnEV09ConstructionElementType.Wall:
+                            case EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite:
+                            case EnEVEnums.EnEV09ConstructionElementType.ExternalWall_CeilingToOutsideAir:
                                 tbApplyApplicationRule = true;
                                 break;
                             case EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU:

@@ -124,7 +124,7 @@ namespace VelteVo.P7Calculator2025
         /// </summary>
         protected internal override void CalculatePump(P7CircuitPumpComponent pPump, P7OperatingData pOP, DIN18599Building pBuilding)
         {
-            if (pPump.enumCalculationModePump == P0Enums.PumpSimplificationTypeDistribution.None)
+            if (pPump.enumCalculationModePump == (short)P7Enums.CalculationModePump.DetailedCalculation)
             {
                 P7CircuitPump lCirc = pPump.Pump;
 
@@ -159,7 +159,7 @@ namespace VelteVo.P7Calculator2025
                         // Active-beam cold-water circuits leave here with only the design load
                         // set; all other pump results stay as they were.
                         pPump.fQdot_Z = pOP.fQdot_c_x_max;
-                        if (pPump.enCircuitType == P0Enums.CircuitType.ColdWater && pOP.Configuration.enumCoolingSystem == P7Enums.CoolingSystem.ActiveBeam)
+                        if (pPump.enCircuitType == P0Enums.CircuitType.ColdWater && pOP.Configuration.enumCoolingSystem == (short)P7Enums.CoolingSystem.DirectEvaporation)
                         {
                             return;
                         }
@@ -385,7 +385,7 @@ namespace VelteVo.P7Calculator2025
                 {
                     case P0Enums.CircuitType.ColdWater:
                         pPump.fQdot_Z = pOP.fQdot_c_x_max;
-                        if (pPump.enCircuitType == P0Enums.CircuitType.ColdWater && pOP.Configuration.enumCoolingSystem == P7Enums.CoolingSystem.ActiveBeam)
+                        if (pPump.enCircuitType == P0Enums.CircuitType.ColdWater && pOP.Configuration.enumCoolingSystem == (short)P7Enums.CoolingSystem.DirectEvaporation)
                         {
                             return;
                         }
@@ -421,11 +421,11 @@ namespace VelteVo.P7Calculator2025
                 }
 
                 //select parameters ff_Nutz and ff_z
-                if(pPump.enumCalculationModePump == P0Enums.PumpSimplificationTypeDistribution.Calculate)
+                if(pPump.enumCalculationModePump == (short)P7Enums.CalculationModePump.SimplifiedCalculationCase1)
                 {
                     pPump.ff_Nutz = 5100;
                 }
-                else if (pPump.enumCalculationModePump == P0Enums.PumpSimplificationTypeDistribution.SecondGeneratorCircuit)
+                else if (pPump.enumCalculationModePump == (short)P7Enums.CalculationModePump.SimplifiedCalculationCase2)
                 {
                     pPump.ff_Nutz = 2200;
                 }

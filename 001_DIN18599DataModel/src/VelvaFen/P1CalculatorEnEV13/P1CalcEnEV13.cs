@@ -63,7 +63,7 @@ namespace VelvaFen.P1CalculatorEnEV13
 
                         if (pResultsCETrans.enAdjacentToCaseHeating != P2Enums.AdjacentTo.Internal)
                         {
-                            if (pCe.enumEnEV09ConstructionElementType != EnEV09ConstructionElementType.None && pCe.enumEnEV09ConstructionElementType != EnEV09ConstructionElementType.InternalWall && pCe.enumEnEV09ConstructionElementType != EnEV09ConstructionElementType.InternalCeiling)
+                            if (pCe.enumEnEV09ConstructionElementType != (short)EnEV09ConstructionElementType.NotYetDefined && pCe.enumEnEV09ConstructionElementType != (short)EnEV09ConstructionElementType.NotToBeConsideredForEnEV && pCe.enumEnEV09ConstructionElementType != (short)EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                             {
                                 fHTMnFX = fHTMnFX + pResultsCETrans.Heating.fH_T_D;
                                 fHTAnFX = fHTAnFX + pResultsCETrans.Heating.fH_T_D;
@@ -88,7 +88,7 @@ namespace VelvaFen.P1CalculatorEnEV13
                             foreach (P0FenestrationSystem fs in pCe.FenestrationSystems)
                             {
                                 pResultsFTrans = fs.GetResultsForFs(zone.strObjectID);
-                                if (fs.enumEnEV09FenestrationSystemType != EnEV09FenestrationSystemType.None && fs.enumEnEV09FenestrationSystemType != EnEV09FenestrationSystemType.InternalWindow)
+                                if (fs.enumEnEV09FenestrationSystemType != (short)EnEV09FenestrationSystemType.NotYetDefined && fs.enumEnEV09FenestrationSystemType != (short)EnEV09FenestrationSystemType.NotToBeConsideredForEnEV)
                                 {
                                     fHTMnFX = fHTMnFX + pResultsFTrans.Heating.fH_T_D;
                                     fHTAnFX = fHTAnFX + pResultsFTrans.Heating.fH_T_D;

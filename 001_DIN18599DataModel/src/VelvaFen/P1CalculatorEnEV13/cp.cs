@@ -448,7 +448,7 @@ namespace VelvaFen.P1CalculatorEnEV13
           {
             // Automatic or better control with adaptive setback overrides f_adapt: 1.35 with
             // return-temperature reheat linkage, else 1.2.
-            if (pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating >= TypeOfAutomationOperation.Automatic
+            if (pZone.ResultsParameterZone.AutomationClassForZone.enumAutomationClassHeating >= (short)DIN18599DataModel.DIN18599Enumerations.P0Enums.AutomationClass.ClassB
               && pZone.bHasAdaptiveTemperatureSetback)
             {
               if (pZone.bHasReheatingInformationLinkToReturnTemperature)
