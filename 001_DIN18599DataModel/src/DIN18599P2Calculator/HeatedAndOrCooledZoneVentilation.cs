@@ -439,7 +439,7 @@ namespace DIN18599P2Calculator
                 }
                 else
                 {
-                    if (pZone.enumTypeUnconditionedZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.UnconditionedZoneTypeOfVentilation.GlobalHeatDissipator)
+                    if (pZone.enumTypeUnconditionedZone == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.UnconditionedZoneType.Double_Skin_Facade)
                     {//nach norm
                         float fz_GDF = 1500;//Normwert
                         // Facade gaps under 0.5 m use a flat 10 1/h instead of the opening-area

@@ -413,10 +413,9 @@ namespace DIN18599P2Calculator
 								// neighbour decides it.
 								if (theResults18599.bCalculateWithFXCaseHeating) // ignore Fx=f_light
 								{
-									if ((theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenFenster) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenTuer) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.DachFenster) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.GlasdachGlaswand) || (theCE.Fx.enumConstructionElementType == ConstructionElementType.InnenFenster))
+									if ((theCE.Fx.enConstructionElementType == ConstructionElementType.Wall_Window_Ceiling_2_Outside) ||
+										(theCE.Fx.enConstructionElementType == ConstructionElementType.Roof_SystemBoundary) ||
+										(theCE.Fx.enConstructionElementType == ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer) || (theCE.Fx.enConstructionElementType == ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_DoubleGlazing) || (theCE.Fx.enConstructionElementType == ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_ThermalInsulationGlazing))
 									{
 										// 2019 changed. given up distinction between external and internal wall
 										if (theCE.fIncline > 61.0f)
@@ -427,13 +426,7 @@ namespace DIN18599P2Calculator
 									}
 									else
 									{
-										if ((theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenwandLeicht) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenwandLeichtInnen) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenwandLeicht) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenwandSchwerInnen) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.AussenwandSchwer) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.InnenwandLeicht) ||
-										(theCE.Fx.enumConstructionElementType == ConstructionElementType.InnenwandSchwer))
+										if (theCE.Fx.enConstructionElementType == ConstructionElementType.Wall_Ceiling_2_UnheatedSpace)
 										{
 											if (theCE.fIncline > 61.0f)
 											{
@@ -442,7 +435,7 @@ namespace DIN18599P2Calculator
 											}
 										}
 
-										System.Diagnostics.Debug.WriteLine("{0}:{1}", theCE.Fx.enumConstructionElementType, theCE.Fx.strConstructionElementID);
+										System.Diagnostics.Debug.WriteLine("{0}:{1}", theCE.Fx.enumConstructionElementType, theCE.strObjectID);
 									}
 								}
 								else

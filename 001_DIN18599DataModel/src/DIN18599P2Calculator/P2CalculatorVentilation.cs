@@ -435,7 +435,7 @@ namespace DIN18599P2Calculator
                 }
                 else
                 {
-                    fn_zul = theAdditionalInterfaces.theP10MethodParameters.GetSupplyAirChange();
+                    fn_zul = Getn_mech_zul(pBuild, pZone);
                     fV_ZUL = fn_zul * pZone.ResultsParameterZone.fV;
                 }
             }
@@ -1266,7 +1266,7 @@ namespace DIN18599P2Calculator
 
             P0MonthlyValue theNueDesign = new P0MonthlyValue();
 
-            if (pZone.ZoneVentilation.enumLocatedInBuilding != P2UnconditionedZoneLocatedInBuildingEnclosure.InBuilding)
+            if (pZone.ZoneVentilation.enumLocatedInBuilding != (short)LocatedInBuilding.Inside)
             {
                 // AddUp is called first so that fValue holds the total of the monthly entries
                 // before it is tested.
@@ -1280,7 +1280,7 @@ namespace DIN18599P2Calculator
                 }
                 else
                 {
-                    if (pZone.enumTypeUnconditionedZone == TypeUnconditionedZone.UnderGround)
+                    if (pZone.enumTypeUnconditionedZone == (short)UnconditionedZoneType.Double_Skin_Facade)
                     {
                         for (x = 0; x < Constants.cnTwelve; x++)
                         {
@@ -1785,7 +1785,7 @@ namespace DIN18599P2Calculator
         protected internal void CalculateSpecificHeatTransferVentilationForNaturalVentilation(DIN18599Building pBuild, P0Zone pZone)
         {
 
-            if ((pZone.ZoneVentilation.enumLocatedInBuilding == (short)LocatedInBuilding.Inside) || (pZone.ZoneVentilation.enumLocatedInBuilding == P2UnconditionedZoneLocatedInBuildingEnclosure.Corridor))
+            if (pZone.ZoneVentilation.enumLocatedInBuilding == (short)LocatedInBuilding.Inside)
             {
                 return;
             }

@@ -182,35 +182,37 @@ namespace DIN18599P2Calculator {
 				theResultsCeZoneX.bCalculateWithFXCaseHeating = true;
 				
 				switch (pCE.Fx.enumConstructionElementType) {
-					case ConstructionElement.Fx_Type.Barrier: {//Schranke
+					case (short)P2Enums.ConstructionElementType.NotDefined: {//Schranke
 						theAdditionalInterfaces.theEvents?.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0017");
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
 						theResParam.bHasSolarGains = true;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Roof_or_Slab_to_Outside:  //Dach, Kellerdecke oder Decke
-					case ConstructionElement.Fx_Type.Windows_in_Roof_or_Facade: {//Fenster
+					case (short)P2Enums.ConstructionElementType.Roof_SystemBoundary:  //Dach, Kellerdecke oder Decke
+					case (short)P2Enums.ConstructionElementType.Wall_Window_Ceiling_2_Outside: {//Fenster
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
 						theResParam.bHasSolarGains = true;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Roof_and_Slab_to_Rooftop:  
-					case ConstructionElement.Fx_Type.Roof_or_Slab_to_Attic: 
-					case ConstructionElement.Fx_Type.Roof_to_NonheatedCellar_and_Slab_to_GroundUnderCellar: 
-					case ConstructionElement.Fx_Type.Two_BasementStairs: { 
+					case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:  
+					case (short)P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic: 
+					case (short)P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_Without_PerimeterInsulation: 
+					case (short)P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
+					case (short)P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulationOfWallsAndBasePlate:
+					case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedSpace: { 
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
 						theResParam.bHasSolarGains = false;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Shaft_or_Basement_Window:
-					case ConstructionElement.Fx_Type.Shaft_or_Basement_Window_with_Shutter:
-					case ConstructionElement.Fx_Type.Shaft_or_Basement_Window_with_Cover: {
+					case (short)P2Enums.ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer:
+					case (short)P2Enums.ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_DoubleGlazing:
+					case (short)P2Enums.ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_ThermalInsulationGlazing: {
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
 						theResParam.bHasSolarGains = true;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Earth_Wall:
-					case ConstructionElement.Fx_Type.Earth_Wall_with_Insulation: {
+					case (short)P2Enums.ConstructionElementType.HeatedBasementWall_2_Ground:
+					case (short)P2Enums.ConstructionElementType.HeatedBasementFloor_2_Ground: {
 						// Earth-wall and ground Fx types stay on ground but use the element's own
 						// U, not the DIN 13370 ground value.
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
@@ -219,20 +221,19 @@ namespace DIN18599P2Calculator {
 						theResultsCeZoneX.bUseValueOfDIN13370 = false;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Wall_to_Ground:
-					case ConstructionElement.Fx_Type.Wall_to_Ground_w_heated_Cellar:
-					case ConstructionElement.Fx_Type.Exterior_Slab:
-					case ConstructionElement.Fx_Type.Ground_Slab_w_heated_Cellar://WU und B1 und B2
-					case ConstructionElement.Fx_Type.Ground_Slab_wo_heated_Cellar:
-					case ConstructionElement.Fx_Type.HDS: {//HDS
+					case (short)P2Enums.ConstructionElementType.SimplifiedToGround:
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
+					case (short)P2Enums.ConstructionElementType.Elevated_Floor:
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter://WU und B1 und B2
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+					case (short)P2Enums.ConstructionElementType.Baseplate_Low_Heated_Spaces: {//HDS
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
 						theResParam.bHasSolarGains = false;
 						IAmHeatedToFloor = false;
 						theResultsCeZoneX.bUseValueOfDIN13370 = false;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Heated_Basementstairs://beheizt
-					case ConstructionElement.Fx_Type.Heated_Basementstairs_with_Door: {
+					case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_LowHeatedSpace: {
 						// The heated basement stairs are treated as unconditioned space, not as
 						// ground.
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;//Haus beheizt, daher unkonditioniert
@@ -241,21 +242,22 @@ namespace DIN18599P2Calculator {
 						theResParam.bHasSolarGains = false;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Window_in_Stairs: {//unbeheizt
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter_GroundWaterFlows: {//unbeheizt
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
 						theResParam.bHasSolarGains = false;
 						IAmHeatedToFloor = false;
 						theResultsCeZoneX.bUseValueOfDIN13370 = false;
 					}
 					break;
-					case ConstructionElement.Fx_Type.BuriedWalls: {
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_GroundWaterFlows: {
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
 						theResParam.bHasSolarGains = false;
 						IAmHeatedToFloor = false;
 						theResultsCeZoneX.bUseValueOfDIN13370 = false;
 					}
 					break;
-					case ConstructionElement.Fx_Type.Table1_No6_Row2Column2: {
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep_GroundWaterFlows:
+					case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep: {
 						theResultsCeZoneX.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
 						theResParam.bHasSolarGains = false;
 						IAmHeatedToFloor = false;
@@ -267,7 +269,7 @@ namespace DIN18599P2Calculator {
 				// Barrier forces fFx to 1 whether or not an override is wanted. An element that
 				// leaves at the Internal/Internal return keeps this 1. Otherwise GetFx below
 				// replaces it.
-				if (pCE.Fx.enumConstructionElementType == ConstructionElement.Fx_Type.Barrier) {
+				if (pCE.Fx.enumConstructionElementType == (short)P2Enums.ConstructionElementType.NotDefined) {
 					theResParam.fFx = 1F; ;//wird immer berücksichtigt, egal ob man eine Überschreibung haben will.	
 				}
 			}

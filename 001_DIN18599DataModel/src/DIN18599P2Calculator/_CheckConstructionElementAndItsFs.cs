@@ -128,7 +128,7 @@ namespace DIN18599P2Calculator
                 B_T_SO.bCalculateWithFXCaseHeating = true; //der flag
                 switch (pCE.Fx.enumConstructionElementType)
                 {
-                    case (Int16)ConstructionElementType.e_Roof://AW_ueberDach
+                    case (Int16)ConstructionElementType.Roof_SystemBoundary://AW_ueberDach
                         if (theAdditionalInterfaces.theEvents != null)
                         {
                             theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
@@ -137,40 +137,40 @@ namespace DIN18599P2Calculator
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                         PAConstrPara.bHasSolarGains = true;
                         break;
-                    case (Int16)ConstructionElementType.e_WallToOutside:
-                    case (Int16)ConstructionElementType.e_OutsideDoor:
+                    case (Int16)ConstructionElementType.Wall_Window_Ceiling_2_Outside:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                         PAConstrPara.bHasSolarGains = true;
                         break;
-                    case (Int16)ConstructionElementType.e_WallToUnconditioned://Wand zu Flur
-                    case (Int16)ConstructionElementType.e_CeilingToUnconditioned: //Keller nicht beheizt
-                    case (Int16)ConstructionElementType.e_FloorToUnconditioned://Decken zu unbeheiztem Dachspitz
-                    case (Int16)ConstructionElementType.e_DoorToUnconditioned:
+                    case (Int16)ConstructionElementType.Wall_Ceiling_2_UnheatedSpace://Wand zu Flur
+                    case (Int16)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_Without_PerimeterInsulation: //Keller nicht beheizt
+                    case (Int16)ConstructionElementType.Ceiling_2_UnheatedAttic://Decken zu unbeheiztem Dachspitz
+                    case (Int16)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
+                    case (Int16)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulationOfWallsAndBasePlate:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                         PAConstrPara.bHasSolarGains = false;
                         break;
-                    case (Int16)ConstructionElementType.e_RoofToUnconditioned:
-                    case (Int16)ConstructionElementType.e_InnerDoor:
-                    case (Int16)ConstructionElementType.e_RoofToUnconditionedAttic:
+                    case (Int16)ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer:
+                    case (Int16)ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_DoubleGlazing:
+                    case (Int16)ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_ThermalInsulationGlazing:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                         PAConstrPara.bHasSolarGains = true;
                         break;
 
                     // With Fx on ground-type elements, the simple A·U path is used instead of the
                     // DIN EN ISO 13370 ground value, so both ground flags are cleared again.
-                    case (Int16)ConstructionElementType.e_WallToGround:
-                    case (Int16)ConstructionElementType.e_CeilingToGround:
+                    case (Int16)ConstructionElementType.HeatedBasementWall_2_Ground:
+                    case (Int16)ConstructionElementType.HeatedBasementFloor_2_Ground:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                         PAConstrPara.bHasSolarGains = false;
                         needToConsiderGround = false;
                         B_T_SO.bUseValueOfDIN13370 = false;
 
                         break;
-                    case (Int16)ConstructionElementType.e_FloorToGround://AT to Hallenboden
-                    case (Int16)ConstructionElementType.e_WallToUnderGroundGarage:
-                    case (Int16)ConstructionElementType.e_WallToUnderGround:
-                    case (Int16)ConstructionElementType.e_CeilingToUnderGround:
-                    case (Int16)ConstructionElementType.e_FloorToUnderGroundGarage:
+                    case (Int16)ConstructionElementType.Baseplate_Low_Heated_Spaces://AT to Hallenboden
+                    case (Int16)ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+                    case (Int16)ConstructionElementType.Floor_2_Ground_Without_Perimeter_GroundWaterFlows:
+                    case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter:
+                    case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_GroundWaterFlows:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                         PAConstrPara.bHasSolarGains = false;
                         needToConsiderGround = false;
@@ -179,28 +179,29 @@ namespace DIN18599P2Calculator
 
                     // Gable walls and floors to outside are booked here as ground contact without
                     // solar gains, like the other Fx ground types.
-                    case (Int16)ConstructionElementType.e_GableWallToOutside:
-                    case (Int16)ConstructionElementType.e_FloorToOutside:
+                    case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
+                    case (Int16)ConstructionElementType.Elevated_Floor:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                         PAConstrPara.bHasSolarGains = false;
                         needToConsiderGround = false;
                         B_T_SO.bUseValueOfDIN13370 = false;
                         break;
 
-                    case (Int16)ConstructionElementType.e_GableWallToUnconditioned:
-                    case (Int16)ConstructionElementType.e_GableRoofToUnconditioned:
+                    case (Int16)ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
+                    case (Int16)ConstructionElementType.Wall_Ceiling_2_Abseite:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                         needToConsiderGround = false;
                         B_T_SO.bUseValueOfDIN13370 = false;
                         PAConstrPara.bHasSolarGains = false;
                         break;
-                    case (Int16)ConstructionElementType.e_GableWallToGround:
+                    case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep:
+                    case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep_GroundWaterFlows:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                         PAConstrPara.bHasSolarGains = false;
                         needToConsiderGround = false;
                         B_T_SO.bUseValueOfDIN13370 = false;
                         break;
-                    case (Int16)ConstructionElementType.e_WallBelowGround:
+                    case (Int16)ConstructionElementType.SimplifiedToGround:
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                         PAConstrPara.bHasSolarGains = false;
                         needToConsiderGround = false;
@@ -216,7 +217,7 @@ namespace DIN18599P2Calculator
 
             // For roofs, Fx starts at 1. If the element is not internal, the value is later
             // replaced by GetFx.
-            if (pCE.Fx.enumConstructionElementType == (short)ConstructionElementType.e_Roof)
+            if (pCE.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
             {
                 PAConstrPara.fFx = 1f;
             }
@@ -267,24 +268,26 @@ namespace DIN18599P2Calculator
 
                         switch (pCE.Fx.enumConstructionElementType)
                         {
-                            case (Int16)ConstructionElementType.e_WallToGround:
-                            case (Int16)ConstructionElementType.e_CeilingToGround:
-                            case (Int16)ConstructionElementType.e_FloorToGround:
-                            case (Int16)ConstructionElementType.e_FloorToOutside:
-                            case (Int16)ConstructionElementType.e_WallToUnderGroundGarage:
-                            case (Int16)ConstructionElementType.e_WallToUnderGround:
-                            case (Int16)ConstructionElementType.e_CeilingToUnderGround:
-                            case (Int16)ConstructionElementType.e_FloorToUnderGroundGarage:
-                            case (Int16)ConstructionElementType.e_GableWallToOutside:
-                            case (Int16)ConstructionElementType.e_WallBelowGround:
+                            case (Int16)ConstructionElementType.HeatedBasementWall_2_Ground:
+                            case (Int16)ConstructionElementType.HeatedBasementFloor_2_Ground:
+                            case (Int16)ConstructionElementType.Baseplate_Low_Heated_Spaces:
+                            case (Int16)ConstructionElementType.Elevated_Floor:
+                            case (Int16)ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+                            case (Int16)ConstructionElementType.Floor_2_Ground_Without_Perimeter_GroundWaterFlows:
+                            case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter:
+                            case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_GroundWaterFlows:
+                            case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
+                            case (Int16)ConstructionElementType.SimplifiedToGround:
+                                case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep:
+                                case (Int16)ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep_GroundWaterFlows:
                                 //"Auf Erdreich grenzende oder unbeheizt angrenzende Bauteile: = 0,5 x U x A"
                                 B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneGround;
                                 B_T_SO.bCalculateWithFXCaseCooling = true;
                                 celsu = true;
                                 break;
 
-                            case (Int16)ConstructionElementType.e_GableWallToUnconditioned:
-                            case (Int16)ConstructionElementType.e_GableRoofToUnconditioned:
+                            case (Int16)ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
+                            case (Int16)ConstructionElementType.Wall_Ceiling_2_Abseite:
                                 //"Auf Erdreich grenzende oder unbeheizt angrenzende Bauteile: = 0,5 x U x A"
                                 B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneUnconditionedZone;
                                 B_T_SO.bCalculateWithFXCaseCooling = true;
@@ -950,19 +953,17 @@ namespace DIN18599P2Calculator
                     {
                         switch (pFS.enumEnEV09FenestrationSystemType)
                         {
-                            case (Int16)FSType.e_InternalOpaqueTransparent:
-                            case (Int16)FSType.e_InternalOpaqueTransparentHolGlasGreated:
-                            case (Int16)FSType.e_OpaqueTransparent:
-                            case (Int16)FSType.e_OpaqueTransparentP2AddedFs:
-                            case (Int16)FSType.e_CurtainWall:
-                            case (Int16)FSType.e_OpaqueTransparentDaylightInlet:
-                            case (Int16)FSType.e_OpaqueTransparentDaylightInletP2AddedFs:
+                            case (Int16)EnEV09FenestrationSystemType.Window_GlazedDoor:
+                            case (Int16)EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
+                            case (Int16)EnEV09FenestrationSystemType.Skylight:
+                            case (Int16)EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
+                            case (Int16)EnEV09FenestrationSystemType.CurtainWall:
+                            case (Int16)EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
+                            case (Int16)EnEV09FenestrationSystemType.LightDome:
                                 _UMethodFs(pBuilding, pZone, pCE, pFS, fsPara, pF_v_UP);
                                 break;
-                            case (Int16)FSType.e_HollowGlassBrick:
-                            case (Int16)FSType.e_GlassBrick:
-                            case (Int16)FSType.e_BrickSkylight:
-                            case (Int16)FSType.e_BrickSkylightP2AddedFs:
+                            case (Int16)EnEV09FenestrationSystemType.GlassRoof:
+                            case (Int16)EnEV09FenestrationSystemType.LightBand:
                                 _V_DesignMethodFsForGSystem(pBuilding, pZone, pCE, pFS, fsPara, pF_v_UP);
                                 break;
                             default:
@@ -970,8 +971,8 @@ namespace DIN18599P2Calculator
                                 break;
                         }
                     }
-                    else if (pFS.enumEnEV09FenestrationSystemType == (Int16)FSType.e_OpaqueTransparentDaylightInlet ||
-                        pFS.enumEnEV09FenestrationSystemType == (Int16)FSType.e_OpaqueTransparentDaylightInletP2AddedFs)
+                    else if (pFS.enumEnEV09FenestrationSystemType == (Int16)EnEV09FenestrationSystemType.LightDome ||
+                        pFS.enumEnEV09FenestrationSystemType == (Int16)EnEV09FenestrationSystemType.Skylight)
                     {
                         _UMethodFs(pBuilding, pZone, pCE, pFS, fsPara, pF_v_UP);
                     }

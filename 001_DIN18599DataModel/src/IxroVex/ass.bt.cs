@@ -844,7 +844,7 @@ namespace IxroVex
 											if (adjZone != null && adjZone.ResultsParameterZone.IsNeitherHeatedNorCooled == true)
 											{
 												// Fx-Factor based on Construction
-												if (ce.Fx.enumConstructionElementType == (Int16)EnumConstructionElementType.RooftopOrUpperFloorSlab)
+												if (ce.Fx.enumConstructionElementType == (Int16)ConstructionElementType.Roof_SystemBoundary)
 												{
 													// Fx = (theta_int_setpoint - theta_ue_Jan) / (theta_int_setpoint + 1.3 K)
 													fftemp = zone.ResultsParameterZone.ftheta_i_h_setpoint;
@@ -880,44 +880,45 @@ namespace IxroVex
 										{
 											switch (ce.Fx.enumConstructionElementType)
 											{
-												case (Int16)EnumConstructionElementType.OuterWall:
-												case (Int16)EnumConstructionElementType.RooftopOrUpperFloorSlab:
-												case (Int16)EnumConstructionElementType.WindowOrDoor:
+												case (Int16)ConstructionElementType.Wall_Window_Ceiling_2_Outside:
+												case (Int16)ConstructionElementType.Roof_SystemBoundary:
+												// WindowOrDoor: same row (Wall_Window_Ceiling_2_Outside) as OuterWall
 													// Outer walls, roofs and windows facing outside
 													// count directly, without Fx.
 													fftemp = fHT;
 													htRes.fH_T_D += fftemp;
 													break;
-												case (Int16)EnumConstructionElementType.UpperFloorInAttic:
-												case (Int16)EnumConstructionElementType.VerticalSiteWall:
-												case (Int16)EnumConstructionElementType.DormerStepDown:
-												case (Int16)EnumConstructionElementType.AdjoiningRoofWindow:
-												case (Int16)EnumConstructionElementType.Skylight:
-												case (Int16)EnumConstructionElementType.VerticalGlazing:
-												case (Int16)EnumConstructionElementType.GableWall:
+												case (Int16)ConstructionElementType.Ceiling_2_UnheatedAttic:
+												case (Int16)ConstructionElementType.Wall_Ceiling_2_Abseite:
+												// DormerStepDown: row Roof_SystemBoundary, counted directly above
+												// AdjoiningRoofWindow: row Roof_SystemBoundary, counted directly above
+												// Skylight: row Roof_SystemBoundary, counted directly above
+												// VerticalGlazing: row Wall_Window_Ceiling_2_Outside, counted directly above
+												// GableWall: row Wall_Window_Ceiling_2_Outside, counted directly above
 													fftemp = fHT * fFx;
 													htRes.fF_X_H_T_iu += fftemp;
 													break;
-												case (Int16)EnumConstructionElementType.GableroofSlope:
-												case (Int16)EnumConstructionElementType.RooftopSlope:
-												case (Int16)EnumConstructionElementType.RoofWindow:
-													{
-														fftemp = fHT * fFx;
-														htRes.fF_X_H_T_iu += fftemp;
-														break;
-													}
-												case (Int16)EnumConstructionElementType.FlatRoof:
-												case (Int16)EnumConstructionElementType.FlatRoofGlazing:
-												case (Int16)EnumConstructionElementType.RoofWindowFlatRoofConstruction:
-												case (Int16)EnumConstructionElementType.SkylightStructure:
-												case (Int16)EnumConstructionElementType.HorizontalGlazing:
-												case (Int16)EnumConstructionElementType.InclinedGlazing:
+												// GableroofSlope, RooftopSlope, RoofWindow: row Roof_SystemBoundary, counted directly above
+												// case (Int16)EnumConstructionElementType.GableroofSlope:
+												// case (Int16)EnumConstructionElementType.RooftopSlope:
+												// case (Int16)EnumConstructionElementType.RoofWindow:
+													// {
+														// fftemp = fHT * fFx;
+														// htRes.fF_X_H_T_iu += fftemp;
+														// break;
+													// }
+												// FlatRoof: row Roof_SystemBoundary, counted directly above
+												// FlatRoofGlazing: row Roof_SystemBoundary, counted directly above
+												// RoofWindowFlatRoofConstruction: row Roof_SystemBoundary, counted directly above
+												// SkylightStructure: row Roof_SystemBoundary, counted directly above
+												// HorizontalGlazing: row Roof_SystemBoundary, counted directly above
+												// InclinedGlazing: row Roof_SystemBoundary, counted directly above
 												// Floors and horizontal or flat roof parts are
 												// summed together with ground elements.
-												case (Int16)EnumConstructionElementType.LowerFloorSlab:
-												case (Int16)EnumConstructionElementType.FloorOverOutsideAir:
-												case (Int16)EnumConstructionElementType.Rooflight:
-												case (Int16)EnumConstructionElementType.GlassRoof:
+												case (Int16)ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+												case (Int16)ConstructionElementType.Elevated_Floor:
+												// Rooflight: row Roof_SystemBoundary, counted directly above
+												// GlassRoof: row Roof_SystemBoundary, counted directly above
 													fftemp = fHT * fFx;
 													htRes.fF_X_H_T_s += fftemp;
 													break;

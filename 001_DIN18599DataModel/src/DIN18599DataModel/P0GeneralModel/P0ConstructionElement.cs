@@ -692,6 +692,43 @@ namespace DIN18599DataModel.P0GeneralModel
 			return this.m_HeatTransferToGroundProperty;
 		}
 		/// <summary>
+		/// Sets the element's category for the Beiblatt-3 result file (enumTypeOfConstructionElement)
+		/// from its Fx type: roofs and ceilings to an attic or roof space close the building at the
+		/// top, floors and basement ceilings to the ground or an unheated basement at the bottom, all
+		/// other elements count as external walls. The P2 calculators call it for every element
+		/// before the Fx overrule.
+		/// </summary>
+		public void DetermineElementCategoryForBB3()
+		{
+			switch (m_Fx.enConstructionElementType)
+			{
+				case P2Enums.ConstructionElementType.Roof_SystemBoundary:
+				case P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic:
+				case P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
+					m_enumTypeOfConstructionElement = (short)P2Enums.TypeOfConstructionElement.UpperBuildingCompletion;
+					break;
+				case P2Enums.ConstructionElementType.HeatedBasementFloor_2_Ground:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter_GroundWaterFlows:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_GroundWaterFlows:
+				case P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
+				case P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_Without_PerimeterInsulation:
+				case P2Enums.ConstructionElementType.Elevated_Floor:
+				case P2Enums.ConstructionElementType.Baseplate_Low_Heated_Spaces:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep_GroundWaterFlows:
+				case P2Enums.ConstructionElementType.SimplifiedToGround:
+				case P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
+				case P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulationOfWallsAndBasePlate:
+					m_enumTypeOfConstructionElement = (short)P2Enums.TypeOfConstructionElement.LowerBuildingCompletion;
+					break;
+				default:
+					m_enumTypeOfConstructionElement = (short)P2Enums.TypeOfConstructionElement.ExternalWalls;
+					break;
+			}
+		}
+		/// <summary>
 		/// true if the fenestration systems of this element bring daylight into the zone
 		/// pZoneID: the element has fenestration systems, belongs to the zone and lies at the
 		/// outside or at an unconditioned zone.

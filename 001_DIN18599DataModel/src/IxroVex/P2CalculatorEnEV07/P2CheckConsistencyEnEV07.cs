@@ -185,7 +185,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         rPaCEAndZone.bCalculateWithFXCaseHeating = true;
                         switch (cpto.Fx.enumConstructionElementType)
                         {
-                            case (short)ConstructionElementType.Dach_Oben_B_Reserve:
+                            case (short)ConstructionElementType.Roof_SystemBoundary:
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
                                     theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0017");
@@ -193,65 +193,66 @@ namespace IxroVex.P2CalculatorEnEV07
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                                 rPaCE.bHasSolarGains = true;
                                 break;
-                            case (short)ConstructionElementType.AWD_Mit_Oenungen:
-                            case (short)ConstructionElementType.AW_Mit_Oenungen:
+                            case (short)ConstructionElementType.Wall_Window_Ceiling_2_Outside:
+                            // AW_Mit_Oenungen: same row (Wall_Window_Ceiling_2_Outside) as the label above
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                                 rPaCE.bHasSolarGains = true;
                                 break;
-                            case (short)ConstructionElementType.Innenwand:
-                            case (short)ConstructionElementType.Innentuer:
-                            case (short)ConstructionElementType.Innenfenster:
-                            case (short)ConstructionElementType.Glasvorbau_beheizt:
+                            case (short)ConstructionElementType.Wall_Ceiling_2_UnheatedSpace:
+                            // Innentuer: same row (Wall_Ceiling_2_UnheatedSpace) as the label above
+                            // Innenfenster: same row (Wall_Ceiling_2_UnheatedSpace) as the label above
+                            case (short)ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer:
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                                 rPaCE.bHasSolarGains = false;
                                 break;
-                            case (short)ConstructionElementType.IW_angrenzend_Raum_nicht_ausgebaut:
-                            case (short)ConstructionElementType.ID_angrenzend_Raum_nicht_ausgebaut:
-                            case (short)ConstructionElementType.ID_mit_Oeffnungen_angrenzend_Raum_nicht_ausgebaut:
+                            case (short)ConstructionElementType.Wall_Ceiling_2_Abseite:
+                            case (short)ConstructionElementType.Ceiling_2_UnheatedAttic:
+                            // ID_mit_Oeffnungen_angrenzend_Raum_nicht_ausgebaut: same row (Ceiling_2_UnheatedAttic) as the label above
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                                 rPaCE.bHasSolarGains = true;
                                 break;
-                            case (short)ConstructionElementType.AWD_ohne_Oenungen:
-                            case (short)ConstructionElementType.AW_ohne_Oenungen:
-                                // Exterior walls without openings are booked like ground contact,
-                                // without the 13370 ground value. The Fx factor then carries the
-                                // reduced temperature difference.
+                            // AWD/AW_ohne_Oenungen(_fensterlos) are row Wall_Window_Ceiling_2_Outside (outside air, case above):
+                            // case (short)ConstructionElementType.AWD_ohne_Oenungen:
+                            // case (short)ConstructionElementType.AW_ohne_Oenungen:
+                                // // Exterior walls without openings are booked like ground contact,
+                                // // without the 13370 ground value. The Fx factor then carries the
+                                // // reduced temperature difference.
+                                // rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
+                                // rPaCE.bHasSolarGains = false;
+                                // bDoExtraCalculateFx = false;
+                                // rPaCEAndZone.bUseValueOfDIN13370 = false;
+                                // break;
+                            case (short)ConstructionElementType.HeatedBasementWall_2_Ground:
+                            case (short)ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+                            case (short)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_Without_PerimeterInsulation:
+                            // Waende_gegen_Erdreich: same row (HeatedBasementWall_2_Ground) as Aussenwand_ans_Erdreich
+                            // aAussenwand_ans_Erdreich: same row (HeatedBasementWall_2_Ground) as Aussenwand_ans_Erdreich
+                            case (short)ConstructionElementType.Floor_2_Ground_With_Perimeter:
+                            case (short)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                                 rPaCE.bHasSolarGains = false;
                                 bDoExtraCalculateFx = false;
                                 rPaCEAndZone.bUseValueOfDIN13370 = false;
                                 break;
-                            case (short)ConstructionElementType.Aussenwand_ans_Erdreich:
-                            case (short)ConstructionElementType.Bodenplatte:
-                            case (short)ConstructionElementType.Kellerdecke:
-                            case (short)ConstructionElementType.Waende_gegen_Erdreich:
-                            case (short)ConstructionElementType.aAussenwand_ans_Erdreich:
-                            case (short)ConstructionElementType.aBodenplatte:
-                            case (short)ConstructionElementType.aKellerdecke:
-                                rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
-                                rPaCE.bHasSolarGains = false;
-                                bDoExtraCalculateFx = false;
-                                rPaCEAndZone.bUseValueOfDIN13370 = false;
-                                break;
-                            case (short)ConstructionElementType.Spitzboden:
-                            case (short)ConstructionElementType.Treppenraum:
+                            case (short)ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
+                            // Treppenraum: row Wall_Ceiling_2_UnheatedSpace, taken by the Innenwand case above
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneUnconditionedZone;
                                 rPaCE.bHasSolarGains = false;
                                 bDoExtraCalculateFx = false;
                                 rPaCEAndZone.bUseValueOfDIN13370 = false;
                                 break;
-                            case (short)ConstructionElementType.Kaltlufttreppe_gegen_Aussenluft:
+                            case (short)ConstructionElementType.Elevated_Floor:
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
                                 rPaCE.bHasSolarGains = false;
                                 bDoExtraCalculateFx = false;
                                 rPaCEAndZone.bUseValueOfDIN13370 = false;
                                 break;
-                            case (short)ConstructionElementType.AW_ohne_Oenungen_fensterlos:
-                                rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
-                                rPaCE.bHasSolarGains = false;
-                                bDoExtraCalculateFx = false;
-                                rPaCEAndZone.bUseValueOfDIN13370 = false;
-                                break;
+                            // case (short)ConstructionElementType.AW_ohne_Oenungen_fensterlos:
+                                // rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneGround;
+                                // rPaCE.bHasSolarGains = false;
+                                // bDoExtraCalculateFx = false;
+                                // rPaCEAndZone.bUseValueOfDIN13370 = false;
+                                // break;
 
                         }
                     }
@@ -259,7 +260,7 @@ namespace IxroVex.P2CalculatorEnEV07
             }
             // This type always gets Fx 1. The GetFx call further down overwrites fFx for every
             // element that does not return early.
-            if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Dach_Oben_B_Reserve)
+            if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
             {
                 rPaCE.fFx = 1.0F;
             }
@@ -325,29 +326,29 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         switch (cpto.Fx.enumConstructionElementType)
                         {
-                            case (short)ConstructionElementType.AWD_ohne_Oenungen:
-                            case (short)ConstructionElementType.AW_ohne_Oenungen:
-                            case (short)ConstructionElementType.Aussenwand_ans_Erdreich:
-                            case (short)ConstructionElementType.Bodenplatte:
-                            case (short)ConstructionElementType.Kellerdecke:
-                            case (short)ConstructionElementType.Waende_gegen_Erdreich:
-                            case (short)ConstructionElementType.AW_ohne_Oenungen_fensterlos:
-                            case (short)ConstructionElementType.aAussenwand_ans_Erdreich:
-                            case (short)ConstructionElementType.aBodenplatte:
-                            case (short)ConstructionElementType.aKellerdecke:
+                            // AWD_ohne_Oenungen: row Wall_Window_Ceiling_2_Outside is outside air, not ground
+                            // AW_ohne_Oenungen: row Wall_Window_Ceiling_2_Outside is outside air, not ground
+                            case (short)ConstructionElementType.HeatedBasementWall_2_Ground:
+                            case (short)ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+                            case (short)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_Without_PerimeterInsulation:
+                            // Waende_gegen_Erdreich: same row (HeatedBasementWall_2_Ground) as Aussenwand_ans_Erdreich
+                            // AW_ohne_Oenungen_fensterlos: row Wall_Window_Ceiling_2_Outside is outside air, not ground
+                            // aAussenwand_ans_Erdreich: same row (HeatedBasementWall_2_Ground) as Aussenwand_ans_Erdreich
+                            case (short)ConstructionElementType.Floor_2_Ground_With_Perimeter:
+                            case (short)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneGround;
                                 rPaCEAndZone.bCalculateWithFXCaseCooling = true;
-                                if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Dach_Oben_B_Reserve)
+                                if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
                                 {
                                     rPaCE.fFx = 1.0F;
                                 }
                                 bUseFulfilledpoints = true;
                                 break;
-                            case (short)ConstructionElementType.Spitzboden:
-                            case (short)ConstructionElementType.Treppenraum:
+                            case (short)ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
+                            case (short)ConstructionElementType.Wall_Ceiling_2_UnheatedSpace:
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneUnconditionedZone;
                                 rPaCEAndZone.bCalculateWithFXCaseCooling = true;
-                                if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Dach_Oben_B_Reserve)
+                                if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
                                 {
                                     rPaCE.fFx = 1.0F;
                                 }
@@ -1138,25 +1139,25 @@ namespace IxroVex.P2CalculatorEnEV07
                     // pairs. Unlisted types keep the table values.
                     if (cpd.Window != null)
                     {
-                        switch ((List_EnEV_Glazingtypes)cpd.Window.enumEnEVGlazingType)
+                        switch ((EnEVEnums.EnEVGlazingType)cpd.Window.enumEnEVGlazingType)
                         {
-                            case List_EnEV_Glazingtypes.DoubleGlazing:
+                            case EnEVEnums.EnEVGlazingType.TwoPaneGlazing:
                                 l_g_senkrecht_Ref = 0.65F;
                                 l_tau_g_senkrecht_Ref = 0.78F;
                                 break;
-                            case List_EnEV_Glazingtypes.TripleGlazing:
+                            case EnEVEnums.EnEVGlazingType.TripplePaneGlazing:
                                 l_g_senkrecht_Ref = 0.48F;
                                 l_tau_g_senkrecht_Ref = 0.72F;
                                 break;
-                            case List_EnEV_Glazingtypes.DoubleGlazing1Silver:
+                            case EnEVEnums.EnEVGlazingType.SunProtectionGlazing:
                                 l_g_senkrecht_Ref = 0.35F;
                                 l_tau_g_senkrecht_Ref = 0.62F;
                                 break;
-                            case List_EnEV_Glazingtypes.ThermalStandardDoubleGlazing:
+                            case EnEVEnums.EnEVGlazingType.LightBand:
                                 l_g_senkrecht_Ref = 0.7F;
                                 l_tau_g_senkrecht_Ref = 0.62F;
                                 break;
-                            case List_EnEV_Glazingtypes.ThermalStandardTripleGlazing:
+                            case EnEVEnums.EnEVGlazingType.LightDome:
                                 l_g_senkrecht_Ref = 0.72F;
                                 l_tau_g_senkrecht_Ref = 0.73F;
                                 break;
@@ -1447,12 +1448,12 @@ namespace IxroVex.P2CalculatorEnEV07
                         // Sonderbehandlung für Fensterluft I
                         switch (pce.Fx.enumConstructionElementType)
                         {
-                            case (short)ConstructionElementType.AWD_Mit_Oenungen:
-                            case (short)ConstructionElementType.AW_Mit_Oenungen:
-                            case (short)ConstructionElementType.IW_angrenzend_Raum_nicht_ausgebaut:
-                            case (short)ConstructionElementType.ID_angrenzend_Raum_nicht_ausgebaut:
-                            case (short)ConstructionElementType.ID_mit_Oeffnungen_angrenzend_Raum_nicht_ausgebaut:
-                            case (short)ConstructionElementType.Dach_Oben_B_Reserve:
+                            case (short)ConstructionElementType.Wall_Window_Ceiling_2_Outside:
+                            // AW_Mit_Oenungen: same row (Wall_Window_Ceiling_2_Outside) as a label here
+                            case (short)ConstructionElementType.Wall_Ceiling_2_Abseite:
+                            case (short)ConstructionElementType.Ceiling_2_UnheatedAttic:
+                            // ID_mit_Oeffnungen_angrenzend_Raum_nicht_ausgebaut: same row (Ceiling_2_UnheatedAttic) as a label here
+                            case (short)ConstructionElementType.Roof_SystemBoundary:
                                 // Only surfaces steeper than 61 degrees count towards the
                                 // window-to-wall ratio, so flat and shallow roofs and their
                                 // skylights stay out of both fA_W and fA_AW.
@@ -1638,25 +1639,25 @@ namespace IxroVex.P2CalculatorEnEV07
 
                                     if (fct.Window != null)
                                     {
-                                        switch ((List_EnEV_Glazingtypes)fct.Window.enumEnEVGlazingType)
+                                        switch ((EnEVEnums.EnEVGlazingType)fct.Window.enumEnEVGlazingType)
                                         {
-                                            case List_EnEV_Glazingtypes.DoubleGlazing:
+                                            case EnEVEnums.EnEVGlazingType.TwoPaneGlazing:
                                                 l_g_senkrecht_Ref = 0.65F;
                                                 l_tau_g_senkrecht_Ref = 0.78F;
                                                 break;
-                                            case List_EnEV_Glazingtypes.TripleGlazing:
+                                            case EnEVEnums.EnEVGlazingType.TripplePaneGlazing:
                                                 l_g_senkrecht_Ref = 0.48F;
                                                 l_tau_g_senkrecht_Ref = 0.72F;
                                                 break;
-                                            case List_EnEV_Glazingtypes.DoubleGlazing1Silver:
+                                            case EnEVEnums.EnEVGlazingType.SunProtectionGlazing:
                                                 l_g_senkrecht_Ref = 0.35F;
                                                 l_tau_g_senkrecht_Ref = 0.62F;
                                                 break;
-                                            case List_EnEV_Glazingtypes.ThermalStandardDoubleGlazing:
+                                            case EnEVEnums.EnEVGlazingType.LightBand:
                                                 l_g_senkrecht_Ref = 0.7F;
                                                 l_tau_g_senkrecht_Ref = 0.62F;
                                                 break;
-                                            case List_EnEV_Glazingtypes.ThermalStandardTripleGlazing:
+                                            case EnEVEnums.EnEVGlazingType.LightDome:
                                                 l_g_senkrecht_Ref = 0.72F;
                                                 l_tau_g_senkrecht_Ref = 0.73F;
                                                 break;

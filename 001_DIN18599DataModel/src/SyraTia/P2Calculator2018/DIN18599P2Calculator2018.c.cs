@@ -117,7 +117,7 @@ namespace SyraTia.P2Calculator2018
                 respZone.bCalculateWithFXCaseHeating = true;
                 switch ((DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType)pCE.Fx.enumConstructionElementType)
                 {
-                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Ceiling_2_InteriroWallToRowHouse:
+                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.NotDefined:
                         if (theAdditionalInterfaces.theEvents != null)
                             theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0017");
                         respZone.enAdjacentToCaseHeating = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneOutside;
@@ -161,7 +161,7 @@ namespace SyraTia.P2Calculator2018
                         resp.bHasSolarGains = false;
                         break;
 
-                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.WallToGround_MinusOne:
+                    case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
                         respZone.enAdjacentToCaseHeating = DIN18599DataModel.DIN18599Enumerations.P2Enums.AdjacentTo.ZoneGround;
                         resp.bHasSolarGains = false;
                         isCalculateWithFXCase = false;
@@ -184,7 +184,7 @@ namespace SyraTia.P2Calculator2018
                 }
             }
 
-            if (pCE.Fx.enumConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.Ceiling_2_InteriroWallToRowHouse)
+            if (pCE.Fx.enumConstructionElementType == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementType.NotDefined)
                 resp.fFx = 1.0f;
 
             // isCooledCase set to true means the cooling classification below is skipped. With no
@@ -700,7 +700,7 @@ namespace SyraTia.P2Calculator2018
             if (!bGetOnlyReferenceValues)
             {
                 if (pZone.ResultsParameterZone.IsNeitherHeatedNorCooled == false &&
-                    pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Generic &&
+                    pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
                     theAdditionalInterfaces.theEvents != null)
                     theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065");
             }
@@ -749,7 +749,7 @@ namespace SyraTia.P2Calculator2018
 
                 case DIN18599DataModel.DIN18599Enumerations.P2Enums.UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
                     if (pZone.ResultsParameterZone.IsNeitherHeatedNorCooled == false &&
-                        pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Generic &&
+                        pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.NotYetDefined &&
                         theAdditionalInterfaces.theEvents != null)
                         theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0065");
 
@@ -759,8 +759,7 @@ namespace SyraTia.P2Calculator2018
                     // entered window data. All other types use reference values.
                     if (pZone.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        if (pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Door_NRB_UAtLeast2_9_GlazingLessThen50Percent ||
-                            pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.DoorWithWindow_Dyn_Bio_NRB_UAtLeast2_4_GlazingLessThen50Percent)
+                        if (pFS.enumEnEV09FenestrationSystemType == (short)DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.ToBeConsideredButNoReferenceValueAvailable)
                             GetFSValues_Window(pBuilding, pZone, pCE, pFS, pRespFS, pF_v_UP, pBuilding.ResultsParameterBuilding.ClimaticZone?.strObjectID);
                         else
                             GetFSValues_Reference(pBuilding, pZone, pCE, pFS, pRespFS, pF_v_UP, pBuilding.ResultsParameterBuilding.ClimaticZone?.strObjectID);
@@ -770,23 +769,19 @@ namespace SyraTia.P2Calculator2018
 
                     switch (fsType)
                     {
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_UpTo1_6:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_1_5To1_8:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_UpTo3_1:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_UpTo2_6:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Roof_LightDome_Multi:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Roof_LightDome_Single:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightDome:
                         case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.SkylightWithThermalInsulationGlazing:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Door_NRB_UAtLeast2_9_GlazingLessThen50Percent:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.DoorWithWindow_Dyn_Bio_NRB_UAtLeast2_4_GlazingLessThen50Percent:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.ToBeConsideredButNoReferenceValueAvailable:
                             GetFSValues_Window(pBuilding, pZone, pCE, pFS, pRespFS, pF_v_UP, pBuilding.ResultsParameterBuilding.ClimaticZone?.strObjectID);
                             break;
 
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.SkylightWithThermalInsulationGlazing_Or_DoubleGlazing:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.TransparentDoor:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.TransparentDoor_NightChangeToNoon:
-                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.TransparentDoor_DayChangeToNight:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.GlassRoof:
+                        case DIN18599DataModel.DIN18599Enumerations.EnEVEnums.EnEV09FenestrationSystemType.LightBand:
                             GetFSValues_Reference(pBuilding, pZone, pCE, pFS, pRespFS, pF_v_UP, pBuilding.ResultsParameterBuilding.ClimaticZone?.strObjectID);
                             break;
                     }

@@ -432,7 +432,7 @@ namespace SyraTia.P2Calculator2018
           for (index1 = 0; index1 < 12; ++index1)
             p0MonthlyValue[index1] = pZone.ZoneVentilation.n_ue_design[index1];
         }
-        else if (pZone.enumTypeUnconditionedZone == P0Zone.enumTypeOfUnconditionedZone.TypeOfUnconditionedZone_DoubleSkinFacade)
+        else if (pZone.enumTypeUnconditionedZone == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.UnconditionedZoneType.Double_Skin_Facade)
         {
           float num1 = 1500f;
           // The air gap must exceed about 0.5 m for the flow-coefficient method. Otherwise a fixed

@@ -144,7 +144,7 @@ namespace VelteVo.P2Calculator2025
                 switch ((P2Enums.ConstructionElementType)pCE.Fx.enumConstructionElementType)
                 {
                     #region Wall, ceiling above 0
-                    case P2Enums.ConstructionElementType.Wall_Ceiling_0_Up:
+                    case P2Enums.ConstructionElementType.NotDefined:
                         #region Fehler falls in dem übergeordneten Bauteil Gefällewerte gegeben sind
                         // This type still raises a warning and is then handled like an exterior
                         // element.
@@ -211,7 +211,7 @@ namespace VelteVo.P2Calculator2025
                         break;
                     #endregion
                     #region Floor - Wall (floor in dry basement) against grade
-                    case P2Enums.ConstructionElementType.Floor_InteriorWall_2_Ground:
+                    case P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
                         tpResCEandZone.enAdjacentToCaseHeating = P2Enums.AdjacentTo.ZoneGround;
                         tpResCE.bHasSolarGains = false;
                         bIsGround = false;
@@ -225,7 +225,7 @@ namespace VelteVo.P2Calculator2025
             #region Wall, ceiling above 0: Fx is 1
             // Independent of the heating overrule: this type always gets Fx = 1, even when no Fx
             // calculation is requested.
-            if (pCE.Fx.enumConstructionElementType == (short)P2Enums.ConstructionElementType.Wall_Ceiling_0_Up)
+            if (pCE.Fx.enumConstructionElementType == (short)P2Enums.ConstructionElementType.NotDefined)
             {
                 tpResCE.fFx = 1.0f;
             }
