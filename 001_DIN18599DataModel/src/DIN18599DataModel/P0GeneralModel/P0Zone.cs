@@ -136,9 +136,10 @@ namespace DIN18599DataModel.P0GeneralModel
 		// EnEV 2009 results of the zone, set by the EnEV calculation
 		[NonSerialized]
 		protected DIN18599DataModel.EnEV.ResultsEnEV09Zone m_ResultsEnEV09;
-		// EnEV 2013 results of the zone, set by the EnEV calculation
+		// EnEV 2013 results of the zone, set by the EnEV calculation; a copied zone (the reference
+		// building of the GEG kernels) starts with empty ones, which the reference preparation fills
 		[NonSerialized]
-		protected DIN18599DataModel.EnEV.ResultsEnEV09Zone m_ResultsEnEV13;
+		protected DIN18599DataModel.EnEV.ResultsEnEV09Zone m_ResultsEnEV13 = new DIN18599DataModel.EnEV.ResultsEnEV09Zone();
 		#endregion
 		#region init
 		/// <summary>
@@ -649,7 +650,10 @@ namespace DIN18599DataModel.P0GeneralModel
 		/// </summary>
 		public void ResetResultsObjects()
 		{
-			this.m_P2Results = new DIN18599DataModel.P2HeatingCooling.P2ResultsZone();
+			// only the members the zone's conditioning needs (no mechanical ventilation: H_V_mech null)
+			Results.P0ZoneResultsParameter rp = this.m_ResultsParameterZone;
+			this.m_P2Results = new DIN18599DataModel.P2HeatingCooling.P2ResultsZone(rp.IsHeated, rp.IsCooled, rp.IsConsideredForCalculationUncooledZones,
+				this.m_Building != null && this.m_Building.ResultsParameterBuilding.NumberOfZonesCooled > 0, rp.IsVentilated);
 			this.m_P4LightingResults = new DIN18599DataModel.P4Lighting.P4Results();
 		}
 		/// <summary>

@@ -22,7 +22,7 @@ namespace QuavoNix.P58Calculator2011 {
 
         protected internal override void CalculateEmission(P58EmissionComponent pEmission, DIN18599Building pBuilding) {
             P5HeatEmissionComponent p5EmissionComponent = (P5HeatEmissionComponent)pEmission;
-            P5EmissionData p5Emission = (P5EmissionData)pEmission.Emission;
+            P5EmissionData p5Emission = pEmission.Emission as P5EmissionData;   // null for the heat air emissions of RV circuits (own branch below)
             P5HeatEmissionAuxiliary p5Auxiliary;
             P5HeatEmissionWaterRadiator p5Radiator;
             P5HeatEmissionWaterPanel p5Panel;

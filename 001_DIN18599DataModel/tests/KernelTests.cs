@@ -1,0 +1,185 @@
+using System;
+using System.Reflection;
+using DIN18599DataModel.DIN18599Enumerations;
+using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P58HeatingDHWSystems;
+using Xunit;
+
+namespace DIN18599DataModel.Tests
+{
+    // The kernels (jobs 12-14): each calculates a small house from its own NewBuilding.
+    public class KernelTests
+    {
+        // One residential zone (150 m², profile EFH, reference climate) with an external wall and
+        // its window, a roof and a floor to the ground; a gas condensing boiler feeds radiators.
+        private static DIN18599Building SmallHouse(Func<string, string, DIN18599Building> newBuilding)
+        {
+            DIN18599Building b = newBuilding("B1", "Haus");
+            b.SetStandardClimaticZone("c_RefClimate_Dtl");
+            P0Zone z = b.NewZone("Z1", "Wohnen");
+            z.Geometry.fA_NGF = 150f; z.Geometry.fV_e = 600f; z.Geometry.fV_design = 450f; z.Geometry.fh_G = 2.5f; z.Geometry.sn_G = 2;
+            z.BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
+            z.ZoneVentilation.enumAirTightness = (short)P2Enums.AirTightness.Category_II;
+            foreach (P0Geometry g in new[] { b.InputEnEV.GeometryHeatSupplyResidential, b.InputEnEV.GeometryDHWSupplyResidential })
+            { g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; }
+
+            P0ConstructionElement Element(string id, float u, float a, P2Enums.AdjacentTo adjacent, P2Enums.ConstructionElementType type,
+                P0Enums.Orientations orientation, P0Enums.Inclines incline, EnEVEnums.EnEV09ConstructionElementType enevType)
+            {
+                b.NewConstruction("C_" + id, id, u);
+                var ce = new P0ConstructionElement(b, id, id);
+                z.ConstructionElements.Add(id, ce);
+                ce.strAdjacentZoneID1 = z.strObjectID; ce.ConstructionID = "C_" + id; ce.fA = a; ce.enAdjacentTo = adjacent;
+                ce.enOrientation = orientation; ce.enIncline = incline; ce.enEnEV09ConstructionElementType = enevType;
+                ce.Fx.enumConstructionElementType = (short)type; ce.Fx.bCalculateCaseHeatingWithFx = true;
+                return ce;
+            }
+            P0ConstructionElement wall = Element("Wand", 0.28f, 120f, P2Enums.AdjacentTo.ZoneOutside, P2Enums.ConstructionElementType.Wall_Window_Ceiling_2_Outside,
+                P0Enums.Orientations.South, P0Enums.Inclines.Incline_90, EnEVEnums.EnEV09ConstructionElementType.ExternalWall_CeilingToOutsideAir);
+            Element("Dach", 0.2f, 90f, P2Enums.AdjacentTo.ZoneOutside, P2Enums.ConstructionElementType.Roof_SystemBoundary,
+                P0Enums.Orientations.Horizontal, P0Enums.Inclines.Incline_0, EnEVEnums.EnEV09ConstructionElementType.Roof_UpperCeiling_WallsToAbseite);
+            Element("Boden", 0.35f, 80f, P2Enums.AdjacentTo.ZoneGround, P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter,
+                P0Enums.Orientations.Horizontal, P0Enums.Inclines.Incline_0, EnEVEnums.EnEV09ConstructionElementType.WallToGround_GroundPlate_WallsAndCeilingsToUnheatedRooms);
+            b.NewWindow("WIN", "Fenster", 0.7f, 0.7f, 0.9f, 0.85f, 0.6f, 1.3f);
+            var window = new P0FenestrationSystem { Building = b, ContainedIn = wall, strObjectID = "FS1", fA = 20f,
+                enEnEV09FenestrationSystemType = EnEVEnums.EnEV09FenestrationSystemType.Window_GlazedDoor };
+            window.strWindowID = "WIN";
+            wall.FenestrationSystems.Add(window);
+
+            b.NewHeatGeneratorBoiler("HG1", "Brennwertkessel").enumBoilerType = (short)P58Enums.HgBoilerType.CondensingBoiler;
+            P5HeatGenerationUnit unit = b.NewUnitHeating("HU1", "Heizung");
+            // The units have no New... method for boilers; the kernels use the building-bound constructor.
+            var boiler = (P58HeatGeneratorBoilerComponent)Activator.CreateInstance(typeof(P58HeatGeneratorBoilerComponent),
+                BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { "HU1_B", "Kessel", b }, null);
+            boiler.strGeneratorID = "HG1"; boiler.strEnergySource = "id_NaturalGas";
+            unit.Generators.Add(boiler);
+            P5HeatWaterCircuit circuit = b.NewCircuitHeatWater("HC1", "Heizkreis");
+            circuit.ftheta_VA = 55f; circuit.ftheta_RA = 45f;
+            b.UnitCircuitInterrelation.AddRelation("HU1", "HC1");
+            P5HeatEmissionWaterRadiator radiator = b.NewHeatEmissionWaterRadiator("HE1", "Heizkörper");
+            radiator.bP_C_Standard = false; radiator.bP_V_Standard = false;   // thermostatic valves: no actuators, no fans
+            P58EmissionComponent emission = circuit.NewEmissionHeatWater("HC1_E", "Übergabe Wohnen");
+            emission.strEmissionID = "HE1"; emission.strIDLink = z.strObjectID;
+            return b;
+        }
+
+        // Net heating demand of the house per m²: its envelope gives some 100 to 150 kWh/(m²a).
+        private static void AssertPlausibleNetEnergy(DIN18599Building b)
+        {
+            P0Zone zone = b.GetZone("Z1");
+            Assert.InRange(zone.NetEnergy.Q_h_b.fValue / 150f, 60f, 200f);
+            Assert.True(zone.NetEnergy.Q_w_b.fValue > 0f);
+            Assert.True(b.PrimaryEnergy.Q_p.fValue > zone.NetEnergy.Q_h_b.fValue);
+        }
+
+        [Fact]
+        public void Navigator2018CalculatesTheZone()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            AssertPlausibleNetEnergy(b);
+        }
+
+        [Fact]
+        public void Navigator2025CalculatesTheZone()
+        {
+            var kernel = new BeldeRen.KernelNavigator2025();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2025(b) >= 0);
+            AssertPlausibleNetEnergy(b);
+        }
+
+        [Fact]
+        public void Navigator2011CalculatesTheZone()
+        {
+            var kernel = new BeldeRen.KernelNavigator2011();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2011(b) >= 0);
+            AssertPlausibleNetEnergy(b);
+        }
+
+        [Fact]
+        public void Navigator2007CalculatesTheZone()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            AssertPlausibleNetEnergy(b);
+        }
+
+        [Fact]
+        public void GEG24GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            DIN18599Building reference = kernel.CalculateForGEG24(b);
+            Assert.NotNull(reference);
+            AssertPlausibleNetEnergy(b);
+            Assert.Equal(b.PrimaryEnergy.Q_p.fValue, b.ResultsGEG20.fQ_p_exist, 1);
+            Assert.InRange(reference.ResultsGEG20.fQ_p_ReferenceBuilding, 0.5f * b.ResultsGEG20.fQ_p_exist, 1.5f * b.ResultsGEG20.fQ_p_exist);
+            // GEG 2024 § 15: the new building may need 55 % of the reference building.
+            Assert.Equal(0.55f * reference.ResultsGEG20.fQ_p_ReferenceBuilding, reference.ResultsGEG20.fQ_p_max, 0);
+        }
+
+        [Fact]
+        public void GEG20GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
+        {
+            var kernel = new TalveLio.KernelGEG20();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            DIN18599Building reference = kernel.CalculateForGEG20AndUseOfRenewables(b);
+            Assert.NotNull(reference);
+            AssertPlausibleNetEnergy(b);
+            Assert.True(reference.ResultsGEG20.fQ_p_ReferenceBuilding > 0f);
+            // GEG 2020 § 15: 75 % of the reference building.
+            Assert.Equal(0.75f * reference.ResultsGEG20.fQ_p_ReferenceBuilding, reference.ResultsGEG20.fQ_p_max, 0);
+        }
+
+        [Fact]
+        public void LCAKernelCalculatesBuildingAndReferenceBuilding()
+        {
+            var kernel = new TalveLio.KernelLCA();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+            DIN18599Building reference = kernel.CalculateForQNG(b);
+            Assert.NotNull(reference);
+            AssertPlausibleNetEnergy(b);
+            Assert.True(reference.PrimaryEnergy.Q_p.fValue > 0f);
+            Assert.NotNull(b.EnergyResultsLCA);
+        }
+
+        [Fact]
+        public void EnEV13GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
+        {
+            var kernel = new VelvaFen.KernelEnEV13();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            DIN18599Building reference = kernel.CalculateForEnEV13(b);
+            Assert.NotNull(reference);
+            AssertPlausibleNetEnergy(b);
+            Assert.Equal(b.PrimaryEnergy.Q_p.fValue, b.ResultsEnEV13.fQ_p_exist, 1);
+            Assert.Equal(reference.PrimaryEnergy.Q_p.fValue, reference.ResultsEnEV13.fQ_p_max, 1);
+        }
+
+        [Fact]
+        public void EnEV09GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
+        {
+            var kernel = new BrivaLio.KernelEnEV09();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            DIN18599Building reference = kernel.CalculateForEnEV09(b);
+            Assert.NotNull(reference);
+            AssertPlausibleNetEnergy(b);
+            Assert.Equal(b.PrimaryEnergy.Q_p.fValue, b.ResultsEnEV09.fQ_p_exist, 1);
+            Assert.True(reference.ResultsEnEV09.fQ_p_max > 0f);
+        }
+
+        [Fact]
+        public void ABuildingWithoutZonesEndsInTheKernelsError()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = kernel.NewBuilding("B1", "leer");
+
+            Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
+            Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
+        }
+    }
+}
