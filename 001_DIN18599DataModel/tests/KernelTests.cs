@@ -12,7 +12,7 @@ namespace DIN18599DataModel.Tests
     {
         // One residential zone (150 m², profile EFH, reference climate) with an external wall and
         // its window, a roof and a floor to the ground; a gas condensing boiler feeds radiators.
-        private static DIN18599Building SmallHouse(Func<string, string, DIN18599Building> newBuilding)
+        internal static DIN18599Building SmallHouse(Func<string, string, DIN18599Building> newBuilding)
         {
             DIN18599Building b = newBuilding("B1", "Haus");
             b.SetStandardClimaticZone("c_RefClimate_Dtl");
