@@ -309,6 +309,9 @@ Friend Module DynaPDFStandIn
         If I.Gfx IsNot Nothing Then pdfEndPage(IPDF)
         I.Page = I.Document.Pages(PageNum - 1)
         I.Gfx = XGraphics.FromPdfPage(I.Page, XGraphicsPdfPageOptions.Append)
+        ' A page the program leaves empty would get an empty content stream, which does not survive
+        ' flate and AES; a saved and restored state gives it content.
+        I.Gfx.Restore(I.Gfx.Save())
         Return 1
     End Function
 

@@ -285,9 +285,9 @@ namespace IxroVex
 				return false;
 			}
 
-			// This is reached only when the building has exactly one zone, so index 0 is that
+			// This is reached only when the building has exactly one zone, so the first zone is that
 			// zone.
-			P0Zone zone = (P0Zone)buil.Zones[0];
+			P0Zone zone = System.Linq.Enumerable.First(System.Linq.Enumerable.OfType<P0Zone>(buil.Zones.Values));
 			// Static conditioning beyond the allowed level, or air conditioning with a heating
 			// function, rules out the simplified method.
 			if ((zone.enumConditioningByStaticSystems > (short)ConditioningStatic.Only_Heated) ||

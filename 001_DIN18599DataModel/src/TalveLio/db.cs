@@ -347,9 +347,9 @@ namespace TalveLio
                 return false;
             }
 
-            // Safe only because the count check above guarantees exactly one zone. Zones is
-            // indexed here with the key 0.
-            DIN18599DataModel.P0GeneralModel.P0Zone tmpZone = (DIN18599DataModel.P0GeneralModel.P0Zone)building.Zones[0];
+            // Safe only because the count check above guarantees exactly one zone, which is taken
+            // from the values.
+            DIN18599DataModel.P0GeneralModel.P0Zone tmpZone = building.Zones.Values.OfType<DIN18599DataModel.P0GeneralModel.P0Zone>().First();
 
             // This comparison depends on the order of the ConditioningStatic and AirConditioning
             // enums. Reordering them changes which zones qualify.

@@ -86,7 +86,7 @@ namespace TorlaFen
                 EnEVDaten result = new EnEVDaten();
 
                 // Transfer given data to EnEV and complete missing data
-                TransferBuildingDataEnEV.SetEnEVDataObjectFromDIN1899Building_NonResidential(result, pBuilding);
+                TransferBuildingDataEnEV.SetEnEVDataObjectFromDIN1899Building_Residential(result, pBuilding);
 
                 return result;
             }

@@ -1,3 +1,4 @@
+using System.Linq;
 using System.Runtime.InteropServices;
 using DIN18599DataModel.P0GeneralModel;
 
@@ -13,7 +14,7 @@ namespace TorlaFen
         /// </summary>
         public string CreateOutputForGuetegemeinschaft(DIN18599Building pBuildingGEG, string pSoftware, string pHersteller, string pBearbeiter)
         {
-            return Worker_OutputGG.FormatOutput(pBuildingGEG, pBuildingGEG.Zones[0] as P0Zone, pSoftware, pHersteller, pBearbeiter);
+            return Worker_OutputGG.FormatOutput(pBuildingGEG, pBuildingGEG.Zones.Values.OfType<P0Zone>().FirstOrDefault(), pSoftware, pHersteller, pBearbeiter);
         }
     }
 }

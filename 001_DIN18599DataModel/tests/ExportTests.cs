@@ -1,0 +1,185 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Xml.Linq;
+using DIN18599DataModel.P0GeneralModel;
+using Xunit;
+
+namespace DIN18599DataModel.Tests
+{
+    // The exports (job 16): TorlaFen turns the calculated small house into each document, writes it and
+    // validates it against its schema in InputFiles/.
+    public class ExportTests
+    {
+        // The exports read their schemas from BaseDirectory + "InputFiles/". .NET Framework ends a domain's base
+        // directory with a separator, Mono keeps the one xunit gives its test domain, which has none: add it.
+        static ExportTests()
+        {
+            string dir = AppDomain.CurrentDomain.BaseDirectory;
+            if (!dir.EndsWith("/") && !dir.EndsWith("\\"))
+                ((AppDomainSetup)typeof(AppDomain).GetProperty("SetupInformationNoCopy", BindingFlags.NonPublic | BindingFlags.Instance)
+                    .GetValue(AppDomain.CurrentDomain)).ApplicationBase = dir + "/";
+        }
+
+        private static DIN18599Building CalculatedGEG24House()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            return b;
+        }
+
+        private static string TempXml() => Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".xml");
+
+        // Writes the document, validates it with the export's own check and returns it.
+        private static XDocument WriteAndValidate(Func<string, bool> write, Func<string, string> validate, Func<string> details)
+        {
+            string file = TempXml();
+            try
+            {
+                Assert.True(write(file), "not written");
+                string errors = validate(file);
+                Assert.True(errors == "", (errors ?? "no validation") + details());
+                return XDocument.Load(file);
+            }
+            finally { File.Delete(file); }
+        }
+
+        // Primary energy per m² of A_N, as the exports round it.
+        private static decimal PrimaryEnergyAN(DIN18599Building b) => Math.Round((decimal)(b.ResultsGEG20.Residential.fQ_p_exist / b.ResultsGEG20.Residential.fA_N), 1);
+
+        [Fact]
+        public void GEG24ControlFileOfTheCalculatedHouseIsValid()
+        {
+            DIN18599Building b = CalculatedGEG24House();
+            var export = new TorlaFen.CreateCertificateGEG24();
+            Kontrollsystem_GEG_2024.GEGDaten data = export.CreateCertificateDataObjectFromBuildingResidential(b);
+            Assert.NotNull(data);
+            data.EnergieausweisDaten.Registriernummer = "BE-2024-000123456";
+
+            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2024_V1_0.xsd";
+            Assert.Equal("BE-2024-000123456", (string)doc.Root.Element(ns + "Energieausweis-Daten").Element(ns + "Registriernummer"));
+            Assert.Equal(PrimaryEnergyAN(b), (decimal)doc.Descendants(ns + "Primaerenergiebedarf-AN").Single());
+        }
+
+        [Fact]
+        public void GEG20AndGEG23ControlFilesOfTheCalculatedHouseAreValid()
+        {
+            var kernel20 = new TalveLio.KernelGEG20();
+            DIN18599Building b20 = KernelTests.SmallHouse(kernel20.NewBuilding);
+            Assert.NotNull(kernel20.CalculateForGEG20AndUseOfRenewables(b20));
+            var export20 = new TorlaFen.CreateCertificateGEG();
+            Kontrollsystem_GEG_2020.GEGDaten data20 = export20.CreateCertificateDataObjectFromBuildingResidential(b20);
+            Assert.NotNull(data20);
+            XDocument doc20 = WriteAndValidate(f => export20.WriteCertificateXML(data20, f), export20.ValidateCertificateXml, export20.GetDetailErrors);
+            Assert.Equal(PrimaryEnergyAN(b20), (decimal)doc20.Descendants().Single(e => e.Name.LocalName == "Primaerenergiebedarf-AN"));
+
+            var kernel23 = new TalveLio.KernelGEG23();
+            DIN18599Building b23 = KernelTests.SmallHouse(kernel23.NewBuilding);
+            Assert.NotNull(kernel23.CalculateForGEG23AndUseOfRenewables(b23));
+            var export23 = new TorlaFen.CreateCertificateGEG23();
+            Kontrollsystem_GEG_2023.GEGDaten data23 = export23.CreateCertificateDataObjectFromBuildingResidential(b23);
+            Assert.NotNull(data23);
+            XDocument doc23 = WriteAndValidate(f => export23.WriteCertificateXML(data23, f), export23.ValidateCertificateXml, export23.GetDetailErrors);
+            Assert.Equal(PrimaryEnergyAN(b23), (decimal)doc23.Descendants().Single(e => e.Name.LocalName == "Primaerenergiebedarf-AN"));
+        }
+
+        [Fact]
+        public void BEGConfirmationOfTheCalculatedHouseIsValid()
+        {
+            var kernel = new TalveLio.KernelGEG20();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            Assert.NotNull(kernel.CalculateForBEG21(b));
+            var export = new TorlaFen.CreateCertificateBEG();
+            BEG_KfW_antragsbestaetigung.antragsbestaetigung data = export.CreateCertificateDataObjectFromBuilding(b);
+            Assert.NotNull(data);
+            WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            Assert.Equal(PrimaryEnergyAN(b), data.energieeffizienzangaben.jahresprimaerenergiebedarf.berechnungsobjekt);
+        }
+
+        [Fact]
+        public void BEG23ConfirmationOfTheCalculatedHouseIsValid()
+        {
+            var kernel = new TalveLio.KernelGEG23();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            Assert.NotNull(kernel.CalculateForBEG23(b));
+            var export = new TorlaFen.CreateCertificateBEG23();
+            BzA_Aantragsbestaetigung_V6.antragsbestaetigung data = export.CreateCertificateDataObjectFromBuilding(b);
+            Assert.NotNull(data);
+            WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            Assert.Equal(PrimaryEnergyAN(b), data.energieeffizienzangaben.jahresprimaerenergiebedarf.berechnungsobjekt);
+        }
+
+        [Fact]
+        public void BEG25AndKFNApplicationDataOfTheCalculatedHouseAreWritten()
+        {
+            var export = new TorlaFen.CreateCertificateBEG25();
+            DIN18599Building b = CalculatedGEG24House();
+            TorlaFen.KfWMarch2025BEG.beg beg = export.CreateCertificateDataObjectFromBuildingBEG(b);
+            Assert.Equal(PrimaryEnergyAN(b), beg.energieeffizienzangaben.jahresprimaerenergiebedarf.berechnungsobjekt);
+            // The KFN application adds the life cycle assessment of the house calculated for QNG.
+            var kernel = new TalveLio.KernelLCA();
+            DIN18599Building q = KernelTests.SmallHouse(kernel.NewBuilding);
+            q.theAdditionalInputLCA.fArea_nrf = 150f; q.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+            Assert.NotNull(kernel.CalculateForQNG(q));
+            TorlaFen.KfWMarch2025KFN.kfn kfn = export.CreateCertificateDataObjectFromBuildingKFN(q);
+            Assert.Equal(140, kfn.energieeffizienzangaben.lebenszyklusanalyse.nrfbeheizt);
+            string file = TempXml();
+            try
+            {
+                Assert.True(export.WriteCertificateKFNBEG(beg, file));
+                Assert.Equal("beg", XDocument.Load(file).Root.Name.LocalName);
+                Assert.True(export.WriteCertificateKFNXML(kfn, file));
+                Assert.Equal("kfn", XDocument.Load(file).Root.Name.LocalName);
+            }
+            finally { File.Delete(file); }
+        }
+
+        [Fact]
+        public void RenovationRoadmapOfTheCalculatedHouseIsValid()
+        {
+            // The roadmap takes GEG 2020/2023 results only.
+            var kernel = new TalveLio.KernelGEG23();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            Assert.NotNull(kernel.CalculateForGEG23AndUseOfRenewables(b));
+            var export = new TorlaFen.CreateCertificateSFP();
+            TorlaFen.DataModel.Sanierungsfahrplan.TiSFPProjekt data = export.CreateCertificateDataObjectFromBuildingResidential(b);
+            Assert.NotNull(data);
+            WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            Assert.Equal((int)Math.Round(b.ResultsGEG20.Residential.fA_N), data.bilanz.allgemein.AN);
+        }
+
+        [Fact]
+        public void QualityAssociationReportOfTheCalculatedHouseNamesItsSoftware()
+        {
+            DIN18599Building b = CalculatedGEG24House();
+            string report = new TorlaFen.CreateOutputGG().CreateOutputForGuetegemeinschaft(b, "Programm", "Hersteller", "Bearbeiter");
+            Assert.Contains("Software = Programm", report);
+        }
+
+        [Fact]
+        public void AnUncalculatedHouseGivesNoDocument()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new TalveLio.KernelGEG24().NewBuilding);
+            Assert.Null(new TorlaFen.CreateCertificateGEG24().CreateCertificateDataObjectFromBuildingResidential(b));
+            Assert.Null(new TorlaFen.CreateCertificateBEG().CreateCertificateDataObjectFromBuilding(b));
+        }
+
+        [Fact]
+        public void AControlFileWithAnUnknownStateFailsValidation()
+        {
+            var export = new TorlaFen.CreateCertificateGEG24();
+            string file = TempXml();
+            try
+            {
+                Assert.True(export.WriteCertificateXML(export.CreateCertificateDataObjectForConsumptionResidential(), file));
+                File.WriteAllText(file, File.ReadAllText(file).Replace(">Baden-Württemberg<", ">Atlantis<"));
+                Assert.Equal("Bundesland" + Environment.NewLine, export.ValidateCertificateXml(file));
+                Assert.Contains("Atlantis", export.GetDetailErrors());
+            }
+            finally { File.Delete(file); }
+        }
+    }
+}

@@ -1,0 +1,67 @@
+using System;
+using System.IO;
+using CyvaNo;
+using DIN18599DataModel.P0GeneralModel;
+using Xunit;
+
+namespace DIN18599DataModel.Tests
+{
+    // Beiblatt-3 result files from a calculated building (job 16): each mapping writes the small house of the
+    // kernel tests onto the CyvaNo model, the file is written and read back.
+    public class MappingTests
+    {
+        private static void MapsTheCalculatedHouseAndRoundTripsTheFile(Func<DIN18599Building, Supplement3Project> map)
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            ((P0ConstructionElement)b.GetZone("Z1").ConstructionElements["Wand"]).fIncline = 90f;   // the window's host is a facade, no roof
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+
+            Supplement3Project project = map(b);
+
+            Building building = project.Building;
+            Assert.Equal("Z1", Assert.Single(building.Zones).ObjectID);
+            Assert.Equal(b.NetEnergy.fValue, building.EnergyResults.EnergyNeed.Absolute.Total, 1);
+            Assert.Equal(b.NetEnergy.Q_w_b.fValue, building.EnergyResults.EnergyNeed.Absolute.DHW, 1);
+            // CalculateValuesAndValidateValues (run by the mapping) relates the need to the 150 m².
+            Assert.Equal(b.NetEnergy.fValue / 150f, building.EnergyResults.EnergyNeed.RelatedToArea.Total, 2);
+            Assert.Equal(120f, Assert.Single(building.EnvelopeElements.WA_FacadeToOutsideAir.ListOfElements).Area);
+            EnvelopeElement window = Assert.Single(building.EnvelopeElements.FA_VerticalWindows.ListOfElements);
+            Assert.Equal("FS1", window.ReferenceID);
+            Assert.Equal(20f, window.Area);
+            Assert.Equal(20f, building.Zones[0].EnvelopeElements.TransparentElements.Area);
+
+            string file = Path.GetTempFileName();
+            try
+            {
+                Assert.Null(project.SaveToFile(file));
+                Building read = Supplement3Project.LoadFromFile(file).Building;
+                Assert.Equal("Z1", Assert.Single(read.Zones).ObjectID);
+                Assert.Equal(building.EnergyResults.EnergyNeed.Absolute.Total, read.EnergyResults.EnergyNeed.Absolute.Total);
+                Assert.Equal(building.EnergyResults.EnergyNeed.RelatedToArea.Total, read.EnergyResults.EnergyNeed.RelatedToArea.Total);
+                Assert.Equal(20f, Assert.Single(read.EnvelopeElements.FA_VerticalWindows.ListOfElements).Area);
+            }
+            finally { File.Delete(file); }
+        }
+
+        [Fact]
+        public void AlveRelMapsTheCalculatedHouseAndRoundTripsTheFile()
+        {
+            MapsTheCalculatedHouseAndRoundTripsTheFile(new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building);
+        }
+
+        [Fact]
+        public void PelviTixMapsTheCalculatedHouseAndRoundTripsTheFile()
+        {
+            MapsTheCalculatedHouseAndRoundTripsTheFile(new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building);
+        }
+
+        [Fact]
+        public void AFailingTransferReachesTheCallerAsTheMappingsException()
+        {
+            Assert.IsType<NullReferenceException>(Assert.Throws<PelviTix.DataMappingException>(
+                () => new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(null)).InnerException);
+            Assert.Throws<TorlaFen.OutputTemplateException>(() => new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building(null));
+        }
+    }
+}
