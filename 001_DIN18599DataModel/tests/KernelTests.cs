@@ -173,6 +173,20 @@ namespace DIN18599DataModel.Tests
         }
 
         [Fact]
+        public void EnEV07GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            // The EnEV 2007 proof by DIN V 18599 covers non-residential buildings: the zone is an office.
+            b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.Equal(b.PrimaryEnergy.Q_p.fValue, b.ResultsEnEV07.fQ_p_exist, 1);
+            Assert.Equal(reference.PrimaryEnergy.Q_p.fValue, reference.ResultsEnEV07.fQ_p_max, 1);
+            Assert.Equal(reference.ResultsEnEV07.fQ_p_max, b.ResultsEnEV07.fQ_p_max);
+        }
+
+        [Fact]
         public void ABuildingWithoutZonesEndsInTheKernelsError()
         {
             var kernel = new BeldeRen.KernelNavigator2018();

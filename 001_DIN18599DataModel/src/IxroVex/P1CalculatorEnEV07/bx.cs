@@ -55,7 +55,7 @@ namespace IxroVex.P1CalculatorEnEV07
 				pZone.ResultsParameterZone = new DIN18599DataModel.P0GeneralModel.Results.P0ZoneResultsParameter();
 				pZone.ResultsEnEV07 = new DIN18599DataModel.EnEV.ResultsEnEVZone();
 				pZone.ResultsEnEV09 = null;
-				pZone.ResultsEnEV13 = null;
+				pZone.ResultsEnEV13 = new DIN18599DataModel.EnEV.ResultsEnEV09Zone();
 				pZone.CheckConditioning();
 			}
 		}
