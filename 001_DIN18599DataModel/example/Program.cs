@@ -141,11 +141,11 @@ namespace DIN18599Example
             if (!input.ContainsKey("Zone_Flaeche")) return b;
             P0Zone z = b.NewZone("Z1", "Wohnen");
             z.Geometry.fA_NGF = Number("Zone_Flaeche"); z.Geometry.fV_e = Number("Zone_Volumen_brutto"); z.Geometry.fV_design = Number("Zone_Volumen_netto");
-            z.Geometry.fh_G = Number("Geschosshoehe"); z.Geometry.sn_G = (short)Number("Geschosse");
+            z.Geometry.fh_G = Number("Geschosshoehe"); z.Geometry.sn_G = (short)Number("Geschosse"); z.Geometry.sn_we = (short)Number("Wohneinheiten");
             z.BoundaryCondition.strUserProfileID = Text("Nutzungsprofil");
             z.ZoneVentilation.enumAirTightness = (short)P2Enums.AirTightness.Category_II;
             foreach (P0Geometry g in new[] { b.InputEnEV.GeometryHeatSupplyResidential, b.InputEnEV.GeometryDHWSupplyResidential })
-            { g.fL = Number("Laenge"); g.fB = Number("Breite"); g.fh_G = z.Geometry.fh_G; g.sn_G = z.Geometry.sn_G; g.fA_NGF = z.Geometry.fA_NGF; }
+            { g.fL = Number("Laenge"); g.fB = Number("Breite"); g.fh_G = z.Geometry.fh_G; g.sn_G = z.Geometry.sn_G; g.fA_NGF = z.Geometry.fA_NGF; g.sn_we = z.Geometry.sn_we; }
 
             P0ConstructionElement Element(string id, P2Enums.AdjacentTo adjacent, P2Enums.ConstructionElementType type,
                 P0Enums.Orientations orientation, P0Enums.Inclines incline, EnEVEnums.EnEV09ConstructionElementType enevType)

@@ -21,7 +21,7 @@ namespace DIN18599DataModel.Tests
             z.BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
             z.ZoneVentilation.enumAirTightness = (short)P2Enums.AirTightness.Category_II;
             foreach (P0Geometry g in new[] { b.InputEnEV.GeometryHeatSupplyResidential, b.InputEnEV.GeometryDHWSupplyResidential })
-            { g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; }
+            { g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; g.sn_we = 1; }
 
             P0ConstructionElement Element(string id, float u, float a, P2Enums.AdjacentTo adjacent, P2Enums.ConstructionElementType type,
                 P0Enums.Orientations orientation, P0Enums.Inclines incline, EnEVEnums.EnEV09ConstructionElementType enevType)
@@ -184,6 +184,22 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(b.PrimaryEnergy.Q_p.fValue, b.ResultsEnEV07.fQ_p_exist, 1);
             Assert.Equal(reference.PrimaryEnergy.Q_p.fValue, reference.ResultsEnEV07.fQ_p_max, 1);
             Assert.Equal(reference.ResultsEnEV07.fQ_p_max, b.ResultsEnEV07.fQ_p_max);
+        }
+
+        [Fact]
+        public void GModG26GivesTheReferenceBuildingAndTheEnvelopeLimit()
+        {
+            var kernel = new VelsaNex.KernelGModG26();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            DIN18599Building reference = kernel.CalculateForGModG26(b);
+            Assert.NotNull(reference);
+            AssertPlausibleNetEnergy(b);
+            Assert.True(reference.PrimaryEnergy.Q_p.fValue > 0f);
+            Assert.Equal(150f, b.ResultsGModG.A_NRF_Thermally_Conditioned);
+            // A new building may lose as much heat through its envelope as the reference building;
+            // the house has the reference U values of the walls, roof, floor and window.
+            Assert.Equal(b.ResultsGEG20.Residential.fH_T_Ref_KfW, b.ResultsGEG20.Residential.fH_T_max);
+            Assert.Equal(b.ResultsGEG20.Residential.fH_T_Ref_KfW, b.ResultsGEG20.Residential.fH_T_exist, 3);
         }
 
         [Fact]

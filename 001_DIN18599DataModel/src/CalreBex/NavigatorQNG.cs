@@ -42,6 +42,8 @@ namespace CalreBex
             // The result object is replaced on every run, so totals from an earlier call never
             // carry over into this one.
             pBuilding.EnergyResultsLCA = new DIN18599DataModel.LCA.ResultsLCABuilding();
+            // The LCA kernel replaces EnergyResultsLCA, so it runs before the ratio is set on it.
+            LcaKernel.CalculateForQNG(pBuilding);
 
             float f_Qh_GEG_exist = 0;
             float f_Qh_GEG_max = 0;
@@ -57,7 +59,6 @@ namespace CalreBex
                     pBuilding.EnergyResultsLCA.RatioResidentialBuildingAsIsToReferenceBuilding = f_Qh_GEG_exist / f_Qh_GEG_max;
                 }
             }
-            LcaKernel.CalculateForQNG(pBuilding);
 
             {
                 //Read data if not already done!

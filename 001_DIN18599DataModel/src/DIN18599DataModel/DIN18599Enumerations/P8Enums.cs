@@ -40,15 +40,15 @@ namespace DIN18599DataModel.DIN18599Enumerations
 		}
 
 		/// <summary>
-		/// Where the storage stands; the storage efficiency of DIN V 18599-8 depends on it.
+		/// Where the storage stands; the storage efficiency of DIN V 18599-8 depends on it. The
+		/// storage calculators of every edition set it for these two values only; a new storage
+		/// stands below one meter from the building shell.
 		/// </summary>
 		[ComVisible(true)]
 		public static class PositioningType
 		{
 			public const short IsolatedHeatedRoomLoessThanOneMeterFromBuildingShell = 0;
 			public const short UnsulatedHeatedRoomWithMoreThanOneMeterDistanceFromBuildingShell = 1;
-			/// <summary>storage in a colder room or the basement (default of P58StorageComponent)</summary>
-			public const short ColderRoom_Basement = 2;
 		}
 
 		[ComVisible(true)]

@@ -151,7 +151,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		}
 		private void Initialize()
 		{
-			m_enumPositioningType	= P8Enums.PositioningType.ColderRoom_Basement;
+			m_enumPositioningType	= P8Enums.PositioningType.IsolatedHeatedRoomLoessThanOneMeterFromBuildingShell;
 		}
 		/// <summary>
 		/// Clears the calculated values only. fV_s_max, ftheta_w_m and the input values stay as

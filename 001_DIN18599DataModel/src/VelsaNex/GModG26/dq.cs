@@ -1107,6 +1107,7 @@ namespace VelsaNex.GModG26
                 unit.Geometry.fh_G = m_SourceBuilding.InputEnEV.GeometryDHWSupplyResidential.fh_G;
                 unit.Geometry.sn_G = m_SourceBuilding.InputEnEV.GeometryDHWSupplyResidential.sn_G;
                 unit.Geometry.fA_NGF = m_SourceBuilding.InputEnEV.GeometryDHWSupplyResidential.fA_NGF;
+                unit.Geometry.sn_we = m_SourceBuilding.InputEnEV.GeometryDHWSupplyResidential.sn_we;
             }
         }
 

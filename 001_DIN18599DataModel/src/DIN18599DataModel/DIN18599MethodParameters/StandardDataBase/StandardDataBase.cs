@@ -65,6 +65,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             FillP1(db, pEdition);
             FillP2(db, pEdition);
             FillP5(db, pEdition);
+            FillP6(db, pEdition);
             FillP10(db, pEdition);
             FillEnEV09(db);
             return db;

@@ -118,6 +118,39 @@ namespace DIN18599DataModel.DIN18599MethodParameters
                 }
             }
             db.m_Part5_U_Pipe_Insulated = pipes;
+
+            // DIN V 18599-8 Table 5, DHW temperatures as P58MethodParameters reads them by row: rows 2
+            // and 3 the factor and exponent of the mean temperature without circulation (the values
+            // Get_theta_w_m_decentral states), 4 the mean temperature with circulation, 5 the storage
+            // temperature, 6 the cold water temperature, 7 the temperature drop of the circulation
+            // (60 °C out, 55 °C back). Rows 4 to 7 are written from memory: check them against the
+            // standard. Rows 0 and 1 are not read.
+            db.m_Part5_P8GeneralData = new float[] { 0f, 0f, 20f, -0.2f, 57f, 60f, 10f, 5f };
+
+            // DIN V 18599-5, factor of the hydraulic balance f_hydr of the heat emission, three
+            // classes (Get_ff_hydr). The table's values are not at hand: 1.0 (no surcharge) stands
+            // for each until they are checked against the standard.
+            db.m_Part5_f_hydr = new float[] { 1f, 1f, 1f };
+
+            // DIN V 18599-5, standard auxiliary powers of the heat emission [W]: controls per
+            // HceActuator (P_C) and fans of three fan systems (P_V). The table's values are not at
+            // hand: 0 stands for each until they are checked against the standard (the reference
+            // buildings count no controls and fans, so their results do not depend on them).
+            db.m_Part5_P_C = ByEnum<HceActuator>();
+            db.m_Part5_P_V = new float[3];
+
+            // DIN V 18599-5 Table 17, district heating substations per HgDistrictType (hot water
+            // low/high temperature, steam low/high pressure): primary temperature theta_prim,DS [°C]
+            // and its weight D_DS in the station temperature, and the loss coefficient B_DS per
+            // HgDistrictInsulationClass, read as the middle of each class (4-5 ... 1-2). The
+            // temperatures and weights are written from memory: check them against the standard.
+            db.m_Part5_theta_prim_DS = ByEnum<HgDistrictType>((HgDistrictType.WaterLowTemp, 105f), (HgDistrictType.WaterHighTemp, 150f),
+                (HgDistrictType.SteamLowPress, 110f), (HgDistrictType.SteamHighPress, 180f));
+            db.m_Part5_D_DS = ByEnum<HgDistrictType>((HgDistrictType.WaterLowTemp, 0.4f), (HgDistrictType.WaterHighTemp, 0.6f),
+                (HgDistrictType.SteamLowPress, 0.6f), (HgDistrictType.SteamHighPress, 0.6f));
+            float[] classes = ByEnum<HgDistrictInsulationClass>((HgDistrictInsulationClass.Class45, 4.5f), (HgDistrictInsulationClass.Class34, 3.5f),
+                (HgDistrictInsulationClass.Class23, 2.5f), (HgDistrictInsulationClass.Class12, 1.5f));
+            db.m_Part5_B_DS = new float[][] { classes, classes, classes, classes };
         }
 
         /// <summary>One boiler row: A, B, C, D for every age (upper age limit 2999).</summary>

@@ -1,0 +1,43 @@
+namespace DIN18599DataModel.DIN18599MethodParameters
+{
+    internal static partial class StandardDataBase
+    {
+        /// <summary>
+        /// Part 6 (residential ventilation): emission of heat by the supply air and the fan powers.
+        /// </summary>
+        private static void FillP6(DataTablesAndStructures db, StandardDataBaseEdition pEdition)
+        {
+            // DIN V 18599-6 Table 23, efficiency of the heat emission by the supply air eta_rv_ce,
+            // supply air above the room temperature per system (exhaust, supply and exhaust) and
+            // control slot (P6MethodParameters.Get_eta_rv_ce), below it without/with reheating.
+            // The table's values are not at hand: 1.0 (no emission surcharge) stands for each of
+            // them until they are checked against the standard.
+            db.m_Part6_eta_rv_ce_aboveInternalTemperature = new float[][]
+            {
+                new float[] { 1f, 1f, 1f, 1f, 1f, 1f, 1f, 1f },
+                new float[] { 1f, 1f, 1f, 1f, 1f, 1f, 1f, 1f },
+            };
+            db.m_Part6_eta_rv_ce_belowInternalTemperature = new float[] { 1f, 1f };
+
+            // DIN V 18599-6, specific electric fan power p_el,Vent [W/(m³/h)] per system row of
+            // Get_p_el_Vent_rv (0 central exhaust, 1 exhaust with heat pump, 2 decentral exhaust,
+            // 3 supply and exhaust with heat recovery, 4 with heat pump, 5 decentral, 6 air heating
+            // with heat recovery, 7 with heat pump, 8 central supply, 9 decentral supply) and fan
+            // (AC, DC, from 2016); the getters add 0.1 for systems built before 2000. The orders of
+            // magnitude of the standard's values, written from memory: check them against it.
+            db.m_Part6_p_el_Vent = new float[][]
+            {
+                new float[] { 0.25f, 0.15f, 0.15f },
+                new float[] { 0.30f, 0.20f, 0.20f },
+                new float[] { 0.15f, 0.10f, 0.10f },
+                new float[] { 0.50f, 0.35f, 0.35f },
+                new float[] { 0.55f, 0.40f, 0.40f },
+                new float[] { 0.45f, 0.30f, 0.30f },
+                new float[] { 0.60f, 0.45f, 0.45f },
+                new float[] { 0.65f, 0.50f, 0.50f },
+                new float[] { 0.25f, 0.15f, 0.15f },
+                new float[] { 0.15f, 0.10f, 0.10f },
+            };
+        }
+    }
+}
