@@ -202,6 +202,25 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(b.ResultsGEG20.Residential.fH_T_Ref_KfW, b.ResultsGEG20.Residential.fH_T_exist, 3);
         }
 
+        // Supplement 2 through the EnEV 2009 kernel: a gas boiler meets the duty to use renewable
+        // energy only by the substitute measure, an envelope and primary energy 15 % below the limits.
+        [Fact]
+        public void Supplement2CountsABetterEnvelopeAsSubstituteMeasure()
+        {
+            foreach ((float factorU, bool fulfilled) in new[] { (1f, false), (0.3f, true) })
+            {
+                var kernel = new BrivaLio.KernelEnEV09();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                foreach (string id in new[] { "C_Wand", "C_Dach", "C_Boden" })
+                    b.GetConstruction(id).fU *= factorU;
+                b.InputEnEV.Supplement2.bBuildingFulfillsRequirementsForEnEVOverfulfillment = true;
+
+                Assert.True(kernel.CalculateSupplement2(b));
+                Assert.True(b.ResultsEnEV09.Residential.Supplement2.fQ_h_outg > 0f);
+                Assert.Equal(fulfilled, b.ResultsEnEV09.Residential.Supplement2.bSupplement2Fulfilled);
+            }
+        }
+
         [Fact]
         public void ABuildingWithoutZonesEndsInTheKernelsError()
         {

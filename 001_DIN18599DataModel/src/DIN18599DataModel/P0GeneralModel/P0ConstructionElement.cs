@@ -50,13 +50,15 @@ namespace DIN18599DataModel.P0GeneralModel
 			EnEV09,
 		}
 		/// <summary>
-		/// base classes of the construction elements according to EnEV 2009
+		/// base classes of the construction elements according to EnEV 2009, compared with the
+		/// element's EnEVEnums.EnEV09ConstructionElementType; that list has no existing elements,
+		/// so their codes follow its last type and no element type is read as one of them
 		/// </summary>
 		[System.Runtime.InteropServices.ComVisible(true)]
 		public enum enumEnEV09BaseClass : short
 		{
 			none,
-			ExistingWall,
+			ExistingWall = EnEVEnums.EnEV09ConstructionElementType.Gate_NotConsideredInMeanU + 1,
 			ExistingCeiling,
 			ExistingWindow,
 			ExistingUpperFloor,

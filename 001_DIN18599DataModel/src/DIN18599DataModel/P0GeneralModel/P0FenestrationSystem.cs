@@ -30,13 +30,15 @@ namespace DIN18599DataModel.P0GeneralModel
 			EnEV09,
 		}
 		/// <summary>
-		/// base classes of the fenestration systems according to EnEV 2009
+		/// base classes of the fenestration systems according to EnEV 2009, compared with the
+		/// system's EnEVEnums.EnEV09FenestrationSystemType; that list has no existing windows, so
+		/// their codes follow its last type and no system type is read as one of them
 		/// </summary>
 		[System.Runtime.InteropServices.ComVisible(true)]
 		public enum enumEnEV09FenestrationSystemBaseClass : short
 		{
 			none,
-			ExistingWindow,
+			ExistingWindow = EnEVEnums.EnEV09FenestrationSystemType.ToBeConsideredButNoReferenceValueAvailable + 1,
 			ExistingDoorWithGlazing,
 		}
 		/// <summary>

@@ -83,13 +83,13 @@ namespace FenraRio.Calculation
 			if (m_EnEVResults == null)
 				return false;
 
-			if (m_Building.ResultsEnEV13.Residential != null && m_Building.ResultsEnEV13.NonResidential.fA < 1e-4f)
+			if (GetEnEVResults(m_Building).Residential != null && GetEnEVResults(m_Building).NonResidential.fA < 1e-4f)
 			{
 				m_Result = m_EnEVResults.Residential.Supplement2;
 				m_bResidential = true;
 			}
 			else
-			if (m_Building.ResultsEnEV13.Residential != null && m_Building.ResultsEnEV13.Residential.fA < 1e-4f)
+			if (GetEnEVResults(m_Building).Residential != null && GetEnEVResults(m_Building).Residential.fA < 1e-4f)
 			{
 				m_Result = m_EnEVResults.NonResidential.Supplement2;
 				m_bResidential = false;

@@ -46,7 +46,7 @@ namespace FenraRio.CalculationEnEV09
         {
             theAdditionalInterfaces = pAdditionalInterfaces;
             theCalculatorsInterfaces = pCalculatorsInterfaces;
-            m_Calculator = new Supplement2Calculation(theAdditionalInterfaces, pNav);
+            m_Calculator = new Supplement2CalculationEnEV09(theAdditionalInterfaces, pNav as IBeldeRenBase);
         }
     }
 }
