@@ -120,6 +120,10 @@ namespace DIN18599DataModel.Tests
             Assert.InRange(reference.ResultsGEG20.fQ_p_ReferenceBuilding, 0.5f * b.ResultsGEG20.fQ_p_exist, 1.5f * b.ResultsGEG20.fQ_p_exist);
             // GEG 2024 § 15: the new building may need 55 % of the reference building.
             Assert.Equal(0.55f * reference.ResultsGEG20.fQ_p_ReferenceBuilding, reference.ResultsGEG20.fQ_p_max, 0);
+            // GEG 2024 § 71: a gas boiler alone does not supply 65 % of the heat from renewable energy.
+            var renewables = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
+            Assert.Equal(EnEVEnums.GEG65PercentFulfillmentResult.None, Assert.Single(renewables.ResultsGEG24HeatGeneration).enumFulfillsGEG65PercentResult);
+            Assert.False(renewables.bSupplement2Fulfilled);
         }
 
         [Fact]
