@@ -154,7 +154,7 @@ namespace DIN18599P1Calculator
                 // expected to be at least Hi.
                 if (lvESrc.ff_HS_HI < 0.99f && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, lvESrc.strObjectID, lvESrc.strName, (short)22, "P1_Calculator_Warning_0004");
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, lvESrc.strObjectID, lvESrc.strName, (short)Warning.Simulation, "P1_Calculator_Warning_0004");
                 }
             }
 
@@ -2952,7 +2952,7 @@ namespace DIN18599P1Calculator
                 // error event when events are available. Neither is rethrown.
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError((short)42, "general_error_0001",
+                    theAdditionalInterfaces.theEvents.TriggerError((short)FatalCode.ProgramFlowNotOk, "general_error_0001",
                         ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
                 }
             }
@@ -2972,7 +2972,7 @@ namespace DIN18599P1Calculator
             {
                 if (!(ex is DIN18599InternalException) && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError((short)42, "general_error_0001",
+                    theAdditionalInterfaces.theEvents.TriggerError((short)FatalCode.ProgramFlowNotOk, "general_error_0001",
                         ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
                 }
             }

@@ -55,7 +55,7 @@ namespace DIN18599P1Calculator
 			{
 				if (theAdditionalInterfaces.theEvents != null)
 				{
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, (short)19, "P10_DataModel_Error_0004", true);
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, (short)DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0004", true);
 
                 }
 				return;
@@ -91,7 +91,7 @@ namespace DIN18599P1Calculator
 
                 if (theZone.BoundaryCondition.UserProfile == null && theAdditionalInterfaces.theEvents != null)
 				{
-					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, theZone.strObjectID, theZone.strName, (short)23, "P1_Calculator_Error_0002", true);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, theZone.strObjectID, theZone.strName, (short)DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
 				}
 										
 				//without this line, the temperatur will be set to non office buildings for zones, which should be a residential zone e.g. fs_heat =0.18 as the result of this a line in P7
@@ -1279,7 +1279,7 @@ namespace DIN18599P1Calculator
 			{
 				if (theAdditionalInterfaces.theEvents != null)
 				{
-					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)0, "P0_DataModel_Warning_0013", strNotExists, pAsError);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.DefaultValueUsed, "P0_DataModel_Warning_0013", strNotExists, pAsError);
 				}
 			}
 
@@ -1372,7 +1372,7 @@ namespace DIN18599P1Calculator
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0002", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
                     }
                 }
                 else
@@ -1553,14 +1553,14 @@ namespace DIN18599P1Calculator
 				
 				if (tempUP.bIsNonResidential == false && theAdditionalInterfaces.theEvents != null)
 				{
-					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0002", true);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0002", true);
 				}
 
 				foreach (DIN18599DataModel.P10BoundaryConditions.P10PartialUse therow in tempBC.alPartialUse)
 				{
 					if (therow.UserProfile.bIsNonResidential == false && theAdditionalInterfaces.theEvents != null)
 					{
-						theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0002", true);
+						theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0002", true);
 					}
 
 					A_NGF_sum -= therow.fArea;
@@ -1568,7 +1568,7 @@ namespace DIN18599P1Calculator
 					// and is subtracted; the error is reported, but the calculation continues.
 					if (A_NGF_sum < 0.0001f && theAdditionalInterfaces.theEvents != null) //if the sum of profiles takes the whole area, then there would be no area left for the main usage, beccause it will become 0, so no heating and cooling would be calculated
 					{
-						theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0001", true);
+						theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0001", true);
 					}
 
 					perc_use = therow.fArea / A_NGF;
@@ -1837,7 +1837,7 @@ namespace DIN18599P1Calculator
 					{
 						if (theAdditionalInterfaces.theEvents != null)
 						{
-							theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, therow.strObjectID, therow.strName, (short)40, "MethodParameters_Error_0005", therow.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
+							theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, therow.strObjectID, therow.strName, (short)DIN18599EnumsError.AnotherObjectWarning, "MethodParameters_Error_0005", therow.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 						}
 					}
 					else
@@ -1869,7 +1869,7 @@ namespace DIN18599P1Calculator
 							{
 								// With no multiplier, tempQWB keeps the value of the previous
 								// demand, and that value is added again below.
-								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0004", therow.strObjectID, true);
+								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0004", therow.strObjectID, true);
 							}
 						}
 						
@@ -1898,7 +1898,7 @@ namespace DIN18599P1Calculator
 						{
 							if (theAdditionalInterfaces.theEvents != null)
 							{
-								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0005", therow.strDHWDemandID, true);
+								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0005", therow.strDHWDemandID, true);
 							}
 						}
 						else if (otherDHWDemand.fExternalDHWDemand > 0.0001f)
@@ -1916,7 +1916,7 @@ namespace DIN18599P1Calculator
 						{
 							if (theAdditionalInterfaces.theEvents != null)
 							{
-								theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, otherDHWDemand.strObjectID, otherDHWDemand.strName, (short)40, "MethodParameters_Error_0005", otherDHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
+								theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, otherDHWDemand.strObjectID, otherDHWDemand.strName, (short)DIN18599EnumsError.AnotherObjectWarning, "MethodParameters_Error_0005", otherDHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 							}
 						}
 						else
@@ -1944,7 +1944,7 @@ namespace DIN18599P1Calculator
 								}
 								else if (theAdditionalInterfaces.theEvents != null)
 								{
-									theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0004", otherDHWDemand.strObjectID, true);
+									theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0004", otherDHWDemand.strObjectID, true);
 								}
 							}
 
@@ -2015,7 +2015,7 @@ namespace DIN18599P1Calculator
 	
 				if (iNumber > 1 && theAdditionalInterfaces.theEvents != null)
 				{//gefundene Warnungen 
-					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24, "P2_Calculator_Warning_0029");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0029");
 				}	//If iAnzahl > 1 Then	
 			}
 
@@ -2034,7 +2034,7 @@ namespace DIN18599P1Calculator
 				{
 					if (theAdditionalInterfaces.theEvents != null)
 					{ //gefundene Warnungen 
-						theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24, "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
+						theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
 					}
 
 					pZone.ResultsParameterZone.bPartialHeatingForSingleZoneBuildingsIsUsed = false;
@@ -2054,7 +2054,7 @@ namespace DIN18599P1Calculator
 			{
 				if (theAdditionalInterfaces.theEvents != null)
 				{
-					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
 				}
 				valFaulEmp = 0.5f;
 			}
@@ -2105,7 +2105,7 @@ namespace DIN18599P1Calculator
 			{
 				if (theAdditionalInterfaces.theEvents != null)
 				{
-					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)22, "P1_Calculator_Warning_0009", "");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.Renewables_Erzeugeraufruf_ist_unwirksam, "P1_Calculator_Warning_0009", "");
 				}
 			}
 		}

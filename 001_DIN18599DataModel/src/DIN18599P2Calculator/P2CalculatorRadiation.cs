@@ -550,7 +550,7 @@ namespace DIN18599P2Calculator
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pCE.strObjectID, pCE.strName, (short)(24), "P2_Calculator_Warning_0011", "tau_ue");
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pCE.strObjectID, pCE.strName, (short)(ChangeType.RadiationGains), "P2_Calculator_Warning_0011", "tau_ue");
                 }
             }
 
@@ -663,7 +663,7 @@ namespace DIN18599P2Calculator
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pCE.strObjectID, pCE.strName, (short)(24), "P2_Calculator_Warning_0011", "tau_ue");
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pCE.strObjectID, pCE.strName, (short)(ChangeType.RadiationGains), "P2_Calculator_Warning_0011", "tau_ue");
                 }
             }
 

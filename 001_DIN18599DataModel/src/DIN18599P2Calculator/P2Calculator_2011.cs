@@ -339,7 +339,7 @@ namespace DIN18599P2Calculator
                     if (theAdditionalInterfaces.theEvents != null)
                     {
                         theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                            (short)24, "P2_Calculator_Warning_0031");
+                            (short)Enums.EnumErrorCode.GeometryParametersCheck, "P2_Calculator_Warning_0031");
                     }
                 }
             }
@@ -357,7 +357,7 @@ namespace DIN18599P2Calculator
                 if (theAdditionalInterfaces.theEvents != null)
                 {
                     theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                        (short)24, "P2_Calculator_Warning_0030");
+                        (short)Enums.EnumErrorCode.GeometryParametersCheck, "P2_Calculator_Warning_0030");
                 }
             }
             #endregion

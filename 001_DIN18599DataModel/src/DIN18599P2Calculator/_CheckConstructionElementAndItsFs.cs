@@ -34,7 +34,7 @@ namespace DIN18599P2Calculator
                 && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.NotYetDefined && theAdditionalInterfaces.theEvents != null)
             {
 
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                     "P0_DataModel_Error_0065", true);
             }
             P2ResultsParameterConstructionElement PAConstrPara = pCE.ResultsParameter;
@@ -69,7 +69,7 @@ namespace DIN18599P2Calculator
                         //Warnung rausgeben:
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                         "P2_Calculator_Warning_0024");
                         }
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;//Ist Gebaeudehuelle
@@ -131,7 +131,7 @@ namespace DIN18599P2Calculator
                     case (Int16)ConstructionElementType.Roof_SystemBoundary://AW_ueberDach
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                         "P2_Calculator_Warning_0017");
                         }
                         B_T_SO.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
@@ -312,7 +312,7 @@ namespace DIN18599P2Calculator
                                     //Warnung rausgeben:
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                                     "P2_Calculator_Warning_0024");
                                     }
                                     B_T_SO.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;//gehört zur Gebaeudehuelle
@@ -376,7 +376,7 @@ namespace DIN18599P2Calculator
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)25,
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)CheckCategory.NoObjectError,
                                   "P2_Calculator_Error_0001", true);
                     }
                 }
@@ -386,7 +386,7 @@ namespace DIN18599P2Calculator
                     // the element as not needing consideration.
                     if ((heatTransferToGround.fL_s < 0.0001f) && !pCE.DIN13370Ground.bNotNecessaryToBeConsidered && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)CheckCategory.DataConsitencyWarning,
                                  "P2_Calculator_Warning_0001", "Bauteil: " + pCE.strName + " (" + pCE.strObjectID + ")");
                     }
                 }
@@ -409,7 +409,7 @@ namespace DIN18599P2Calculator
                     if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pCE.enumEnEV09ConstructionElementType == (Int16)EnEV09ConstructionElementType.NotYetDefined
                         && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                                 "P0_DataModel_Error_0065", true);
                     }
                     bool CalculatewithU = false;
@@ -498,7 +498,7 @@ namespace DIN18599P2Calculator
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                      "P2_Calculator_Warning_0003");
                         }
                     }
@@ -628,7 +628,7 @@ namespace DIN18599P2Calculator
                 //Fehler rausgeben, weil CeDef im System nicht gefunden wurde:
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                              "P0_DataModel_Error_0001", true);
                 }
             }
@@ -667,7 +667,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0025", "R_e");
 
                         pConstrPara.fR_e = 0.04f; //worse case
@@ -679,7 +679,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0025", "F_f");
 
                         pConstrPara.fF_F = 1f; //worse case
@@ -692,7 +692,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0025", "g_TI");
                         pConstrPara.fg_TI = 0.35f; //worse case
                     }
@@ -713,7 +713,7 @@ namespace DIN18599P2Calculator
                         else
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                         "P2_Calculator_Warning_0025", "g_TI");
                             pConstrPara.fF_w = 0.9f; //worse case
                         }
@@ -755,7 +755,7 @@ namespace DIN18599P2Calculator
             // is.
             if (pCE.fU_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                          "P0_DataModel_Error_0064", true);
             }
             pConstrPara.fU = pCE.fU_design;
@@ -808,7 +808,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0025", "R_e");
                         pConstrPara.fR_e = 0.04f; //worse case
                     }
@@ -819,7 +819,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0025", "F_f");
                         pConstrPara.fF_F = 1f; //worse case
                     }
@@ -831,7 +831,7 @@ namespace DIN18599P2Calculator
                     else
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0025", "g_TI");
                         pConstrPara.fg_TI = 0.35f; //worse case
                     }
@@ -850,7 +850,7 @@ namespace DIN18599P2Calculator
                         else
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataConsitencyWarning,
                                         "P2_Calculator_Warning_0025", "g_TI");
                             pConstrPara.fF_w = 0.9f; //worse case
                         }
@@ -884,7 +884,7 @@ namespace DIN18599P2Calculator
             if (!pIsReferenceBuilding && !pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)EnEV09FenestrationSystemType.NotYetDefined
                 && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                         "P0_DataModel_Error_0065", true);
             }
 
@@ -942,7 +942,7 @@ namespace DIN18599P2Calculator
                     if (!pZone.ResultsParameterZone.IsNeitherHeatedNorCooled && pFS.enumEnEV09FenestrationSystemType == (Int16)EnEV09FenestrationSystemType.NotYetDefined
                          && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                                 "P0_DataModel_Error_0065", true);
                     }
 
@@ -1031,7 +1031,7 @@ namespace DIN18599P2Calculator
                     if (pCE.LinearThermalBridges == null || pCE.LinearThermalBridges.Count < 1)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0003");//"The Zone demands a linear thermal bridge, but there is not one defined")
                     }
                     else
@@ -1114,7 +1114,7 @@ namespace DIN18599P2Calculator
             float uRef = 0f, uMax = 0f, gRef = 0f, tauRef = 0f;
             if (pFS.Window == null && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
                             "P0_DataModel_Error_0008", true);
             }
             // Reference U, g and τ for the fenestration type are always fetched. They serve as
@@ -1134,7 +1134,7 @@ namespace DIN18599P2Calculator
             if (pFS.Window.fU < 0.01f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                  "P2_Calculator_Warning_0025", "U"); //U-Value
                 pFS.Window.fU = uRef; //Default Value from list
             }
@@ -1154,7 +1154,7 @@ namespace DIN18599P2Calculator
                 else
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                   "P2_Calculator_Warning_0025", "f_F"); //FF = Area factor that considers the carrier material
                     pFsPara.fF_F = 0.7f; //worse case
                 }
@@ -1163,7 +1163,7 @@ namespace DIN18599P2Calculator
                 if (pFS.Window.fg_perpendicular < 0.01f)
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                 "P2_Calculator_Warning_0025", "g_senkrecht");
                     pFsPara.fg = gRef; //Default Value from list
                 }
@@ -1175,7 +1175,7 @@ namespace DIN18599P2Calculator
                 if (pFS.Window.ftau_D65_SNA < 0.01f)
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                    "P2_Calculator_Warning_0025", "tau_D65_SNA");
                     pFsPara.ftau_D_65_SNA = tauRef; //Default Value from list
                 }
@@ -1193,7 +1193,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                  "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1206,7 +1206,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                      "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1253,19 +1253,19 @@ namespace DIN18599P2Calculator
             float uRef = 0f, uMax = 0f, gRef = 0f, tauRef = 0f;
             if (pFS.fU_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
                             "P0_DataModel_Error_0064", true);
             }
 
             if (pFS.fg_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
                         "P0_DataModel_Error_0066", true);
             }
 
             if (pFS.ftau_d_65_SNA_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataBaseCheckError,
                             "P0_DataModel_Error_0067", true);
             }
 
@@ -1300,7 +1300,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                  "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1313,7 +1313,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                  "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = gRef; //Default Value from list
                     }
@@ -1381,7 +1381,7 @@ namespace DIN18599P2Calculator
                 else
                 {
                     if (theAdditionalInterfaces.theEvents != null)
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                      "P2_Calculator_Warning_0025", "f_F");
                     pFsPara.fF_F = 0.7f; //worse case     // The factor that considers the proportion of translucent materials due to the frame
                 }
@@ -1398,7 +1398,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                          "P2_Calculator_Warning_0025", "g_tot_summer");
                         pFsPara.fg_tot = 0f; //flase value 
                     }
@@ -1410,7 +1410,7 @@ namespace DIN18599P2Calculator
                     if (ftoteff < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                          "P2_Calculator_Warning_0025", "g_tot");
                         ftoteff = 0f; //flase value 
                     }
@@ -1424,7 +1424,7 @@ namespace DIN18599P2Calculator
                     if (pFsPara.fg_tot < 0.01f)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                          "P2_Calculator_Warning_0025", "g_tot");
                         pFsPara.fg_tot = 0f;//flase value 
                     }
@@ -1472,7 +1472,7 @@ namespace DIN18599P2Calculator
 
             if (pFS.Window == null && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)24,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                             "P2_Calculator_Warning_0025", true);
             }
  
@@ -1489,7 +1489,7 @@ namespace DIN18599P2Calculator
             if (pFS.Window.ftau_D65_SNA <0.01f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)24,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                              "P2_Calculator_Warning_0025", "tau_D65_SNA");
                 pFsPara.ftau_D_65_SNA = tauRef; //Default Value from list
             }
@@ -1519,7 +1519,7 @@ namespace DIN18599P2Calculator
 
             if (pFS.ftau_d_65_SNA_design < 0.0001f && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)1,
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                             "P0_DataModel_Error_0067", true);
             }
 
