@@ -211,7 +211,7 @@ namespace DIN18599P2Calculator
                         // Without a design value the table value set above stays in place, but an
                         // error is still raised.
                         if (theAdditionalInterfaces.theEvents != null)
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0009", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, DIN18599DataModel.DIN18599Enumerations.P0Enums.ErrorObject.P0ZoneProperties, "P2_Calculator_Error_0009", true);
                     }
                 }
                 else
@@ -220,7 +220,7 @@ namespace DIN18599P2Calculator
                     pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
                     if ((pZone.ResultsParameterZone.fn_50 < 0.01f)
                         && (theAdditionalInterfaces.theEvents != null))
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0010", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, DIN18599DataModel.DIN18599Enumerations.P0Enums.ErrorObject.P0ZoneProperties, "P2_Calculator_Error_0010", true);
                 }
             }
             else
@@ -449,7 +449,7 @@ namespace DIN18599P2Calculator
                             if (pZone.ZoneVentilation.fA_GDF < 0)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
-                                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 5, "P2_DataModel_Error_0002", true);
+                                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, DIN18599DataModel.DIN18599Enumerations.P0Enums.ErrorObject.P2ZoneVentilation, "P2_DataModel_Error_0002", true);
                             }
                             if (pZone.ZoneVentilation.fz_GDF_design > 0.0001f)//Norm Zahl kann überschrieben werden
                             {

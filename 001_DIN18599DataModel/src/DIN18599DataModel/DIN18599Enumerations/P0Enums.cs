@@ -3,7 +3,7 @@ namespace DIN18599DataModel.DIN18599Enumerations
 	[System.Serializable]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
 	[System.Runtime.InteropServices.ComVisibleAttribute(true)]
-	public class P0Enums
+	public partial class P0Enums
 	{
 		[System.Runtime.InteropServices.ComVisibleAttribute(true)]
 		public enum AutomationClass : short
