@@ -58,7 +58,7 @@ namespace DIN18599P58Calculator
                     // meaning f_Qdot is above 1.
                     if (m == 0 && pBoiler.ff_Qdot[m] > 1f && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pBoiler.strObjectID, pBoiler.strName, (short)30, "P58_Calculator_Warning_0004", "Handbeschickter Biomasseerzeuger: f_Qdot[0] > 1. Die angegebene Leistung ist nicht ausreichend. fQdot_N_min muss angepasst (erhöht) werden.");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pBoiler.strObjectID, pBoiler.strName, (short)TriggerWarningIDs.P58_Calculator_Warning_0004, "P58_Calculator_Warning_0004", "Handbeschickter Biomasseerzeuger: f_Qdot[0] > 1. Die angegebene Leistung ist nicht ausreichend. fQdot_N_min muss angepasst (erhöht) werden.");
                     }
                     #endregion
                     // 7.4.3.4.4.2
@@ -236,7 +236,7 @@ namespace DIN18599P58Calculator
                         {
                             // Here theEvents is dereferenced without the null check used
                             // elsewhere. The loss for this month keeps its previous value.
-                            theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)11, "P58_DataModel_Error_0021", false);
+                            theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)TriggerErrorIDs.P58_DataModel_Error_0021, "P58_DataModel_Error_0021", false);
                             break;
                         }
                 }
@@ -788,7 +788,7 @@ namespace DIN18599P58Calculator
             // logarithms then run on near-zero values.
             if (pSolar.fA_c <= 0.001 && theAdditionalInterfaces.theEvents != null)
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pSolar.strObjectID, pSolar.strName, (short)31, "P58_Calculator_Error_0009", "Solaranlage: Kollektorfläche A_c nicht angegeben, notwendig für Berechnung.", true);
+                theAdditionalInterfaces.theEvents.TriggerError(pSolar.strObjectID, pSolar.strName, (short)TriggerErrorIDs.P58_Calculator_Error_0009, "P58_Calculator_Error_0009", "Solaranlage: Kollektorfläche A_c nicht angegeben, notwendig für Berechnung.", true);
             }
         }
 

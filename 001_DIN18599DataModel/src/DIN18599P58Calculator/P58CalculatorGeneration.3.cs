@@ -210,7 +210,7 @@ namespace DIN18599P58Calculator
                 if (theAdditionalInterfaces.theEvents != null)
                 {
                     // no results per bin given, but at least one expected
-                    theAdditionalInterfaces.theEvents.TriggerError(oGen.strObjectID, oGen.strName, (short)31, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
+                    theAdditionalInterfaces.theEvents.TriggerError(oGen.strObjectID, oGen.strName, Event.SeverityLevel.Exception, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
                 }
             }
 
@@ -310,7 +310,7 @@ namespace DIN18599P58Calculator
                         {
                             if (theAdditionalInterfaces.theEvents != null) // shouldn't be possible
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pHeatPump.strObjectID, pHeatPump.strName, (short)31, "P58_Calculator_Error_0024",
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pHeatPump.strObjectID, pHeatPump.strName, Event.SeverityLevel.Exception, "P58_Calculator_Error_0024",
                                     true);
                             }
                         }

@@ -85,7 +85,7 @@ namespace DIN18599P58Calculator
 						        lopHGC.fQdot_N = 0.01f;
 						        if(theAdditionalInterfaces.theEvents!=null)
 						            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lopHGC.strObjectID, 
-						                lopHGC.strName, (short)31, 
+						                lopHGC.strName, (short)EventManager.MessageTypes.ActionMayContainError, 
 						                "P58_Calculator_Error_0002", "Qdot_N darf nicht null sein", true);
 						    }
 
@@ -118,7 +118,7 @@ namespace DIN18599P58Calculator
 							// Any later division by this value has to deal with zero itself.
 							if(Utilities.CompareFloats3(lopHGC.fQdot_N, 0) && theAdditionalInterfaces.theEvents!=null)
 							    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lopHGC.strObjectID, 
-							        lopHGC.strName, (short)31, 
+							        lopHGC.strName, (short)EventManager.MessageTypes.ActionMayContainError, 
 							        "P58_Calculator_Error_0002", "Qdot_N darf nicht null sein", true);
 						}
 						else if(lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DistrictHeating)
@@ -130,7 +130,7 @@ namespace DIN18599P58Calculator
 
 							if(Utilities.CompareFloats3(lopHGC.fQdot_N, 0) && theAdditionalInterfaces.theEvents!=null)
 							    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, lopHGC.strObjectID, 
-							        lopHGC.strName, (short)31, 
+							        lopHGC.strName, (short)EventManager.MessageTypes.ActionMayContainError, 
 							        "P58_Calculator_Error_0002", "Qdot_N darf nicht null sein", true);
 						}
 						else if(lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DHWLinkedToHeating)
@@ -200,7 +200,7 @@ namespace DIN18599P58Calculator
 							{
 								if(theAdditionalInterfaces.theEvents!=null)
 								    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, 
-								        lopHGC.strObjectID, lopHGC.strName, (short)31, 
+								        lopHGC.strObjectID, lopHGC.strName, (short)EventManager.MessageTypes.ActionMayContainError, 
 								        "P58_Calculator_Error_0003", "Bei Mehrkesselanlagen muss " +
 								        "P58HeatGeneratorBoilerComponent.sMultiGeneratorSequence bei allen Kesseln unterschiedlich sein.", true);
 							}
@@ -332,7 +332,7 @@ namespace DIN18599P58Calculator
 							if(lopHGC.fbeta_h[i] >= 1)
 								if(theAdditionalInterfaces.theEvents!=null)
 									theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, 
-									    lopHGC.strObjectID, lopHGC.strName, (short)30, 
+									    lopHGC.strObjectID, lopHGC.strName, (short)EventManager.MessageTypes.Warning, 
 									    "P58_Calculator_Warning_0006", "");
 						}
 					}
@@ -368,7 +368,7 @@ namespace DIN18599P58Calculator
 					if(theAdditionalInterfaces.theEvents!=null)
 						theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, 
 						    pGenerator.strObjectID, pGenerator.strName, 
-						    (short)11, "P58_DataModel_Error_0014", true);
+						    (short)EventManager.MessageTypes.PreconditionIsNotFulfilled, "P58_DataModel_Error_0014", true);
 
 				// Falls back to the building's electrical energy source when none is given. The
 				// error above is reported but does not stop the calculation.
@@ -586,7 +586,7 @@ namespace DIN18599P58Calculator
 			// override it to do the actual calculation.
 			if(theAdditionalInterfaces.theEvents!=null)
 				theAdditionalInterfaces.theEvents.TriggerError(
-				    (short)11, 
+				    (short)EventManager.MessageTypes.PreconditionIsNotFulfilled, 
 				    "P58_DataModel_Error_0015", pGenerator.strObjectID, true);
 		}
 
@@ -595,7 +595,7 @@ namespace DIN18599P58Calculator
 		{
 			if(theAdditionalInterfaces.theEvents!=null)
 				theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, 
-				    pGenerator.strName, (short)31, "P58_Calculator_Error_0040", 
+				    pGenerator.strName, (short)EventManager.MessageTypes.ActionMayContainError, "P58_Calculator_Error_0040", 
 				    "DHWGenerationType: P8DHWGeneratorStation", true);
 		}
 	}

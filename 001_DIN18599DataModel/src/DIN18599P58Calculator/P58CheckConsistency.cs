@@ -367,7 +367,7 @@ namespace DIN18599P58Calculator
                     // they exceed the zone area, and an error is reported.
                     if (ldDcase1122 > 1.0f && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError((short)31, "FactorAreaOver1", true);
+                        theAdditionalInterfaces.theEvents.TriggerError((short)P6Enums.broCalculatorP6IdentifierReference.IdentSeldomResidentialVentilationError1, "FactorAreaOver1", true);
                     }
 
                     //Schritt 2: Aggregierung

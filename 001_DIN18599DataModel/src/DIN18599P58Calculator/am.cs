@@ -244,7 +244,7 @@ namespace DIN18599P58Calculator
                 {
                     theAdditionalInterfaces.theEvents.TriggerError(
                         pBuilding.strObjectID, pHeatPump.strObjectID, pHeatPump.strName,
-                        (short)31, "P58_Calculator_Error_0038", true);
+                        (short)DinCalculationModul.Lüftung, "P58_Calculator_Error_0038", true);
                 }
             }
 
@@ -275,7 +275,7 @@ namespace DIN18599P58Calculator
                     if (theAdditionalInterfaces.theEvents != null)
                     {
                         theAdditionalInterfaces.theEvents.TriggerError(
-                            heatPump.strObjectID, heatPump.strName, (short)31,
+                            heatPump.strObjectID, heatPump.strName, (short)DinCalculationModul.Lüftung,
                             "P58_Calculator_Error_0010",
                             "Wärmepumpe: keine Datensätze (Temperaturklassen) für drehzahlgeregelte WP angegeben."
                             , true);

@@ -73,7 +73,7 @@ namespace DIN18599P7Calculator
                             {
                                 if (this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName,
-                                                                                        (short)35,
+                                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                                         "P7_Calculator_Error_0001",
                                                                                         "EER für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen 20, 22, 24 und 25.", false);
                                 pGenerator.fEER = 0f;
@@ -134,7 +134,7 @@ namespace DIN18599P7Calculator
                             {
                                 if (this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName,
-                                                                                        (short)35,
+                                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                                         "P7_Calculator_Error_0001",
                                                                                         "zeta für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 27.", false);
                                 pGenerator.fzeta = 0f;
@@ -241,7 +241,7 @@ namespace DIN18599P7Calculator
                     {
                         if (this.theAdditionalInterfaces.theEvents != null)
                             this.theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName,
-                                                                                (short)35,
+                                                                                (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                                 "P7_Calculator_Error_0001",
                                                                                 "q_R_elektr für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 28.", false);
                         pGenerator.fq_R_elektr = 0f;
@@ -301,7 +301,7 @@ namespace DIN18599P7Calculator
                 {
                     if (this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                            (short)35,
+                                                                            (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                             "P7_Calculator_Error_0001",
                                                                             "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                     pCircuit.OperatingData.fPLV_AV = 0f;
@@ -328,7 +328,7 @@ namespace DIN18599P7Calculator
                 {
                     if (this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                            (short)35,
+                                                                            (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                             "P7_Calculator_Error_0001",
                                                                             "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                     pCircuit.OperatingData.fPLV_AV = 0f;
@@ -355,7 +355,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)35,
+                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                         "P7_Calculator_Error_0001",
                                                                         "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pCircuit.OperatingData.fPLV_AV = 0f;
@@ -424,7 +424,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)35,
+                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                         "P7_Calculator_Error_0001",
                                                                         "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pCircuit.OperatingData.ff_R_AV = 0f;
@@ -500,7 +500,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)35,
+                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                         "P7_Calculator_Error_0001",
                                                                         "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pUnit.OperatingData.fPLV_AV = 0f;
@@ -565,7 +565,7 @@ namespace DIN18599P7Calculator
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName,
-                                                                        (short)35,
+                                                                        (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError,
                                                                         "P7_Calculator_Error_0001",
                                                                         "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                 pUnit.OperatingData.ff_R_AV = 0f;

@@ -277,5 +277,14 @@ namespace DIN18599DataModel.DIN18599Enumerations
             Category_UserDefined3 = 2,
             Category_UserDefined4 = 3,
         }
+
+        /// <summary>
+        /// Values for pEventWasTriggeredBy of the ventilation checks' TriggerError calls.
+        /// </summary>
+        [ComVisible(true)]
+        public enum broCalculatorP6IdentifierReference : short
+        {
+            IdentSeldomResidentialVentilationError1 = 31,
+        }
     }
 }
