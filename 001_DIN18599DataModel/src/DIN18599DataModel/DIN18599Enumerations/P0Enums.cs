@@ -3,7 +3,7 @@ namespace DIN18599DataModel.DIN18599Enumerations
 	[System.Serializable]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.AutoDual)]
 	[System.Runtime.InteropServices.ComVisibleAttribute(true)]
-	public partial class P0Enums
+	public class P0Enums
 	{
 		[System.Runtime.InteropServices.ComVisibleAttribute(true)]
 		public enum AutomationClass : short
@@ -175,6 +175,14 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			GeneralSurcharge = (short)P2Enums.ConsiderationOfThermalBridges.Use_Default,
 			SorgfaeltigeAusfuehrung = (short)P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_003,
 			WithoutExternalGroundcontact = 8,
+		}
+		/// <summary>
+		/// Values for pEventWasTriggeredBy of events on a zone's data (passed as short, so constants, not an enum).
+		/// </summary>
+		public static class ErrorObject
+		{
+			public const short P2ZoneVentilation = 5;
+			public const short P0ZoneProperties = 25;
 		}
 	}
 }
