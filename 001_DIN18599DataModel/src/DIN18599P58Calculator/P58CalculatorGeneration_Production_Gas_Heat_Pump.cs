@@ -265,7 +265,7 @@ namespace DIN18599P58Calculator
                     // carry only their load share. The loss is therefore weighted by beta_h as
                     // well. The same condition is repeated for the room heat further down and must
                     // stay in step with this one.
-                    if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == 1 && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
+                    if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == MultiGeneratorPlant_MainGenenerationUnit.MainHeatingDHWGenenerator && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
                     {
                         pBoiler.ResultsEnergy.fQ_x[i] = (pBoiler.fQ_h_g_v[i] * pOP.Monthly[i].fd_h_rB) * pBoiler.fbeta_h[i];
                     }
@@ -298,7 +298,7 @@ namespace DIN18599P58Calculator
                     // With no heating runtime this month, no heat is released to the room.
                     if (pOP.Monthly[i].ft_h_rL_d > 0.0001f)
                     {
-                        if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == 1 && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
+                        if (pOP.Configuration.bMultiGeneratorPlant && pUnit.enumMultiGeneratorPrinciple == MultiGeneratorPlant_MainGenenerationUnit.MainHeatingDHWGenenerator && pBoiler.sMultiGeneratorSequence > 0 && pBoiler.bWaterFlowSeparation)
                         {
                             pBoiler.ResultsEnergy.fQ_I_x[i] = pBoiler.fq_s_theta_h[i] * (pBoiler.fQdot_N / pBoiler.feta_k_Pn) * (pOP.Monthly[i].ft_h_rL_d - pBoiler.ft_w_100[i]) * pOP.Monthly[i].fd_h_rB * pBoiler.fbeta_h[i];
                         }
