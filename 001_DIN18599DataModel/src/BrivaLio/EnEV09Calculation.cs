@@ -639,7 +639,7 @@ namespace BrivaLio
             {
                 fCooledAreaOfResidentialBuilding = 0;
                 if (theKernelNavigator.theEvents != null)
-                    theKernelNavigator.theEvents.TriggerWarning(theBuilding.strObjectID, theBuilding.strObjectID, theBuilding.strName, (short)43, "EnEV_Warning_0008");
+                    theKernelNavigator.theEvents.TriggerWarning(theBuilding.strObjectID, theBuilding.strObjectID, theBuilding.strName, ERROR_CODE.WARNING_ENEV_09_0008, "EnEV_Warning_0008");
             }
             // Example: SplitAirCondition on 100 m² gives 1620 primary and 600 final.
             fValue *= fCooledAreaOfResidentialBuilding;

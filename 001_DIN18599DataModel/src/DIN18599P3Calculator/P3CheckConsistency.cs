@@ -104,7 +104,7 @@ namespace DIN18599P3Calculator
             {
                 // This KVS error is raised with the last argument false, while the VVS check below
                 // passes true.
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pUnit.strObjectID, pUnit.strName, (byte)27, "P3_Calculator_Error_0003", xMessage, false);
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pUnit.strObjectID, pUnit.strName, (byte)CalcType.PrimaryEnergy, "P3_Calculator_Error_0003", xMessage, false);
             }
         }
 
@@ -160,7 +160,7 @@ namespace DIN18599P3Calculator
             }
             if ((xErrorEncountered) && (theAdditionalInterfaces.theEvents != null))
             {
-                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pUnit.strObjectID, pUnit.strName, (byte)27, "P3_Calculator_Error_0003", xMessage, true);
+                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pUnit.strObjectID, pUnit.strName, (byte)CalcType.PrimaryEnergy, "P3_Calculator_Error_0003", xMessage, true);
             }
         }
 
@@ -869,7 +869,7 @@ namespace DIN18599P3Calculator
                             theAdditionalInterfaces.theEvents.TriggerError(
                                 pBuilding.strObjectID,
                                 pUnit.strObjectID,
-                                pUnit.strName, (byte)27, "P3_Calculator_Error_0018", true);
+                                pUnit.strName, (byte)PCalcError.HeatingCoolingCalculation, "P3_Calculator_Error_0018", true);
                             break;
                         }
                 }

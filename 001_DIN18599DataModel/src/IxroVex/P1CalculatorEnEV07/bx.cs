@@ -75,7 +75,7 @@ namespace IxroVex.P1CalculatorEnEV07
 
 				if (pZone.BoundaryCondition.UserProfile == null && theAdditionalInterfaces.theEvents != null)
 				{
-					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0002", true);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.P0ProcessStateHandling.SolutionStepTypes.P1Calculator, "P1_Calculator_Error_0002", true);
 				}
 				if (pZone.BoundaryCondition.UserProfile != null)
 				{
@@ -157,7 +157,7 @@ namespace IxroVex.P1CalculatorEnEV07
 
 			if (!bAllOK && (theAdditionalInterfaces.theEvents != null))
 			{
-				theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)0, "P0_DataModel_Warning_0013", strMissingParameter, pAsError);
+				theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.P0ProcessStateHandling.SolutionStepTypes.P0DataModel, "P0_DataModel_Warning_0013", strMissingParameter, pAsError);
 			}
 
 			if (pZone.ResultsParameterZone.bIsNonResidentialZone)

@@ -110,7 +110,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0024");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
                         }
                         rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                         rPaCE.bHasSolarGains = true;
@@ -188,7 +188,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             case (short)ConstructionElementType.Roof_SystemBoundary:
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0017");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0017");
                                 }
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                                 rPaCE.bHasSolarGains = true;
@@ -369,7 +369,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 //only warning, stays since it is only cooling and adjacent to reference building
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0024");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
                                 }
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;
                             }
@@ -439,14 +439,14 @@ namespace IxroVex.P2CalculatorEnEV07
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)25, "P2_Calculator_Error_0001", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Error_0001, "P2_Calculator_Error_0001", true);
                     }
                 }
                 if ((p2htd.fL_s < 0.0001F) && (!cpto.DIN13370Ground.bNotNecessaryToBeConsidered))
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)24, "P2_Calculator_Warning_0001", "Bauteil: " + cpto.strName + " (" + cpto.strObjectID + ")");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0001", "Bauteil: " + cpto.strName + " (" + cpto.strObjectID + ")");
                     }
                 }
             }
@@ -459,7 +459,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0001", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0001", true);
                         }
                     }
                     // The two out values are stored as reference U and maximum U. The names of the
@@ -496,7 +496,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0007", "R_e");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0007", "R_e");
                                 }
                                 rPaCE.fR_e = 0.04F;
                             }
@@ -509,7 +509,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "F_f");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
                                 }
                                 rPaCE.fF_F = 1.0F;
                             }
@@ -521,7 +521,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                 }
                                 rPaCE.fg_TI = 0.35F;
                             }
@@ -542,7 +542,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 {
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                     }
                                     rPaCE.fF_w = 0.9F;
                                 }
@@ -578,7 +578,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0064", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
                         }
                     }
                     rPaCE.fU = cpto.fU_design;
@@ -627,7 +627,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "R_e");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "R_e");
                                 }
                                 rPaCE.fR_e = 0.04F;
                             }
@@ -640,7 +640,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "F_f");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
                                 }
                                 rPaCE.fF_F = 1.0F;
                             }
@@ -652,7 +652,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                 }
                                 rPaCE.fg_TI = 0.35F;
                             }
@@ -671,7 +671,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 {
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "g_TI");
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                     }
                                     rPaCE.fF_w = 0.9F;
                                 }
@@ -743,7 +743,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0003");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
                         }
                     }
                     else
@@ -874,7 +874,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0022");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0022");
                         }
                         cpd.enumTypeSolarProtection = (short)P0FenestrationSystem.enumFenestrationSolarProtection.None;
                     }
@@ -899,7 +899,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0008", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
                         }
                     }
                     // The reference values for U, g, tau and maximum U come from the EnEV window
@@ -915,7 +915,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "U");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "U");
                         }
                         cpd.Window.fU = l_fU_Ref;
                     }
@@ -934,7 +934,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "f_F");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
                             }
                             // When the frame factor is missing, 0.7 is used.
                             rPaFS.fF_F = 0.7F;
@@ -944,7 +944,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_senkrecht");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_senkrecht");
                             }
                             rPaFS.fg = l_g_senkrecht_Ref;
                         }
@@ -957,7 +957,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "tau_D65_SNA");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
                             }
                             rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                         }
@@ -980,7 +980,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
@@ -996,7 +996,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0010", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0010", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1039,21 +1039,21 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0064", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
                         }
                     }
                     if (cpd.fg_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0066", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0066", true);
                         }
                     }
                     if (cpd.ftau_d_65_SNA_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)1, "P0_DataModel_Error_0067", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
                         }
                     }
                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(cpd.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
@@ -1085,7 +1085,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
@@ -1101,7 +1101,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1184,7 +1184,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)24, "P2_Calculator_Warning_0025", "f_F");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
                             }
                             rPaFS.fF_F = 0.7F;
                         }
@@ -1200,7 +1200,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
@@ -1216,7 +1216,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1291,7 +1291,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)24, "P2_Calculator_Warning_0003");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
                             }
                         }
                         else
@@ -1582,7 +1582,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)1, "P0_DataModel_Error_0008", true);
+                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
                                         }
                                     }
                                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
@@ -1596,7 +1596,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, fct.strObjectID, fct.strName, (short)24, "P2_Calculator_Warning_0025", "tau_D65_SNA");
+                                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, fct.strObjectID, fct.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
                                         }
                                         rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                                     }
@@ -1615,7 +1615,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)1, "P0_DataModel_Error_0067", true);
+                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
                                         }
                                     }
                                     theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);

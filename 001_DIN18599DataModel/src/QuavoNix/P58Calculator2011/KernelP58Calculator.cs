@@ -869,7 +869,7 @@ namespace QuavoNix.P58Calculator2011
                             else if (theAdditionalInterfaces.theEvents != null)
                             {
                                 theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, varHeatPump.strObjectID, varHeatPump.strName,
-                                    30, "P58_Calculator_Warning_0003", "Wärmepumpe: monovalenter Betrieb reicht nicht aus, es ist eine Nachheizung vorzusehen, oder eine Verknüpfung mit einer statischen Übergabe.");
+                                    EventType.Warning, "P58_Calculator_Warning_0003", "Wärmepumpe: monovalenter Betrieb reicht nicht aus, es ist eine Nachheizung vorzusehen, oder eine Verknüpfung mit einer statischen Übergabe.");
                             }
                         }
                     }

@@ -26,7 +26,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 23, "P1_Calculator_Error_0002", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, MethodParametersBase.eventHandleIds.UserProfileIsMissingForZone, "P1_Calculator_Error_0002", true);
                     }
                 }
                 else
@@ -228,7 +228,7 @@ namespace TalveLio.P1CalculatorGEG20
                         // has no null check on theEvents, unlike the missing-profile branch.
                         if (pBuilding.theAdditionalInputLCA.fArea_nrf_heated < 0.1f)
                         { 
-                            theAdditionalInterfaces.theEvents.TriggerErrorAndGetDescriptionFromErrorCode(48, "QNG_Error_0002", true);
+                            theAdditionalInterfaces.theEvents.TriggerErrorAndGetDescriptionFromErrorCode(eventIdsGeneralized.NRFAtHeatedZonesWasNotSet, "QNG_Error_0002", true);
                         }
                         // The guard checks ResultsParameterZone.fA_NGF, but the division uses
                         // Geometry.fA_NGF.
@@ -248,7 +248,7 @@ namespace TalveLio.P1CalculatorGEG20
                         // Same NRF check as the single-family case.
                         if (pBuilding.theAdditionalInputLCA.fArea_nrf_heated < 0.1f)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerErrorAndGetDescriptionFromErrorCode(48, "QNG_Error_0002", true);
+                            theAdditionalInterfaces.theEvents.TriggerErrorAndGetDescriptionFromErrorCode(eventIdsGeneralized.NRFAtHeatedZonesWasNotSet, "QNG_Error_0002", true);
                         }
                         if ((pBuilding.theAdditionalInputLCA.fArea_nrf_heated > 0) && (pZone.ResultsParameterZone.fA_NGF > 0.01f))
                         {

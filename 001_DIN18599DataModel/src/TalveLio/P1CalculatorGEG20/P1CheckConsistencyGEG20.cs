@@ -96,7 +96,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                            (short)23,
+                                                                            (short)DINEventReferences.ErrorReferences.DataModel,
                                                                             "P1_Calculator_Error_0002", true);
                 }
 
@@ -109,7 +109,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                              (short)43,
+                                                                              (short)DINEventReferences.WarningReferences.EnEV,
                                                                               "EnEV_Warning_0006");
                 }
 
@@ -313,7 +313,7 @@ namespace TalveLio.P1CalculatorGEG20
             {
                 if(this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                        (short)19,
+                                                                        (short)DINEventReferences.ErrorReferences.DIN18599Building,
                                                                         "P10_DataModel_Error_0003", strErrorParameters, true);
 
                 return 0f;
@@ -408,7 +408,7 @@ namespace TalveLio.P1CalculatorGEG20
             {
                 if(this.theAdditionalInterfaces.theEvents != null)
                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                        (short)0,
+                                                                        (short)DINEventReferences.ErrorReferences.Geometry,
                                                                         "P0_DataModel_Warning_0013", strMissingElements, bTriggerMessages);
             }
 
@@ -493,7 +493,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                              (short)22,
+                                                                              (short)DINEventReferences.WarningReferences.DataModel,
                                                                               "P1_Calculator_Warning_0008");
                 }
             }
@@ -550,7 +550,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                            (short)23,
+                                                                            (short)DINEventReferences.ErrorReferences.DataModel,
                                                                             "P1_Calculator_Error_0002", true);
                 }
                 else
@@ -960,7 +960,7 @@ namespace TalveLio.P1CalculatorGEG20
                             {
                                 if(this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pDHW.strObjectID, pDHW.strName,
-                                                                                         (short)40,
+                                                                                         (short)DINEventReferences.WarningReferences.MethodParameters,
                                                                                          "MethodParameters_Error_0005", pDHW.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
                                 continue;
                             }
@@ -998,7 +998,7 @@ namespace TalveLio.P1CalculatorGEG20
                                 {
                                     if(this.theAdditionalInterfaces.theEvents != null)
                                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                            (short)23,
+                                                                                            (short)DINEventReferences.ErrorReferences.DataModel,
                                                                                             "P1_Calculator_Error_0004", pDHW.strObjectID, true);
                                     continue;
                                 }
@@ -1030,7 +1030,7 @@ namespace TalveLio.P1CalculatorGEG20
                     {
                         if(this.theAdditionalInterfaces.theEvents != null)
                             this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                (short)23,
+                                                                                (short)DINEventReferences.ErrorReferences.DataModel,
                                                                                 "P1_Calculator_Error_0005", p10DHWDemandFromOtherZone.strDHWDemandID, true);
                         continue;
                     }
@@ -1069,7 +1069,7 @@ namespace TalveLio.P1CalculatorGEG20
                         {
                             if(this.theAdditionalInterfaces.theEvents != null)
                                 this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pDHW.strObjectID, pDHW.strName,
-                                                                                     (short)40,
+                                                                                     (short)DINEventReferences.WarningReferences.MethodParameters,
                                                                                      "MethodParameters_Error_0005", pDHW.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
                             continue;
                         }
@@ -1103,7 +1103,7 @@ namespace TalveLio.P1CalculatorGEG20
                             {
                                 if(this.theAdditionalInterfaces.theEvents != null)
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                        (short)23,
+                                                                                        (short)DINEventReferences.ErrorReferences.DataModel,
                                                                                         "P1_Calculator_Error_0004", pDHW.strObjectID, true);
                                 continue;
                             }
@@ -1237,7 +1237,7 @@ namespace TalveLio.P1CalculatorGEG20
                     {
                         if(this.theAdditionalInterfaces.theEvents != null)
                             this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                  (short)24,
+                                                                                  (short)DINEventReferences.WarningReferences.DataModelDefaultValueUsed,
                                                                                   "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
                         pZone.ResultsParameterZone.bPartialHeatingForSingleZoneBuildingsIsUsed = false;
                         return;
@@ -1259,7 +1259,7 @@ namespace TalveLio.P1CalculatorGEG20
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                              (short)24,
+                                                                              (short)DINEventReferences.WarningReferences.DataModelDefaultValueUsed,
                                                                               "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
                     fa_tb = 0.5f;
                 }

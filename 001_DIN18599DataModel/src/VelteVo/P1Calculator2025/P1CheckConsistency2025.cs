@@ -65,7 +65,7 @@ namespace VelteVo.P1Calculator2025
                 btotreat = true;  // wir behandeln das Ergebnis gemäß Vorgabe des Users, 
                 //--- wir belasssen es immer beim Warning falls es sie gibt
                 if (zm > 1 && theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)24,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.p2_HeatingCooling,
                         "P2_Calculator_Warning_0029");
 
             }
@@ -97,7 +97,7 @@ namespace VelteVo.P1Calculator2025
             if (afactor > 0.5f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)24,
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.p2_HeatingCooling,
                                                      "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
 
                 afactor = 0.5f;
@@ -370,7 +370,7 @@ namespace VelteVo.P1Calculator2025
                         if (AD == null)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)40,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
                                                                 "MethodParameters_Error_0005", dhw.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 
 
@@ -401,7 +401,7 @@ namespace VelteVo.P1Calculator2025
                                 fValue = AD.fValueBasedOnUse * dhw.fMultiplier;
                             else if (theAdditionalInterfaces.theEvents != null)
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                (Int16)23,
+                                                                (Int16)SOLRETEC18599error_navigator_codes.E_input,
                                                                 "P1_Calculator_Error_0004", dhw.strObjectID, true);
                         }
 
@@ -431,7 +431,7 @@ namespace VelteVo.P1Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                             theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                            (Int16)23,
+                                                            (Int16)SOLRETEC18599error_navigator_codes.E_input,
                                                             "P1_Calculator_Error_0005", DHWZN.strDHWDemandID, true);
                         continue;  //--- avoid that the program crashed
                     }
@@ -475,7 +475,7 @@ namespace VelteVo.P1Calculator2025
                         if (AD == null)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
-                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)40,
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, dhw.strObjectID, dhw.strName, (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters,
                                                                 "MethodParameters_Error_0005", dhw.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 
                             continue;  //--- avoid that the program crashed
@@ -499,7 +499,7 @@ namespace VelteVo.P1Calculator2025
                                 fValue = AD.fValueBasedOnUse * dhw.fMultiplier;
                             else if (theAdditionalInterfaces.theEvents != null)
                                 theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                (Int16)23,
+                                                                (Int16)SOLRETEC18599error_navigator_codes.E_input,
                                                                 "P1_Calculator_Error_0004", dhw.strObjectID, true);
                         }
 

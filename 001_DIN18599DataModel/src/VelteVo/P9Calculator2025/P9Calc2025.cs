@@ -245,7 +245,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0035", "VPS");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0035", "VPS");
                         }
                     }
 
@@ -253,7 +253,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0035", "Pth,CHP");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0035", "Pth,CHP");
                         }
                     }
 
@@ -263,7 +263,7 @@ namespace VelteVo.P9Calculator2025
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "Qoutg,a");
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Qoutg,a");
                             }
                         }
 
@@ -273,7 +273,7 @@ namespace VelteVo.P9Calculator2025
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "Qw,outg,a");
+                                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Qw,outg,a");
                                 }
                             }
                         }
@@ -282,7 +282,7 @@ namespace VelteVo.P9Calculator2025
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "VPS");
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "VPS");
                             }
                         }
 
@@ -290,7 +290,7 @@ namespace VelteVo.P9Calculator2025
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0034", "Pth,CHP");
+                                theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Pth,CHP");
                             }
                         }
 
@@ -320,7 +320,7 @@ namespace VelteVo.P9Calculator2025
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 30, "P58_Calculator_Warning_0007", "BHKW: der Nutzungsgrad ist zu hoch angegeben, d.h. es ergibt sich ein Belastungsgrad KWK-Anlage > 1.");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_WarningEvent_SingleError, "P58_Calculator_Warning_0007", "BHKW: der Nutzungsgrad ist zu hoch angegeben, d.h. es ergibt sich ein Belastungsgrad KWK-Anlage > 1.");
                     }
                 }
 
@@ -339,7 +339,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0021", "BHKW: die Feuerungsleistung ist zu niedrig angegeben, d.h. es ergibt sich ein Nutzungsgrad KWK-Anlage > 1.");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0021", "BHKW: die Feuerungsleistung ist zu niedrig angegeben, d.h. es ergibt sich ein Nutzungsgrad KWK-Anlage > 1.");
                         }
                     }
                 }
@@ -357,7 +357,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0004", "BHKW: die Feuerungsleistung ist zu niedrig angegeben bzw. passt nicht zum angegebenen Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta).");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0004", "BHKW: die Feuerungsleistung ist zu niedrig angegeben bzw. passt nicht zum angegebenen Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta).");
                         }
                     }
                 }
@@ -368,7 +368,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0005", "BHKW: der Nutzungsgrad (eta_CHP) ist nicht angegeben.");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0005", "BHKW: der Nutzungsgrad (eta_CHP) ist nicht angegeben.");
                         }
                     }
                 }
@@ -380,7 +380,7 @@ namespace VelteVo.P9Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 31, "P58_Calculator_Error_0006", "BHKW: die Feuerungsleistung (Q_h_f_CHP) ist nicht angegeben.");
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0006", "BHKW: die Feuerungsleistung (Q_h_f_CHP) ist nicht angegeben.");
                         }
                     }
                 }
@@ -389,7 +389,7 @@ namespace VelteVo.P9Calculator2025
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, 30, "P58_Calculator_Warning_0005", "BHKW: der Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta) ist größer 100%.");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, ErrWarnMessageType.P58_WarningEvent_SingleError, "P58_Calculator_Warning_0005", "BHKW: der Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta) ist größer 100%.");
                     }
                 }
 
