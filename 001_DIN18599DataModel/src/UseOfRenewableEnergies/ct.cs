@@ -873,7 +873,7 @@ namespace UseOfRenewableEnergies
             Results.enumFulfillsGEG65PercentType   = EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.DHWDecentralElectric;
             // Only modulating control is complete. The cast assumes the generator is a
             // P8DHWGeneratorElectric.
-            if((DHWComponent.Generator as P58HeatingDHWSystems.P8DHWGeneratorElectric).enumControlType == 1)
+            if((DHWComponent.Generator as P58HeatingDHWSystems.P8DHWGeneratorElectric).enumControlType == (short)P58Enums.P8DHWElectricState.Modulating)
             {
                 Results.enumFulfillsGEG65PercentResult = EnEVEnums.GEG65PercentFulfillmentResult.Complete;
                 Results.fQ_outg_renewable              = Results.fQ_outg_total;

@@ -153,6 +153,24 @@ namespace DIN18599DataModel.DIN18599Enumerations
             LocalRenewable = 25,
             ImmissionsschutzGesetz = 26,
         }
+        /// <summary>
+        /// Operation modes of the heating written to a zone's results by the older P1 checks.
+        /// </summary>
+        [ComVisible(true)]
+        public enum OperationModeHeating : short
+        {
+            ContinuousEnvelopHeating = 1,
+            IntermittedPartlyHeatedEnvelopeHeating = 2,
+        }
+
+        /// <summary>
+        /// The same modes as the GModG 2026 check assigns them to a short field, so constants, not an enum.
+        /// </summary>
+        public static class OperationModeHeatingDuringNonOperatingTimes
+        {
+            public const short MeintainRoomTemperature = 1;
+            public const short IntensifiedHeatingAccrodingToPhysicalRequirements = 2;
+        }
         #endregion Enums
     }
 }

@@ -115,5 +115,14 @@ namespace DIN18599DataModel.DIN18599Enumerations
             /// </summary>
             IndirectEvaporativeChillerAndSorptionBasedChiller = 2
         }
+
+        /// <summary>
+        /// Operation modes of the heating as the GEG 2020 P1 check assigns them to a short field, so constants, not an enum.
+        /// </summary>
+        public static class OperationModeHeatingOperatingTime
+        {
+            public const short Normal = 1;
+            public const short Continuous = 2;
+        }
     }
 }

@@ -1101,5 +1101,22 @@ namespace DIN18599DataModel.DIN18599Enumerations
 			TILE_OVEN = (short)HgFuelDecentralType.TiledStove,
 			IRON_OVEN = (short)HgFuelDecentralType.CoalStove,
 		}
+		/// <summary>
+		/// Index of the value Get_MicroCHP returns; passed as short, so constants, not an enum.
+		/// </summary>
+		public static class MicroCHPIndex
+		{
+			public const short beta = 0;
+			public const short C = 1;
+			public const short eta_therm = 2;
+		}
+		/// <summary>
+		/// Control of an electric DHW generator (enumControlType).
+		/// </summary>
+		[ComVisible(true)]
+		public enum P8DHWElectricState : short
+		{
+			Modulating = 1,
+		}
 	}
 }

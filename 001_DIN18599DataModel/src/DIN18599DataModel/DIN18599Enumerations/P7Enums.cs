@@ -645,5 +645,15 @@ namespace DIN18599DataModel.DIN18599Enumerations
             LowTemperatureContinuous = 1,
             ConstantFlow = 2
         }
+
+        /// <summary>
+        /// Surface of a cooling panel, the temperature selection of Get_EER_RV.
+        /// </summary>
+        [ComVisible(true)]
+        public enum ModeCoolingPanel : short
+        {
+            MetallicCover = 0,
+            Plaster = 1,
+        }
     }
 }

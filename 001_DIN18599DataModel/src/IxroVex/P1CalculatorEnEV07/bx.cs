@@ -89,13 +89,13 @@ namespace IxroVex.P1CalculatorEnEV07
 				{
                     if (pZone.Geometry.fh_G > 4.0f)
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;  //2.
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;  //2.
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.IntermittedPartlyHeatedEnvelopeHeating;  //2.
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.IntermittedPartlyHeatedEnvelopeHeating;  //2.
                     }
                     else
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;  //1.;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;  //1.;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.ContinuousEnvelopHeating;  //1.;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.OperationModeHeating.ContinuousEnvelopHeating;  //1.;
                     }
 				}
                 if (pBuilding.IsReferenceBuilding)

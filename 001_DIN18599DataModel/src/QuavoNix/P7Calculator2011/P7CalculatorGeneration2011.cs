@@ -658,16 +658,16 @@ namespace QuavoNix.P7Calculator2011
 
                 EER_RV[0] = new s21DPoint();
                 EER_RV[0].fx = 6;
-                EER_RV[0].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, 0);
+                EER_RV[0].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, (short)ModeCoolingPanel.MetallicCover);
 
                 EER_RV[1] = new s21DPoint();
                 EER_RV[1].fx = 16;
-                EER_RV[1].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, 1);
+                EER_RV[1].fy = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, (short)ModeCoolingPanel.Plaster);
                 result = Interpolation.InterpolateNonAequidistantArray(EER_RV, pOD.ftheta_VL);
             }
             else
             {
-                result = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, 0);
+                result = theAdditionalInterfaces.theP6MethodParameters.Get_EER_RV(pCCGC.enumSystemTypeRV, (short)ModeCoolingPanel.MetallicCover);
             }
 
             return result;

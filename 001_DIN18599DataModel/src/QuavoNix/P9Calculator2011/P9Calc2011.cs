@@ -196,9 +196,9 @@ namespace QuavoNix.P9Calculator2011
           // Table-based micro CHP types take beta, C and the thermal efficiency from the method
           // parameters and overwrite any entered values; the efficiency is turned from a lower to
           // an upper heating value basis through f_HsHi.
-          pGenerator.fbeta = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, 0);
-          pGenerator.fC = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, 1);
-          pGenerator.feta_CHP = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, 2) / pGenerator.ff_HsHi;
+          pGenerator.fbeta = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, DIN18599Enumerations.P58Enums.MicroCHPIndex.beta);
+          pGenerator.fC = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, DIN18599Enumerations.P58Enums.MicroCHPIndex.C);
+          pGenerator.feta_CHP = this.theAdditionalInterfaces.theP58MethodParameters.Get_MicroCHP(pGenerator.enumCHPType, DIN18599Enumerations.P58Enums.MicroCHPIndex.eta_therm) / pGenerator.ff_HsHi;
         }
       }
       if (pGenerator.fbeta > 1.0f && this.theAdditionalInterfaces.theEvents != null)

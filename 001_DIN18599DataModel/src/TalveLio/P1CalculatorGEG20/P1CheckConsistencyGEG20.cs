@@ -135,13 +135,13 @@ namespace TalveLio.P1CalculatorGEG20
 
                     if (fRoomHeight > 4.0f)
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
                     }
                     else
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
                     }
                 }
                 else
@@ -150,14 +150,14 @@ namespace TalveLio.P1CalculatorGEG20
                     // residential profile keeps the modes copied from the zone above.
                     if (pZone.BoundaryCondition.strUserProfileID == "w01_ResidentialBuilding_EFH")
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Continuous;
                     }
 
                     if (pZone.BoundaryCondition.strUserProfileID == "w02_ResidentialBuilding_MFH")
                     {
-                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
-                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
+                        pZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = DIN18599Enumerations.P3Enums.OperationModeHeatingOperatingTime.Normal;
                     }
                 }
                 //---------------------------

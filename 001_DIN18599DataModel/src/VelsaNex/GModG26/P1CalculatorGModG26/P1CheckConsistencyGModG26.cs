@@ -160,13 +160,13 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     // height of exactly 4 m takes the maintain branch.
                     if (_fRoomHeightToDetermineReferenceHeatingSystem > 4)
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
                     }
                     else
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
                     }
                 }
                 else
@@ -175,13 +175,13 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     // with any other ID keeps the modes copied from the zone input above.
                     if (oZone.BoundaryCondition.strUserProfileID == "w01_ResidentialBuilding_EFH")
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 2;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 2;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.IntensifiedHeatingAccrodingToPhysicalRequirements;
                     }
                     if (oZone.BoundaryCondition.strUserProfileID == "w02_ResidentialBuilding_MFH")
                     {
-                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = 1;
-                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = 1;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
+                        oZone.ResultsParameterZone.enumOperationModeHeatingNonOperatingTimes = OperationModeHeatingDuringNonOperatingTimes.MeintainRoomTemperature;
                     }
                 }
 
