@@ -42,6 +42,12 @@ namespace CalreBex
             // The result object is replaced on every run, so totals from an earlier call never
             // carry over into this one.
             pBuilding.EnergyResultsLCA = new DIN18599DataModel.LCA.ResultsLCABuilding();
+            // The LCA kernel reports to the navigator's handler, so that a failed energy calculation
+            // (an empty building, say) reaches the host.
+            if (ExtraInterfaces.theEvents != null)
+            {
+                LcaKernel.ReplaceEventHandler(ExtraInterfaces.theEvents);
+            }
             // The LCA kernel replaces EnergyResultsLCA, so it runs before the ratio is set on it.
             LcaKernel.CalculateForQNG(pBuilding);
 
