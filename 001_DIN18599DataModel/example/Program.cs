@@ -43,6 +43,7 @@ namespace DIN18599Example
             DIN18599Building b23 = Run("GEG 2023", geg23.NewBuilding, geg23.CalculateForGEG23, geg23.GetEventHandling);
             DIN18599Building b20 = Run("GEG 2020", geg20.NewBuilding, geg20.CalculateForGEG20AndUseOfRenewables, geg20.GetEventHandling);
             Run("QNG/LCA", lca.NewBuilding, b => { if (input.ContainsKey("NRF_beheizt")) b.theAdditionalInputLCA.fArea_nrf_heated = Number("NRF_beheizt"); return lca.CalculateForQNG(b); }, lca.GetEventHandling);
+            RunNavigatorQNG(lca.NewBuilding);
             Run("GModG 2026", gmodg26.NewBuilding, gmodg26.CalculateForGModG26, gmodg26.GetEventHandling);
             DIN18599Building b13 = Run("EnEV 2013", enev13.NewBuilding, enev13.CalculateForEnEV13, enev13.GetEventHandling);
             Run("DIN V 18599:2018", nav2018.NewBuilding, b => nav2018.CalculateForDIN18599Ver2018(b) >= 0 ? b : null, nav2018.GetEventHandling);
@@ -98,11 +99,7 @@ namespace DIN18599Example
             if (result == null)
             {
                 Console.WriteLine(name + ": Berechnung abgebrochen");
-                foreach (DIN18599KernelEventArgument e in events().GetArrayErrors())
-                {
-                    string[] lines = e.ToString().Split('\n');   // the report, and where an exception came from
-                    Console.WriteLine("  " + lines[0].Trim() + (lines.Length > 1 ? " in " + lines[1].Trim().Split(' ')[1] + ")" : ""));
-                }
+                PrintErrors(events());
                 return null;
             }
             P0Zone z = b.GetZone("Z1");
@@ -116,6 +113,38 @@ namespace DIN18599Example
                 line += string.Format(CultureInfo.InvariantCulture, "; Q_p = {0:F1} kWh/(m²a) NGF", b.PrimaryEnergy.Q_p.fValue / area);
             Console.WriteLine(name + ": " + line);
             return b;
+        }
+
+        private static void PrintErrors(EventHandling events)
+        {
+            foreach (DIN18599KernelEventArgument e in events.GetArrayErrors())
+            {
+                string[] lines = e.ToString().Split('\n');   // the report, and where an exception came from
+                Console.WriteLine("  " + lines[0].Trim() + (lines.Length > 1 ? " in " + lines[1].Trim().Split(' ')[1] + ")" : ""));
+            }
+        }
+
+        // The QNG navigator as a host calls it: Init, its own event handler, the house (its net floor area is the
+        // heated one of the input), then GWP and PENRT, B6 and the total compared with the QNG requirement, or the
+        // navigator's error report.
+        private static void RunNavigatorQNG(Func<string, string, DIN18599Building> newBuilding)
+        {
+            var navigator = new CalreBex.NavigatorQNG();
+            if (!navigator.Init()) { Console.WriteLine("QNG (NavigatorQNG): Datentabellen nicht gelesen"); return; }
+            var events = new EventHandling();
+            navigator.ReplaceEventHandler(events);
+            DIN18599Building b = Build(newBuilding);
+            if (input.ContainsKey("NRF_beheizt")) b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = Number("NRF_beheizt");
+            navigator.StartCalculationQNG(b, null);
+            if (events.GetArrayErrors().Length > 0)
+            {
+                Console.WriteLine("QNG (NavigatorQNG): Berechnung abgebrochen");
+                PrintErrors(events);
+                return;
+            }
+            DIN18599DataModel.LCA.ResultSetLCA r = b.EnergyResultsLCA.theResultsBuildingAsIs;
+            Console.WriteLine(string.Format(CultureInfo.InvariantCulture, "QNG (NavigatorQNG): GWP B6 = {0:F0} kg CO2-Äq./a, gesamt {1:F0} kg CO2-Äq.; PENRT B6 = {2:F0} kWh/a, gesamt {3:F0} kWh",
+                r.GWP.B6, r.GWP.Total_Plus, r.PENRT.B6, r.PENRT.Total_Plus));
         }
 
         private static string Export<T>(string name, string outDir, string file, Func<T> create, Func<T, string, bool> write, Func<string, string> validate) where T : class

@@ -152,6 +152,37 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(b.EnergyResultsLCA);
         }
 
+        // The QNG navigator as a host calls it: B6 is each carrier's final energy times its table value (natural gas
+        // 0.24 kg CO2-eq and 1.1 kWh per kWh, grid electricity 0.56 and 1.8: GEG Anlage 9 and 4), PENRT counted in kWh.
+        [Fact]
+        public void NavigatorQNGGivesB6FromTheFinalEnergyPerCarrier()
+        {
+            foreach (string energySource in new[] { "id_NaturalGas", "id_FuelOil" })
+            {
+                var navigator = new CalreBex.NavigatorQNG();
+                Assert.True(navigator.Init());
+                var events = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
+                navigator.ReplaceEventHandler(events);
+                DIN18599Building b = SmallHouse(new TalveLio.KernelLCA().NewBuilding);
+                b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+                ((P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0]).strEnergySource = energySource;
+
+                Assert.Equal(0, navigator.StartCalculationQNG(b, null));
+                if (energySource == "id_FuelOil")
+                {
+                    // An oil condensing boiler ("10.8") has no entry in the table: the navigator's error report.
+                    Assert.Contains(events.GetArrayErrors(), e => e.strEventCode == "QNG");
+                    continue;
+                }
+                Assert.Empty(events.GetArrayErrors());
+                var r = b.EnergyResultsLCA.theResultsBuildingAsIs;
+                float gas = Assert.Single(r.OtherEnergySourcesByEnergyCarrier_HI).fValue, electricity = r.fFinalEnergy_ElectricalPower_B6;
+                Assert.True(gas > 0f && electricity > 0f);
+                Assert.Equal(gas * 0.24f + electricity * 0.56f, r.GWP.B6, 1f);
+                Assert.Equal(gas * 1.1f + electricity * 1.8f, r.PENRT.B6, 1f);
+            }
+        }
+
         [Fact]
         public void EnEV13GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
         {
