@@ -299,9 +299,12 @@ namespace AlsaDex {
             pExcept = null;
             try
             {
+                MemoryStream ms = Serialize(out pExcept);
+                if (ms == null)
+                    return false;
                 using (FileStream fileStream = File.Create(pFilename))
                 {
-                    using (StreamReader reader = new StreamReader(Serialize(out pExcept)))
+                    using (StreamReader reader = new StreamReader(ms))
                     {
                         reader.BaseStream.Seek(0, System.IO.SeekOrigin.Begin);
                         reader.BaseStream.CopyTo(fileStream);
@@ -445,8 +448,8 @@ namespace AlsaDex {
                 elementsToCheck = newElementsToCheck.Where(ace => (ace.IsEmpty || string.IsNullOrEmpty(ace.Value.Trim()) && !ace.Descendants().Any()) && !ace.HasAttributes).ToList();
             }
 
-            doc.Descendants().Where(ace => ace.Value == "0").Remove();
-            doc.Descendants().Where(ace => ace.Value == "false").Remove();
+            doc.Descendants().Where(ace => trimDefaultValues && ace.Value == "0").Remove();
+            doc.Descendants().Where(ace => trimDefaultValues && ace.Value == "false").Remove();
             doc.Descendants().Where(ace => !ace.Attributes("href").Any() && (ace.IsEmpty || string.IsNullOrWhiteSpace(ace.Value))).Remove();
             doc.Descendants().Attributes().Where(ace => ace.IsNamespaceDeclaration).Remove();
             doc.Root.DescendantsAndSelf().Attributes().Where(ace => ace.IsNamespaceDeclaration).Remove();
