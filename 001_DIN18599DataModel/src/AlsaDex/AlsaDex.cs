@@ -442,15 +442,15 @@ namespace AlsaDex {
         
         public void CalculateWeightedTotals(float pFactor, EnergyResultsWithShares pSingleValues = null) {
             bool existing = (pSingleValues != null);
-            this.Total = ((existing ? this.Total + pSingleValues.Total : 0) * pFactor);
-            this.HeatingTotal = ((existing ? this.HeatingTotal + pSingleValues.HeatingTotal : 0) * pFactor);
-            this.HeatingOnlyAC = ((existing ? this.HeatingOnlyAC + pSingleValues.HeatingOnlyAC : 0) * pFactor);
-            this.CoolingTotal = ((existing ? this.CoolingTotal + pSingleValues.CoolingTotal : 0) * pFactor);
-            this.CoolingOnlyAC = ((existing ? this.CoolingOnlyAC + pSingleValues.CoolingOnlyAC : 0) * pFactor);
-            this.DHW = ((existing ? this.DHW + pSingleValues.DHW : 0) * pFactor);
-            this.Lighting = ((existing ? this.Lighting + pSingleValues.Lighting : 0) * pFactor);
-            this.Humidification = ((existing ? this.Humidification + pSingleValues.Humidification : 0) * pFactor);
-            this.Ventilation = ((existing ? this.Ventilation + pSingleValues.Ventilation : 0) * pFactor);
+            this.Total = ((existing ? this.Total + pSingleValues.Total : this.Total) * pFactor);
+            this.HeatingTotal = ((existing ? this.HeatingTotal + pSingleValues.HeatingTotal : this.HeatingTotal) * pFactor);
+            this.HeatingOnlyAC = ((existing ? this.HeatingOnlyAC + pSingleValues.HeatingOnlyAC : this.HeatingOnlyAC) * pFactor);
+            this.CoolingTotal = ((existing ? this.CoolingTotal + pSingleValues.CoolingTotal : this.CoolingTotal) * pFactor);
+            this.CoolingOnlyAC = ((existing ? this.CoolingOnlyAC + pSingleValues.CoolingOnlyAC : this.CoolingOnlyAC) * pFactor);
+            this.DHW = ((existing ? this.DHW + pSingleValues.DHW : this.DHW) * pFactor);
+            this.Lighting = ((existing ? this.Lighting + pSingleValues.Lighting : this.Lighting) * pFactor);
+            this.Humidification = ((existing ? this.Humidification + pSingleValues.Humidification : this.Humidification) * pFactor);
+            this.Ventilation = ((existing ? this.Ventilation + pSingleValues.Ventilation : this.Ventilation) * pFactor);
             if (existing) {
                 this.CO2Factor = pSingleValues.CO2Factor;
                 this.PrimaryEnergyFactor = pSingleValues.PrimaryEnergyFactor;
