@@ -112,8 +112,11 @@ namespace AlsaDex
             CalculateUValue(pTargetObject.ElementsToHeatedAreasOutside);
             CalculateUValue(pTargetObject.DoorsAndShutterBoxes);
 
-            // A total's U-value is the unweighted mean of its group averages: groups averaging 0.2
-            // and 0.4 give 0.3, whatever their areas.
+            // A total's U-value is the area-weighted mean of its group averages.
+            CalculateTotalUValue(pTargetObject.TotalFacadeToOutsideAir, new System.Collections.Generic.List<ElementCollectionBase>() {
+                pTargetObject.FacadeToOutsideAir,  pTargetObject.DoorsAndShutterBoxes
+            });
+
             CalculateTotalUValue(pTargetObject.TotalUpperCompletionToOutsideAir, new System.Collections.Generic.List<ElementCollectionBase>() {
                 pTargetObject.UpperCompletionToOutsideAir,  pTargetObject.UpperCompletionToUnheatedAreas
             });
@@ -123,8 +126,6 @@ namespace AlsaDex
             });
 
             CalculateTotalUValue(pTargetObject.TotalToUnheatedAreas, new System.Collections.Generic.List<ElementCollectionBase>() {
-                pTargetObject.UpperCompletionToUnheatedAreas,
-                pTargetObject.LowerCompletionToUnheatedAreas,
                 pTargetObject.ElementsToUnheatedAreas,
             });
 
@@ -189,8 +190,7 @@ namespace AlsaDex
                 pTargetObject.MullionTransomFacade
             });
 
-            // TotalFacadeToOutsideAir is never filled in this method, so it contributes only what
-            // it already held.
+            // TotalFacadeToOutsideAir holds the walls together with doors and shutter boxes.
             pTargetObject.TotalHullArea.Area = (pTargetObject.TotalFacadeToOutsideAir != null ? pTargetObject.TotalFacadeToOutsideAir.Area : 0f) +
                                                 (pTargetObject.TotalUpperCompletionToOutsideAir != null ? pTargetObject.TotalUpperCompletionToOutsideAir.Area : 0f) +
                                                 (pTargetObject.TotalLowerCompletion != null ? pTargetObject.TotalLowerCompletion.Area : 0f) +
@@ -230,9 +230,8 @@ namespace AlsaDex
         private static void CalculateTotalUValue(ElementCollectionBase pObject, System.Collections.Generic.List<ElementCollectionBase> pElementCollectionBases)
         {
             pObject.Area = pElementCollectionBases.Sum(fmo => fmo.Area);
-            // Divides by the number of groups, counting empty ones too; two groups at 0.4 and 0
-            // give 0.2.
-            pObject.UValue = pElementCollectionBases.Sum(fmo => fmo.UValue) / pElementCollectionBases.Count();
+            // Weights each group's U-value by its area, so empty groups add nothing.
+            pObject.UValue = pObject.Area > 0 ? pElementCollectionBases.Sum(fmo => fmo.UValue * fmo.Area) / pObject.Area : 0f;
         }
     }
 }
