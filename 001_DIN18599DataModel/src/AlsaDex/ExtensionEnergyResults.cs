@@ -107,19 +107,19 @@ namespace AlsaDex
 
 
                 pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.
-                    AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float)zone.Geometry.NetFloorArea);
+                    AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float)zone.Geometry.NetFloorArea);
                 pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.
-                    AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float)zone.Geometry.NetFloorArea);
+                    AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float)zone.Geometry.NetFloorArea);
                 pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.
-                    AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float)zone.Geometry.NetFloorArea);
+                    AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float)zone.Geometry.NetFloorArea);
 
 
                 pSourceObject.CO2.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.
-                    AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float)zone.Geometry.NetFloorArea);
+                    AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float)zone.Geometry.NetFloorArea);
                 pSourceObject.CO2.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.
-                    AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float)zone.Geometry.NetFloorArea);
+                    AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float)zone.Geometry.NetFloorArea);
                 pSourceObject.CO2.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.
-                    AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float)zone.Geometry.NetFloorArea);
+                    AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float)zone.Geometry.NetFloorArea);
 
 
             }
