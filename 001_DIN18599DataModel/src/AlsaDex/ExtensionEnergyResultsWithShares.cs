@@ -93,10 +93,9 @@ namespace AlsaDex
             // one wins.
             foreach (EnergyResultsWithShares lChek in pRelevantList)
             {
-                // The lookup compares against pEnergyObject.referenceID, but a new entry stores
-                // pEnergyObject.objectID. A later call finds the new entry only where those two
-                // values are equal; otherwise another entry is created each call.
-                if (lChek.referenceID == pEnergyObject.referenceID)
+                // The lookup compares against pEnergyObject.objectID, which is what a new entry
+                // stores as its referenceID, so a later call finds that entry again.
+                if (lChek.referenceID == pEnergyObject.objectID)
                 {
                     lLocalTarget = lChek;
                 }
