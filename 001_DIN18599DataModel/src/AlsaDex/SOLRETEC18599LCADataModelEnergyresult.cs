@@ -17,10 +17,10 @@ namespace AlsaDex
       // exception.
       float factor = designatedReference==enumCalorificValueUsed.LowerCalorificValue? 1/pSourceObject.Absolute.HsHi: pSourceObject.Absolute.HsHi;
 
-      // This rescales Absolute in place from itself. It must run before the next line, which
-      // derives RelatedToArea from the already converted Absolute values.
+      // This rescales Absolute in place from itself. The next line rescales RelatedToArea in
+      // place from itself in the same way.
       pSourceObject.Absolute.FillResultsFromAbsoluteValuesAndFactor(pSourceObject.Absolute, factor);
-      pSourceObject.RelatedToArea.FillResultsFromAbsoluteValuesAndFactor(pSourceObject.Absolute, factor);
+      pSourceObject.RelatedToArea.FillResultsFromAbsoluteValuesAndFactor(pSourceObject.RelatedToArea, factor);
 
       if (pSourceObject.Absolute.ByEnergyCarrier!=null)
       {
