@@ -404,7 +404,7 @@ namespace AlveRel
                 {
                     foreach (P7CircuitPumpComponent pump in distr.Pumps)
                     {
-                        if (pump.Pump.bP_Pump_Standard)
+                        if (!pump.Pump.bP_Pump_Standard)
                             ch.AreCoolingAuxiliaryEnergyFromDetailedPlanning = true;
                         else
                         {
