@@ -35,10 +35,10 @@ namespace AlveRel
 				vs.SupplyAir.DesignVolumeFlow += unit.P3ResultsForUnit.fVdot_ac_ZUL;
 				vs.ExhaustAir.DesignVolumeFlow += unit.P3ResultsForUnit.fVdot_ac_ABL;
 				// Summed over all units: daily operating time times operating days, e.g. 10 × 250
-				// = 2500 for one unit; the total is then truncated to an int.
+				// = 2500 for one unit; the total is then averaged over the units and truncated to an int.
 				cumulativeTimeOfUsage += unit.P3ResultsForUnit.ft_v_op_d * unit.P3ResultsForUnit.fd_op_a;
 			}
-			vs.MeanFullOperatingTime = (int)cumulativeTimeOfUsage;
+			vs.MeanFullOperatingTime = (int)(cumulativeTimeOfUsage / Math.Max(1, p0Building.UnitAC.Values.Count()));
 
 			if (vs.SupplyAir.DesignVolumeFlow > 0.1f) 
 				vs.SupplyAir.FanPowerPerFlow = vs.SupplyAir.FanPower / vs.SupplyAir.DesignVolumeFlow * 3600f;
@@ -284,9 +284,8 @@ namespace AlveRel
 					vs.ListStorage.Add(storageS3);
 					myDesignationsBySolretecID.Add(storage.strObjectID, storageS3);
 				}
-				// systemIndex advances here, before the heating generators below are mapped, and
+				// systemIndex advances after the heating generators below are mapped, and
 				// generatorIndex keeps counting across both loops.
-				systemIndex += 1;
 
 
 				//Increases generatorIndex so that it stays synchronous with the DIN 18599 Numbering in the final balance:
@@ -304,6 +303,7 @@ namespace AlveRel
 						}
 					}
 				}
+				systemIndex += 1;
 			}
 
 			int emissionIndex = 1;
