@@ -306,17 +306,16 @@ namespace AlveRel
         }
 
         /// <summary>
-        /// Rewrites the fields of numbers in place, turning summed energies into ratios; each later
-        /// line reads the values already replaced by the lines above it, so the order of these
-        /// assignments changes the results.
+        /// Rewrites the fields of numbers in place, turning summed energies into ratios; the
+        /// stage ratios read their energies from absolute, so earlier replaced values are not reused.
         /// </summary>
         private void ComputeExpenditureNumbers(CyvaNo.HVACEnergyForConditionedAreas absolute, CyvaNo.HVACEnergyForConditionedAreas numbers)
         {
             // Cumulative ratio over the preceding stage, e.g. b = 100 and ce = 10 give (100 + 10)
             // / 100 = 1.1.
-            numbers.ce = SafeDivide((float)(numbers.b + numbers.ce), (float)numbers.b);
-            numbers.d = SafeDivide((float)(numbers.b + numbers.ce + numbers.d), (float)(numbers.b + numbers.ce));
-            numbers.s = SafeDivide((float)(numbers.b + numbers.ce + numbers.d + numbers.s), (float)(numbers.b + numbers.ce + numbers.d));
+            numbers.ce = SafeDivide((float)(absolute.b + absolute.ce), (float)absolute.b);
+            numbers.d = SafeDivide((float)(absolute.b + absolute.ce + absolute.d), (float)(absolute.b + absolute.ce));
+            numbers.s = SafeDivide((float)(absolute.b + absolute.ce + absolute.d + absolute.s), (float)(absolute.b + absolute.ce + absolute.d));
             // The last three ratios are taken against outg, so any outg at or below 0.001 turns
             // all three into 0.
             numbers.g = SafeDivide((float)numbers.f, (float)numbers.outg);
@@ -735,7 +734,7 @@ namespace AlveRel
 
             balance.ExpenditureNumber = new BaseEnergyForConditionedAreas()
                 {
-                    f_in = balance.EnergyAbsolute.f_in / balance.EnergyAbsolute.b,
+                    f_in = (balance.EnergyAbsolute.b > 0) ? (balance.EnergyAbsolute.f_in / balance.EnergyAbsolute.b) : 0,
                 };
         }
 
