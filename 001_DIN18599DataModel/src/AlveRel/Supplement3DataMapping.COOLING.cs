@@ -63,8 +63,8 @@ namespace AlveRel
 
             foreach (P0Zone P0Zone in fce.Zones.Values)
             {
-                // Counts zones flagged non-residential and heated by an AC system.
-                if (P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsHeatedByACSystem)
+                // Counts zones not flagged non-residential and heated by an AC system.
+                if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsHeatedByACSystem)
                 {
                     totalServicedArea += P0Zone.Geometry.fA_NGF;
                 }
@@ -176,7 +176,7 @@ namespace AlveRel
                     EnergyResults = new HVACEnergyResults()
                     {
                         HeatLoss = dinAirCircuit.ResultsEnergy.Annual.fQ_vh.d * fcf,
-                        ExpenditureNumber = dinAirCircuit.ExpenditureNumbers.e_d.fe * fcf
+                        ExpenditureNumber = dinAirCircuit.ExpenditureNumbers.e_d.fe
                     },
                     TechnicalCharacteristic = dinAirCircuit.Distributions.Count <= 0 ? null : new TechnicalCharacteristic()
                     {
@@ -299,6 +299,7 @@ namespace AlveRel
 
             int cgCount = 1;
             int csCount = 1;
+            int csCounter = 1;
 
             hvacSys.ListGeneration = new List<Generation>();
             hvacSys.ListStorage = new List<Storage>();
@@ -351,14 +352,12 @@ namespace AlveRel
                     },
                     TechnicalCharacteristic = new TechnicalCharacteristic()
                     {
-                        EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
+                        EnergyCarrier = (dinGenerator.strEnergySource != null && fce.GetEnergySource(dinGenerator.strEnergySource) != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
                         Power = dinGenerator.fQ_C_outg.fValue,
                     }
                 });
 
-                // This is reset for every unit, so the increment never carries over and each
-                // storage entry gets Index 1.
-                int csCounter = 1;
+                // csCounter runs on across the units, so storage indices do not repeat.
                 if (dinGenerationUnit.enumCoolingStorageType != (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdStorageType.NoStorage)
                 {
                     hvacSys.ListStorage.Add(new Storage()
