@@ -139,10 +139,8 @@ namespace BeldeRen.DIN13370Calculator
             foreach (P0Zone zone in pBuilding.Zones.Values)
             {
                 res13370 = zone.ResultsParameterZone.ResultsDIN13370;
-                // mintemp and maxtemp are declared once per zone and shared by all four passes
-                // below. A later pass only updates its own coldest-month index when it finds a
-                // value lower than every earlier pass. If it does not, its index keeps its
-                // previous value, which is 0 on a fresh results object.
+                // mintemp and maxtemp are declared once per zone and reset at the start of each
+                // of the four passes below, so every pass finds its own coldest month.
                 float mintemp = 100.0f,
                   maxtemp = -100.0f,
                   temperature = 0.0f;
@@ -179,6 +177,8 @@ namespace BeldeRen.DIN13370Calculator
                     }
 
                     // weekend times heating
+                    mintemp = 100.0f;
+                    maxtemp = -100.0f;
                     for (short i = 0; i < 12; i++)
                     {
                         temperature = zone.P2Results.Q_h_b_a[i].Q_b_we.ftheta_i;
@@ -202,11 +202,13 @@ namespace BeldeRen.DIN13370Calculator
                     }
                 }
 
-                // A zone can be both heated and cooled; in that case both blocks run and they
-                // share the same min/max state.
+                // A zone can be both heated and cooled; in that case both blocks run, each pass
+                // with its own min/max state.
                 if (zone.ResultsParameterZone.IsCooled)
                 {
                     // operation times cooling
+                    mintemp = 100.0f;
+                    maxtemp = -100.0f;
                     for (short i = 0; i < 12; i++)
                     {
                         temperature = zone.P2Results.Q_c_b_a[i].Q_b_nutz.ftheta_i;
@@ -230,6 +232,8 @@ namespace BeldeRen.DIN13370Calculator
                     }
 
                     // weekend times cooling
+                    mintemp = 100.0f;
+                    maxtemp = -100.0f;
                     for (short i = 0; i < 12; i++)
                     {
                         temperature = zone.P2Results.Q_c_b_a[i].Q_b_we.ftheta_i;
