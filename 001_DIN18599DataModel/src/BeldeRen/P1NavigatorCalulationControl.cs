@@ -383,10 +383,10 @@ namespace BeldeRen
                 }
 
                 //AC SYSTEM calculation (AC, Humidification)   (theta_memory) with final calculation flag
-                theCalculatorsInterfaces.CalculatorP7.CalculateCoolingACSystem(pBuilding, (i == 0), true);
+                theCalculatorsInterfaces.CalculatorP7.CalculateCoolingACSystem(pBuilding, (sMaxNumberOfIterations <= 1), true);
 
                 //DHW System                                    (temperature modification in zone)
-                theCalculatorsInterfaces.CalculatorP58.CalculateHeatingDHWSystem(pBuilding, (i == 0), true);
+                theCalculatorsInterfaces.CalculatorP58.CalculateHeatingDHWSystem(pBuilding, (sMaxNumberOfIterations <= 1), true);
 
                 //Calculate (Q_f_in,E) Fill final energy in the full calculation into total balance
                 theCalculatorsInterfaces.CalculatorP1.CollectNetAndFinalEnergyBeforeConsideringProducedEnergy(pBuilding);
