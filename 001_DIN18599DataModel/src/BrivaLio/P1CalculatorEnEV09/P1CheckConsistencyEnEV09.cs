@@ -81,7 +81,10 @@ namespace BrivaLio.P1CalculatorEnEV09
 					if( theAdditionalInterfaces.theEvents != null)
 						theAdditionalInterfaces.theEvents.TriggerError( pBuilding.strObjectID, zone.strObjectID, zone.strName, 23, "P1_Calculator_Error_0002", true);
 				}
-				zone.ResultsParameterZone.bIsNonResidentialZone=zone.BoundaryCondition.UserProfile.bIsNonResidential;
+				else
+				{
+					zone.ResultsParameterZone.bIsNonResidentialZone=zone.BoundaryCondition.UserProfile.bIsNonResidential;
+				}
 
 				// Prüfen ob das Geometriemodell vollständig ist: (wird auch vom P2Prozessor gemacht, ist aber dort nur eine Warnung)
 				CheckZoneGeometry(pBuilding, zone, true);
@@ -796,7 +799,8 @@ namespace BrivaLio.P1CalculatorEnEV09
 					Q_w_b[i]+=fq_w_b_Local * pZone.ResultsParameterZone.d_nutz[i];
 				}
 
-				// In this early return, AddUp is not called before fValue is read.
+				// In this early return, AddUp is also called before fValue is read.
+				Q_w_b.AddUp();
 				pZone.ResultsParameterZone.HasDHWDemand=Q_w_b.fValue > 0f;
 				return;
 			}
