@@ -77,10 +77,17 @@ namespace CalreBex.Parser
                 // GetQNGCodeFromEnergysource maps that ID later.
                 if (sc.strQNGCode_design != "")
                 {
-                    // Add throws on a duplicate key. Two carriers that share the same design code,
-                    // or a source ID that equals another source's code, make the whole run fail.
+                    // Carriers that share the same design code are summed under that code. A source
+                    // ID that equals another source's code can still make Add below fail.
                     // GetAllCodesFromBuilding then catches and reports the exception.
-                    pDictionary_EnergySourcesAndDemand.Add(sc.strQNGCode_design, le.fValue);
+                    if (pDictionary_EnergySourcesAndDemand.ContainsKey(sc.strQNGCode_design))
+                    {
+                        pDictionary_EnergySourcesAndDemand[sc.strQNGCode_design] += le.fValue;
+                    }
+                    else
+                    {
+                        pDictionary_EnergySourcesAndDemand.Add(sc.strQNGCode_design, le.fValue);
+                    }
                     if (dicEnergySources.ContainsKey(sc.strQNGCode_design) == false)
                     {
                         DBRechenwerttabelle rw = dataAdminQNG.GetRechenwertByCode(sc.strQNGCode_design);
@@ -172,14 +179,13 @@ namespace CalreBex.Parser
                         {
                             // The generator output is divided by the carrier's ff_HS_HI factor.
                             // Example: 11000 / 1.11 ≈ 9910, which is moved from the carrier onto
-                            // "b 1". The indexer throws when the carrier's ID is not a key in the
-                            // dictionary, for example when that carrier was keyed by its design
-                            // code instead. ff_HS_HI must not be zero.
+                            // "b 1". The carrier is looked up under its design code when it has
+                            // one, otherwise under its ID. ff_HS_HI must not be zero.
                             float fReduced = gc.fQ_outg_g.fValue / es.ff_HS_HI;
 
                             // The carrier can end up with a negative value when the shifted output
                             // exceeds its recorded demand. Nothing clamps it.
-                            pDictionary_EnergySourcesAndDemand[gc.strEnergySource] -= fReduced;
+                            pDictionary_EnergySourcesAndDemand[es.strQNGCode_design != "" ? es.strQNGCode_design : gc.strEnergySource] -= fReduced;
 
                             if (pDictionary_EnergySourcesAndDemand.ContainsKey("b 1") == false)
                             {
@@ -201,7 +207,7 @@ namespace CalreBex.Parser
                                 // exist in the dictionary.
                                 float fReduced = gc.fQ_outg_g.fValue / es.ff_HS_HI;
 
-                                pDictionary_EnergySourcesAndDemand[gc.strEnergySource] -= fReduced;
+                                pDictionary_EnergySourcesAndDemand[es.strQNGCode_design != "" ? es.strQNGCode_design : gc.strEnergySource] -= fReduced;
                                 if (pDictionary_EnergySourcesAndDemand.ContainsKey("b 4") == false)
                                 {
                                     pDictionary_EnergySourcesAndDemand.Add("b 4", 0);
@@ -228,7 +234,7 @@ namespace CalreBex.Parser
                         {
                             float fReduced = gc.fQ_outg_g.fValue / es.ff_HS_HI;
 
-                            pDictionary_EnergySourcesAndDemand[gc.strEnergySource] -= fReduced;
+                            pDictionary_EnergySourcesAndDemand[es.strQNGCode_design != "" ? es.strQNGCode_design : gc.strEnergySource] -= fReduced;
 
                             if (pDictionary_EnergySourcesAndDemand.ContainsKey("b 1") == false)
                             {
@@ -247,7 +253,7 @@ namespace CalreBex.Parser
                             {
                                 float fReduced = gc.fQ_outg_g.fValue / es.ff_HS_HI;
 
-                                pDictionary_EnergySourcesAndDemand[gc.strEnergySource] -= fReduced;
+                                pDictionary_EnergySourcesAndDemand[es.strQNGCode_design != "" ? es.strQNGCode_design : gc.strEnergySource] -= fReduced;
 
                                 if (pDictionary_EnergySourcesAndDemand.ContainsKey("b 4") == false)
                                 {
