@@ -151,6 +151,10 @@ namespace CyvaNo
                 this.EnvelopeAndStructure.Characteristics.ThermalBridgesSurcharge = 0;
                 this.EnvelopeAndStructure.Characteristics.AirTightnessPerArea_q_50 = 0;
                 this.EnvelopeAndStructure.Characteristics.AirTightnessPerVolume_n_50 = 0;
+                Ventilation.FreshAir.FlowPerAirVolume = 0;
+                Ventilation.FreshAir.MeanVolumeFlowMininum = 0;
+                Ventilation.FreshAir.FlowPerArea = 0;
+                Ventilation.FreshAir.MeanWindowAirExchange = 0;
 
                 float rNetFloorAreaRec = 0f;
                 float rVolumeRec = 0f;
