@@ -206,15 +206,15 @@ namespace CyvaNo {
         public void CalculateWeightedTotals(float pFactor, EnergyResultsWithShares pSingleValues = null)
         {
             bool lSingleValuesAvailable = pSingleValues != null ? true : false;
-            this.Total = ((lSingleValuesAvailable) ? (this.Total + pSingleValues.Total) : 0.0f) * pFactor;
-            this.HeatingTotal = ((lSingleValuesAvailable) ? (this.HeatingTotal + pSingleValues.HeatingTotal) : 0.0f) * pFactor;
-            this.HeatingOnlyAC = ((lSingleValuesAvailable) ? (this.HeatingOnlyAC + pSingleValues.HeatingOnlyAC) : 0.0f) * pFactor;
-            this.CoolingTotal = ((lSingleValuesAvailable) ? (this.CoolingTotal + pSingleValues.CoolingTotal) : 0.0f) * pFactor;
-            this.CoolingOnlyAC = ((lSingleValuesAvailable) ? (this.CoolingOnlyAC + pSingleValues.CoolingOnlyAC) : 0.0f) * pFactor;
-            this.DHW = ((lSingleValuesAvailable) ? (this.DHW + pSingleValues.DHW) : 0.0f) * pFactor;
-            this.Lighting = ((lSingleValuesAvailable) ? (this.Lighting + pSingleValues.Lighting) : 0.0f) * pFactor;
-            this.Humidification = ((lSingleValuesAvailable) ? (this.Humidification + pSingleValues.Humidification) : 0.0f) * pFactor;
-            this.Ventilation = ((lSingleValuesAvailable) ? (this.Ventilation + pSingleValues.Ventilation) : 0.0f) * pFactor;
+            this.Total = ((lSingleValuesAvailable) ? (this.Total + pSingleValues.Total) : this.Total) * pFactor;
+            this.HeatingTotal = ((lSingleValuesAvailable) ? (this.HeatingTotal + pSingleValues.HeatingTotal) : this.HeatingTotal) * pFactor;
+            this.HeatingOnlyAC = ((lSingleValuesAvailable) ? (this.HeatingOnlyAC + pSingleValues.HeatingOnlyAC) : this.HeatingOnlyAC) * pFactor;
+            this.CoolingTotal = ((lSingleValuesAvailable) ? (this.CoolingTotal + pSingleValues.CoolingTotal) : this.CoolingTotal) * pFactor;
+            this.CoolingOnlyAC = ((lSingleValuesAvailable) ? (this.CoolingOnlyAC + pSingleValues.CoolingOnlyAC) : this.CoolingOnlyAC) * pFactor;
+            this.DHW = ((lSingleValuesAvailable) ? (this.DHW + pSingleValues.DHW) : this.DHW) * pFactor;
+            this.Lighting = ((lSingleValuesAvailable) ? (this.Lighting + pSingleValues.Lighting) : this.Lighting) * pFactor;
+            this.Humidification = ((lSingleValuesAvailable) ? (this.Humidification + pSingleValues.Humidification) : this.Humidification) * pFactor;
+            this.Ventilation = ((lSingleValuesAvailable) ? (this.Ventilation + pSingleValues.Ventilation) : this.Ventilation) * pFactor;
             if (lSingleValuesAvailable)
             {
                 this.CO2Factor = pSingleValues.CO2Factor;
