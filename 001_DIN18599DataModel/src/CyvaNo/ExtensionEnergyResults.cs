@@ -53,15 +53,13 @@ namespace CyvaNo
         pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
         pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
 
-        // The primary-energy and CO2 groups are fed from the zone's DeliveredEnergy values, not
-        // from zone primary or CO2 values.
-        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
 
-        pSourceObject.CO2.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.CO2.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.CO2.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.CO2.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.CO2.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.CO2.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
       }
 
       // Scaling comes after the loop, so pFactor applies once to the whole sum. For example, zones
@@ -88,13 +86,14 @@ namespace CyvaNo
     /// <summary>
     /// Rebuilds the per-group results from ResultsByEnergySource. Each matching source replaces the
     /// group objects with fresh instances, so a later source of the same kind discards what an
-    /// earlier one set.
+    /// earlier one set. Delivered shares of other input sources are summed across sources instead.
     /// </summary>
     public static void PopulateEnergyGroup(this EnergyResults pSourceObject)
     {
       if (pSourceObject == null)
         return;
 
+      EnergyResultsWithSharesAndListOfEnergyCarriers otherDeliveredIn = null;
       foreach (EnergySource item in pSourceObject.ResultsByEnergySource)
       {
         // This is reassigned on every iteration, so only a fresh, empty object remains after the
@@ -173,8 +172,8 @@ namespace CyvaNo
               pSourceObject.PrimaryEnergy.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
               pSourceObject.CO2.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-              pSourceObject.DeliveredEnergy.OtherEnergySources.Absolute = deliveredIn =
-                                                                          new
+              pSourceObject.DeliveredEnergy.OtherEnergySources.Absolute = deliveredIn = otherDeliveredIn =
+                                                                          otherDeliveredIn ?? new
                                                                               EnergyResultsWithSharesAndListOfEnergyCarriers();
               EnergyResultConversionSharesAndListOfEnergyCarriers primaryIn;
               EnergyResultConversionSharesAndListOfEnergyCarriers co2In;
