@@ -175,12 +175,14 @@ namespace DIN18599DataModel.AdditionalElements
         /// <param name="pExist">Existing instance of the same type</param>
         public LayerOfConstruction(LayerOfConstruction pExist)
         {
-            // Copies thickness, material ID, rafter/rib material and fraction from the source
-            // instance. pExist must not be null, because it is dereferenced here without a check.
+            // Copies thickness, material ID, rafter/rib material, fraction and compartment flag
+            // from the source instance. pExist must not be null, because it is dereferenced here
+            // without a check.
             this.fThickness = pExist.fThickness;
             this.strMaterialID = pExist.strMaterialID;
             this.strMaterialID_RafterOrRip = pExist.strMaterialID_RafterOrRip;
             this.fFractionCompartment = pExist.fFractionCompartment;
+            this.bIsCompartmentLAyer = pExist.bIsCompartmentLAyer;
         }
 
         /// <summary>
