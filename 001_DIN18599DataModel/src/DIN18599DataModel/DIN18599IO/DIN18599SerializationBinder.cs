@@ -67,12 +67,12 @@ namespace DIN18599DataModel.DIN18599IO
             // P7HeatAirCircuit aus DataModelXML V3.6
             if (aui == "DIN18599DataModel.P7Cooling.P7HeatAirCircuit")
             {
-                return "DIN18599DataModel.P7Cooling.P7AirCiruit";
+                return "DIN18599DataModel.P7Cooling.P7AirCircuit";
             }
             // P7ColdAirCircuit aus DataModelXML V3.6
             if (aui == "DIN18599DataModel.P7Cooling.P7ColdAirCircuit")
             {
-                return "DIN18599DataModel.P7Cooling.P7AirCiruit";
+                return "DIN18599DataModel.P7Cooling.P7AirCircuit";
             }
             // P7HeatAirDistribution aus DataModelXML V3.6
             if (aui == "DIN18599DataModel.P7Cooling.P7HeatAirDistribution")
