@@ -192,13 +192,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters {
         /// </summary>
         public void UnsetHeatPumpClimateDataObject()
         {
-            // The saved values are kept after restoring, and the guard tests only the first saved
-            // field, so Unset without a prior Set does nothing and a repeated Unset restores the
-            // same values again.
+            // The saved values are cleared after restoring, and the guard tests only the first saved
+            // field, so Unset without a prior Set does nothing and a repeated Unset does nothing
+            // as well.
             if (this.tempPart5TemperatureClasses != null) {
                 this.CurrentlySelectedDataTablesAndStructures.m_Part5_theta_e_1k = this.tempPart5TemperatureClasses;
                 this.CurrentlySelectedDataTablesAndStructures.m_Part5_n_theta_1k = this.tempFn_M_HG_PART5_Theta_i_I_i_VF_Norm;
                 this.CurrentlySelectedDataTablesAndStructures.m_Part5_n_theta_Classes = this.tempFn_M_HG_PART5_Theta_i_I_i_FF_FG_Norm;
+                this.tempPart5TemperatureClasses = null;
+                this.tempFn_M_HG_PART5_Theta_i_I_i_VF_Norm = null;
+                this.tempFn_M_HG_PART5_Theta_i_I_i_FF_FG_Norm = null;
             }
         }
 
