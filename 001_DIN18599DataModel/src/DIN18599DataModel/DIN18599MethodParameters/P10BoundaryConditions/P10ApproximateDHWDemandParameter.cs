@@ -66,6 +66,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 			m_fValueBasedOnArea = pExistingObject.m_fValueBasedOnArea;
 			m_sn_sp = pExistingObject.m_sn_sp;
 			m_iReferenceCount = pExistingObject.m_iReferenceCount;
+			m_sCouldBeBasedOn = pExistingObject.m_sCouldBeBasedOn;
+			m_bIsStandardInternalGain = pExistingObject.m_bIsStandardInternalGain;
 		}
 
 
