@@ -829,8 +829,10 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 		/// <param name="pExist"></param>
 		public P10UserProfile(P10UserProfile pExist):base(pExist)
 		{
-			// The derived enums are not copied here and are not recomputed, so a clone keeps the
-			// default value 0 for both until a relevant setter runs.
+			// The derived enums are copied from the source together with the inputs they are
+			// derived from.
+			m_enumPossibleConditioning = pExist.m_enumPossibleConditioning;
+			m_enumMinimumExternalAirFlowCouldBeBasedOn = pExist.m_enumMinimumExternalAirFlowCouldBeBasedOn;
 			m_fBegin_nutz_d = pExist.m_fBegin_nutz_d;
 			m_fEnd_nutz_d = pExist.m_fEnd_nutz_d;
 			m_ft_nutz_d = pExist.m_ft_nutz_d;
@@ -2202,11 +2204,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 				m_bStandardProfile = info.GetBoolean("m_bStandardProfile");
 			}
 
-			// Before 20112 the same flag was stored under a different key, so older streams are
-			// read from that key.
+			// From 20013 until 20112 the same flag was stored under a different key, so those
+			// streams are read from that key.
 			if (version < 20112)
 			{
-				m_bUseTotalValueForInternalHeatSourcesAndDoNotCalculateLightingForResidentialUse = info.GetBoolean("m_bLightingIncludedInInternalGainsForResidentialUse");
+				if (version >= 20013)
+					m_bUseTotalValueForInternalHeatSourcesAndDoNotCalculateLightingForResidentialUse = info.GetBoolean("m_bLightingIncludedInInternalGainsForResidentialUse");
 			}
 			else
 			{
