@@ -612,11 +612,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P1Navigator
 		public void UpdateValuesFromDataBase(P1EnergySource pDatabaseObject)
 		{
 			// These writes bypass the standard guard, so standard carriers are refreshed too. CO2
-			// is kept only when it is flagged for individual calculation. The primary-energy flag
-			// is not consulted here.
+			// is kept only when it is flagged for individual calculation. The primary energy
+			// factors are likewise kept when flagged for individual calculation.
 			m_enumCategory = pDatabaseObject.m_enumCategory;
-			m_ff_p_total = pDatabaseObject.m_ff_p_total;
-			m_ff_p_notRenewable = pDatabaseObject.m_ff_p_notRenewable;
+			if (m_bPrimaryEnergyFactorMustBeCalculatedIndividually == false)
+			{
+				m_ff_p_total = pDatabaseObject.m_ff_p_total;
+				m_ff_p_notRenewable = pDatabaseObject.m_ff_p_notRenewable;
+			}
 			m_ff_HS_HI = pDatabaseObject.m_ff_HS_HI;
 			if (m_bCO2FactorMustBeCalculatedIndividually == false)
 			{
