@@ -457,12 +457,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
             short control_winter = (short)P2Enums.ShadingDeviceControl.ManualOrTimerControlled;
 
             // A separate summer system only counts when the flag is set and the summer object
-            // exists. In that case ShadingSystem is also dereferenced for winter without a null
-            // check.
+            // exists. In that case winter reads ShadingSystem when present and otherwise stays
+            // uncontrolled.
             if (pFS.bDifferentShadingSystemsForWinterAndSummer == true && pFS.ShadingSystemSummer != null)
             {
                 control_summer = pFS.ShadingSystemSummer.enumControlShadingDevice;
-                control_winter = pFS.ShadingSystem.enumControlShadingDevice;
+                if (pFS.ShadingSystem != null)
+                    control_winter = pFS.ShadingSystem.enumControlShadingDevice;
             }
             else if (pFS.ShadingSystem != null)
             {
