@@ -180,8 +180,8 @@ namespace DIN18599DataModel.DIN18599Utilities
                 value1_greater = 0;
             }
 
-            float lowestValue = 100;
-            float highestValue = 0;
+            float lowestValue = pArray[0].fx;
+            float highestValue = pArray[0].fx;
 
             for (int i = 0; i < pArray.Length; i++)
             {
