@@ -200,7 +200,7 @@ namespace DIN18599DataModel.DIN18599Utilities
 			if (ColumnIndex < 0)
 				return null;
 
-			if (ColumnIndex > a.GetLength(0))
+			if (a.Length > 0 && ColumnIndex >= a[0].Length)
 				return null;
 
 			int count = a.Length;
