@@ -95,6 +95,8 @@ namespace DIN18599DataModel.EnEV
 
 			m_fA_NGF = pExistingObject.m_fA_NGF;
 
+			m_bSimplifiedCalculationForNRBuildingsIsApplied = pExistingObject.m_bSimplifiedCalculationForNRBuildingsIsApplied;
+
             m_H_T_BuildingPartsBelow19 = new ResultsEnEVHtBuildingParts(pExistingObject.m_H_T_BuildingPartsBelow19);
 
             m_H_T_BuildingPartsEqualOrGreater19 = new ResultsEnEVHtBuildingParts(pExistingObject.m_H_T_BuildingPartsEqualOrGreater19);
