@@ -45,6 +45,8 @@ namespace DIN18599DataModel.EnEV
 			// the same.
 			m_fHeating = pExistingObject.fHeating;
 
+			m_strObjectID = pExistingObject.m_strObjectID;
+
 			m_fDHW = pExistingObject.m_fDHW;
 
 			m_fLighting = pExistingObject.m_fLighting;
@@ -63,10 +65,10 @@ namespace DIN18599DataModel.EnEV
 
 	    public override void AddUp()
 	    {
-	        // Export and deductions are subtracted. Example: heating 100, DHW 20, lighting 10,
-	        // ventilation 5, cooling 0, Q_f_x 3, Q_prod_x 7, PV 15 give 110. The result can be
-	        // negative.
-	        fValue = m_fHeating + m_fDHW + m_fLighting + m_fVentilation + m_fCooling - m_fQ_f_x - m_fQ_prod_x - fDeductionPVFromAdditionalCalculationOfGEG;
+	        // Other demand is added, export and deductions are subtracted. Example: heating 100,
+	        // DHW 20, lighting 10, ventilation 5, cooling 0, Q_f_x 3, Q_prod_x 7, PV 15 give 116.
+	        // The result can be negative.
+	        fValue = m_fHeating + m_fDHW + m_fLighting + m_fVentilation + m_fCooling + m_fQ_f_x - m_fQ_prod_x - fDeductionPVFromAdditionalCalculationOfGEG;
 	    }
 
 		/// <summary>
