@@ -136,6 +136,7 @@ namespace DIN18599DataModel.EnEV
 		public ResultsEnEVEnergySummaryFinalEnergy(ResultsEnEVEnergySummaryFinalEnergy pSource)
 			: base(pSource)
 		{
+			m_strObjectID			= pSource.m_strObjectID;
 			strEnergySourceID		= pSource.strEnergySourceID;
 			strEnergySourceName		= pSource.strEnergySourceName;
 			fConversionFactor		= pSource.fConversionFactor;
@@ -185,8 +186,8 @@ namespace DIN18599DataModel.EnEV
 			for (int i = 0; i < 12; i++)
 			{
 				// Example for one month: heating 50, DHW 10, lighting 5, ventilation 3, cooling 2,
-				// Q_f_x 4, Q_prod_x 6 give 60.
-				fValues[i] = m_Heating.fValues[i] + m_DHW.fValues[i] + m_Lighting.fValues[i] + m_Ventilation.fValues[i] + m_Cooling.fValues[i] - m_Q_f_x.fValues[i] - m_Q_prod_x.fValues[i];
+				// Q_f_x 4, Q_prod_x 6 give 68.
+				fValues[i] = m_Heating.fValues[i] + m_DHW.fValues[i] + m_Lighting.fValues[i] + m_Ventilation.fValues[i] + m_Cooling.fValues[i] + m_Q_f_x.fValues[i] - m_Q_prod_x.fValues[i];
 			}
 			base.AddUp();
 
