@@ -51,8 +51,8 @@ namespace DIN18599DataModel.EnEV
         private ResultsEnEVPrimaryEnergy m_Q_p_zone = new ResultsEnEVPrimaryEnergy();
 
         /// <summary>
-        /// The copy leaves out strUserIDForSimplifiedCalculation and Q_p_zone; the clone keeps
-        /// their initial values, an empty string and a new ResultsEnEVPrimaryEnergy.
+        /// The copy also takes strUserIDForSimplifiedCalculation and Q_p_zone from the existing
+        /// object.
         /// </summary>
         public ResultsEnEVZone(ResultsEnEVZone pExistingObject)
             
@@ -70,6 +70,8 @@ namespace DIN18599DataModel.EnEV
             this.m_bConsiderLigthing = pExistingObject.m_bConsiderLigthing;
             this.m_bConsiderAuxVentilation = pExistingObject.m_bConsiderAuxVentilation;
             this.m_H_T = new ResultsEnEVHT (pExistingObject.m_H_T);
+            this.m_strUserIDForSimplifiedCalculation = pExistingObject.m_strUserIDForSimplifiedCalculation;
+            this.m_Q_p_zone = new ResultsEnEVPrimaryEnergy (pExistingObject.m_Q_p_zone);
         }
 
         public ResultsEnEVZone()
