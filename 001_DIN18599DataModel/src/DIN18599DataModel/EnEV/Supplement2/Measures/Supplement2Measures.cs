@@ -696,6 +696,7 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 		#region protected memberfields:		
 		//not initialized since it could have been set previously 
 		private float m_fQ_outg_WP;////Output energy HP, alt fQ_outg_WP		
+		private float m_fSPRgen_t_a;
 		#endregion
 		#region public memberfunctions: Supplement2MeasureHeatPump
 		public Supplement2MeasureHeatPump()
@@ -728,8 +729,8 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 
 		public float fSPRgen_t_a
 		{
-			set { this.m_fQ_outg_WP = value; }
-			get { return this.m_fQ_outg_WP; }
+			set { this.m_fSPRgen_t_a = value; }
+			get { return this.m_fSPRgen_t_a; }
 		}
 		#endregion
 	}//public class Supplement2MeasureHeatPump
