@@ -721,14 +721,20 @@ namespace DIN18599DataModel.LCA
                     this.strAdditionalInfo3 = aon.GetString("strAdditionalInfo3");
                     this.strAdditionalInfo4 = aon.GetString("strAdditionalInfo4");
                 }
-                // This gate needs a version above the 499052 that GetObjectData writes. So for
-                // streams written by this class the three flags are not read back and keep their
-                // initial values: false, false and true.
-                if(intSerializationVersion >= 499053)
+                // Streams from version 499052 on carry the three flags. A stream without them
+                // keeps the initial values: false, false and true.
+                if(intSerializationVersion >= 499052)
                 {
-                    this.ConsideredAsNewForKG300_LCA = aon.GetBoolean("ConsideredAsNewForKG300_LCA");
-                    this.ConsideredAsExistingForKG300_LCA = aon.GetBoolean("ConsideredAsExistingForKG300_LCA");
-                    this.IsConsideredForBuildingMassOfRenewableRawMaterials = aon.GetBoolean("IsConsideredForBuildingMassOfRenewableRawMaterials");
+                    try
+                    {
+                        this.ConsideredAsNewForKG300_LCA = aon.GetBoolean("ConsideredAsNewForKG300_LCA");
+                        this.ConsideredAsExistingForKG300_LCA = aon.GetBoolean("ConsideredAsExistingForKG300_LCA");
+                        this.IsConsideredForBuildingMassOfRenewableRawMaterials = aon.GetBoolean("IsConsideredForBuildingMassOfRenewableRawMaterials");
+                    }
+                    catch
+                    {
+
+                    }
                 }
             }
 
