@@ -542,7 +542,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfExternalWalls.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfExternalWalls.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.UpperBuildingCompletion:
@@ -552,7 +552,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfExternalRoofs.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfExternalRoofs.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.LowerBuildingCompletion:
@@ -562,7 +562,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfFloors.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfFloors.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsNorth:
@@ -572,7 +572,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsNorth.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsNorth.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsNorthEast:
@@ -582,7 +582,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsNorthEast.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsNorthEast.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsEast:
@@ -592,7 +592,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsEast.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsEast.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsSouthEast:
@@ -602,7 +602,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsSouthEast.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsSouthEast.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsSouth:
@@ -612,7 +612,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsSouth.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsSouth.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsSouthWest:
@@ -622,7 +622,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsSouthWest.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsSouthWest.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsWest:
@@ -632,7 +632,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsWest.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsWest.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsNorthWest:
@@ -642,7 +642,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsNorthWest.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsNorthWest.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 case TypeOfConstructionElement.WindowsHorizontal:
@@ -652,7 +652,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                     }
                     else
                     {
-                        this.htCEsOfWindowsHorizontal.Add(pIDofCE, pSubtractedValue);
+                        this.htCEsOfWindowsHorizontal.Add(pIDofCE, -pSubtractedValue);
                     }
                     break;
                 // Undefined and unknown groups change nothing.
