@@ -33,11 +33,11 @@ namespace DIN18599DataModel.P0GeneralModel
 
       // property backing variables
       private Int16 m_enumGroundType = 1;
-      private float m_flambda;
-      private float m_frhoc;
+      private float m_flambda = -1.0f;
+      private float m_frhoc = -1.0f;
       private float m_fv = 3.0f;
       private Int16 m_enumLocation = 1;
-      private float m_ff_w;
+      private float m_ff_w = -1.0f;
       private bool m_bFlowingGroundWater;
       private float m_fz_w = 5.0f;
       /// <summary>
