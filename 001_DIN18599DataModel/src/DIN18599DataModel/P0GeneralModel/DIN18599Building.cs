@@ -4369,7 +4369,8 @@ namespace DIN18599DataModel.P0GeneralModel
 				m_SimplifiedGeometryAssigningFromBuilding = (DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry.P0SimplifiedGeometryAssigningFromBuildingSettings)info.GetValue("m_SimplifiedGeometryAssigningFromBuilding",typeof(DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry.P0SimplifiedGeometryAssigningFromBuildingSettings));
 			}
 			// From 40052 on, the building parameters are read, but a read that throws is
-			// swallowed. In that case the field keeps its initial value and loading continues.
+			// swallowed. In that case a new parameter object bound to this building is created
+			// and loading continues.
 			// Files older than 40052 get a new parameter object bound to this building.
 			if(m_iMeassuredVersion >= 40052)
 			{	
@@ -4380,6 +4381,7 @@ namespace DIN18599DataModel.P0GeneralModel
 				catch
 				{
 				//compatibility with new P0BuildingParameters
+					m_BuildingParameters = new P0BuildingParameters(this);
 				}
 			}
 			else
@@ -4530,6 +4532,7 @@ namespace DIN18599DataModel.P0GeneralModel
 			if (m_CircuitHeatAir != null || m_CircuitColdAir!=null)
 			{
 
+				if (m_CircuitHeatAir != null)
 				foreach (DIN18599DataModel.P7Cooling.P7AirCircuit circ in m_CircuitHeatAir.Values)
 				{
 					// Add throws if an ID from a legacy table already exists in CircuitAir. Heat
@@ -4542,6 +4545,7 @@ namespace DIN18599DataModel.P0GeneralModel
 
 				}
 
+				if (m_CircuitColdAir != null)
 				foreach (DIN18599DataModel.P7Cooling.P7AirCircuit circ in m_CircuitColdAir.Values)
 				{
 					this.CircuitAir.Add(circ.strObjectID, circ);
