@@ -188,9 +188,9 @@ namespace DIN18599DataModel.P0GeneralModel
         /// </summary>
         public override int GetHashCode()
         {
-            // Uses the reference-based hash, so two objects that are equal by ID can still have
-            // different hash codes; they do not act as the same key in a hash table.
-            return base.GetHashCode();
+            // Uses the hash of the object ID, so two objects that are equal by ID have the same
+            // hash code and act as the same key in a hash table.
+            return this.m_strObjectID == null ? 0 : this.m_strObjectID.GetHashCode();
         }
         #endregion
         #region public properties
