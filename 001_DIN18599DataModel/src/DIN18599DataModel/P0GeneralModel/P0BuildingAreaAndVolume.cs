@@ -12,9 +12,10 @@ namespace DIN18599DataModel.P0GeneralModel {
 
         }
         /// <summary>
-        /// AreaVolume_total is not reset here; only the two conditioned-area totals are cleared.
+        /// Clears the total area and volume and the two conditioned-area totals.
         /// </summary>
         public void Reset () {
+            this.AreaVolume_total.Reset ();
             this.AreaVolume_OnlyThermallyConditioned.Reset ();
             this.AreaVolume_AllConditionedZones.Reset ();
         }
