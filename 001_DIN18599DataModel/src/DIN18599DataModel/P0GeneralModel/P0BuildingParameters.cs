@@ -580,8 +580,7 @@ namespace DIN18599DataModel.P0GeneralModel {
 			}
 			//
 			if (aSerVersion >= 50000) {
-				// strReferencesValidFor is written by GetObjectData but never read back here, so
-				// after loading it always keeps its empty default.
+				this.strReferencesValidFor = info.GetString ("strReferencesValidFor");
 				this.f_B_design = info.GetSingle ("f_B_design");
 				this.f_Ag_design = info.GetSingle ("f_Ag_design");
 				this.f_P_design = info.GetSingle ("f_P_design");
