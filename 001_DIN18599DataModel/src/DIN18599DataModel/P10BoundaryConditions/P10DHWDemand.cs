@@ -80,6 +80,7 @@ namespace DIN18599DataModel.P10BoundaryConditions
 			m_fReferenceArea = pExistingObject.m_fReferenceArea;
 			m_strZoneIDWhereDemandIsCovered = pExistingObject.m_strZoneIDWhereDemandIsCovered;
 			m_strApproxDHWDemandID = pExistingObject.m_strApproxDHWDemandID;
+			m_ParentZone = pExistingObject.m_ParentZone;
 			m_enBasedOn = pExistingObject.m_enBasedOn;
 			m_enCorrectionDHWDemand = pExistingObject.m_enCorrectionDHWDemand;
          // The copy takes over the demand ID without touching reference counts, so the copy and
