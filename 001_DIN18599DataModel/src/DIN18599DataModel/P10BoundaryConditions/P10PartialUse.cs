@@ -223,11 +223,15 @@ namespace DIN18599DataModel.P10BoundaryConditions
       protected P10PartialUse(SerializationInfo info, StreamingContext context)
 			: base(info, context)
 			{
-			// The version entry is not read, so every field here must exist in any file this class
-			// is to load. Adding a field needs a version check like the other classes use.
+			// The version entry is read so that fields added in later versions are only read from
+			// files that contain them. Adding a field needs a version check like the one below.
+			int iSerVersion = info.GetInt32("m_SerVersionP10PartialUse");
 			m_fArea = info.GetSingle("m_fArea");
 			this.m_strUserProfileID = info.GetString("m_strUserProfileID");
-			m_bAverageMinimalExternalAirExchange = info.GetBoolean("m_bAverageMinimalExternalAirExchange");
+			if(iSerVersion >= 10501)
+				{
+				m_bAverageMinimalExternalAirExchange = info.GetBoolean("m_bAverageMinimalExternalAirExchange");
+				}
          // Re-saving always writes the current version number, whatever version was read.
          m_SerVersionP10PartialUse = 10702;
 			}
