@@ -379,8 +379,8 @@ namespace DIN18599DataModel.P1Navigator
             lResult.Q_l_f_in = pObject1.Q_l_f_in * pMult;
             lResult.W_f_in = pObject1.W_f_in * pMult;
             lResult.Q_el_f_in = pObject1.Q_el_f_in * pMult;
-            lResult.Q_h_r_f_in = pObject1.Q_h_r_f_in;
-            lResult.Q_prod_x = pObject1.Q_prod_x;
+            lResult.Q_h_r_f_in = pObject1.Q_h_r_f_in * pMult;
+            lResult.Q_prod_x = pObject1.Q_prod_x * pMult;
             lResult.ImportFloatArray(pObject1.fValues);
             return lResult;
         }
