@@ -184,7 +184,7 @@ namespace DIN18599DataModel.P1Navigator
 
 			foreach (P1FinalEnergyValues l_FinalEnergyValue in this.FinalEnergyByEnergySource.Values)
 			{
-				l_FinalEnergyValue.ConvertToRelatedToLowerCalorificValue();
+				l_FinalEnergyValue.ConvertToRelatedToUpperCalorificValue();
 			}
 
 			this.SumFinalEnergy();
