@@ -114,6 +114,7 @@ namespace DIN18599DataModel.P1Navigator {
             Lighting = new P0MonthlyValue(pExist.Q_f_in.Lighting);
             LightingWithoutAux = new P0MonthlyValue(pExist.Q_f_in.LightingWithoutAux);
             Ventilation = new P0MonthlyValue(pExist.Q_f_in.Ventilation);
+            Steam = new P0MonthlyValue(pExist.Q_f_in.Steam);
             SteamWithoutAux = new P0MonthlyValue(pExist.Q_f_in.SteamWithoutAux);
             Aux = new P0MonthlyValue(pExist.Q_f_in.Aux);
             AuxWithoutVentilation = new P0MonthlyValue(pExist.Q_f_in.AuxWithoutVentilation);
@@ -294,6 +295,7 @@ namespace DIN18599DataModel.P1Navigator {
             // The result is viewed as its base type so that MultiplyWithFactor reaches the
             // inherited monthly values, not the method declared in this class.
             P0MonthlyValue ppBase = pp;
+            ppBase.ImportP0MonthlyValue(pObject1);
             ppBase.MultiplyWithFactor(pMult);
             return pp;
         }
