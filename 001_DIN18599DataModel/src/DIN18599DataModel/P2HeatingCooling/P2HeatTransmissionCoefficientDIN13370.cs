@@ -108,9 +108,9 @@ namespace DIN18599DataModel.P2HeatingCooling
 					bHasHighLosses = info.GetBoolean("m_bHasHighLosses");
 					fL_s = info.GetSingle("m_fL_s");
 					Phi_m_heating = (P0MonthlyValue)info.GetValue("m_Phi_m_heating", typeof(P0MonthlyValue));
-					Phi_m_heating_we = (P0MonthlyValue)info.GetValue("m_Phi_m_heating", typeof(P0MonthlyValue));
+					Phi_m_heating_we = new P0MonthlyValue(Phi_m_heating);
 					Phi_m_cooling = (P0MonthlyValue)info.GetValue("m_Phi_m_cooling", typeof(P0MonthlyValue));
-					Phi_m_cooling_we = (P0MonthlyValue)info.GetValue("m_Phi_m_cooling", typeof(P0MonthlyValue));
+					Phi_m_cooling_we = new P0MonthlyValue(Phi_m_cooling);
 					fPhi_G_jul = info.GetSingle("m_fPhi_G_jul");
 					fPhi_G_sept = info.GetSingle("m_fPhi_G_sept");
 				}
