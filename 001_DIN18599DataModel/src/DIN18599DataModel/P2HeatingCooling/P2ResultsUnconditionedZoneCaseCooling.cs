@@ -27,8 +27,8 @@ namespace DIN18599DataModel.P2HeatingCooling
         private float m_fSumH;
 
         /// <summary>
-        /// Created here and replaced by Reset, but neither copied by the copy constructor nor
-        /// serialized, so both come back empty after Clone or deserialization.
+        /// Created here and replaced by Reset, and copied by the copy constructor but not
+        /// serialized, so both come back empty after deserialization.
         /// </summary>
         private P0MonthlyValue m_n_ue = new P0MonthlyValue();
         private P0MonthlyValue m_H_V_ue = new P0MonthlyValue();
@@ -63,6 +63,8 @@ namespace DIN18599DataModel.P2HeatingCooling
             m_fH_T_iu = pExistingObject.m_fH_T_iu;
             m_fH_V_iu = pExistingObject.m_fH_V_iu;
             m_fSumH = pExistingObject.m_fSumH;
+            m_n_ue = new P0MonthlyValue(pExistingObject.m_n_ue);
+            m_H_V_ue = new P0MonthlyValue(pExistingObject.m_H_V_ue);
         }
         public Object Clone()
         {
