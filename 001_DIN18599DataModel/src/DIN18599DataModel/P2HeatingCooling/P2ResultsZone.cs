@@ -96,12 +96,12 @@ namespace DIN18599DataModel.P2HeatingCooling
                 return;
 
             // Each nested copy constructor is given the source member as is; a null member in the
-            // source, as left by the flag constructor for unheated or uncooled zones, is passed on
-            // unchanged to that constructor.
-            this.m_Q_h_b_a = new P2NetEnergyAnnual(pExistingObject.m_Q_h_b_a);
-            this.m_Q_c_b_a = new P2NetEnergyAnnual(pExistingObject.m_Q_c_b_a);
-            this.m_Qdot_h_max = new P2NetEnergyMaximumHeatingPower(pExistingObject.m_Qdot_h_max);
-            this.m_Qdot_c_max = new P2NetEnergyMaximumCoolingPower(pExistingObject.m_Qdot_c_max);
+            // source, as left by the flag constructor for unheated or uncooled zones, stays null
+            // in the copy.
+            this.m_Q_h_b_a = pExistingObject.m_Q_h_b_a == null ? null : new P2NetEnergyAnnual(pExistingObject.m_Q_h_b_a);
+            this.m_Q_c_b_a = pExistingObject.m_Q_c_b_a == null ? null : new P2NetEnergyAnnual(pExistingObject.m_Q_c_b_a);
+            this.m_Qdot_h_max = pExistingObject.m_Qdot_h_max == null ? null : new P2NetEnergyMaximumHeatingPower(pExistingObject.m_Qdot_h_max);
+            this.m_Qdot_c_max = pExistingObject.m_Qdot_c_max == null ? null : new P2NetEnergyMaximumCoolingPower(pExistingObject.m_Qdot_c_max);
             
 			this.m_fC_wirk = pExistingObject.m_fC_wirk;
 
@@ -135,10 +135,10 @@ namespace DIN18599DataModel.P2HeatingCooling
                 }
             }
 
-            // Always creates both unconditioned-zone objects; the heating one turns a null source
-            // into an object with empty month slots rather than null.
-            this.m_Theta_u_h = new P2ResultsUnconditionedZoneCaseHeating(pExistingObject.m_Theta_u_h);
-            this.m_Theta_u_c = new P2ResultsUnconditionedZoneCaseCooling(pExistingObject.m_Theta_u_c);
+            // Creates each unconditioned-zone object only when the source has one; a null source
+            // stays null.
+            this.m_Theta_u_h = pExistingObject.m_Theta_u_h == null ? null : new P2ResultsUnconditionedZoneCaseHeating(pExistingObject.m_Theta_u_h);
+            this.m_Theta_u_c = pExistingObject.m_Theta_u_c == null ? null : new P2ResultsUnconditionedZoneCaseCooling(pExistingObject.m_Theta_u_c);
         }
 		
 		/// <summary>
