@@ -196,9 +196,14 @@ namespace DIN18599DataModel.P2HeatingCooling
             // 40099) marks when a key first appears in the stored data.
             int iVersionNumber = (int)info.GetInt32("m_SerVersionP2TemperatureCorrectionFactor");
 
-            // m_fRx is written by GetObjectData but never read here, so after loading it keeps its
+            // m_fRx is read only when the stored data contains it; otherwise it keeps its
             // default of -1.
             this.m_fB = (float)info.GetSingle("m_fB");  // 10700
+            foreach (SerializationEntry entry in info)
+            {
+                if (entry.Name == "m_fRx")
+                    this.m_fRx = (float)info.GetSingle("m_fRx");
+            }
 
             // Data older than 30012 has no flag keys, so both flags are set to false explicitly.
             if (iVersionNumber < 30012)
