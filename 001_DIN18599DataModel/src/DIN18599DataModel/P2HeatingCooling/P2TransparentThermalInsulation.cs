@@ -218,9 +218,16 @@ namespace DIN18599DataModel.P2HeatingCooling
 			this.m_enumCalculationShadingByBuildings		= (short)info.GetInt16("m_enumCalculationShadingByBuildings"); // 10555
 
 
-			// The large-component flag is read unconditionally. Data written without this key
-			// makes GetBoolean throw.
-			this.m_bIsLargeComponent = (bool)info.GetBoolean("m_bIsLargeComponent");  // 10557
+			// The large-component flag is read only when present. Data written without this key
+			// keeps the default value false.
+			foreach (SerializationEntry entry in info)
+			{
+				if (entry.Name == "m_bIsLargeComponent")
+				{
+					this.m_bIsLargeComponent = (bool)info.GetBoolean("m_bIsLargeComponent");  // 10557
+					break;
+				}
+			}
 
 
 			// The version is not read from the data, only set to 10702 after loading.
