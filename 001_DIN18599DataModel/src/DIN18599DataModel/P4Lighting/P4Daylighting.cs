@@ -137,11 +137,11 @@ namespace DIN18599DataModel.P4Lighting
 			m_enumDaylightMode		= info.GetInt16("m_enumDaylightMode");
 			m_fD_RB = info.GetSingle("m_fD_RB");
 
-			// Files older than 20100 have no fD_mean_j entry. They load as 0, not as the -1
-			// default a new object gets, so a check for -1 will not catch them.
+			// Files older than 20100 have no fD_mean_j entry. They load as the -1
+			// default a new object gets, so a check for -1 will catch them.
 			if(m_SerVersion <	20100)
 			{
-				m_fD_mean_j = 0.0f;
+				m_fD_mean_j = -1.0f;
 			}
 			else
 			{
