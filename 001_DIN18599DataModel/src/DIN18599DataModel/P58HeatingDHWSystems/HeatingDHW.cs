@@ -1344,10 +1344,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             protected P8DHWGeneratorHeatedStorage( SerializationInfo info, StreamingContext context )
                 : base( info, context )
                 {
-                // These two values are read unconditionally, so any file loaded here must carry
-                // the storage data written by GetObjectData.
-                bStandard = info.GetBoolean("m_beta_k_100_Standard");
-                fbeta_k_100 = info.GetSingle("m_feta_k_100");
+                // Files written before the storage data was added lack these two values; they
+                // then keep their defaults.
+                try
+                    {
+                    bStandard = info.GetBoolean("m_beta_k_100_Standard");
+                    fbeta_k_100 = info.GetSingle("m_feta_k_100");
+                    }
+                catch (SerializationException)
+                    {
+                    }
 		        // The stored version is not read; the field is reset to the current value.
 		        m_iSerVersion = 10702;
                 }
