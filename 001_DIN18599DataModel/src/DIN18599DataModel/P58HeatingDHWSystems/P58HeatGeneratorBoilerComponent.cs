@@ -910,9 +910,21 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			
 			if (iSerializationVersion >= 49919)
 			{
-				// This value is always written, but it is read only from 49919 on. For older data
-				// it stays 0.
+				// This value is always written. From 49919 on it is read directly. Older data is
+				// read only when the entry is present, otherwise it stays 0.
 				m_fP_aux_pl = info.GetSingle("m_fP_aux_pl");
+			}
+			else
+			{
+				SerializationInfoEnumerator tmpPl = info.GetEnumerator();
+				while (tmpPl.MoveNext())
+				{
+					if (tmpPl.Current.Name.Equals("m_fP_aux_pl"))
+					{
+						m_fP_aux_pl = info.GetSingle("m_fP_aux_pl");
+						break;
+					}
+				}
 			}
 		}
 		
