@@ -329,6 +329,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			if (pExistingObject.theLCACalculationDataPipes != null)
 				this.theLCACalculationDataPipes = pExistingObject.theLCACalculationDataPipes.CloneThis();
 			this.fTheta_e_min = pExistingObject.fTheta_e_min;
+			this.m_bElectricBackupHeatingIsExternal = pExistingObject.m_bElectricBackupHeatingIsExternal;
 			this.fPhi_HL_biv = pExistingObject.fPhi_HL_biv;
 			this.fPhi_hp_biv = pExistingObject.fPhi_hp_biv;
 			this.fP_rated = pExistingObject.fP_rated;
@@ -703,7 +704,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 					P58GenerationUnit lGenerationUnit = Building.GetUnitDHW(m_strLinkedDHWUnitID);
 					if (lGenerationUnit != null)
 					{
-						lGenerationUnit.iReferenceCount -= 1;
+						if (m_strParentUnitID != m_strLinkedDHWUnitID)
+							lGenerationUnit.iReferenceCount -= 1;
 						if (m_strLinkedStorageDHWID != null && m_strLinkedStorageDHWID != "")
 						{
 							P58StorageComponent lStorage = lGenerationUnit.GetStorage(m_strLinkedStorageDHWID);
@@ -770,7 +772,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			{
 				if (m_strLinkedDHWUnitID != null && m_strLinkedDHWUnitID != "")
 				{
-					P58GenerationUnit lGenerationUnit = Building.GetUnitHeating(m_strLinkedDHWUnitID);
+					P58GenerationUnit lGenerationUnit = Building.GetUnitDHW(m_strLinkedDHWUnitID);
 					if (lGenerationUnit != null)
 					{
 						lGenerationUnit.iReferenceCount -= 1;
@@ -801,7 +803,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 						}
 					}
 					value.iReferenceCount += 1;
-					P58GenerationUnit lGenerationUnit = Building.GetUnitHeating(m_strLinkedDHWUnitID);
+					P58GenerationUnit lGenerationUnit = Building.GetUnitDHW(m_strLinkedDHWUnitID);
 					if (lGenerationUnit != null)
 						lGenerationUnit.iReferenceCount += 1;
 				}
@@ -2469,8 +2471,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				float[] myValues_l_15 = (float[])info.GetValue("m_fdeltatheta_B", typeof(float[]));
 				float[] myValues_l_19 = (float[])info.GetValue("m_fQ_w_f_1", typeof(float[]));
 				float[] myValues_l_24 = (float[])info.GetValue("m_ft_ON_w_aux", typeof(float[]));
-				// The old key "m_fn_hours_t" feeds m_fHH_t. A later branch reads m_fHH_t again for
-				// every version, and that read wins.
+				// The old key "m_fn_hours_t" feeds m_fHH_t. A later branch reads m_fHH_t again only
+				// from version 10901 on.
 				float[] myValues_l_18 = (float[])info.GetValue("m_fn_hours_t", typeof(float[]));
 				float[] myValues_l_23 = (float[])info.GetValue("m_fp_bu_w", typeof(float[]));
 				//Werte für Monate befüllen
@@ -2608,7 +2610,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			{
 				this.m_bCalculate_theta_HG = info.GetBoolean("m_bCalculate_theta_t");
 				this.m_ftheta_HG = info.GetSingle("m_ftheta_t");
-				this.m_fHH_t = (P0MonthlyValue)info.GetValue("m_fn_hours_t", typeof(P0MonthlyValue));
+				if (mSerVersionP58HeatGeneratorHeatPumpComponent >= 10901)
+					this.m_fHH_t = (P0MonthlyValue)info.GetValue("m_fn_hours_t", typeof(P0MonthlyValue));
 			}
 			else
 			{
