@@ -256,12 +256,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             m_roomaut = p_oInfo.GetSingle("m_roomaut");
             m_int_inc = p_oInfo.GetSingle("m_int_inc");
 
-            // Only streams written with a version above 40046 contain "m__". Older streams would
-            // throw on this read, so m__ keeps its default of 0 for them and AddUp falls back to
+            // Older streams do not contain "m__" and would throw on a direct read, so the key is
+            // looked up first. m__ keeps its default of 0 for them and AddUp falls back to
             // str + ctr + emb.
-            if (iStoredSerializationVersion > 40046)
+            foreach (SerializationEntry oEntry in p_oInfo)
             {
-                m__ = p_oInfo.GetSingle("m__");
+                if (oEntry.Name == "m__")
+                {
+                    m__ = p_oInfo.GetSingle("m__");
+                    break;
+                }
             }
         }
         /// <summary>
@@ -271,9 +275,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// <param name="context"></param>
         public void GetObjectData(SerializationInfo info, StreamingContext context)
         {
-            // The version is written first and read before any field on load. Because the constant
-            // is still 40046, streams written here fail the "> 40046" test and m__ is skipped on
-            // load even though it is written below.
+            // The version is written first and read before any field on load. m__ is read back on
+            // load whenever its key is present in the stream.
             info.AddValue("m_SerVersionP58ResultsEmission", m_cnstSerializationVersion);
 
             base.GetObjectData(info, context);
@@ -300,8 +303,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             info.AddValue("m_roomaut", m_roomaut);
             info.AddValue("m_int_inc", m_int_inc);
 
-            // Writing a new key is not enough; the reading constructor only picks it up behind a
-            // version check, and the constant has to be raised past that check's threshold.
+            // The reading constructor picks this key up only when it is present in the stream.
             info.AddValue("m__", m__);
         }
 
