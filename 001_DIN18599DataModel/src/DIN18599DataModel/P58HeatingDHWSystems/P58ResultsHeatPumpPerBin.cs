@@ -876,8 +876,20 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         [XmlElement(Order = 9310)]
         public List<P58ResultsHeatPumpPerBin14825> Points
         {
-            get { return m_lstPoints; }
+            get { RemoveReplacedPoints(); return m_lstPoints; }
             set { m_lstPoints = value; }
+        }
+
+        /// <summary>
+        /// Keeps only the last entry for each point name, so points read back from XML replace
+        /// the default points created by the constructor.
+        /// </summary>
+        private void RemoveReplacedPoints()
+        {
+            if (m_lstPoints == null || m_lstPoints.Select(item => item.strPoint).Distinct().Count() == m_lstPoints.Count)
+                return;
+            List<P58ResultsHeatPumpPerBin14825> lst = m_lstPoints;
+            m_lstPoints = lst.Where((item, i) => lst.FindLastIndex(other => other.strPoint == item.strPoint) == i).ToList();
         }
 
         /// <summary>
