@@ -69,6 +69,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             m_fP_V = pExistingObject.m_fP_V;
             m_fP_P = pExistingObject.m_fP_P;
             m_fQdot_LH = pExistingObject.m_fQdot_LH;
+            m_sNumUnits = pExistingObject.m_sNumUnits;
             // Deep copies, so a clone and its source do not share monthly arrays.
             if (pExistingObject.m_fQ_C != null)
             {
