@@ -595,8 +595,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
       this.m_bConstantTemperatureBoiler          = false;
       this.m_bBiomassBoiler                      = false;
       this.m_bCondensingBoiler                   = false;
+      this.m_bCombinationBoiler                  = false;
       this.m_bSolarGeneration                    = false;
       this.m_bHeatPump                           = false;
+      this.m_bCHP                                = false;
       // ftheta_VA, ftheta_RA and bConnectedToDHWStation go through their property setters. These
       // are plain assignments, so the result is the same as setting the fields.
       this.ftheta_VA                             = 0;
