@@ -27,7 +27,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 	{
 		/// <summary>
 		/// Version written with every save under the key "m_SerVersionP5OperatingDataMonth". The
-		/// loading constructor compares it against thresholds such as 20010, 30040 and 49901, so it
+		/// loading constructor compares it against thresholds such as 20010, 30040 and 40045, so it
 		/// must be raised whenever a field is added to the saved set.
 		/// </summary>
 		private int m_SerVersion = 40045;				// Serialization info
@@ -99,9 +99,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		{
 			// Berechnungsschritt 1
             m_ftheta_e = pSource.m_ftheta_e;
-            // The copy constructor copies every field of this class except m_fNetEnergy, m_fQoutg
-            // and m_fQoutgInd. After CloneThis, the three Stove* values of the copy keep their
-            // default of zero.
+            // The copy constructor copies every field of this class, including the three Stove*
+            // values.
             m_ftheta_i = pSource.m_ftheta_i;
             m_fQ_x_b = pSource.m_fQ_x_b;
             m_fQ_h_b = pSource.m_fQ_h_b;
@@ -160,6 +159,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fQ_w_outg_WST = pSource.m_fQ_w_outg_WST;
 
 			m_fLossesInRVAirCircuit = pSource.m_fLossesInRVAirCircuit;
+
+			m_fNetEnergy = pSource.m_fNetEnergy;
+			m_fQoutg = pSource.m_fQoutg;
+			m_fQoutgInd = pSource.m_fQoutgInd;
 		}
 
 		#region Interface ICloneable
@@ -616,12 +619,15 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			{ 
 				m_fQ_x_outg_total = pSource.GetSingle("m_fQ_x_outg_total");
 			}
-			// Threshold 49901 is above the m_SerVersion of 40045 that this class writes, so this
-			// branch is never taken for files saved by this class. m_fQ_w_outg_WST therefore loads
-			// as 0 even though GetObjectData writes it.
-			if(_serVersion >= 49901)
+			// Files of this class carry version 40045, so m_fQ_w_outg_WST is looked up by its key;
+			// older files without it keep 0.
+			foreach(SerializationEntry oEntry in pSource)
 			{ 
-				m_fQ_w_outg_WST = pSource.GetSingle("m_fQ_w_outg_WST");
+				if(oEntry.Name == "m_fQ_w_outg_WST")
+				{
+					m_fQ_w_outg_WST = pSource.GetSingle("m_fQ_w_outg_WST");
+					break;
+				}
 			}
 		}
 
