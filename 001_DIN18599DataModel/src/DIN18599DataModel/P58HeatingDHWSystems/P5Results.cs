@@ -2,6 +2,8 @@ using System;
 using System.Runtime.Serialization;
 using System.Security;
 using System.Runtime.InteropServices;
+using System.IO;
+using System.Runtime.Serialization.Formatters.Binary;
 
 using DIN18599DataModel.P0GeneralModel;
 
@@ -28,6 +30,31 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <param name="pExistingObject">object that shall be copied</param>
 		public P5Results(P5Results pExistingObject):base(pExistingObject)
 		{
+			m_fQ_h = (P58ResultsEnergy) DeepCopy(pExistingObject.m_fQ_h);
+			m_fQ_h_ac = (P58ResultsEnergy) DeepCopy(pExistingObject.m_fQ_h_ac);
+			m_fQ_h_r = (P58ResultsEnergy) DeepCopy(pExistingObject.m_fQ_h_r);
+			m_fQ_rv = (P58ResultsEnergy) DeepCopy(pExistingObject.m_fQ_rv);
+			m_fQ_w = (P58ResultsEnergy) DeepCopy(pExistingObject.m_fQ_w);
+			m_fQ_h_aux = (P58ResultsAuxiliary) DeepCopy(pExistingObject.m_fQ_h_aux);
+			m_fQ_h_ac_aux = (P58ResultsAuxiliary) DeepCopy(pExistingObject.m_fQ_h_ac_aux);
+			m_fQ_h_r_aux = (P58ResultsAuxiliary) DeepCopy(pExistingObject.m_fQ_h_r_aux);
+			m_fQ_rv_aux = (P58ResultsAuxiliary) DeepCopy(pExistingObject.m_fQ_rv_aux);
+			m_fQ_w_aux = (P58ResultsAuxiliary) DeepCopy(pExistingObject.m_fQ_w_aux);
+			m_fQ_I_h = pExistingObject.m_fQ_I_h;
+			m_fQ_I_w = pExistingObject.m_fQ_I_w;
+		}
+
+		private static object DeepCopy(object pSource)
+		{
+			if (pSource == null)
+				return null;
+			using (MemoryStream _stream = new MemoryStream())
+			{
+				BinaryFormatter _formatter = new BinaryFormatter();
+				_formatter.Serialize(_stream, pSource);
+				_stream.Position = 0;
+				return _formatter.Deserialize(_stream);
+			}
 		}
 
 		#region default constructor and destructor
@@ -62,9 +89,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		  
 		public P5Results CloneThis()
 		{
-			// The copy constructor only passes the object to P0ResultsBaseClass. The ten
-			// P58Results* members of the copy are fresh empty objects, and m_fQ_I_h is 0, so none
-			// of this class's own values is copied.
+			// The copy constructor passes the object to P0ResultsBaseClass and makes deep copies
+			// of the ten P58Results* members; m_fQ_I_h and m_fQ_I_w are copied as well.
 			return new P5Results(this);
 		}
 		#endregion
