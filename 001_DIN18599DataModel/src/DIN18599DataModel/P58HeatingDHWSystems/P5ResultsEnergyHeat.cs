@@ -44,6 +44,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			{
 				m_Monthly[i]	= new P5Results(pExistingObject.m_Monthly[i]);
 			}
+			m_fStoveSPF    = pExistingObject.m_fStoveSPF;
+			m_fVentStoveSFP = pExistingObject.m_fVentStoveSFP;
 		}
 
 		public P5ResultsEnergyHeat()
@@ -89,8 +91,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				AddEnergy(m_Annual.fQ_h_r,m_Monthly[i].fQ_h_r);
 				AddEnergy(m_Annual.fQ_rv,m_Monthly[i].fQ_rv);
 				AddEnergy(m_Annual.fQ_w,m_Monthly[i].fQ_w);
-				// The DHW auxiliary values (fQ_w_aux) are not summed into the annual total, unlike
+				// The DHW auxiliary values (fQ_w_aux) are summed into the annual total, like
 				// the other auxiliary groups.
+				AddAux(m_Annual.fQ_w_aux,m_Monthly[i].fQ_w_aux);
 				AddAux(m_Annual.fQ_h_aux,m_Monthly[i].fQ_h_aux);
 				AddAux(m_Annual.fQ_h_ac_aux,m_Monthly[i].fQ_h_ac_aux);
 				AddAux(m_Annual.fQ_h_r_aux,m_Monthly[i].fQ_h_r_aux);
