@@ -247,6 +247,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fP_th_CHP														= pExistingObject.m_fP_th_CHP;
 			m_fV_PS															= pExistingObject.m_fV_PS;
 			m_feta_el														= pExistingObject.m_feta_el;
+			m_t_Volllast_CHP_NZ												= ((pExistingObject.m_t_Volllast_CHP_NZ != null) ? new P0GeneralModel.P0MonthlyValue(pExistingObject.m_t_Volllast_CHP_NZ) : null);
+			m_t_Volllast_CHP_NNZ											= ((pExistingObject.m_t_Volllast_CHP_NNZ != null) ? new P0GeneralModel.P0MonthlyValue(pExistingObject.m_t_Volllast_CHP_NNZ) : null);
 			m_feta_el_CHP_BOL												= pExistingObject.m_feta_el_CHP_BOL;
 			m_feta_CHP_BOL													= pExistingObject.m_feta_CHP_BOL;
 			m_fP_el_CHP_BOL													= pExistingObject.m_fP_el_CHP_BOL;
