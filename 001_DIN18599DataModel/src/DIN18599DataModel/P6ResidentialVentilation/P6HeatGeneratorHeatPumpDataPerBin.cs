@@ -64,8 +64,9 @@ namespace DIN18599DataModel.P6ResidentialVentilation
             m_fp_el_x_WP_i = pExistingObject.m_fp_el_x_WP_i;
             m_fCOP_t_x_i = pExistingObject.m_fCOP_t_x_i;
             m_fepsilon_el_h_WP_i = pExistingObject.m_fepsilon_el_h_WP_i;
-            // m_ftheta_sink_i and m_enDataType are not copied here, so a clone keeps default sink
+            // m_ftheta_sink_i and m_enDataType are copied here, so a clone keeps the sink
             // temperature and data type.
+            m_enDataType = pExistingObject.m_enDataType;
             fVdotAtDatapoint = pExistingObject.fVdotAtDatapoint;
         }
 
