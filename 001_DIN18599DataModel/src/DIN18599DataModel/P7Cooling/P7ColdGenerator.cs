@@ -293,14 +293,15 @@ namespace DIN18599DataModel.P7Cooling
 		public P7ColdGeneratorComponentGroundWater( P7ColdGeneratorComponentGroundWater pExistingObject )
 			: base( pExistingObject )
 		{
-			// The monthly values in m_QC_reg_GW are not copied. A clone keeps the empty
-			// P0MonthlyValue from the field initializer instead of the source's values.
+			// The monthly values in m_QC_reg_GW are deep copied. When the source holds null, the
+			// clone keeps the empty P0MonthlyValue from the field initializer.
 			if( pExistingObject == null ) return;
 			
 			m_fm_dot_GW									= pExistingObject.m_fm_dot_GW;								
 			m_ftheta_W_Rueck							= pExistingObject.m_ftheta_W_Rueck;							
 			m_enumGroundWaterPumpType                   = pExistingObject.m_enumGroundWaterPumpType;                
 			m_enumGroundWaterPumpControl                = pExistingObject.m_enumGroundWaterPumpControl;             
+			if( pExistingObject.m_QC_reg_GW			 != null ) m_QC_reg_GW			= new P0GeneralModel.P0MonthlyValue( pExistingObject.m_QC_reg_GW		);
 		}
 
 
@@ -488,8 +489,8 @@ namespace DIN18599DataModel.P7Cooling
 		public P7ColdGeneratorComponentRV( P7ColdGeneratorComponentRV pExistingObject )
 			: base( pExistingObject )
 		{
-			// Unlike the ground probe class, the monthly values m_Q_rc_g and m_f_g_cu are not
-			// copied. A clone starts with new empty instances.
+			// As in the ground probe class, the monthly values m_Q_rc_g and m_f_g_cu are deep
+			// copied. A null in the source leaves the clone with a new empty instance.
 			if( pExistingObject == null ) return;
 
 			// V 30.06)
@@ -511,6 +512,8 @@ namespace DIN18599DataModel.P7Cooling
 			m_fP_el_c                                   = pExistingObject.m_fP_el_c                                 ;                 
 			m_fP_el_c_P0                                = pExistingObject.m_fP_el_c_P0                              ;              
 			m_fP_el_c_therm                             = pExistingObject.m_fP_el_c_therm                           ;              
+			if( pExistingObject.m_Q_rc_g != null ) m_Q_rc_g = new P0GeneralModel.P0MonthlyValue( pExistingObject.m_Q_rc_g );
+			if( pExistingObject.m_f_g_cu != null ) m_f_g_cu = new P0GeneralModel.P0MonthlyValue( pExistingObject.m_f_g_cu );
 		}
 
 
@@ -1403,30 +1406,32 @@ namespace DIN18599DataModel.P7Cooling
 		}
 
 		/// <summary>
-		/// Unlike the cold water circuit, the result of Add is ignored here. The new emission is
-		/// returned and typed even if the collection rejected it, so the caller can get an object
-		/// that is not held by the circuit.
+		/// As in the cold water circuit, this returns null when the emission collection rejects the
+		/// new item. On success the emission inherits the circuit's type.
 		/// </summary>
 		public P7EmissionComponent NewEmission( string pID, string pName )
 		{
 			P7EmissionComponent pSubNew = new P7EmissionComponent(pID, pName, base.enumLibraryType );
 			pSubNew.strParentID = base.strObjectID;
 
-			m_P2Emissions.Add(pSubNew);
-			pSubNew.enCircuitType = base.enCircuitType;
+			if( !m_P2Emissions.Add(pSubNew) )
+				return null;
+			else
+				pSubNew.enCircuitType = base.enCircuitType;
 
 			return pSubNew;
 		}
 
 		/// <summary>
-		/// The result of Add is ignored here as well. A rejected distribution is still returned,
-		/// and GetDistribution will not find it afterwards.
+		/// This returns null when m_AddOns rejects the distribution.
 		/// </summary>
 		public P7ColdWaterForACDistribution NewDistribution( string pID, string pName )
 		{
 			P7ColdWaterForACDistribution pSubNew = new P7ColdWaterForACDistribution(pID, pName, Building );
-			m_AddOns.Add(pSubNew);
-			pSubNew.enCircuitType = base.enCircuitType;
+			if ( !m_AddOns.Add(pSubNew) )
+				return null;
+			else
+				pSubNew.enCircuitType = base.enCircuitType;
 
 			return pSubNew;
 		}
