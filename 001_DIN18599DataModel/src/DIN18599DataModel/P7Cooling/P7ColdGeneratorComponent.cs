@@ -365,6 +365,8 @@ namespace DIN18599DataModel.P7Cooling
             this.m_ff_R_av = pExistingObject.m_ff_R_av;
             this.m_ff_R_FC_design = pExistingObject.m_ff_R_FC_design;
             this.m_ff_R_FC = pExistingObject.m_ff_R_FC;
+            this.m_ff_FC = pExistingObject.m_ff_FC;
+            this.m_ff_FC_design = pExistingObject.m_ff_FC_design;
             this.m_bFreeCoolingServerRoomHighLoad = pExistingObject.m_bFreeCoolingServerRoomHighLoad;
             this.m_enumFreeCooling = pExistingObject.m_enumFreeCooling;
             this.m_enumFreeReCooling = pExistingObject.m_enumFreeReCooling;
