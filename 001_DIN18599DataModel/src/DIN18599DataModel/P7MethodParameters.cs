@@ -1415,8 +1415,8 @@ namespace DIN18599DataModel
                         }
                     }
 
-                    // The two values are passed as fC_Wirk first and fTheta second.
-                    return Interpolation.Get_2DInterpolation(fC_Wirk, fTheta, inter);
+                    // The two values are passed as fTheta first and fC_Wirk second.
+                    return Interpolation.Get_2DInterpolation(fTheta, fC_Wirk, inter);
                 } // endmethod public float P7_Get_f_FC_Air
 
                 /// <summary>
@@ -1457,7 +1457,7 @@ namespace DIN18599DataModel
                             }
                         }
 
-                        // The water variants pass fTheta first and fC_Wirk second, the reverse of
+                        // The water variants pass fTheta first and fC_Wirk second, the same as
                         // Get_f_FC_Air.
                         return Interpolation.Get_2DInterpolation(fTheta, fC_Wirk, inter);
                     } // endif HowFCType
