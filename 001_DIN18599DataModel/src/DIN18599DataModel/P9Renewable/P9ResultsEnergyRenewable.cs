@@ -440,8 +440,7 @@ namespace DIN18599DataModel.P9Renewable
         /// <summary>
         /// Totals each monthly series. Order matters for production: the three sources are totalled
         /// first, then Q_f_prod is replaced by their sum and totalled again. Anything stored in
-        /// Q_f_prod before this call is discarded. TotalElectricityNonResidentialZones is not
-        /// totalled here.
+        /// Q_f_prod before this call is discarded.
         /// </summary>
         public virtual void AddUp()
         {
@@ -468,6 +467,7 @@ namespace DIN18599DataModel.P9Renewable
 		
           TotalElectricityBuilding.AddUp();
           TotalElectricityResidentialZones.AddUp();
+          TotalElectricityNonResidentialZones.AddUp();
           Q_feedin.AddUp();
           Q_gridneed.AddUp();
           Q_selfuse.AddUp();
@@ -490,8 +490,8 @@ namespace DIN18599DataModel.P9Renewable
 	    }//AddUp
       
         /// <summary>
-        /// Clears every series that AddUp totals, in the same grouping.
-        /// TotalElectricityNonResidentialZones is left as it is here too. The float factors are not
+        /// Clears every series that AddUp totals, in the same grouping, except
+        /// TotalElectricityNonResidentialZones, which is left as it is. The float factors are not
         /// reset.
         /// </summary>
         public virtual void Reset()
