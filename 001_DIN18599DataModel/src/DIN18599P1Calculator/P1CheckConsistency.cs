@@ -96,7 +96,10 @@ namespace DIN18599P1Calculator
 										
 				//without this line, the temperatur will be set to non office buildings for zones, which should be a residential zone e.g. fs_heat =0.18 as the result of this a line in P7
 				//here at an position after the line theZone.BoundaryCondition.UserProfile = pBuilding.GetUserProfile(theZone.BoundaryCondition.strUserProfileID);
-				theZone.ResultsParameterZone.bIsNonResidentialZone = theZone.BoundaryCondition.UserProfile.bIsNonResidential;
+				if (theZone.BoundaryCondition.UserProfile != null)
+				{
+					theZone.ResultsParameterZone.bIsNonResidentialZone = theZone.BoundaryCondition.UserProfile.bIsNonResidential;
+				}
 				
 				CheckZoneGeometry(pBuilding, theZone, true);
 
@@ -689,11 +692,10 @@ namespace DIN18599P1Calculator
                         {
                             AdoptGeometry(circ.Geometry, generator.Geometry, null, null);
                         }
-                        else if (circ.Geometry.bGetLandBFromSimplificationP1)
+                        else if (circ.Geometry.bGetLandBFromSimplificationP1 && sum_a_ngf_generator > 0)
                         {
-                            // This runs even when the generator has no linked area, so the sums
-                            // can be 0/0 here and the simplified geometry receives NaN height and
-                            // zero area.
+                            // This is skipped when the generator has no linked area, so the sums
+                            // never give 0/0 here.
                             ProcessSimplifiedGeometryP1(pBuilding, circ.Geometry, sum_a_ngf_generator, sum_h_a_ngf_generator / sum_a_ngf_generator, pBuilding.BuildingGeometry.sn_G, ze_gr_h, false);
                         }
 
@@ -902,9 +904,9 @@ namespace DIN18599P1Calculator
                     }
                     else if (circ.Geometry.bGetLandBFromSimplificationP1)
                     {
-                        // Uses the raw heating group, so an unset value of -1 is passed through
-                        // rather than the default substituted above.
-                        ProcessSimplifiedGeometryP1(pBuilding, circ.Geometry, sum_a_ngf_circ, sum_h_a_ngf_circ / sum_a_ngf_circ, pBuilding.BuildingGeometry.sn_G, pBuilding.BuildingParameters.enumBuildingGroupForHeating, false);
+                        // Uses the heating group with the default substituted above for an
+                        // unset value of -1.
+                        ProcessSimplifiedGeometryP1(pBuilding, circ.Geometry, sum_a_ngf_circ, sum_h_a_ngf_circ / sum_a_ngf_circ, pBuilding.BuildingGeometry.sn_G, ze_gr_h, false);
                     }
                 }
 
