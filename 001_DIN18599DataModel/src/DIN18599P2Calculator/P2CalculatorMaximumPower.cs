@@ -712,7 +712,7 @@ namespace DIN18599P2Calculator
                                     }
                                     else
                                     {
-                                        pJuly.Qdot_sink_max.Q_T.fQ_T_s += l_GroundProperty.fL_s * pdeltaTJuly * -1.0f * 0.001f;
+                                        pJuly.Qdot_source_max.Q_T.fQ_T_s += l_GroundProperty.fL_s * pdeltaTJuly * -1.0f * 0.001f;
                                     }
                                     // September
                                     if (pdeltaTSept > 0)
@@ -721,7 +721,7 @@ namespace DIN18599P2Calculator
                                     }
                                     else
                                     {
-                                        pSept.Qdot_sink_max.Q_T.fQ_T_s += l_GroundProperty.fL_s * pdeltaTSept * -1.0f * 0.001f;
+                                        pSept.Qdot_source_max.Q_T.fQ_T_s += l_GroundProperty.fL_s * pdeltaTSept * -1.0f * 0.001f;
                                     }
                                     break;
                                 }
