@@ -493,7 +493,7 @@ namespace DIN18599P2Calculator
                                 }
                                 else
                                 {
-                                    wResults_theta_u_c.fLs += wTemperatureFactors.fL_s;
+                                    wResults_theta_u_c.fH_T_us += wCE_FS_Results.Cooling.fH_T_s;
                                 }
                             }
                             break;
@@ -597,6 +597,10 @@ namespace DIN18599P2Calculator
 
             wResults_theta_u_c.fH_T_ue = 0;
             wResults_theta_u_c.fH_T_iu = 0;
+            wResults_theta_u_c.fLs = 0;
+            wResults_theta_u_c.fH_T_us = 0;
+            wResults_theta_u_c.theta_u_c_Max_CoolingPower_July.fSum_theta_i_mult_H = 0;
+            wResults_theta_u_c.theta_u_c_Max_CoolingPower_September.fSum_theta_i_mult_H = 0;
 
             P2ResultsParameterConstructionElement wCE_Results = null;
             P2ResultsTransmissionAndSolar wCE_FS_Results = null;
