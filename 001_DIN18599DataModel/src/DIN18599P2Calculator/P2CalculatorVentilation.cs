@@ -123,8 +123,8 @@ namespace DIN18599P2Calculator
                             {
                                 // When a mechanical system is involved, the transfer runs only
                                 // during fan hours. Worked example: 100 m³/h over 12 h gives 100 *
-                                // 0.34 * 0.5 = 17 W/K. fV_air_hour only acts as a threshold; the
-                                // heat uses H_V_z.
+                                // 0.34 * 0.5 = 17 W/K. fV_air_hour is this neighbour's share of
+                                // the heat transfer coefficient.
                                 fV_air_hour = fVdot_z * 0.34f * theZone.BoundaryCondition.UserProfile.ft_v_op_d / 24f;
                                 bIncludeNonOperatingTimes = true;
                             }
@@ -149,11 +149,11 @@ namespace DIN18599P2Calculator
                                 // / 1000 = 0.024.
                                 if (ftheta_i_d > CONSTANT_CALCULATION_PRECISION)
                                 {
-                                    theQ_b_x.Q_sink.Q_V.fQ_V_z += theQ_b_x.H_V.H_V_z.fValue * ftheta_i_d * 0.024f;
+                                    theQ_b_x.Q_sink.Q_V.fQ_V_z += fV_air_hour * ftheta_i_d * 0.024f;
                                 }
                                 else
                                 {
-                                    theQ_b_x.Q_source.Q_V.fQ_V_z += theQ_b_x.H_V.H_V_z.fValue * -1f * ftheta_i_d * 0.024f;
+                                    theQ_b_x.Q_source.Q_V.fQ_V_z += fV_air_hour * -1f * ftheta_i_d * 0.024f;
                                 }
 
                                 // Non-operating days count only if that period is included and the
@@ -174,11 +174,11 @@ namespace DIN18599P2Calculator
                                         }
                                         if (ftheta_i_d > CONSTANT_CALCULATION_PRECISION)
                                         {
-                                            theQ_b_x.Q_sink.Q_V.fQ_V_z += theQ_b_x.H_V.H_V_z.fValue * ftheta_i_d * 0.024f;
+                                            theQ_b_x.Q_sink.Q_V.fQ_V_z += fV_air_hour * ftheta_i_d * 0.024f;
                                         }
                                         else
                                         {
-                                            theQ_b_x.Q_source.Q_V.fQ_V_z += theQ_b_x.H_V.H_V_z.fValue * -1f * ftheta_i_d * 0.024f;
+                                            theQ_b_x.Q_source.Q_V.fQ_V_z += fV_air_hour * -1f * ftheta_i_d * 0.024f;
                                         }
                                     }
                                 }
