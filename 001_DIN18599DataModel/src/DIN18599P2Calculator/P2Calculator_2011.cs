@@ -59,10 +59,10 @@ namespace DIN18599P2Calculator
             }
             else
             {
-                // Without ventilation, only half of the infiltration and window ventilation load
+                // Without ventilation, the full infiltration and window ventilation load
                 // is counted, and the mechanical minimum term is left out entirely.
                 fP2NetEnergyMaximumHeatingPower.fQdot_h_max = fP2NetEnergyMaximumHeatingPower.fQdot_h_max_res =
-                    fP2NetEnergyMaximumHeatingPower.fQdot_T_max + 0.5f * fP2NetEnergyMaximumHeatingPower.fQdot_V_max;
+                    fP2NetEnergyMaximumHeatingPower.fQdot_T_max + fP2NetEnergyMaximumHeatingPower.fQdot_V_max;
             }
         }
 
