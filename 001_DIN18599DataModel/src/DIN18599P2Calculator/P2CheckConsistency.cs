@@ -590,6 +590,7 @@ namespace DIN18599P2Calculator {
 		private void GetCEValues_Construction(DIN18599Building pBuilding, P0Zone pZone, P0ConstructionElement pCE, float pF_v_UP, P2ResultsParameterConstructionElement pResParamCE) {
 			if (pCE.Construction == null) {
 				theAdditionalInterfaces.theEvents?.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, 1, "P0_DataModel_Error_0001", true);
+				return;
 			}
 			pResParamCE.fU = pCE.Construction.fU;
 
@@ -895,6 +896,7 @@ namespace DIN18599P2Calculator {
 				}
 				break;
 			}
+			theResultsCeFsZoneX.Heating.AddUp();
 			theResultsCeFsZoneX.Cooling.AddUp();
 			// The combined totals grow by each window, so each window must be processed only once
 			// per reset.
@@ -948,12 +950,13 @@ namespace DIN18599P2Calculator {
 			// Keine andere Vorbelegung möglich
 			if (pFS.Window == null) {
 				theAdditionalInterfaces.theEvents?.TriggerError(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, 1, "P0_DataModel_Error_0008", true);
+				return;
 			}
 
 			// Prüfung auf Werte
 			if (pFS.Window.fU < 0.01F) {
 				theAdditionalInterfaces.theEvents?.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, 24, "P2_Calculator_Warning_0025", "U");
-				pFS.Window.fU = 0.0F;               //evtl. Fehlereintrag?? nehme an, dass die Komponente keine Transmissionswärme abgibt
+				pResParamFS.fU = 0.0F;               //evtl. Fehlereintrag?? nehme an, dass die Komponente keine Transmissionswärme abgibt
 			} else {
 				pResParamFS.fU = pFS.Window.fU;     //Wert von der Komponente
 			}
@@ -1273,6 +1276,9 @@ namespace DIN18599P2Calculator {
 
 			theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(pFS.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out fU_Ref, out fg_Ref, out ftau_D_65_SNA_Ref, out fU_Max);
 			pResParamFS.fU_Ref = fU_Ref; pResParamFS.fU_Max = fU_Max; pResParamFS.ftau_D_65_SNA_Ref = ftau_D_65_SNA_Ref; pResParamFS.fg_Ref = fg_Ref;
+
+			if (pFS.Window == null)
+				return;
 
 			if (pFS.Window.ftau_D65_SNA < 0.01F) {
 				theAdditionalInterfaces.theEvents?.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, 24, "P2_Calculator_Warning_0025", "tau_D65_SNA");
