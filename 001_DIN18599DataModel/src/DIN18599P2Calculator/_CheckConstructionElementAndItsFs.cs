@@ -631,6 +631,7 @@ namespace DIN18599P2Calculator
                     theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)CheckCategory.DataBaseCheckError,
                              "P0_DataModel_Error_0001", true);
                 }
+                return;
             }
 
             //U-Methode beginnt ///////////////////////                
@@ -1131,12 +1132,15 @@ namespace DIN18599P2Calculator
 
 
 
+            if (pFS.Window == null)
+                return;
+
             if (pFS.Window.fU < 0.01f)
             {
                 if (theAdditionalInterfaces.theEvents != null)
                     theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                  "P2_Calculator_Warning_0025", "U"); //U-Value
-                pFS.Window.fU = uRef; //Default Value from list
+                pFsPara.fU = uRef; //Default Value from list
             }
             else
             {
