@@ -486,8 +486,8 @@ namespace DIN18599P3Calculator
                     }
                     if (pIsCooled)
                     {
-                        ft_C_Results_1 = (pACDefConfLower.t_C_r_14C_12h + ((pACDefConfLower.t_C_r_22C_12h - pACDefConfLower.t_C_r_14C_12h) * Convert_theta_h_V_mech_Gem_1)) * pResParam.ff_h_C;
-                        ft_C_Results_2 = (pACDefConfUpper.t_C_r_14C_12h + ((pACDefConfUpper.t_C_r_22C_12h - pACDefConfUpper.t_C_r_14C_12h) * Convert_theta_h_V_mech_Gem_1)) * pResParam.ff_h_C;
+                        ft_C_Results_1 = pACDefConfLower.t_C_r_14C_12h + ((pACDefConfLower.t_C_r_22C_12h - pACDefConfLower.t_C_r_14C_12h) * Convert_theta_h_V_mech_Gem_1);
+                        ft_C_Results_2 = pACDefConfUpper.t_C_r_14C_12h + ((pACDefConfUpper.t_C_r_22C_12h - pACDefConfUpper.t_C_r_14C_12h) * Convert_theta_h_V_mech_Gem_1);
 
                         pResParam.ft_C_r = ft_C_Results_1 + (ft_C_Results_2 - ft_C_Results_1) * pInterpol;
                     }
@@ -865,7 +865,7 @@ namespace DIN18599P3Calculator
                 pResMonthsAll[iMonth].ft_H = pResParam.ft_H_r * MonthlyDailyRatioForHeating[iMonth] * ftv_mechSum_daily * sum;
                 pResMonthsAll[iMonth].ft_C = pResParam.ft_C_r * MonthlyDailyRatioForCooling[iMonth] * ftv_mechSum_daily * sum;
                 pResMonthsAll[iMonth].ft_VB = pResParam.ft_VB_r * MonthlyDailyRatioForCooling[iMonth] * ftv_mechSum_daily * sum;
-                pResMonthsAll[iMonth].ft_St = pResParam.ft_St_r * MonthlyDailyRatioForHeating[iMonth] * ftv_mechSum_daily * sum;
+                pResMonthsAll[iMonth].ft_St = pResParam.ft_St_r * MonthlyDailyRatioForSteamHumidification[iMonth] * ftv_mechSum_daily * sum;
                 pResMonthsAll[iMonth].ft_WRG = pResParam.ft_WRG_r * MonthlyDailyRatioForHeating[iMonth] * ftv_mechSum_daily * sum;
 
 
