@@ -160,6 +160,8 @@ namespace DIN18599P3Calculator
                 // Teil A Gebäudenutzung
 
                 par = P3Results.ResultsAC_nutz[MonthIndex];
+                fP_V_ZUL_add = 0.0f;
+                fP_V_ABL_add = 0.0f;
                 if (par.fVdot_mech_m > 0.1f)
                 {
                     // Fan power has a part linear in flow plus a part that scales with flow cubed
@@ -180,8 +182,7 @@ namespace DIN18599P3Calculator
                     fP_V_ABL_add = fAnteil_constant_part + fAnteil_cubic_part;
                     par.fP_V_ABL_m += fP_V_ABL_add;
                 }
-                // If a flow is at or below 0.1, the add value from the previous month or part is
-                // used again, because it is not reset.
+                // If a flow is at or below 0.1, the add value is 0 for this month and part.
                 fQ_v_E_ZUL_add = fP_V_ZUL_add * P3Results.d_nutz[MonthIndex] * P3Results.ft_v_op_d * 0.001f;
                 par.fQ_v_E_ZUL_m += fQ_v_E_ZUL_add;
                 fQ_v_E_ABL_add = fP_V_ABL_add * P3Results.d_nutz[MonthIndex] * P3Results.ft_v_op_d * 0.001f;
@@ -193,6 +194,8 @@ namespace DIN18599P3Calculator
                 if (bMechanicalVentilationTimeControlled)
                 {
                     par = P3Results.ResultsAC_we[MonthIndex];
+                    fP_V_ZUL_add = 0.0f;
+                    fP_V_ABL_add = 0.0f;
                     if (par.fVdot_mech_m > 0.1f)
                     {
                         float fAnteil_constant_part = par.fVdot_mech_m * fP_V_ZUL_c * fP_V_ZUL_fanpower_proVdot_constant;
@@ -307,7 +310,7 @@ namespace DIN18599P3Calculator
                 {
                     // SFP - Wert
                     fPart_constant = fP_V_ABL_fanpower_proVdot_constant * pUnit.fP_sfp_ABL * par.fSumVdot_ABL / 3.6f * 0.001f;
-                    if (fVdot2ZUL < 0.01f)
+                    if (fVdot2ABL < 0.01f)
                         fPart_cubic = 0.0f;
                     else
                         fPart_cubic = pUnit.fP_sfp_ABL * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / fVdot2ABL * fP_V_ABL_c / 3.6f * 0.001f;
@@ -315,7 +318,7 @@ namespace DIN18599P3Calculator
                 else
                 {
                     fPart_constant = fP_V_ABL_fanpower_proVdot_constant * pUnit.fdelta_p_ac_ABL / pUnit.feta_ABL * par.fSumVdot_ABL / 3600.0f * 0.001f;
-                    if (pUnit.feta_ZUL * fVdot2ZUL < 0.01f)
+                    if (pUnit.feta_ABL * fVdot2ABL < 0.01f)
                         fPart_cubic = 0.0f;
                     else
                         fPart_cubic = (pUnit.fdelta_p_ac_ABL / pUnit.feta_ABL) * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / fVdot2ABL * fP_V_ABL_c / 3600.0f * 0.001f;
@@ -337,15 +340,15 @@ namespace DIN18599P3Calculator
                     if (pUnit.fP_sfp_ZUL > 0.0001f)
                     {
                         // SFP - Wert
-                        fPart_constant = (pUnit.fP_sfp_ZUL) * (pUnit.feta_ZUL) * par.fSumVdot_ZUL / 3.6f * 0.001f;
-                        if (pUnit.feta_ZUL * fVdot2ZUL < 0.01f)
+                        fPart_constant = (pUnit.fP_sfp_ZUL) * fP_V_ZUL_fanpower_proVdot_constant * par.fSumVdot_ZUL / 3.6f * 0.001f;
+                        if (fVdot2ZUL < 0.01f)
                             fPart_cubic = 0.0f;
                         else
                             fPart_cubic = pUnit.fP_sfp_ZUL * (1.0f - fP_V_ZUL_fanpower_proVdot_constant) / fVdot2ZUL * fP_V_ZUL_c / 3.6f * 0.001f;
                     }
                     else
                     {
-                        fPart_constant = fP_V_ZUL_fanpower_proVdot_constant * (pUnit.fdelta_p_ac_ZUL) * (pUnit.feta_ZUL) * par.fSumVdot_ZUL / 3600.0f * 0.001f;
+                        fPart_constant = fP_V_ZUL_fanpower_proVdot_constant * (pUnit.fdelta_p_ac_ZUL) / (pUnit.feta_ZUL) * par.fSumVdot_ZUL / 3600.0f * 0.001f;
                         if (pUnit.feta_ZUL * fVdot2ZUL < 0.01f)
                             fPart_cubic = 0.0f;
                         else
@@ -356,17 +359,17 @@ namespace DIN18599P3Calculator
                     if (pUnit.fP_sfp_ABL > 0.0001f)
                     {
                         // SFP - Wert
-                        fPart_constant = pUnit.fP_sfp_ABL * fP_V_ABL_fanpower_proVdot_constant * par.fSumVdot_ABL / 3600.0f * 0.001f;
-                        if (pUnit.feta_ZUL * fVdot2ZUL < 0.01f)
+                        fPart_constant = pUnit.fP_sfp_ABL * fP_V_ABL_fanpower_proVdot_constant * par.fSumVdot_ABL / 3.6f * 0.001f;
+                        if (fVdot2ABL < 0.01f)
                             fPart_cubic = 0.0f;
                         else
-                            fPart_cubic = pUnit.fP_sfp_ABL * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / fVdot2ABL * fP_V_ABL_c / 3600.0f * 0.001f;
+                            fPart_cubic = pUnit.fP_sfp_ABL * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / fVdot2ABL * fP_V_ABL_c / 3.6f * 0.001f;
 
                     }
                     else
                     {
                         fPart_constant = (pUnit.fdelta_p_ac_ABL / pUnit.feta_ABL) * fP_V_ABL_fanpower_proVdot_constant * par.fSumVdot_ABL / 3600.0f * 0.001f;
-                        if (pUnit.feta_ZUL * fVdot2ZUL < 0.01f)
+                        if (pUnit.feta_ABL * fVdot2ABL < 0.01f)
                             fPart_cubic = 0.0f;
                         else
                             fPart_cubic = (pUnit.fdelta_p_ac_ABL / pUnit.feta_ABL) * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / fVdot2ABL * fP_V_ABL_c / 3600.0f * 0.001f;
@@ -509,10 +512,17 @@ namespace DIN18599P3Calculator
                                 float temp_vdot;
                                 temp_vdot = partload.Vdot_ZUL_we[MonthIndex];
 
-                                fPower_constant = temp_vdot * pUnit.fdelta_p_ac_ZUL * fP_V_ZUL_fanpower_proVdot_constant / (pUnit.feta_ZUL * 3600.0f);
-                                fPower_cubic = temp_vdot * Math.Abs(temp_vdot) * Math.Abs(temp_vdot) * pUnit.fdelta_p_ac_ZUL * (1.0f - fP_V_ZUL_fanpower_proVdot_constant) / (pUnit.feta_ZUL * fVdot2ZUL * 3600.0f);
-                                fPower = fPower_constant + fPower_cubic;
-                                part_load_vent_ZUL = fPower;
+                                if (fpkw_ZUL > 0.0001f)
+                                {
+                                    part_load_vent_ZUL = fpkw_ZUL * temp_vdot / 3.6f;
+                                }
+                                else
+                                {
+                                    fPower_constant = temp_vdot * pUnit.fdelta_p_ac_ZUL * fP_V_ZUL_fanpower_proVdot_constant / (pUnit.feta_ZUL * 3600.0f);
+                                    fPower_cubic = temp_vdot * Math.Abs(temp_vdot) * Math.Abs(temp_vdot) * pUnit.fdelta_p_ac_ZUL * (1.0f - fP_V_ZUL_fanpower_proVdot_constant) / (pUnit.feta_ZUL * fVdot2ZUL * 3600.0f);
+                                    fPower = fPower_constant + fPower_cubic;
+                                    part_load_vent_ZUL = fPower;
+                                }
 
                             }
 
@@ -521,10 +531,17 @@ namespace DIN18599P3Calculator
                                 float temp_vdot;
                                 temp_vdot = partload.Vdot_ABL_we[MonthIndex];
 
-                                fPower_constant = temp_vdot * pUnit.fdelta_p_ac_ABL * fP_V_ABL_fanpower_proVdot_constant / (pUnit.feta_ABL * 3600.0f);
-                                fPower_cubic = temp_vdot * Math.Abs(temp_vdot) * Math.Abs(temp_vdot) * pUnit.fdelta_p_ac_ABL * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / (pUnit.feta_ABL * fVdot2ABL * 3600.0f);
-                                fPower = fPower_constant + fPower_cubic;
-                                part_load_vent_ABL = fPower;
+                                if (fpkw_ABL > 0.0001f)
+                                {
+                                    part_load_vent_ABL = fpkw_ABL * temp_vdot / 3.6f;
+                                }
+                                else
+                                {
+                                    fPower_constant = temp_vdot * pUnit.fdelta_p_ac_ABL * fP_V_ABL_fanpower_proVdot_constant / (pUnit.feta_ABL * 3600.0f);
+                                    fPower_cubic = temp_vdot * Math.Abs(temp_vdot) * Math.Abs(temp_vdot) * pUnit.fdelta_p_ac_ABL * (1.0f - fP_V_ABL_fanpower_proVdot_constant) / (pUnit.feta_ABL * fVdot2ABL * 3600.0f);
+                                    fPower = fPower_constant + fPower_cubic;
+                                    part_load_vent_ABL = fPower;
+                                }
                             }
 
                             // The 0.001 scaling is applied here for the non-usage part, because
