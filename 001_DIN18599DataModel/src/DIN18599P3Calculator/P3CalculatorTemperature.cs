@@ -288,14 +288,14 @@ namespace DIN18599P3Calculator
                 };
                 if (((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingFunction && ZoneResults != null)
                 {
-                    ZoneResults.ftheta_V_mech_MaxHeatingPower += ZoneResults.theta_V_mech[Constants.cnEleven] * ActHVACSystem.ContributionTotal;
+                    ZoneResults.ftheta_V_mech_MaxHeatingPower += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnEleven] * ActHVACSystem.ContributionTotal;
                 };
                 if (((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingAndCoolingFunction && ZoneResults != null)
                 {
-                    ZoneResults.ftheta_V_mech_MaxHeatingPower += ZoneResults.theta_V_mech[Constants.cnEleven] * ActHVACSystem.ContributionTotal;
-                    ZoneResults.ftheta_V_mech_MaxCoolingPowerJuly += ZoneResults.theta_V_mech[Constants.cnSix] * ActHVACSystem.ContributionTotal;
-                    ZoneResults.ftheta_V_mech_MaxCoolingPowerSeptember += ZoneResults.theta_V_mech[Constants.cnEight] * ActHVACSystem.ContributionTotal;
-                    return;
+                    ZoneResults.ftheta_V_mech_MaxHeatingPower += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnEleven] * ActHVACSystem.ContributionTotal;
+                    ZoneResults.ftheta_V_mech_MaxCoolingPowerJuly += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnSix] * ActHVACSystem.ContributionTotal;
+                    ZoneResults.ftheta_V_mech_MaxCoolingPowerSeptember += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnEight] * ActHVACSystem.ContributionTotal;
+                    continue;
                 }
             };
         }
