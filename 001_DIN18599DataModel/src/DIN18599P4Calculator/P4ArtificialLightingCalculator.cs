@@ -24,11 +24,12 @@ namespace DIN18599P4Calculator
         }
 
         /// <summary>
-        /// This constructor assigns through theAdditionalInterfaces, which it does not set itself,
+        /// This constructor creates theAdditionalInterfaces, assigns through it,
         /// and then calculates at once.
         /// </summary>
         protected internal P4ArtificialLightingCalculator(P4LightingDomain pLightingDomain, DIN18599MethodParameters.MethodParameters pMethodParameters)
         {
+            theAdditionalInterfaces = new AdditionalInterfaces();
             theAdditionalInterfaces.theP4MethodParameters = pMethodParameters.GetP4MethodParameters();
             CalculateArtificialLighting(pLightingDomain);
         }
