@@ -210,10 +210,10 @@ namespace DIN18599P4Calculator
                 {
                     // calculation of A'_w (independent of orientation)
                     float fPartY = 0;
-                    // fPartY can only be negative here and is then reset to 0 just below, so the
-                    // full window height fh always goes into fI_Tr.
+                    // fPartY is the part of the window below the working plane, which is taken
+                    // off the window height fh in fI_Tr.
                     if (p_FS.Origin.Y < p_fh_Ne)
-                        fPartY = p_FS.Origin.Y - p_fh_Ne;
+                        fPartY = p_fh_Ne - p_FS.Origin.Y;
                     if (fPartY < 0)
                         fPartY = 0;
 
