@@ -223,8 +223,8 @@ namespace DIN18599P58Calculator
                                 opDHW.Q_w_outg_d, opDHW.Q_h_outg_d);
                             pStorage.fV_s_aux = Standard_V_s_Aux(pStorage.bV_s_aux_Standard, pStorage.Storage.fV_s_aux,
                                  opDHW.Q_w_outg_d, opDHW.Q_h_outg_d, pStorage.ff_N);
-                            // For a combined storage the volume that is split into tanks and
-                            // passed to the pump sizing is the aux part only.
+                            // For a combined storage the volume passed to the pump sizing is the
+                            // aux part only; the tank count uses the whole combined volume.
                             pStorage.fV_s = pStorage.fV_s_aux;
                         }
                         else
@@ -243,7 +243,7 @@ namespace DIN18599P58Calculator
                         else
                         {
                             // Zero volume gives zero tanks and the loss loop is skipped.
-                            pStorage.sn_s = (short)Math.Ceiling(pStorage.fV_s / pStorage.fV_s_max);
+                            pStorage.sn_s = (short)Math.Ceiling((pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage ? pStorage.fV_s_aux + pStorage.fV_s_sol : pStorage.fV_s) / pStorage.fV_s_max);
                         }
                         #endregion
                         #region losses
@@ -273,8 +273,8 @@ namespace DIN18599P58Calculator
                                 }
 
                                 // Up to 1000 l in total uses the combined loss formula; above
-                                // that, the aux slice is treated as small storage and the
-                                // accumulated fUA_sb_s is passed as the user value.
+                                // that, the aux slice is treated as small storage and the user
+                                // fUA_sb_s is passed as a daily loss (x 1080 / 1000).
                                 if (pStorage.fV_s_aux + pStorage.fV_s_sol <= 1000)
                                 {
                                     loss = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.Storage.fUA_sb_s, pStorage.Storage.enumDHWStorageType,
@@ -282,7 +282,7 @@ namespace DIN18599P58Calculator
                                 }
                                 else
                                 {
-                                    loss = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.fUA_sb_s, (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated, aux_storageVolume, pStorage.Storage.sAgeStorage, 0f, 0f);
+                                    loss = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.Storage.fUA_sb_s * 1080 / 1000, (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated, aux_storageVolume, pStorage.Storage.sAgeStorage, 0f, 0f);
                                 }
                                 pStorage.fq_B_s += loss;
                                 // Only combined storage builds UA from the loss; other types leave
@@ -352,11 +352,15 @@ namespace DIN18599P58Calculator
                             case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                             case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                 {
+                                    for (short mm = 0; mm < 12; mm++)
+                                    {
+                                        pStorage.ft_P[mm] = 0;
+                                        pStorage.ResultsEnergy.fQ_x_aux[mm] = 0;
+                                    }
                                     if(pStorage.Storage.bCirculationPumpDHW)
                                     {
-                                        // Without rated power, pump energy stays at whatever
-                                        // values were already there, since dividing by zero is
-                                        // avoided.
+                                        // Without rated power, pump energy stays at zero, since
+                                        // dividing by zero is avoided.
                                         if (opDHW.fQdot_N > 0)
                                         {
                                             switch (pStorage.Storage.enumDHWStorageType)
@@ -386,10 +390,9 @@ namespace DIN18599P58Calculator
                                             }
                                         }
 
-                                        // Totals are added up only when a DHW circulation pump
-                                        // exists.
-                                        pStorage.ResultsEnergy.AddUp();
                                     }
+                                    // Totals are added up for small and combined storage.
+                                    pStorage.ResultsEnergy.AddUp();
                                     break;
                                 }
                             case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.ElectricHeated:
