@@ -153,17 +153,20 @@ namespace DIN18599P58Calculator
                 pSolar.ExternalDataFromSimulation_Heating.AddUp();
             }
             // When simulation data for heating is present and positive, it replaces the
-            // calculation. Each month is capped at the demand. The DHW simulation array is then
-            // used without a null check.
+            // calculation. Each month is capped at the demand. The DHW simulation array is used
+            // only when it is set.
             if (pSolar.ExternalDataFromSimulation_Heating != null && pSolar.ExternalDataFromSimulation_Heating.fValue > 0f)
             {
                 for (month = 0; month < 12; month = (short)(month + 1))
                 {
                     pSolar.fQ_h_sol[(int)month] = Math.Min(pSolar.ExternalDataFromSimulation_Heating[(int)month], pOP.Monthly[(int)month].fQ_x_outg);
                 }
-                for (dhwMonth = 0; dhwMonth < 12; dhwMonth = (short)(dhwMonth + 1))
+                if (pSolar.ExternalDataFromSimulation_DHW != null)
                 {
-                    pSolar.fQ_w_sol[(int)dhwMonth] = Math.Min(pSolar.ExternalDataFromSimulation_DHW[(int)dhwMonth], dhwOperatingData.Monthly[(int)dhwMonth].fQ_w_outg);
+                    for (dhwMonth = 0; dhwMonth < 12; dhwMonth = (short)(dhwMonth + 1))
+                    {
+                        pSolar.fQ_w_sol[(int)dhwMonth] = Math.Min(pSolar.ExternalDataFromSimulation_DHW[(int)dhwMonth], dhwOperatingData.Monthly[(int)dhwMonth].fQ_w_outg);
+                    }
                 }
                 return;
             }
@@ -176,8 +179,8 @@ namespace DIN18599P58Calculator
                 usableYield = Math.Min(pSolar.fQ_K_sol[(int)month], pOP.Monthly[(int)month].fQ_x_outg + dhwOperatingData.Monthly[(int)month].fQ_w_outg);
                 pSolar.fQ_h_sol[(int)month] = usableYield * pOP.Monthly[(int)month].fQ_x_outg / (pOP.Monthly[(int)month].fQ_x_outg + dhwOperatingData.Monthly[(int)month].fQ_w_outg);
                 pSolar.fQ_w_sol[(int)month] = usableYield * dhwOperatingData.Monthly[(int)month].fQ_w_outg / (pOP.Monthly[(int)month].fQ_x_outg + dhwOperatingData.Monthly[(int)month].fQ_w_outg);
-                pSolar.fGeneratorFractionHeating[(int)month] = pSolar.fQ_h_sol[(int)month] / pOP.Monthly[(int)month].fQ_x_outg;
-                pSolar.fGeneratorFractionDHW[(int)month] = pSolar.fQ_w_sol[(int)month] / dhwOperatingData.Monthly[(int)month].fQ_w_outg;
+                pSolar.fGeneratorFractionHeating[(int)month] = pOP.Monthly[(int)month].fQ_x_outg > 0f ? pSolar.fQ_h_sol[(int)month] / pOP.Monthly[(int)month].fQ_x_outg : 0f;
+                pSolar.fGeneratorFractionDHW[(int)month] = dhwOperatingData.Monthly[(int)month].fQ_w_outg > 0f ? pSolar.fQ_w_sol[(int)month] / dhwOperatingData.Monthly[(int)month].fQ_w_outg : 0f;
                 pSolar.ResultsEnergy.fQ_x[(int)month] = pSolar.fQ_h_sol[(int)month];
                 pSolar.fQ_outg_g[(int)month] = pOP.Monthly[(int)month].fQ_x_outg;
                 pSolar.fQ_outg_h_g[(int)month] = pOP.Monthly[(int)month].fQ_x_outg;
@@ -617,7 +620,7 @@ namespace DIN18599P58Calculator
                                                pBoiler.ff_HsHi;
                     pBoiler.fQ_w_g_100[(int)month] =
                         (pBoiler.ff_HsHi - pBoiler.feta_k_Pn_w) / pBoiler.feta_k_Pn_w *
-                        pOP.Monthly[(int)month].fQ_w_outg / 24f / pOP.Monthly[(int)month].fd_nutz;
+                        pBoiler.fQdot_N;
                     pBoiler.ResultsEnergy.fQ_x[(int)month] = pBoiler.fQ_w_g_100[(int)month] *
                                                            pBoiler.ft_w_100[(int)month] *
                                                            pOP.Monthly[(int)month].fd_nutz + pBoiler.fQ_B_w[(int)month] *
