@@ -297,7 +297,7 @@ namespace DIN18599P58Calculator
                                     for (iter = 0; iter < 12; iter++)
                                     {
                                         theDINemissionComponent.fP_h_aux[iter] = Standard_P_h_ce_aux_HallAir(theDINemissionHallWarmAirHeating.bP_h_aux_Standard, theDINemissionHallWarmAirHeating.fP_h_aux, theDINemissionHallWarmAirHeating.enumIndirectAirType, theDINemissionHallWarmAirHeating.fRoomHeight, theDINemissionComponent.OperatingData.Monthly[iter].fQ_h_b);
-                                        theDINemissionComponent.fP_h_ce_aux[iter] = theDINemissionHallWarmAirHeating.fP_h_ce_aux;
+                                        theDINemissionComponent.fP_h_ce_aux[iter] = Standard_P_h_ce_aux_HallAir(theDINemissionHallWarmAirHeating.bP_h_aux_Standard, theDINemissionHallWarmAirHeating.fP_h_ce_aux, theDINemissionHallWarmAirHeating.enumIndirectAirType, theDINemissionHallWarmAirHeating.fRoomHeight, theDINemissionComponent.OperatingData.Monthly[iter].fQ_h_b);
                                         pEmission.ResultsEnergy.fQ_x_aux[iter] = theDINemissionComponent.fP_h_ce_aux[iter] * theDINemissionComponent.OperatingData.Monthly[iter].ft_h_rL / 1000.0f;
                                     }
                                     break;
