@@ -373,14 +373,17 @@ namespace DIN18599P58Calculator
             }
 
             // Simulated yields are used only when their annual total is positive, and each month
-            // is capped at that month's outgoing heat. The DHW series is read unchecked here,
-            // while it is checked against null in Calculate_Solar_DHW.
+            // is capped at that month's outgoing heat. The DHW series is checked against null
+            // here, as it is in Calculate_Solar_DHW.
             if (pSolar.ExternalDataFromSimulation_Heating != null && pSolar.ExternalDataFromSimulation_Heating.fValue > 0)
             {
                 for (short m = 0; m < 12; m++)
                 {
                     pSolar.fQ_h_sol[m] = Math.Min(pSolar.ExternalDataFromSimulation_Heating[m], pOP.Monthly[m].fQ_x_outg);
-                    pSolar.fQ_w_sol[m] = Math.Min(pSolar.ExternalDataFromSimulation_DHW[m], pOP.Monthly[m].fQ_w_outg);
+                    if (pSolar.ExternalDataFromSimulation_DHW != null)
+                    {
+                        pSolar.fQ_w_sol[m] = Math.Min(pSolar.ExternalDataFromSimulation_DHW[m], pOP.Monthly[m].fQ_w_outg);
+                    }
                 }
             }
             else
