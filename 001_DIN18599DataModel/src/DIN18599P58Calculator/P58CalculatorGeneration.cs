@@ -245,6 +245,16 @@ namespace DIN18599P58Calculator
 						}
 					}
 				}
+				// In priority mode the table is re-keyed "0".."n-1" in ascending sequence order.
+				if(lopP5.enumMultiGeneratorPrinciple == (short)P58Enums.HgMultiGeneratorPrinciple.Serial)
+				{
+					SortedList lopSorted = new SortedList();
+					foreach(P58HeatGeneratorComponent lopHGC in gensByPriority.Values)
+						lopSorted.Add(lopHGC.sMultiGeneratorSequence, lopHGC);
+					gensByPriority = new Hashtable();
+					for(short j=0; j<lopSorted.Count; j++)
+						gensByPriority.Add(j.ToString(), lopSorted.GetByIndex(j));
+				}
 				if(lopP5.OperatingData.fQdot_N>0)
 				{
 					for(short i=0; i<12; i++)
@@ -261,8 +271,8 @@ namespace DIN18599P58Calculator
 							lopP5.OperatingData.Monthly[i].fQdot_d_in = lopP5.OperatingData.Monthly[i].fQ_x_outg/dt;
 						}
 						float fQdot_N_tot=0;
-						// Relies on keys "0".."Count-1" being dense. With gaps in the priority
-						// sequence, a lookup returns null and the cast fails on dereference.
+						// Relies on keys "0".."Count-1" being dense, which the re-keying above
+						// ensures for the priority sequence.
 						for(short j=0; j<gensByPriority.Count; j++)
 						{
 							P58HeatGeneratorComponent lopHGC = (P58HeatGeneratorComponent)gensByPriority[j.ToString()];
@@ -287,7 +297,8 @@ namespace DIN18599P58Calculator
 								// power. Example: 20 kW and 30 kW give shares of 0.4 and 0.6.
 								lopHGC.Kappa_Multigenerator[i] = lopHGC.fQdot_N/fQdot_N_tot;
 								lopHGC.fQ_outg_h_g[i] = lopP5.OperatingData.Monthly[i].fQ_x_outg*lopHGC.Kappa_Multigenerator[i];
-								lopHGC.fbeta_h[i] = lopHGC.fQ_outg_h_g[i]/fQreq;
+								if(!(fQreq<0.0001f))
+									lopHGC.fbeta_h[i] = lopHGC.fQ_outg_h_g[i]/fQreq;
 							}
 							else if(lopP5.enumMultiGeneratorPrinciple == (short)P58Enums.HgMultiGeneratorPrinciple.Serial)
 							{
