@@ -53,7 +53,7 @@ namespace DIN18599P58Calculator
                     theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pHeatPump.strObjectID, pHeatPump.strName, 11, "P58_DataModel_Error_0012", true);
                 }
                 pHStorage = pHeatPump.LinkedStorageHeating;
-                for (short sn_month = 0; sn_month < 12; sn_month++)
+                for (short sn_month = 0; pHStorage != null && sn_month < 12; sn_month++)
                 {
                     pHeatPump.fQ_h_s[sn_month] = pHStorage.ResultsEnergy.fQ_x[sn_month];
                     // The heat taken by the integrated storage is subtracted from the heat the
@@ -62,7 +62,7 @@ namespace DIN18599P58Calculator
                     // counted a second time.
                     pOP.Monthly[sn_month].fQ_x_outg -= pHeatPump.fQ_h_s[sn_month];
                 }
-                pHStorage.ResultsEnergy.Reset();
+                pHStorage?.ResultsEnergy.Reset();
             }
             // Temperaturen der bivalenten BP und LT
             if (pHeatPump.bBivalentOperationHeating)
@@ -76,7 +76,7 @@ namespace DIN18599P58Calculator
             Calculate_HeatPump_HeatingCircuit(pHeatPump, pOP);
             // A limit temperature below 8 °C is flagged because the heat pump would then cover
             // very few heating hours.
-            if (pHeatPump.ftheta_HG < 8)
+            if (pHeatPump.ftheta_HG < 8 && theAdditionalInterfaces.theEvents != null)
             {
                 theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pHeatPump.strObjectID, pHeatPump.strName, 30, "P58_Calculator_Warning_0013", "");
             }
@@ -229,8 +229,8 @@ namespace DIN18599P58Calculator
             for (short sn_bin = 0; sn_bin < pHeatPump.sn_bin; sn_bin++)
             {
                 P58HeatingDHWSystems.P58ResultsHeatPumpPerBin oBin = pHeatPump.bin[sn_bin];
-                oBin.HDH_theta_uG.ImportFloatArray(theAdditionalInterfaces.theP58MethodParameters.Get_HDH_theta_x_2018(oBin.ftheta_uG, pHeatPump.ftheta_HG, pHeatPump.ftheta_i, (sn_bin == pHeatPump.sn_bin)));
-                oBin.HDH_theta_oG.ImportFloatArray(theAdditionalInterfaces.theP58MethodParameters.Get_HDH_theta_x_2018(oBin.ftheta_oG, pHeatPump.ftheta_HG, pHeatPump.ftheta_i, (sn_bin == pHeatPump.sn_bin)));
+                oBin.HDH_theta_uG.ImportFloatArray(theAdditionalInterfaces.theP58MethodParameters.Get_HDH_theta_x_2018(oBin.ftheta_uG, pHeatPump.ftheta_HG, pHeatPump.ftheta_i, (sn_bin == pHeatPump.sn_bin - 1)));
+                oBin.HDH_theta_oG.ImportFloatArray(theAdditionalInterfaces.theP58MethodParameters.Get_HDH_theta_x_2018(oBin.ftheta_oG, pHeatPump.ftheta_HG, pHeatPump.ftheta_i, (sn_bin == pHeatPump.sn_bin - 1)));
 
                 oBin.fm = Get_m(pHeatPump, sn_bin);
                 oBin.fn = Get_n(pHeatPump, sn_bin);
@@ -584,7 +584,7 @@ namespace DIN18599P58Calculator
                         // Combined operation time is the smallest of three limits: the hot-water
                         // running time for this bin, the time needed at combined power, and the
                         // bin's available hours less the utility blocking time.
-                        oBin.t_gen_op_combi[sn_month] = Math.Min(fTwo, Math.Min(fThree, oBin.H_bin[sn_month] * pOP.Monthly[sn_month].ft_x / pHeatPump.fHH_t[sn_month] - oBin.delta_t_op_EVU[sn_month]));
+                        oBin.t_gen_op_combi[sn_month] = Math.Min(fTwo, Math.Min(fThree, (pHeatPump.fHH_t[sn_month] > 0 ? oBin.H_bin[sn_month] * pOP.Monthly[sn_month].ft_x / pHeatPump.fHH_t[sn_month] : 0f) - oBin.delta_t_op_EVU[sn_month]));
 
                         // The hot-water combined time is raised to at least this bin's combined
                         // time. This shared value is then changed for later bins and months, so
