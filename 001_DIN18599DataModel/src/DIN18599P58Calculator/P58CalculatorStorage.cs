@@ -189,7 +189,8 @@ namespace DIN18599P58Calculator
                         pStorage.fV_s_aux = Standard_V_s_DHW(pStorage.bV_s_Standard, pStorage.Storage.fV_s_aux, pStorage.Storage.enumDHWStorageType, pStorage.Storage.enumDHWElectricStorageType, theP8OperatingData.fQ_w_b_d, pStorage.ff_N, pStorage.ftheta_w_m, pStorage.ftheta_k, pStorage.feta_s);
 
                         // For the solar combined tank, fV_s holds only the part above the solar
-                        // flow. So the tank count and the pump power below both use that part.
+                        // flow. The pump power below uses that part; the tank count uses the whole
+                        // combined volume.
                         pStorage.fV_s = pStorage.fV_s_aux;
                     }
                     else
@@ -210,7 +211,7 @@ namespace DIN18599P58Calculator
                     }
                     else
                     {
-                        pStorage.sn_s = (short)Math.Ceiling(pStorage.fV_s / pStorage.fV_s_max);
+                        pStorage.sn_s = (short)Math.Ceiling((pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage ? pStorage.fV_s_aux + pStorage.fV_s_sol : pStorage.fV_s) / pStorage.fV_s_max);
                     }
 
                     //Storage heat loss
@@ -309,8 +310,9 @@ namespace DIN18599P58Calculator
                         case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                         case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
                             // Without a positive rated power, the runtime below cannot be
-                            // computed. In that case fP_Pumpe and fQ_x_aux keep their earlier
-                            // values.
+                            // computed. In that case fP_Pumpe keeps its earlier value and
+                            // fQ_x_aux stays zero.
+                            pStorage.ResultsEnergy.fQ_x_aux.SetConstantValues(0);
                             if (theP8OperatingData.fQdot_N > 0)
                             {
                                 //Pump power always with the values in the DIN 18599-8 tables
