@@ -74,9 +74,8 @@ namespace DIN18599P58Calculator
                     {
                         float factor = theAdditionalInterfaces.theP58MethodParameters.Get_eta_h_gen(gen.enumHallDecentralType, gen.enumHallDecentralTypeDetailed);
 
-                        // This check reads the efficiency as it stood before this step sets it,
-                        // not the factor just looked up.
-                        if (hallgen.Eta_h_gen.fValue < 0 && theAdditionalInterfaces.theEvents != null)
+                        // This check reads the factor just looked up, before the size correction.
+                        if (factor < 0 && theAdditionalInterfaces.theEvents != null)
                         {
                             theAdditionalInterfaces.theEvents.TriggerError(gen.strObjectID, gen.strName, 31, "P58_Calculator_Error_0030", "Kombination nicht erlaubt nach Tabelle 50", true);
                         }
