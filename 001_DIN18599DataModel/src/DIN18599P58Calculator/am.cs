@@ -439,10 +439,10 @@ namespace DIN18599P58Calculator
                             result.sBin, t, 0);
 
                         // The off-time t_off_hp is given in hours per day. It is spread over the
-                        // bin in proportion to the bin's share of the month's hours. Example: 31
-                        // days, a bin of 186 h and t_off_hp = 2 h/d give 2 * 186 / 24 / 31 = 0.5 h
+                        // bin in proportion to the bin's share of the month's hours. Example: a
+                        // bin of 186 h and t_off_hp = 2 h/d give 2 * 186 / 24 = 15.5 h
                         // to subtract.
-                        float fSubstrahend = pHeatPump.t_off_hp[t] * result.ft_on_h_max_i[t] / 24 / Utilities.GetDaysPerMonth(t);
+                        float fSubstrahend = pHeatPump.t_off_hp[t] * result.ft_on_h_max_i[t] / 24;
 
                         result.ft_on_h_max_i[t] -= fSubstrahend;
 
