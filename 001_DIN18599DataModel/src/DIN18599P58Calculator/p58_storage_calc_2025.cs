@@ -177,7 +177,8 @@ namespace DIN18599P58Calculator
 
                     // Indirect storage is handled as parallel solar and auxiliary parts.
                     // AddUpMonth must run first so that the daily heating output Q_h_outg_d is
-                    // available. Only the auxiliary part becomes fV_s.
+                    // available. Only the auxiliary part becomes fV_s; the tank count uses both
+                    // parts.
                     if (pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage)
                     {
                         P8OperatingData.AddUpMonth();
@@ -201,7 +202,7 @@ namespace DIN18599P58Calculator
                     }
                     else
                     {
-                        pStorage.sn_s = (short)Math.Ceiling(pStorage.fV_s / pStorage.fV_s_max);
+                        pStorage.sn_s = (short)Math.Ceiling((pStorage.Storage.enumDHWStorageType == (short)P58Enums.HsDHWStorageType.BalancedSolarStorage ? pStorage.fV_s_aux + pStorage.fV_s_sol : pStorage.fV_s) / pStorage.fV_s_max);
                     }
 
                     pStorage.fq_B_s = 0;
@@ -230,15 +231,15 @@ namespace DIN18599P58Calculator
                                 lV_s_sol = pStorage.fV_s_max * pStorage.fV_s_sol / (pStorage.fV_s_aux + pStorage.fV_s_sol);
                             }
                             // At or below 1000 in total, the parallel formula uses both parts.
-                            // Above that, the stored fUA_sb_s and the auxiliary volume are passed
-                            // with type 0, which the standard branch maps to 0.
+                            // Above that, the auxiliary volume is passed with type 0 (indirectly
+                            // heated), and a user fUA_sb_s as a daily loss (x 1080 / 1000).
                             if (pStorage.fV_s_aux + pStorage.fV_s_sol <= 1000)
                             {
                                 lq_B_s = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.Storage.fUA_sb_s, pStorage.Storage.enumDHWStorageType, 0, pStorage.Storage.sAgeStorage, lV_s_aux, lV_s_sol);
                             }
                             else
                             {
-                                lq_B_s = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.fUA_sb_s, 0, lV_s_aux, pStorage.Storage.sAgeStorage, 0, 0);
+                                lq_B_s = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.Storage.fUA_sb_s * 1080 / 1000, 0, lV_s_aux, pStorage.Storage.sAgeStorage, 0, 0);
                             }
                             pStorage.fq_B_s += lq_B_s;
                             // Mit q_B,s,i ein iteratives UAs;B,s berechnen
@@ -288,11 +289,12 @@ namespace DIN18599P58Calculator
                     {
                         case (short)P58Enums.HsDHWStorageType.IndirectHeated:
                         case (short)P58Enums.HsDHWStorageType.BalancedSolarStorage:
+                            pStorage.ResultsEnergy.fQ_x_aux.SetConstantValues(0);
                             if (pStorage.Storage.bCirculationPumpDHW == true)
                             {
                                 // Pump energy is computed only when a nominal power is set,
                                 // because it is the divisor of the run time. Otherwise fQ_x_aux
-                                // keeps its earlier values.
+                                // stays zero.
                                 if (P8OperatingData.fQdot_N > 0)
                                 {
                                     switch (pStorage.Storage.enumDHWStorageType)
