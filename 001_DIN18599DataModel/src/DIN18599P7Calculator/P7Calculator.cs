@@ -628,9 +628,9 @@ namespace DIN18599P7Calculator
 					for (short i = 0; i < 12; i++)
 					{
 						unit.fQ_d_aux_PRI[i] += pump.fQ_Z_d_aux[i];
-						unit.fQ_d_aux_PRI_a += unit.fQ_d_aux_PRI[i];
-						unit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += unit.fQ_d_aux_PRI[i] * fhilf_a_cw[i];
-                        unit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += unit.fQ_d_aux_PRI[i] * fhilf_a_cwa[i];
+						unit.fQ_d_aux_PRI_a += pump.fQ_Z_d_aux[i];
+						unit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += pump.fQ_Z_d_aux[i] * fhilf_a_cw[i];
+                        unit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += pump.fQ_Z_d_aux[i] * fhilf_a_cwa[i];
                     }
                 }
                 // These temperatures overwrite the primary-circuit values set above. Any later
@@ -644,9 +644,9 @@ namespace DIN18599P7Calculator
 					for (short i = 0; i < 12; i++)
 					{
 						unit.fQ_d_aux_RKK[i] += pump.fQ_Z_d_aux[i];
-						unit.fQ_d_aux_RKK_a += unit.fQ_d_aux_RKK[i];
-						unit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += unit.fQ_d_aux_RKK[i] * fhilf_a_cw[i];
-                        unit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += unit.fQ_d_aux_RKK[i] * fhilf_a_cwa[i];
+						unit.fQ_d_aux_RKK_a += pump.fQ_Z_d_aux[i];
+						unit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += pump.fQ_Z_d_aux[i] * fhilf_a_cw[i];
+                        unit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += pump.fQ_Z_d_aux[i] * fhilf_a_cwa[i];
                     }
                 }
                 unit.ResultsEnergy.AddUp();
