@@ -333,8 +333,11 @@ namespace DIN18599P7Calculator
                                                                             "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15.", false);
                     pCircuit.OperatingData.fPLV_AV = 0f;
                 }
-                PLV_AV_Zone = PLV_AV_Zone + f_R_AV_Zone * theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
-                f_R_AV_Zone_Anteil = f_R_AV_Zone_Anteil + theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
+                if (theZone.P3Results != null)
+                {
+                    PLV_AV_Zone = PLV_AV_Zone + f_R_AV_Zone * theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
+                    f_R_AV_Zone_Anteil = f_R_AV_Zone_Anteil + theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
+                }
             }
 
             // With no demand at all, the factor becomes 0 rather than a division by zero. A PLV_AV
@@ -481,8 +484,11 @@ namespace DIN18599P7Calculator
                                                                                        theZone.BoundaryCondition.UserProfile.sCharacteristic_Value_Table_for_P7,
                                                                                        pUnit.OperatingData.Configuration.enumColdWaterInlet,
                                                                                        pUnit.OperatingData.Configuration.enumRecooling);
-                PLV_AV_Zone = PLV_AV_Zone + f_R_AV_Zone * theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
-                f_R_AV_Zone_Anteil = f_R_AV_Zone_Anteil + theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
+                if (theZone.P3Results != null)
+                {
+                    PLV_AV_Zone = PLV_AV_Zone + f_R_AV_Zone * theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
+                    f_R_AV_Zone_Anteil = f_R_AV_Zone_Anteil + theZone.P3Results.fQ_V_c_b.fValue * theRel.fContribution;
+                }
             }
 
             // Zero total weight gives 0 instead of a division by zero.
