@@ -33,6 +33,9 @@ namespace DIN18599P9Calculator {
             
             // assemble data
             P1EnergySource ecd_HS = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
+            if ((P0BaseClass)ecd_HS == null) {
+                ecd_HS = theAdditionalInterfaces.theP1MethodParameters.GetEnergySource(pGenerator.strEnergySource);
+            }
             pGenerator.ff_HsHi = (float)ecd_HS.ff_HS_HI;
 
             // calc sums
@@ -232,8 +235,8 @@ namespace DIN18599P9Calculator {
                     pGenerator.fQ_w_f[c] = pGenerator.fQ_h_f_a * Q_w[c] / fQ_h_outg_Monthly;
                     pGenerator.fQ_h_outg_CHP[c] = pGenerator.fQ_h_outg_CHP_a * Q_h[c] / fQ_h_outg_Monthly;
                     pGenerator.fQ_w_outg_CHP[c] = pGenerator.fQ_h_outg_CHP_a * Q_w[c] / fQ_h_outg_Monthly;
-                    // fQ_outg_g receives only the heating share, not DHW.
-                    pGenerator.fQ_outg_g[c] = (float)Q_h[c];
+                    // fQ_outg_g receives the heating plus the DHW share.
+                    pGenerator.fQ_outg_g[c] = (float)(Q_h[c] + Q_w[c]);
                     pGenerator.fQ_outg_h_g[c] = (float)Q_h[c];
                     pGenerator.fQ_outg_w_g[c] = (float)Q_w[c];
                 }
