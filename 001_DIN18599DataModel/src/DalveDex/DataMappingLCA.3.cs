@@ -64,11 +64,9 @@ namespace DalveDex
                         }
                         else
                         {
-                            // Without product data this writes false to the standard flag, while
-                            // ground probes and ground water write true to it. The result
-                            // therefore depends on the order of the generators: the last one that
-                            // writes the flag decides it.
-                            CharsOfBuilding.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = false;
+                            // Without product data the standard efficiency parameters are used,
+                            // so the standard flag is set, as for ground probes and ground water.
+                            CharsOfBuilding.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = true;
                         }
                     }
 
@@ -87,9 +85,8 @@ namespace DalveDex
                         }
                         else
                         {
-                            // This writes false to the same flag, so the last generator in the
-                            // loop wins here too.
-                            CharsOfBuilding.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = false;
+                            // Without product data the standard efficiency parameters are used.
+                            CharsOfBuilding.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = true;
                         }
                     }
 
@@ -98,8 +95,6 @@ namespace DalveDex
                     if (KaelteGen is P7ColdGeneratorComponentGroundProbes)
                     {
                         CharsOfBuilding.Cooling.HasColdGeneratorGeothermal = true;
-                        // This may overwrite a false written by an earlier chiller without product
-                        // data.
                         CharsOfBuilding.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = true;
                     }
 
@@ -175,10 +170,10 @@ namespace DalveDex
                 {
                     foreach (P7CircuitPumpComponent Pump in Distribution.Pumps)
                     {
-                        // When the standard pump-power flag is set, the pump counts as detailed
+                        // When the standard pump-power flag is not set, the pump counts as detailed
                         // planning. Otherwise the graph calculation mode means the detailed
                         // approach, and everything else means the simplified approach.
-                        if (Pump.Pump.bP_Pump_Standard)
+                        if (!Pump.Pump.bP_Pump_Standard)
                         {
                             CharsOfBuilding.Cooling.AreCoolingAuxiliaryEnergyFromDetailedPlanning = true;
                         }
@@ -648,10 +643,8 @@ namespace DalveDex
                     CreatedDesignations.Add(DHWStorage.strObjectID, ConsumerStorage);
                 }
 
-                // The index advances here, before linked heating generators are added. Those
-                // generators therefore get the index of the next unit, not the index of the unit
-                // whose storages were just added.
-                globalflowindex++;
+                // Linked heating generators are added before the index advances, so they get
+                // the index of the unit whose storages were just added.
 
                 // integrate DHW-Units linked to heating-Units
                 foreach (var HeatingUnit in objDIN18599building.UnitHeating.Values)
@@ -670,6 +663,8 @@ namespace DalveDex
                         }
                     }
                 }
+
+                globalflowindex++;
             }
 
             // Hot Water Circuit: Distribution + ControlAndEmission
