@@ -269,6 +269,7 @@ namespace DalveDex
 
             var outputGeneratorCounter = 1;
             var unitCounter = 1;
+            var storageCounter = 1;
             outputSystem.ListGeneration = new List<AlsaDex.Generation>();
             outputSystem.ListStorage = new List<AlsaDex.Storage>();
             foreach (var inputUnit in this.gjr.UnitCooling.Values)
@@ -316,13 +317,13 @@ namespace DalveDex
                             HeatLoss = gCostAndEnvirFactor,
                             AuxiliaryEnergy = inputGenerator.Q_aux_C_f_therm.fValue * this.gjt,
                             COP = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? inputUnit.ResultsEnergy.Annual.fQ_c.outg / (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) : 0f,
-                            ExpenditureNumber = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? 1 / inputUnit.ResultsEnergy.Annual.fQ_c.outg / (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) : 0f
+                            ExpenditureNumber = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? 1 / (inputUnit.ResultsEnergy.Annual.fQ_c.outg / (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg)) : 0f
                         },
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
-                            EnergyCarrier = inputGenerator.strEnergySource != null ? this.gjr.GetEnergySource(inputGenerator.strEnergySource).strName : null,
+                            EnergyCarrier = inputGenerator.strEnergySource != null && this.gjr.GetEnergySource(inputGenerator.strEnergySource) != null ? this.gjr.GetEnergySource(inputGenerator.strEnergySource).strName : null,
                             Power = inputUnit.OperatingData.fQdot_c_x_max,
-                            TypeOfRecooling = TranslateTypeOfRecooling(inputGenerator.Generator.enumRecooling)
+                            TypeOfRecooling = inputGenerator.Generator == null ? default : TranslateTypeOfRecooling(inputGenerator.Generator.enumRecooling)
                         },
                         Specification = inputGenerator.Generator == null ? null : new AlsaDex.Specification { ConstructionDate = inputGenerator.Generator.sGeneratorAge.ToString() },
                         SuppliedAreaGeometry = this.TranslateCharacteristicGeometry(new AlsaDex.CharacteristicGeometry(), inputUnit.Geometry)
@@ -331,7 +332,6 @@ namespace DalveDex
                 }
 
                 // Storages
-                var storageCounter = 1;
                 // At most one storage is recorded per cooling unit, and only when its storage type
                 // is not noStorage. It is linked through EnergyFrom to the unit designation, not
                 // through IsPartOf.
@@ -462,7 +462,7 @@ namespace DalveDex
                     EnergyResults = new AlsaDex.HVACEnergyResults
                     {
                         HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_vh.d * this.gjt,
-                        ExpenditureNumber = inputDistribution.ExpenditureNumbers.e_d.fe * this.gjt
+                        ExpenditureNumber = inputDistribution.ExpenditureNumbers.e_d.fe
                     },
                     TechnicalCharacteristic = inputDistribution.Distributions.Count > 0 ? new AlsaDex.TechnicalCharacteristic { OutdoorDuctSurface = (inputDistribution.Distributions[0] as DIN18599DataModel.P7Cooling.P7AirDistribution).fA_K_A } : null
                 });
@@ -616,9 +616,9 @@ namespace DalveDex
             var totalServicedArea = 0.0f;
             foreach (var zone in this.gjr.Zones.Values)
             {
-                // Counts non-residential zones heated by the AC system, and merges the unit
+                // Counts residential zones heated by the AC system, and merges the unit
                 // results from fQ_c_rc.
-                if (!(zone.ResultsParameterZone.bIsNonResidentialZone && zone.ResultsParameterZone.IsHeatedByACSystem))
+                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsHeatedByACSystem))
                 {
                     // nicht geheizt
                     continue;
