@@ -138,7 +138,7 @@ namespace DalveDex
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
                             // F9.28-54 -- Energieträger
-                            EnergyCarrier = thisG.strEnergySource != null ? gjr.GetEnergySource(thisG.strEnergySource).strName : null,
+                            EnergyCarrier = thisG.strEnergySource != null && gjr.GetEnergySource(thisG.strEnergySource) != null ? gjr.GetEnergySource(thisG.strEnergySource).strName : null,
                             // F9.72-75 -- Kälteleistung
                             Power = thisG.fQ_C_outg.fValue,
                         },
@@ -965,9 +965,10 @@ namespace DalveDex
             AlsaDex.HVACEnergyForConditionedAreas div
             )
         {
-            div.ce = Calc(div.b + div.ce, div.b);
-            div.d = Calc(div.b + div.ce + div.d, div.b + div.ce);
-            div.s = Calc(div.b + div.ce + div.d + div.s, div.b + div.ce + div.d);
+            float ce = div.ce, d = div.d;
+            div.ce = Calc(div.b + ce, div.b);
+            div.d = Calc(div.b + ce + d, div.b + ce);
+            div.s = Calc(div.b + ce + d + div.s, div.b + ce + d);
 
             div.g = Calc(div.f, div.outg);
 
