@@ -305,9 +305,9 @@ namespace DalveDex
                     addit_obj.SurveillanceSystemInformation = new SurveillanceSystemInformation
                     {
                         Area = AdditObjects.fVideoSurveilleidArea,
-                        ElectricalEnergyDemandRelatedToArea = 0.6f * AdditObjects.fVideoSurveilleidArea,
+                        ElectricalEnergyDemandRelatedToArea = 0.6f,
                         TotalAnnualElectricalEnergyDemand =
-                            0.6f * AdditObjects.fVideoSurveilleidArea * AdditObjects.fVideoSurveilleidArea
+                            0.6f * AdditObjects.fVideoSurveilleidArea
                     };
                 }
                 lca.AdditionalLCAInput = addit_obj;
@@ -747,7 +747,7 @@ namespace DalveDex
             // 1.2. Only f_in is set here.
             balanceresults.ExpenditureNumber = new BaseEnergyForConditionedAreas
             {
-                f_in = balanceresults.EnergyAbsolute.f_in / balanceresults.EnergyAbsolute.b
+                f_in = balanceresults.EnergyAbsolute.b > 0 ? balanceresults.EnergyAbsolute.f_in / balanceresults.EnergyAbsolute.b : 0
             };
         }
 
