@@ -115,8 +115,12 @@ namespace DalveDex
                 // m².
                 if (area > 0)
                     divArea = 1 / area;
+                else
+                    divArea = 1;
                 if (zone.Geometry.fV_design > 0)
                     divNVolume = 1 / zone.Geometry.fV_design;
+                else
+                    divNVolume = 1;
                 // A set point of exactly 18 sets neither flag. Below 18 counts as low temperature
                 // and above 18 as default.
                 theZone.Charateristics = new ZoneCharateristics()
@@ -265,9 +269,8 @@ namespace DalveDex
                             );
                     }
 
-                    // From here on, theZone.UserProfile is a fresh instance, and only the
-                    // specification fields below are set on it.
-                    theZone.UserProfile = new UserProfile();
+                    // The specification fields below are added to the profile filled above.
+                    theZone.UserProfile = theZone.UserProfile ?? new UserProfile();
 
                     if (zone.BoundaryCondition.UserProfile.bIsStandardProfile)
                     {
@@ -370,8 +373,9 @@ namespace DalveDex
                         if (zone.ResultsParameterZone.fDelta_U_WB > 0.0001)
                         theZone.EnvelopeAndStructure.ThermalBridgesMeanSurcharge = zone.ResultsParameterZone.fDelta_U_WB;
 
-                    // The four tabulated Delta_U_wb values all map to "standard with proof".
-                    // Entered or calculated thermal bridges map to free entry.
+                    // The tabulated Delta_U_wb values 0.03 and 0.05 map to "standard with proof",
+                    // 0.10 and 0.15 to "standard without proof". Entered or calculated thermal
+                    // bridges map to free entry.
                     switch (zone.enModeThermalBridge)
                     {
                         case ConsiderationOfThermalBridges.Delta_U_wb_005:
@@ -380,7 +384,7 @@ namespace DalveDex
                             break;
                         case ConsiderationOfThermalBridges.Delta_U_wb_010:
                         case ConsiderationOfThermalBridges.Delta_U_wb_015:
-                            dataModel.Characteristics.BuildingFabricSpecs.AreHeatBridgesStandardWithProof = true;
+                            dataModel.Characteristics.BuildingFabricSpecs.AreHeatBridgesStandardWithoutProof = true;
                             break;
                         case ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         case ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
@@ -872,7 +876,7 @@ namespace DalveDex
                             theZone.ThermalDemand.CoolingDemandPerYear.ExternalUtilizationFactor = 0;
                     }
                     // The containers for the energy results are created here. DeliveredEnergy,
-                    // PrimaryEnergy and CO2 are created again for every energy source below.
+                    // PrimaryEnergy and CO2 are kept across all energy sources below.
                     theZone.EnergyResults = new EnergyResults()
                     {
                         EnergyNeed = new EnergyResult()
@@ -907,9 +911,9 @@ namespace DalveDex
                         fCo2 = 1;
 
                         inType = rawData.GetEnergySource(item.strEnergySourceID);
-                        theZone.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
-                        theZone.EnergyResults.PrimaryEnergy = new EnergyResultConversionAggregates();
-                        theZone.EnergyResults.CO2 = new EnergyResultConversionAggregates();
+                        theZone.EnergyResults.DeliveredEnergy = theZone.EnergyResults.DeliveredEnergy ?? new DeliveredEnergy();
+                        theZone.EnergyResults.PrimaryEnergy = theZone.EnergyResults.PrimaryEnergy ?? new EnergyResultConversionAggregates();
+                        theZone.EnergyResults.CO2 = theZone.EnergyResults.CO2 ?? new EnergyResultConversionAggregates();
 
                         if (inType != null)
                         {
@@ -987,17 +991,6 @@ namespace DalveDex
                                                   item, conversionFactorFromFinalEnergyToPrimary, fCo2);
                                     }
                                     break;
-                            }
-                            // energyResultsWithShares1 is null only when the source type matched
-                            // no case above. The same sums are added again here for every matched
-                            // type.
-                            if (energyResultsWithShares1 != null)
-                            {
-                                energyResultsWithShares = BuildingFealMapper.AddDeliveredEnergy(energyResultsWithShares1.ByEnergyCarrier,energyResultsWithShares1,
-                                    item, 1);
-                                BuildingFealMapper.AddConvertedEnergy(energyResultConversionAndEnergyCarriers.ByEnergyCarrier, energyResultConversionAndEnergyCarriers,
-                                                  energyResultConversionAndEnergyCarriers1.ByEnergyCarrier, energyResultConversionAndEnergyCarriers1,
-                                                  item, conversionFactorFromFinalEnergyToPrimary, fCo2);
                             }
                         }
                     }
