@@ -382,16 +382,15 @@ namespace DalveDex
                             }
                             else
                             {
-                                // These containers are created anew for each produced
-                                // non-electrical source. Only the last such source in the
-                                // dictionary order ends up in the result, because any earlier
-                                // content is replaced.
+                                // These containers are created for the first produced
+                                // non-electrical source and reused for later ones, so every
+                                // such source ends up in the result.
                                 this.m_lcaBuilding.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies =
-                                    new EnergyResult();
+                                    this.m_lcaBuilding.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResult();
                                 this.m_lcaBuilding.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies =
-                                    new EnergyResultConversion();
+                                    this.m_lcaBuilding.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
                                 this.m_lcaBuilding.EnergyResults.CO2.ProducedAndUsedThermalEnergies =
-                                    new EnergyResultConversion();
+                                    this.m_lcaBuilding.EnergyResults.CO2.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
 
                                 curERCurentEnergy = this.m_lcaBuilding.EnergyResults.DeliveredEnergy
                                     .ProducedAndUsedThermalEnergies.Absolute;
@@ -524,7 +523,10 @@ namespace DalveDex
             // Gebäudehülle und Tragstruktur
             this.m_lcaBuilding.BuildingFabric = new BuildingFabricTotals();
 
-            this.m_lcaBuilding.BuildingFabric.RawElements = Hlp.MapConstructionElementsToBaseCE(m_lcaBuilding, m_mod18599.SimplifiedGeometryAssigningFromBuilding.ConstructionElements, false, true, m_mod18599, lca);
+            if (m_mod18599.SimplifiedGeometryAssigningFromBuilding != null)
+            {
+                this.m_lcaBuilding.BuildingFabric.RawElements = Hlp.MapConstructionElementsToBaseCE(m_lcaBuilding, m_mod18599.SimplifiedGeometryAssigningFromBuilding.ConstructionElements, false, true, m_mod18599, lca);
+            }
         }
 
         /// <summary>
