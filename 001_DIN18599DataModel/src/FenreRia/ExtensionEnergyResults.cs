@@ -107,10 +107,16 @@ namespace FenreRia
             EnergyResultConversionAndEnergyCarriers electricalEnergyConversion = null;
             EnergyResultConversionAndEnergyCarriers electricalEnergyConversionCO2 = null;
 
+            bool firstSource = true;
+            bool otherSourcesCreated = false;
+            bool electricalProducedCreated = false;
+            bool thermalProducedCreated = false;
+
             foreach (EnergySource source in pEnergyResults.RawEnergyResultsBySource.EnergySource)
             {
-                // Each result group gets a new EnergyResult with an empty Absolute container
-                // before values are added, so the Add calls never read a null Absolute.
+                // On the first source each result group gets a new EnergyResult with an empty
+                // Absolute container before values are added, so the Add calls never read a null Absolute.
+                if (firstSource)
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -120,6 +126,7 @@ namespace FenreRia
                 // "WithoutEnvironmental" variants use Q_del_in.
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del_in, 1f);
 
+                if (firstSource)
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -127,6 +134,7 @@ namespace FenreRia
                 
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del_in, 1f);
 
+                if (firstSource)
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -134,6 +142,7 @@ namespace FenreRia
 
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del_in, 1f);
 
+                if (firstSource)
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -143,6 +152,7 @@ namespace FenreRia
                 // only for delivered energy; primary energy and CO2 have no such variants.
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del, 1f);
 
+                if (firstSource)
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -150,6 +160,7 @@ namespace FenreRia
 
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del, 1f);
 
+                if (firstSource)
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -158,6 +169,7 @@ namespace FenreRia
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del, 1f);
 
                 // P_E
+                if (firstSource)
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -167,6 +179,7 @@ namespace FenreRia
                 // ConversionFactor. Example: 1000 kWh with a factor of 1.1 gives 1100 kWh.
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del_in, source.ConversionFactor);
 
+                if (firstSource)
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -174,6 +187,7 @@ namespace FenreRia
 
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del_in, source.ConversionFactor);
 
+                if (firstSource)
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -183,6 +197,7 @@ namespace FenreRia
                 
                 // CO_2
                 
+                if (firstSource)
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -192,6 +207,7 @@ namespace FenreRia
                 // CO2Factor instead of the ConversionFactor.
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del_in, source.CO2Factor);
 
+                if (firstSource)
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
@@ -199,12 +215,15 @@ namespace FenreRia
 
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del_in, source.CO2Factor);
 
+                if (firstSource)
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
                 {
                     Absolute = new EnergyResultWithShareAndEnergyCarriers()
                 };
 
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del_in, source.CO2Factor);
+
+                firstSource = false;
 
                 // Cleared so that a source whose type matches no case below does not keep a
                 // reference to the previous source's group.
@@ -240,6 +259,12 @@ namespace FenreRia
                             electricalEnergy.ByEnergyCarrier = new List<EnergyResultsWithShares>();
                             electricalEnergy.AddEnergyResultsBySource(electricalEnergy.ByEnergyCarrier, source, source.Q_del);
 
+                            ExtensionEnergyResultConversion.AddEnergyResultsBySource(
+                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_del);
+
+                            ExtensionEnergyResultConversion.AddEnergyResultsBySource(
+                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_del);
+
                             pEnergyResults.DeliveredEnergy.ElectricalEnergyIn = new EnergyResult();
 
                             pEnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultConversion();
@@ -268,26 +293,31 @@ namespace FenreRia
                         }
                         else
                         {
-                            pEnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
+                            if (!otherSourcesCreated)
+                            {
+                                pEnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
 
-                            pEnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultConversion();
+                                pEnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultConversion();
 
-                            pEnergyResults.CO2.OtherEnergySources = new EnergyResultConversion();
+                                pEnergyResults.CO2.OtherEnergySources = new EnergyResultConversion();
 
-                            electricalEnergy = pEnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultWithShareAndEnergyCarriers();
+                                otherSourcesCreated = true;
+                            }
 
-                            electricalEnergyConversion = pEnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                            electricalEnergy = pEnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = pEnergyResults.DeliveredEnergy.OtherEnergySources.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
 
-                            electricalEnergyConversionCO2 = pEnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                            electricalEnergyConversion = pEnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = pEnergyResults.PrimaryEnergy.OtherEnergySources.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
 
-                            electricalEnergy.ByEnergyCarrier = new List<EnergyResultsWithShares>();
+                            electricalEnergyConversionCO2 = pEnergyResults.CO2.OtherEnergySources.Absolute = pEnergyResults.CO2.OtherEnergySources.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+
+                            electricalEnergy.ByEnergyCarrier = electricalEnergy.ByEnergyCarrier ?? new List<EnergyResultsWithShares>();
                             electricalEnergy.AddEnergyResultsBySource(electricalEnergy.ByEnergyCarrier, source, source.Q_del_in);
 
                             ExtensionEnergyResultConversion.AddEnergyResultsBySource(
-                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_del_in);
+                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = electricalEnergyConversion.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), source, source.Q_del_in);
 
                             ExtensionEnergyResultConversion.AddEnergyResultsBySource(
-                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_del_in);
+                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = electricalEnergyConversionCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), source, source.Q_del_in);
                         }
                         break;
 
@@ -297,49 +327,59 @@ namespace FenreRia
 
                         if (source.Category == enumCategoryOfEnergySource.Electrical)
                         {
-                            pEnergyResults.DeliveredEnergy.ElectricalEnergyProduced = new EnergyResult();
+                            if (!electricalProducedCreated)
+                            {
+                                pEnergyResults.DeliveredEnergy.ElectricalEnergyProduced = new EnergyResult();
 
-                            pEnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultConversion();
+                                pEnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultConversion();
 
-                            pEnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultConversion();
+                                pEnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultConversion();
 
-                            electricalEnergy = pEnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultWithShareAndEnergyCarriers();
+                                electricalProducedCreated = true;
+                            }
 
-                            electricalEnergyConversion = pEnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                            electricalEnergy = pEnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute = pEnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
 
-                            electricalEnergyConversionCO2 = pEnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                            electricalEnergyConversion = pEnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = pEnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+
+                            electricalEnergyConversionCO2 = pEnergyResults.CO2.ElectricalEnergyProduced.Absolute = pEnergyResults.CO2.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
                             
-                            electricalEnergy.ByEnergyCarrier = new List<EnergyResultsWithShares>();
+                            electricalEnergy.ByEnergyCarrier = electricalEnergy.ByEnergyCarrier ?? new List<EnergyResultsWithShares>();
                             electricalEnergy.AddEnergyResultsBySource(electricalEnergy.ByEnergyCarrier, source, source.Q_prod);
 
                             ExtensionEnergyResultConversion.AddEnergyResultsBySource(
-                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_prod);
+                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = electricalEnergyConversion.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), source, source.Q_prod);
 
                             ExtensionEnergyResultConversion.AddEnergyResultsBySource(
-                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_prod);
+                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = electricalEnergyConversionCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), source, source.Q_prod);
                         }
                         else
                         {
-                            pEnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
+                            if (!thermalProducedCreated)
+                            {
+                                pEnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
 
-                            pEnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
+                                pEnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
 
-                            pEnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
+                                pEnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
 
-                            electricalEnergy = pEnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultWithShareAndEnergyCarriers();
+                                thermalProducedCreated = true;
+                            }
 
-                            electricalEnergyConversion = pEnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                            electricalEnergy = pEnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = pEnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
 
-                            electricalEnergyConversionCO2 = pEnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                            electricalEnergyConversion = pEnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = pEnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
 
-                            electricalEnergy.ByEnergyCarrier = new List<EnergyResultsWithShares>();
+                            electricalEnergyConversionCO2 = pEnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = pEnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+
+                            electricalEnergy.ByEnergyCarrier = electricalEnergy.ByEnergyCarrier ?? new List<EnergyResultsWithShares>();
                             electricalEnergy.AddEnergyResultsBySource(electricalEnergy.ByEnergyCarrier, source, source.Q_prod);
 
                             ExtensionEnergyResultConversion.AddEnergyResultsBySource(
-                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_prod);
+                                electricalEnergyConversion, electricalEnergyConversion.ByEnergyCarrier = electricalEnergyConversion.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), source, source.Q_prod);
 
                             ExtensionEnergyResultConversion.AddEnergyResultsBySource(
-                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), source, source.Q_prod);
+                                electricalEnergyConversionCO2, electricalEnergyConversionCO2.ByEnergyCarrier = electricalEnergyConversionCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), source, source.Q_prod);
                         }
                         break;
                 }
