@@ -63,7 +63,7 @@ namespace GarvoZa
                         }
                         else
                         {
-                            characteristics.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = false;
+                            characteristics.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = true;
                         }
                     }
 
@@ -81,7 +81,7 @@ namespace GarvoZa
                         }
                         else
                         {
-                            characteristics.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = false;
+                            characteristics.Cooling.AreCoolingGeneratorEfficiencyParametersStandard = true;
                         }
                     }
 
@@ -159,7 +159,7 @@ namespace GarvoZa
                 {
                     foreach (DIN18599DataModel.P7Cooling.P7CircuitPumpComponent pu in wd.Pumps)
                     {
-                        if (pu.Pump.bP_Pump_Standard == true)
+                        if (pu.Pump.bP_Pump_Standard == false)
                         {
                             characteristics.Cooling.AreCoolingAuxiliaryEnergyFromDetailedPlanning = true;
                         }
@@ -484,6 +484,7 @@ namespace GarvoZa
             }
 
             float totalMeanFullOperatingTime = 0f;
+            int unitCount = 0;
 
             foreach (DIN18599DataModel.P7Cooling.P7ACSystemUnit unit in this.m_DIN18599Building.UnitAC.Values)
             {
@@ -499,13 +500,14 @@ namespace GarvoZa
                     ventilation.ExhaustAir.DesignVolumeFlow += unit.P3ResultsForUnit.fVdot_ac_ABL;
 
                     // Daily operating hours times operating days per year are summed over all
-                    // units. Example: 12 h × 250 d = 3000 per unit.
+                    // units and then divided by their number. Example: 12 h × 250 d = 3000 per unit.
                     totalMeanFullOperatingTime += unit.P3ResultsForUnit.ft_v_op_d * unit.P3ResultsForUnit.fd_op_a;
+                    unitCount++;
                 }
             }
 
             // The cast to int truncates the fraction toward zero, so 2999.9 becomes 2999.
-            ventilation.MeanFullOperatingTime = (int)totalMeanFullOperatingTime;
+            ventilation.MeanFullOperatingTime = unitCount > 0 ? (int)(totalMeanFullOperatingTime / unitCount) : 0;
 
 
             if (ventilation.SupplyAir.DesignVolumeFlow > 0.1f)
