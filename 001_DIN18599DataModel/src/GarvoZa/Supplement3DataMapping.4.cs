@@ -63,7 +63,7 @@ namespace GarvoZa
                     Index = iGenerationPart++,
                     Prefix = enumCodePrefix.VCd,
                     SystemInfo = new SystemInfo() { Description = dc.strName },
-                    EnergyResults = new HVACEnergyResults() { HeatLoss = dc.ResultsEnergy.Annual.fQ_vh.d * this.fdz, ExpenditureNumber = dc.ExpenditureNumbers.e_d.fe * this.fdz },
+                    EnergyResults = new HVACEnergyResults() { HeatLoss = dc.ResultsEnergy.Annual.fQ_vh.d * this.fdz, ExpenditureNumber = dc.ExpenditureNumbers.e_d.fe },
                     TechnicalCharacteristic = dc.Distributions.Count <= 0 ? null : new TechnicalCharacteristic() { OutdoorDuctSurface = (dc.Distributions[0] as P7AirDistribution).fA_K_A }
                 };
                 hvacCooling.ListDistributionNonRes.Add(dist);
@@ -162,6 +162,7 @@ namespace GarvoZa
 
             int iCouplingPart = 1;
             int iGenerationPart = 1;
+            int iStoragePart = 1;
             hvacCooling.ListGeneration = new List<Generation>();
             hvacCooling.ListStorage = new List<Storage>();
             foreach (P7ColdGenerationUnit cgu in this.fdy.UnitCooling.Values)
@@ -197,14 +198,13 @@ namespace GarvoZa
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = cgc.strEnergySource != null ? this.fdy.GetEnergySource(cgc.strEnergySource).strName : null,
+                            EnergyCarrier = cgc.strEnergySource != null && this.fdy.GetEnergySource(cgc.strEnergySource) != null ? this.fdy.GetEnergySource(cgc.strEnergySource).strName : null,
                             Power = cgc.fQ_C_outg.fValue
                         }
                     }
                     );
-                // The storage counter is reset for each generation unit, so every storage entry
-                // gets Index 1. It is tied to its unit only through iCouplingPart.
-                int iStoragePart = 1;
+                // The storage counter runs on across the generation units. A storage is tied to
+                // its unit through iCouplingPart.
                 if (cgu.enumCoolingStorageType != 0)
                 {
                     hvacCooling.ListStorage.Add(
