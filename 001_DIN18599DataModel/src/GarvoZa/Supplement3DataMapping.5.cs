@@ -42,9 +42,13 @@ namespace GarvoZa
             // Converts the accumulated sums in this object into ratios in place, so call it once,
             // after every processResultsForCondAreas call. Further accumulation would add absolute
             // values onto ratios. Example: b = 100, ce = 10 gives ce = 110 / 100 = 1.1.
-            result.ce = calcSafe((float)(result.b + result.ce), (float)result.b);
-            result.d = calcSafe((float)(result.b + result.ce + result.d), (float)(result.b + result.ce));
-            result.s = calcSafe((float)(result.b + result.ce + result.d + result.s), (float)(result.b + result.ce + result.d));
+            float b = (float)result.b;
+            float ce = (float)result.ce;
+            float d = (float)result.d;
+            float s = (float)result.s;
+            result.ce = calcSafe(b + ce, b);
+            result.d = calcSafe(b + ce + d, b + ce);
+            result.s = calcSafe(b + ce + d + s, b + ce + d);
             // The f / outg ratio. Example: f = 120, outg = 100 gives g = 1.2. If outg is 0.001 or
             // below, g becomes 0.
             result.g = calcSafe((float)result.f, (float)result.outg);
@@ -453,8 +457,8 @@ namespace GarvoZa
 				},
 				SurveillanceSystemInformation = new FenreRia.SurveillanceSystemInformation {
 					Area = e_.fVideoSurveilleidArea,
-					ElectricalEnergyDemandRelatedToArea = 0.6f * e_.fVideoSurveilleidArea,
-					TotalAnnualElectricalEnergyDemand = 0.6f * e_.fVideoSurveilleidArea * e_.fVideoSurveilleidArea
+					ElectricalEnergyDemandRelatedToArea = 0.6f,
+					TotalAnnualElectricalEnergyDemand = 0.6f * e_.fVideoSurveilleidArea
 				}
 		    };
 
