@@ -216,7 +216,7 @@ namespace GarvoZa
             
             le.ExpenditureNumber = new BaseEnergyForConditionedAreas()
             {
-                f_in = le.EnergyAbsolute.f_in / le.EnergyAbsolute.b
+                f_in = le.EnergyAbsolute.b > 0 ? le.EnergyAbsolute.f_in / le.EnergyAbsolute.b : 0
             };
         }
 
