@@ -400,7 +400,7 @@ namespace GarvoZa
 							break;
 						case P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_010:
 						case P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_015:
-							_Supplement3QuaderProjectBuildingActive.Characteristics.BuildingFabricSpecs.AreHeatBridgesStandardWithProof = true;
+							_Supplement3QuaderProjectBuildingActive.Characteristics.BuildingFabricSpecs.AreHeatBridgesStandardWithoutProof = true;
 							break;
 						case P2Enums.ConsiderationOfThermalBridges.HeatBridgesIncluded:        // bWbIncludedInSimulation
 						case P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_Calculated:        // Value User defined     
@@ -1006,22 +1006,18 @@ namespace GarvoZa
 									}
 									break;
 							}
-
-							// Maps the same source a second time into the lists that the switch
-							// has just created.
-							if (eDelivered != null)
-							{
-								resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier, eDelivered, summTemp, 1);
-								Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier, ePrimary, eCO2.ByEnergyCarrier, eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
-							}
 						}
 					}
 
 
 					// Net electricity is the demand minus the electricity recorded under
-					// ElectricalEnergyIn. When ElectricalEnergyIn is not set, 0 is subtracted.
+					// ElectricalEnergyIn. A demand or ElectricalEnergyIn that is not set counts as 0.
+					objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyUsedProduced = new EnergyResult
+					{
+						Absolute = new EnergyResultWithShareAndEnergyCarriers(),
+					};
 					objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyUsedProduced.Absolute.Total =
-						objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total -
+						(objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand != null ? objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total : 0) -
 						(objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyIn != null ? objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyIn.Absolute.Total : 0);
 
 					objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced = new EnergyResultConversion
@@ -1030,11 +1026,11 @@ namespace GarvoZa
 					};
 
 					objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced.Absolute.DeliveredEnergy =
-						objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy -
+						(objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand != null ? objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy : 0) -
 						(objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyIn != null ? objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute.DeliveredEnergy : 0);
 
 					objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced.Absolute.PrimaryEnergyOrCO2 =
-						objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 -
+						(objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand != null ? objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 : 0) -
 						(objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyIn != null ? objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute.PrimaryEnergyOrCO2 : 0);
 
 					objZone.EnergyResults.CO2.ElectricalEnergyUsedProduced = new EnergyResultConversion
@@ -1043,11 +1039,11 @@ namespace GarvoZa
 					};
 
 					objZone.EnergyResults.CO2.ElectricalEnergyUsedProduced.Absolute.DeliveredEnergy =
-						objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy -
+						(objZone.EnergyResults.CO2.ElectricalEnergyDemand != null ? objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy : 0) -
 						(objZone.EnergyResults.CO2.ElectricalEnergyIn != null ? objZone.EnergyResults.CO2.ElectricalEnergyIn.Absolute.DeliveredEnergy : 0);
 
 					objZone.EnergyResults.CO2.ElectricalEnergyUsedProduced.Absolute.PrimaryEnergyOrCO2 =
-						objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 -
+						(objZone.EnergyResults.CO2.ElectricalEnergyDemand != null ? objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 : 0) -
 						(objZone.EnergyResults.CO2.ElectricalEnergyIn != null ? objZone.EnergyResults.CO2.ElectricalEnergyIn.Absolute.PrimaryEnergyOrCO2 : 0);
 
 
@@ -1056,15 +1052,15 @@ namespace GarvoZa
 						Absolute = new EnergyResultWithShareAndEnergyCarriers(),
 					};
 
-					// This writes to EnergyWithoutEnvironmentalWithoutAux, which the next
-					// statement replaces. Only the result of WriteOnly remains in that property.
+					// This writes to EnergyWithoutEnvironmentalWithoutAux. The result of
+					// WriteOnly goes to the aux-only property below.
 					Supplement3MappingActive.Write(objZone.Name, objZone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.FinalEnergyHs.NonRenewableFinalEnergy);
 
-					objZone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult
+					objZone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult
 					{
 						Absolute = new EnergyResultWithShareAndEnergyCarriers(),
 					};
-					Supplement3MappingActive.WriteOnly(objZone.Name, objZone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.FinalEnergyHs.NonRenewableFinalEnergy);
+					Supplement3MappingActive.WriteOnly(objZone.Name, objZone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, zone.FinalEnergyHs.NonRenewableFinalEnergy);
 
 					objZone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult
 					{
@@ -1099,15 +1095,14 @@ namespace GarvoZa
 						Absolute = new EnergyResultWithShareAndEnergyCarriers(),
 					};
 
-					// This is replaced by the new object below. Only the result of WriteOnly
-					// remains in that property.
+					// The result of WriteOnly goes to the aux-only property below.
 					Supplement3MappingActive.Write(objZone.Name, objZone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.PrimaryEnergyNonRenewable);
 
-					objZone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult
+					objZone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult
 					{
 						Absolute = new EnergyResultWithShareAndEnergyCarriers(),
 					};
-					Supplement3MappingActive.WriteOnly(objZone.Name, objZone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.PrimaryEnergyNonRenewable);
+					Supplement3MappingActive.WriteOnly(objZone.Name, objZone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, zone.PrimaryEnergyNonRenewable);
 
 					objZone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult
 					{
