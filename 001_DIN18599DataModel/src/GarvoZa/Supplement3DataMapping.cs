@@ -122,7 +122,7 @@ namespace GarvoZa
                     };
                 }
 
-                if (_Suppl3Building.Geometry.NotConditionedAreas != null)
+                if (_Suppl3Building.Geometry.NotConditionedAreas == null)
                 {
                     _Suppl3Building.Geometry.NotConditionedAreas = new ConditionedAreaQuantities()
                     {
@@ -290,8 +290,11 @@ namespace GarvoZa
                 }
                 //Electrical Energy
                 // Delivered Energy
+                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyUsedProduced = new EnergyResult() { Absolute = new EnergyResultWithShareAndEnergyCarriers() };
                 this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyUsedProduced.Absolute.Total =
-                    _Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total -
+                    (_Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand != null
+                        ? _Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total
+                        : 0f) -
                     (this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn != null
                         ? this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn.Absolute.Total
                         : 0f);
@@ -303,14 +306,18 @@ namespace GarvoZa
                 // The same demand-minus-incoming rule is applied to both the delivered and the
                 // converted value of primary energy, and below to CO2.
                 this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced.Absolute.DeliveredEnergy =
-                    _Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy -
+                    (_Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand != null
+                        ? _Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy
+                        : 0f) -
                     (this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn != null
                         ? this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute
                             .DeliveredEnergy
                         : 0f);
 
                 this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced.Absolute.PrimaryEnergyOrCO2 =
-                    _Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 -
+                    (_Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand != null
+                        ? _Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2
+                        : 0f) -
                     (this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn != null
                         ? this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute
                             .PrimaryEnergyOrCO2
@@ -321,13 +328,17 @@ namespace GarvoZa
                 { Absolute = new EnergyResultConversionAndEnergyCarriers() };
 
                 this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyUsedProduced.Absolute.DeliveredEnergy =
-                    _Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy -
+                    (_Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand != null
+                        ? _Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy
+                        : 0f) -
                     (this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn != null
                         ? this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn.Absolute.DeliveredEnergy
                         : 0f);
 
                 this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyUsedProduced.Absolute.PrimaryEnergyOrCO2 =
-                    _Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 -
+                    (_Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand != null
+                        ? _Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2
+                        : 0f) -
                     (this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn != null
                         ? this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn.Absolute.PrimaryEnergyOrCO2
                         : 0f);
