@@ -378,6 +378,7 @@ namespace GarvoZa
 			}
 			int iGenerationObjectID = 1;
 			int iGenerationUnitObjectID = 1;
+			int iStorageObjectID = 1;
 			HVACSystem.ListGeneration = new List<FenreRia.Generation>();
 			HVACSystem.ListStorage = new List<FenreRia.Storage>();
 			foreach (var bGenerationUnit in bBuildingResults.UnitCooling.Values)
@@ -427,19 +428,19 @@ namespace GarvoZa
 					};
 					HVACSystem.ListGeneration.LastOrDefault().TechnicalCharacteristic = new FenreRia.TechnicalCharacteristic()
 					{
-						EnergyCarrier = bGenerator.strEnergySource != null ? bBuildingResults.GetEnergySource(bGenerator.strEnergySource).strName : null,
+						EnergyCarrier = bGenerator.strEnergySource != null && bBuildingResults.GetEnergySource(bGenerator.strEnergySource) != null ? bBuildingResults.GetEnergySource(bGenerator.strEnergySource).strName : null,
 						Power = bGenerationUnit.OperatingData.fQdot_c_x_max,
-						TypeOfRecooling = ConvertRecoolingToTypeOfRecooling(bGenerator.Generator.enumRecooling),
 					};
+					if (bGenerator.Generator != null)
+						HVACSystem.ListGeneration.LastOrDefault().TechnicalCharacteristic.TypeOfRecooling = ConvertRecoolingToTypeOfRecooling(bGenerator.Generator.enumRecooling);
 					HVACSystem.ListGeneration.LastOrDefault().Specification = !(bGenerator.Generator != null) ? null : new FenreRia.Specification()
 					{
 						ConstructionDate = bGenerator.Generator.sGeneratorAge.ToString()
 					};
 					HVACSystem.ListGeneration.LastOrDefault().SuppliedAreaGeometry = ConvertGeometry(new FenreRia.CharacteristicGeometry(), bGenerationUnit.Geometry);
 				}
-				// Each cooling unit has at most one storage. Its index is always 1, and it is
-				// identified by the unit it draws from.
-				int iStorageObjectID = 1;
+				// Each cooling unit has at most one storage. Its index runs on across the units,
+				// and it is tied to the unit it draws from.
 				if (bGenerationUnit.enumCoolingStorageType != CoolingStorageUnit.NoStorage)
 				{
 					HVACSystem.ListStorage.Add(new FenreRia.Storage()
@@ -575,7 +576,7 @@ namespace GarvoZa
 			float fServicedArea = 0;
 			foreach (var bZone in bBuildingResults.Zones.Values)
 			{
-				if (bZone.ResultsParameterZone.bIsNonResidentialZone && bZone.ResultsParameterZone.IsHeatedByACSystem)
+				if (!bZone.ResultsParameterZone.bIsNonResidentialZone && bZone.ResultsParameterZone.IsHeatedByACSystem)
 					fServicedArea += bZone.Geometry.fA_NGF;
 			}
 			HVACEnergyBalance.TotalServicedArea = fServicedArea;
