@@ -917,7 +917,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         {
                             theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "U");
                         }
-                        cpd.Window.fU = l_fU_Ref;
+                        rPaFS.fU = l_fU_Ref;
                     }
                     else
                     {
@@ -1029,8 +1029,8 @@ namespace IxroVex.P2CalculatorEnEV07
                             }
                         }
                     }
-                    // g_tot is derived from tau times the three reduction factors of the window.
-                    rPaFS.fg_tot = rPaFS.ftau_D_65_SNA * cpd.Window.fk_1 * cpd.Window.fk_2 * cpd.Window.fk_3;
+                    // The effective tau is derived from tau times the three reduction factors of the window.
+                    rPaFS.ftau_eff_D65_SNA = rPaFS.ftau_D_65_SNA * cpd.Window.fk_1 * cpd.Window.fk_2 * cpd.Window.fk_3;
                     break;
                 case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     // Uroof requires design U, g and tau values. A missing value raises an error,
@@ -1171,8 +1171,8 @@ namespace IxroVex.P2CalculatorEnEV07
                     rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                     rPaFS.ftau_D_65_SNA_Ref = l_tau_g_senkrecht_Ref;
 
-                    // This initial g_tot is replaced below when the window has solar gains.
-                    rPaFS.fg_tot = l_tau_g_senkrecht_Ref * 0.7F * 0.9F * 0.85F;
+                    // The effective tau is derived from the reference tau and fixed reduction factors.
+                    rPaFS.ftau_eff_D65_SNA = l_tau_g_senkrecht_Ref * 0.7F * 0.9F * 0.85F;
                     
                     if (rPaFS.bHasSolarGains)
                     {
@@ -1604,9 +1604,9 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         rPaFS.ftau_D_65_SNA = fct.Window.ftau_D65_SNA;
                                     }
-                                    // Example: tau 0.7 with k1 0.7, k2 0.9, k3 0.85 gives a g_tot
-                                    // of about 0.375.
-                                    rPaFS.fg_tot = rPaFS.ftau_D_65_SNA * fct.Window.fk_1 * fct.Window.fk_2 * fct.Window.fk_3;
+                                    // Example: tau 0.7 with k1 0.7, k2 0.9, k3 0.85 gives an
+                                    // effective tau of about 0.375.
+                                    rPaFS.ftau_eff_D65_SNA = rPaFS.ftau_D_65_SNA * fct.Window.fk_1 * fct.Window.fk_2 * fct.Window.fk_3;
 
                                     break;
                                 case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
@@ -1631,7 +1631,7 @@ namespace IxroVex.P2CalculatorEnEV07
 
                                     // The same fixed factors as for Uroof above are applied to the
                                     // design tau.
-                                    rPaFS.fg_tot = rPaFS.ftau_D_65_SNA * 0.7F * 0.9F * 0.85F;
+                                    rPaFS.ftau_eff_D65_SNA = rPaFS.ftau_D_65_SNA * 0.7F * 0.9F * 0.85F;
 
                                     break;
                                 case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
@@ -1670,7 +1670,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     rPaFS.fg_Ref = l_g_senkrecht_Ref;
                                     rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                                     rPaFS.ftau_D_65_SNA_Ref = l_tau_g_senkrecht_Ref;
-                                    rPaFS.fg_tot = l_tau_g_senkrecht_Ref * 0.7F * 0.9F * 0.85F;
+                                    rPaFS.ftau_eff_D65_SNA = l_tau_g_senkrecht_Ref * 0.7F * 0.9F * 0.85F;
                                     break;
                             }
                         }
