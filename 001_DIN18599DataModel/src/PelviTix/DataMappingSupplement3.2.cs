@@ -174,7 +174,7 @@ namespace PelviTix
                     }
 
                     return 0;
-                });
+                }).ToList();
             }
 
             var blnFndExSimpGeoAssigned = false;
