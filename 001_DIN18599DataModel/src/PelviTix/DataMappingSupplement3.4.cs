@@ -477,12 +477,11 @@ namespace PelviTix
 					//Look at pumps for determination of energy consumption
 					foreach (P7CircuitPumpComponent pump in dist.Pumps)
 					{
-						// The flag names are inverted here: a standard pump power sets the
-						// detailed-planning flag, and only a non-standard pump is split by
-						// calculation mode, 0 meaning detailed.
-						if (pump.Pump.bP_Pump_Standard)
+						// A non-standard pump power sets the detailed-planning flag, and only a
+						// standard pump is split by calculation mode, 0 meaning detailed.
+						if (!pump.Pump.bP_Pump_Standard)
 						{
-							//Standard -> entry
+							//Entry -> detailed planning
 							bc.AreCoolingAuxiliaryEnergyFromDetailedPlanning = true;
 						}
 						else
@@ -826,6 +825,7 @@ namespace PelviTix
 
 			//Initialization only                  
 			float operatingTime = 0;
+			int acCount = 0;
 
 			foreach (P7ACSystemUnit acSystem in this.fsf.UnitAC.Values)
 			{
@@ -838,12 +838,13 @@ namespace PelviTix
 				vc.ExhaustAir.DesignVolumeFlow += acSystem.P3ResultsForUnit.fVdot_ac_ABL;
 
 				// Operating time adds daily hours times operating days for each AC unit, e.g. 12 h
-				// x 250 d = 3000 h; with two units the result is the sum rather than a mean, and
+				// x 250 d = 3000 h; the sum is divided by the number of units to give the mean, and
 				// the cast to int drops the fraction.
 				operatingTime += acSystem.P3ResultsForUnit.ft_v_op_d * acSystem.P3ResultsForUnit.fd_op_a;
+				acCount++;
 			}
 			// Calculate mean values and check 
-			vc.MeanFullOperatingTime = (int)operatingTime;
+			vc.MeanFullOperatingTime = acCount > 0 ? (int)(operatingTime / acCount) : 0;
 
 			// The threshold avoids dividing by a zero or tiny flow; below it FanPowerPerFlow keeps
 			// its earlier value.
