@@ -89,17 +89,15 @@ namespace PelviTix
                     _dictionary.Add(storageComponent.strObjectID, storage);
                 }
 
-                // This increment happens before the linked heating generators are filled. Those
-                // generators therefore get the next unit number, not the one used for this unit's
-                // generators and storage.
-                generationUnitNumber++;
+                // The unit number advances only after the linked heating generators are filled, so
+                // those generators share the number used for this unit's generators and storage.
                 foreach (P58GenerationUnit heatingGeneratorUnit in _building.UnitHeating.Values)
                 {
                     foreach (P58HeatGeneratorComponent heatingGenerator in heatingGeneratorUnit.Generators)
                     {
                         // Only heating generators whose linked DHW unit ID matches this DHW unit
                         // are added here. They are numbered after this unit's own generators and
-                        // use the already incremented unit number.
+                        // use this unit's number.
                         if (heatingGenerator.strLinkedDHWUnitID != generationUnit.strObjectID)
                             continue;
                         var item = FillGenerationDHW(generationNumber++, generationUnitNumber, generationUnit, heatingGenerator, null);
@@ -113,6 +111,7 @@ namespace PelviTix
                         }
                     }
                 }
+                generationUnitNumber++;
             }
 
             // Verteilung und Abgabe nach letztem Update
@@ -506,8 +505,8 @@ namespace PelviTix
             int NumberOfServicedZones = 0;
             foreach (P0Zone zone in _building.Zones.Values)
             {
-                // This counts every zone heated by the AC system, residential or not.
-                if (zone.ResultsParameterZone.IsHeatedByACSystem)
+                // This counts only non-residential zones heated by the AC system.
+                if (zone.ResultsParameterZone.bIsNonResidentialZone && zone.ResultsParameterZone.IsHeatedByACSystem)
                 {
                     TotalServicedArea += zone.Geometry.fA_NGF;
                     NumberOfServicedZones++;
