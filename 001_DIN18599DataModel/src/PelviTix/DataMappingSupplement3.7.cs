@@ -44,7 +44,7 @@ namespace PelviTix
 				distribution.EnergyResults = new HVACEnergyResults
 				{
 					HeatLoss = value.ResultsEnergy.Annual.fQ_vh.d * fsg,
-					ExpenditureNumber = value.ExpenditureNumbers.e_d.fe * fsg
+					ExpenditureNumber = value.ExpenditureNumbers.e_d.fe
 				};
 				// This is null when the circuit has no distributions. Otherwise only the first
 				// distribution supplies the duct surface.
@@ -150,6 +150,7 @@ namespace PelviTix
 			HVACSystem hVACSystem = this.fse.Building.CoolingSystem_AC;
 			int num = 1;
 			int designationIndex = 1;
+			int designationIndex2 = 1;
 			hVACSystem.ListGeneration = new List<Generation>();
 			hVACSystem.ListStorage = new List<Storage>();
 			foreach (P7ColdGenerationUnit item in this.fsf.UnitCooling.Values)
@@ -195,11 +196,10 @@ namespace PelviTix
 					},
 					TechnicalCharacteristic = new TechnicalCharacteristic
 					{
-						EnergyCarrier = ((p7ColdGeneratorComponent.strEnergySource != null) ? fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource).strName : null),
+						EnergyCarrier = ((p7ColdGeneratorComponent.strEnergySource != null && fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource) != null) ? fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource).strName : null),
 						Power = p7ColdGeneratorComponent.fQ_C_outg.fValue
 					}
 				});
-				int designationIndex2 = 1;
 				// A storage entry is written only for a storage type other than 0.
 				if (item.enumCoolingStorageType != 0)
 				{
@@ -639,12 +639,11 @@ namespace PelviTix
 
 		private void ajAuxNormResults(HVACEnergyForConditionedAreas h, HVACEnergyForConditionedAreas hp)
 		{
-			// The statements run in order and each one reads fields that the lines above have
-			// already turned into ratios, so reordering them changes the results. Only hp is
-			// converted, in place; h is not read.
-			hp.ce = ajAuxSetNorm((float)(hp.b + hp.ce), (float)hp.b);
-			hp.d = ajAuxSetNorm((float)(hp.b + hp.ce + hp.d), (float)(hp.b + hp.ce));
-			hp.s = ajAuxSetNorm((float)(hp.b + hp.ce + hp.d + hp.s), (float)(hp.b + hp.ce + hp.d));
+			// The stage ratios read their energies from h, so values already turned into ratios
+			// are not reused. Only hp is converted, in place.
+			hp.ce = ajAuxSetNorm((float)(h.b + h.ce), (float)h.b);
+			hp.d = ajAuxSetNorm((float)(h.b + h.ce + h.d), (float)(h.b + h.ce));
+			hp.s = ajAuxSetNorm((float)(h.b + h.ce + h.d + h.s), (float)(h.b + h.ce + h.d));
 			hp.g = ajAuxSetNorm((float)hp.f, (float)hp.outg);
 			hp.f_in = ajAuxSetNorm((float)hp.f_in, (float)hp.outg);
 			hp.f_prod = ajAuxSetNorm((float)hp.f_prod, (float)hp.outg);
