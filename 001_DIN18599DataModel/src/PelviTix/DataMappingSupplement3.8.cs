@@ -419,7 +419,7 @@ namespace PelviTix
             };
             leb.ExpenditureNumber = new CyvaNo.BaseEnergyForConditionedAreas()
             {
-                f_in = leb.EnergyAbsolute.f_in / leb.EnergyAbsolute.b
+                f_in = (leb.EnergyAbsolute.b > 0) ? (leb.EnergyAbsolute.f_in / leb.EnergyAbsolute.b) : 0
             };
         }
 
