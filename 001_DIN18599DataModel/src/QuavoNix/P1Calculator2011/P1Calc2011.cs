@@ -199,8 +199,8 @@ namespace QuavoNix.P1Calculator2011
             P8DHWGenerationUnit pUnit, 
             DIN18599Building pBuilding)
         {
-            // therm and extra are shared by all generators and never reset, so the default branch
-            // accumulates across generators within this call.
+            // therm and extra are reset for each generator, so the default branch books only the
+            // current generator's losses and output.
             float[] Qw_t = new float[12], extra = new float[12], therm = new float[12];
             P1EnergySummary fes;
 
@@ -214,6 +214,8 @@ namespace QuavoNix.P1Calculator2011
                     pBuilding.GetEnergySourceOrDefault(g.strEnergySourceProd, pBuilding.ResultsParameterBuilding.EnergySourceIDForProducedThermalHeatingEnergy));
                 for (short j = 0; j < 12; j++)
                 {
+                    therm[j] = 0;
+                    extra[j] = 0;
                     // A stratified tank books its generator losses plus delivered heat as DHW
                     // final energy.
                     if (g.enumGenerationType == (short)HgHeatGenerationType.DHWHeatedStorage) //Schichtenspeicher
