@@ -19,9 +19,9 @@ namespace QuavoNix.P1Calculator2011
             // Falls kein Nutzerprofil zugewiesen wurde
             if (pZone.BoundaryCondition.UserProfile == null)
             {
-                // The error is only reported; execution continues and the next line dereferences
-                // the null profile.
+                // The error is reported and no values are taken from the profile.
                 if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0002", true); }
+                return;
             }
 
             // Uebertragung relevanter Informationen aus dem Nutzerprofil
