@@ -154,13 +154,10 @@ namespace QuavoNix.P3Calculator2011
                     }
                     if (pIsCooled)
                     {
-                        // In this branch the cooling hours are scaled by ff_h_C before blending;
-                        // the equal-bounds branch above does not scale them.
-                        h1 = (pACDefConfLower.t_C_r_14C_12h
-                            + (pACDefConfLower.t_C_r_22C_12h - pACDefConfLower.t_C_r_14C_12h) * s_mean_April2September) * pResParam.ff_h_C;
-                        h2 = (pACDefConfUpper.t_C_r_14C_12h
-                            + (pACDefConfUpper.t_C_r_22C_12h - pACDefConfUpper.t_C_r_14C_12h) * s_mean_April2September) 
-                            * pResParam.ff_h_C;
+                        h1 = pACDefConfLower.t_C_r_14C_12h
+                            + (pACDefConfLower.t_C_r_22C_12h - pACDefConfLower.t_C_r_14C_12h) * s_mean_April2September;
+                        h2 = pACDefConfUpper.t_C_r_14C_12h
+                            + (pACDefConfUpper.t_C_r_22C_12h - pACDefConfUpper.t_C_r_14C_12h) * s_mean_April2September;
                         pResParam.ft_C_r = h1 + (h2 - h1) * pInterpol;
                     }
                     if (pIsHumidifiedBySteam)
@@ -175,14 +172,13 @@ namespace QuavoNix.P3Calculator2011
                         f2 = pACDefConfUpper.t_Wrg_r_14C_12h
                             + (pACDefConfUpper.t_Wrg_r_22C_12h - pACDefConfUpper.t_Wrg_r_14C_12h) * s_mean_October2March;
                         pResParam.ft_WRG_r = f1 + (f2 - f1) * pInterpol;
-
-                        // Evaporative humidification hours are set only when heat recovery is also
-                        // present in this branch; the equal-bounds branch sets them independently.
-                        if (pIsHumidifiedByEvaporation)
-                        {
-                            pResParam.ft_VB_r = pACDefConfLower.t_VB_r_14C_12h 
-                                + (pACDefConfUpper.t_VB_r_14C_12h - pACDefConfLower.t_VB_r_14C_12h) * pInterpol;
-                        }
+                    }
+                    // Evaporative humidification hours are set independently of heat recovery,
+                    // as in the equal-bounds branch.
+                    if (pIsHumidifiedByEvaporation)
+                    {
+                        pResParam.ft_VB_r = pACDefConfLower.t_VB_r_14C_12h 
+                            + (pACDefConfUpper.t_VB_r_14C_12h - pACDefConfLower.t_VB_r_14C_12h) * pInterpol;
                     }
                 }
             }
@@ -270,17 +266,15 @@ namespace QuavoNix.P3Calculator2011
                                     {
                                         q_c_18 = theMonthlyResult.ff_IEC * (theMonthChar.sq_C_18C_12h - theMonthChar.sg_C_o * (h4 - 18.0f));
                                     }
-                                    // Steam humidification is only evaluated at or above 18 °C in
-                                    // this branch. Below that, fq_St_m keeps its previous value
-                                    // while q_St_18 is reused from an earlier month.
-                                    if (pIsHumidifiedBySteam)
-                                    {
-                                        q_St_18 = theMonthChar.sq_St_18C_12h;
-                                        // Scaled by the daily operating time relative to 12 h and
-                                        // by the used-day fraction, e.g. 12 h/day and 0.5 of the
-                                        // month halve the tabulated value.
-                                        theMonthlyResult.fq_St_m = q_St_18 * ptv_mech_divided_12 * h3;
-                                    }
+                                }
+                                // Steam humidification is evaluated at every supply temperature.
+                                if (pIsHumidifiedBySteam)
+                                {
+                                    q_St_18 = theMonthChar.sq_St_18C_12h;
+                                    // Scaled by the daily operating time relative to 12 h and
+                                    // by the used-day fraction, e.g. 12 h/day and 0.5 of the
+                                    // month halve the tabulated value.
+                                    theMonthlyResult.fq_St_m = q_St_18 * ptv_mech_divided_12 * h3;
                                 }
                                 if (pIsHeated)
                                 {
@@ -345,7 +339,7 @@ namespace QuavoNix.P3Calculator2011
                                         q3a = f5a * (theMonthChar.sq_C_18C_12h - theMonthChar.sg_C_o * (h4 - 18.0f));
                                     }
                                 }
-                                // Unlike the equal-bounds branch, steam humidification here is
+                                // As in the equal-bounds branch, steam humidification here is
                                 // evaluated at every supply temperature.
                                 if (pIsHumidifiedBySteam)
                                 {
