@@ -68,9 +68,9 @@ namespace QuavoNix.P3Calculator2011
 				if (pIsFirstRun)
 				{
 					// Example: peak 3.4 with a 10 K difference gives 3400 / 3.4 = 1000. When the
-					// set point equals the supply temperature, this divides by zero and no guard
-					// applies.
-					fVdot_mech_max = pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f / (0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech));
+					// set point equals the supply temperature, no load-driven maximum flow is
+					// used.
+					fVdot_mech_max = (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech) != 0f ? pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f / (0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech)) : 0f;
 					if (fVdot_mech_max_year < fVdot_mech_max)
 					{
 						fVdot_mech_max_year = fVdot_mech_max;
