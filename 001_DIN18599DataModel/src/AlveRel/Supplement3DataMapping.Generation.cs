@@ -30,6 +30,7 @@ namespace AlveRel
             // Index of the C designation that both generators and storage point back to.
             int cgCount = 1;
             int csCount = 1;
+            int csCounter = 1;
 
             // The lists are replaced rather than appended to, so calling this twice does not
             // duplicate entries.
@@ -86,9 +87,9 @@ namespace AlveRel
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
+                            EnergyCarrier = (dinGenerator.strEnergySource != null && fce.GetEnergySource(dinGenerator.strEnergySource) != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
                             Power = dinGenerationUnit.OperatingData.fQdot_c_x_max,
-                            TypeOfRecooling = GetRecoolingText(dinGenerator.Generator.enumRecooling)
+                            TypeOfRecooling = dinGenerator.Generator == null ? null : GetRecoolingText(dinGenerator.Generator.enumRecooling)
                         },
                         Specification = dinGenerator.Generator == null ? null : new Specification()
                         {
@@ -100,17 +101,15 @@ namespace AlveRel
                     cs.ListGeneration.Add(cgOfCs);
                 }
 
-                // This is reset for every unit, so each storage entry gets Index 1. Its tie to the
-                // unit is the EnergyFrom designation built with csCount.
-                int csCounter = 1;
-
+                // csCounter runs on across the units, so storage indices do not repeat. Its tie to
+                // the unit is the EnergyFrom designation built with csCount.
                 // A storage entry is added only when the unit has a storage type other than
                 // Without.
                 if (dinGenerationUnit.enumCoolingStorageType != (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdStorageType.NoStorage)
                 {
                     Storage csOfCs = new Storage()
                     {
-                        Index = csCounter,
+                        Index = csCounter++,
                         Prefix = enumCodePrefix.Cs,
                         SystemInfo = new SystemInfo()
                         {
