@@ -262,9 +262,12 @@ namespace CyvaNo
       pExcept = null;
       try
       {
+        MemoryStream mem = Serialize(out pExcept);
+        if (mem == null)
+          return false;
         using (FileStream ff = File.Create(pFilename)) // dieser Block sichert das Zugriffsendezusammen mit dem Schließen
         {
-          using (var reader = new System.IO.StreamReader(Serialize(out pExcept)))
+          using (var reader = new System.IO.StreamReader(mem))
           {
             reader.BaseStream.Seek(0, SeekOrigin.Begin);
             reader.BaseStream.CopyTo(ff);
