@@ -90,8 +90,8 @@ namespace DIN18599DataModel.P2HeatingCooling
 
             this.m_theta_u_h_MaxHeatingPower = new P2TemperatureUnheatedZone(pExistingObject.m_theta_u_h_MaxHeatingPower);
 
-            // n_ue and H_V_ue are not copied, so a clone keeps the fresh empty monthly values from
-            // the field initialisers.
+            this.m_n_ue = new P0MonthlyValue(pExistingObject.m_n_ue);
+            this.m_H_V_ue = new P0MonthlyValue(pExistingObject.m_H_V_ue);
             this.m_fH_T_ue = pExistingObject.m_fH_T_ue;
             this.m_fH_T_us = pExistingObject.m_fH_T_us;
             this.m_fLs = pExistingObject.m_fLs;
