@@ -30,14 +30,13 @@ namespace DIN18599P58Calculator
 			if (pHeatPump.bIntegratedStorageHeating && !pHeatPump.bQ_h_s_ExternalData && pHeatPump.bQ_h_s_Standard)
 			{
 				P58StorageComponent theStorage = pHeatPump.LinkedStorageHeating;
-				// Only an error event is raised; execution continues into the loop, which
-				// dereferences the storage.
+				// A missing storage raises an error event and its losses are skipped.
 				if (theStorage == null)
 				{
 					if (this.theAdditionalInterfaces.theEvents != null)
                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pHeatPump.strObjectID, pHeatPump.strName, 11, "P58_DataModel_Error_0012", true);
 				}
-				for (short i = 0; i < 12; i++)
+				for (short i = 0; theStorage != null && i < 12; i++)
 				{
 					// Storage losses become part of the generator load here and are taken out of
 					// the outgoing heat, so later bin shares are computed on the reduced demand.
@@ -47,7 +46,7 @@ namespace DIN18599P58Calculator
 				}
 				// Resetting the storage results after copying keeps the storage losses from being
 				// counted twice, once here and once at the storage itself.
-				theStorage.ResultsEnergy.Reset();
+				theStorage?.ResultsEnergy.Reset();
 			}
 			if (theHeatPump.bDataPerBin_Standard)
 			{
