@@ -477,7 +477,7 @@ namespace DIN18599P58Calculator
                     #endregion
 
                     #region Report: '2.2.3.4.11.6 Wärmeerzeugeraufwand für Trinkwassererwärmung |20|'
-                    pBoiler.fQ_w_g_100[i] = (((pBoiler.ff_HsHi - pBoiler.feta_k_Pn) / pBoiler.feta_k_Pn) * pOP.Monthly[i].fQ_w_outg) / pOP.Monthly[i].fd_nutz;
+                    pBoiler.fQ_w_g_100[i] = ((pBoiler.ff_HsHi - pBoiler.feta_k_Pn) / pBoiler.feta_k_Pn) * pBoiler.fQdot_N * 24f;
 
                     // Full-load loss for burner hours, plus standby loss only on use days outside
                     // the heating season. During heating the standby loss is counted in the
