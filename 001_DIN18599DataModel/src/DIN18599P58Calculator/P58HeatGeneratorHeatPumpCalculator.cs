@@ -97,9 +97,8 @@ namespace DIN18599P58Calculator
                         pSolar.fQ_w_sol[h] = Math.Min(pSolar.fQ_K_sol[h]
                                                                 , pOP.Monthly[h].fQ_w_outg);
                         pSolar.fGeneratorFractionHeating[h] = 0;
-                        // A month with zero DHW output gives NaN here, because the numerator is
-                        // capped at zero as well.
-                        pSolar.fGeneratorFractionDHW[h] = pSolar.fQ_w_sol[h] / pOP.Monthly[h].fQ_w_outg;
+                        // A month with zero DHW output gets a share of zero.
+                        pSolar.fGeneratorFractionDHW[h] = pOP.Monthly[h].fQ_w_outg > 0f ? pSolar.fQ_w_sol[h] / pOP.Monthly[h].fQ_w_outg : 0f;
 
                         pSolar.ResultsEnergy.fQ_x[h] = pSolar.fQ_h_sol[h];
                         pSolar.fQ_outg_g[h] = pOP.Monthly[h].fQ_w_outg;
@@ -140,7 +139,7 @@ namespace DIN18599P58Calculator
                         pSolar.fQ_w_sol[h] = Math.Min(pSolar.fQ_K_sol[h]
                                                                 , pOP.Monthly[h].fQ_w_outg);
                         pSolar.fGeneratorFractionHeating[h] = 0;
-                        pSolar.fGeneratorFractionDHW[h] = pSolar.fQ_w_sol[h] / pOP.Monthly[h].fQ_w_outg;
+                        pSolar.fGeneratorFractionDHW[h] = pOP.Monthly[h].fQ_w_outg > 0f ? pSolar.fQ_w_sol[h] / pOP.Monthly[h].fQ_w_outg : 0f;
 
                         pSolar.ResultsEnergy.fQ_x[h] = pSolar.fQ_h_sol[h];
                         pSolar.fQ_outg_g[h] = pOP.Monthly[h].fQ_w_outg;
