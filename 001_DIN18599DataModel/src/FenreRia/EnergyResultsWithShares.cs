@@ -72,21 +72,21 @@ namespace FenreRia
         /// <summary>
         /// Accumulate-then-scale step. With pSingleValues given, each value becomes (own + single)
         /// * pFactor. Example: Total 10, single 5, pFactor 2 gives 30. Without pSingleValues, every
-        /// value becomes 0 regardless of pFactor.
+        /// value is scaled by pFactor alone.
         /// </summary>
         public void CalculateWeightedTotals(float pFactor, EnergyResultsWithShares pSingleValues = null)
         {
             bool fIsBaseEnergyCarrier = pSingleValues != null;
 
-            this.Total = ((fIsBaseEnergyCarrier) ? (this.Total + pSingleValues.Total) : 0) * pFactor;
-            this.HeatingTotal = ((fIsBaseEnergyCarrier) ? (this.HeatingTotal + pSingleValues.HeatingTotal) : 0) * pFactor;
-            this.HeatingOnlyAC = ((fIsBaseEnergyCarrier) ? (this.HeatingOnlyAC + pSingleValues.HeatingOnlyAC) : 0) * pFactor;
-            this.CoolingTotal = ((fIsBaseEnergyCarrier) ? (this.CoolingTotal + pSingleValues.CoolingTotal) : 0) * pFactor;
-            this.CoolingOnlyAC = ((fIsBaseEnergyCarrier) ? (this.CoolingOnlyAC + pSingleValues.CoolingOnlyAC) : 0) * pFactor;
-            this.DHW = ((fIsBaseEnergyCarrier) ? (this.DHW + pSingleValues.DHW) : 0) * pFactor;
-            this.Lighting = ((fIsBaseEnergyCarrier) ? (this.Lighting + pSingleValues.Lighting) : 0) * pFactor;
-            this.Humidification = ((fIsBaseEnergyCarrier) ? (this.Humidification + pSingleValues.Humidification) : 0) * pFactor;
-            this.Ventilation = ((fIsBaseEnergyCarrier) ? (this.Ventilation + pSingleValues.Ventilation) : 0) * pFactor;
+            this.Total = ((fIsBaseEnergyCarrier) ? (this.Total + pSingleValues.Total) : this.Total) * pFactor;
+            this.HeatingTotal = ((fIsBaseEnergyCarrier) ? (this.HeatingTotal + pSingleValues.HeatingTotal) : this.HeatingTotal) * pFactor;
+            this.HeatingOnlyAC = ((fIsBaseEnergyCarrier) ? (this.HeatingOnlyAC + pSingleValues.HeatingOnlyAC) : this.HeatingOnlyAC) * pFactor;
+            this.CoolingTotal = ((fIsBaseEnergyCarrier) ? (this.CoolingTotal + pSingleValues.CoolingTotal) : this.CoolingTotal) * pFactor;
+            this.CoolingOnlyAC = ((fIsBaseEnergyCarrier) ? (this.CoolingOnlyAC + pSingleValues.CoolingOnlyAC) : this.CoolingOnlyAC) * pFactor;
+            this.DHW = ((fIsBaseEnergyCarrier) ? (this.DHW + pSingleValues.DHW) : this.DHW) * pFactor;
+            this.Lighting = ((fIsBaseEnergyCarrier) ? (this.Lighting + pSingleValues.Lighting) : this.Lighting) * pFactor;
+            this.Humidification = ((fIsBaseEnergyCarrier) ? (this.Humidification + pSingleValues.Humidification) : this.Humidification) * pFactor;
+            this.Ventilation = ((fIsBaseEnergyCarrier) ? (this.Ventilation + pSingleValues.Ventilation) : this.Ventilation) * pFactor;
 
             // The factors are taken from the last carrier passed in. Earlier ones are overwritten,
             // and without pSingleValues the existing factors are kept.
