@@ -459,6 +459,7 @@ namespace PelviTix
             // u_unit advances for every cooling unit, so the C designation index matches the
             // unit's position in UnitCooling.
             int u_unit = 1;
+            int u_stor = 1;
             hvac_u.ListGeneration = new List<Generation>();
             hvac_u.ListStorage = new List<Storage>();
 
@@ -510,9 +511,9 @@ namespace PelviTix
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = g.strEnergySource != null ? this.fsf.GetEnergySource(g.strEnergySource).strName : null,
+                            EnergyCarrier = g.strEnergySource != null && this.fsf.GetEnergySource(g.strEnergySource) != null ? this.fsf.GetEnergySource(g.strEnergySource).strName : null,
                             Power = u.OperatingData.fQdot_c_x_max,
-                            TypeOfRecooling = this.GetRecoolingTypeAsString(g.Generator.enumRecooling)
+                            TypeOfRecooling = g.Generator != null ? this.GetRecoolingTypeAsString(g.Generator.enumRecooling) : null
                         },
                         Specification = g.Generator != null ? new Specification()
                         {
@@ -525,9 +526,8 @@ namespace PelviTix
                 }
 
                 //DTO Ouput storage units
-                int u_stor = 1;
                 // A unit gets at most one storage entry, and only when its storage type is not
-                // none. u_stor therefore never exceeds 1 per unit.
+                // none. u_stor runs on across the units.
                 if (u.enumCoolingStorageType != (short)DIN18599DataModel.DIN18599Enumerations.P7Enums.ColdStorageType.NoStorage)
                     hvac_u.ListStorage.Add(new Storage()
                     {
@@ -694,7 +694,7 @@ namespace PelviTix
             hvac_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_conho = 0;
             foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
-                if (z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
+                if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
                     a_conho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_conho;
 
