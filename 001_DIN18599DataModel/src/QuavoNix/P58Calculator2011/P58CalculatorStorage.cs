@@ -193,7 +193,7 @@ namespace QuavoNix.P58Calculator2011
                     }
                     else
                     {
-                        pStorage.sn_s = (short)Math.Ceiling(pStorage.fV_s / pStorage.fV_s_max);
+                        pStorage.sn_s = (short)Math.Ceiling((pStorage.Storage.enumDHWStorageType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage ? pStorage.fV_s_aux + pStorage.fV_s_sol : pStorage.fV_s) / pStorage.fV_s_max);
                     }
 
                     pStorage.fq_B_s = 0;
@@ -225,15 +225,15 @@ namespace QuavoNix.P58Calculator2011
 
                                 // The per-tank formula depends on the total volume, not the tank
                                 // volume. Above 1000 l the type-0 curve is used on the aux volume
-                                // alone, and its non-standard value comes from the component's
-                                // accumulated fUA_sb_s, not from the input.
+                                // alone, and its non-standard value is the input fUA_sb_s turned
+                                // into kWh/d (x 1080 / 1000).
                                 if ((pStorage.fV_s_aux + pStorage.fV_s_sol) <= 1000)
                                 {
                                     fq_Bs = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.Storage.fUA_sb_s, pStorage.Storage.enumDHWStorageType, 0, pStorage.Storage.sAgeStorage, fV_s_aux, fV_s_sol);
                                 }
                                 else
                                 {
-                                    fq_Bs = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.fUA_sb_s, (short)0, fV_s_aux, pStorage.Storage.sAgeStorage, 0, 0);
+                                    fq_Bs = Standard_q_B_s_DHW(pStorage.bUA_sb_s_Standard, pStorage.Storage.fUA_sb_s * 1080 / 1000, (short)0, fV_s_aux, pStorage.Storage.sAgeStorage, 0, 0);
                                 }
 
                                 pStorage.fq_B_s += fq_Bs;
@@ -290,7 +290,8 @@ namespace QuavoNix.P58Calculator2011
                             // Combined storage sizes the pump from the aux volume. Runtime is the
                             // monthly heat delivered plus storage loss, with a 10 % margin,
                             // divided by the nominal power; a nominal power of zero skips this
-                            // part.
+                            // part and leaves it at zero.
+                            pStorage.ResultsEnergy.fQ_x_aux.SetConstantValues(0);
                             if (pStorage.Storage.bCirculationPumpDHW && opW.fQdot_N > 0)
                             {
                                 switch (pStorage.Storage.enumDHWStorageType)
