@@ -799,9 +799,12 @@ namespace QuavoNix.P7Calculator2011
                     pCircuit.OperatingData.fPLV_AV = 0;
                 }
 
-                ActualPLV_AV = ActualPLV_AV * currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
-                loadKLRVMin += ActualPLV_AV;
-                sumPLVLoad += currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
+                if (currentZone.P3Results != null)
+                {
+                    ActualPLV_AV = ActualPLV_AV * currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
+                    loadKLRVMin += ActualPLV_AV;
+                    sumPLVLoad += currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
+                }
             }
 
 
@@ -934,9 +937,12 @@ namespace QuavoNix.P7Calculator2011
 
                 ActualPLV_AV = theAdditionalInterfaces.theP7MethodParameters.Get_PLV_AV_fR_AV_2011((Chiller)pUnit.OperatingData.Configuration.enumChiller, (ChillerCompression)pUnit.OperatingData.Configuration.enumCompressionChiller, (SystemType)pUnit.OperatingData.Configuration.enumSystemType, currentZone.BoundaryCondition.strUserProfileID, CircuitType.ColdWaterForAC, pUnit.OperatingData.enumHumidificationRequirement, pUnit.OperatingData.enumTypeHeatRecovery, 1, pUnit.OperatingData.Configuration.enumColdWaterInlet, pUnit.OperatingData.Configuration.enumRecooling, 0);
 
-                ActualPLV_AV = ActualPLV_AV * currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
-                loadKLRVMin += ActualPLV_AV;
-                sumPLVLoad += currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
+                if (currentZone.P3Results != null)
+                {
+                    ActualPLV_AV = ActualPLV_AV * currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
+                    loadKLRVMin += ActualPLV_AV;
+                    sumPLVLoad += currentZone.P3Results.fQ_V_c_b.fValue * tRelation.fContribution;
+                }
             }
 
             if (sumPLVLoad > 0)
