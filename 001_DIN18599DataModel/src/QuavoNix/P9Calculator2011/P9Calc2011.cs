@@ -278,7 +278,7 @@ namespace QuavoNix.P9Calculator2011
           pGenerator.fQ_w_outg_CHP[index] = pGenerator.fQ_h_outg_CHP_a * pQ_soll_DHW[index] / fQ_outg_a / pGenerator.feta_HN;
           pGenerator.fQ_h_outg_HP[index] = pGenerator.fQ_h_outg_HP_a * pQ_soll[index] / fQ_outg_a / pGenerator.feta_HN;
           pGenerator.fQ_w_outg_HP[index] = pGenerator.fQ_h_outg_HP_a * pQ_soll_DHW[index] / fQ_outg_a / pGenerator.feta_HN;
-          pGenerator.fQ_outg_g[index] = pQ_soll[index];
+          pGenerator.fQ_outg_g[index] = pQ_soll[index] + pQ_soll_DHW[index];
           pGenerator.fQ_outg_h_g[index] = pQ_soll[index];
           pGenerator.fQ_outg_w_g[index] = pQ_soll_DHW[index];
         }
