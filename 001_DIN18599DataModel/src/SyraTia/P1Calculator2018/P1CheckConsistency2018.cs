@@ -38,8 +38,8 @@ namespace SyraTia.P1Calculator2018
 		protected internal override void GetValuesFromUserProfile(DIN18599Building pBuilding, P0Zone pZone)
 		{
 
-			// The error is only reported, execution goes on, so a null profile still reaches the
-			// dereference on the next statement.
+			// The error is only reported, execution goes on; the flag below is taken only from a
+			// profile that exists.
 			if (pZone.BoundaryCondition.UserProfile == null)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
@@ -49,7 +49,8 @@ namespace SyraTia.P1Calculator2018
 
 			// The non-residential flag must be set before the following steps, since partial
 			// heating, geometry and automation read it from the results.
-			pZone.ResultsParameterZone.bIsNonResidentialZone = pZone.BoundaryCondition.UserProfile.bIsNonResidential;
+			if (pZone.BoundaryCondition.UserProfile != null)
+				pZone.ResultsParameterZone.bIsNonResidentialZone = pZone.BoundaryCondition.UserProfile.bIsNonResidential;
 
 			GetSetpointTemperature(pZone);
 
