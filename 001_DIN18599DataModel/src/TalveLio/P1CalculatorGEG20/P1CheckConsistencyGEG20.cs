@@ -100,11 +100,13 @@ namespace TalveLio.P1CalculatorGEG20
                                                                             "P1_Calculator_Error_0002", true);
                 }
 
-                pZone.ResultsParameterZone.bIsNonResidentialZone = pZone.BoundaryCondition.UserProfile.bIsNonResidential;
+                if (pZone.BoundaryCondition.UserProfile != null)
+                    pZone.ResultsParameterZone.bIsNonResidentialZone = pZone.BoundaryCondition.UserProfile.bIsNonResidential;
 
                 // Residential zones with a non-standard user profile still pass and only raise a
                 // warning.
-                if (pZone.ResultsParameterZone.bIsNonResidentialZone == false &&
+                if (pZone.BoundaryCondition.UserProfile != null &&
+                    pZone.ResultsParameterZone.bIsNonResidentialZone == false &&
                     pZone.BoundaryCondition.UserProfile.bIsStandardProfile == false)
                 {
                     if(this.theAdditionalInterfaces.theEvents != null)
