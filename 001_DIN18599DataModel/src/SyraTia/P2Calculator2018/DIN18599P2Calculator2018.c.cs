@@ -497,6 +497,9 @@ namespace SyraTia.P2Calculator2018
             pResParamCE.fU_Ref = refValue;
             pResParamCE.fU_Max = maxValue;
 
+            if (pCE.Construction == null)
+                return;
+
             pResParamCE.fU = pCE.Construction.fU;
             if (pResParamCE.bPassThroughForReferenceBuilding)
                 pResParamCE.fU_Ref = pResParamCE.fU;
@@ -890,6 +893,9 @@ namespace SyraTia.P2Calculator2018
             pResFS.fU_Max = maxValue;
             pResFS.ftau_D_65_SNA_Ref = refValueTau;
             pResFS.fg_Ref = refValueG;
+
+            if (pFS.Window == null)
+                return;
 
             if (pFS.Window.fU < 0.01f)
             {
