@@ -477,7 +477,7 @@ namespace SyraTia.P2Calculator2018
                                 }
                                 else
                                 {
-                                    zoneResultsCooling.fLs = zoneResultsCooling.fLs + heatTransferToGround.fL_s;
+                                    zoneResultsCooling.fH_T_us = zoneResultsCooling.fH_T_us + ceZoneResult.Cooling.fH_T_s;
                                 }
                             }
                             break;
@@ -589,10 +589,12 @@ namespace SyraTia.P2Calculator2018
                 // H_V_ue for maximum cooling power
                 zoneResultsCooling.H_V_ue[monthcounter] = (zoneResultsCooling.n_ue[monthcounter] * Qdot_coolingUnheatedZone);
             }           
-            // fH_T_us and fLs are not reset here, so they keep earlier values and the sums below
-            // add to them.
             zoneResultsCooling.fH_T_ue = 0.0F;
             zoneResultsCooling.fH_T_iu = 0.0F;
+            zoneResultsCooling.fLs = 0.0F;
+            zoneResultsCooling.fH_T_us = 0.0F;
+            zoneResultsCooling.theta_u_c_Max_CoolingPower_July.fSum_theta_i_mult_H = 0.0F;
+            zoneResultsCooling.theta_u_c_Max_CoolingPower_September.fSum_theta_i_mult_H = 0.0F;
 
             foreach (P0ConstructionElement constructionElement in pZone.ConstructionElements.Values)
             {
