@@ -99,10 +99,8 @@ namespace SyraTia.P3Calculator2018
                     }
                     if (pIsCooled)
                     {
-                        // Only in this branch is the cooling runtime multiplied by ff_h_C; the
-                        // single-configuration branch does not apply it.
-                        m1               = (pACDefConfLower.t_C_r_14C_12h + (pACDefConfLower.t_C_r_22C_12h - pACDefConfLower.t_C_r_14C_12h) * theta_V_mech_VS) * pResParam.ff_h_C;
-                        m2               = (pACDefConfUpper.t_C_r_14C_12h + (pACDefConfUpper.t_C_r_22C_12h - pACDefConfUpper.t_C_r_14C_12h) * theta_V_mech_VS) * pResParam.ff_h_C;
+                        m1               = pACDefConfLower.t_C_r_14C_12h + (pACDefConfLower.t_C_r_22C_12h - pACDefConfLower.t_C_r_14C_12h) * theta_V_mech_VS;
+                        m2               = pACDefConfUpper.t_C_r_14C_12h + (pACDefConfUpper.t_C_r_22C_12h - pACDefConfUpper.t_C_r_14C_12h) * theta_V_mech_VS;
                         pResParam.ft_C_r  = m1 + (m2 - m1) * pInterpol;
                     }
                     if (pIsHumidifiedBySteam)
@@ -112,12 +110,9 @@ namespace SyraTia.P3Calculator2018
                         m1               = pACDefConfLower.t_Wrg_r_14C_12h + (pACDefConfLower.t_Wrg_r_22C_12h - pACDefConfLower.t_Wrg_r_14C_12h) * theta_V_mech_KS;
                         m2               = pACDefConfUpper.t_Wrg_r_14C_12h + (pACDefConfUpper.t_Wrg_r_22C_12h - pACDefConfUpper.t_Wrg_r_14C_12h) * theta_V_mech_KS;
                         pResParam.ft_WRG_r = m1 + (m2 - m1) * pInterpol;
-
-                        // Evaporative humidification runtime is only set here when heat recovery
-                        // is also present.
-                        if (pIsHumidifiedByEvaporation)
-                            pResParam.ft_VB_r = pACDefConfLower.t_VB_r_14C_12h + (pACDefConfUpper.t_VB_r_14C_12h - pACDefConfLower.t_VB_r_14C_12h) * pInterpol;
                     }
+                    if (pIsHumidifiedByEvaporation)
+                        pResParam.ft_VB_r = pACDefConfLower.t_VB_r_14C_12h + (pACDefConfUpper.t_VB_r_14C_12h - pACDefConfLower.t_VB_r_14C_12h) * pInterpol;
                 } // if (LowerBoundEqualsUpperBound) {...} else ...
             } // if (pIsOperatingTimes) ...
 
