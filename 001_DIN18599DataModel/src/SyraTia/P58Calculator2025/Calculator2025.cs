@@ -668,9 +668,8 @@ namespace SyraTia.P58Calculator2025
 				}
 
 				pStoreage = pHeatPump.LinkedStorageHeating;
-				// This loop runs even when the linked storage is null and the error above was
-				// raised.
-				for ( short i = 0 ; i < 12 ; i++ )
+				// Without a linked storage the error above is raised and its losses are skipped.
+				for ( short i = 0 ; pStoreage != null && i < 12 ; i++ )
 				{
 					pHeatPump.fQ_h_s[ i ] = pStoreage.ResultsEnergy.fQ_x[ i ];
 					result.fQ_x_aux[ i ] = pStoreage.ResultsEnergy.fQ_x_aux[ i ];
@@ -681,7 +680,7 @@ namespace SyraTia.P58Calculator2025
 
 				// Storage results are cleared so the same losses are not counted a second time via
 				// the storage.
-				pStoreage.ResultsEnergy.Reset( );
+				pStoreage?.ResultsEnergy.Reset( );
 			}
 
 			// The order below matters: each step reads values that the previous one wrote, such as
@@ -883,9 +882,8 @@ namespace SyraTia.P58Calculator2025
 
 			// A heating limit below 8 °C is only warned about; calculation continues with the
 			// value.
-			if ( lType.ftheta_HG < 8 )
+			if ( lType.ftheta_HG < 8 && theAdditionalInterfaces.theEvents != null )
 			{
-				// theEvents is used here without a null check, unlike other calls in this class.
 				theAdditionalInterfaces.theEvents.TriggerWarning( pBuilding.strObjectID , lType.strObjectID , lType.strName , (short)30 , "P58_Calculator_Warning_0013" , "" );
 			}
 
