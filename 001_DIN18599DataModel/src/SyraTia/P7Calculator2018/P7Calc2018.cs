@@ -205,9 +205,9 @@ namespace SyraTia.P7Calculator2018
                     for (short i = 0; i < 12; i++)
                     {
                         CurrentUnit.fQ_d_aux_PRI[i] += Pump.fQ_Z_d_aux[i];
-                        CurrentUnit.fQ_d_aux_PRI_a += CurrentUnit.fQ_d_aux_PRI[i];
-                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += CurrentUnit.fQ_d_aux_PRI[i] * fCooling_Water_share[i];
-                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += CurrentUnit.fQ_d_aux_PRI[i] * fCooling_Water_share_AC[i];
+                        CurrentUnit.fQ_d_aux_PRI_a += Pump.fQ_Z_d_aux[i];
+                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share[i];
+                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share_AC[i];
                     }
                     
                 }
@@ -226,9 +226,9 @@ namespace SyraTia.P7Calculator2018
                     for (short i = 0; i < 12; i++)
                     {
                         CurrentUnit.fQ_d_aux_RKK[i] += Pump.fQ_Z_d_aux[i];
-                        CurrentUnit.fQ_d_aux_RKK_a += CurrentUnit.fQ_d_aux_RKK[i];
-                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += CurrentUnit.fQ_d_aux_RKK[i] * fCooling_Water_share[i];
-                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += CurrentUnit.fQ_d_aux_RKK[i] * fCooling_Water_share_AC[i];
+                        CurrentUnit.fQ_d_aux_RKK_a += Pump.fQ_Z_d_aux[i];
+                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share[i];
+                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share_AC[i];
                     }
 
                 }
