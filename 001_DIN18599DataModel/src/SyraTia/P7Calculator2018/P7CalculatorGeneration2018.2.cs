@@ -537,8 +537,11 @@ namespace SyraTia.P7Calculator2018
 					pCircuit.OperatingData.fPLV_AV = 0;
 				}
 
-				pfZonfNumenator = pfZonfNumenator + pfInterZonfAveragedPLVAV * thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
-				pfZonfDenominator = pfZonfDenominator + thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
+				if (thisZone.P3Results != null)
+				{
+					pfZonfNumenator = pfZonfNumenator + pfInterZonfAveragedPLVAV * thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
+					pfZonfDenominator = pfZonfDenominator + thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
+				}
 
 			}
 
@@ -672,8 +675,11 @@ namespace SyraTia.P7Calculator2018
 				   pUnit.OperatingData.Configuration.enumRecooling,
 				   0);
 
-				pfZonfNumenator = pfZonfNumenator + pfInterZonfAveragedPLVAV * thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
-				pfZonfDenominator = pfZonfDenominator + thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
+				if (thisZone.P3Results != null)
+				{
+					pfZonfNumenator = pfZonfNumenator + pfInterZonfAveragedPLVAV * thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
+					pfZonfDenominator = pfZonfDenominator + thisZone.P3Results.fQ_V_c_b.fValue * thisZoneRelation.fContribution;
+				}
 			}
 
 			if (pfZonfDenominator > 0) { pfZonfNumenator = pfZonfNumenator / pfZonfDenominator; } else { pfZonfNumenator = 0; }
