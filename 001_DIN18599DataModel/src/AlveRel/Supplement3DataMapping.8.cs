@@ -343,8 +343,8 @@ namespace AlveRel
                         zone.Envelope.ThermalBridgesSurcharge = dinZone.ResultsParameterZone.fDelta_U_WB;
                     }
                     DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges enModeThermalBridge = dinZone.enModeThermalBridge;
-                    // Both standard surcharge groups set the same with-proof flag. Modes not
-                    // listed set no flag.
+                    // 0.03 and 0.05 set the with-proof flag, 0.10 and 0.15 the without-proof flag.
+                    // Modes not listed set no flag.
                     switch (enModeThermalBridge)
                     {
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_005:
@@ -353,7 +353,7 @@ namespace AlveRel
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_010:
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_015:
-                            building.Characteristics.AreHeatBridgesStandardWithProof = true;
+                            building.Characteristics.AreHeatBridgesStandardWithoutProof = true;
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
