@@ -381,8 +381,8 @@ namespace PelviTix
                     {
                         zone.Envelope.ThermalBridgesSurcharge = P0Zone.ResultsParameterZone.fDelta_U_WB;
                     }
-                    // Both groups of standard surcharges set the same "with proof" flag. Only
-                    // calculated or included thermal bridges count as free entry.
+                    // 0.03 and 0.05 count as standard with proof, 0.10 and 0.15 as standard without
+                    // proof. Only calculated or included thermal bridges count as free entry.
                     switch (P0Zone.enModeThermalBridge)
                     {
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_003:
@@ -391,7 +391,7 @@ namespace PelviTix
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_010:
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_015:
-                            building.Characteristics.AreHeatBridgesStandardWithProof = true;
+                            building.Characteristics.AreHeatBridgesStandardWithoutProof = true;
                             break;
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         case DIN18599DataModel.DIN18599Enumerations.P2Enums.ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
