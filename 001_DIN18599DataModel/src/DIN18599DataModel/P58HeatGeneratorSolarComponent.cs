@@ -416,8 +416,8 @@ namespace DIN18599DataModel
     	{ 
     		get { return this.m_strLinkedStorageDHWID; }
 
-    		// Unlinking removes one reference from the DHW unit held in m_strLinkedDHWUnitID and, if a storage ID is
-    		// set, one from that storage. Both happen before any new value is applied.
+    		// Unlinking removes one reference from the DHW unit held in m_strLinkedDHWUnitID unless it is the parent
+    		// unit and, if a storage ID is set, one from that storage. Both happen before any new value is applied.
     		set 
             {
                 // Reference counting
@@ -426,7 +426,10 @@ namespace DIN18599DataModel
                     P58GenerationUnit unit = this.Building.GetUnitDHW(this.m_strLinkedDHWUnitID);
                     if (unit != null)
                     {
-                        unit.iReferenceCount--;
+                        if (m_strParentUnitID != this.m_strLinkedDHWUnitID)
+                        {
+                            unit.iReferenceCount--;
+                        }
                         if (this.m_strLinkedStorageDHWID != null && this.m_strLinkedStorageDHWID != "") 
                         {
                             P58StorageComponent storage = unit.GetStorage(this.m_strLinkedStorageDHWID);
@@ -546,7 +549,7 @@ namespace DIN18599DataModel
                     // Reference counting
                     value.iReferenceCount++;
 
-                    P58GenerationUnit unit = this.Building.GetUnitHeating(this.m_strLinkedDHWUnitID);
+                    P58GenerationUnit unit = this.Building.GetUnitDHW(this.m_strLinkedDHWUnitID);
                     if (unit != null)
                     {
                         unit.iReferenceCount++;
