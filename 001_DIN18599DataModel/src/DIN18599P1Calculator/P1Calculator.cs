@@ -1742,6 +1742,8 @@ namespace DIN18599P1Calculator
                     lvChpZoneByESrc = pZone.FinalEnergyHs.GetFinalEnergyByEnergySource(pBuilding.GetEnergySourceOrDefault(lvGen.strEnergySourceProd, pBuilding.ResultsParameterBuilding.EnergySourceIDForProducedThermalHeatingEnergy));
                     for (short month = 0; month < 12; month++)
                     {
+                        lvFinalElectricityZone[month] = 0;
+                        lvProducedThermalHeatingEnergy[month] = 0;
                         if (lvGen.enumGenerationType == (short)HgHeatGenerationType.DHWElectric)
                         {
                             lvFinalEnergyZone[month] = lvGen.ResultsEnergy.fQ_x[month] + lvGen.fQ_outg_g[month];
@@ -1797,8 +1799,6 @@ namespace DIN18599P1Calculator
                         {
                             lvFinalEnergyZone[month] = 0;
                             lvChpZone[month] = 0;
-                            // These two arrays are not cleared per generator. They hold running
-                            // totals over all generators of the unit handled so far.
                             lvFinalElectricityZone[month] += lvGen.ResultsEnergy.fQ_x[month];
                             lvProducedThermalHeatingEnergy[month] += lvGen.fQ_outg_g[month];
                         }
