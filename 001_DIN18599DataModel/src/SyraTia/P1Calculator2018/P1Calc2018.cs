@@ -888,7 +888,9 @@ namespace SyraTia.P1Calculator2018
                 {
                     // Qf_el holds the energy obtained from fuel (or electrical energy in some cases)
                     // Qe_el holds the energy obtained from the environment, solar irradiation or heat recovery
-                    // Qx_g and Qg_outg_w sum up the losses and the output of the generators without own final energy
+                    // Qx_g and Qg_outg_w hold the losses and the output of the current generator without own final energy
+                    Qx_g[iM] = 0.0f;
+                    Qg_outg_w[iM] = 0.0f;
                     if (itemGen.enumGenerationType == (short)HgHeatGenerationType.DHWElectric)
                     {
                         Qf_el[iM] = itemGen.fQ_outg_g[iM] + itemGen.ResultsEnergy.fQ_x[iM];
@@ -963,8 +965,7 @@ namespace SyraTia.P1Calculator2018
                     theEnergySourceFinal.DHW[iM] += Qf_el[iM]* pRatioZone[iM];
 
                     // Generators without own final energy book their losses and output onto the
-                    // final energy source; Qx_g and Qg_outg_w add up across generators of the
-                    // unit.
+                    // final energy source.
                     if (Qf_el[iM] <= 0.001 && Qx_g[iM] > 0)
                     {
                         theEnergySourceFinal.DHW[iM] += (Qx_g[iM] + Qg_outg_w[iM]) * pRatioZone[iM];
