@@ -87,10 +87,10 @@ namespace SyraTia.P3Calculator2018
                 // 1103. Later runs reuse the stored value.
                 if (pIsFirstRun)
                 {
-                    // This has no guard against a zero denominator; when the setpoint equals the
-                    // supply temperature, float division gives infinity instead of throwing.
-                    vdot_mech_max_m = pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f/ (0.34f * 
-                        (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech));
+                    // When the setpoint equals the supply temperature, no load-driven maximum
+                    // flow is used.
+                    vdot_mech_max_m = (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech) != 0f ? pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f/ (0.34f * 
+                        (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech)) : 0f;
                     if (max_fVdot_mech_max_m < vdot_mech_max_m)
                         max_fVdot_mech_max_m = vdot_mech_max_m;
                 }
