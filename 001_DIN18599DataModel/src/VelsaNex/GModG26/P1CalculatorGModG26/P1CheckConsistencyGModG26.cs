@@ -109,9 +109,8 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
               // Reset P3ResultsParameterMechanicalVentilationNonResidential
                 oZone.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation = new DIN18599DataModel.P3AirConditioning.P3ResultsParameterMechanicalVentilationNonResidential();
 
-                // A missing user profile only raises an error here. Execution carries on, and the
-                // next statement reads the profile, so this path depends on the error handler
-                // stopping the run.
+                // A missing user profile only raises an error here. Execution carries on; the
+                // two statements below read the profile only when it is set.
                 if (oZone.BoundaryCondition.UserProfile == null)
                 {
                     if (this.theAdditionalInterfaces.theEvents != null)
@@ -123,9 +122,11 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                 // The residential or non-residential flag has to be set before
                 // DetermineNormGeometryValues is called, because that method chooses its volume
                 // and area rules from this flag.
-                oZone.ResultsParameterZone.bIsNonResidentialZone = oZone.BoundaryCondition.UserProfile.bIsNonResidential;
+                if (oZone.BoundaryCondition.UserProfile != null)
+                    oZone.ResultsParameterZone.bIsNonResidentialZone = oZone.BoundaryCondition.UserProfile.bIsNonResidential;
 
-                if ((oZone.ResultsParameterZone.bIsNonResidentialZone == false) &&
+                if ((oZone.BoundaryCondition.UserProfile != null) &&
+                    (oZone.ResultsParameterZone.bIsNonResidentialZone == false) &&
                     (oZone.BoundaryCondition.UserProfile.bIsStandardProfile == false) &&
                     (this.theAdditionalInterfaces.theEvents != null))
                 {
