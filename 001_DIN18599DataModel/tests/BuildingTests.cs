@@ -1,7 +1,12 @@
+using System;
 using System.Collections.Generic;
+using System.IO;
+using System.Runtime.Serialization;
+using System.Runtime.Serialization.Formatters.Binary;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
 using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P58HeatingDHWSystems;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -54,6 +59,41 @@ namespace DIN18599DataModel.Tests
             Assert.Equal("MethodParameters_Error_0006", Assert.Single(received).strEventCode);
             Assert.Single(replaced.GetArrayErrors());
             Assert.Empty(original.GetArrayErrors());
+        }
+
+        // A heated storage written before the BKI 2017 storage data (version 17-04) lacks its two values; it
+        // is read back with the standard value (the read failed and gave null).
+        [Fact]
+        public void AHeatedStorageWrittenBeforeTheBKI2017DataIsReadBack()
+        {
+            var building = new DIN18599Building();
+            P8DHWGeneratorHeatedStorage storage = building.NewDHWGeneratorHeatedStorage("G1", "Elektro-Speicher");
+            storage.beta_k_100_Standard = false;
+            var selector = new SurrogateSelector();
+            selector.AddSurrogate(typeof(P8DHWGeneratorHeatedStorage), new StreamingContext(StreamingContextStates.All), new WithoutBKI2017Data());
+            var stream = new MemoryStream();
+            new BinaryFormatter { SurrogateSelector = selector }.Serialize(stream, storage);
+            stream.Position = 0;
+
+            var read = new IO().ReadObjectFromStream(stream, true) as P8DHWGeneratorHeatedStorage;
+
+            Assert.NotNull(read);
+            Assert.Equal("Elektro-Speicher", read.strName);
+            Assert.True(read.beta_k_100_Standard);
+        }
+
+        // Writes the storage as a version before 17-04 did: all entries but the two BKI 2017 values.
+        private class WithoutBKI2017Data : ISerializationSurrogate
+        {
+            public void GetObjectData(object obj, SerializationInfo info, StreamingContext context)
+            {
+                var all = new SerializationInfo(obj.GetType(), new FormatterConverter());
+                ((ISerializable)obj).GetObjectData(all, context);
+                foreach (SerializationEntry entry in all)
+                    if (entry.Name != "m_beta_k_100_Standard" && entry.Name != "m_feta_k_100")
+                        info.AddValue(entry.Name, entry.Value, entry.ObjectType);
+            }
+            public object SetObjectData(object obj, SerializationInfo info, StreamingContext context, ISurrogateSelector selector) => throw new NotSupportedException();
         }
     }
 }

@@ -183,6 +183,25 @@ namespace DIN18599DataModel.Tests
             }
         }
 
+        // A carrier that names its QNG data set by its design code is found under that code.
+        [Fact]
+        public void NavigatorQNGFindsACarrierKeyedByItsDesignCode()
+        {
+            var navigator = new CalreBex.NavigatorQNG();
+            Assert.True(navigator.Init());
+            var events = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
+            navigator.ReplaceEventHandler(events);
+            DIN18599Building b = SmallHouse(new TalveLio.KernelLCA().NewBuilding);
+            b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+            b.GetEnergySource("id_NaturalGas").strQNGCode_design = "b 2";
+
+            Assert.Equal(0, navigator.StartCalculationQNG(b, null));
+            Assert.Empty(events.GetArrayErrors());
+            var r = b.EnergyResultsLCA.theResultsBuildingAsIs;
+            float gas = Assert.Single(r.OtherEnergySourcesByEnergyCarrier_HI).fValue, electricity = r.fFinalEnergy_ElectricalPower_B6;
+            Assert.Equal(gas * 0.24f + electricity * 0.56f, r.GWP.B6, 1f);
+        }
+
         [Fact]
         public void EnEV13GivesPrimaryEnergyOfBuildingAndReferenceBuilding()
         {
@@ -254,6 +273,117 @@ namespace DIN18599DataModel.Tests
                 Assert.True(b.ResultsEnEV09.Residential.Supplement2.fQ_h_outg > 0f);
                 Assert.Equal(fulfilled, b.ResultsEnEV09.Residential.Supplement2.bSupplement2Fulfilled);
             }
+        }
+
+        // An office window shaded in summer only: the 2018 kernel calculates it (it ended in -1).
+        [Fact]
+        public void Navigator2018CalculatesAnOfficeWhoseWindowHasABlindForSummerOnly()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P0Zone zone = b.GetZone("Z1");
+            zone.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            var window = (P0FenestrationSystem)zone.GetConstructionElement("Wand").FenestrationSystems[0];
+            window.bDifferentShadingSystemsForWinterAndSummer = true;
+            window.ShadingSystemSummer = b.NewShadingSystem("S1", "Raffstore");
+            window.enumTypeSolarProtection_Summer = 2;
+            window.fg_tot_Summer = 0.1f;
+
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(zone.NetEnergy.Q_h_b.fValue > 0f);
+        }
+
+        // A wall whose construction is missing is reported; the calculation does not end in a null reference.
+        [Fact]
+        public void Navigator2018ReportsAWallWithoutConstruction()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.GetZone("Z1").GetConstructionElement("Wand").ConstructionID = "C_Unbekannt";
+
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            var errors = kernel.GetEventHandling().GetArrayErrors();
+            Assert.Contains(errors, e => e.strEventCode == "P0_DataModel_Error_0001");
+            Assert.DoesNotContain(errors, e => e.strEventCode == "general_error_0001");
+        }
+
+        // Final energy on the lower calorific value converts back to the one on the upper value.
+        [Fact]
+        public void FinalEnergyOnLowerCalorificValueConvertsBackToTheUpperOne()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            float fHs = b.FinalEnergyHs.TotalFinalEnergy.Q_f_in.fValue;
+            Assert.True(b.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue < 0.95f * fHs);   // gas: H_s/H_i = 1.11
+
+            b.FinalEnergyHi.ConvertFinalEnergyToRelatedToUpperCalorificValue();
+
+            Assert.Equal(fHs, b.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue, 0);
+        }
+
+        // Two boilers by priority, numbered 1 and 2 as a user numbers them, are calculated (the lookup of
+        // the first one failed).
+        [Fact]
+        public void TwoBoilersByPriorityNumberedFromOneAreCalculated()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            P58HeatGeneratorBoilerComponent peak = NewBoiler(b, "HU1_B2");
+            unit.Generators.Add(peak);
+            unit.enumMultiGeneratorPrinciple = (short)P58Enums.HgMultiGeneratorPrinciple.Serial;
+            ((P58HeatGeneratorComponent)unit.Generators[0]).sMultiGeneratorSequence = 1;
+            peak.sMultiGeneratorSequence = 2;
+
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.Empty(kernel.GetEventHandling().GetArrayErrors());
+        }
+
+        // A boiler heating water loses (H_s/H_i - eta) / eta of the heat it delivers at full load, some
+        // 5 to 30 %, in the 2007 and the 2018 calculation (it came out about a hundred times too small).
+        [Fact]
+        public void ABoilerHeatingWaterLosesAShareOfTheHeatItDelivers()
+        {
+            var kernel2007 = new BeldeRen.KernelNavigator();
+            var kernel2018 = new BeldeRen.KernelNavigator2018();
+            foreach (bool is2007 in new[] { true, false })
+            {
+                DIN18599Building b = SmallHouse(is2007 ? (Func<string, string, DIN18599Building>)kernel2007.NewBuilding : kernel2018.NewBuilding);
+                P8DHWGenerationUnit unit = b.NewUnitDHW("WU1", "Warmwasser");
+                unit.Generators.Add(NewBoiler(b, "WU1_B"));
+                P8DHWCircuit circuit = b.NewCircuitDHW("WC1", "Warmwasser");
+                b.UnitCircuitInterrelation.AddRelation("WU1", "WC1");
+                b.NewDHWEmission("DE1", "Zapfstelle");
+                P8DHWEmissionComponent tap = circuit.NewEmissionDHW("WC1_E", "Zapfstelle Wohnen");
+                tap.strEmissionID = "DE1"; tap.strIDLink = "Z1";
+
+                Assert.True((is2007 ? kernel2007.StartCalculationAccordingDINV18599(b) : kernel2018.CalculateForDIN18599Ver2018(b)) >= 0);
+                Assert.True(unit.OperatingData.fQ_w_outg > 0f);
+                Assert.InRange(unit.ResultsEnergy.Annual.fQ_w.g / unit.OperatingData.fQ_w_outg, 0.05f, 0.3f);
+            }
+        }
+
+        // A gas boiler bound to the house's boiler type HG1, built as the kernels build it.
+        private static P58HeatGeneratorBoilerComponent NewBoiler(DIN18599Building b, string id)
+        {
+            var boiler = (P58HeatGeneratorBoilerComponent)Activator.CreateInstance(typeof(P58HeatGeneratorBoilerComponent),
+                BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { id, "Kessel", b }, null);
+            boiler.strGeneratorID = "HG1"; boiler.strEnergySource = "id_NaturalGas";
+            return boiler;
+        }
+
+        // Without mechanical ventilation the 2011 design heating load is the transmission load plus the
+        // full infiltration and window load.
+        [Fact]
+        public void Navigator2011DesignHeatingLoadCountsTheFullVentilationLoad()
+        {
+            var kernel = new BeldeRen.KernelNavigator2011();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2011(b) >= 0);
+            var max = b.GetZone("Z1").P2Results.Qdot_h_max;
+            Assert.True(max.fQdot_V_max > 0f);
+            Assert.Equal(max.fQdot_T_max + max.fQdot_V_max, max.fQdot_h_max, 3);
         }
 
         [Fact]
