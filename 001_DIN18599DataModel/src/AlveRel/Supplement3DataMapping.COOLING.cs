@@ -352,7 +352,7 @@ namespace AlveRel
                     },
                     TechnicalCharacteristic = new TechnicalCharacteristic()
                     {
-                        EnergyCarrier = (dinGenerator.strEnergySource != null && fce.GetEnergySource(dinGenerator.strEnergySource) != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
+                        EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource)?.strName : null,
                         Power = dinGenerator.fQ_C_outg.fValue,
                     }
                 });

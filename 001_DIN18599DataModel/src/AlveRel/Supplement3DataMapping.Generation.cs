@@ -87,7 +87,7 @@ namespace AlveRel
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = (dinGenerator.strEnergySource != null && fce.GetEnergySource(dinGenerator.strEnergySource) != null) ? fce.GetEnergySource(dinGenerator.strEnergySource).strName : null,
+                            EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource)?.strName : null,
                             Power = dinGenerationUnit.OperatingData.fQdot_c_x_max,
                             TypeOfRecooling = dinGenerator.Generator == null ? null : GetRecoolingText(dinGenerator.Generator.enumRecooling)
                         },

@@ -321,7 +321,7 @@ namespace DalveDex
                         },
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
-                            EnergyCarrier = inputGenerator.strEnergySource != null && this.gjr.GetEnergySource(inputGenerator.strEnergySource) != null ? this.gjr.GetEnergySource(inputGenerator.strEnergySource).strName : null,
+                            EnergyCarrier = inputGenerator.strEnergySource != null ? this.gjr.GetEnergySource(inputGenerator.strEnergySource)?.strName : null,
                             Power = inputUnit.OperatingData.fQdot_c_x_max,
                             TypeOfRecooling = inputGenerator.Generator == null ? default : TranslateTypeOfRecooling(inputGenerator.Generator.enumRecooling)
                         },

@@ -138,7 +138,7 @@ namespace DalveDex
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
                             // F9.28-54 -- Energieträger
-                            EnergyCarrier = thisG.strEnergySource != null && gjr.GetEnergySource(thisG.strEnergySource) != null ? gjr.GetEnergySource(thisG.strEnergySource).strName : null,
+                            EnergyCarrier = thisG.strEnergySource != null ? gjr.GetEnergySource(thisG.strEnergySource)?.strName : null,
                             // F9.72-75 -- Kälteleistung
                             Power = thisG.fQ_C_outg.fValue,
                         },

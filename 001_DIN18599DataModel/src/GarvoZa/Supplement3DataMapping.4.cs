@@ -198,7 +198,7 @@ namespace GarvoZa
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = cgc.strEnergySource != null && this.fdy.GetEnergySource(cgc.strEnergySource) != null ? this.fdy.GetEnergySource(cgc.strEnergySource).strName : null,
+                            EnergyCarrier = cgc.strEnergySource != null ? this.fdy.GetEnergySource(cgc.strEnergySource)?.strName : null,
                             Power = cgc.fQ_C_outg.fValue
                         }
                     }

@@ -428,7 +428,7 @@ namespace GarvoZa
 					};
 					HVACSystem.ListGeneration.LastOrDefault().TechnicalCharacteristic = new FenreRia.TechnicalCharacteristic()
 					{
-						EnergyCarrier = bGenerator.strEnergySource != null && bBuildingResults.GetEnergySource(bGenerator.strEnergySource) != null ? bBuildingResults.GetEnergySource(bGenerator.strEnergySource).strName : null,
+						EnergyCarrier = bGenerator.strEnergySource != null ? bBuildingResults.GetEnergySource(bGenerator.strEnergySource)?.strName : null,
 						Power = bGenerationUnit.OperatingData.fQdot_c_x_max,
 					};
 					if (bGenerator.Generator != null)

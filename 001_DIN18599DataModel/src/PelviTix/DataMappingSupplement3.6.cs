@@ -511,7 +511,7 @@ namespace PelviTix
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = g.strEnergySource != null && this.fsf.GetEnergySource(g.strEnergySource) != null ? this.fsf.GetEnergySource(g.strEnergySource).strName : null,
+                            EnergyCarrier = g.strEnergySource != null ? this.fsf.GetEnergySource(g.strEnergySource)?.strName : null,
                             Power = u.OperatingData.fQdot_c_x_max,
                             TypeOfRecooling = g.Generator != null ? this.GetRecoolingTypeAsString(g.Generator.enumRecooling) : null
                         },

@@ -196,7 +196,7 @@ namespace PelviTix
 					},
 					TechnicalCharacteristic = new TechnicalCharacteristic
 					{
-						EnergyCarrier = ((p7ColdGeneratorComponent.strEnergySource != null && fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource) != null) ? fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource).strName : null),
+						EnergyCarrier = ((p7ColdGeneratorComponent.strEnergySource != null) ? fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource)?.strName : null),
 						Power = p7ColdGeneratorComponent.fQ_C_outg.fValue
 					}
 				});
