@@ -48,11 +48,7 @@ namespace DIN18599DataModel.Tests
 
             b.NewHeatGeneratorBoiler("HG1", "Brennwertkessel").enumBoilerType = (short)P58Enums.HgBoilerType.CondensingBoiler;
             P5HeatGenerationUnit unit = b.NewUnitHeating("HU1", "Heizung");
-            // The units have no New... method for boilers; the kernels use the building-bound constructor.
-            var boiler = (P58HeatGeneratorBoilerComponent)Activator.CreateInstance(typeof(P58HeatGeneratorBoilerComponent),
-                BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { "HU1_B", "Kessel", b }, null);
-            boiler.strGeneratorID = "HG1"; boiler.strEnergySource = "id_NaturalGas";
-            unit.Generators.Add(boiler);
+            unit.Generators.Add(NewBoiler(b, "HU1_B"));
             P5HeatWaterCircuit circuit = b.NewCircuitHeatWater("HC1", "Heizkreis");
             circuit.ftheta_VA = 55f; circuit.ftheta_RA = 45f;
             b.UnitCircuitInterrelation.AddRelation("HU1", "HC1");
@@ -159,12 +155,7 @@ namespace DIN18599DataModel.Tests
         {
             foreach (string energySource in new[] { "id_NaturalGas", "id_FuelOil" })
             {
-                var navigator = new CalreBex.NavigatorQNG();
-                Assert.True(navigator.Init());
-                var events = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
-                navigator.ReplaceEventHandler(events);
-                DIN18599Building b = SmallHouse(new TalveLio.KernelLCA().NewBuilding);
-                b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+                var navigator = NewNavigatorQNG(out var events, out DIN18599Building b);
                 ((P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0]).strEnergySource = energySource;
 
                 Assert.Equal(0, navigator.StartCalculationQNG(b, null));
@@ -183,16 +174,23 @@ namespace DIN18599DataModel.Tests
             }
         }
 
+        // The QNG navigator reporting to its own event handler, and the small house on 140 m² net room area.
+        private static CalreBex.NavigatorQNG NewNavigatorQNG(out DIN18599DataModel.DIN18599EventHandling.EventHandling events, out DIN18599Building b)
+        {
+            var navigator = new CalreBex.NavigatorQNG();
+            Assert.True(navigator.Init());
+            events = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
+            navigator.ReplaceEventHandler(events);
+            b = SmallHouse(new TalveLio.KernelLCA().NewBuilding);
+            b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+            return navigator;
+        }
+
         // A carrier that names its QNG data set by its design code is found under that code.
         [Fact]
         public void NavigatorQNGFindsACarrierKeyedByItsDesignCode()
         {
-            var navigator = new CalreBex.NavigatorQNG();
-            Assert.True(navigator.Init());
-            var events = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
-            navigator.ReplaceEventHandler(events);
-            DIN18599Building b = SmallHouse(new TalveLio.KernelLCA().NewBuilding);
-            b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = 140f;
+            var navigator = NewNavigatorQNG(out var events, out DIN18599Building b);
             b.GetEnergySource("id_NaturalGas").strQNGCode_design = "b 2";
 
             Assert.Equal(0, navigator.StartCalculationQNG(b, null));
@@ -364,7 +362,8 @@ namespace DIN18599DataModel.Tests
             }
         }
 
-        // A gas boiler bound to the house's boiler type HG1, built as the kernels build it.
+        // A gas boiler bound to the house's boiler type HG1. The units have no New... method for boilers;
+        // the kernels use the building-bound constructor.
         private static P58HeatGeneratorBoilerComponent NewBoiler(DIN18599Building b, string id)
         {
             var boiler = (P58HeatGeneratorBoilerComponent)Activator.CreateInstance(typeof(P58HeatGeneratorBoilerComponent),
