@@ -362,6 +362,21 @@ namespace DIN18599DataModel.Tests
             }
         }
 
+        // The house's boiler loses heat in heating too, a share of the heat it delivers (the daily heating
+        // hours were never set, and the temperature corrections were taken as fractions while given in % per K).
+        [Fact]
+        public void TheHeatingBoilerLosesAShareOfTheHeatItDelivers()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            float fLoss = 0f;
+            foreach (float f in ((P58HeatGeneratorComponent)unit.Generators[0]).ResultsEnergy.fQ_x.fValues)
+                fLoss += f;
+            Assert.InRange(fLoss / unit.OperatingData.fQ_x_outg, 0.02f, 0.3f);
+        }
+
         // A gas boiler bound to the house's boiler type HG1. The units have no New... method for boilers;
         // the kernels use the building-bound constructor.
         private static P58HeatGeneratorBoilerComponent NewBoiler(DIN18599Building b, string id)

@@ -139,6 +139,8 @@ namespace DIN18599P58Calculator
                     op.Monthly[i].ft_h_rL = ft;
                     // Heating days of the month: the heating hours as whole days of 24 h.
                     op.Monthly[i].fd_h_rB = ft / 24.0f;
+                    // Heating hours per heating day, which the boiler losses and the multi-generator demand read.
+                    op.Monthly[i].ft_h_rL_d = op.Monthly[i].fd_h_rB > 0f ? ft / op.Monthly[i].fd_h_rB : 0f;
                     op.Monthly[i].ftheta_i = oZone.ResultsParameterZone.ftheta_i_h_setpoint;
                     op.Monthly[i].ftheta_e = pBuilding.ResultsParameterBuilding.ClimaticZone.OutsideTemperatures[i];
                 }
@@ -260,6 +262,7 @@ namespace DIN18599P58Calculator
                 oTarget.ft_x_ColdUnitSupply = Math.Max(oTarget.ft_x_ColdUnitSupply, oSource.ft_x_ColdUnitSupply);
                 oTarget.ft_h_rL = Math.Max(oTarget.ft_h_rL, oSource.ft_h_rL);
                 oTarget.fd_h_rB = Math.Max(oTarget.fd_h_rB, oSource.fd_h_rB);
+                oTarget.ft_h_rL_d = Math.Max(oTarget.ft_h_rL_d, oSource.ft_h_rL_d);
                 oTarget.ftheta_i = Math.Max(oTarget.ftheta_i, oSource.ftheta_i);
                 oTarget.ftheta_e = oSource.ftheta_e;
             }

@@ -61,16 +61,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters
                 (HgBoilerType.LowTemperatureCirculatoryCombinationBoiler, 40f), (HgBoilerType.CondensingCirculatoryCombinationBoiler, 30f));
 
             // DIN V 18599-5, boilers, correction of the efficiency for the boiler temperature
-            // [% per K] at nominal load (G) and intermediate load (H) per HgBoilerType, taken as
-            // the factors of DIN EN 15316-4-1 (standard/low temperature 0.04/0.05, condensing gas
-            // 0.20, oil 0.10); column 0 gas, column 1 oil.
+            // at nominal load (G) and intermediate load (H) per HgBoilerType, as fractions per K
+            // (the efficiencies are fractions), taken from the factors of DIN EN 15316-4-1 in % per K
+            // (standard/low temperature 0.04/0.05, condensing gas 0.20, oil 0.10); column 0 gas, column 1 oil.
             float[][] factorG = new float[Enum.GetValues(typeof(HgBoilerType)).Length][];
             float[][] factorH = new float[factorG.Length][];
             foreach (HgBoilerType type in Enum.GetValues(typeof(HgBoilerType)))
             {
                 bool condensing = type == HgBoilerType.CondensingBoiler || type == HgBoilerType.CondensingCirculatoryCombinationBoiler;
-                factorG[(int)type] = condensing ? new float[] { 0.20f, 0.10f } : new float[] { 0.04f, 0.04f };
-                factorH[(int)type] = condensing ? new float[] { 0.20f, 0.10f } : new float[] { 0.05f, 0.05f };
+                factorG[(int)type] = condensing ? new float[] { 0.0020f, 0.0010f } : new float[] { 0.0004f, 0.0004f };
+                factorH[(int)type] = condensing ? new float[] { 0.0020f, 0.0010f } : new float[] { 0.0005f, 0.0005f };
             }
             db.m_Part5_Factor_G = factorG;
             db.m_Part5_Factor_H = factorH;
