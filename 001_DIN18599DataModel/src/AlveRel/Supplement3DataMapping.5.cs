@@ -38,7 +38,7 @@ namespace AlveRel
 				// = 2500 for one unit; the total is then averaged over the units and truncated to an int.
 				cumulativeTimeOfUsage += unit.P3ResultsForUnit.ft_v_op_d * unit.P3ResultsForUnit.fd_op_a;
 			}
-			vs.MeanFullOperatingTime = (int)(cumulativeTimeOfUsage / Math.Max(1, p0Building.UnitAC.Values.Count()));
+			vs.MeanFullOperatingTime = (int)(cumulativeTimeOfUsage / Math.Max(1, p0Building.UnitAC.Count));
 
 			if (vs.SupplyAir.DesignVolumeFlow > 0.1f) 
 				vs.SupplyAir.FanPowerPerFlow = vs.SupplyAir.FanPower / vs.SupplyAir.DesignVolumeFlow * 3600f;

@@ -503,7 +503,8 @@ namespace DIN18599DataModel
                 return m_Building.GetUnitDHW(this.m_strLinkedDHWUnitID).GetStorage(this.m_strLinkedStorageDHWID); 
             }
 
-            // Same unlink steps as the strLinkedStorageDHWID setter. The unit is looked up by the
+            // Same unlink steps as the strLinkedStorageDHWID setter, except that the unit count is
+            // lowered also for the parent unit, as it is raised below. The unit is looked up by the
             // ID stored in m_strLinkedDHWUnitID.
             set
             {

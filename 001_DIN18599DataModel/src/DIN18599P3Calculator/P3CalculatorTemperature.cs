@@ -295,7 +295,6 @@ namespace DIN18599P3Calculator
                     ZoneResults.ftheta_V_mech_MaxHeatingPower += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnEleven] * ActHVACSystem.ContributionTotal;
                     ZoneResults.ftheta_V_mech_MaxCoolingPowerJuly += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnSix] * ActHVACSystem.ContributionTotal;
                     ZoneResults.ftheta_V_mech_MaxCoolingPowerSeptember += ((ActHVACSystem.Unit as P7ACSystemUnit)).P3ResultsForUnit.theta_V_mech[Constants.cnEight] * ActHVACSystem.ContributionTotal;
-                    continue;
                 }
             };
         }

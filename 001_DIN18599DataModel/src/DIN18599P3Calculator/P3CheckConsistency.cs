@@ -957,7 +957,8 @@ namespace DIN18599P3Calculator
                     // setpoint and mechanical supply temperature. Example: 3 kW, setpoint 26 and
                     // supply 18 give 3000 / (0.34 * 8) ≈ 1103. A setpoint equal to the supply
                     // temperature gives no load-driven reference flow.
-                    xVRefCooling = (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - xQ_j_Aj.H_V.ftheta_V_mech) != 0f ? (pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f) / (0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - xQ_j_Aj.H_V.ftheta_V_mech)) : 0f;
+                    float xDeltaCooling = pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - xQ_j_Aj.H_V.ftheta_V_mech;
+                    xVRefCooling = xDeltaCooling != 0f ? (pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f) / (0.34f * xDeltaCooling) : 0f;
                     if (xMaxVal < xVRefCooling)
                     {
                         xMaxVal = xVRefCooling;

@@ -352,11 +352,8 @@ namespace DIN18599P58Calculator
                             case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.IndirectHeated:
                             case (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HsDHWStorageType.BalancedSolarStorage:
                                 {
-                                    for (short mm = 0; mm < 12; mm++)
-                                    {
-                                        pStorage.ft_P[mm] = 0;
-                                        pStorage.ResultsEnergy.fQ_x_aux[mm] = 0;
-                                    }
+                                    pStorage.ft_P.SetConstantValues(0);
+                                    pStorage.ResultsEnergy.fQ_x_aux.SetConstantValues(0);
                                     if(pStorage.Storage.bCirculationPumpDHW)
                                     {
                                         // Without rated power, pump energy stays at zero, since

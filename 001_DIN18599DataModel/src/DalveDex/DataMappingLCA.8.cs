@@ -270,7 +270,6 @@ namespace DalveDex
                     }
 
                     // The specification fields below are added to the profile filled above.
-                    theZone.UserProfile = theZone.UserProfile ?? new UserProfile();
 
                     if (zone.BoundaryCondition.UserProfile.bIsStandardProfile)
                     {
@@ -911,9 +910,6 @@ namespace DalveDex
                         fCo2 = 1;
 
                         inType = rawData.GetEnergySource(item.strEnergySourceID);
-                        theZone.EnergyResults.DeliveredEnergy = theZone.EnergyResults.DeliveredEnergy ?? new DeliveredEnergy();
-                        theZone.EnergyResults.PrimaryEnergy = theZone.EnergyResults.PrimaryEnergy ?? new EnergyResultConversionAggregates();
-                        theZone.EnergyResults.CO2 = theZone.EnergyResults.CO2 ?? new EnergyResultConversionAggregates();
 
                         if (inType != null)
                         {

@@ -382,15 +382,9 @@ namespace DalveDex
                             }
                             else
                             {
-                                // These containers are created for the first produced
-                                // non-electrical source and reused for later ones, so every
-                                // such source ends up in the result.
-                                this.m_lcaBuilding.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies =
-                                    this.m_lcaBuilding.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResult();
-                                this.m_lcaBuilding.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies =
-                                    this.m_lcaBuilding.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
-                                this.m_lcaBuilding.EnergyResults.CO2.ProducedAndUsedThermalEnergies =
-                                    this.m_lcaBuilding.EnergyResults.CO2.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
+                                // These containers come from the DeliveredEnergy, PrimaryEnergy and CO2
+                                // constructors above and are shared by every produced non-electrical
+                                // source, so every such source ends up in the result.
 
                                 curERCurentEnergy = this.m_lcaBuilding.EnergyResults.DeliveredEnergy
                                     .ProducedAndUsedThermalEnergies.Absolute;

@@ -107,123 +107,96 @@ namespace FenreRia
             EnergyResultConversionAndEnergyCarriers electricalEnergyConversion = null;
             EnergyResultConversionAndEnergyCarriers electricalEnergyConversionCO2 = null;
 
-            bool firstSource = true;
+            // Each result group gets a new EnergyResult with an empty Absolute container before
+            // values are added, so the Add calls never read a null Absolute.
+            pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            }; ;
+            pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+            pEnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
+            {
+                Absolute = new EnergyResultWithShareAndEnergyCarriers()
+            };
+
             bool otherSourcesCreated = false;
             bool electricalProducedCreated = false;
             bool thermalProducedCreated = false;
 
             foreach (EnergySource source in pEnergyResults.RawEnergyResultsBySource.EnergySource)
             {
-                // On the first source each result group gets a new EnergyResult with an empty
-                // Absolute container before values are added, so the Add calls never read a null Absolute.
-                if (firstSource)
-                pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 // Delivered energy is not converted, so the factor is 1. The
                 // "WithoutEnvironmental" variants use Q_del_in.
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del_in, 1f);
 
-                if (firstSource)
-                pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-                
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del_in, 1f);
 
-                if (firstSource)
-                pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 pEnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del_in, 1f);
-
-                if (firstSource)
-                pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                }; ;
 
                 // The "IncludingEnvironmental" variants use Q_del instead of Q_del_in. They exist
                 // only for delivered energy; primary energy and CO2 have no such variants.
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del, 1f);
 
-                if (firstSource)
-                pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del, 1f);
-
-                if (firstSource)
-                pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
 
                 pEnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del, 1f);
 
                 // P_E
-                if (firstSource)
-                pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 // Primary energy is the energy of Q_del_in scaled by the source's
                 // ConversionFactor. Example: 1000 kWh with a factor of 1.1 gives 1100 kWh.
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del_in, source.ConversionFactor);
 
-                if (firstSource)
-                pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del_in, source.ConversionFactor);
-
-                if (firstSource)
-                pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
 
                 pEnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del_in, source.ConversionFactor);
                 
                 // CO_2
-                
-                if (firstSource)
-                pEnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 // CO2 uses the same Q_del_in values as primary energy, scaled by the source's
                 // CO2Factor instead of the ConversionFactor.
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute.AddEnergyResultsWithoutAux(source.Q_del_in, source.CO2Factor);
 
-                if (firstSource)
-                pEnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux.Absolute.AddEnergyResultsOnlyAux(source.Q_del_in, source.CO2Factor);
 
-                if (firstSource)
-                pEnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
-                {
-                    Absolute = new EnergyResultWithShareAndEnergyCarriers()
-                };
-
                 pEnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux.Absolute.AddEnergyResultsIncludingAux(source.Q_del_in, source.CO2Factor);
-
-                firstSource = false;
 
                 // Cleared so that a source whose type matches no case below does not keep a
                 // reference to the previous source's group.

@@ -825,7 +825,6 @@ namespace PelviTix
 
 			//Initialization only                  
 			float operatingTime = 0;
-			int acCount = 0;
 
 			foreach (P7ACSystemUnit acSystem in this.fsf.UnitAC.Values)
 			{
@@ -841,10 +840,9 @@ namespace PelviTix
 				// x 250 d = 3000 h; the sum is divided by the number of units to give the mean, and
 				// the cast to int drops the fraction.
 				operatingTime += acSystem.P3ResultsForUnit.ft_v_op_d * acSystem.P3ResultsForUnit.fd_op_a;
-				acCount++;
 			}
 			// Calculate mean values and check 
-			vc.MeanFullOperatingTime = acCount > 0 ? (int)(operatingTime / acCount) : 0;
+			vc.MeanFullOperatingTime = this.fsf.UnitAC.Count > 0 ? (int)(operatingTime / this.fsf.UnitAC.Count) : 0;
 
 			// The threshold avoids dividing by a zero or tiny flow; below it FanPowerPerFlow keeps
 			// its earlier value.

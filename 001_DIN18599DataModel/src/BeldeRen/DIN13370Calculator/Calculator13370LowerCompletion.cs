@@ -139,8 +139,8 @@ namespace BeldeRen.DIN13370Calculator
             foreach (P0Zone zone in pBuilding.Zones.Values)
             {
                 res13370 = zone.ResultsParameterZone.ResultsDIN13370;
-                // mintemp and maxtemp are declared once per zone and reset at the start of each
-                // of the four passes below, so every pass finds its own coldest month.
+                // mintemp is declared once per zone and reset at the start of each of the four
+                // passes below, so every pass finds its own coldest month.
                 float mintemp = 100.0f,
                   maxtemp = -100.0f,
                   temperature = 0.0f;
@@ -178,7 +178,6 @@ namespace BeldeRen.DIN13370Calculator
 
                     // weekend times heating
                     mintemp = 100.0f;
-                    maxtemp = -100.0f;
                     for (short i = 0; i < 12; i++)
                     {
                         temperature = zone.P2Results.Q_h_b_a[i].Q_b_we.ftheta_i;
@@ -208,7 +207,6 @@ namespace BeldeRen.DIN13370Calculator
                 {
                     // operation times cooling
                     mintemp = 100.0f;
-                    maxtemp = -100.0f;
                     for (short i = 0; i < 12; i++)
                     {
                         temperature = zone.P2Results.Q_c_b_a[i].Q_b_nutz.ftheta_i;
@@ -233,7 +231,6 @@ namespace BeldeRen.DIN13370Calculator
 
                     // weekend times cooling
                     mintemp = 100.0f;
-                    maxtemp = -100.0f;
                     for (short i = 0; i < 12; i++)
                     {
                         temperature = zone.P2Results.Q_c_b_a[i].Q_b_we.ftheta_i;

@@ -720,11 +720,8 @@ namespace DIN18599DataModel.LCA
                     this.sNumberOfReplacements = aon.GetInt16("sNumberOfReplacements");
                     this.strAdditionalInfo3 = aon.GetString("strAdditionalInfo3");
                     this.strAdditionalInfo4 = aon.GetString("strAdditionalInfo4");
-                }
-                // Streams from version 499052 on carry the three flags. A stream without them
-                // keeps the initial values: false, false and true.
-                if(intSerializationVersion >= 499052)
-                {
+                    // A stream of this version without the three flags keeps the initial values:
+                    // false, false and true.
                     try
                     {
                         this.ConsideredAsNewForKG300_LCA = aon.GetBoolean("ConsideredAsNewForKG300_LCA");

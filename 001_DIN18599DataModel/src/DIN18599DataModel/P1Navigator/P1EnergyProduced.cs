@@ -221,8 +221,7 @@ namespace DIN18599DataModel.P1Navigator {
             x.Q_rc_f_prod = pObject1.Q_rc_f_prod * pMult;
             x.Q_w_f_prod = pObject1.Q_w_f_prod * pMult;
 
-            x.ImportP0MonthlyValue( pObject1 );
-            x.MultiplyWithFactor( pMult );
+            x.MultiplyWithFactor( pObject1, pMult );
 
             return x;
         }

@@ -295,8 +295,7 @@ namespace DIN18599DataModel.P1Navigator {
             // The result is viewed as its base type so that MultiplyWithFactor reaches the
             // inherited monthly values, not the method declared in this class.
             P0MonthlyValue ppBase = pp;
-            ppBase.ImportP0MonthlyValue(pObject1);
-            ppBase.MultiplyWithFactor(pMult);
+            ppBase.MultiplyWithFactor(pObject1, pMult);
             return pp;
         }
         #endregion Operator Overloading

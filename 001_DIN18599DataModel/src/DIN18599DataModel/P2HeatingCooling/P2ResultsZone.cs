@@ -95,9 +95,8 @@ namespace DIN18599DataModel.P2HeatingCooling
             if (pExistingObject == null)
                 return;
 
-            // Each nested copy constructor is given the source member as is; a null member in the
-            // source, as left by the flag constructor for unheated or uncooled zones, stays null
-            // in the copy.
+            // A null member in the source, as left by the flag constructor for unheated or uncooled
+            // zones, stays null in the copy.
             this.m_Q_h_b_a = pExistingObject.m_Q_h_b_a == null ? null : new P2NetEnergyAnnual(pExistingObject.m_Q_h_b_a);
             this.m_Q_c_b_a = pExistingObject.m_Q_c_b_a == null ? null : new P2NetEnergyAnnual(pExistingObject.m_Q_c_b_a);
             this.m_Qdot_h_max = pExistingObject.m_Qdot_h_max == null ? null : new P2NetEnergyMaximumHeatingPower(pExistingObject.m_Qdot_h_max);

@@ -205,10 +205,6 @@ namespace DIN18599DataModel.P4Lighting
             }
 
 			m_fA = fA;
-			// If the element has no facade opening, pFenestrationSystem is still null at this
-			// point and the facade model keeps its default.
-			if (pFenestrationSystem != null)
-				m_enumP4FacadeModel = pFenestrationSystem.enumP4FacadeModel;
 			// The height is the band between the two lighting-domain heights fh_St and fh_Br. The
 			// width is chosen so that w·h equals the summed area; for example, A = 6 m² with fh_St
 			// 2.8 and fh_Br 0.8 gives h = 2 and w = 3.
@@ -229,7 +225,9 @@ namespace DIN18599DataModel.P4Lighting
 			// The opening's lower edge is placed at fh_Br.
 			m_Origin.Y = pLD.fh_Br;
 
+            // Without a facade opening the facade model and the references below keep their defaults.
             if (pFenestrationSystem == null) return;
+            m_enumP4FacadeModel = pFenestrationSystem.enumP4FacadeModel;
             // These references are shared with the source opening, not copied, unlike in the copy
             // constructor.
             m_ShadingSystem = pFenestrationSystem.ShadingSystem;

@@ -34,8 +34,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				return;
 
 			// Each month is wrapped by the P5Results copy constructor, so the copy has its own
-			// array and its own month objects. The month values themselves are copied only as far
-			// as that constructor and its base class copy them.
+			// array and its own month objects.
 			m_Annual       = new P5Results(pExistingObject.m_Annual);
 			// Keeps the source array's length instead of assuming 12, although AddUpMonth, AddUp
 			// and Reset all index months 0 to 11.

@@ -65,12 +65,13 @@ namespace QuavoNix.P3Calculator2011
 			{
 				P3ACResultDetailsZone resultsAC = p3Results.ResultsAC_nutz[(int)month];
 				P2ResultsSinksAndSources sinksAndSources = pZone.P2Results.Q_c_b_a.Q_b_mth[(int)month].Q_b_nutz;
+				fAirFactor = 0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech);
 				if (pIsFirstRun)
 				{
 					// Example: peak 3.4 with a 10 K difference gives 3400 / 3.4 = 1000. When the
 					// set point equals the supply temperature, no load-driven maximum flow is
 					// used.
-					fVdot_mech_max = (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech) != 0f ? pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f / (0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech)) : 0f;
+					fVdot_mech_max = fAirFactor != 0f ? pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f / fAirFactor : 0f;
 					if (fVdot_mech_max_year < fVdot_mech_max)
 					{
 						fVdot_mech_max_year = fVdot_mech_max;
@@ -80,7 +81,6 @@ namespace QuavoNix.P3Calculator2011
 				{
 					fVdot_mech_max = resultsAC.fVdot_mech_max_m;
 				}
-				fAirFactor = 0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - sinksAndSources.H_V.ftheta_V_mech);
 				float fDays = pZone.ResultsParameterZone.d_nutz[(int)month];
 				// A zero daily operating time or a zero temperature difference means no extra flow
 				// for the load; only the base flow is used.

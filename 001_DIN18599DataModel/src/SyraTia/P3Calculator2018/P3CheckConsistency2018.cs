@@ -81,6 +81,8 @@ namespace SyraTia.P3Calculator2018
                 resultsMonth =  resultsZone.ResultsAC_nutz [i];
                 Q_c_b        = pZone.P2Results.Q_c_b_a.Q_b_mth [i].Q_b_nutz; 
 
+                denominator      = 0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech);
+
                 // On the first run the maximum flow is derived from the maximum cooling load:
                 // Qdot_c_max in kW times 1000 over 0.34 times the temperature difference. For
                 // example, 3 kW with a 26 setpoint and an 18 supply gives 3000 / (0.34 * 8), about
@@ -89,15 +91,13 @@ namespace SyraTia.P3Calculator2018
                 {
                     // When the setpoint equals the supply temperature, no load-driven maximum
                     // flow is used.
-                    vdot_mech_max_m = (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech) != 0f ? pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f/ (0.34f * 
-                        (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech)) : 0f;
+                    vdot_mech_max_m = denominator != 0f ? pZone.P2Results.Qdot_c_max.fQdot_c_max * 1000f/ denominator : 0f;
                     if (max_fVdot_mech_max_m < vdot_mech_max_m)
                         max_fVdot_mech_max_m = vdot_mech_max_m;
                 }
                 else
                     vdot_mech_max_m = resultsMonth.fVdot_mech_max_m;
 
-                denominator      = 0.34f * (pZone.BoundaryCondition.UserProfile.ftheta_i_c_setpoint - Q_c_b.H_V.ftheta_V_mech);
                 hv_mech          = pZone.ResultsParameterZone.d_nutz [i];
 
                 // A zero height or a setpoint equal to the supply temperature would divide by
