@@ -59,6 +59,40 @@ namespace DIN18599DataModel.Tests
             return b;
         }
 
+        // The house's boiler type also heats its water, as GModG26's dq.cs builds hot water: a unit with a
+        // storage in the zone, taps in the zone and standard distribution, riser and connection pipes there,
+        // with or without circulation and its pump.
+        internal static P8DHWCircuit AddHotWater(DIN18599Building b, bool circulation)
+        {
+            P0Geometry g = b.BuildingGeometry;
+            g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; g.sn_we = 1;
+            P8DHWGenerationUnit unit = b.NewUnitDHW("WU1", "Warmwasser");
+            unit.Generators.Add(NewBoiler(b, "WU1_B"));
+            P58StorageComponent storage = unit.NewStorage("WU1_S", "Speicher");
+            storage.Storage = b.NewHeatStorage("S1", "Speicher");
+            storage.AmbientTemperature.enumAmbientType = 2; storage.AmbientTemperature.NewAmbientZoneLink("Z1");
+            P8DHWCircuit circuit = b.NewCircuitDHW("WC1", "Warmwasser");
+            b.UnitCircuitInterrelation.AddRelation("WU1", "WC1");
+            b.NewDHWEmission("DE1", "Zapfstelle");
+            P8DHWEmissionComponent tap = circuit.NewEmissionDHW("WC1_E", "Zapfstelle Wohnen");
+            tap.strEmissionID = "DE1"; tap.strIDLink = "Z1";
+            P8DHWDistribution distribution = circuit.NewDistribution("WC1_D", "Verteilung");
+            distribution.enumCirculation = (short)(circulation ? P58Enums.HdCirculationType.WithCirculation : P58Enums.HdCirculationType.WithoutCirculation);
+            b.NewHeatingCircuitPipe("PI1", "Rohr").enumPipeInsulation = (short)P58Enums.HdPipeInsulation.ClassAfter1995;
+            foreach (P58Enums.HdPipeType type in new[] { P58Enums.HdPipeType.DistributionPipe, P58Enums.HdPipeType.RiserPipe, P58Enums.HdPipeType.ConnectionPipe })
+            {
+                P58CircuitPipeComponent pipe = distribution.NewPipe("WC1_" + type, type.ToString());
+                pipe.enPipeType = type; pipe.strPipeID = "PI1";
+                pipe.AmbientTemperature.enumAmbientType = 2; pipe.AmbientTemperature.NewAmbientZoneLink("Z1");
+            }
+            if (circulation)
+            {
+                b.NewHeatingCircuitPump("PU1", "Zirkulationspumpe");
+                distribution.NewPump("WC1_PU", "Zirkulationspumpe").strPumpID = "PU1";
+            }
+            return circuit;
+        }
+
         // Net heating demand of the house per m²: its envelope gives some 100 to 150 kWh/(m²a).
         private static void AssertPlausibleNetEnergy(DIN18599Building b)
         {
@@ -375,6 +409,20 @@ namespace DIN18599DataModel.Tests
             foreach (float f in ((P58HeatGeneratorComponent)unit.Generators[0]).ResultsEnergy.fQ_x.fValues)
                 fLoss += f;
             Assert.InRange(fLoss / unit.OperatingData.fQ_x_outg, 0.02f, 0.3f);
+        }
+
+        // A house whose boiler also heats its water counts the hot water: final energy for hot water above its
+        // need, primary energy above the same house's without it (the unit's results never reached the zone).
+        [Fact]
+        public void GEG24CountsTheHotWaterOfABoilerFedUnit()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building without = SmallHouse(kernel.NewBuilding), b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            Assert.NotNull(kernel.CalculateForGEG24(without));
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.Q_w.fValue > b.GetZone("Z1").NetEnergy.Q_w_b.fValue);
+            Assert.True(b.PrimaryEnergy.Q_p.fValue > without.PrimaryEnergy.Q_p.fValue);
         }
 
         // A gas boiler bound to the house's boiler type HG1. The units have no New... method for boilers;

@@ -204,7 +204,7 @@ namespace DIN18599P58Calculator
         /// <summary>
         /// Operating data of a DHW emission component from the zone it supplies: monthly DHW
         /// demand, days of use, daily demand and daily hours of use, each with the share
-        /// fContribution. The zone is recorded as supplied by the emission.
+        /// fContribution. The zone is recorded as supplied by the emission, with its monthly demand.
         /// </summary>
         protected internal virtual void CalcOperatingData(P8DHWEmissionComponent pEmission, DIN18599Building pBuilding)
         {
@@ -214,7 +214,8 @@ namespace DIN18599P58Calculator
                 return;
 
             float fShare = pEmission.fContribution;
-            op.ZoneRelationDHW.Add(new P0ZoneRelation(oZone.strObjectID, fShare));
+            P0ZoneRelation oRelation = new P0ZoneRelation(oZone.strObjectID, fShare);
+            op.ZoneRelationDHW.Add(oRelation);
             op.ftheta_i_h_soll = oZone.ResultsParameterZone.ftheta_i_h_setpoint;
             op.fA_NGF = oZone.ResultsParameterZone.fA_NGF * fShare;
             op.ft_nutz_d = oZone.ResultsParameterZone.ft_nutz_d;
@@ -223,6 +224,7 @@ namespace DIN18599P58Calculator
             for (short i = 0; i < 12; i++)
             {
                 op.Monthly[i].fQ_w_b = oZone.ResultsParameterZone.fQ_w_b[i] * fShare;
+                oRelation.fEnergyUse_h[i] = op.Monthly[i].fQ_w_b;
                 op.Monthly[i].fd_nutz = oZone.ResultsParameterZone.d_nutz[i];
                 op.Monthly[i].ft_x = oZone.ResultsParameterZone.d_nutz[i] * oZone.ResultsParameterZone.ft_nutz_d;
             }
@@ -306,12 +308,11 @@ namespace DIN18599P58Calculator
 
         /// <summary>
         /// DHW counterpart: demands and outputs are summed with the weight; the zones supplied are
-        /// passed on; daily hours and days are taken as their largest values.
+        /// passed on with their demands; daily hours and days are taken as their largest values.
         /// </summary>
         protected internal virtual void CalcOperatingData(P8OperatingData pTarget, P8OperatingData pSource, float pWeight)
         {
-            foreach (P0ZoneRelation oRelation in pSource.ZoneRelationDHW)
-                pTarget.ZoneRelationDHW.Add(new P0ZoneRelation(oRelation.strZoneID, oRelation.fContribution * pWeight));
+            AddZoneRelations(pTarget.ZoneRelationDHW, pSource.ZoneRelationDHW, pWeight);
             pTarget.fA_NGF += pSource.fA_NGF * pWeight;
             pTarget.fQ_w_b_d += pSource.fQ_w_b_d * pWeight;
             pTarget.ftheta_i_h_soll = Math.Max(pTarget.ftheta_i_h_soll, pSource.ftheta_i_h_soll);
