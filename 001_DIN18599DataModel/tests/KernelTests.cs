@@ -425,6 +425,19 @@ namespace DIN18599DataModel.Tests
             Assert.True(b.PrimaryEnergy.Q_p.fValue > without.PrimaryEnergy.Q_p.fValue);
         }
 
+        // The hot-water pipes lose heat and the circulation pump uses electricity (the distribution never got
+        // its hours of use, so both were 0).
+        [Fact]
+        public void HotWaterPipesLoseHeatAndTheCirculationPumpUsesElectricity()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P8DHWCircuit circuit = AddHotWater(b, true);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(circuit.ResultsEnergy.Annual.fQ_w.d > 0f);
+            Assert.True(circuit.ResultsEnergy.Annual.fQ_w_aux.d_aux > 0f);
+        }
+
         // A gas boiler bound to the house's boiler type HG1. The units have no New... method for boilers;
         // the kernels use the building-bound constructor.
         private static P58HeatGeneratorBoilerComponent NewBoiler(DIN18599Building b, string id)

@@ -246,6 +246,8 @@ namespace DIN18599P58Calculator
 
             foreach (P58Distribution oDistribution in pCircuit.Distributions)
             {
+                // The hours of use and circulation times the pipes and pumps read.
+                m_CalculatorDistribution.CalculateDistribution(oDistribution, pCircuit.OperatingData, pCircuit.Geometry);
                 CalcDistribution(oDistribution, pCircuit.OperatingData, pBuilding, pCircuit.Geometry.fA_NGF);
                 for (short i = 0; i < 12; i++)
                 {
@@ -449,6 +451,7 @@ namespace DIN18599P58Calculator
 
                 foreach (P58Distribution oDistribution in oUnit.StorageDistribution)
                 {
+                    m_CalculatorDistribution.CalculateDistribution(oDistribution, oUnit.OperatingData, oUnit.Geometry);
                     CalcDistribution(oDistribution, oUnit.OperatingData, pBuilding, oUnit.Geometry.fL * oUnit.Geometry.fB);
                     for (short i = 0; i < 12; i++)
                     {
