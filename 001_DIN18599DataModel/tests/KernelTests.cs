@@ -3,6 +3,7 @@ using System.Reflection;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
+using DIN18599DataModel.P6ResidentialVentilation;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -398,6 +399,49 @@ namespace DIN18599DataModel.Tests
             var max = b.GetZone("Z1").P2Results.Qdot_h_max;
             Assert.True(max.fQdot_V_max > 0f);
             Assert.Equal(max.fQdot_T_max + max.fQdot_V_max, max.fQdot_h_max, 3);
+        }
+
+        // A residential ventilation unit for the house's zone, built as the GModG 2026 reference building
+        // builds one (VelsaNex dq.cs): a domain over the whole zone and a heat air circuit whose emission
+        // links the zone and the domain. An exhaust unit, or a supply-and-exhaust unit with the standard
+        // heat recovery.
+        internal static P6RVSystemUnit AddVentilationUnit(DIN18599Building b, bool bSupplyAndExhaust)
+        {
+            P6RVDomain domain = b.GetZone("Z1").ZoneVentilation.AddDomainForMechanicalVentilationForResidentialZone("RVD1", "Lüftung");
+            domain.fA = 150f;
+            domain.enRVSystem = bSupplyAndExhaust ? P6Enums.RVSystem.SupplyAndExhaustVentilationSystem : P6Enums.RVSystem.ExhaustSystem;
+            P6RVSystemUnit unit = b.NewUnitRV("RV1", "Lüftungsanlage");
+            unit.enumFanType = 1; unit.sSystemAge = 2026;
+            unit.bCalculateAuxiliaryEnergyFans = true; unit.bp_el_Vent_Standard = true; unit.bf_z_Standard = true;
+            unit.bRVHeatExchanger = bSupplyAndExhaust; unit.beta_WRG_Standard = true;
+            P6HeatAirCircuit circuit = b.NewCircuitHeatAirRV("RVC1", "Lüftung");
+            b.UnitCircuitInterrelation.AddRelation("RV1", "RVC1");
+            circuit.NewDistribution("RVC1_D", "Luftverteilung");
+            b.NewEmissionHeatAirRV("RVE1", "Luftauslass").sNumControls = 0;
+            P6HeatAirEmissionComponent emission = circuit.NewEmissionHeatAir("RVC1_E", "Lüftung Wohnen");
+            emission.LinkZone("Z1"); emission.strEmissionID = "RVE1"; emission.strLinkedRVDomain = "RVD1";
+            return unit;
+        }
+
+        // An exhaust unit's fans use electricity, which adds to the building's auxiliary energy W (the
+        // unit was handed over without air flows and running times, and nothing booked its energy).
+        [Fact]
+        public void AnExhaustUnitsFansUseElectricityThatReachesTheBuildingsW()
+        {
+            var fW = new float[2];
+            float fFans = 0f;
+            foreach (bool bFans in new[] { false, true })
+            {
+                var kernel = new TalveLio.KernelGEG24();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                P6RVSystemUnit unit = AddVentilationUnit(b, false);
+                unit.bCalculateAuxiliaryEnergyFans = bFans;
+                Assert.NotNull(kernel.CalculateForGEG24(b));
+                fW[bFans ? 1 : 0] = b.FinalEnergyHs.TotalFinalEnergy.Q_f.W.fValue;
+                fFans = unit.fQ_Vent_aux.fValue;
+            }
+            Assert.True(fFans > 0f);
+            Assert.Equal(fFans, fW[1] - fW[0], 0);
         }
 
         [Fact]

@@ -115,6 +115,12 @@ namespace DIN18599P58Calculator
                 oUnit.Reset();
             foreach (P8DHWGenerationUnit oUnit in pBuilding.UnitDHW.Values)
                 oUnit.Reset();
+            // Not the ventilation unit's Reset: its effective heat recovery comes from the zone balance.
+            foreach (P6RVSystemUnit oUnit in pBuilding.UnitRV.Values)
+            {
+                oUnit.OperatingData.Reset();
+                oUnit.ResultsEnergy.Reset();
+            }
         }
 
         #endregion
@@ -131,12 +137,22 @@ namespace DIN18599P58Calculator
         }
 
         /// <summary>
-        /// Auxiliary energy and operating data of the residential ventilation units.
+        /// Operating data and auxiliary energy of the residential ventilation units. The energy of
+        /// fans, control and preheating is the unit's generation auxiliary energy, which P1 hands
+        /// to the zones the unit ventilates.
         /// </summary>
         protected internal virtual void CalcResidentialVentilationUnit(DIN18599Building pBuilding)
         {
             foreach (P6RVSystemUnit oUnit in pBuilding.UnitRV.Values)
+            {
+                m_CalculatorOperatingData.CalcOperatingData(oUnit, pBuilding);
                 m_CalculatorGeneration.CalculateRVSystem(oUnit, pBuilding);
+                for (short i = 0; i < 12; i++)
+                    oUnit.ResultsEnergy.Monthly[i].fQ_rv_aux.g_aux = oUnit.fQ_Vent_aux[i] + oUnit.fQ_Reg_aux[i] + oUnit.fQ_Vorw_aux[i];
+                oUnit.ResultsEnergy.AddUp();
+                oUnit.ResultsEnergy.AddUpMonth();
+                oUnit.AddUp();
+            }
         }
 
         protected internal virtual void CalcHeatingCircuit(DIN18599Building pBuilding, bool pFirstIteration)

@@ -88,12 +88,10 @@ namespace DIN18599P58Calculator
                 }
             }
 
-            // The ventilation units are not reset with the heating: their relations to the heat air
-            // circuits and to the zones heated by those (filled with the emissions) start new here.
+            // The ventilation units' relations to their heat air circuits; the zones heated by those
+            // are added with the emissions.
             foreach (P6RVSystemUnit oUnitRV in pBuilding.UnitRV.Values)
             {
-                oUnitRV.OperatingData.ZoneRelationHeatAirRV.Clear();
-                oUnitRV.OperatingData.CircuitRelationHeatAirRV.Clear();
                 foreach (P6HeatAirCircuit oCircuit in pBuilding.UnitCircuitInterrelation.GetAllRelatedCircuitsHeatAirRV(oUnitRV.strObjectID))
                 {
                     P0CircuitRelation oRelation = new P0CircuitRelation();
@@ -199,6 +197,50 @@ namespace DIN18599P58Calculator
                 op.Monthly[i].fbeta_h = (fDenominator > 0) ? Math.Min(1.0f, op.Monthly[i].fQ_x_b / fDenominator) : 0.0f;
             }
             op.AddUpMonth();
+        }
+
+        /// <summary>
+        /// Operating data of a residential ventilation unit from the zones its heat air circuits
+        /// ventilate: the monthly supply and extract air flows of each zone (air change of part 2
+        /// times the zone volume) with the share of the domain the emission links (no domain: the
+        /// whole zone), of the emission and of the unit in the circuit; the zones' days and daily
+        /// hours of ventilation, the largest; the system kind of the domain; the ventilated area,
+        /// by which P1 shares the unit's energy out to the zones; the age of the unit.
+        /// </summary>
+        protected internal virtual void CalcOperatingData(P6RVSystemUnit pUnit, DIN18599Building pBuilding)
+        {
+            P5OperatingData op = pUnit.OperatingData;
+            op.RVConfiguration.sSystemAge = pUnit.sSystemAge;
+            // P1 takes the domains' share of a zone that has domains; a zone without one is ventilated whole.
+            op.f_rv_part = 1.0f;
+            foreach (P6HeatAirCircuit oCircuit in pBuilding.UnitCircuitInterrelation.GetAllRelatedCircuitsHeatAirRV(pUnit.strObjectID))
+            {
+                foreach (P6HeatAirEmissionComponent oEmission in oCircuit.Emissions)
+                {
+                    P0Zone oZone = pBuilding.GetZone(oEmission.strIDLink);
+                    if (oZone == null)
+                        continue;
+                    float fShare = oEmission.fContribution * GetShare(pBuilding, pUnit.strObjectID, oCircuit.strObjectID);
+                    float fShareZUL = fShare, fShareABL = fShare, fA = oZone.ResultsParameterZone.fA_NGF;
+                    P6RVDomain oDomain = oZone.ZoneVentilation.GetDomainForMechanicalVentilationForResidentialZone(oEmission.strLinkedRVDomain);
+                    if (oDomain != null)
+                    {
+                        fShareZUL *= oDomain.ResultsParameterRVDomain.ff_rv_part_n_mech_ZUL;
+                        fShareABL *= oDomain.ResultsParameterRVDomain.ff_rv_part_n_mech_ABL;
+                        fA = oDomain.ResultsParameterRVDomain.fA;
+                        op.enRVSystem = oDomain.enRVSystem;
+                    }
+                    op.fA_NGF_rv += fA * fShare;
+                    op.ft_rv_mech_day = Math.Max(op.ft_rv_mech_day, oZone.ResultsParameterZone.ft_v_op_d);
+                    float fV = oZone.ResultsParameterZone.fV;
+                    for (short i = 0; i < 12; i++)
+                    {
+                        op.Monthly[i].fVdot_mech_mth += oZone.P2Results.H_V_mech_nutz[i].fn_mech_ZUL * fV * fShareZUL;
+                        op.Monthly[i].fVdot_mech_ABL_mth += oZone.P2Results.H_V_mech_nutz[i].fn_mech_ABL * fV * fShareABL;
+                        op.Monthly[i].ft_rv_mech_mth = Math.Max(op.Monthly[i].ft_rv_mech_mth, oZone.ResultsParameterZone.d_nutz[i]);
+                    }
+                }
+            }
         }
 
         /// <summary>
