@@ -3,6 +3,7 @@ using System.Reflection;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
+using DIN18599DataModel.P6ResidentialVentilation;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -398,6 +399,41 @@ namespace DIN18599DataModel.Tests
             var max = b.GetZone("Z1").P2Results.Qdot_h_max;
             Assert.True(max.fQdot_V_max > 0f);
             Assert.Equal(max.fQdot_T_max + max.fQdot_V_max, max.fQdot_h_max, 3);
+        }
+
+        // A residential ventilation unit built as for the GModG 2026 reference building: the unit, a domain over the
+        // whole zone, a heat air circuit whose emission links the zone and the domain.
+        internal static P6RVSystemUnit AddVentilationUnit(DIN18599Building b, bool bSupplyAndExhaust)
+        {
+            P6RVSystemUnit unit = b.NewUnitRV("RV1", "Lüftung");
+            unit.enumFanType = 1; unit.sSystemAge = 2020; unit.bCalculateAuxiliaryEnergyFans = true;
+            unit.bp_el_Vent_Standard = true; unit.bf_z_Standard = true; unit.bRVHeatExchanger = bSupplyAndExhaust;
+            P0Zone z = b.GetZone("Z1");
+            P6RVDomain domain = z.ZoneVentilation.AddDomainForMechanicalVentilationForResidentialZone("RVD1", "Lüftung Wohnen");
+            domain.fA = z.Geometry.fA_NGF;
+            domain.enRVSystem = bSupplyAndExhaust ? P6Enums.RVSystem.SupplyAndExhaustVentilationSystem : P6Enums.RVSystem.ExhaustSystem;
+            P6HeatAirCircuit circuit = b.NewCircuitHeatAirRV("RC1", "Lüftung");
+            b.UnitCircuitInterrelation.AddRelation("RV1", "RC1");
+            circuit.NewDistribution("RC1_D", "Verteilung");
+            b.NewEmissionHeatAirRV("RE1", "Zuluft").sNumControls = 0;
+            P6HeatAirEmissionComponent emission = circuit.NewEmissionHeatAir("RC1_E", "Lüftung Wohnen");
+            emission.LinkZone(z.strObjectID); emission.strEmissionID = "RE1"; emission.strLinkedRVDomain = "RVD1";
+            return unit;
+        }
+
+        // A unit with its own heat-recovery figure is calculated (DIN V 18599-6 table 22 was empty: the run
+        // ended in a null reference and every result was 0).
+        [Fact]
+        public void AVentilationUnitWithItsOwnHeatRecoveryIsCalculated()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P6RVSystemUnit unit = AddVentilationUnit(b, true);
+            unit.beta_WRG_Standard = false; unit.feta_WRG = 0.8f;
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            AssertPlausibleNetEnergy(b);
         }
 
         [Fact]

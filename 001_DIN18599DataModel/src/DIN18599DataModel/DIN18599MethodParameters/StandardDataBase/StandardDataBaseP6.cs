@@ -19,6 +19,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             };
             db.m_Part6_eta_rv_ce_belowInternalTemperature = new float[] { 1f, 1f };
 
+            // DIN V 18599-6 Table 22, reductions of a unit's own heat recovery rate eta_WRG, in the
+            // slots of P6MethodParameters.Get_f_v_WUET_Frost (0 electrical defrosting with supply
+            // fan off, 1 without, 2 special, 3 no information, 4 heating register, 5 hot air),
+            // _Waerme (0 without rotor, 1 without plate, 2 none) and _Dicht (0 exhaust air
+            // temperature control, 1 higher tightness class). The table's values are not at hand:
+            // 0 (no reduction) stands for each of them until they are checked against the standard.
+            db.m_Part6_f_v_WUET_Frost = new float[] { 0f, 0f, 0f, 0f, 0f, 0f };
+            db.m_Part6_f_v_WUET_Waerme = new float[] { 0f, 0f, 0f };
+            db.m_Part6_f_v_WUET_Dicht = new float[] { 0f, 0f };
+
             // DIN V 18599-6, specific electric fan power p_el,Vent [W/(m³/h)] per system row of
             // Get_p_el_Vent_rv (0 central exhaust, 1 exhaust with heat pump, 2 decentral exhaust,
             // 3 supply and exhaust with heat recovery, 4 with heat pump, 5 decentral, 6 air heating
