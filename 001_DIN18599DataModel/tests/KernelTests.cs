@@ -505,6 +505,21 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(fFans, fW[1] - fW[0], 0);
         }
 
+        // A unit with its own heat-recovery figure is calculated (DIN V 18599-6 table 22 was empty: the run
+        // ended in a null reference and every result was 0).
+        [Fact]
+        public void AVentilationUnitWithItsOwnHeatRecoveryIsCalculated()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P6RVSystemUnit unit = AddVentilationUnit(b, true);
+            unit.beta_WRG_Standard = false; unit.feta_WRG = 0.8f;
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            AssertPlausibleNetEnergy(b);
+        }
+
         [Fact]
         public void ABuildingWithoutZonesEndsInTheKernelsError()
         {
