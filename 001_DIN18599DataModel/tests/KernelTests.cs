@@ -377,6 +377,31 @@ namespace DIN18599DataModel.Tests
             Assert.InRange(fLoss / unit.OperatingData.fQ_x_outg, 0.02f, 0.3f);
         }
 
+        // The house's heating circuit with standard pipes and a pump, as dq.cs gives the GModG 2026 reference
+        // building, loses heat and uses electricity (the circuit had no load degree and no pump management).
+        [Fact]
+        public void AHeatingCircuitWithPipesAndAPumpLosesHeatAndUsesElectricity()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P0Geometry g = b.BuildingGeometry; g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2;
+            P5HeatWaterCircuit circuit = b.GetCircuitHeatWater("HC1");
+            P5HeatDistribution distribution = circuit.NewDistribution("HC1_D", "Verteilung");
+            distribution.NewPump("HC1_P", "Pumpe").strPumpID = b.NewHeatingCircuitPump("PU1", "Pumpe").strObjectID;
+            P58CircuitPipe pipeType = b.NewHeatingCircuitPipe("PI1", "Rohr");
+            pipeType.enumPipeInsulation = (short)P58Enums.HdPipeInsulation.ClassAfter1995;   // as dq.cs; the table has no U before 1980
+            for (short i = 0; i < 3; i++)
+            {
+                P58CircuitPipeComponent pipe = distribution.NewPipe("HC1_R" + i, "Rohr");
+                pipe.strPipeID = pipeType.strObjectID; pipe.enumPipeType = i;   // standard U, and length from the building's geometry
+                pipe.AmbientTemperature.enumAmbientType = 2; pipe.AmbientTemperature.NewAmbientZoneLink("Z1");
+            }
+
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(circuit.ResultsEnergy.Annual.fQ_h.d > 0f);
+            Assert.True(circuit.ResultsEnergy.Annual.fQ_h_aux.d_aux > 0f);
+        }
+
         // A gas boiler bound to the house's boiler type HG1. The units have no New... method for boilers;
         // the kernels use the building-bound constructor.
         private static P58HeatGeneratorBoilerComponent NewBoiler(DIN18599Building b, string id)

@@ -192,14 +192,18 @@ namespace DIN18599P58Calculator
                 m_CalculatorOperatingData.CalcOperatingData(pCircuit.OperatingData, oEmission.OperatingData, 1.0f);
             }
 
-            // The monthly heat at the emission is what the distribution has to carry; the
-            // temperature level follows the design temperatures of the circuit.
+            // The monthly heat at the emission is what the distribution has to carry; it gives the
+            // circuit's load degree (the emission's rule), which the temperature level follows with the
+            // design temperatures of the circuit. The pumps take the pump management of the units.
             pCircuit.OperatingData.Configuration.ftheta_VA = pCircuit.ftheta_VA;
             pCircuit.OperatingData.Configuration.ftheta_RA = pCircuit.ftheta_RA;
+            foreach (P5HeatGenerationUnit oUnit in pBuilding.UnitCircuitInterrelation.GetAllRelatedHeatingUnits(pCircuit.strObjectID))
+                pCircuit.OperatingData.Configuration.ff_d_PM = Math.Max(pCircuit.OperatingData.Configuration.ff_d_PM, oUnit.OperatingData.Configuration.ff_d_PM);
             for (short i = 0; i < 12; i++)
             {
                 P58ResultsEnergy oEnergy = GetEnergy(pCircuit.ResultsEnergy.Monthly[i], pCircuit.enCircuitType);
                 pCircuit.OperatingData.Monthly[i].fQ_x_outg = oEnergy.b + oEnergy.ce;
+                pCircuit.OperatingData.Monthly[i].fbeta_h = m_CalculatorOperatingData.CalcLoadDegree(pCircuit.OperatingData, i, pCircuit.OperatingData.Monthly[i].fQ_x_outg);
             }
             m_CalculatorOperatingData.CalcMediumTemperature(pCircuit.OperatingData, null);
 

@@ -194,11 +194,18 @@ namespace DIN18599P58Calculator
 
             // Load degree of the emission: demand over maximum load times heating hours.
             for (short i = 0; i < 12; i++)
-            {
-                float fDenominator = op.fQdot_x_max * op.Monthly[i].ft_x;
-                op.Monthly[i].fbeta_h = (fDenominator > 0) ? Math.Min(1.0f, op.Monthly[i].fQ_x_b / fDenominator) : 0.0f;
-            }
+                op.Monthly[i].fbeta_h = CalcLoadDegree(op, i, op.Monthly[i].fQ_x_b);
             op.AddUpMonth();
+        }
+
+        /// <summary>
+        /// Load degree of an emission or heating circuit in the month: the heat pQ it carries over its
+        /// maximum load times its heating hours, limited to 1. Example: 1000 kWh with 10 kW over 200 h gives 0.5.
+        /// </summary>
+        protected internal float CalcLoadDegree(P5OperatingData op, short pMonth, float pQ)
+        {
+            float fDenominator = op.fQdot_x_max * op.Monthly[pMonth].ft_x;
+            return (fDenominator > 0) ? Math.Min(1.0f, pQ / fDenominator) : 0.0f;
         }
 
         /// <summary>
