@@ -65,8 +65,6 @@ namespace DIN18599DataModel.Tests
         // with or without circulation and its pump.
         internal static P8DHWCircuit AddHotWater(DIN18599Building b, bool circulation)
         {
-            P0Geometry g = b.BuildingGeometry;
-            g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; g.sn_we = 1;
             P8DHWGenerationUnit unit = b.NewUnitDHW("WU1", "Warmwasser");
             unit.Generators.Add(NewBoiler(b, "WU1_B"));
             P58StorageComponent storage = unit.NewStorage("WU1_S", "Speicher");
@@ -79,19 +77,28 @@ namespace DIN18599DataModel.Tests
             tap.strEmissionID = "DE1"; tap.strIDLink = "Z1";
             P8DHWDistribution distribution = circuit.NewDistribution("WC1_D", "Verteilung");
             distribution.enumCirculation = (short)(circulation ? P58Enums.HdCirculationType.WithCirculation : P58Enums.HdCirculationType.WithoutCirculation);
-            b.NewHeatingCircuitPipe("PI1", "Rohr").enumPipeInsulation = (short)P58Enums.HdPipeInsulation.ClassAfter1995;
-            foreach (P58Enums.HdPipeType type in new[] { P58Enums.HdPipeType.DistributionPipe, P58Enums.HdPipeType.RiserPipe, P58Enums.HdPipeType.ConnectionPipe })
-            {
-                P58CircuitPipeComponent pipe = distribution.NewPipe("WC1_" + type, type.ToString());
-                pipe.enPipeType = type; pipe.strPipeID = "PI1";
-                pipe.AmbientTemperature.enumAmbientType = 2; pipe.AmbientTemperature.NewAmbientZoneLink("Z1");
-            }
+            AddStandardPipes(b, distribution);
             if (circulation)
             {
                 b.NewHeatingCircuitPump("PU1", "Zirkulationspumpe");
                 distribution.NewPump("WC1_PU", "Zirkulationspumpe").strPumpID = "PU1";
             }
             return circuit;
+        }
+
+        // Standard distribution, riser and connection pipes in the zone, their length from the building's
+        // geometry; insulated after 1995 as in dq.cs (the table has no U for pipes before 1980).
+        private static void AddStandardPipes(DIN18599Building b, P58Distribution distribution)
+        {
+            P0Geometry g = b.BuildingGeometry;
+            g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; g.sn_we = 1;
+            b.NewHeatingCircuitPipe("PI1", "Rohr").enumPipeInsulation = (short)P58Enums.HdPipeInsulation.ClassAfter1995;
+            foreach (P58Enums.HdPipeType type in new[] { P58Enums.HdPipeType.DistributionPipe, P58Enums.HdPipeType.RiserPipe, P58Enums.HdPipeType.ConnectionPipe })
+            {
+                P58CircuitPipeComponent pipe = distribution.NewPipe(distribution.strObjectID + "_" + type, type.ToString());
+                pipe.enPipeType = type; pipe.strPipeID = "PI1";
+                pipe.AmbientTemperature.enumAmbientType = 2; pipe.AmbientTemperature.NewAmbientZoneLink("Z1");
+            }
         }
 
         // Net heating demand of the house per m²: its envelope gives some 100 to 150 kWh/(m²a).
@@ -446,18 +453,10 @@ namespace DIN18599DataModel.Tests
         {
             var kernel = new BeldeRen.KernelNavigator2018();
             DIN18599Building b = SmallHouse(kernel.NewBuilding);
-            P0Geometry g = b.BuildingGeometry; g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2;
             P5HeatWaterCircuit circuit = b.GetCircuitHeatWater("HC1");
             P5HeatDistribution distribution = circuit.NewDistribution("HC1_D", "Verteilung");
             distribution.NewPump("HC1_P", "Pumpe").strPumpID = b.NewHeatingCircuitPump("PU1", "Pumpe").strObjectID;
-            P58CircuitPipe pipeType = b.NewHeatingCircuitPipe("PI1", "Rohr");
-            pipeType.enumPipeInsulation = (short)P58Enums.HdPipeInsulation.ClassAfter1995;   // as dq.cs; the table has no U before 1980
-            for (short i = 0; i < 3; i++)
-            {
-                P58CircuitPipeComponent pipe = distribution.NewPipe("HC1_R" + i, "Rohr");
-                pipe.strPipeID = pipeType.strObjectID; pipe.enumPipeType = i;   // standard U, and length from the building's geometry
-                pipe.AmbientTemperature.enumAmbientType = 2; pipe.AmbientTemperature.NewAmbientZoneLink("Z1");
-            }
+            AddStandardPipes(b, distribution);
 
             Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
             Assert.True(circuit.ResultsEnergy.Annual.fQ_h.d > 0f);
