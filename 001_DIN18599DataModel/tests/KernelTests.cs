@@ -544,6 +544,20 @@ namespace DIN18599DataModel.Tests
             AssertPlausibleNetEnergy(b);
         }
 
+        // The 2007 edition calculates the house with its ventilation unit (the emission calculation cast the
+        // heat air circuit's emission to a water emission: the run ended in general_error_0001).
+        [Fact]
+        public void Navigator2007CalculatesTheHouseWithItsVentilationUnit()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddVentilationUnit(b, true);
+
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            AssertPlausibleNetEnergy(b);
+        }
+
         [Fact]
         public void ABuildingWithoutZonesEndsInTheKernelsError()
         {

@@ -44,7 +44,7 @@ namespace DIN18599P58Calculator
             // This is the same object as pEmission.Emission, so efficiencies and factors written
             // through the typed radiator, panel, electric, air or hall casts below are what the
             // loss loop later reads through this variable.
-            DIN18599DataModel.P58HeatingDHWSystems.P5EmissionData theDINemissionData = (DIN18599DataModel.P58HeatingDHWSystems.P5EmissionData)pEmission.Emission;
+            DIN18599DataModel.P58HeatingDHWSystems.P5EmissionData theDINemissionData = pEmission.Emission as DIN18599DataModel.P58HeatingDHWSystems.P5EmissionData;
 
             DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionAuxiliary theDINemissionAuxiliary;
             DIN18599DataModel.P58HeatingDHWSystems.P5HeatEmissionWaterRadiator theDINemissionRadiator;
