@@ -558,6 +558,31 @@ namespace DIN18599DataModel.Tests
             AssertPlausibleNetEnergy(b);
         }
 
+        // A supply air duct of 20 m in the unheated space in the ventilation unit's circuit, on the standard
+        // U value or on the U of its pipe type.
+        internal static P6CircuitPipeComponent AddSupplyAirDuct(DIN18599Building b, bool bStandardU)
+        {
+            P6CircuitPipeComponent duct = b.GetCircuitHeatAirRV("RVC1").GetDistribution("RVC1_D").NewPipe("RVC1_K", "Zuluftkanal");
+            duct.enumDuctType = (short)P6Enums.RVAirDuct.SupplyAirDuct; duct.fL = 20f; duct.bL_Standard = false; duct.bU_Standard = bStandardU;
+            duct.strPipeID = b.NewHeatingCircuitPipe("PI_K", "Luftkanal").strObjectID;
+            duct.AmbientTemperature.enumAmbientType = (short)P58Enums.HAmbientType.StandardBoundaryUnheated;
+            return duct;
+        }
+
+        // A supply air duct on the standard U value is calculated (the table of the standard U values was
+        // empty: the run ended in a null reference).
+        [Fact]
+        public void ASupplyAirDuctOnTheStandardUValueIsCalculated()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddVentilationUnit(b, true);
+            AddSupplyAirDuct(b, true);
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+        }
+
         [Fact]
         public void ABuildingWithoutZonesEndsInTheKernelsError()
         {

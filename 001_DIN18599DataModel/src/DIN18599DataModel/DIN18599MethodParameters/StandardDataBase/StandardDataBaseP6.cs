@@ -29,6 +29,17 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             db.m_Part6_f_v_WUET_Waerme = new float[] { 0f, 0f, 0f };
             db.m_Part6_f_v_WUET_Dicht = new float[] { 0f, 0f };
 
+            // DIN V 18599-6, standard length related heat transfer coefficients U of the pipes and air
+            // ducts of a ventilation circuit [W/(mK)], as P6MethodParameters.Get_U_Pipe_rv reads them:
+            // row 0 uninsulated, 1 insulated; column 0 pipe outside the thermal envelope, 1 inside,
+            // 2 air duct. The table's values are not at hand: 0 (no loss) stands for each of them
+            // until they are checked against the standard.
+            db.m_Part6_U_pipe_rv = new float[][]
+            {
+                new float[] { 0f, 0f, 0f },
+                new float[] { 0f, 0f, 0f },
+            };
+
             // DIN V 18599-6, specific electric fan power p_el,Vent [W/(m³/h)] per system row of
             // Get_p_el_Vent_rv (0 central exhaust, 1 exhaust with heat pump, 2 decentral exhaust,
             // 3 supply and exhaust with heat recovery, 4 with heat pump, 5 decentral, 6 air heating
