@@ -280,6 +280,21 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(reference.ResultsEnEV07.fQ_p_max, b.ResultsEnEV07.fQ_p_max);
         }
 
+        // An office whose zone gives its own hot-water demand, 5 kWh a day, in a row naming no approximate
+        // demand is calculated (the row's null ID ended the run).
+        [Fact]
+        public void Navigator2007CalculatesAZonesOwnHotWaterDemand()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            P0Zone z = b.GetZone("Z1");
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            z.BoundaryCondition.alDHWDemand.Add(new P10BoundaryConditions.P10DHWDemand { fExternalDHWDemand = 5f });
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            Assert.Equal(5f * 250f, z.NetEnergy.Q_w_b.fValue, 1);
+        }
+
         [Fact]
         public void GModG26GivesTheReferenceBuildingAndTheEnvelopeLimit()
         {

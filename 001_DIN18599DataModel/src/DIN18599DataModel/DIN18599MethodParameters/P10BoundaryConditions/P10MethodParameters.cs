@@ -150,7 +150,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
             {
                 foreach (P10DHWDemand lDHW in lZone.BoundaryCondition.alDHWDemand)
                 {
-                    if (pBuilding.ApproxDHWDemand.ContainsKey(lDHW.strApproxDHWDemandID))
+                    if (lDHW.strApproxDHWDemandID != null && pBuilding.ApproxDHWDemand.ContainsKey(lDHW.strApproxDHWDemandID))
                         lDHW.ApproxDHWDemand = pBuilding.ApproxDHWDemand[lDHW.strApproxDHWDemandID] as P10ApproximateDHWDemandParameter;
                 }
             }
