@@ -280,6 +280,20 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(reference.ResultsEnEV07.fQ_p_max, b.ResultsEnEV07.fQ_p_max);
         }
 
+        // EnEV 2007 calculates the house with hot water: its reference building gets the hot-water need once
+        // (it had none, and its hot-water boiler was sized at 0).
+        [Fact]
+        public void EnEV07CalculatesTheHouseWithHotWater()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.Q_w.fValue > b.GetZone("Z1").NetEnergy.Q_w_b.fValue);
+            Assert.Equal(b.GetZone("Z1").NetEnergy.Q_w_b.fValue, reference.GetZone("Z1").NetEnergy.Q_w_b.fValue, 1);
+        }
+
         // An office whose zone gives its own hot-water demand, 5 kWh a day, in a row naming no approximate
         // demand is calculated (the row's null ID ended the run).
         [Fact]

@@ -216,6 +216,16 @@ namespace IxroVex.P1CalculatorEnEV07
 			return (bAllOK);
 		}
 		/// <summary>
+		/// Ermitteln des Trinkwarmwasser-Nutzenergiebedarfs für das Referenzgebäude: wie für das Gebäude, einmal vor dem Rechenlauf
+		/// (im Rechenlauf übergeht DetermineNetEnergyForDHW das Referenzgebäude).
+		/// </summary>
+		protected internal override void DetermineNetEnergyForDHWForRefBuilding(DIN18599Building pBuilding)
+		{
+			pBuilding.IsReferenceBuilding = false;
+			base.DetermineNetEnergyForDHWForRefBuilding(pBuilding);
+			pBuilding.IsReferenceBuilding = true;
+		}
+		/// <summary>
 		/// Funktion setzt die Werte für Windgeschwindigkeiten und den n50-Wert fest.
 		/// </summary>
 		public void SetWindspeedValuesForUEbergreifendeBerechnung(DIN18599Building pBuilding, P0Zone pZone)
