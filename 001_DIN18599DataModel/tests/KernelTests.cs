@@ -280,6 +280,35 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(reference.ResultsEnEV07.fQ_p_max, b.ResultsEnEV07.fQ_p_max);
         }
 
+        // EnEV 2007 calculates the house with hot water: its reference building gets the hot-water need once
+        // (it had none, and its hot-water boiler was sized at 0).
+        [Fact]
+        public void EnEV07CalculatesTheHouseWithHotWater()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.Q_w.fValue > b.GetZone("Z1").NetEnergy.Q_w_b.fValue);
+            Assert.Equal(b.GetZone("Z1").NetEnergy.Q_w_b.fValue, reference.GetZone("Z1").NetEnergy.Q_w_b.fValue, 1);
+        }
+
+        // An office whose zone gives its own hot-water demand, 5 kWh a day, in a row naming no approximate
+        // demand is calculated (the row's null ID ended the run).
+        [Fact]
+        public void Navigator2007CalculatesAZonesOwnHotWaterDemand()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            P0Zone z = b.GetZone("Z1");
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            z.BoundaryCondition.alDHWDemand.Add(new P10BoundaryConditions.P10DHWDemand { fExternalDHWDemand = 5f });
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            Assert.Equal(5f * 250f, z.NetEnergy.Q_w_b.fValue, 1);
+        }
+
         [Fact]
         public void GModG26GivesTheReferenceBuildingAndTheEnvelopeLimit()
         {
