@@ -1784,7 +1784,7 @@ namespace DIN18599P1Calculator
         /// <param name="pZone"></param>
         protected internal virtual void DetermineNetEnergyForDHW(DIN18599DataModel.P0GeneralModel.DIN18599Building pBuild, DIN18599DataModel.P0GeneralModel.P0Zone pZone)
 		{
-			//for the reference building the kernel determines the need once, in DetermineNetEnergyForDHWForRefBuilding of its consistency class
+			//for the reference building the method "P1GetValuesForReferenceBuilding" in the class P1RefCalculator is used
             if (pBuild.IsReferenceBuilding)
 			{
 				return;
