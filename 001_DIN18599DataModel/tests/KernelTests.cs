@@ -544,6 +544,38 @@ namespace DIN18599DataModel.Tests
             AssertPlausibleNetEnergy(b);
         }
 
+        // The heat air circuit's supply air duct (20 m, own U 0.3 W/(mK), unheated space) loses heat, and its fan
+        // and two room controls use electricity that adds to the building's W (the circuit's operating data had
+        // no hours, air flow or air temperatures, and its auxiliary energy reached no unit).
+        [Fact]
+        public void AHeatAirCircuitsDuctLosesHeatAndItsFanAndControlsUseElectricityThatReachesW()
+        {
+            var fW = new float[2];
+            float fAux = 0f, fDuct = 0f;
+            foreach (bool bAux in new[] { false, true })
+            {
+                var kernel = new TalveLio.KernelGEG24();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                AddVentilationUnit(b, true);
+                P6HeatAirCircuit circuit = b.GetCircuitHeatAirRV("RVC1");
+                var distribution = (P6HeatAirDistribution)circuit.Distributions[0];
+                P6CircuitPipeComponent duct = distribution.NewPipe("RVC1_K", "Zuluftkanal");
+                duct.enumDuctType = 0; duct.bL_Standard = false; duct.fL = 20f; duct.bU_Standard = false;
+                duct.strPipeID = b.NewHeatingCircuitPipe("PI1", "Kanal").strObjectID; duct.Pipe.fU = 0.3f;
+                duct.AmbientTemperature.enumAmbientType = (short)P58Enums.HAmbientType.StandardBoundaryUnheated;
+                distribution.NewPump("RVC1_V", "Ventilator").bCalculateAuxiliaryEnergyFans = bAux;
+                b.GetEmissionHeatAirRV("RVE1").sNumControls = (short)(bAux ? 2 : 0);
+
+                Assert.NotNull(kernel.CalculateForGEG24(b));
+                fW[bAux ? 1 : 0] = b.FinalEnergyHs.TotalFinalEnergy.Q_f.W.fValue;
+                fDuct = circuit.ResultsEnergy.Annual.fQ_rv.d;
+                fAux = circuit.ResultsEnergy.Annual.fQ_rv_aux.ce_aux + circuit.ResultsEnergy.Annual.fQ_rv_aux.d_aux;
+            }
+            Assert.True(fDuct > 0f);
+            Assert.True(fAux > 0f);
+            Assert.Equal(fAux, fW[1] - fW[0], 0);
+        }
+
         [Fact]
         public void ABuildingWithoutZonesEndsInTheKernelsError()
         {

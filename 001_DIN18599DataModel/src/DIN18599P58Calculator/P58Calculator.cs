@@ -326,7 +326,10 @@ namespace DIN18599P58Calculator
         /// <summary>
         /// Hands the balance of a heating circuit to the heating units supplying it, each with the
         /// contribution of its relation: the units' operating data get the circuit's demand and
-        /// times, their results the circuit's energies.
+        /// times, their results the circuit's energies. The auxiliary energy of a heat air circuit
+        /// (controls, fans) goes to its ventilation units, which P1 books like their own fans; it
+        /// runs before the units are calculated, which set only their generation auxiliary energy.
+        /// The duct losses stay in the circuit.
         /// </summary>
         protected internal void TransferCircuitToUnits(P5Circuit pCircuit, DIN18599Building pBuilding)
         {
@@ -341,6 +344,15 @@ namespace DIN18599P58Calculator
                     P58ResultsAuxiliary oCircuitAux = GetAuxiliary(pCircuit.ResultsEnergy.Monthly[i], pCircuit.enCircuitType);
                     oUnitAux.ce_aux += oCircuitAux.ce_aux * fShare;
                     oUnitAux.d_aux += oCircuitAux.d_aux * fShare;
+                }
+            }
+            foreach (P6RVSystemUnit oUnit in pBuilding.UnitCircuitInterrelation.GetAllRelatedRVUnits(pCircuit.strObjectID))
+            {
+                float fShare = GetContribution(pBuilding, oUnit.strObjectID, pCircuit.strObjectID);
+                for (short i = 0; i < 12; i++)
+                {
+                    oUnit.ResultsEnergy.Monthly[i].fQ_rv_aux.ce_aux += pCircuit.ResultsEnergy.Monthly[i].fQ_rv_aux.ce_aux * fShare;
+                    oUnit.ResultsEnergy.Monthly[i].fQ_rv_aux.d_aux += pCircuit.ResultsEnergy.Monthly[i].fQ_rv_aux.d_aux * fShare;
                 }
             }
         }

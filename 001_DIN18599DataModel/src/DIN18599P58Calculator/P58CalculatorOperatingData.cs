@@ -146,6 +146,19 @@ namespace DIN18599P58Calculator
                 {
                     // A heat air circuit heats the zone for the ventilation units it belongs to.
                     op.ZoneRelationHeatAirRV.Add(oRelation);
+                    // Its ducts, fans and controls run with the zone's ventilation: days and daily hours, the
+                    // zone's volume and supply air change (the domain's share, as the units take it), the supply
+                    // air temperature of part 2 and the room's as extract air temperature.
+                    P6RVDomain oDomain = oZone.ZoneVentilation.GetDomainForMechanicalVentilationForResidentialZone(((P6HeatAirEmissionComponent)pEmission).strLinkedRVDomain);
+                    op.fV = oZone.ResultsParameterZone.fV * fShare;
+                    op.ft_rv_mech_day = oZone.ResultsParameterZone.ft_v_op_d;
+                    for (short i = 0; i < 12; i++)
+                    {
+                        op.Monthly[i].ft_rv_mech_mth = oZone.ResultsParameterZone.d_nutz[i];
+                        op.Monthly[i].fn_mech_mean = oZone.P2Results.H_V_mech_nutz[i].fn_mech_ZUL * (oDomain != null ? oDomain.ResultsParameterRVDomain.ff_rv_part_n_mech_ZUL : 1.0f);
+                        op.RVConfiguration.ftheta_L_m_Zuluft[i] = oZone.P2Results.Q_h_b_a.Q_b_mth[i].Q_b_nutz.H_V.ftheta_V_mech;
+                        op.RVConfiguration.ftheta_L_m_Abluft[i] = op.Monthly[i].ftheta_i;
+                    }
                     foreach (P6RVSystemUnit oUnitRV in pBuilding.UnitCircuitInterrelation.GetAllRelatedRVUnits(pCircuit.strObjectID))
                         oUnitRV.OperatingData.ZoneRelationHeatAirRV.Add(CopyZoneRelation(oRelation, GetShare(pBuilding, oUnitRV.strObjectID, pCircuit.strObjectID)));
                 }
@@ -282,8 +295,9 @@ namespace DIN18599P58Calculator
 
         /// <summary>
         /// Adds the operating data of an emission or circuit (pSource) with the weight pWeight to
-        /// the operating data of its circuit or unit (pTarget): demands, outputs and areas are
-        /// summed; set-point, times and maximum load are taken as their largest values. Example:
+        /// the operating data of its circuit or unit (pTarget): demands, outputs, areas and air
+        /// volumes are summed, the mean air change weighted by the volumes; set-point, times, air
+        /// temperatures and maximum load are taken as their largest values. Example:
         /// two emissions with 300 and 200 kWh of demand in January give 500 kWh for the circuit.
         /// </summary>
         protected internal virtual void CalcOperatingData(P5OperatingData pTarget, P5OperatingData pSource, float pWeight)
@@ -297,10 +311,17 @@ namespace DIN18599P58Calculator
             pTarget.fd_nutz_a = Math.Max(pTarget.fd_nutz_a, pSource.fd_nutz_a);
             pTarget.fh_R = Math.Max(pTarget.fh_R, pSource.fh_R);
             pTarget.fn = Math.Max(pTarget.fn, pSource.fn);
+            pTarget.ft_rv_mech_day = Math.Max(pTarget.ft_rv_mech_day, pSource.ft_rv_mech_day);
+            float fV = pTarget.fV + pSource.fV * pWeight;
             for (short i = 0; i < 12; i++)
             {
                 P5OperatingDataMonth oTarget = pTarget.Monthly[i];
                 P5OperatingDataMonth oSource = pSource.Monthly[i];
+                if (fV > 0)
+                    oTarget.fn_mech_mean = (oTarget.fn_mech_mean * pTarget.fV + oSource.fn_mech_mean * pSource.fV * pWeight) / fV;
+                oTarget.ft_rv_mech_mth = Math.Max(oTarget.ft_rv_mech_mth, oSource.ft_rv_mech_mth);
+                pTarget.RVConfiguration.ftheta_L_m_Zuluft[i] = Math.Max(pTarget.RVConfiguration.ftheta_L_m_Zuluft[i], pSource.RVConfiguration.ftheta_L_m_Zuluft[i]);
+                pTarget.RVConfiguration.ftheta_L_m_Abluft[i] = Math.Max(pTarget.RVConfiguration.ftheta_L_m_Abluft[i], pSource.RVConfiguration.ftheta_L_m_Abluft[i]);
                 oTarget.fQ_x_b += oSource.fQ_x_b * pWeight;
                 oTarget.fQ_h_b += oSource.fQ_h_b * pWeight;
                 oTarget.fQ_h_ac_b += oSource.fQ_h_ac_b * pWeight;
@@ -317,6 +338,7 @@ namespace DIN18599P58Calculator
                 oTarget.ftheta_i = Math.Max(oTarget.ftheta_i, oSource.ftheta_i);
                 oTarget.ftheta_e = oSource.ftheta_e;
             }
+            pTarget.fV = fV;
             AddZoneRelations(pTarget.ZoneRelationHeatWater, pSource.ZoneRelationHeatWater, pWeight);
             AddZoneRelations(pTarget.ZoneRelationHeatWaterAC, pSource.ZoneRelationHeatWaterAC, pWeight);
             AddZoneRelations(pTarget.ZoneRelationHeatWaterChiller, pSource.ZoneRelationHeatWaterChiller, pWeight);
