@@ -854,7 +854,7 @@ namespace DIN18599P58Calculator
         /// <summary>
         /// Contribution of a unit to a circuit from their relation; 1 if the relation gives none.
         /// </summary>
-        private static float GetContribution(DIN18599Building pBuilding, string pUnitID, string pCircuitID)
+        internal static float GetContribution(DIN18599Building pBuilding, string pUnitID, string pCircuitID)
         {
             P0UnitCircuitInterrelationElement oRelation = pBuilding.UnitCircuitInterrelation.GetRelation(pUnitID, pCircuitID);
             if (oRelation == null || oRelation.fContribution <= 0)

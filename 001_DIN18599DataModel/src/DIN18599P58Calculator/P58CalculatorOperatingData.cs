@@ -83,7 +83,7 @@ namespace DIN18599P58Calculator
                             foreach (P8DHWEmissionComponent oEmissionDHW in oCircuitDHW.Emissions)
                                 if (pBuilding.GetZone(oEmissionDHW.strIDLink) != null)
                                     oUnit.OperatingData.ZoneRelationHeatForDHW.Add(new P0ZoneRelation(oEmissionDHW.strIDLink,
-                                        oEmissionDHW.fContribution * GetShare(pBuilding, oUnitDHW.strObjectID, oCircuitDHW.strObjectID)));
+                                        oEmissionDHW.fContribution * P58Calculator.GetContribution(pBuilding, oUnitDHW.strObjectID, oCircuitDHW.strObjectID)));
                     }
                 }
             }
@@ -96,7 +96,7 @@ namespace DIN18599P58Calculator
                 {
                     P0CircuitRelation oRelation = new P0CircuitRelation();
                     oRelation.strCircuitID = oCircuit.strObjectID;
-                    oRelation.fContribution = GetShare(pBuilding, oUnitRV.strObjectID, oCircuit.strObjectID);
+                    oRelation.fContribution = P58Calculator.GetContribution(pBuilding, oUnitRV.strObjectID, oCircuit.strObjectID);
                     oUnitRV.OperatingData.CircuitRelationHeatAirRV.Add(oRelation);
                 }
             }
@@ -160,7 +160,7 @@ namespace DIN18599P58Calculator
                         op.RVConfiguration.ftheta_L_m_Abluft[i] = op.Monthly[i].ftheta_i;
                     }
                     foreach (P6RVSystemUnit oUnitRV in pBuilding.UnitCircuitInterrelation.GetAllRelatedRVUnits(pCircuit.strObjectID))
-                        oUnitRV.OperatingData.ZoneRelationHeatAirRV.Add(CopyZoneRelation(oRelation, GetShare(pBuilding, oUnitRV.strObjectID, pCircuit.strObjectID)));
+                        oUnitRV.OperatingData.ZoneRelationHeatAirRV.Add(CopyZoneRelation(oRelation, P58Calculator.GetContribution(pBuilding, oUnitRV.strObjectID, pCircuit.strObjectID)));
                 }
                 else
                     op.ZoneRelationHeatWater.Add(oRelation);
@@ -230,7 +230,7 @@ namespace DIN18599P58Calculator
                     P0Zone oZone = pBuilding.GetZone(oEmission.strIDLink);
                     if (oZone == null)
                         continue;
-                    float fShare = oEmission.fContribution * GetShare(pBuilding, pUnit.strObjectID, oCircuit.strObjectID);
+                    float fShare = oEmission.fContribution * P58Calculator.GetContribution(pBuilding, pUnit.strObjectID, oCircuit.strObjectID);
                     float fShareZUL = fShare, fShareABL = fShare, fA = oZone.ResultsParameterZone.fA_NGF;
                     P6RVDomain oDomain = oZone.ZoneVentilation.GetDomainForMechanicalVentilationForResidentialZone(oEmission.strLinkedRVDomain);
                     if (oDomain != null)
@@ -365,16 +365,6 @@ namespace DIN18599P58Calculator
                 oCopy.fEnergyUse_h_ac[i] = pSource.fEnergyUse_h_ac[i] * pWeight;
             }
             return oCopy;
-        }
-
-        /// <summary>
-        /// Share of a unit in a circuit from the unit-circuit relation (1 without one), as
-        /// P58Calculator takes it when it hands a circuit to its units.
-        /// </summary>
-        private static float GetShare(DIN18599Building pBuilding, string pUnitID, string pCircuitID)
-        {
-            P0UnitCircuitInterrelationElement oRelation = pBuilding.UnitCircuitInterrelation.GetRelation(pUnitID, pCircuitID);
-            return (oRelation == null || oRelation.fContribution <= 0) ? 1.0f : oRelation.fContribution;
         }
 
         /// <summary>
