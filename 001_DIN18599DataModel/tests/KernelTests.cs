@@ -649,5 +649,45 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
         }
+
+        // Lighting (part 4): the office with one lighting domain on the zone, lit as the GEG 2024 reference building
+        // lights it (db.cs id_AL_Ref: tabular, LED, direct/indirect; manual switching); with daylight through the zone's
+        // window (facade model analytical) and presence control.
+        private static P4Lighting.P4LightingDomain AddOfficeLighting(DIN18599Building b, bool bDaylight)
+        {
+            P0Zone z = b.GetZone("Z1");
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            z.UseUserprofileFromZoneForAllLightingDomains = true;
+            z.UseConstructionElementsFromZoneForAllLightingDomains = bDaylight;
+            ((P0FenestrationSystem)z.GetConstructionElement("Wand").FenestrationSystems[0]).enumP4FacadeModel = (short)P4Enums.FacadeModel.Analytical;
+            P4Lighting.P4ArtificialLighting al = b.NewArtificialLighting("AL1", "Beleuchtung");
+            al.enumArtificialLightingMode = (short)P4Enums.ArtificialLightingMode.Tabular;
+            al.enumLamp = (short)P4Enums.LampType.LEDinLEDLuminairesOthers;
+            al.enumLigthingType = (short)P4Enums.LightingType.DirectIndirect;
+            var presence = bDaylight ? P4Enums.PresenceControlType.Automatic : P4Enums.PresenceControlType.Manual;
+            var domain = new P4Lighting.P4LightingDomain("LD1", "Büro") { fA = 150f, enumRoomIndex = 1, fk_AL = 1.25f, fh_Br = 0.9f, fh_St = 2.4f, ArtificialLighting = al,
+                LightingControl = b.NewLightingControl("LC1", "Schalter", (short)presence, (short)P4Enums.DaylightDependingControl.Manual) };
+            z.LightingDomains.Add(domain.strObjectID, domain);
+            return domain;
+        }
+
+        // The office's lighting reaches net, final and primary energy of building and reference building (no part-4
+        // table was filled: the run ended in a null reference; the zone's net lighting energy was reset to 0).
+        [Fact]
+        public void GEG24CountsTheOfficesLightingInNetFinalAndPrimaryEnergy()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddOfficeLighting(b, false);
+
+            DIN18599Building reference = kernel.CalculateForGEG24(b);
+            Assert.NotNull(reference);
+            foreach (DIN18599Building building in new[] { b, reference })
+            {
+                Assert.True(building.GetZone("Z1").NetEnergy.Q_l_b.fValue > 0f);
+                Assert.True(building.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
+                Assert.True(building.PrimaryEnergy.Q_p.Q_l.fValue > 0f);
+            }
+        }
     }
 }

@@ -553,9 +553,6 @@ namespace DIN18599P4Calculator
             if (pZone.ResultsParameterZone.bIsNonResidentialZone == false)
                 return;
 
-            // reset actual monthly value
-            pZone.P4LightingResults.Q_l_b.Reset();
-
             // calculate all lighting domains
             foreach (DIN18599DataModel.P4Lighting.P4LightingDomain ld in pZone.LightingDomains.Values)
             {
