@@ -689,5 +689,22 @@ namespace DIN18599DataModel.Tests
                 Assert.True(building.PrimaryEnergy.Q_p.Q_l.fValue > 0f);
             }
         }
+
+        // An east window gives the office daylight (east had no column of the part-4 tables; the window counted as
+        // horizontal).
+        [Fact]
+        public void Navigator2018LightsTheOfficeWithDaylightThroughAnEastWindow()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.GetZone("Z1").GetConstructionElement("Wand").enOrientation = P0Enums.Orientations.East;
+            P4Lighting.P4LightingDomain domain = AddOfficeLighting(b, true);
+
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "MethodParameters_Error_0007");
+            Assert.Equal((short)P0Enums.Orientations.East, ((P4Lighting.P4FenestrationSystemSubstituteForSimple2D)domain.alFsSubstitutesForSimple2D[0]).enumOrientation);
+            Assert.True(domain.fA_TL > 0f && domain.fC_TL_Vers > 0f);
+            Assert.True(b.GetZone("Z1").NetEnergy.Q_l_b.fValue > 0f);
+        }
     }
 }

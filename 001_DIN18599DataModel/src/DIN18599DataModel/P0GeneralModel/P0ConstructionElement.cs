@@ -88,7 +88,7 @@ namespace DIN18599DataModel.P0GeneralModel
 		// orientation of the element (P0Enums.Orientations)
 		protected short m_enumOrientation;
 		// orientation of its fenestration systems for part 4 if it differs from the element
-		protected short m_enumOptionalOrientationOfFenestrationSystemsForCalculationAccordingPart4;
+		protected short m_enumOptionalOrientationOfFenestrationSystemsForCalculationAccordingPart4 = (short)P0Enums.Orientations.NotDefined;
 		// heat transfer coefficient U given for the element [W/(m²K)]
 		protected float m_fU_design;
 		// solar absorption coefficient alpha of the outer surface

@@ -16,7 +16,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P4Lighting
         {
             Zenith = (short)P0Enums.Orientations.Horizontal,
             S = (short)P0Enums.Orientations.South,
+            SE = (short)P0Enums.Orientations.SouthEast,
+            SW = (short)P0Enums.Orientations.SouthWest,
+            E = (short)P0Enums.Orientations.East,
             W = (short)P0Enums.Orientations.West,
+            NW = (short)P0Enums.Orientations.NorthWest,
+            NE = (short)P0Enums.Orientations.NorthEast,
             N = (short)P0Enums.Orientations.North,
             NoSun = (short)P0Enums.Orientations.NotDefined,
             V = 10,

@@ -805,20 +805,27 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P4Lighting
         public short CheckAndConvertOrientation(string pLD_ID, string pFs_id, string pFs_Name, short pOrientation)
         {
             // Several facade orientations share one index, since the tables only have four
-            // orientation rows. Roof is treated like N.
+            // orientation rows, grouped as fny_mth names its columns: 2 north (N, NE, NW), 1 and 3
+            // the sides (E and SE, W and SW), 0 the default (S, horizontal and not given).
             switch (pOrientation)
             {
                 case (short)CGlobDeclar.FacadeOrientation.N:
-                    return (0);
-                case (short)CGlobDeclar.FacadeOrientation.NoSun:
-                    return (1);
-                case (short)CGlobDeclar.FacadeOrientation.Zenith:
-                    return (1);
-                case (short)CGlobDeclar.FacadeOrientation.S:
+                case (short)CGlobDeclar.FacadeOrientation.NE:
+                case (short)CGlobDeclar.FacadeOrientation.NW:
                     return (2);
+                case (short)CGlobDeclar.FacadeOrientation.NoSun:
+                    return (0);
+                case (short)CGlobDeclar.FacadeOrientation.Zenith:
+                    return (0);
+                case (short)CGlobDeclar.FacadeOrientation.S:
+                    return (0);
+                case (short)CGlobDeclar.FacadeOrientation.E:
+                case (short)CGlobDeclar.FacadeOrientation.SE:
+                    return (1);
                 case (short)CGlobDeclar.FacadeOrientation.V:
                     return (2);
                 case (short)CGlobDeclar.FacadeOrientation.W:
+                case (short)CGlobDeclar.FacadeOrientation.SW:
                     return (3);
                 case (short)CGlobDeclar.FacadeOrientation.UserDefined:
                     return (3);
