@@ -706,5 +706,23 @@ namespace DIN18599DataModel.Tests
             Assert.True(domain.fA_TL > 0f && domain.fC_TL_Vers > 0f);
             Assert.True(b.GetZone("Z1").NetEnergy.Q_l_b.fValue > 0f);
         }
+
+        // Constant-light control without a factor of its own lowers the lighting (its factor started at 0: no effect).
+        [Fact]
+        public void ConstantLightControlLowersTheOfficesLighting()
+        {
+            var fQ_l = new float[2];
+            foreach (bool bConstant in new[] { false, true })
+            {
+                var kernel = new TalveLio.KernelGEG24();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                AddOfficeLighting(b, false).bHasConstantLightingControlMode = bConstant;
+
+                Assert.NotNull(kernel.CalculateForGEG24(b));
+                fQ_l[bConstant ? 1 : 0] = b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue;
+            }
+            Assert.True(fQ_l[0] > 0f);
+            Assert.True(fQ_l[1] < fQ_l[0]);
+        }
     }
 }

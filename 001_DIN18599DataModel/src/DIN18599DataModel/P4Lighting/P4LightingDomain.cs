@@ -58,7 +58,7 @@ namespace DIN18599DataModel.P4Lighting
         /// <summary>maintenance factor given for the domain; -1 when not given</summary>
         protected float m_fWF_design = -1;
         /// <summary>factor of the constant lighting control</summary>
-        protected float m_fC_KLR = 0;
+        protected float m_fC_KLR = 1;
         /// <summary>constant lighting control (Konstantlichtregelung)</summary>
         protected bool m_bHasConstantLightingControlMode = false;
         /// <summary>room depth a_R [m]</summary>
