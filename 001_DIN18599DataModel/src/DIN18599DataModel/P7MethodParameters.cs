@@ -228,7 +228,7 @@ namespace DIN18599DataModel
                             int n = m_Data.m_Part7_f_c_ce_aux_ColdWater[0].Length;
                             // The error is raised only when an events object is present. With no
                             // events object, no error is reported.
-                            if ( pEmissionType > n && fgu.theEvents != null ) 
+                            if ( pEmissionType >= m_Data.m_Part7_f_c_ce_aux_ColdWater.Length && fgu.theEvents != null ) 
                                 fgu.theEvents.TriggerError( 15, "P7_DataModel_Error_0010", true );
                             s20DPoint[] inter = new s20DPoint[n];
                             for (int i = 0; i < n; i++)

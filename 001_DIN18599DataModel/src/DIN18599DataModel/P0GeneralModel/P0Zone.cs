@@ -694,6 +694,24 @@ namespace DIN18599DataModel.P0GeneralModel
 				|| (this.m_ZoneVentilation != null && this.m_ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones.Count > 0);
 
 			res.HasDHWDemand = this.m_BoundaryCondition != null && this.m_BoundaryCondition.alDHWDemand != null && this.m_BoundaryCondition.alDHWDemand.Count > 0;
+
+			// the building counts its heated, cooled and ventilated zones (the last zone checked counts them all)
+			if (this.m_Building == null)
+				return;
+			Results.DIN18599BuildingResultsParameter counts = this.m_Building.ResultsParameterBuilding;
+			counts.NumberOfZonesHeated = counts.NumberOfZonesHeatedByStaticSystem = counts.NumberOfZonesHeatedByACSystem = 0;
+			counts.NumberOfZonesCooled = counts.NumberOfZonesCooledByStaticSystem = counts.NumberOfZonesCooledByACSystem = counts.NumberOfZonesVentilated = 0;
+			foreach (P0Zone zone in this.m_Building.Zones.Values)
+			{
+				Results.P0ZoneResultsParameter z = zone.ResultsParameterZone;
+				counts.NumberOfZonesHeated += z.IsHeated ? 1 : 0;
+				counts.NumberOfZonesHeatedByStaticSystem += z.IsHeatedByStaticSystem ? 1 : 0;
+				counts.NumberOfZonesHeatedByACSystem += z.IsHeatedByACSystem ? 1 : 0;
+				counts.NumberOfZonesCooled += z.IsCooled ? 1 : 0;
+				counts.NumberOfZonesCooledByStaticSystem += z.IsCooledByStaticSystem ? 1 : 0;
+				counts.NumberOfZonesCooledByACSystem += z.IsCooledByACSystem ? 1 : 0;
+				counts.NumberOfZonesVentilated += z.IsVentilated ? 1 : 0;
+			}
 		}
 		/// <summary>
 		/// A zone that is not cooled gets its temperature for the cooling case calculated (like an

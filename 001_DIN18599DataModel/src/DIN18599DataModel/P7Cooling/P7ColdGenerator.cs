@@ -946,6 +946,7 @@ namespace DIN18599DataModel.P7Cooling
 			// The parent link is set before Add, so the collection already sees it when the item
 			// is accepted.
 			pSubNew.strParentID = base.strObjectID;
+			pSubNew.Building = Building;
 
 			if( !m_P2Emissions.Add(pSubNew) )	
 				return null;
@@ -1413,6 +1414,7 @@ namespace DIN18599DataModel.P7Cooling
 		{
 			P7EmissionComponent pSubNew = new P7EmissionComponent(pID, pName, base.enumLibraryType );
 			pSubNew.strParentID = base.strObjectID;
+			pSubNew.Building = Building;
 
 			if( !m_P2Emissions.Add(pSubNew) )
 				return null;
