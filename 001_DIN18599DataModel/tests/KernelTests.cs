@@ -649,5 +649,80 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
         }
+
+        // Cooling (issue 38): the office's zone cooled by an electric compression chiller as ReferenceCoolingSystemSetup
+        // builds the reference's: cold water unit 6/12 °C, circuit 14/18 °C, chilled ceiling, a pump in each circuit;
+        // air-cooled, or water-cooled with an open cooling tower and its pump.
+        private static P7Cooling.P7ColdGeneratorComponent AddChiller(DIN18599Building b, bool bCoolingTower)
+        {
+            P0Zone z = b.GetZone("Z1");
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            z.enConditioningByStaticSystems = P2Enums.ConditioningStatic.HeatedAndCooled;
+            foreach (P0ConstructionElement ce in z.ConstructionElements.Values) ce.Fx.bCalculateCaseCoolingWithFx = true;
+            P7Cooling.P7ColdGenerationUnit unit = b.NewUnitCooling("KU1", "Kälte");
+            unit.enumCoolingSystem = P7Enums.CoolingSystem.ColdWater; unit.ftheta_VL = 6f; unit.ftheta_RL = 12f;
+            P7Cooling.P7ColdGenerator type = b.NewColdGenerator("KG1", "Kältemaschine");
+            type.enumChiller = (short)P7Enums.Chiller.CompressionChiller; type.enumRefrigerantMedium = (short)P7Enums.ChillerRefrigerantMedium.R134a;
+            type.enumCompressor = (short)P7Enums.ChillerCompressor.ReciprocatingScrollCompressor;
+            type.enumControlReciprocatingCompressor = (short)P7Enums.ChillerCompressorControlAirCooled.MultistageOperation;
+            type.enumCompressionChiller = (short)(bCoolingTower ? P7Enums.ChillerCompression.WaterCooled : P7Enums.ChillerCompression.AirCooled);
+            type.enumRecoolingCircuit = (short)P7Enums.ChillerRecoolingWaterCircuit.OpenCircuit; type.fWaterOutletTemperature = 6f;
+            P7Cooling.P7ColdGeneratorComponent generator = unit.NewColdGeneratorCompressionChiller("KU1_G", "Kältemaschine");
+            generator.strGeneratorID = "KG1"; generator.strEnergySource = b.BuildingParameters.strEnergySourceIDForElectricalEnergy;
+            P7Cooling.P7CircuitPumpComponent Pump(P7Cooling.P7CircuitPumpComponent pump)
+            {
+                pump.strPumpID = b.NewP7CircuitPump("P_" + pump.strObjectID, "Pumpe").strObjectID;
+                pump.bHydraulicBalance = true; pump.enumOperationModePumps = 2;
+                return pump;
+            }
+            Pump(unit.NewPrimaryCircuitPump("KU1_P", "Primärpumpe"));
+            if (bCoolingTower)
+            {
+                P7Cooling.P7CircuitPumpComponent recooling = Pump(unit.NewPrimaryCircuitPump("KU1_R", "Rückkühlpumpe"));
+                unit.PrimaryCircuitPumps.Remove(recooling); unit.RecoolingCircuitPumps.Add(recooling);
+                recooling.enCircuitType = P0Enums.CircuitType.ColdGenerationRecoolingCircuit;
+                unit.ftheta_VL_RKK = 27f; unit.ftheta_RL_RKK = 32f;
+            }
+            P7Cooling.P7ColdWaterCircuit circuit = b.NewCircuitColdWater("KC1", "Kaltwasserkreis");
+            circuit.ftheta_VL = 14f; circuit.ftheta_RL = 18f;
+            b.UnitCircuitInterrelation.AddRelation("KU1", "KC1");
+            b.NewEmissionColdWater("KE1", "Kühldecke").enumEmissionType = (short)P7Enums.EmissionType.Coldwater16_18_Ceiling;
+            P7Cooling.P7EmissionComponent emission = circuit.NewEmission("KC1_E", "Übergabe Büro");
+            emission.strEmissionID = "KE1"; emission.strIDLink = "Z1"; emission.bf_c_ce_aux_Standard = true;
+            Pump(circuit.NewDistribution("KC1_D", "Verteilung").NewPump("KC1_P", "Kreispumpe")).bPumpControled = true;
+            return generator;
+        }
+
+        // The office's air-cooled chiller and its pumps use electricity that reaches final and primary energy, in
+        // the building and its reference (the run ended in a null reference: nothing counted the cooled zones).
+        [Fact]
+        public void AnOfficesAirCooledChillerAndItsPumpsUseElectricityThatReachesFinalAndPrimaryEnergy()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P7Cooling.P7ColdGeneratorComponent chiller = AddChiller(b, false);
+
+            DIN18599Building reference = kernel.CalculateForGEG24(b);
+            Assert.NotNull(reference);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            Assert.True(chiller.fQ_C_f_elektr.fValue > 0f);
+            Assert.Equal(chiller.fQ_C_f_elektr.fValue, b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_c.fValue, 0);
+            foreach (DIN18599Building building in new[] { b, reference })
+                foreach (P1Navigator.P1EnergyTotalValues energy in new[] { building.FinalEnergyHs.TotalFinalEnergy.Q_f, building.PrimaryEnergy.Q_p })
+                    Assert.True(energy.Q_c.fValue > 0f && energy.W.Cooling.fValue > 0f);
+        }
+
+        // A water-cooled chiller with an open cooling tower uses electricity for its recooling (recooler and pump).
+        [Fact]
+        public void AWaterCooledChillersCoolingTowerUsesElectricity()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P7Cooling.P7ColdGeneratorComponent chiller = AddChiller(b, true);
+
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(chiller.fQ_C_f_R_elektr.fValue > 0f);
+            Assert.True(((P7Cooling.P7CircuitPumpComponent)((P7Cooling.P7ColdGenerationUnit)b.UnitCooling["KU1"]).RecoolingCircuitPumps[0]).fQ_Z_d_aux.fValue > 0f);
+        }
     }
 }

@@ -52,6 +52,7 @@ namespace DIN18599P7Calculator
 					oConfig.enumControlReciprocatingCompressor = oGenerator.enumControlReciprocatingCompressor;
 					oConfig.enumRecooling = oGenerator.enumRecooling;
 					oConfig.enumColdWaterInlet = oGenerator.enumColdWaterInlet;
+					oConfig.enumSystemType = theAdditionalInterfaces.theP7MethodParameters.Get_SystemType(oGenerator.enumChiller, oGenerator.enumCompressionChiller, oGenerator.enumCompressor, oGenerator.enumControlReciprocatingCompressor);
 					break;
 				}
 				AddCircuitRelations(oMatrix, unit.strObjectID, oMatrix.GetAllRelatedCircuitsColdWater(unit.strObjectID), unit.OperatingData.CircuitRelationColdWater, oConfig);
@@ -83,7 +84,11 @@ namespace DIN18599P7Calculator
 			oRelation.fContribution = pContribution;
 			pRelations.Add(oRelation);
 			if (pConfig != null)
+			{
 				pCircuit.OperatingData.Configuration = new P7OperatingConfiguration(pConfig);
+				pCircuit.OperatingData.ftheta_VL = pCircuit.ftheta_VL;
+				pCircuit.OperatingData.ftheta_RL = pCircuit.ftheta_RL;
+			}
 		}
 
 		/// <summary>

@@ -70,10 +70,10 @@ namespace DIN18599DataModel.P7Cooling
         private float m_fdeltap_RV;
         private bool m_bdeltap_RV_Standard = true;
         private Int16 m_enumRV;
-        /// <summary>spezifische Wärmekapazität des Kälteträgers</summary>
-        private float m_fc_cl;
-        /// <summary>Dichte des Kälteträgers</summary>
-        private float m_frho_cl;
+        /// <summary>spezifische Wärmekapazität des Kälteträgers [kJ/(kgK)]; Wasser, wo keiner angegeben ist</summary>
+        private float m_fc_cl = 4.18f;
+        /// <summary>Dichte des Kälteträgers [kg/m³]; Wasser, wo keiner angegeben ist</summary>
+        private float m_frho_cl = 1000f;
         /// <summary>Kennwert des Kälteträgers für die Pumpenleistung (Standard_P_Pump)</summary>
         private float m_fny_cl;
         /// <summary>
