@@ -649,5 +649,18 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
         }
+
+        // Issue 40: a solar collector and a PV system on standard values, and the collector's heat as renewable heat.
+        // A PV system of 5 kWp on the roof, on standard values, yields electricity (the PV tables were empty).
+        [Fact]
+        public void GEG24APVSystemOnStandardValuesYieldsElectricity()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            var pv = b.UnitRenewable.NewP9RenewableGeneratorPV("PV1", "PV-Anlage");
+            pv.fP_pk_design = 5f; pv.enumOrientation = (short)P0Enums.Orientations.South; pv.fIncline = 30f;
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(pv.Q_f_prod_PV.fValue > 0f);
+        }
     }
 }

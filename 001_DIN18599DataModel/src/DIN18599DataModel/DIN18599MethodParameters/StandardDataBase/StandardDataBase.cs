@@ -66,6 +66,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             FillP2(db, pEdition);
             FillP5(db, pEdition);
             FillP6(db, pEdition);
+            FillP9(db, pEdition);
             FillP10(db, pEdition);
             FillEnEV09(db);
             return db;

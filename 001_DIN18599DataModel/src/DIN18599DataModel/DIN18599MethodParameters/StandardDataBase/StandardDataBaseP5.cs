@@ -151,6 +151,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             float[] classes = ByEnum<HgDistrictInsulationClass>((HgDistrictInsulationClass.Class45, 4.5f), (HgDistrictInsulationClass.Class34, 3.5f),
                 (HgDistrictInsulationClass.Class23, 2.5f), (HgDistrictInsulationClass.Class12, 1.5f));
             db.m_Part5_B_DS = new float[][] { classes, classes, classes, classes };
+            FillP5Solar(db, pEdition);
         }
 
         /// <summary>One boiler row: A, B, C, D for every age (upper age limit 2999).</summary>
@@ -182,6 +183,48 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             for (int i = 0; i < points.Length; i++)
                 points[i] = new s21DPoint(pXY[2 * i], pXY[2 * i + 1]);
             return points;
+        }
+
+        /// <summary>
+        /// DIN V 18599-8, solar collectors for DHW: standard collector values, the correction for slope
+        /// and orientation and the monthly shares of the yield. The same for every edition.
+        /// </summary>
+        private static void FillP5Solar(DataTablesAndStructures db, StandardDataBaseEdition pEdition)
+        {
+            // DIN V 18599-8, standard values of the collectors per HgCollectorType (flat plate, evacuated
+            // tube) and age class (0 after 1998, 1 1990 to 1998, 2 before 1990), lines 0 eta_0, 1 k_1
+            // [W/(m²K)], 2 k_2 [W/(m²K²)], 3 IAM_50, 4 c [kJ/(m²K)], 5 slope [°] and 6 orientation [° from
+            // south] of the standard collector (45°, south; read from column 0, class 2). The table's
+            // values are not at hand: the figures of current flat plate and tube collectors (Solar
+            // Keymark orders of magnitude) stand for every age class until they are checked against it.
+            float[] flatPlate = { 0.80f, 3.5f, 0.015f, 0.94f, 7f, 45f, 0f };
+            float[] tube = { 0.65f, 1.3f, 0.005f, 0.95f, 8f, 45f, 0f };
+            db.m_Part5_P8SolarGeneralData = new float[][][]
+            {
+                new float[][] { flatPlate, flatPlate, flatPlate },
+                new float[][] { tube, tube, tube },
+            };
+
+            // DIN V 18599-8, correction f_NA of the yield for the collector's slope and orientation,
+            // 1 at 45° south: per orientation [° from south, -180 to 180] the points over the slope
+            // (0, 30, 45, 60, 90°). The table's values are not at hand: the ratios of the yearly
+            // irradiation on the tilted plane in Germany to that at 45° south stand for them.
+            s21DPoint[] south = Points(0f, 0.87f, 30f, 1f, 45f, 1f, 60f, 0.95f, 90f, 0.72f);
+            s21DPoint[] southEastWest = Points(0f, 0.87f, 30f, 0.97f, 45f, 0.95f, 60f, 0.90f, 90f, 0.68f);
+            s21DPoint[] eastWest = Points(0f, 0.87f, 30f, 0.85f, 45f, 0.80f, 60f, 0.74f, 90f, 0.56f);
+            s21DPoint[] northEastWest = Points(0f, 0.87f, 30f, 0.71f, 45f, 0.60f, 60f, 0.52f, 90f, 0.38f);
+            s21DPoint[] north = Points(0f, 0.87f, 30f, 0.65f, 45f, 0.52f, 60f, 0.40f, 90f, 0.28f);
+            db.m_Part5_f_NA_P8 = new s22DPoint[]
+            {
+                new s22DPoint(-180f, north), new s22DPoint(-135f, northEastWest), new s22DPoint(-90f, eastWest),
+                new s22DPoint(-45f, southEastWest), new s22DPoint(0f, south), new s22DPoint(45f, southEastWest),
+                new s22DPoint(90f, eastWest), new s22DPoint(135f, northEastWest), new s22DPoint(180f, north),
+            };
+
+            // DIN V 18599-8, monthly shares f_M of the yearly solar yield (January to December, sum 1).
+            // The table's values are not at hand: the shares of the monthly irradiation of a south
+            // facing collector in Germany stand for them.
+            db.m_Part5_f_M_P8 = new float[] { 0.030f, 0.050f, 0.085f, 0.110f, 0.125f, 0.125f, 0.130f, 0.120f, 0.095f, 0.065f, 0.040f, 0.025f };
         }
     }
 }
