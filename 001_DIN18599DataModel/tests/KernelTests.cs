@@ -651,6 +651,38 @@ namespace DIN18599DataModel.Tests
         }
 
         // Issue 40: a solar collector and a PV system on standard values, and the collector's heat as renewable heat.
+        // The house's hot water with a flat-plate collector on standard values in its unit, the storage as bivalent
+        // solar storage.
+        private static P58HeatGeneratorSolarComponent AddSolarHotWater(DIN18599Building b)
+        {
+            AddHotWater(b, false);
+            b.NewHeatGeneratorSolar("HS1", "Flachkollektor");
+            var solar = (P58HeatGeneratorSolarComponent)Activator.CreateInstance(typeof(P58HeatGeneratorSolarComponent),
+                BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { "WU1_SOL", "Solaranlage", b, "WU1" }, null);
+            solar.strGeneratorID = "HS1";
+            P8DHWGenerationUnit unit = b.GetUnitDHW("WU1");
+            unit.Generators.Insert(0, solar);
+            unit.GetStorage("WU1_S").Storage.enumDHWStorageType = (short)P58Enums.HsDHWStorageType.BalancedSolarStorage;
+            solar.strLinkedStorageDHWID = "WU1_S";
+            return solar;
+        }
+
+        // The collector on standard values yields heat through GEG 2024 and lowers the heat the boiler delivers
+        // for hot water (the solar tables were empty: the run ended in a null reference).
+        [Fact]
+        public void GEG24ACollectorOnStandardValuesLowersTheBoilersHotWaterHeat()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building without = SmallHouse(kernel.NewBuilding), b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(without, false);
+            P58HeatGeneratorSolarComponent solar = AddSolarHotWater(b);
+            Assert.NotNull(kernel.CalculateForGEG24(without));
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(solar.fQ_w_sol.fValue > 0f);
+            float Boiler(DIN18599Building x) => ((P58HeatGeneratorComponent)x.GetUnitDHW("WU1").Generators[x.GetUnitDHW("WU1").Generators.Count - 1]).fQ_outg_w_g.fValue;
+            Assert.True(Boiler(b) < Boiler(without));
+        }
+
         // A PV system of 5 kWp on the roof, on standard values, yields electricity (the PV tables were empty).
         [Fact]
         public void GEG24APVSystemOnStandardValuesYieldsElectricity()
@@ -661,6 +693,26 @@ namespace DIN18599DataModel.Tests
             pv.fP_pk_design = 5f; pv.enumOrientation = (short)P0Enums.Orientations.South; pv.fIncline = 30f;
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.True(pv.Q_f_prod_PV.fValue > 0f);
+        }
+
+        // With the solar keymark the collector's heat is the renewable heat of GEG 2024's check (its yearly total
+        // was never added up, so the check read 0).
+        [Fact]
+        public void GEG24WithTheKeymarkTheCollectorsHeatIsRenewable()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorSolarComponent solar = AddSolarHotWater(b);
+            b.InputEnEV.Supplement2.bSolarKeymark = true;
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var check = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
+            var result = Assert.Single(check.ResultsGEG24HeatGeneration,
+                r => r.enumFulfillsGEG65PercentType == EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarThermal);
+            float fSolar = 0f;
+            foreach (float f in solar.fQ_w_sol.fValues)
+                fSolar += f;
+            Assert.True(fSolar > 0f);
+            Assert.Equal(fSolar, result.fQ_outg_renewable, 1);
         }
     }
 }

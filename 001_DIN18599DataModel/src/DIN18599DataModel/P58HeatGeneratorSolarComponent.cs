@@ -318,7 +318,7 @@ namespace DIN18599DataModel
         /// Builds the yearly totals of the monthly series after base.AddUp. ff_M is averaged rather
         /// than summed: twelve months of 0.5 give 0.5, not 6.
         /// </summary>
-        public void AddUp()
+        public override void AddUp()
         {
             base.AddUp();
             this.m_ft_P_sol.AddUp();

@@ -415,7 +415,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// <summary>
         /// Adds up the monthly values for each month
         /// </summary>
-        public void AddUp()
+        public virtual void AddUp()
         {
             // beta_h is an availability ratio, so its yearly value is an average of the months,
             // while the heat quantities below are summed.
