@@ -64,6 +64,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             DataTablesAndStructures db = new DataTablesAndStructures("db_" + pEdition, "DIN V 18599 standard data " + pEdition);
             FillP1(db, pEdition);
             FillP2(db, pEdition);
+            FillP3(db, pEdition);
             FillP5(db, pEdition);
             FillP6(db, pEdition);
             FillP7(db, pEdition);
