@@ -3,7 +3,9 @@ using System.Reflection;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
+using DIN18599DataModel.P3AirConditioning;
 using DIN18599DataModel.P6ResidentialVentilation;
+using DIN18599DataModel.P7Cooling;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -648,6 +650,76 @@ namespace DIN18599DataModel.Tests
 
             Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
+        }
+
+        // The office supplied by an air handling unit as ReferenceCoolingSystemSetup sets one up: supply and extract
+        // fans (SFP 1.5/1.0) for the office's 600 m³/h of outdoor air (4 m³/(m²h)), heat recovery 0.6 without moisture
+        // transfer, no humidification, on an air circuit whose emission links the zone; with a heating coil, the emission
+        // heats the air and a heat water for AC circuit of the boiler unit feeds the unit's coil.
+        internal static P7ACSystemUnit AddAirHandlingUnit(DIN18599Building b, bool bCoil)
+        {
+            P0Zone z = b.GetZone("Z1");
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            P3ACDomain domain = z.ZoneVentilation.MechanicalVentilationForNonResZone;
+            domain.enAirConditioning = bCoil ? P2Enums.AirConditioning.ACTemperaturControlledWithHeatingFunction : P2Enums.AirConditioning.SimpleACWithHeatExchangersWithoutControls;
+            domain.enMechanicalVentilationInZone = P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir;
+            domain.fVdot_ac_ZUL_Design = domain.fVdot_ac_ABL_Design = 600f;
+            P7ACSystemUnit unit = b.NewUnitAC("AC1", "RLT-Anlage");
+            unit.enTypeHumidification = P3Enums.HumidificationSystem.NoHumidification;
+            unit.enTypeHeatRecovery = P3Enums.HeatRecovery.Recovery_NoTransfer; unit.fHeatRecoveryRate = 0.6f;
+            unit.fP_sfp_ZUL = 1.5f; unit.fP_sfp_ABL = 1.0f; unit.bHasConstantVolumeFlow = true;
+            unit.bMechanicalVentilationSwitchedOffWhileNonOperatingTimes = true;
+            P7AirCircuit circuit = b.NewCircuitAir("AIR1", "Luftkreis");
+            b.UnitCircuitInterrelation.AddRelation("AC1", "AIR1");
+            P7EmissionComponent emission = circuit.NewEmission("AIR1_E", "Luftauslass Büro");
+            emission.strEmissionID = b.NewEmissionAir("AE1", "Luftauslass").strObjectID; emission.strIDLink = "Z1";
+            emission.bHasHeatAir = bCoil;
+            if (bCoil)
+            {
+                P5HeatWaterForACCircuit coil = b.NewCircuitHeatWaterAC("HAC1", "Heizregister");
+                b.UnitCircuitInterrelation.AddRelation("HU1", "HAC1");
+                P5HeatEmissionComponent feed = coil.NewEmissionHeatWaterAC("HAC1_E", "Heizregister RLT");
+                feed.strEmissionID = b.NewHeatEmissionAC("HEA1", "Heizregister").strObjectID; feed.strIDLink = "AC1";
+            }
+            return unit;
+        }
+
+        // The office's unit calculates through GEG 2024, building and reference, and the 2018 edition: its fans use
+        // (600 · 1.5 + 600 · 1.0) / 3.6 W over 12 h on 250 days, which reach the final energy and, with grid electricity's
+        // 1.8, the primary energy, and its humidification demand stays 0 (the 2018 edition ignored the unit on a first
+        // calculation, a ventilated zone had no part-3 results, part 3's tables were empty, the fans were booked as humidification).
+        [Fact]
+        public void AnAirHandlingUnitsFansReachFinalAndPrimaryEnergy()
+        {
+            float fFans = (600f * 1.5f + 600f * 1.0f) / 3.6f * 12f * 250f / 1000f;
+            var kernel = new TalveLio.KernelGEG24();
+            var kernel2018 = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding), b2018 = SmallHouse(kernel2018.NewBuilding);
+            P7ACSystemUnit unit = AddAirHandlingUnit(b, false);
+            AddAirHandlingUnit(b2018, false);
+            DIN18599Building reference = kernel.CalculateForGEG24(b);
+            Assert.NotNull(reference);
+            Assert.True(kernel2018.CalculateForDIN18599Ver2018(b2018) >= 0);
+            foreach (DIN18599Building x in new[] { b, reference, b2018 })
+            {
+                Assert.Equal(fFans, x.FinalEnergyHs.TotalFinalEnergy.Q_f.W.Ventilation.fValue, 0);
+                Assert.Equal(1.8f * fFans, x.PrimaryEnergy.Q_p.W.Ventilation.fValue, 0);
+            }
+            Assert.Equal(0f, unit.ResultsEnergy.Annual.fQ_m_ac.fValue);
+        }
+
+        // The heat of the unit's heating coil (supply air 18 °C) goes through the heat water for AC circuit to the
+        // boiler unit, with the air emission's loss on top.
+        [Fact]
+        public void AnAirHandlingUnitsHeatingCoilIsFedByTheBoilerUnit()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddAirHandlingUnit(b, true).theta_ZUL_setpoint.SetConstantValues(18f);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            float fCoil = b.GetZone("Z1").P3Results.fQ_V_h_b.fValue;
+            Assert.True(fCoil > 0f);
+            Assert.InRange(b.GetUnitHeating("HU1").ResultsEnergy.Annual.fQ_h_ac.outg, fCoil, 1.2f * fCoil);
         }
     }
 }

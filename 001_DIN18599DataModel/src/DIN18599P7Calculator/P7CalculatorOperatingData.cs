@@ -173,7 +173,7 @@ namespace DIN18599P7Calculator
 								oMonth.fQ_h_ac_b = oZone.P3Results.fQ_V_h_b[i] * fShare;
 							if (pEmission.bHasColdAir)
 								oMonth.fQ_c_ac_b = oZone.P3Results.fQ_V_c_b[i] * fShare;
-							oMonth.fQ_m_ac_b = oZone.P3Results.fQ_V_E_m[i] * fShare;
+							oMonth.fQ_m_ac_b = oZone.P3Results.fQ_V_St_b[i] * fShare;
 							oMonth.ft_h_ac_op = oMonth.ft_c_ac_op = oMonth.ft_RLT_Betrieb;
 							oRelation.fEnergyUse_h[i] = oMonth.fQ_h_ac_b;
 							oRelation.fEnergyUse_c[i] = oMonth.fQ_c_ac_b;

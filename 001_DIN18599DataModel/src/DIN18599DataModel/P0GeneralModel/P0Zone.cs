@@ -645,8 +645,8 @@ namespace DIN18599DataModel.P0GeneralModel
 		#endregion
 		#region methods
 		/// <summary>
-		/// Replaces the results of part 2 and part 4 of this zone by empty ones before the zone is
-		/// calculated again (the other parts reset their zone results themselves).
+		/// Replaces the results of part 2, part 3 (a ventilated zone) and part 4 of this zone by empty
+		/// ones before the zone is calculated again (the other parts reset their zone results themselves).
 		/// </summary>
 		public void ResetResultsObjects()
 		{
@@ -654,6 +654,8 @@ namespace DIN18599DataModel.P0GeneralModel
 			Results.P0ZoneResultsParameter rp = this.m_ResultsParameterZone;
 			this.m_P2Results = new DIN18599DataModel.P2HeatingCooling.P2ResultsZone(rp.IsHeated, rp.IsCooled, rp.IsConsideredForCalculationUncooledZones,
 				this.m_Building != null && this.m_Building.ResultsParameterBuilding.NumberOfZonesCooled > 0, rp.IsVentilated);
+			if (rp.IsVentilated)
+				this.m_P3Results = new DIN18599DataModel.P3AirConditioning.P3ResultsZone();
 			this.m_P4LightingResults = new DIN18599DataModel.P4Lighting.P4Results();
 		}
 		/// <summary>
@@ -689,9 +691,13 @@ namespace DIN18599DataModel.P0GeneralModel
 			res.IsCooled = res.IsCooledByStaticSystem || res.IsCooledByACSystem;
 			res.IsNeitherHeatedNorCooled = !res.IsHeated && !res.IsCooled;
 
-			// ventilated: supplied by an air circuit or by a residential ventilation system
-			res.IsVentilated = this.m_alLinkedEmissionsAC.Count > 0
-				|| (this.m_ZoneVentilation != null && this.m_ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones.Count > 0);
+			// ventilated: supplied by a residential ventilation system or by an air circuit (its
+			// emissions are read here: m_alLinkedEmissionsAC is filled only later, by the consistency check)
+			res.IsVentilated = this.m_ZoneVentilation != null && this.m_ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones.Count > 0;
+			if (this.m_Building != null)
+				foreach (DIN18599DataModel.P7Cooling.P7AirCircuit circuit in this.m_Building.CircuitAir.Values)
+					foreach (DIN18599DataModel.P7Cooling.P7EmissionComponent emission in circuit.Emissions)
+						res.IsVentilated |= emission.strIDLink == this.strObjectID;
 
 			res.HasDHWDemand = this.m_BoundaryCondition != null && this.m_BoundaryCondition.alDHWDemand != null && this.m_BoundaryCondition.alDHWDemand.Count > 0;
 		}
