@@ -649,5 +649,46 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
         }
+
+        // Heat pumps: the house heated by an electric heat pump on the standard data (year 2020, output relative
+        // to its nominal output, flow up to 55 °C) in place of its boiler.
+        private static P58HeatGeneratorHeatPumpComponent NewHeatPump(DIN18599Building b, string unitID, P58Enums.HpHeatPumpType type)
+        {
+            P58HeatGeneratorHeatPump hp = b.NewHeatGeneratorHeatPump("HP_" + unitID, "Wärmepumpe");
+            hp.enumHeatPumpType = (short)type; hp.enumHeatPumpDrive = (short)P58Enums.HpHeatPumpDrive.ElectricDriven;
+            hp.sGeneratorAge = 2020; hp.bOutputCapacityIsRelative = true; hp.ftheta_upper_hp = 55f;
+            var pump = (P58HeatGeneratorHeatPumpComponent)Activator.CreateInstance(typeof(P58HeatGeneratorHeatPumpComponent),
+                BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { unitID + "_WP", "Wärmepumpe", b, unitID }, null);
+            pump.strGeneratorID = hp.strObjectID; pump.strEnergySource = "id_Electrical";
+            P58GenerationUnit unit = (P58GenerationUnit)b.GetUnitHeating(unitID) ?? b.GetUnitDHW(unitID);
+            unit.Generators.Clear();
+            unit.Generators.Add(pump);
+            return pump;
+        }
+
+        private static float Sum(P0MonthlyValue pValue)
+        {
+            float f = 0f;
+            foreach (float x in pValue.fValues)
+                f += x;
+            return f;
+        }
+
+        // An air/water heat pump heats the house through GEG 2024, on less electricity than the heat it
+        // delivers, and a second calculation gives the same electricity (no tables: the run ended in a null
+        // reference; then the unit did not reset its heat pump, whose sums doubled on every pass).
+        [Fact]
+        public void AnAirWaterHeatPumpHeatsTheHouse()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.Empty(kernel.GetEventHandling().GetArrayErrors());
+            float fElectricity = Sum(pump.fQ_h_f);
+            Assert.InRange(fElectricity, 1f, Sum(pump.fQ_outg_h_WP));
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.Equal(fElectricity, Sum(pump.fQ_h_f), 0);
+        }
     }
 }

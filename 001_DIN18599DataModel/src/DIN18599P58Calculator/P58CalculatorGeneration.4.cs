@@ -122,7 +122,7 @@ namespace DIN18599P58Calculator
 				pHeatPump.bin[i].ftheta_OperatingPoint_i = this.theAdditionalInterfaces.theP58MethodParameters.Get_theta_OperatingPoint(i);
 				pHeatPump.bin[i].ftheta_source_i = Get_theta_Source_i(theHeatPump.enumHeatPumpType, pHeatPump.bin[i], pHeatPump.AirSourceTemperature);
 			}
-			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.AirToWater)
+			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.AirToAir)
 			{
 				for (short i = 0; i < 12; i++)
 				{

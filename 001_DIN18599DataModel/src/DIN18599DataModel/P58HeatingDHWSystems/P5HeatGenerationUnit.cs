@@ -183,6 +183,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 if (p.enumGenerationType == 4)
                     p.Reset();
 
+                if (p.enumGenerationType == 5)
+                    ((P58HeatGeneratorHeatPumpComponent)p).Reset();
+
                 if (p.enumGenerationType == 3)
                     p.Reset();
 

@@ -151,6 +151,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             float[] classes = ByEnum<HgDistrictInsulationClass>((HgDistrictInsulationClass.Class45, 4.5f), (HgDistrictInsulationClass.Class34, 3.5f),
                 (HgDistrictInsulationClass.Class23, 2.5f), (HgDistrictInsulationClass.Class12, 1.5f));
             db.m_Part5_B_DS = new float[][] { classes, classes, classes, classes };
+            FillP5HeatPumps(db, pEdition);
         }
 
         /// <summary>One boiler row: A, B, C, D for every age (upper age limit 2999).</summary>
@@ -182,6 +183,117 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             for (int i = 0; i < points.Length; i++)
                 points[i] = new s21DPoint(pXY[2 * i], pXY[2 * i + 1]);
             return points;
+        }
+
+        /// <summary>
+        /// Part 5, electric heat pumps (heating and DHW): the bins of the outside temperature, the
+        /// temperature classes, the source temperatures, the standard heating outputs and COPs at
+        /// 35 and 50 °C and the correction factors. The same values stand for every edition: the
+        /// generation calculator that every kernel calls reads these tables alike. The gas-engine
+        /// and absorption tables are not filled.
+        /// </summary>
+        private static void FillP5HeatPumps(DataTablesAndStructures db, StandardDataBaseEdition pEdition)
+        {
+            // DIN V 18599-5 T22, hours of the 1 K bins of the outside temperature per month (column
+            // 12 the year). The table is not at hand: each month's hours are spread over the bins
+            // -20 to 35 °C as a normal distribution (standard deviation 4.5 K) around the monthly
+            // mean of the reference climate (DIN V 18599-10, Potsdam).
+            float[] theta_e_m = BuildReferenceClimate().OutsideTemperatures.fValues;
+            int[] days = { 31, 28, 31, 30, 31, 30, 31, 31, 30, 31, 30, 31 };
+            float[] bins = new float[56];
+            float[][] hours = new float[bins.Length][];
+            for (int i = 0; i < bins.Length; i++)
+            {
+                bins[i] = i - 20f;
+                hours[i] = new float[13];
+            }
+            for (int m = 0; m < 12; m++)
+            {
+                double sum = 0;
+                foreach (float t in bins)
+                    sum += Math.Exp(-0.5 * Math.Pow((t - theta_e_m[m]) / 4.5, 2));
+                for (int i = 0; i < bins.Length; i++)
+                {
+                    hours[i][m] = (float)(days[m] * 24 * Math.Exp(-0.5 * Math.Pow((bins[i] - theta_e_m[m]) / 4.5, 2)) / sum);
+                    hours[i][12] += hours[i][m];
+                }
+            }
+            db.m_Part5_theta_e_1k = bins;
+            db.m_Part5_n_theta_1k = hours;
+
+            // DIN V 18599-5 T35, five temperature classes (lower limit excluded, upper included)
+            // with their operating points -15, -7, 2, 7 and 10 °C, the test points of the source
+            // air; the top class reaches 20 °C, above any heating limit temperature. T36, hours
+            // per class and month, summed from the bins above. The standard's classes are not at
+            // hand: these stand in for them; check them against the standard.
+            db.m_Part5_OperatingPointClass = new float[] { -15f, -7f, 2f, 7f, 10f };
+            db.m_Part5_LowerClassLimit = new float[] { -30f, -10f, -3f, 4f, 8f };
+            db.m_Part5_UpperClassLimit = new float[] { -10f, -3f, 4f, 8f, 20f };
+            db.m_Part5_n_theta_Classes = new float[5][];
+            for (int c = 0; c < 5; c++)
+            {
+                db.m_Part5_n_theta_Classes[c] = new float[12];
+                for (int i = 0; i < bins.Length; i++)
+                    if (bins[i] > db.m_Part5_LowerClassLimit[c] && bins[i] <= db.m_Part5_UpperClassLimit[c])
+                        for (int m = 0; m < 12; m++)
+                            db.m_Part5_n_theta_Classes[c][m] += hours[i][m];
+            }
+
+            // DIN V 18599-5, brine and ground water temperature over the outside temperature (ten
+            // points, -20 to 25 °C), and T39 per month. Not at hand: brine 2 °C + 0.2 x the outside
+            // temperature (0 °C at -10 °C), ground water 10 °C all year (the rating point W10);
+            // the monthly brine of collectors and boreholes from the monthly means above.
+            float[] brine = new float[20];
+            for (int i = 0; i < 10; i++)
+            {
+                brine[2 * i] = 5f * i - 20f;
+                brine[2 * i + 1] = 2f + 0.2f * brine[2 * i];
+            }
+            db.m_Part5_theta_Brine_OutsideAir = Points(brine);
+            db.m_Part5_theta_GroundWater_OutsideAir = Points(-20f, 10f, -15f, 10f, -10f, 10f, -5f, 10f, 0f, 10f, 5f, 10f, 10f, 10f, 15f, 10f, 20f, 10f, 25f, 10f);
+            db.m_Part5_theta_e_Monthly = (float[])theta_e_m.Clone();
+            db.m_Part5_theta_Brine_Monthly = new float[12];
+            for (int m = 0; m < 12; m++)
+                db.m_Part5_theta_Brine_Monthly[m] = 2f + 0.2f * theta_e_m[m];
+            db.m_Part5_theta_Brine_Downhole_Monthly = (float[])db.m_Part5_theta_Brine_Monthly.Clone();
+            db.m_Part5_theta_GroundWater_Monthly = new float[] { 10f, 10f, 10f, 10f, 10f, 10f, 10f, 10f, 10f, 10f, 10f, 10f };
+
+            // DIN V 18599-5 T41 (35 °C) and T42 (50 °C), standard heating output per source
+            // temperature (air -15/-7/2/7/10 °C, brine -5/0/5 °C, water 10/15 °C) relative to the
+            // nominal output (1 at A2, B0, W10 and 35 °C); T43 (35 °C) and T44 (50 °C), standard
+            // COP for the age classes from 1995, 1979 to 1994, before 1979. The tables are not
+            // at hand: the values stand in for them, typical of units from 1995 (90 % and 80 % of
+            // the COP for the older classes); check them against the standard.
+            s2xDPoint[] Cops(params float[] pXY)
+            {
+                s2xDPoint[] points = new s2xDPoint[pXY.Length / 2];
+                for (int i = 0; i < points.Length; i++)
+                    points[i] = new s2xDPoint(pXY[2 * i], new float[] { pXY[2 * i + 1], 0.9f * pXY[2 * i + 1], 0.8f * pXY[2 * i + 1] });
+                return points;
+            }
+            db.m_Part5_Phi_g_i_AirToWater35 = Points(-15f, 0.65f, -7f, 0.8f, 2f, 1f, 7f, 1.15f, 10f, 1.25f);
+            db.m_Part5_Phi_g_i_AirToWater50 = Points(-15f, 0.6f, -7f, 0.75f, 2f, 0.95f, 7f, 1.1f, 10f, 1.2f);
+            db.m_Part5_Phi_g_i_BrineToWater35 = Points(-5f, 0.9f, 0f, 1f, 5f, 1.1f);
+            db.m_Part5_Phi_g_i_BrineToWater50 = Points(-5f, 0.85f, 0f, 0.95f, 5f, 1.05f);
+            db.m_Part5_Phi_g_i_WaterToWater35 = Points(10f, 1f, 15f, 1.1f);
+            db.m_Part5_Phi_g_i_WaterToWater50 = Points(10f, 0.95f, 15f, 1.05f);
+            db.m_Part5_COP_i_AirToWater35 = Cops(-15f, 2.3f, -7f, 2.8f, 2f, 3.4f, 7f, 4f, 10f, 4.3f);
+            db.m_Part5_COP_i_AirToWater50 = Cops(-15f, 1.7f, -7f, 2.1f, 2f, 2.5f, 7f, 2.9f, 10f, 3.1f);
+            db.m_Part5_COP_i_BrineToWater35 = Cops(-5f, 3.8f, 0f, 4.3f, 5f, 4.8f);
+            db.m_Part5_COP_i_BrineToWater50 = Cops(-5f, 2.8f, 0f, 3.1f, 5f, 3.4f);
+            db.m_Part5_COP_i_WaterToWater35 = Cops(10f, 5.2f, 15f, 5.8f);
+            db.m_Part5_COP_i_WaterToWater50 = Cops(10f, 3.6f, 15f, 4f);
+
+            // DIN V 18599-5 T37, correction of the COP for the spread of the heating circuit over
+            // the spread at the test (outer points the test spread, inner the circuit's), and T67
+            // and T68, part-load factor of radiators/fan coils over load and water content and of
+            // light/heavy floor heating over load and pipe distance, in percent. Not at hand:
+            // neutral values stand in (1 and 100 %), no correction.
+            db.m_Part5_f_deltatheta = new s22DPoint[] { new s22DPoint(5f, Points(5f, 1f, 15f, 1f)), new s22DPoint(10f, Points(5f, 1f, 15f, 1f)) };
+            s21DPoint[] full = Points(0f, 100f, 100f, 100f);
+            db.m_Part5_f_pl_FanCoilRadiator = new s22DPoint[] { new s22DPoint(0f, full), new s22DPoint(50f, full) };
+            s22DPoint[] floor = { new s22DPoint(10f, full), new s22DPoint(20f, full), new s22DPoint(30f, full) };
+            db.m_Part5_f_pl_FloorHeating = new s22DPoint[][] { floor, floor };
         }
     }
 }
