@@ -690,5 +690,17 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.Equal(fElectricity, Sum(pump.fQ_h_f), 0);
         }
+
+        // A heat pump of the hot-water unit heats it (its nominal output stayed 0, the backup heated all).
+        [Fact]
+        public void AHeatPumpOfTheHotWaterUnitHeatsIt()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "WU1", P58Enums.HpHeatPumpType.AirToWater);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(Sum(pump.fQ_outg_w_WP) > 0.5f * Sum(pump.fQ_outg_w_g));
+        }
     }
 }

@@ -121,7 +121,7 @@ namespace DIN18599P58Calculator
 							        lopHGC.strName, (short)EventManager.MessageTypes.ActionMayContainError, 
 							        "P58_Calculator_Error_0002", "Qdot_N darf nicht null sein", true);
 						}
-						else if(lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DistrictHeating)
+						else if(lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.DistrictHeating || lopHGC.enumGenerationType == (short)P58Enums.HgHeatGenerationType.HeatPump)
 						{
 							fQ_DHW = lop8.OperatingData.fQ_w_b_d;
 
