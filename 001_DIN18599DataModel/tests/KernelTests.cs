@@ -702,5 +702,23 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.True(Sum(pump.fQ_outg_w_WP) > 0.5f * Sum(pump.fQ_outg_w_g));
         }
+
+        // A brine/water heat pump with the manufacturer's own data (B0/W35 and B0/W55) calculates (the
+        // calculator read its flat data, which stayed empty).
+        [Fact]
+        public void ABrineWaterHeatPumpWithItsOwnDataCalculates()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.BrineToWater);
+            var hp = (P58HeatGeneratorHeatPump)pump.Generator;
+            hp.bDataPerBin_Standard = false;
+            var data = new P58HeatGeneratorHeatPumpDataClass { enumDataClassType = (short)P58Enums.HpHeatPumpDataClassType.SingleStage_HeatingOnly };
+            data.DataPerBin.Add(new P58HeatGeneratorHeatPumpDataPerBin { ftheta_source_i = 0f, ftheta_sink_i = 35f, fCOP_w_t_i = 4.5f, fPhi_g_rel_i = 1f });
+            data.DataPerBin.Add(new P58HeatGeneratorHeatPumpDataPerBin { ftheta_source_i = 0f, ftheta_sink_i = 55f, fCOP_w_t_i = 3f, fPhi_g_rel_i = 0.92f });
+            hp.DataClasses.Add(data);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
+        }
     }
 }

@@ -229,17 +229,20 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             set { m_DataClasses = value; }
         }
 
-        /// <summary>Operating points used for heating (P58HeatGeneratorHeatPumpDataPerBin).</summary>
+        /// <summary>Operating points used for heating (P58HeatGeneratorHeatPumpDataPerBin); with the
+        /// manufacturer's data those of its single stage data class, or of the highest stage of a
+        /// multi stage or steadily controlled heat pump, where it gives them.</summary>
         public ArrayList DataPerBinHeating
         {
-            get { return m_DataPerBinHeating; }
+            get { return (m_bDataPerBin_Standard ? null : GetDataPerBin((short)(m_enumControlTypeHeatPump == (short)P58Enums.HpHeatPumpExternalDataType.SingleStage ? P58Enums.HpHeatPumpDataClassType.SingleStage_HeatingOnly : P58Enums.HpHeatPumpDataClassType.MultiStageMax_HeatingOnly))) ?? m_DataPerBinHeating; }
             set { m_DataPerBinHeating = value; }
         }
 
-        /// <summary>Operating points used for DHW (P58HeatGeneratorHeatPumpDataPerBin).</summary>
+        /// <summary>Operating points used for DHW (P58HeatGeneratorHeatPumpDataPerBin); with the
+        /// manufacturer's data those of its DHW data class, where it gives them.</summary>
         public ArrayList DataPerBinDHW
         {
-            get { return m_DataPerBinDHW; }
+            get { return (m_bDataPerBin_Standard ? null : GetDataPerBin((short)P58Enums.HpHeatPumpDataClassType.DHW)) ?? m_DataPerBinDHW; }
             set { m_DataPerBinDHW = value; }
         }
 
