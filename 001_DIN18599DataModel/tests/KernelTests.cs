@@ -691,6 +691,22 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(fElectricity, Sum(pump.fQ_h_f), 0);
         }
 
+        // The heating heat pump linked to the hot-water unit heats the hot water, and its electricity for it
+        // is in the final energy for hot water (the hot-water unit did not name the heating unit).
+        [Fact]
+        public void TheHeatingHeatPumpHeatsTheLinkedHotWater()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            b.GetUnitDHW("WU1").Generators.Clear();
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            pump.strLinkedDHWUnitID = "WU1"; pump.bIntegratedBackupSystemDHW = true;
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(Sum(pump.fQ_outg_w_WP) > 0.5f * Sum(pump.fQ_outg_w_g));
+            Assert.InRange(Sum(pump.fQ_w_f), 1f, b.FinalEnergy.TotalFinalEnergy.Q_f.Q_w.fValue);
+        }
+
         // A heat pump of the hot-water unit heats it (its nominal output stayed 0, the backup heated all).
         [Fact]
         public void AHeatPumpOfTheHotWaterUnitHeatsIt()

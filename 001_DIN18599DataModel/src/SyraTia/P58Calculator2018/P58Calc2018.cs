@@ -287,6 +287,7 @@ namespace SyraTia.P58Calculator2018
                                 // A combined heat pump also serves DHW, so the linked DHW unit's
                                 // remaining output is set the same way.
                                 P8DHWGenerationUnit dhwunit = heatpump.LinkedDHWUnit;
+                                dhwunit.OperatingData.strLinkingHeatUnitID = unit.strObjectID;
                                 dhwunit.OperatingData.Monthly[cn].fQ_w_outg_bu = heatpump.fQ_w_outg_bu[cn];
                                 dhwunit.OperatingData.Monthly[cn].fQ_w_outg = heatpump.fQ_w_outg_bu[cn];
                                 dhwunit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(dhwunit.OperatingData.Monthly[cn].fQ_w_outg, 0);
