@@ -650,13 +650,13 @@ namespace DIN18599DataModel.Tests
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "P0_DataModel_Error_0068");
         }
 
-        // Heat pumps: the house heated by an electric heat pump on the standard data (year 2020, output relative
-        // to its nominal output, flow up to 55 °C) in place of its boiler.
+        // Heat pumps: the house heated by an electric heat pump on the standard data (year 2020, flow up to
+        // 55 °C) in place of its boiler.
         private static P58HeatGeneratorHeatPumpComponent NewHeatPump(DIN18599Building b, string unitID, P58Enums.HpHeatPumpType type)
         {
             P58HeatGeneratorHeatPump hp = b.NewHeatGeneratorHeatPump("HP_" + unitID, "Wärmepumpe");
             hp.enumHeatPumpType = (short)type; hp.enumHeatPumpDrive = (short)P58Enums.HpHeatPumpDrive.ElectricDriven;
-            hp.sGeneratorAge = 2020; hp.bOutputCapacityIsRelative = true; hp.ftheta_upper_hp = 55f;
+            hp.sGeneratorAge = 2020; hp.ftheta_upper_hp = 55f;
             var pump = (P58HeatGeneratorHeatPumpComponent)Activator.CreateInstance(typeof(P58HeatGeneratorHeatPumpComponent),
                 BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { unitID + "_WP", "Wärmepumpe", b, unitID }, null);
             pump.strGeneratorID = hp.strObjectID; pump.strEnergySource = "id_Electrical";
@@ -674,9 +674,10 @@ namespace DIN18599DataModel.Tests
             return f;
         }
 
-        // An air/water heat pump heats the house through GEG 2024, on less electricity than the heat it
-        // delivers, and a second calculation gives the same electricity (no tables: the run ended in a null
-        // reference; then the unit did not reset its heat pump, whose sums doubled on every pass).
+        // An air/water heat pump heats the house through GEG 2024 (more than half of the heat, the rest is the
+        // backup's), on less electricity than the heat it delivers, and a second calculation gives the same electricity (no tables: the run ended in a null
+        // reference; then the unit did not reset its heat pump, whose sums doubled on every pass, and the
+        // standard outputs were taken as kW).
         [Fact]
         public void AnAirWaterHeatPumpHeatsTheHouse()
         {
@@ -686,6 +687,7 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.Empty(kernel.GetEventHandling().GetArrayErrors());
             float fElectricity = Sum(pump.fQ_h_f);
+            Assert.True(Sum(pump.fQ_outg_h_WP) > 0.5f * Sum(pump.fQ_outg_h_g));
             Assert.InRange(fElectricity, 1f, Sum(pump.fQ_outg_h_WP));
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.Equal(fElectricity, Sum(pump.fQ_h_f), 0);
@@ -719,8 +721,8 @@ namespace DIN18599DataModel.Tests
             Assert.True(Sum(pump.fQ_outg_w_WP) > 0.5f * Sum(pump.fQ_outg_w_g));
         }
 
-        // A brine/water heat pump with the manufacturer's own data (B0/W35 and B0/W55) calculates (the
-        // calculator read its flat data, which stayed empty).
+        // A brine/water heat pump with the manufacturer's own data (B0/W35 and B0/W55, output relative to its
+        // nominal output) calculates (the calculator read its flat data, which stayed empty).
         [Fact]
         public void ABrineWaterHeatPumpWithItsOwnDataCalculates()
         {
@@ -728,7 +730,7 @@ namespace DIN18599DataModel.Tests
             DIN18599Building b = SmallHouse(kernel.NewBuilding);
             P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.BrineToWater);
             var hp = (P58HeatGeneratorHeatPump)pump.Generator;
-            hp.bDataPerBin_Standard = false;
+            hp.bDataPerBin_Standard = false; hp.bOutputCapacityIsRelative = true;
             var data = new P58HeatGeneratorHeatPumpDataClass { enumDataClassType = (short)P58Enums.HpHeatPumpDataClassType.SingleStage_HeatingOnly };
             data.DataPerBin.Add(new P58HeatGeneratorHeatPumpDataPerBin { ftheta_source_i = 0f, ftheta_sink_i = 35f, fCOP_w_t_i = 4.5f, fPhi_g_rel_i = 1f });
             data.DataPerBin.Add(new P58HeatGeneratorHeatPumpDataPerBin { ftheta_source_i = 0f, ftheta_sink_i = 55f, fCOP_w_t_i = 3f, fPhi_g_rel_i = 0.92f });

@@ -134,7 +134,7 @@ namespace DIN18599P58Calculator
 				theHeatPump.DataPerBinHeating,
 				pHeatPump.bin,
 				pOP,
-				theHeatPump.bOutputCapacityIsRelative
+				theHeatPump.bDataPerBin_Standard || theHeatPump.bOutputCapacityIsRelative
 			);
 
 			float[] Sum_w = new float[12];

@@ -507,7 +507,7 @@ namespace DIN18599P58Calculator
                 oBin.fCOP_C_eff_g_i[i] = CarnotCOP(Math.Max(fSink, oBin.ftheta_source_i[i] + 10.0f), oBin.ftheta_source_i[i]);
                 oBin.ff_T_g_i[i] = oBin.fCOP_C_eff_g_i[i] / pHeatPump.fCOP_C_standard_g_i;
                 oBin.fCOP_sin_i[i] = oPoint.fCOP_w_t_i * oBin.ff_T_g_i[i];
-                oBin.P_gen_sng[i] = oPoint.fPhi_g_rel_i * oBin.ff_T_g_i[i] * (theHeatPump.bOutputCapacityIsRelative ? pQdot_w_max : 1.0f);
+                oBin.P_gen_sng[i] = oPoint.fPhi_g_rel_i * oBin.ff_T_g_i[i] * (theHeatPump.bDataPerBin_Standard || theHeatPump.bOutputCapacityIsRelative ? pQdot_w_max : 1.0f);
                 oBin.P_gen_combi[i] = oBin.P_gen_sng[i];
                 oBin.fCOP_combi_i[i] = oBin.fCOP_sin_i[i];
                 oBin.Phi_gen_combi_corr[i] = oBin.P_gen_combi[i] * oBin.fCOP_combi_i[i];

@@ -311,10 +311,10 @@ namespace DIN18599P58Calculator
                 theResPerDHWBin.ff_T_g_i[i] = theResPerDHWBin.fCOP_C_eff_g_i[i] / pHeatPump.fCOP_C_standard_g_i;
                 theResPerDHWBin.fCOP_sin_i[i] = fheatPumpDataPerBin.fCOP_w_t_i * theResPerDHWBin.ff_T_g_i[i];
 
-				if (theHeatPump.bOutputCapacityIsRelative)
+				if (theHeatPump.bDataPerBin_Standard || theHeatPump.bOutputCapacityIsRelative)
 				{
-					// Relative capacity is multiplied by the maximum DHW load; absolute capacity
-					// is used as given.
+					// Relative capacity, as the standard data give it, is multiplied by the maximum
+					// DHW load; absolute capacity is used as given.
 					theResPerDHWBin.P_gen_sng[i] = fheatPumpDataPerBin.fPhi_g_rel_i * theResPerDHWBin.ff_T_g_i[i] * pQdot_w_max;
 				}
 				else
