@@ -936,5 +936,94 @@ namespace DIN18599DataModel.Tests
             Assert.True(fCoil > 0f);
             Assert.InRange(b.GetUnitHeating("HU1").ResultsEnergy.Annual.fQ_h_ac.outg, fCoil, 1.2f * fCoil);
         }
+
+        // Heat pumps: the house heated by an electric heat pump on the standard data (year 2020, flow up to
+        // 55 °C) in place of its boiler.
+        private static P58HeatGeneratorHeatPumpComponent NewHeatPump(DIN18599Building b, string unitID, P58Enums.HpHeatPumpType type)
+        {
+            P58HeatGeneratorHeatPump hp = b.NewHeatGeneratorHeatPump("HP_" + unitID, "Wärmepumpe");
+            hp.enumHeatPumpType = (short)type; hp.enumHeatPumpDrive = (short)P58Enums.HpHeatPumpDrive.ElectricDriven;
+            hp.sGeneratorAge = 2020; hp.ftheta_upper_hp = 55f;
+            var pump = (P58HeatGeneratorHeatPumpComponent)Activator.CreateInstance(typeof(P58HeatGeneratorHeatPumpComponent),
+                BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { unitID + "_WP", "Wärmepumpe", b, unitID }, null);
+            pump.strGeneratorID = hp.strObjectID; pump.strEnergySource = "id_Electrical";
+            P58GenerationUnit unit = (P58GenerationUnit)b.GetUnitHeating(unitID) ?? b.GetUnitDHW(unitID);
+            unit.Generators.Clear();
+            unit.Generators.Add(pump);
+            return pump;
+        }
+
+        private static float Sum(P0MonthlyValue pValue)
+        {
+            float f = 0f;
+            foreach (float x in pValue.fValues)
+                f += x;
+            return f;
+        }
+
+        // An air/water heat pump heats the house through GEG 2024 (more than half of the heat, the rest is the
+        // backup's), on less electricity than the heat it delivers, and a second calculation gives the same electricity (no tables: the run ended in a null
+        // reference; then the unit did not reset its heat pump, whose sums doubled on every pass, and the
+        // standard outputs were taken as kW).
+        [Fact]
+        public void AnAirWaterHeatPumpHeatsTheHouse()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.Empty(kernel.GetEventHandling().GetArrayErrors());
+            float fElectricity = Sum(pump.fQ_h_f);
+            Assert.True(Sum(pump.fQ_outg_h_WP) > 0.5f * Sum(pump.fQ_outg_h_g));
+            Assert.InRange(fElectricity, 1f, Sum(pump.fQ_outg_h_WP));
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.Equal(fElectricity, Sum(pump.fQ_h_f), 0);
+        }
+
+        // The heating heat pump linked to the hot-water unit heats the hot water, and its electricity for it
+        // is in the final energy for hot water (the hot-water unit did not name the heating unit).
+        [Fact]
+        public void TheHeatingHeatPumpHeatsTheLinkedHotWater()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            b.GetUnitDHW("WU1").Generators.Clear();
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            pump.strLinkedDHWUnitID = "WU1"; pump.bIntegratedBackupSystemDHW = true;
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(Sum(pump.fQ_outg_w_WP) > 0.5f * Sum(pump.fQ_outg_w_g));
+            Assert.InRange(Sum(pump.fQ_w_f), 1f, b.FinalEnergy.TotalFinalEnergy.Q_f.Q_w.fValue);
+        }
+
+        // A heat pump of the hot-water unit heats it (its nominal output stayed 0, the backup heated all).
+        [Fact]
+        public void AHeatPumpOfTheHotWaterUnitHeatsIt()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "WU1", P58Enums.HpHeatPumpType.AirToWater);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(Sum(pump.fQ_outg_w_WP) > 0.5f * Sum(pump.fQ_outg_w_g));
+        }
+
+        // A brine/water heat pump with the manufacturer's own data (B0/W35 and B0/W55, output relative to its
+        // nominal output) calculates (the calculator read its flat data, which stayed empty).
+        [Fact]
+        public void ABrineWaterHeatPumpWithItsOwnDataCalculates()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.BrineToWater);
+            var hp = (P58HeatGeneratorHeatPump)pump.Generator;
+            hp.bDataPerBin_Standard = false; hp.bOutputCapacityIsRelative = true;
+            var data = new P58HeatGeneratorHeatPumpDataClass { enumDataClassType = (short)P58Enums.HpHeatPumpDataClassType.SingleStage_HeatingOnly };
+            data.DataPerBin.Add(new P58HeatGeneratorHeatPumpDataPerBin { ftheta_source_i = 0f, ftheta_sink_i = 35f, fCOP_w_t_i = 4.5f, fPhi_g_rel_i = 1f });
+            data.DataPerBin.Add(new P58HeatGeneratorHeatPumpDataPerBin { ftheta_source_i = 0f, ftheta_sink_i = 55f, fCOP_w_t_i = 3f, fPhi_g_rel_i = 0.92f });
+            hp.DataClasses.Add(data);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
+        }
     }
 }
