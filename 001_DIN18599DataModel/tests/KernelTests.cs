@@ -727,7 +727,7 @@ namespace DIN18599DataModel.Tests
             Assert.True(fQ_l[1] < fQ_l[0]);
         }
 
-        // Cooling (issue 38): the office's zone cooled by an electric compression chiller as ReferenceCoolingSystemSetup
+        // Cooling: the office's zone cooled by an electric compression chiller as ReferenceCoolingSystemSetup
         // builds the reference's: cold water unit 6/12 °C, circuit 14/18 °C, chilled ceiling, a pump in each circuit;
         // air-cooled, or water-cooled with an open cooling tower and its pump.
         private static P7Cooling.P7ColdGeneratorComponent AddChiller(DIN18599Building b, bool bCoolingTower)
@@ -802,8 +802,7 @@ namespace DIN18599DataModel.Tests
             Assert.True(((P7Cooling.P7CircuitPumpComponent)((P7Cooling.P7ColdGenerationUnit)b.UnitCooling["KU1"]).RecoolingCircuitPumps[0]).fQ_Z_d_aux.fValue > 0f);
         }
 
-        // Issue 40: a solar collector and a PV system on standard values, and the collector's heat as renewable heat.
-        // The house's hot water with a flat-plate collector on standard values in its unit, the storage as bivalent
+        // Solar: the house's hot water with a flat-plate collector on standard values in its unit, the storage as bivalent
         // solar storage.
         private static P58HeatGeneratorSolarComponent AddSolarHotWater(DIN18599Building b)
         {
@@ -860,9 +859,7 @@ namespace DIN18599DataModel.Tests
             var check = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
             var result = Assert.Single(check.ResultsGEG24HeatGeneration,
                 r => r.enumFulfillsGEG65PercentType == EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarThermal);
-            float fSolar = 0f;
-            foreach (float f in solar.fQ_w_sol.fValues)
-                fSolar += f;
+            float fSolar = Sum(solar.fQ_w_sol);
             Assert.True(fSolar > 0f);
             Assert.Equal(fSolar, result.fQ_outg_renewable, 1);
         }
@@ -962,9 +959,9 @@ namespace DIN18599DataModel.Tests
         }
 
         // An air/water heat pump heats the house through GEG 2024 (more than half of the heat, the rest is the
-        // backup's), on less electricity than the heat it delivers, and a second calculation gives the same electricity (no tables: the run ended in a null
-        // reference; then the unit did not reset its heat pump, whose sums doubled on every pass, and the
-        // standard outputs were taken as kW).
+        // backup's), on less electricity than the heat it delivers, and a second calculation gives the same
+        // electricity (no tables: the run ended in a null reference; then the unit did not reset its heat pump,
+        // whose sums doubled on every pass, and the standard outputs were taken as kW).
         [Fact]
         public void AnAirWaterHeatPumpHeatsTheHouse()
         {
