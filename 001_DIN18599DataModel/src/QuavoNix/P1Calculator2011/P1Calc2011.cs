@@ -60,14 +60,14 @@ namespace QuavoNix.P1Calculator2011
 
             P0MonthlyValue RenewableEnergy_x = new P0MonthlyValue();
 
-            // Only final energy for heating by sources in the renewable category counts as
-            // renewable demand that on-site production can cover.
+            // The final energy of the electrical sources is the demand that on-site
+            // production can cover.
             foreach (P0Zone zn in pBuilding.Zones.Values)
             {
                 foreach (P1EnergySummary fs in zn.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
                     P1EnergySource es = pBuilding.GetEnergySource(fs.strEnergySourceID);
-                    if (es != null && es.enumCategory == (short)CategoryEnergySource.Renewable)
+                    if (es != null && es.enumCategory == (short)CategoryEnergySource.Electrical)
                     {
                         for (short i = 0; i < 12; i++)
                         {
