@@ -248,8 +248,9 @@ namespace SyraTia.P1Calculator2018
                                     Q_f_rest[iMonth] = 0.0f;
                                 }
                             }
-                            // Add the amount of PV energy that can not be used instantaneous. 
-                            theFeedInRenewableEnergyFromRenewable.Q_f_out_PV[iMonth] += pBuilding.UnitRenewable.ResultsEnergy.Q_f_prod_PV[iMonth] - pBuilding.UnitRenewable.ResultsEnergy.Q_f_use_PV[iMonth];
+                            // Add the amount of PV energy that can not be used instantaneous to the
+                            // feed-in of the building and of the feed-in carrier (both hold the same so far).
+                            theFeedInRenewableEnergyFromRenewable.Q_f_out_PV[iMonth] = theFeedInPVOrWind.Q_f_out_PV[iMonth] += pBuilding.UnitRenewable.ResultsEnergy.Q_f_prod_PV[iMonth] - pBuilding.UnitRenewable.ResultsEnergy.Q_f_use_PV[iMonth];
                         }
                     }
                     else

@@ -4,7 +4,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters
     {
         /// <summary>
         /// Part 9 (electricity generation): the peak power coefficients and the performance factors
-        /// of PV systems on standard values.
+        /// of PV systems on standard values, and the operating times and battery values of the
+        /// self-use method.
         /// </summary>
         private static void FillP9(DataTablesAndStructures db, StandardDataBaseEdition pEdition)
         {
@@ -36,6 +37,26 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             // for every technology.
             float[] performance = { 0.70f, 0.75f, 0.80f };
             db.m_Part9_f_perf = new float[][] { performance, performance, performance };
+
+            // DIN V 18599-9, self-use of PV electricity: the daily operating time t_d [h] of heat pumps
+            // (f_HP = 24 / t_d) and of electric storage heating (f_ESP = 24 / t_d) per
+            // P9Enums.HeatpumpOperationTime / StorageOperationTime. Without cut-off times they run
+            // round the clock (24 h, f = 1). The times with cut-off times and with a special control
+            // (SG ready, building energy management) are not at hand: 24 h stands for them (stand-in,
+            // neutral: no share shifted into the PV hours).
+            db.m_Part9_t_d_HP = new float[] { 24f, 24f, 24f };
+            db.m_Part9_t_d_ESP = new float[] { 24f, 24f, 24f };
+
+            // DIN V 18599-9, batteries per P9Enums.BatteryType (lithium, nickel-iron, lead): [0] not
+            // read, [1] the standard efficiency eta_batt, [2] the discharge time t_dis [h]. The table's
+            // values are not at hand: usual round-trip efficiencies and rated discharge times of the
+            // three kinds (C/2, C/5, C/10) stand in.
+            db.m_Part9_Battery = new float[][]
+            {
+                new float[] { 0f, 0.90f, 2f },
+                new float[] { 0f, 0.70f, 5f },
+                new float[] { 0f, 0.80f, 10f },
+            };
         }
     }
 }
