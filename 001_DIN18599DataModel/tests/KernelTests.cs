@@ -1022,5 +1022,42 @@ namespace DIN18599DataModel.Tests
             Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
             Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
         }
+
+        // EnEV 2013 sets the PV of the heat pump house against its electricity: its primary energy falls against the
+        // same house without PV (the 2011 edition set it only against sources of the renewable category, which none
+        // is, and credited nothing).
+        [Fact]
+        public void EnEV13CreditsThePVOfTheHeatPumpHouse()
+        {
+            var kernel = new VelvaFen.KernelEnEV13();
+            DIN18599Building without = SmallHouse(kernel.NewBuilding), b = SmallHouse(kernel.NewBuilding);
+            NewHeatPump(without, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            var pv = b.UnitRenewable.NewP9RenewableGeneratorPV("PV1", "PV-Anlage");
+            pv.fP_pk_design = 5f; pv.enumOrientation = (short)P0Enums.Orientations.South; pv.fIncline = 30f;
+            Assert.NotNull(kernel.CalculateForEnEV13(without));
+            Assert.NotNull(kernel.CalculateForEnEV13(b));
+            Assert.True(b.PrimaryEnergy.Q_p.fValue < without.PrimaryEnergy.Q_p.fValue - 1000f);
+        }
+
+        // The 2018 edition's self-use method (DIN V 18599-9) calculates the heat pump house with its PV: the primary
+        // energy bought falls against the house without PV and the PV fed in is booked (the part-9 tables of the
+        // method were empty: the run ended in the kernel's error; the PV not used at once missed the feed-in carrier).
+        [Fact]
+        public void Navigator2018SelfUseCreditsThePVAndBooksWhatIsFedIn()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building without = SmallHouse(kernel.NewBuilding), b = SmallHouse(kernel.NewBuilding);
+            NewHeatPump(without, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            var pv = b.UnitRenewable.NewP9RenewableGeneratorPV("PV1", "PV-Anlage");
+            pv.fP_pk_design = 5f; pv.enumOrientation = (short)P0Enums.Orientations.South; pv.fIncline = 30f;
+            b.UnitRenewable.bCalculateSelfUse = true;
+            Assert.True(kernel.CalculateForDIN18599Ver2018(without) >= 0);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.Empty(kernel.GetEventHandling().GetArrayErrors());
+            Assert.True(b.PrimaryEnergy.Q_p_in.fValue < without.PrimaryEnergy.Q_p_in.fValue);
+            Assert.True(b.PrimaryEnergy.Q_p_out.fValue > 0f);
+        }
     }
 }
