@@ -1022,5 +1022,28 @@ namespace DIN18599DataModel.Tests
             Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
             Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
         }
+
+        // The collector on standard values yields heat through the 2025 edition's hourly method (its hourly
+        // irradiance and collector tables were empty: the run ended in a null reference).
+        [Fact]
+        public void Navigator2025ACollectorOnStandardValuesYieldsHeat()
+        {
+            var kernel = new BeldeRen.KernelNavigator2025();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorSolarComponent solar = AddSolarHotWater(b);
+            Assert.True(kernel.CalculateForDIN18599Ver2025(b) >= 0);
+            Assert.True(Sum(solar.fQ_w_sol) > 0f);
+        }
+
+        // The same collector yields heat through the 2007 edition, which reads the same hourly tables.
+        [Fact]
+        public void Navigator2007ACollectorOnStandardValuesYieldsHeat()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorSolarComponent solar = AddSolarHotWater(b);
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            Assert.True(Sum(solar.fQ_w_sol) > 0f);
+        }
     }
 }

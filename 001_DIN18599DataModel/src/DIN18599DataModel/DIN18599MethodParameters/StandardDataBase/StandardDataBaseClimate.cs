@@ -85,9 +85,10 @@ namespace DIN18599DataModel.DIN18599MethodParameters
         /// <summary>
         /// Monthly mean irradiance [W/m²] on a tilted surface from the monthly mean horizontal global
         /// irradiance, integrated over the mean day in steps of 6 minutes; pPeak is the highest
-        /// irradiance on the surface during that day.
+        /// irradiance on the surface during that day, pHourly (if given) gets the mean of each
+        /// hour of solar time (index 0 the hour from 0 to 1 h).
         /// </summary>
-        private static float TiltedIrradiance(float pHorizontal, int pDay, double pIncline, double pAzimuth, out float pPeak)
+        private static float TiltedIrradiance(float pHorizontal, int pDay, double pIncline, double pAzimuth, out float pPeak, float[] pHourly = null)
         {
             double rad = Math.PI / 180.0;
             double phi = PotsdamLatitude * rad, beta = pIncline * rad, gamma = pAzimuth * rad;
@@ -128,6 +129,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
                 double scale = steps / sumZenith;
                 double value = beam * scale * cosSurface[s] + (diffuse * skyView + pHorizontal * GroundReflectance * groundView) * scale * cosZenith[s];
                 peak = Math.Max(peak, value);
+                if (pHourly != null) pHourly[s * 24 / steps] += (float)(value * 24 / steps);
             }
             pPeak = (float)Math.Round(peak, 0);
             return (float)Math.Round(tilted, 1);

@@ -2,6 +2,7 @@ using System;
 using DIN18599DataModel.DIN18599Utilities;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using static DIN18599DataModel.DIN18599Enumerations.P58Enums;
+using Orientations = DIN18599DataModel.DIN18599Enumerations.P0Enums.Orientations;
 
 namespace DIN18599DataModel.DIN18599MethodParameters
 {
@@ -226,6 +227,42 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             // The table's values are not at hand: the shares of the monthly irradiation of a south
             // facing collector in Germany stand for them.
             db.m_Part5_f_M_P8 = new float[] { 0.030f, 0.050f, 0.085f, 0.110f, 0.125f, 0.125f, 0.130f, 0.120f, 0.095f, 0.065f, 0.040f, 0.025f };
+
+            // The tables of the hourly collector method (the 2007 and 2025 editions): q_sol_s45, the mean irradiance
+            // [W/m²] on a 45° south plane in the hours 4 to 21 (row = hour - 4, solar time) of each month's mean day;
+            // f_HN_solar, the month's irradiance on the collector's plane per orientation class (north, north-east ...
+            // north-west) and slope class (taken as 0, 30, 45, 60, 90°) over that on 45° south; thetaDiff_solar, the
+            // collector's over the outdoor temperature per orientation class [K]. The tables are not at hand: the first
+            // two stand in worked out from the reference climate (see BuildReferenceClimate), the last as a collector
+            // at 40 °C over the monthly mean outdoor temperature, for every orientation.
+            P10BoundaryConditions.P10ClimaticZone climate = BuildReferenceClimate();
+            Orientations[] orientationClasses = { Orientations.North, Orientations.NorthEast, Orientations.East, Orientations.SouthEast,
+                Orientations.South, Orientations.SouthWest, Orientations.West, Orientations.NorthWest };
+            db.m_Part5_q_sol_s45 = new float[18][];
+            for (int h = 0; h < 18; h++)
+                db.m_Part5_q_sol_s45[h] = new float[12];
+            for (int m = 0; m < 12; m++)
+            {
+                float[] hourly = new float[24];
+                TiltedIrradiance(climate.Radiation[(int)Orientations.Horizontal][0][m], s_MidMonthDays[m], 45, 0, out float peak, hourly);
+                for (int h = 0; h < 18; h++)
+                    db.m_Part5_q_sol_s45[h][m] = (float)Math.Round(hourly[h + 4], 0);
+            }
+            db.m_Part5_thetaDiff_solar = new float[8][];
+            db.m_Part5_f_HN_solar = new float[8][][];
+            for (int c = 0; c < 8; c++)
+            {
+                db.m_Part5_thetaDiff_solar[c] = new float[12];
+                db.m_Part5_f_HN_solar[c] = new float[5][];
+                for (int i = 0; i < 5; i++)
+                    db.m_Part5_f_HN_solar[c][i] = new float[12];
+                for (int m = 0; m < 12; m++)
+                {
+                    db.m_Part5_thetaDiff_solar[c][m] = 40f - climate.OutsideTemperatures.fValues[m];
+                    for (int i = 0; i < 5; i++)
+                        db.m_Part5_f_HN_solar[c][i][m] = (float)Math.Round(climate.Radiation[(int)orientationClasses[c]][i][m] / climate.Radiation[(int)Orientations.South][2][m], 2);
+                }
+            }
         }
 
         /// <summary>
