@@ -1023,6 +1023,38 @@ namespace DIN18599DataModel.Tests
             Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
         }
 
+        // The air/water heat pump on standard data heats the house through the 2025 edition on less electricity
+        // than its heat, and the electricity reaches final and primary energy (annex C's data were empty and never
+        // reached the calculator: the run ended in a null reference; the heat pump ran 0 days and took the
+        // combined-operation branch, which gave NaN).
+        [Fact]
+        public void Navigator2025AnAirWaterHeatPumpOnStandardDataHeatsTheHouse()
+        {
+            var kernel = new BeldeRen.KernelNavigator2025();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            Assert.True(kernel.CalculateForDIN18599Ver2025(b) >= 0);
+            float fElectricity = Sum(pump.fQ_h_f);
+            Assert.InRange(fElectricity, 1f, Sum(pump.fQ_outg_h_WP));
+            Assert.Equal(fElectricity, b.FinalEnergyHs.TotalFinalEnergy.Q_f_in.fValue, 0);
+            Assert.True(b.PrimaryEnergy.Q_p.fValue > fElectricity);
+        }
+
+        // The same heat pump linked to the hot-water unit heats the hot water through the 2025 edition on less
+        // electricity than that heat.
+        [Fact]
+        public void Navigator2025TheHeatingHeatPumpHeatsTheLinkedHotWater()
+        {
+            var kernel = new BeldeRen.KernelNavigator2025();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            b.GetUnitDHW("WU1").Generators.Clear();
+            P58HeatGeneratorHeatPumpComponent pump = NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            pump.strLinkedDHWUnitID = "WU1"; pump.bIntegratedBackupSystemDHW = true;
+            Assert.True(kernel.CalculateForDIN18599Ver2025(b) >= 0);
+            Assert.InRange(Sum(pump.fQ_w_f), 1f, Sum(pump.fQ_outg_w_WP));
+        }
+
         // The collector on standard values yields heat through the 2025 edition's hourly method (its hourly
         // irradiance and collector tables were empty: the run ended in a null reference).
         [Fact]

@@ -81,12 +81,22 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             set { m_lstPoints_mTn = value; }
         }
 
+        /// <summary>Transfer buffers: the formatter restores the points after the constructor, so OnDeserialized makes the lists.</summary>
+        private P58HeatGeneratorHeatPumpDataPoint14825[] m_Points_nTnForSerialization, m_Points_mTnForSerialization;
+
         protected P58HeatGeneratorHeatPumpData14825(SerializationInfo info, StreamingContext context)
         {
             fTheta_VL_WTOL = info.GetSingle("fTheta_VL_WTOL");
-            m_lstPoints_nTn = new List<P58HeatGeneratorHeatPumpDataPoint14825>((P58HeatGeneratorHeatPumpDataPoint14825[])info.GetValue("m_lstPoints_nTn", typeof(P58HeatGeneratorHeatPumpDataPoint14825[])));
-            m_lstPoints_mTn = new List<P58HeatGeneratorHeatPumpDataPoint14825>((P58HeatGeneratorHeatPumpDataPoint14825[])info.GetValue("m_lstPoints_mTn", typeof(P58HeatGeneratorHeatPumpDataPoint14825[])));
+            m_Points_nTnForSerialization = (P58HeatGeneratorHeatPumpDataPoint14825[])info.GetValue("m_lstPoints_nTn", typeof(P58HeatGeneratorHeatPumpDataPoint14825[]));
+            m_Points_mTnForSerialization = (P58HeatGeneratorHeatPumpDataPoint14825[])info.GetValue("m_lstPoints_mTn", typeof(P58HeatGeneratorHeatPumpDataPoint14825[]));
             m_SerVersionP58HeatGeneratorHeatPumpData14825 = 10702;
+        }
+
+        [OnDeserialized]
+        private void OnDeserialized(StreamingContext context)
+        {
+            m_lstPoints_nTn = new List<P58HeatGeneratorHeatPumpDataPoint14825>(m_Points_nTnForSerialization);
+            m_lstPoints_mTn = new List<P58HeatGeneratorHeatPumpDataPoint14825>(m_Points_mTnForSerialization);
         }
 
         public void GetObjectData(SerializationInfo info, StreamingContext context)

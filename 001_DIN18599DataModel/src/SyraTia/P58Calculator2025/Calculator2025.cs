@@ -383,7 +383,7 @@ namespace SyraTia.P58Calculator2025
 			{
 				for ( short i = 0 ; i < 12 ; i++ )
 				{
-					float ftheta_get_VL = Type.Data14825.fTheta_VL_WTOL;
+					float ftheta_get_VL = get_Data14825( pHeatPump ).fTheta_VL_WTOL;
 
 					// The share above the heat pump's maximum flow temperature falls to the backup
 					// heater. Example: loading 60 °C, cold 10 °C, heat pump limit 55 °C gives
@@ -612,9 +612,9 @@ namespace SyraTia.P58Calculator2025
 				float S_t_OH = pHeatPump.binDHW.ftheta_source_i[ i ] - deltaTheta;
 				float S_t_HG = ftheta_sink + deltaTheta;
 
-				float S_COP_ref = pHeatPump.Gen.Data14825.GetDatapoint_mTn( "C" ).fCOP;
-				float S_T_VL = pHeatPump.Gen.Data14825.GetDatapoint_mTn( "C" ).fTheta_source - deltaTheta;
-				float S_T_HG = pHeatPump.Gen.Data14825.GetDatapoint_mTn( "C" ).fTheta_sink + deltaTheta;
+				float S_COP_ref = get_Data14825( pHeatPump ).GetDatapoint_mTn( "C" ).fCOP;
+				float S_T_VL = get_Data14825( pHeatPump ).GetDatapoint_mTn( "C" ).fTheta_source - deltaTheta;
+				float S_T_HG = get_Data14825( pHeatPump ).GetDatapoint_mTn( "C" ).fTheta_sink + deltaTheta;
 
 				// The Carnot ratio scales the reference COP from test point C to the actual
 				// temperatures. Example with equal temperatures the factor is 1.
@@ -912,7 +912,7 @@ namespace SyraTia.P58Calculator2025
 		//Leistung der Elektro-Wärmepumpe
 		private void DetermineOperatingTimePower( P58HeatGeneratorHeatPumpComponent pHeatPump , P5OperatingData pOP )
 		{
-			if ( pHeatPump.Gen.bOutputCapacityIsRelative )
+			if ( pHeatPump.Gen.bDataPerBin_Standard || pHeatPump.Gen.bOutputCapacityIsRelative )
 			{
 				float t_hp_max = 0;
 				for ( short i = 0 ; i < 12 ; i++ )
@@ -1398,8 +1398,8 @@ namespace SyraTia.P58Calculator2025
 
 				for ( int ithm = 0 ; ithm < 12 ; ithm++ )
 				{
-					// Bin hours are scaled by the share of operating days in a 365-day year.
-					result.H_bin_korr[ ithm ] = result.H_bin[ ithm ] * pOP.fd_x_op_a / 365;
+					// Bin hours are scaled by the share of operating days (the days of use) in a 365-day year.
+					result.H_bin_korr[ ithm ] = result.H_bin[ ithm ] * pOP.fd_nutz_a / 365;
 				}
 
 				result.DH_bin = result.HDH_theta_oG - result.HDH_theta_uG;
@@ -1412,7 +1412,7 @@ namespace SyraTia.P58Calculator2025
 							for ( short j = 0 ; j < 12 ; j++ )
 							{
 								// WTOL ist die Max VL-Temperatur des Wärmeerzeugers
-								if ( Type.Data14825.fTheta_VL_WTOL <= pHeatPump.ftheta_bp )
+								if ( get_Data14825( pHeatPump ).fTheta_VL_WTOL <= pHeatPump.ftheta_bp )
 								{
 									if ( pHeatPump.ftheta_bp <= result.ftheta_uG )
 									{
@@ -1427,7 +1427,7 @@ namespace SyraTia.P58Calculator2025
 										result.fKappa_bu_h[ j ] = result.DH_bin[ j ] / pHeatPump.fHDH_theta_HG[ j ];
 									}
 								}
-								else if ( Type.Data14825.fTheta_VL_WTOL <= result.ftheta_uG )
+								else if ( get_Data14825( pHeatPump ).fTheta_VL_WTOL <= result.ftheta_uG )
 								{
 									result.fKappa_bu_h[ j ] = 0;
 								}
@@ -1634,8 +1634,8 @@ namespace SyraTia.P58Calculator2025
 
 					float tOH = lBinResults.ftheta_source_i[ j ] - deltaTheta;
 					float tHG = pOP.Monthly[ j ].ftheta_VL + deltaTheta;
-					float fT_VL = pHeatPump.Gen.Data14825.GetDatapoint_nTn( "B" ).fTheta_source - deltaTheta;
-					float fT_HG = pHeatPump.Gen.Data14825.GetDatapoint_nTn( "B" ).fTheta_sink + deltaTheta;
+					float fT_VL = get_Data14825( pHeatPump ).GetDatapoint_nTn( "B" ).fTheta_source - deltaTheta;
+					float fT_HG = get_Data14825( pHeatPump ).GetDatapoint_nTn( "B" ).fTheta_sink + deltaTheta;
 					// The Carnot ratio shifts the optimal COP at point B to actual source and flow
 					// temperatures, with a 4 K spread.
 					lBinResults.fCOP_source_sink[ j ] = lBinResults.P( "B" ).fCOP_opt * ( ToKelvin( tHG ) *
@@ -1673,15 +1673,17 @@ namespace SyraTia.P58Calculator2025
 				for ( short i = 0 ; i < pHeatPump.sn_bin ; i++ )
 				{
 					P58ResultsHeatPumpPerBin lBinResults = pHeatPump.bin[ i ];
-					if ( pHeatPump.enumCombinedOperation == (short)P8Enums.HpCombinedOperation.Blocked )
+					if ( pHeatPump.bCombinedHeatPump && pHeatPump.enumCombinedOperation == (short)P8Enums.HpCombinedOperation.Blocked )
 					{
 						// Hot-water hours are split across bins in proportion to the bin's share
 						// of month hours.
 						lBinResults.t_w_gen_op_combi[ j ] = pHeatPump.binDHW.t_w_gen_op_combi[ j ] * lBinResults.H_bin[ j ] / ( Utilities.GetDaysPerMonth( j ) * 24 );
 					}
 					lBinResults.t_w_gen_op_sng[ j ] = pHeatPump.binDHW.t_w_gen_op_sng[ j ] * lBinResults.H_bin[ j ] / ( Utilities.GetDaysPerMonth( j ) * 24 );
-					if ( pHeatPump.enumCombinedOperation == (short)P8Enums.HpCombinedOperation.Blocked )
+					if ( pHeatPump.bCombinedHeatPump && pHeatPump.enumCombinedOperation == (short)P8Enums.HpCombinedOperation.Blocked )
 					{
+						// In combined operation the heat pump heats with its full output in the bin.
+						lBinResults.fPhi_g_i_combi[ j ] = lBinResults.fPhi_100;
 						lBinResults.t_h_gen_op_combi[ j ] = pHeatPump.fQ_outg_h_g[ j ] / lBinResults.fPhi_g_i_combi[ j ];
 						lBinResults.t_gen_op_combi[ j ] = Math.Min( Math.Min( lBinResults.t_w_gen_op_combi[ j ] , lBinResults.t_h_gen_op_combi[ j ] ) , lBinResults.w_time_i_corr[ j ] * pHeatPump.fHH_t[ j ] );
 						lBinResults.fQ_h_outg_combi_i[ j ] = lBinResults.fPhi_g_i_combi[ j ] * lBinResults.t_gen_op_combi[ j ];
@@ -1907,7 +1909,7 @@ namespace SyraTia.P58Calculator2025
 				case P58Enums.HpHeatPumpType.BrineToWater:
 				case P58Enums.HpHeatPumpType.WaterToWater:
 				case P58Enums.HpHeatPumpType.ExhaustToWater:
-					return (float)Math.Round( pHeatPump.ftheta_i - ( pHeatPump.ftheta_i - pHeatPump.fTheta_e_min ) * (float)Math.Pow( ( pHeatPump.Gen.Data14825.fTheta_VL_WTOL - pHeatPump.ftheta_i ) / ( pOP.Configuration.ftheta_VA - pHeatPump.ftheta_i ) , pOP.fn ) );
+					return (float)Math.Round( pHeatPump.ftheta_i - ( pHeatPump.ftheta_i - pHeatPump.fTheta_e_min ) * (float)Math.Pow( ( get_Data14825( pHeatPump ).fTheta_VL_WTOL - pHeatPump.ftheta_i ) / ( pOP.Configuration.ftheta_VA - pHeatPump.ftheta_i ) , pOP.fn ) );
 
 				case P58Enums.HpHeatPumpType.DXToWater:
 				default:
@@ -1947,17 +1949,18 @@ namespace SyraTia.P58Calculator2025
 		{
 			if ( HighTemperatureRow )
 			{
-				return ( pHeatPump.Generator as P58HeatGeneratorHeatPump ).Data14825.GetDatapoint_nTn( LetterID );
+				return get_Data14825( pHeatPump ).GetDatapoint_nTn( LetterID );
 			}
 			else
 			{
-				return ( pHeatPump.Generator as P58HeatGeneratorHeatPump ).Data14825.GetDatapoint_mTn( LetterID );
+				return get_Data14825( pHeatPump ).GetDatapoint_mTn( LetterID );
 			}
 		}
 
 		protected P58HeatGeneratorHeatPumpData14825 get_Data14825( P58HeatGeneratorHeatPumpComponent pHeatPump )
 		{
-			return ( pHeatPump.Generator as P58HeatGeneratorHeatPump ).Data14825;
+			// On standard data the heat pump takes annex C's data set of its kind, else its own data.
+			return pHeatPump.Gen.bDataPerBin_Standard ? theAdditionalInterfaces.theMethodParameters.CurrentlySelectedDataTablesAndStructures.m_Part5_TablesC_HeatpumpDefaults[ (int)pHeatPump.Gen.enHeatPumpType ].Data14825 : ( pHeatPump.Generator as P58HeatGeneratorHeatPump ).Data14825;
 		}
 
 		public float get_deltatheta_M( P58HeatGeneratorHeatPumpComponent pHeatPump )

@@ -374,6 +374,45 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             db.m_Part5_f_pl_FanCoilRadiator = new s22DPoint[] { new s22DPoint(0f, full), new s22DPoint(50f, full) };
             s22DPoint[] floor = { new s22DPoint(10f, full), new s22DPoint(20f, full), new s22DPoint(30f, full) };
             db.m_Part5_f_pl_FloorHeating = new s22DPoint[][] { floor, floor };
+
+            // DIN V 18599-5 T62 and T63, part-load factor f_Pint over the running time share FC [%] (10 points) of the
+            // water heat distributions (radiators/fan coils, the same with storage, floor heating, direct evaporation)
+            // and of the air/air units (compact, split, multisplit, VRF). Not at hand: 1 (no correction) stands in.
+            s21DPoint[] neutral = Points(10f, 1f, 20f, 1f, 30f, 1f, 40f, 1f, 50f, 1f, 60f, 1f, 70f, 1f, 80f, 1f, 90f, 1f, 100f, 1f);
+            db.m_Part5_f_pint_2018_Water = new s21DPoint[][] { neutral, neutral, neutral, neutral };
+            db.m_Part5_f_pint_2018_Air = new s21DPoint[][] { neutral, neutral, neutral, neutral };
+
+            // DIN V 18599-5:2025 annex C, the DIN EN 14825 data set of a heat pump on standard data, one per
+            // HpHeatPumpType (its value the list index), read by the 2025 calculator: the points A to F (outside -7, 2,
+            // 7, 12 °C, E the operating limit -10 °C, F the bivalent point -7 °C) of the 35 °C row (Points_nTn, sinks
+            // 34/30/27/24/35/34 °C) and of the 55 °C row (Points_mTn, 52/42/36/30/55/52 °C), the output in % of the
+            // rated output (the part loads of DIN EN 14825's average climate, 100 % at E), the COP, and the highest
+            // flow temperature 55 °C. The annex is not at hand: COPs typical of current units stand in; the source is
+            // the outside air for air, exhaust air 20 °C, brine 0 °C (also direct evaporation), water 10 °C.
+            if (pEdition == StandardDataBaseEdition.DIN18599_2025 || pEdition == StandardDataBaseEdition.GModG2026)
+            {
+                float[] outside = { -7f, 2f, 7f, 12f, -10f, -7f }, sink35 = { 34f, 30f, 27f, 24f, 35f, 34f }, sink55 = { 52f, 42f, 36f, 30f, 55f, 52f };
+                float[] load = { 88f, 54f, 35f, 15f, 100f, 88f };
+                P58HeatGeneratorHeatPumpDataSet14825 Set(float pSource, float[] pCop35, float[] pCop55)
+                {
+                    P58HeatGeneratorHeatPumpDataSet14825 set = new P58HeatGeneratorHeatPumpDataSet14825();
+                    set.Data14825.fTheta_VL_WTOL = 55f;
+                    for (int i = 0; i < 6; i++)
+                    {
+                        string letter = ((char)('A' + i)).ToString();
+                        float source = float.IsNaN(pSource) ? outside[i] : pSource;
+                        set.Data14825.Points_nTn.Add(new P58HeatGeneratorHeatPumpDataPoint14825 { strPoint = letter, fTheta_source = source, fTheta_sink = sink35[i], fPhi_rel = load[i], fCOP = pCop35[i] });
+                        set.Data14825.Points_mTn.Add(new P58HeatGeneratorHeatPumpDataPoint14825 { strPoint = letter, fTheta_source = source, fTheta_sink = sink55[i], fPhi_rel = load[i], fCOP = pCop55[i] });
+                    }
+                    return set;
+                }
+                P58HeatGeneratorHeatPumpDataSet14825 airSet = Set(float.NaN, new[] { 2.8f, 4.2f, 5.4f, 6.6f, 2.5f, 2.8f }, new[] { 2.0f, 3.0f, 3.9f, 4.9f, 1.8f, 2.0f });
+                P58HeatGeneratorHeatPumpDataSet14825 brineSet = Set(0f, new[] { 4.5f, 5.0f, 5.4f, 5.8f, 4.4f, 4.5f }, new[] { 3.0f, 3.7f, 4.2f, 4.8f, 2.8f, 3.0f });
+                P58HeatGeneratorHeatPumpDataSet14825 waterSet = Set(10f, new[] { 5.5f, 6.0f, 6.4f, 6.8f, 5.4f, 5.5f }, new[] { 3.6f, 4.4f, 5.0f, 5.6f, 3.4f, 3.6f });
+                P58HeatGeneratorHeatPumpDataSet14825 exhaustSet = Set(20f, new[] { 4.0f, 4.4f, 4.8f, 5.2f, 3.9f, 4.0f }, new[] { 2.8f, 3.3f, 3.8f, 4.3f, 2.6f, 2.8f });
+                // AirToWater, AirToAir, BrineToWater, WaterToWater, WaterToDX, BrineToDX, ExhaustToWater, DXToWater.
+                db.m_Part5_TablesC_HeatpumpDefaults = new System.Collections.Generic.List<P58HeatGeneratorHeatPumpDataSet14825> { airSet, airSet, brineSet, waterSet, waterSet, brineSet, exhaustSet, brineSet };
+            }
         }
     }
 }
