@@ -613,7 +613,7 @@ namespace DIN18599DataModel
                         case (int)SystemType.CompressionAirScrewCompressorWithInverter_D:
                         case (int)SystemType.CompressionAirTurboCompressorWithInverter_E:
                         case (int)SystemType.CompressionAirDigitalScrollCompressor_F:
-                            n = m_Data.m_Part7_EER_water_indirect[0].Length;
+                            n = m_Data.m_Part7_EER_air_indirect[0].Length;
                             inter1 = new s20DPoint[n];
                             inter2 = new s20DPoint[n];
 
