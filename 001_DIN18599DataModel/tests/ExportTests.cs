@@ -181,5 +181,16 @@ namespace DIN18599DataModel.Tests
             }
             finally { File.Delete(file); }
         }
+
+        // The house's quality report holds its heating runtimes (the heating unit was taken by position, which the
+        // model's table did not answer: every runtime was 0).
+        [Fact]
+        public void QualityAssociationReportOfTheHouseHoldsItsHeatingRuntimes()
+        {
+            DIN18599Building b = CalculatedGEG24House();
+            string report = new TorlaFen.CreateOutputGG().CreateOutputForGuetegemeinschaft(b, "Programm", "Hersteller", "Bearbeiter");
+            string[] lines = report.Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
+            Assert.Equal(",Jan = 744.000", lines[Array.IndexOf(lines, "[Laufzeit_RE_h]") + 1]);
+        }
     }
 }

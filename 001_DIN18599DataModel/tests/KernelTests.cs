@@ -655,7 +655,7 @@ namespace DIN18599DataModel.Tests
         // Lighting (part 4): the office with one lighting domain on the zone, lit as the GEG 2024 reference building
         // lights it (db.cs id_AL_Ref: tabular, LED, direct/indirect; manual switching); with daylight through the zone's
         // window (facade model analytical) and presence control.
-        private static P4Lighting.P4LightingDomain AddOfficeLighting(DIN18599Building b, bool bDaylight)
+        internal static P4Lighting.P4LightingDomain AddOfficeLighting(DIN18599Building b, bool bDaylight)
         {
             P0Zone z = b.GetZone("Z1");
             z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
@@ -730,7 +730,7 @@ namespace DIN18599DataModel.Tests
         // Cooling: the office's zone cooled by an electric compression chiller as ReferenceCoolingSystemSetup
         // builds the reference's: cold water unit 6/12 °C, circuit 14/18 °C, chilled ceiling, a pump in each circuit;
         // air-cooled, or water-cooled with an open cooling tower and its pump.
-        private static P7Cooling.P7ColdGeneratorComponent AddChiller(DIN18599Building b, bool bCoolingTower)
+        internal static P7Cooling.P7ColdGeneratorComponent AddChiller(DIN18599Building b, bool bCoolingTower)
         {
             P0Zone z = b.GetZone("Z1");
             z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
@@ -1021,6 +1021,19 @@ namespace DIN18599DataModel.Tests
             hp.DataClasses.Add(data);
             Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
             Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
+        }
+
+        // The office with its lighting calculates through the 2025 edition (its ventilation took the zone's first
+        // lighting domain by position, which the model's table did not answer: the run ended in general_error_0001).
+        [Fact]
+        public void Navigator2025CalculatesTheOfficeWithItsLighting()
+        {
+            var kernel = new BeldeRen.KernelNavigator2025();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddOfficeLighting(b, true);
+            Assert.True(kernel.CalculateForDIN18599Ver2025(b) >= 0);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            Assert.True(b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
         }
     }
 }

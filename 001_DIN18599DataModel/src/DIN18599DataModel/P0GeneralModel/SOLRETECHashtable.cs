@@ -54,6 +54,23 @@ namespace DIN18599DataModel.P0GeneralModel
 		#endregion
 		#region methods
 		/// <summary>
+		/// The value under the key; an int gives the value at that position, in the order of Values
+		/// (null past the end).
+		/// </summary>
+		public override object this[object key]
+		{
+			get
+			{
+				if (!(key is int))
+					return base[key];
+				int position = (int)key;
+				foreach (object value in base.Values)
+					if (position-- == 0)
+						return value;
+				return null;
+			}
+		}
+		/// <summary>
 		/// Adds a value under the given key. Returns false and leaves the table unchanged when the
 		/// key is null or already used.
 		/// </summary>
