@@ -182,6 +182,28 @@ namespace DIN18599DataModel.Tests
             finally { File.Delete(file); }
         }
 
+        // The EnEV 2013 control file of the office with lighting and air handling unit lists its carriers, gas and
+        // electricity (they were looked up under an ID the entries never had, and the unit's humidifier without a
+        // carrier ended the export: the list was empty).
+        [Fact]
+        public void EnEV13ControlFileOfTheOfficeListsItsCarriers()
+        {
+            var kernel = new VelvaFen.KernelEnEV13();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddOfficeLighting(b, false);
+            KernelTests.AddAirHandlingUnit(b, false);
+            Assert.NotNull(kernel.CalculateForEnEV13(b));
+            var export = new TorlaFen.CreateCertificateEnEV();
+            TorlaFen.DataModel.EnEV.EnEVDaten data = export.CreateCertificateDataObjectFromBuildingNonResidential(b);
+            Assert.NotNull(data);
+
+            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem_Versionsstand_2016-06-30.xsd";
+            var carriers = doc.Descendants(ns + "Energietraeger-Liste").ToDictionary(e => (string)e.Element(ns + "Energietraegerbezeichnung"),
+                e => (decimal)e.Element(ns + "Endenergiebedarf-Energietraeger-Gesamtgebaeude-spezifisch"));
+            Assert.True(carriers["Erdgas H"] > 0m && carriers["allgemeiner Strommix"] > 0m);
+        }
+
         // The house's quality report holds its heating runtimes (the heating unit was taken by position, which the
         // model's table did not answer: every runtime was 0).
         [Fact]

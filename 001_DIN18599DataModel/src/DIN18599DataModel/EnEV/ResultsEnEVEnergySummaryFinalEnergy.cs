@@ -218,13 +218,14 @@ namespace DIN18599DataModel.EnEV
 		}
 
 		/// <summary>
-		/// ID to identify if this object is resulting from a unit or from an (eg. whole building result)
+		/// ID to identify if this object is resulting from a unit or from an (eg. whole building result);
+		/// where none is set, the ID of its energy source
 		/// </summary>
 		public string strObjectID
 		{
 			get
 			{
-				return m_strObjectID;
+				return m_strObjectID ?? m_strEnergySourceID;
 			}
 			set
 			{

@@ -445,7 +445,7 @@ namespace TorlaFen.Utilities
 		private static Energietraegerenum GetHumidifierPrimarySource(DIN18599Building pBuilding, P7ACSystemUnit pUnit)
 		{
 			if (pUnit.SteamMoistener == null) return Energietraegerenum.Sonstiges;
-			if (pUnit.SteamMoistener.strEnergySource=="") return Energietraegerenum.Sonstiges;
+			if (string.IsNullOrEmpty(pUnit.SteamMoistener.strEnergySource)) return Energietraegerenum.Sonstiges;
 			DIN18599MethodParameters.P1Navigator.P1EnergySource pES = pBuilding.GetEnergySource(pUnit.SteamMoistener.strEnergySource);
 			return GetEnergySource(pES);
 		}
