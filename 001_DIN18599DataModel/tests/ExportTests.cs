@@ -182,6 +182,31 @@ namespace DIN18599DataModel.Tests
             finally { File.Delete(file); }
         }
 
+        // The GEG 2024 control file of the office with lighting, chiller and air handling unit holds its zone with the
+        // lighting, the chiller, the unit with its heat recovery and the carriers, and validates (the zone's first
+        // lighting domain was taken by position, which the model's table did not answer, so the file lost all these;
+        // the heat recovery was set but never marked as given).
+        [Fact]
+        public void GEG24ControlFileOfTheOfficeHoldsItsZoneAndSystems()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddOfficeLighting(b, true);
+            KernelTests.AddChiller(b, false);
+            KernelTests.AddAirHandlingUnit(b, false);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var export = new TorlaFen.CreateCertificateGEG24();
+            Kontrollsystem_GEG_2024.GEGDaten data = export.CreateCertificateDataObjectFromBuildingNonResidential(b);
+            Assert.NotNull(data);
+
+            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2024_V1_0.xsd";
+            Assert.NotNull(doc.Descendants(ns + "Zone").Single().Element(ns + "Beleuchtungs-System"));
+            Assert.Single(doc.Descendants(ns + "Kaelteanlage"));
+            Assert.Equal(60, (int)doc.Descendants(ns + "RLT-System").Single().Element(ns + "WRG-Rueckwaermzahl"));
+            Assert.NotEmpty(doc.Descendants(ns + "Energietraeger-Liste"));
+        }
+
         // The EnEV 2013 control file of the office with lighting and air handling unit lists its carriers, gas and
         // electricity (they were looked up under an ID the entries never had, and the unit's humidifier without a
         // carrier ended the export: the list was empty).

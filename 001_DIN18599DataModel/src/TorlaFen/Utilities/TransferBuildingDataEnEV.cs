@@ -154,6 +154,7 @@ namespace TorlaFen.Utilities
             pBedarfsDez.BauteilDach = AddBauteileRoof(pZones);
             pBedarfsDez.Waermebrueckenzuschlag = GetHeatBridgeSurcharge(pBuilding);
             pBedarfsDez.mittlereWaermedurchgangskoeffizienten = pEnEVResults.NonResidential.bIsMaxMeanUValueNotExceeded;
+            pBedarfsDez.mittlereWaermedurchgangskoeffizientenSpecified = true;
             // Type 0 selects the transmission heat sinks.
             pBedarfsDez.Transmissionswaermesenken = GetSinksOrSources(pZones, 0);
             // Air tightness is taken from the first zone only. A building without zones fails here
@@ -177,6 +178,7 @@ namespace TorlaFen.Utilities
             pBedarfsDez.Automatisierungsgrad = GetAutomationHeatingLevel(pBuilding);
             pBedarfsDez.AutomatisierungsgradTechnischesGebaeudemanagement = GetAutomationCoolingLevel(pBuilding);
             pBedarfsDez.angerechneterlokalererneuerbarerStrom = GetPVExport(pEnEVResults, false);
+            pBedarfsDez.angerechneterlokalererneuerbarerStromSpecified = true;
             pBedarfsDez.EnergietraegerListe = GetEnergiesources(pBuilding, pEnEVResults);
 
 			decimal dclEndenergiebedarfWaermeNGF, dclEndenergiebedarfStromNGF;
@@ -196,6 +198,7 @@ namespace TorlaFen.Utilities
 			pBedarfsDez.Vereinfachungen185991D = false;
 			AddNichtwohngebaeudeEEWG(pEnEVResults.NonResidential.Supplement2, pBedarfsDez, pEnEVResults);
 			pBedarfsDez.SommerlicherWaermeschutz = true;
+			pBedarfsDez.SommerlicherWaermeschutzSpecified = true;
 		}
 
 		/// <summary>
@@ -430,12 +433,14 @@ namespace TorlaFen.Utilities
 				pHSU.FunktionZuluft = GetPresentZuluft(pBuilding, pACU);
 				pHSU.FunktionAbluft = GetPresentAbluft(pBuilding, pACU);
 				pHSU.WRGRueckwaermzahl = GetHeatrecoveryRate(pBuilding, pACU);
+				pHSU.WRGRueckwaermzahlSpecified = true;
 				pHSU.FunktionHeizregister = GetHeatingRegister(pBuilding, pACU);
 				pHSU.FunktionDampfbefeuchter = GetSteamHumidifier(pBuilding, pACU);
 				pHSU.FunktionWasserbefeuchter = GetWaterHumidifier(pBuilding, pACU);
 				// Without a steam humidifier, or when its source ID is empty, the carrier is
 				// Sonstiges.
 				pHSU.EnergietraegerBefeuchtung = GetHumidifierPrimarySource(pBuilding, pACU);
+				pHSU.EnergietraegerBefeuchtungSpecified = pACU.enTypeHumidification != P3Enums.HumidificationSystem.NoHumidification;
 				pHSU.Anzahlbaugleiche = 1;
 				lHVAC.Add(pHSU);
 			}

@@ -130,6 +130,7 @@ namespace TorlaFen.Utilities
 
 
             oDaten.mittlereWaermedurchgangskoeffizienten = pGEGResults.NonResidential.bIsMaxMeanUValueNotExceeded;
+            oDaten.mittlereWaermedurchgangskoeffizientenSpecified = true;
             oDaten.Transmissionswaermesenken = GetSinksOrSources(arrZones, 0);
             // Air tightness is taken from the first zone in dictionary order only. With no zones
             // at all, arrZones[0] throws.
@@ -163,6 +164,7 @@ namespace TorlaFen.Utilities
             // Called without the residential flag, so the value comes from the non-residential
             // table. The key check inside still uses the residential table.
             oDaten.angerechneterlokalererneuerbarerStrom = GetLocalRenewableElectricity(pGEGResults);
+            oDaten.angerechneterlokalererneuerbarerStromSpecified = true;
 
             oDaten.EnergietraegerListe = GetEnergietraegerListeNWG(pBuilding, pGEGResults);
 
@@ -250,6 +252,7 @@ namespace TorlaFen.Utilities
             // Summer heat protection is always reported as fulfilled for non-residential
             // buildings, and always as not fulfilled for residential ones.
             oDaten.SommerlicherWaermeschutz = true;
+            oDaten.SommerlicherWaermeschutzSpecified = true;
 
             pDataObject.GebaeudebezogeneDaten.Angabenerhaeltlich = "http://www.meltavik-energieeinsparung.de";
 
@@ -737,10 +740,12 @@ namespace TorlaFen.Utilities
                 oDaten.FunktionZuluft = GetRLTFunction_zuluft(pBuilding, oUnit);
                 oDaten.FunktionAbluft = GetRLTFunction_abluft(pBuilding, oUnit);
                 oDaten.WRGRueckwaermzahl = GetRLTWRGRueckwaermzahl(pBuilding, oUnit);
+                oDaten.WRGRueckwaermzahlSpecified = true;
                 oDaten.FunktionHeizregister = GetRLTFunction_heizregister(pBuilding, oUnit);
                 oDaten.FunktionDampfbefeuchter = GetRLTFunction_dampfbefeuchter(pBuilding, oUnit);
                 oDaten.FunktionWasserbefeuchter = GetRLTFunction_wasserbefeuchter(pBuilding, oUnit);
                 oDaten.EnergietraegerBefeuchtung = GetRLTTraeger(pBuilding, oUnit);
+                oDaten.EnergietraegerBefeuchtungSpecified = oUnit.enTypeHumidification != DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationSystem.NoHumidification;
                 oDaten.Anzahlbaugleiche = 1;
                 lstDaten.Add(oDaten);
             }

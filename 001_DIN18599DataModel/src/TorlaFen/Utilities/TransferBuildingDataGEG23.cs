@@ -247,6 +247,7 @@ namespace TorlaFen.Utilities
             // This flag is taken directly from the results: true when the maximum mean U-values
             // are not exceeded.
             oNWGBedarfsdaten.mittlereWaermedurchgangskoeffizienten = pGEGResults.NonResidential.bIsMaxMeanUValueNotExceeded;
+            oNWGBedarfsdaten.mittlereWaermedurchgangskoeffizientenSpecified = true;
             oNWGBedarfsdaten.Transmissionswaermesenken = GetSinksOrSources(arrZones, 0);
             // Air tightness is read from the first zone only. This requires at least one zone.
             oNWGBedarfsdaten.Luftdichtheit = GetAirTightnessCategory(arrZones[0]);
@@ -271,6 +272,7 @@ namespace TorlaFen.Utilities
             oNWGBedarfsdaten.AutomatisierungsgradTechnischesGebaeudemanagement = AddAutomationLevelTGM(pBuilding);
 
             oNWGBedarfsdaten.angerechneterlokalererneuerbarerStrom = GetLocalElectrictyResidential(pGEGResults, false); //=Stromgutschrift!
+            oNWGBedarfsdaten.angerechneterlokalererneuerbarerStromSpecified = true;
 
             oNWGBedarfsdaten.EnergietraegerListe = AddEnergyCarriers(pBuilding,pGEGResults); 
             decimal decWaerme, decStrom;
@@ -334,6 +336,7 @@ namespace TorlaFen.Utilities
 
 
             oNWGBedarfsdaten.SommerlicherWaermeschutz = true;
+            oNWGBedarfsdaten.SommerlicherWaermeschutzSpecified = true;
 
             pDataObject.GebaeudebezogeneDaten.Angabenerhaeltlich = "http://www.meltavik-energieeinsparung.de";
 
@@ -645,10 +648,12 @@ namespace TorlaFen.Utilities
                 oSys.FunktionZuluft = isSystemWithSupplyAir(pBuilding, pAC);
                 oSys.FunktionAbluft = isSystemWithExtractionAir(pBuilding, pAC);
                 oSys.WRGRueckwaermzahl = GetHeatRecoveryPercentage(pBuilding, pAC);
+                oSys.WRGRueckwaermzahlSpecified = true;
                 oSys.FunktionHeizregister = isHeatingCoil(pBuilding, pAC);
                 oSys.FunktionDampfbefeuchter = isSteamMoistener(pBuilding, pAC);
                 oSys.FunktionWasserbefeuchter = isWaterMoistener(pBuilding, pAC);
                 oSys.EnergietraegerBefeuchtung = GetSteamMoistenerEnergySource(pBuilding, pAC);
+                oSys.EnergietraegerBefeuchtungSpecified = pAC.enTypeHumidification != DIN18599DataModel.DIN18599Enumerations.P3Enums.HumidificationSystem.NoHumidification;
                 oSys.Anzahlbaugleiche = 1;
                 lstDHW.Add(oSys);
             }

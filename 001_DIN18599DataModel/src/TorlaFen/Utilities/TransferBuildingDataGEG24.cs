@@ -125,6 +125,7 @@ namespace TorlaFen.Utilities
             // Called without a zone, this gives the area-weighted surcharge over all zones.
             oBedarfsConfig.Waermebrueckenzuschlag = GetHeatBridgeSurcharge(pBuilding);
             oBedarfsConfig.mittlereWaermedurchgangskoeffizienten = pGEGResults.NonResidential.bIsMaxMeanUValueNotExceeded;
+            oBedarfsConfig.mittlereWaermedurchgangskoeffizientenSpecified = true;
 
             // Type 0 gives the transmission sinks over all zones, truncated to an integer.
             oBedarfsConfig.Transmissionswaermesenken = GetSinksOrSources(arrZones, 0);
@@ -157,6 +158,7 @@ namespace TorlaFen.Utilities
             oBedarfsConfig.AutomatisierungsgradTechnischesGebaeudemanagement = GetAutomatisierungsgradTGA(pBuilding);
 
             oBedarfsConfig.angerechneterlokalererneuerbarerStrom = GetPVResult(pGEGResults, false);
+            oBedarfsConfig.angerechneterlokalererneuerbarerStromSpecified = true;
 
             // Überführung EnergietraegerListe
             oBedarfsConfig.EnergietraegerListe = GetEnergietraegerListeNWG(pBuilding, pGEGResults);
@@ -223,6 +225,7 @@ namespace TorlaFen.Utilities
             // Summer heat protection is reported as fulfilled for non-residential buildings and as
             // not fulfilled for residential ones.
             oBedarfsConfig.SommerlicherWaermeschutz = true;
+            oBedarfsConfig.SommerlicherWaermeschutzSpecified = true;
 
             pDataObject.GebaeudebezogeneDaten.Angabenerhaeltlich = "http://www.meltavik-energieeinsparung.de";
 
@@ -760,10 +763,12 @@ namespace TorlaFen.Utilities
                 rlt.FunktionZuluft = GetFunctionAirSupply(pBuilding, unit);
                 rlt.FunktionAbluft = GetFunctionAirRemove(pBuilding, unit);
                 rlt.WRGRueckwaermzahl = GetWRGRueckwaermzahl(pBuilding, unit);
+                rlt.WRGRueckwaermzahlSpecified = true;
                 rlt.FunktionHeizregister = GetFunctionAirHeataterElement(pBuilding, unit);
                 rlt.FunktionDampfbefeuchter = GetFunctionAirSteamMoistener(pBuilding, unit);
                 rlt.FunktionWasserbefeuchter = GetFunctionAirWaterMoistener(pBuilding, unit);
                 rlt.EnergietraegerBefeuchtung = GetHumidifierEnergy(pBuilding, unit);
+                rlt.EnergietraegerBefeuchtungSpecified = unit.enTypeHumidification != P3Enums.HumidificationSystem.NoHumidification;
                 rlt.Anzahlbaugleiche = 1;
                 listRLTAnlageDaten.Add(rlt);
             }
