@@ -181,5 +181,63 @@ namespace DIN18599DataModel.Tests
             }
             finally { File.Delete(file); }
         }
+
+        // The GEG 2024 control file of the office with lighting, chiller and air handling unit holds its zone with the
+        // lighting, the chiller, the unit with its heat recovery and the carriers, and validates (the zone's first
+        // lighting domain was taken by position, which the model's table did not answer, so the file lost all these;
+        // the heat recovery was set but never marked as given).
+        [Fact]
+        public void GEG24ControlFileOfTheOfficeHoldsItsZoneAndSystems()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddOfficeLighting(b, true);
+            KernelTests.AddChiller(b, false);
+            KernelTests.AddAirHandlingUnit(b, false);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var export = new TorlaFen.CreateCertificateGEG24();
+            Kontrollsystem_GEG_2024.GEGDaten data = export.CreateCertificateDataObjectFromBuildingNonResidential(b);
+            Assert.NotNull(data);
+
+            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2024_V1_0.xsd";
+            Assert.NotNull(doc.Descendants(ns + "Zone").Single().Element(ns + "Beleuchtungs-System"));
+            Assert.Single(doc.Descendants(ns + "Kaelteanlage"));
+            Assert.Equal(60, (int)doc.Descendants(ns + "RLT-System").Single().Element(ns + "WRG-Rueckwaermzahl"));
+            Assert.NotEmpty(doc.Descendants(ns + "Energietraeger-Liste"));
+        }
+
+        // The EnEV 2013 control file of the office with lighting and air handling unit lists its carriers, gas and
+        // electricity (they were looked up under an ID the entries never had, and the unit's humidifier without a
+        // carrier ended the export: the list was empty).
+        [Fact]
+        public void EnEV13ControlFileOfTheOfficeListsItsCarriers()
+        {
+            var kernel = new VelvaFen.KernelEnEV13();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddOfficeLighting(b, false);
+            KernelTests.AddAirHandlingUnit(b, false);
+            Assert.NotNull(kernel.CalculateForEnEV13(b));
+            var export = new TorlaFen.CreateCertificateEnEV();
+            TorlaFen.DataModel.EnEV.EnEVDaten data = export.CreateCertificateDataObjectFromBuildingNonResidential(b);
+            Assert.NotNull(data);
+
+            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem_Versionsstand_2016-06-30.xsd";
+            var carriers = doc.Descendants(ns + "Energietraeger-Liste").ToDictionary(e => (string)e.Element(ns + "Energietraegerbezeichnung"),
+                e => (decimal)e.Element(ns + "Endenergiebedarf-Energietraeger-Gesamtgebaeude-spezifisch"));
+            Assert.True(carriers["Erdgas H"] > 0m && carriers["allgemeiner Strommix"] > 0m);
+        }
+
+        // The house's quality report holds its heating runtimes (the heating unit was taken by position, which the
+        // model's table did not answer: every runtime was 0).
+        [Fact]
+        public void QualityAssociationReportOfTheHouseHoldsItsHeatingRuntimes()
+        {
+            DIN18599Building b = CalculatedGEG24House();
+            string report = new TorlaFen.CreateOutputGG().CreateOutputForGuetegemeinschaft(b, "Programm", "Hersteller", "Bearbeiter");
+            string[] lines = report.Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
+            Assert.Equal(",Jan = 744.000", lines[Array.IndexOf(lines, "[Laufzeit_RE_h]") + 1]);
+        }
     }
 }
