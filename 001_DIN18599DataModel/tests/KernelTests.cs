@@ -1022,5 +1022,41 @@ namespace DIN18599DataModel.Tests
             Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
             Assert.InRange(Sum(pump.fQ_h_f), 1f, Sum(pump.fQ_outg_h_WP));
         }
+
+        // The office with lighting written to its file and read back calculates the same lighting through GEG 2024
+        // (the lighting domain wrote only the IDs of its lighting and control, which came back unlinked: the run
+        // ended in a null reference).
+        [Fact]
+        public void TheOfficesLightingReadBackFromItsFileIsCalculatedAsBefore()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddOfficeLighting(b, false);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var io = new DIN18599IO.IO();
+            var file = new System.IO.MemoryStream();
+            Assert.True(io.WriteObjectToStream(file, b, true));
+            file.Position = 0;
+            var read = (DIN18599Building)io.ReadObjectFromStream(file, true);
+            read.AdditionalInterfaces = b.AdditionalInterfaces;
+
+            Assert.NotNull(kernel.CalculateForGEG24(read));
+            Assert.True(b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
+            Assert.Equal(b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue, read.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue, 1);
+        }
+
+        // EnEV 2007 calculates the office with lighting; its reference building, a clone, lights it with the
+        // reference's fluorescent tubes, more than the office's LEDs (the clone's lighting domains came back unlinked).
+        [Fact]
+        public void EnEV07CalculatesTheOfficesLighting()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddOfficeLighting(b, false);
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
+            Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue);
+        }
     }
 }

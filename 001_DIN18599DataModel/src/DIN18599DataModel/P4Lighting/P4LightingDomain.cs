@@ -11,7 +11,7 @@ namespace DIN18599DataModel.P4Lighting
 {
     /// <summary>
     /// Lighting domain of a zone (DIN V 18599-4, Beleuchtungsbereich): area, room geometry, the
-    /// artificial lighting and lighting control it uses (kept by the building and linked by ID),
+    /// artificial lighting and lighting control it uses (kept by the building, linked and saved with their IDs),
     /// the daylight input, the facades (construction elements) or their Simple2D substitutes, and
     /// the values taken from its user profile. The calculated values and the results are not
     /// saved.
@@ -40,7 +40,7 @@ namespace DIN18599DataModel.P4Lighting
 
         #endregion
 
-        private int m_SerVersionP4LightingDomain = 10702;
+        private int m_SerVersionP4LightingDomain = 10703;
 
         #region input data
         /// <summary>ID of the user profile of the lighting domain</summary>
@@ -100,12 +100,9 @@ namespace DIN18599DataModel.P4Lighting
         protected ArrayList m_alFsSubstitutesForSimple2D = new ArrayList();
         #endregion
 
-        #region references and results (not saved)
-        [NonSerialized]
+        #region references (saved from version 10703 on) and results (not saved)
         protected P4ArtificialLighting m_ArtificialLighting;
-        [NonSerialized]
         protected P4LightingControl m_LightingControl;
-        [NonSerialized]
         protected P0Zone m_ParentZone;
         [NonSerialized]
         protected P4BoundingPolygon m_BoundingPolygon;
@@ -345,6 +342,12 @@ namespace DIN18599DataModel.P4Lighting
             m_Daylighting = (P4Daylighting)info.GetValue("m_Daylighting", typeof(P4Daylighting));
             m_ConstructionElements = (ArrayList)info.GetValue("m_ConstructionElements", typeof(ArrayList));
             m_alFsSubstitutesForSimple2D = (ArrayList)info.GetValue("m_alFsSubstitutesForSimple2D", typeof(ArrayList));
+            if (iSerVersion >= 10703)
+            {
+                m_ArtificialLighting = (P4ArtificialLighting)info.GetValue("m_ArtificialLighting", typeof(P4ArtificialLighting));
+                m_LightingControl = (P4LightingControl)info.GetValue("m_LightingControl", typeof(P4LightingControl));
+                m_ParentZone = (P0Zone)info.GetValue("m_ParentZone", typeof(P0Zone));
+            }
             // results are not saved; field initializers do not run on deserialization
             m_ResultsParameterLightingDomain = new P4LightingDomainResultsParameter();
             m_t_eff_Tag_Tl = new float[12];
@@ -383,6 +386,9 @@ namespace DIN18599DataModel.P4Lighting
             info.AddValue("m_Daylighting", m_Daylighting);
             info.AddValue("m_ConstructionElements", m_ConstructionElements);
             info.AddValue("m_alFsSubstitutesForSimple2D", m_alFsSubstitutesForSimple2D);
+            info.AddValue("m_ArtificialLighting", m_ArtificialLighting);
+            info.AddValue("m_LightingControl", m_LightingControl);
+            info.AddValue("m_ParentZone", m_ParentZone);
         }
         #endregion
     }
