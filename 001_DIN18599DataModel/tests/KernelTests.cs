@@ -1058,5 +1058,29 @@ namespace DIN18599DataModel.Tests
             Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
             Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue);
         }
+
+        // The floor's ground value (steady coefficient L_s, DIN EN ISO 13370), which the 2007 and 2011 editions ask
+        // for in a cooled zone.
+        private static void SetGroundValue(DIN18599Building b)
+        {
+            P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
+            floor.HeatTransferToGroundProperty = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+            floor.HeatTransferToGroundProperty_ReferenceBuilding = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+        }
+
+        // The cooled office calculates its chiller and pumps through the 2007 edition (its part-load table was empty).
+        [Fact]
+        public void Navigator2007CalculatesTheOfficesChiller()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P7Cooling.P7ColdGeneratorComponent chiller = AddChiller(b, false);
+            SetGroundValue(b);
+
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            Assert.True(chiller.fQ_C_f_elektr.fValue > 0f);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Cooling.fValue > 0f);
+        }
     }
 }

@@ -7,7 +7,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters
         /// <summary>
         /// Part 7 (cooling): emission and distribution of cold water, pumps, compression chillers
         /// with their recooling, cold storage, free cooling and the humidifiers of air handling units.
-        /// The tables are the same for every edition.
+        /// The tables are the same for every edition; only the 2007 edition has the joined part-load table.
         /// </summary>
         private static void FillP7(DataTablesAndStructures db, StandardDataBaseEdition pEdition)
         {
@@ -102,6 +102,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters
             // checked against the standard.
             db.m_Part7_PLV_AV_Air = P7Table(8, 5, 17, 2, 1f);
             db.m_Part7_PLV_AV_Water = P7Table(8, 5, 17, 8, 1f);
+            // DIN V 18599-7:2007 Tables A.2 to A.15, PLV_AV and f_R_AV in one table: row = system
+            // group 0..6 * 5 + circuit index, column = characteristic value table 0..13 * 9 +
+            // water-cooled inlet 0/4 + recooling 0/2 + (0 PLV_AV, 1 f_R_AV), air-cooled 8
+            // (P7MethodParameters.Get_PLV_AV, Get_f_R_AV). Not at hand: 1.0, as in the tables
+            // above, stands for each until they are checked against the standard.
+            if (pEdition == StandardDataBaseEdition.DIN18599_2007)
+                db.m_Part7_PLV_AV_and_f_R_AV = P7Table(35, 126, 1f);
 
             // DIN V 18599-7 Table 19, specific electric power of the recooler q_R,el [kW/kW] per
             // ChillerRecooling (evaporative, dry), ChillerRecoolingWaterCircuit (closed, open) and
