@@ -1082,5 +1082,24 @@ namespace DIN18599DataModel.Tests
             Assert.True(chiller.fQ_C_f_elektr.fValue > 0f);
             Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Cooling.fValue > 0f);
         }
+
+        // An air handling unit that heats, cools and humidifies the office with electric steam calculates through
+        // GEG 2024, the steam's electricity in the final energy (the table of the steam generation was empty).
+        [Fact]
+        public void GEG24CalculatesAnAirHandlingUnitWithSteamHumidification()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P7ACSystemUnit unit = AddAirHandlingUnit(b, true);
+            unit.enTypeHumidification = P3Enums.HumidificationSystem.Steam;
+            P3ACDomain domain = b.GetZone("Z1").ZoneVentilation.MechanicalVentilationForNonResZone;
+            domain.enAirConditioning = P2Enums.AirConditioning.ACTemperaturControlledWithHeatingAndCoolingFunction;
+            domain.bHasHumidification = true;
+            SetGroundValue(b);
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(unit.ResultsEnergy.Annual.fQ_m_ac.f > 0f);
+            Assert.Equal(unit.ResultsEnergy.Annual.fQ_m_ac.f, b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_st_ac.fValue, 0);
+        }
     }
 }

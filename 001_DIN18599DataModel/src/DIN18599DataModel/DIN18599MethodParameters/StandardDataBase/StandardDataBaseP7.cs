@@ -144,6 +144,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters
                     db.m_Part7_P_el_mh[type][control] = new float[] { auxiliary[type], 0f };
             }
             db.m_Part7_f_mh = P7Table(4, 4, 2, 1f);
+            // DIN V 18599-7, factor f_m,ac,f of the steam humidifier's final energy to its steam
+            // heat per ACSteamGeneration: electric, gas-fired, oil-fired, district, district with
+            // jacket heating (Get_f_m_ac_f). Not at hand: 1.0 for the electric generator and 1.1
+            // for the others stand in until they are checked against the standard.
+            db.m_Part7_f_m_ac_f = new float[] { 1f, 1.1f, 1.1f, 1.1f, 1.1f };
         }
 
         /// <summary>An interpolation table of (x, y) pairs, as part 7 reads them.</summary>
