@@ -1059,6 +1059,21 @@ namespace DIN18599DataModel.Tests
             Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue);
         }
 
+        // EnEV 2007 calculates the office with an air handling unit; the reference building's unit serves the zone
+        // with the reference fans (SFP 1.5/1.0, as the office's), so they use what the office's fans use (the zone
+        // pointed at the deleted unit; linked, the reference unit moved no air).
+        [Fact]
+        public void EnEV07GivesTheReferenceOfTheOfficeWithAnAirHandlingUnitFanEnergy()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddAirHandlingUnit(b, false);
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Ventilation.fValue > 0f);
+            Assert.Equal(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Ventilation.fValue, reference.FinalEnergy.TotalFinalEnergy.Q_f.W.Ventilation.fValue, 0);
+        }
+
         // The floor's ground value (steady coefficient L_s, DIN EN ISO 13370), which the 2007 and 2011 editions ask
         // for in a cooled zone.
         private static void SetGroundValue(DIN18599Building b)

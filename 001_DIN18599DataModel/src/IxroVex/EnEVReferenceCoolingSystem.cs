@@ -84,11 +84,11 @@ namespace IxroVex
                         }
                         if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == AirConditioning.SimpleACWithHeatExchangersWithoutControls)
                         {
-                            bNeedsACUnit = true;
+                            bNeedsACUnit = bNeedsAirCircuit = true;
                         }
                         else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingFunction)
                         {
-                            bNeedsACUnit = true;
+                            bNeedsACUnit = bNeedsAirCircuit = true;
                             bACWithHeatingFunction = true;
                             bAirHeatingRequired = true;
                         }
@@ -235,8 +235,7 @@ namespace IxroVex
 
         internal void CreateAirCircuit(DIN18599Building building)
         {
-            // Only set by a zone with temperature-controlled AC with heating and cooling function,
-            // and only when the model had both AC and cooling units.
+            // Set by a zone with any air conditioning, and only when the model had an AC unit.
             if (bNeedsAirCircuit)
             {
                 P7AirCircuit airCircuit = building.NewCircuitAir(strAirCircuitID, "EnEV Referenzanlage - Kaltluftkreis");
@@ -341,6 +340,9 @@ namespace IxroVex
         {
             acUnit.bIntegratedFluidCirculationSystem = true;
             acUnit.btheta_h_ac_Standard = true;
+            // specific fan power of supply and exhaust air [kW/(m³/s)], as the EnEV 2009 reference unit has it
+            acUnit.fP_sfp_ZUL = 1.5f;
+            acUnit.fP_sfp_ABL = 1.0f;
         }
 
         internal void SetHeatRecoveryParameters (P7ACHeatRecovery heatRecovery)

@@ -243,6 +243,8 @@ namespace IxroVex
 				prepareVariantCalculation.PrepareReference( pOriginalBuilding, myRefBuilding );
 				myCalculators.CalculatorP1.CheckConsistency.DetermineNetEnergyForDHWForRefBuilding( myRefBuilding );
 				referenceBuildingAdaption.CreateReferenceSystem( myRefBuilding );
+				myRefBuilding.GenerateZoneHVACConfig();
+				myCalculators.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit( myRefBuilding );
 				prepareReferenceBuilding.PrepareCalculation( myRefBuilding );
 			}
 			catch ( Exception e )
