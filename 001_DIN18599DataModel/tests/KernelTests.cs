@@ -1127,5 +1127,99 @@ namespace DIN18599DataModel.Tests
             Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
             Assert.True(b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
         }
+
+        // The office with lighting written to its file and read back calculates the same lighting through GEG 2024
+        // (the lighting domain wrote only the IDs of its lighting and control, which came back unlinked: the run
+        // ended in a null reference).
+        [Fact]
+        public void TheOfficesLightingReadBackFromItsFileIsCalculatedAsBefore()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddOfficeLighting(b, false);
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var io = new DIN18599IO.IO();
+            var file = new System.IO.MemoryStream();
+            Assert.True(io.WriteObjectToStream(file, b, true));
+            file.Position = 0;
+            var read = (DIN18599Building)io.ReadObjectFromStream(file, true);
+            read.AdditionalInterfaces = b.AdditionalInterfaces;
+
+            Assert.NotNull(kernel.CalculateForGEG24(read));
+            Assert.True(b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
+            Assert.Equal(b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue, read.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_l.fValue, 1);
+        }
+
+        // EnEV 2007 calculates the office with lighting; its reference building, a clone, lights it with the
+        // reference's fluorescent tubes, more than the office's LEDs (the clone's lighting domains came back unlinked).
+        [Fact]
+        public void EnEV07CalculatesTheOfficesLighting()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddOfficeLighting(b, false);
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > 0f);
+            Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue > b.FinalEnergy.TotalFinalEnergy.Q_f.Q_l.fValue);
+        }
+
+        // EnEV 2007 calculates the office with an air handling unit; the reference building's unit serves the zone
+        // with the reference fans (SFP 1.5/1.0, as the office's), so they use what the office's fans use (the zone
+        // pointed at the deleted unit; linked, the reference unit moved no air).
+        [Fact]
+        public void EnEV07GivesTheReferenceOfTheOfficeWithAnAirHandlingUnitFanEnergy()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddAirHandlingUnit(b, false);
+            DIN18599Building reference = kernel.CalculateForEnEV(b);
+            Assert.NotNull(reference);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Ventilation.fValue > 0f);
+            Assert.Equal(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Ventilation.fValue, reference.FinalEnergy.TotalFinalEnergy.Q_f.W.Ventilation.fValue, 0);
+        }
+
+        // The floor's ground value (steady coefficient L_s, DIN EN ISO 13370), which the 2007 and 2011 editions ask
+        // for in a cooled zone.
+        private static void SetGroundValue(DIN18599Building b)
+        {
+            P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
+            floor.HeatTransferToGroundProperty = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+            floor.HeatTransferToGroundProperty_ReferenceBuilding = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+        }
+
+        // The cooled office calculates its chiller and pumps through the 2007 edition (its part-load table was empty).
+        [Fact]
+        public void Navigator2007CalculatesTheOfficesChiller()
+        {
+            var kernel = new BeldeRen.KernelNavigator();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P7Cooling.P7ColdGeneratorComponent chiller = AddChiller(b, false);
+            SetGroundValue(b);
+
+            Assert.True(kernel.StartCalculationAccordingDINV18599(b) >= 0);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            Assert.True(chiller.fQ_C_f_elektr.fValue > 0f);
+            Assert.True(b.FinalEnergy.TotalFinalEnergy.Q_f.W.Cooling.fValue > 0f);
+        }
+
+        // An air handling unit that heats, cools and humidifies the office with electric steam calculates through
+        // GEG 2024, the steam's electricity in the final energy (the table of the steam generation was empty).
+        [Fact]
+        public void GEG24CalculatesAnAirHandlingUnitWithSteamHumidification()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P7ACSystemUnit unit = AddAirHandlingUnit(b, true);
+            unit.enTypeHumidification = P3Enums.HumidificationSystem.Steam;
+            P3ACDomain domain = b.GetZone("Z1").ZoneVentilation.MechanicalVentilationForNonResZone;
+            domain.enAirConditioning = P2Enums.AirConditioning.ACTemperaturControlledWithHeatingAndCoolingFunction;
+            domain.bHasHumidification = true;
+            SetGroundValue(b);
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.True(unit.ResultsEnergy.Annual.fQ_m_ac.f > 0f);
+            Assert.Equal(unit.ResultsEnergy.Annual.fQ_m_ac.f, b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_st_ac.fValue, 0);
+        }
     }
 }
