@@ -62,6 +62,9 @@ namespace DIN18599DataModel.Tests
             XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem-GEG-2024_V1_0.xsd";
             Assert.Equal("BE-2024-000123456", (string)doc.Root.Element(ns + "Energieausweis-Daten").Element(ns + "Registriernummer"));
             Assert.Equal(PrimaryEnergyAN(b), (decimal)doc.Descendants(ns + "Primaerenergiebedarf-AN").Single());
+            // Summer heat protection and the credited local renewable electricity are written (their flags were unset).
+            Assert.Equal("false", (string)doc.Descendants(ns + "Sommerlicher-Waermeschutz").Single());
+            Assert.Equal(0m, (decimal)doc.Descendants(ns + "angerechneter-lokaler-erneuerbarer-Strom").Single());
         }
 
         [Fact]

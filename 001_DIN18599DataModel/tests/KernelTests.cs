@@ -1221,5 +1221,20 @@ namespace DIN18599DataModel.Tests
             Assert.True(unit.ResultsEnergy.Annual.fQ_m_ac.f > 0f);
             Assert.Equal(unit.ResultsEnergy.Annual.fQ_m_ac.f, b.FinalEnergyHs.TotalFinalEnergy.Q_f.Q_st_ac.fValue, 0);
         }
+
+        // EnEV 2009's reference building of the cooled office cools with its reference chiller, which uses
+        // electricity (the reference chiller's kind had no case in the calculation).
+        [Fact]
+        public void EnEV09TheReferenceOfTheCooledOfficeUsesElectricityForItsChiller()
+        {
+            var kernel = new BrivaLio.KernelEnEV09();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddChiller(b, false);
+            SetGroundValue(b);
+
+            DIN18599Building reference = kernel.CalculateForEnEV09(b);
+            Assert.NotNull(reference);
+            Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_c.fValue > 0f);
+        }
     }
 }

@@ -600,7 +600,7 @@ namespace DIN18599DataModel.DIN18599Enumerations
             WaterCooled = (short)ChillerCompression.WaterCooled,
             AirCooled = (short)ChillerCompression.AirCooled,
             DRC = (short)ChillerCompression.RoomACSystem,
-            ReversibleChiller = 3,
+            ReversibleChiller = 0,
         }
 
         /// <summary>

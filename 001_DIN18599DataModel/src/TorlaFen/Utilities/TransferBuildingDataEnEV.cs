@@ -251,6 +251,7 @@ namespace TorlaFen.Utilities
 			pBedarfsDez.spezifischerTransmissionswaermetransferkoeffizientIst = Utilities.dec(pEnEVResults.Residential.fH_T_exist, 2);
 			pBedarfsDez.spezifischerTransmissionswaermetransferkoeffizientHoe = Utilities.dec(pEnEVResults.Residential.fH_T_max, 2);
 			pBedarfsDez.angerechneterlokalererneuerbarerStrom = GetPVExport(pEnEVResults, true);
+			pBedarfsDez.angerechneterlokalererneuerbarerStromSpecified = true;
 			// Heat-side final energy is heating plus DHW plus cooling per A_N. Auxiliary energy is
 			// reported separately on the next line.
 			pBedarfsDez.EndenergiebedarfWaermeAN = Utilities.dec( (pEnEVResults.Residential.Qf_tot.fHeating + pEnEVResults.Residential.Qf_tot.fDHW + pEnEVResults.Residential.Qf_tot.fCooling) / pEnEVResults.Residential.fA_N, 1);
@@ -272,6 +273,7 @@ namespace TorlaFen.Utilities
             }
 			
 			pBedarfsDez.SommerlicherWaermeschutz = false;
+			pBedarfsDez.SommerlicherWaermeschutzSpecified = true;
         }
 
         #region Teilmodelle

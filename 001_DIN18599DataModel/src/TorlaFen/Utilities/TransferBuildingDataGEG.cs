@@ -381,6 +381,7 @@ namespace TorlaFen.Utilities
 
             // The flag makes the value come from the residential per-carrier table.
             oDaten.angerechneterlokalererneuerbarerStrom = GetLocalRenewableElectricity(pGEGResults, true);
+            oDaten.angerechneterlokalererneuerbarerStromSpecified = true;
 
             // This assignment is repeated further down with the same value.
             oDaten.PrimaerenergiebedarfHoechstwertBestand = Utilities.dec(pGEGResults.Residential.fQ_p_max_ExistingBuildings / pGEGResults.Residential.fA_N, 2);
@@ -464,6 +465,7 @@ namespace TorlaFen.Utilities
             }
 
             oDaten.SommerlicherWaermeschutz = false;
+            oDaten.SommerlicherWaermeschutzSpecified = true;
         }
 
 

@@ -139,6 +139,7 @@ namespace TorlaFen.Utilities
                 Utilities.dec(pGEGResults.Residential.fH_T_max, 2);
             oWGBedarfsdaten.spezifischerTransmissionswaermetransferkoeffizientHoechstwertSpecified = true;
             oWGBedarfsdaten.angerechneterlokalererneuerbarerStrom = GetLocalElectrictyResidential(pGEGResults, true);
+            oWGBedarfsdaten.angerechneterlokalererneuerbarerStromSpecified = true;
             // New buildings get the three new-building maxima. Existing buildings get final energy
             // and emission maxima. The order of ItemsElementName must match Items entry by entry.
             if (!pBuilding.InputEnEV.bIsExistingBuilding)  //neubau
@@ -222,6 +223,7 @@ namespace TorlaFen.Utilities
             }
 
             oWGBedarfsdaten.SommerlicherWaermeschutz = false;
+            oWGBedarfsdaten.SommerlicherWaermeschutzSpecified = true;
         }
 
         #endregion

@@ -353,6 +353,7 @@ namespace TorlaFen.Utilities
             oBedarfsconfig.spezifischerTransmissionswaermetransferkoeffizientHoechstwertSpecified = true;
 
             oBedarfsconfig.angerechneterlokalererneuerbarerStrom = GetPVResult(pGEGResults, true);
+            oBedarfsconfig.angerechneterlokalererneuerbarerStromSpecified = true;
             oBedarfsconfig.PrimaerenergiebedarfHoechstwertBestand = Utilities.dec(pGEGResults.Residential.fQ_p_max_ExistingBuildings / pGEGResults.Residential.fA_N, 2);
             if (pBuilding.InputEnEV.bIsExistingBuilding)
             {
@@ -427,6 +428,7 @@ namespace TorlaFen.Utilities
             }
 
             oBedarfsconfig.SommerlicherWaermeschutz = false;
+            oBedarfsconfig.SommerlicherWaermeschutzSpecified = true;
             // Overwrites the per-area value set at the start with the total CO2 value.
             energieausweisDaten.Treibhausgasemissionen = Utilities.dec(pGEGResults.Residential.CO2_tot.fValue, 2);
 
