@@ -23,9 +23,12 @@ namespace QuavoNix.P4Calculator2011
 			this.SetDaylightFactor(pBuilding, pZone, pLD);
 			this.SetFactorK(pBuilding, pZone, pLD);
 			pLD.ResultsParameterLightingDomain.e_l.GetExpenditureFactor();
-			// The zone total is reset for each domain and then filled from this domain alone, so
-			// its final value shows only the last domain that was calculated.
-			pZone.P4LightingResults.Q_l_b.Reset();
+			// The zone total is reset before the first domain and then each domain adds its share, so
+			// its final value covers all domains of the zone.
+			if (pZone.LightingDomains[0] == pLD)
+			{
+				pZone.P4LightingResults.Q_l_b.Reset();
+			}
 			float fValue = 0f;
 			for (int i = 0; i < 12; i++)
 			{
