@@ -308,7 +308,7 @@ namespace QuavoNix.P58Calculator2011
                                         varUnitDHW.OperatingData.Monthly[shMonth].fQ_w_outg = varGeneratorHP.fQ_w_outg_bu[shMonth];
                                         varUnitDHW.OperatingData.Monthly[shMonth].fQ_w_outg = Math.Max(varUnitDHW.OperatingData.Monthly[shMonth].fQ_w_outg, 0);
 
-                                        if (varGeneratorHP.bIntegratedBackupSystemDHW) varP5HeatGenerationUnit.OperatingData.Monthly[shMonth].fQ_w_outg = 0;
+                                        if (varGeneratorHP.bIntegratedBackupSystemDHW) varUnitDHW.OperatingData.Monthly[shMonth].fQ_w_outg = 0;
                                     }
                                 }
                                 varP5HeatGenerationUnit.OperatingData.AddUpMonth();
