@@ -556,6 +556,7 @@ namespace QuavoNix.P7Calculator2011
                     }
                     break;
             }
+            pGen.fQ_C_f_elektr.AddUp();
 
         }
 
@@ -1115,12 +1116,16 @@ namespace QuavoNix.P7Calculator2011
             foreach (P0ZoneRelation tRelation in pUnit.OperatingData.ZoneRelationColdWater)
             {
                 P0Zone currentZone = pBuilding.GetZone(tRelation.strZoneID);
+                if (currentZone == null)
+                    break;
                 pUnit.OperatingData.ff_Nutz = Math.Max(pUnit.OperatingData.ff_Nutz, theAdditionalInterfaces.theP7MethodParameters.Get_t_j_D5(currentZone.BoundaryCondition.strUserProfileID, 0));
             }
 
             foreach (P0ZoneRelation tRelation in pUnit.OperatingData.ZoneRelationColdWater)
             {
                 P0Zone currentZone = pBuilding.GetZone(tRelation.strZoneID);
+                if (currentZone == null)
+                    break;
                 pUnit.OperatingData.ff_Nutz = Math.Max(pUnit.OperatingData.ff_Nutz, theAdditionalInterfaces.theP7MethodParameters.Get_t_j_D5(currentZone.BoundaryCondition.strUserProfileID, currentZone.BoundaryCondition.UserProfile.enumHumidificationRequirement));
             }
 
@@ -1136,14 +1141,16 @@ namespace QuavoNix.P7Calculator2011
             foreach (P0ZoneRelation tRelation in pUnit.OperatingData.ZoneRelationCoolingRV)
             {
                 P0Zone currentZone = pBuilding.GetZone(tRelation.strZoneID);
+                if (currentZone == null)
+                    break;
 
                 area += currentZone.Geometry.fA_NGF * tRelation.fContribution;
                 volume += currentZone.Geometry.fV_e * tRelation.fContribution;
 
-                // The areas A_N_c are added without the relation share, but the sum is then
+                // The areas A_N_c are added with the relation share, and the sum is then
                 // divided by the share-weighted floor area. The result is the cooled-area fraction
                 // f_c_part.
-                pUnit.OperatingData.ff_c_part += currentZone.BoundaryCondition.fA_N_c;
+                pUnit.OperatingData.ff_c_part += currentZone.BoundaryCondition.fA_N_c * tRelation.fContribution;
                 pUnit.OperatingData.fV += currentZone.Geometry.fV_e * tRelation.fContribution;
 
 
