@@ -333,8 +333,12 @@ namespace SyraTia.P2Calculator2018
                 if (pBuilding.IsReferenceBuilding)
                     din13370 = pCE.HeatTransferToGroundProperty_ReferenceBuilding;
 
-                if (din13370 == null && theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0001");
+                if (din13370 == null)
+                {
+                    if (theAdditionalInterfaces.theEvents != null)
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0001");
+                    return;
+                }
 
                 // An L_s near zero only warns, and elements marked as not necessary to consider do
                 // not warn. Their H_T_s below then becomes about zero.
@@ -456,7 +460,7 @@ namespace SyraTia.P2Calculator2018
                         if (pBuilding.IsReferenceBuilding)
                             respZone.fH_T_tot = respZone.fH_T_net = respZone.Cooling.fH_T_s = pCE.HeatTransferToGroundProperty_ReferenceBuilding.fL_s;
 
-                        respZone.fH_T_tot = respZone.fH_T_net = respZone.Heating.fH_T_s;
+                        respZone.fH_T_tot = respZone.fH_T_net = respZone.Cooling.fH_T_s;
                     }
                     else
                         respZone.Cooling.fH_T_s = respZone.fH_T_tot;
