@@ -172,6 +172,7 @@ namespace SyraTia.P2Calculator2018
 
                     break;
                 case ConstructionElementType.Ceiling_2_UnheatedAttic:
+                case ConstructionElementType.Wall_Ceiling_2_Abseite:
                 case ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer:
                 case ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_DoubleGlazing:
                 case ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_ThermalInsulationGlazing:
@@ -373,18 +374,17 @@ namespace SyraTia.P2Calculator2018
                     resultsTransmissionAndSolar.Cooling.Q_T.AddUp();
                     resultsTransmissionAndSolar.Cooling.Q_T_we.AddUp();
                 }
-
-                // The element's totals are only summed inside this branch. Without non-operating
-                // times, AddUp is never called for the element or CE-and-FS series here, so their
-                // yearly totals are not refreshed by this method.
-                resultsTransmissionAndSolarCE.Cooling.Q_T.AddUp();
-                resultsTransmissionAndSolarCE.Cooling.Q_T_op.AddUp();
-                resultsTransmissionAndSolarCE.Cooling.Q_T_we.AddUp();
-
-                resultsTransmissionAndSolarCEandFs.Cooling.Q_T.AddUp();
-                resultsTransmissionAndSolarCEandFs.Cooling.Q_T_op.AddUp();
-                resultsTransmissionAndSolarCEandFs.Cooling.Q_T_we.AddUp();
             }
+
+            // The element's totals are summed after this branch, so the element and CE-and-FS
+            // series get their yearly totals refreshed with or without non-operating times.
+            resultsTransmissionAndSolarCE.Cooling.Q_T.AddUp();
+            resultsTransmissionAndSolarCE.Cooling.Q_T_op.AddUp();
+            resultsTransmissionAndSolarCE.Cooling.Q_T_we.AddUp();
+
+            resultsTransmissionAndSolarCEandFs.Cooling.Q_T.AddUp();
+            resultsTransmissionAndSolarCEandFs.Cooling.Q_T_op.AddUp();
+            resultsTransmissionAndSolarCEandFs.Cooling.Q_T_we.AddUp();
         }
 
         /// <summary>Berechnet die Wärmesenken und Wärmequellen für die Transmission für den Fall Kühlen pro Bauteil im Fall FX = Zone-Erdreich.</summary>
@@ -428,7 +428,7 @@ namespace SyraTia.P2Calculator2018
 
                     break;
                 case ConstructionElementType.Ceiling_2_UnheatedAttic:
-                // Unlike the unconditioned-zone method, this list also maps Abseite to 35 degrees
+                // As in the unconditioned-zone method, this list also maps Abseite to 35 degrees
                 // C.
                 case ConstructionElementType.Wall_Ceiling_2_Abseite:
                 case ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer:
@@ -526,17 +526,16 @@ namespace SyraTia.P2Calculator2018
                     resultsTransmissionAndSolarCEandFs.Cooling.Q_T[im] += fQ_T;
                     resultsTransmissionAndSolarCEandFs.Cooling.Q_T_we[im] += fQ_T;
                 }
-
-                // As above, the yearly totals are only summed when the zone has non-operating
-                // times.
-                resultsTransmissionAndSolarCE.Cooling.Q_T.AddUp();
-                resultsTransmissionAndSolarCE.Cooling.Q_T_op.AddUp();
-                resultsTransmissionAndSolarCE.Cooling.Q_T_we.AddUp();
-
-                resultsTransmissionAndSolarCEandFs.Cooling.Q_T.AddUp();
-                resultsTransmissionAndSolarCEandFs.Cooling.Q_T_op.AddUp();
-                resultsTransmissionAndSolarCEandFs.Cooling.Q_T_we.AddUp();
             }
+
+            // As above, the yearly totals are summed with or without non-operating times.
+            resultsTransmissionAndSolarCE.Cooling.Q_T.AddUp();
+            resultsTransmissionAndSolarCE.Cooling.Q_T_op.AddUp();
+            resultsTransmissionAndSolarCE.Cooling.Q_T_we.AddUp();
+
+            resultsTransmissionAndSolarCEandFs.Cooling.Q_T.AddUp();
+            resultsTransmissionAndSolarCEandFs.Cooling.Q_T_op.AddUp();
+            resultsTransmissionAndSolarCEandFs.Cooling.Q_T_we.AddUp();
         }
 
         #endregion
