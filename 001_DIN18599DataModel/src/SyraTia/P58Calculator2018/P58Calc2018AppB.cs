@@ -50,7 +50,7 @@ namespace SyraTia.P58Calculator2018
                 lTemperaturMaxAbs = Math.Max(lTemperaturMaxAbs, pWDS[hour]);
             }
 
-            int lMinTemp = (int)Math.Round(lTemperaturMinAbs);
+            int lMinTemp = (int)Math.Floor(lTemperaturMinAbs + 0.49999f);
             int lMaxTemp = (int)Math.Round(lTemperaturMaxAbs);
 
             //prepare
