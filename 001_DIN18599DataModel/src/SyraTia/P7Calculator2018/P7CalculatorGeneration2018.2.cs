@@ -334,9 +334,10 @@ namespace SyraTia.P7Calculator2018
 
 					// Adds the chiller's own electrical energy on top of the fan, pump and
 					// auxiliary energy summed above. The load includes the extra generation loss
-					// Q_rc_g. This runs after the AddUp above, so the annual total of
-					// fQ_C_f_elektr does not include this share.
+					// Q_rc_g. The annual total of fQ_C_f_elektr is added up again to include
+					// this share.
 					for (short i = 0; i < 12; i++) { pGenerator.fQ_C_f_elektr[i] = pGenerator.fQ_C_f_elektr[i] + (pOP.Monthly[i].fQ_x_outg + pGenerator.Q_rc_g[i]) / (pGenerator.fEER * pGenerator.fPLV_AV); }
+					pGenerator.fQ_C_f_elektr.AddUp();
 					return;
 
 				case ChillerRV.AbsorptionChiller:
@@ -815,13 +816,17 @@ namespace SyraTia.P7Calculator2018
 			{
 				P0Zone thisZone = pBuilding.GetZone(thisZoneRelation.strZoneID);
 
-				// These loops do not check for a missing zone.
+				// A missing zone ends the loop.
+				if (thisZone is null) break;
+
 				pUnit.OperatingData.ff_Nutz = Math.Max(pUnit.OperatingData.ff_Nutz, theAdditionalInterfaces.theP7MethodParameters.Get_t_j_D5(thisZone.BoundaryCondition.strUserProfileID, 0));
 			}
 
 			foreach (P0ZoneRelation thisZoneRelation in pUnit.OperatingData.ZoneRelationColdWater)
 			{
 				P0Zone thisZone = pBuilding.GetZone(thisZoneRelation.strZoneID);
+
+				if (thisZone is null) break;
 
 				pUnit.OperatingData.ff_Nutz = Math.Max(pUnit.OperatingData.ff_Nutz, theAdditionalInterfaces.theP7MethodParameters.Get_t_j_D5(thisZone.BoundaryCondition.strUserProfileID, thisZone.BoundaryCondition.UserProfile.enumHumidificationRequirement));
 			}
@@ -837,6 +842,8 @@ namespace SyraTia.P7Calculator2018
 			foreach (P0ZoneRelation thisZoneRelation in pUnit.OperatingData.ZoneRelationCoolingRV)
 			{
 				P0Zone thisZone = pBuilding.GetZone(thisZoneRelation.strZoneID);
+
+				if (thisZone is null) break;
 
 				fHelpValueTotalArea = fHelpValueTotalArea + thisZone.Geometry.fA_NGF * thisZoneRelation.fContribution;
 				fHelpValueTotalVolume = fHelpValueTotalVolume + thisZone.Geometry.fV_e * thisZoneRelation.fContribution;
