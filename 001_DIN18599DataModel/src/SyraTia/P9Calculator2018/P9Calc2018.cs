@@ -624,9 +624,9 @@ namespace SyraTia.P9Calculator2018
             // fQ_h_f_CHP_a above; from here on it is the credited electricity, limited by the
             // thermal-efficiency ratio and by operating hours capped at 8700 h, minus the annual
             // self-consumption fW_f_CHP_a.
-            fC1 = (float)Math.Min(pGenerator.feta_el_CHP / pGenerator.feta_th_CHP_m * fHeatValueSum, Math.Min(fHeatingValueAnnual * 365.0f, 8700.0f) * pGenerator.fP_el_CHP) - pGenerator.fW_f_CHP_a;
+            fC1 = (float)Math.Min(pGenerator.feta_el_CHP / pGenerator.feta_th_CHP_m * fHeatValueSum, Math.Min(pGenerator.fd_CHP * 365.0f, 8700.0f) * pGenerator.fP_el_CHP) - pGenerator.fW_f_CHP_a;
 
-            pGenerator.fQ_h_outg_CHP_a = pGenerator.fbeta * fHeatValueSum / pGenerator.feta_HN;
+            pGenerator.fQ_h_outg_CHP_a = pGenerator.fbeta * fHeatValueSum;
             // This overwrites the fuel input derived from fC1 a few lines earlier, so only this
             // heat-based value reaches the results.
             pGenerator.fQ_h_f_CHP_a = pGenerator.fQ_h_outg_CHP_a / pGenerator.feta_th_CHP_m;
@@ -635,7 +635,7 @@ namespace SyraTia.P9Calculator2018
 
 
             // get the energysource of the CHP
-            P1Navigator.P1EnergySource ChpEnergySource = pBuilding.GetEnergySource(pGenerator.strEnergySource);
+            P1Navigator.P1EnergySource ChpEnergySource = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
 
             // get the energysource of the energy feed-in
             P1Navigator.P1EnergySource ChpFeedInEnergySource;
@@ -667,12 +667,12 @@ namespace SyraTia.P9Calculator2018
                 }
 
                 // The primary-energy factor is fuel input times its factor, less the fed-in
-                // electricity times the feed-in factor, per unit of heat. fW_f_CHP_a is subtracted
-                // again here although fC1 already had it subtracted.
-                pGenerator.ff_p = ((f_p_WE * pGenerator.fQ_h_f_CHP_a) - (f_p_FW * (fC1 - pGenerator.fW_f_CHP_a))) / fHeatValueSum;
+                // electricity times the feed-in factor, per unit of heat. fC1 already has fW_f_CHP_a
+                // subtracted.
+                pGenerator.ff_p = ((f_p_WE * pGenerator.fQ_h_f_CHP_a) - (f_p_FW * fC1)) / fHeatValueSum;
                 float CO2_WE = ChpEnergySource.fCO2;
                 float CO2_FW = ChpFeedInEnergySource.fCO2;
-                pGenerator.fCO2 = ((CO2_WE * pGenerator.fQ_h_f_CHP_a) - (CO2_FW * (fC1 - pGenerator.fW_f_CHP_a))) / fHeatValueSum;
+                pGenerator.fCO2 = ((CO2_WE * pGenerator.fQ_h_f_CHP_a) - (CO2_FW * fC1)) / fHeatValueSum;
 
                 // The factors are clamped at zero because a large electricity credit could
                 // otherwise turn them negative.
