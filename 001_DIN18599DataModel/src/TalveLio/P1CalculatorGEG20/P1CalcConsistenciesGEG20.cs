@@ -225,8 +225,8 @@ namespace TalveLio.P1CalculatorGEG20
                     else
                     {
                         // A heated NRF below 0.1 counts as not set and raises an error. This call
-                        // has no null check on theEvents, unlike the missing-profile branch.
-                        if (pBuilding.theAdditionalInputLCA.fArea_nrf_heated < 0.1f)
+                        // checks theEvents for null, like the missing-profile branch.
+                        if (pBuilding.theAdditionalInputLCA.fArea_nrf_heated < 0.1f && theAdditionalInterfaces.theEvents != null)
                         { 
                             theAdditionalInterfaces.theEvents.TriggerErrorAndGetDescriptionFromErrorCode(eventIdsGeneralized.NRFAtHeatedZonesWasNotSet, "QNG_Error_0002", true);
                         }
@@ -246,7 +246,7 @@ namespace TalveLio.P1CalculatorGEG20
                     else
                     {
                         // Same NRF check as the single-family case.
-                        if (pBuilding.theAdditionalInputLCA.fArea_nrf_heated < 0.1f)
+                        if (pBuilding.theAdditionalInputLCA.fArea_nrf_heated < 0.1f && theAdditionalInterfaces.theEvents != null)
                         {
                             theAdditionalInterfaces.theEvents.TriggerErrorAndGetDescriptionFromErrorCode(eventIdsGeneralized.NRFAtHeatedZonesWasNotSet, "QNG_Error_0002", true);
                         }
