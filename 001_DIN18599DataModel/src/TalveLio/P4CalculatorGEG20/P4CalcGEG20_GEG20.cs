@@ -160,12 +160,15 @@ namespace TalveLio.P4CalculatorGEG20
 
             if (theUserProfile != null && theUserProfile.bIsNonResidential)
             {
-                // Usage factors below 0.1 are treated as invalid, replaced by 1 and reported. This
-                // call has no null check on theEvents, unlike the one above.
+                // Usage factors below 0.1 are treated as invalid, replaced by 1 and reported. The
+                // report is skipped when no event sink is attached, like the one above.
                 if (theUserProfile.fk_VB < 0.1f)
                 {
                     pLD.ResultsParameterLightingDomain.fk_VB = 1;
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pZone.strObjectID, pLD.strObjectID, pLD.strName, 28, "P4_Calculator_Warning_0005");
+                    if (theAdditionalInterfaces.theEvents != null)
+                    {
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pZone.strObjectID, pLD.strObjectID, pLD.strName, 28, "P4_Calculator_Warning_0005");
+                    }
                 }
                 else
                 {
