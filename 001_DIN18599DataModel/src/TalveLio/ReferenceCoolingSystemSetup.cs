@@ -384,8 +384,8 @@ namespace TalveLio
 
         internal void SetCircuitTemperatures(P7Circuit circuit, P0Enums.CircuitType circuitType)
         {
-            // Both chilled-water circuit types use 14/18 °C; other circuit types keep their
-            // temperatures.
+            // The chilled-water circuit uses 14/18 °C and the AC chilled-water circuit 6/12 °C;
+            // other circuit types keep their temperatures.
             if ((circuitType == P0Enums.CircuitType.ColdWater))
             {
                 circuit.ftheta_VL = 14f;
@@ -393,8 +393,8 @@ namespace TalveLio
             }
             else if (circuitType == P0Enums.CircuitType.ColdWaterForAC)
             {
-                circuit.ftheta_VL = 14f;
-                circuit.ftheta_RL = 18f;
+                circuit.ftheta_VL = 6f;
+                circuit.ftheta_RL = 12f;
             }
         }
 
