@@ -66,8 +66,8 @@ namespace TorlaFen.Utilities
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizungsunterstuetzung.deckungsanteil = 0;
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse = 0;
-                // 1.0 is the starting value; CollectAllGenerators adds solar heat on top of it.
-                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = 1.0M;
+                // 0 is the starting value; CollectAllGenerators adds solar heat on top of it.
+                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = 0M;
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizkreistemperatur = HeizkreistemperaturType.FUSSBODEN_WAND_35_28;
 
                 oantragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.photovoltaikanlage = new PhotovoltaikanlageType();
@@ -213,22 +213,27 @@ namespace TorlaFen.Utilities
                 }
 
                 pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile = new DeckungsanteileEeType();
+                decimal dCollectorAreaUnits = pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse;
                 // Each measure is matched to only one share type because of the continue
-                // statements; measures of any other type add nothing. Biomass boilers and biogas
-                // CHP both count as gaseous biomass.
+                // statements; measures of any other type add nothing. Biomass boilers count their
+                // solid part as solid and their gas part as gaseous biomass, biogas CHP as gaseous
+                // biomass.
                 foreach (Supplement2Measure aMeasure in pResidential.UseOfRenewableEnergies.Measures)
                 {
                     if (aMeasure is Supplement2MeasureSolar)
                     {
                         pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.solarthermie += Utilities.dec(aMeasure.fQ_outg_renewable_BEG * f1, 2);
                         // The result is rounded per measure before adding up, so the total can
-                        // differ slightly from rounding the sum once.
-                        pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse += Utilities.dec((aMeasure as Supplement2MeasureSolar).fA_c_total, 1);
+                        // differ slightly from rounding the sum once. Collector area from these
+                        // measures is only used when CollectAllGenerators found none in the units.
+                        if (dCollectorAreaUnits == 0m)
+                            pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse += Utilities.dec((aMeasure as Supplement2MeasureSolar).fA_c_total, 1);
                         continue;
                     }
                     if (aMeasure is Supplement2MeasureBiomassBoiler)
                     {
-                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec(aMeasure.fQ_outg_renewable_BEG * f1, 2);
+                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerungfesterbiomasse += Utilities.dec((aMeasure as Supplement2MeasureBiomassBoiler).fQ_outg_Bio_fest * f1, 2);
+                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec((aMeasure as Supplement2MeasureBiomassBoiler).fQ_outg_Bio_gas * f1, 2);
                         continue;
                     }
                     if (aMeasure is Supplement2MeasureCoGenBiogas)
@@ -374,8 +379,7 @@ namespace TorlaFen.Utilities
                         P58HeatGeneratorSolarComponent aSolarComponent = aComponent as P58HeatGeneratorSolarComponent;
                         P58HeatGeneratorSolar aSolar = aComponent.Generator as P58HeatGeneratorSolar;
 
-                        // waermeabgabe starts at 1.0 from InitDatenObject, so the accumulated
-                        // total is always one higher than the sum of the solar heat added here.
+                        // waermeabgabe starts at 0 from InitDatenObject.
                         efq.waermeabgabe += Utilities.dec(aSolarComponent.fQ_w_sol.fValue, 0);
 
                         // The collector type is overwritten per component, so the last solar
@@ -385,9 +389,8 @@ namespace TorlaFen.Utilities
                         else
                             efq.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
 
-                        // Collector area is also added per renewable measure in
-                        // AddResidentialData, so the same collectors can be counted twice in
-                        // kollektorengroesse.
+                        // AddResidentialData adds the renewable measures' collector area only when
+                        // no unit holds any.
                         efq.kollektoren.kollektorengroesse += Utilities.dec(aSolarComponent.fA_c, 1);
 
                         f1 += aSolarComponent.fQ_outg_w_g.fValue;
