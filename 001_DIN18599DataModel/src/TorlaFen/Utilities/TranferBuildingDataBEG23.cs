@@ -49,9 +49,8 @@ namespace TorlaFen.Utilities
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.trinkwasserbereitung = new TrinkwasserbereitungType { deckungsanteil = 0M };
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizungsunterstuetzung = new HeizungsunterstuetzungsType { simulation = false, deckungsanteil = 0M };
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren = new KollektorenType { kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN, kollektorengroesse = 0m };
-                // Heat output starts at 1 rather than 0, and WriteCollectors adds solar yields on
-                // top of it.
-                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = 1M;
+                // Heat output starts at 0, and WriteCollectors adds solar yields on top of it.
+                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = 0M;
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizkreistemperatur = HeizkreistemperaturType.FUSSBODEN_WAND_35_28;
                 oantragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.photovoltaikanlage = new PhotovoltaikanlageType { simulation = false, jahresertrag = 0m, flaeche = 0m, peakleistung = 0m };
                 oantragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.windkraftanlage = new WindkraftanlageType { jahresertrag = 0M };
@@ -169,6 +168,7 @@ namespace TorlaFen.Utilities
                 // measure of 3000 against a total of 12000 gives 3000 × (1 / 12000) = 0.25.
                 if (bldResRes.UseOfRenewableEnergies.fQ_outg > 0) ffaktor = 1.0f / bldResRes.UseOfRenewableEnergies.fQ_outg;
                 pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile = new DeckungsanteileEeType();
+                decimal dCollectorAreaUnits = pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse;
 
                 // Shares are added with +=, so several measures of the same kind sum into one
                 // share. Shares start from the defaults of a fresh DeckungsanteileEeType created
@@ -179,15 +179,18 @@ namespace TorlaFen.Utilities
                     if (anteil is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureSolar)
                     {
                         pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.solarthermie += Utilities.dec(anteil.fQ_outg_renewable_BEG * ffaktor, 2);
-                        // Collector area from solar measures is added on top of the area
-                        // WriteCollectors has already accumulated from the DHW and heating
-                        // generators.
-                        pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse += Utilities.dec(((DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureSolar)anteil).fA_c_total, 1);
+                        // Collector area from solar measures is only used when WriteCollectors
+                        // found none in the DHW and heating generators.
+                        if (dCollectorAreaUnits == 0m)
+                            pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse += Utilities.dec(((DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureSolar)anteil).fA_c_total, 1);
                     }
 
                     // Biomasse
                     if (anteil is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureBiomassBoiler)
-                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec(anteil.fQ_outg_renewable_BEG * ffaktor, 2);
+                    {
+                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerungfesterbiomasse += Utilities.dec(((DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureBiomassBoiler)anteil).fQ_outg_Bio_fest * ffaktor, 2);
+                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec(((DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureBiomassBoiler)anteil).fQ_outg_Bio_gas * ffaktor, 2);
+                    }
                     else if (anteil is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureCoGenBiogas)
                         pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec(anteil.fQ_outg_renewable_BEG * ffaktor, 2);
                     else if (anteil is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureCoGenOther)
@@ -250,6 +253,7 @@ namespace TorlaFen.Utilities
                 t.waermeuebertrager = true;
                 t.andere = true;
                 t.kompaktgeraet = true;
+                return t;
             }
             return null;
         }
