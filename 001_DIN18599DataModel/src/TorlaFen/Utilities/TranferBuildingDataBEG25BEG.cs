@@ -60,9 +60,9 @@ namespace TorlaFen.Utilities
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren = new KollektorenType();
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse = new decimal(0.0);
-                // The heat output starts at 1, not 0, and SetSolarSystem adds its values to this
-                // 1.
-                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = new decimal(1.0);
+                // The heat output starts at 0, and SetSolarSystem adds its values to this
+                // 0.
+                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = new decimal(0.0);
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizkreistemperatur = HeizkreistemperaturType.FUSSBODEN_WAND_35_28;
 
                 oantragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.photovoltaikanlage = new PhotovoltaikanlageType();
@@ -221,6 +221,7 @@ namespace TorlaFen.Utilities
                     fFactorSupply = (1.0f / EnEVResult.UseOfRenewableEnergies.fQ_outg);
 
                 pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile = new DeckungsanteileEeType();
+                decimal dCollectorAreaUnits = pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse;
 
                 foreach (Supplement2Measure measure in EnEVResult.UseOfRenewableEnergies.Measures)
                 {
@@ -232,15 +233,18 @@ namespace TorlaFen.Utilities
                         // rounded to two places per measure before summing. Example: 2000 of 8000
                         // adds 0.25.
                         pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.solarthermie += Utilities.dec(measure.fQ_outg_renewable_BEG * fFactorSupply, 2);
-                        // Collector area from these measures adds to the area that SetSolarSystem
-                        // already summed from the generation units. The same collectors can
-                        // therefore be counted twice.
-                        pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse += Utilities.dec((measure as DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureSolar).fA_c_total, 1);
+                        // Collector area from these measures is only used when SetSolarSystem
+                        // found no collector area in the generation units.
+                        if (dCollectorAreaUnits == 0m)
+                            pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse += Utilities.dec((measure as DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureSolar).fA_c_total, 1);
                     }
-                    // Biomass boilers and biogas CHP both count toward the gaseous-biomass share.
-                    // Only the other CHP types go to solid biomass.
+                    // Biomass boilers count their solid part as solid and their gas part as gaseous
+                    // biomass, biogas CHP as gaseous biomass. The other CHP types go to solid biomass.
                     if (measure is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureBiomassBoiler)
-                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec(measure.fQ_outg_renewable_BEG * fFactorSupply, 2);
+                    {
+                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerungfesterbiomasse += Utilities.dec((measure as DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureBiomassBoiler).fQ_outg_Bio_fest * fFactorSupply, 2);
+                        pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec((measure as DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureBiomassBoiler).fQ_outg_Bio_gas * fFactorSupply, 2);
+                    }
                     else if (measure is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureCoGenBiogas) // Biomass and CHP
                         pAntragsbestaetigung.energieeffizienzangaben.eedeckungsanteile.verfeuerunggasfoermigebiomasse += Utilities.dec(measure.fQ_outg_renewable_BEG * fFactorSupply, 2);
                     else if (measure is DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureCoGenOther)
