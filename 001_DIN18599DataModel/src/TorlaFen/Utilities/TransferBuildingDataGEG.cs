@@ -64,12 +64,13 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 Console.WriteLine(e.Message);
+                throw;
             }
         }
 
         /// <summary>
-        /// Residential counterpart of the method above, with the same error handling: exceptions
-        /// are swallowed and only written to the console.
+        /// Residential counterpart of the method above. Here exceptions are swallowed and only
+        /// written to the console.
         /// </summary>
         public static void SetGEGDataObjectFromDIN1899Building_Residential(Kontrollsystem_GEG_2020.GEGDaten pDataObject, DIN18599Building pBuilding)
         {
@@ -162,7 +163,7 @@ namespace TorlaFen.Utilities
             oDaten.AutomatisierungsgradTechnischesGebaeudemanagement = GetAutomatisierunggsgradTGA(pBuilding);
 
             // Called without the residential flag, so the value comes from the non-residential
-            // table. The key check inside still uses the residential table.
+            // table. The key check inside uses the same table.
             oDaten.angerechneterlokalererneuerbarerStrom = GetLocalRenewableElectricity(pGEGResults);
             oDaten.angerechneterlokalererneuerbarerStromSpecified = true;
 
@@ -1208,7 +1209,7 @@ namespace TorlaFen.Utilities
             {
                 case "u01_Single_Office":
                     return Nutzungenum.Item1Einzelbuero;
-                case "u02_office_small:":
+                case "u02_office_small":
                     return Nutzungenum.Item2GruppenbuerozweibissechsArbeitsplaetze;
                 case "u03_office_big":
                     return Nutzungenum.Item3GrossraumbueroabsiebenArbeitsplaetze;
@@ -1736,9 +1737,9 @@ namespace TorlaFen.Utilities
         {
             if (sAge >= 2017)
                 return Altersklasseenum.ab2017;
-            if (sAge >= 2016)
+            if (sAge >= 2010)
                 return Altersklasseenum.Item20102016;
-            if (sAge >= 2009)
+            if (sAge >= 2003)
                 return Altersklasseenum.Item20032009;
             if (sAge >= 2002)
                 return Altersklasseenum.Item19952002;
@@ -1988,11 +1989,11 @@ namespace TorlaFen.Utilities
 
         /// <summary>
         /// Locally generated electricity that is credited, rounded to whole kWh. The key check
-        /// always uses the residential table, even when the non-residential table is read.
+        /// uses the same table that is read.
         /// </summary>
         private static int GetLocalRenewableElectricity(ResultsGEG20Building pBuilding, bool bResidential = false)
         {
-            if (pBuilding.Residential.htQfByEnergySource.ContainsKey("id_Electrical"))
+            if (bResidential ? pBuilding.Residential.htQfByEnergySource.ContainsKey("id_Electrical") : pBuilding.NonResidential.htFinalEnergyByEnergySource_Exist.ContainsKey("id_Electrical"))
             {
                 if (bResidential)
                 {
@@ -2401,7 +2402,7 @@ namespace TorlaFen.Utilities
                 return KaelteTemperaturniveauenum.ueber612;
 
             if (pGenUnit.ftheta_VL > 6.0f)
-                return KaelteTemperaturniveauenum.direktverdampfend;
+                return KaelteTemperaturniveauenum.ueber612;
 
             return KaelteTemperaturniveauenum.Item612oderkaelter;
         }
