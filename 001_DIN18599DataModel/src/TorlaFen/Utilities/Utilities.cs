@@ -192,7 +192,7 @@ namespace TorlaFen.Utilities
                 return null;
 
             //serialize file has to be closed after reading
-            FileStream fse = new FileStream(pFileName, FileMode.Open);
+            FileStream fse = new FileStream(pFileName, FileMode.Open, FileAccess.Read, FileShare.Read);
             fse.Seek(0, SeekOrigin.Begin);
             object pObject = null;
             System.Xml.Serialization.XmlSerializer XmlReadingSerializer = new System.Xml.Serialization.XmlSerializer(pType);
