@@ -53,8 +53,15 @@ namespace UseOfRenewableEnergies
                     // recovery. The clone is stripped and recalculated, so the caller's building
                     // keeps its own results and settings untouched.
                     this.calculationBuilding = this.CloneBuilding(this.building);
-                    RemoveHeatRecovery(this.calculationBuilding);
-                    this.CalculateBuilding(this.calculationBuilding);
+                    if (this.calculationBuilding != null)
+                    {
+                        RemoveHeatRecovery(this.calculationBuilding);
+                        this.CalculateBuilding(this.calculationBuilding);
+                    }
+                    else
+                    {
+                        this.calculationBuilding = this.building;
+                    }
                 }
                 else
                 {
@@ -1728,7 +1735,8 @@ namespace UseOfRenewableEnergies
             {
                 fzaehler += u.ResultsEnergy.Annual.fQ_h.b + u.ResultsEnergy.Annual.fQ_h.d + u.ResultsEnergy.Annual.fQ_h.ce + u.ResultsEnergy.Annual.fQ_h.s + u.ResultsEnergy.Annual.fQ_h_r.outg
                         + u.ResultsEnergy.Annual.fQ_h_ac.b + u.ResultsEnergy.Annual.fQ_h_ac.d + u.ResultsEnergy.Annual.fQ_h_ac.ce + u.ResultsEnergy.Annual.fQ_h_ac.s
-                        + u.ResultsEnergy.Annual.fQ_rv.b + u.ResultsEnergy.Annual.fQ_rv.d + u.ResultsEnergy.Annual.fQ_rv.ce + u.ResultsEnergy.Annual.fQ_rv.s;
+                        + u.ResultsEnergy.Annual.fQ_rv.b + u.ResultsEnergy.Annual.fQ_rv.d + u.ResultsEnergy.Annual.fQ_rv.ce + u.ResultsEnergy.Annual.fQ_rv.s
+                        + u.ResultsEnergy.Annual.fQ_w.d + u.ResultsEnergy.Annual.fQ_w.ce + u.ResultsEnergy.Annual.fQ_w.s;
             }
             foreach (P8DHWGenerationUnit u in pBuilding.GetAllDHWGenerationUnits())
             {
