@@ -1045,7 +1045,8 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                 else
                                 {
                                     // If the multiplier is missing, an error is raised, and fTW
-                                    // keeps whatever value it had before and is added again.
+                                    // is 0, so nothing is added.
+                                    fTW = 0f;
                                     if (_oDHW.fMultiplier > 0.0001f)
                                     {
                                         fTW = _oDHW.ApproxDHWDemand.fValueBasedOnUse * _oDHW.fMultiplier;
@@ -1146,6 +1147,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                         }
                                         else
                                         {
+                                            fTW = 0f;
                                             if (_oDHWZoneArt.fMultiplier > 0.0001f)
                                             {
                                                 fTW = _oDHWZoneArt.ApproxDHWDemand.fValueBasedOnUse * _oDHWZoneArt.fMultiplier;
@@ -1250,9 +1252,9 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                 {
                     return;
                 }
-                // A room height below -0.01 falls back to fh_G. A value of 0 is kept, and 0 is not
-                // above 4.
-                float _fHeightOfRoom = (pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem < -0.01f) ? pZone.Geometry.fh_G :
+                // A room height entered as zero or less falls back to fh_G, as in the heating-mode
+                // selection.
+                float _fHeightOfRoom = (pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem < 0.0001f) ? pZone.Geometry.fh_G :
                                                                                                                    pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem;
 
                 float _fFactor = 0;
