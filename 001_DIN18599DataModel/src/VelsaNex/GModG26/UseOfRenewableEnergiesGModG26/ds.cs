@@ -366,14 +366,20 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                         localResultsGEG24.bSimpleSolarthermal = true;
                         break;
                     case GEG65PercentFulfillmentTypeOfSystem.Biomass:
-                        localResultsGEG24.bSimpleBiomassHeating = genGEGResult.fQ_outg_renewable_h > 0.0f;
-                        localResultsGEG24.bSimpleBiomassDHW = genGEGResult.fQ_outg_renewable_w > 0.0f;
+                        localResultsGEG24.bSimpleBiomassHeating |= genGEGResult.fQ_outg_renewable_h > 0.0f;
+                        localResultsGEG24.bSimpleBiomassDHW |= genGEGResult.fQ_outg_renewable_w > 0.0f;
                         break;
                     case GEG65PercentFulfillmentTypeOfSystem.Biogas:
                         // The bio ratio of each bio gas or bio oil generator is added up. With two
                         // such generators each at 0.3, the report shows 0.6.
-                        localResultsGEG24.fSimpleBiogasBiooilRatioHeating += genGEGResult.fQ_outg_renewable_h / genGEGResult.fQ_outg_h;
-                        localResultsGEG24.fSimpleBiogasBiooilRatioDHW += genGEGResult.fQ_outg_renewable_w / genGEGResult.fQ_outg_w;
+                        if (genGEGResult.fQ_outg_h > 0.0f)
+                        {
+                            localResultsGEG24.fSimpleBiogasBiooilRatioHeating += genGEGResult.fQ_outg_renewable_h / genGEGResult.fQ_outg_h;
+                        }
+                        if (genGEGResult.fQ_outg_w > 0.0f)
+                        {
+                            localResultsGEG24.fSimpleBiogasBiooilRatioDHW += genGEGResult.fQ_outg_renewable_w / genGEGResult.fQ_outg_w;
+                        }
                         break;
                     case GEG65PercentFulfillmentTypeOfSystem.HeatpumpHybrid:
                         localResultsGEG24.fSimpleHybridHeatPumpRatio = genGEGResult.fHybridHeatPumpRatio;
@@ -1814,6 +1820,11 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                             es = localDIN18599Building.GetEnergySource(generator.strEnergySource);
                             if (es.enumCategory != 8)
                             {
+                                biogasRatio = 0.0f;
+                                if (es.fa_bio > 0.0f && es.fa_bio < 1.0f)
+                                {
+                                    biogasRatio = es.fa_bio;
+                                }
                                 P9CombinedHeatPowerGeneration chpGenerator = generator as P9CombinedHeatPowerGeneration;
 
                                 Supplement2MeasureCoGenOther measure = new Supplement2MeasureCoGenOther(supplement2InputValues.bIsExistingPublicBuilding, chpGenerator.enumCHPType == 4);
@@ -2484,9 +2495,6 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
         protected float CollectDataOfQGenBrutto(DIN18599Building pBuilding)
         {
             float fQ_gen = 0;
-            // Heating units are counted without the fQ_w parts here, while
-            // CollectDataOfQGenFromAllGenerationSources does add them. The two totals can
-            // therefore differ.
             foreach (P5HeatGenerationUnit unit in pBuilding.GetAllHeatGenerationUnits())
             {
                 fQ_gen += unit.ResultsEnergy.Annual.fQ_h.b
@@ -2501,7 +2509,10 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                     + unit.ResultsEnergy.Annual.fQ_rv.b
                     + unit.ResultsEnergy.Annual.fQ_rv.d
                     + unit.ResultsEnergy.Annual.fQ_rv.ce
-                    + unit.ResultsEnergy.Annual.fQ_rv.s;
+                    + unit.ResultsEnergy.Annual.fQ_rv.s
+                    + unit.ResultsEnergy.Annual.fQ_w.d
+                    + unit.ResultsEnergy.Annual.fQ_w.ce
+                    + unit.ResultsEnergy.Annual.fQ_w.s;
             }
             foreach (P8DHWGenerationUnit unit in pBuilding.GetAllDHWGenerationUnits())
             {
