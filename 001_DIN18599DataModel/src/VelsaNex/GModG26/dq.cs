@@ -401,7 +401,7 @@ namespace VelsaNex.GModG26
             if (isRes)
             {
                 heatCircuit.bLowerTemperatureLevel = false;
-                if (m_stBuildingCategory.m_bHasAirHeating)
+                if (!declgenType && m_stBuildingCategory.m_bHasAirHeating)
                 {
                     heatCircuit.ftheta_VA = 70f;
                     heatCircuit.ftheta_RA = 55f;
