@@ -95,7 +95,7 @@ namespace VelteVo.MethodParameters2025.P10BoundaryConditions
             foreach( P0Zone lZone in pBuilding.Zones.Values )
             {
                 // Give user profile for internal conditions in zone
-                lZone.BoundaryCondition.strUserProfileID = lZone.BoundaryCondition.strUserProfileID;
+                lZone.BoundaryCondition.strUserProfileID = this.CheckForUserProfileIDsToBeReplaced( lZone.BoundaryCondition.strUserProfileID );
                 // Insert user profiles for lighting demand in each lighting domain
                 foreach( DIN18599DataModel.P4Lighting.P4LightingDomain lLDomain in lZone.LightingDomains.Values )
                 {
