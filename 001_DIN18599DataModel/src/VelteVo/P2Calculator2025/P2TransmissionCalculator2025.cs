@@ -426,14 +426,17 @@ namespace VelteVo.P2Calculator2025
             #region Check heat transfer to the ground
             if (bIsGround)
             {
-                // The reference building takes its own ground property. Only the event sink, not
-                // the method, is stopped by a null property; the fL_s read below would still
-                // dereference it.
+                // The reference building takes its own ground property. A null property raises
+                // an error where an event sink exists and ends the method.
                 P2HeatTransmissionCoefficientDIN13370 m = pCE.HeatTransferToGroundProperty;
                 if (pBuilding.IsReferenceBuilding) m = pCE.HeatTransferToGroundProperty_ReferenceBuilding;
-                if (m == null && this.theAdditionalInterfaces.theEvents != null)
+                if (m == null)
                 {
-                    this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0001", true);
+                    if (this.theAdditionalInterfaces.theEvents != null)
+                    {
+                        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0001", true);
+                    }
+                    return;
                 }
                 // An L_s near zero for a ground element that must be considered gives only a
                 // warning; the calculation continues with that value.
@@ -564,9 +567,8 @@ namespace VelteVo.P2Calculator2025
                     {
                         tpResCEandZone.fH_T_tot = tpResCEandZone.fH_T_net = tpResCEandZone.Cooling.fH_T_s = pCE.GetHeatTransferToGround().fL_s;
                         if (pBuilding.IsReferenceBuilding) tpResCEandZone.fH_T_tot = tpResCEandZone.fH_T_net = tpResCEandZone.Cooling.fH_T_s = pCE.HeatTransferToGroundProperty_ReferenceBuilding.fL_s;
-                        // Whatever was assigned just before, net and total H_T end up as the
-                        // heating ground value for this element.
-                        tpResCEandZone.fH_T_tot = tpResCEandZone.fH_T_net = tpResCEandZone.Heating.fH_T_s;
+                        // Net and total H_T end up as the cooling ground value assigned just before.
+                        tpResCEandZone.fH_T_tot = tpResCEandZone.fH_T_net = tpResCEandZone.Cooling.fH_T_s;
                     }
                     else
                     {
