@@ -664,12 +664,12 @@ namespace VelteVo.P9Calculator2025
             // line 573 and is overwritten again at line 612. Electricity is the smaller of two
             // limits: the one derived from heat, and the one from running hours capped at 8700 h.
             // The annual own consumption fW_f_CHP_a is then subtracted.
-            fW_el_CHP_a = Math.Min(pGenerator.feta_el_CHP / pGenerator.feta_th_CHP_m * fQ_outg_g, Math.Min(fd_h_rB * 365, 8700) * pGenerator.fP_el_CHP) - pGenerator.fW_f_CHP_a;
-            pGenerator.fQ_h_outg_CHP_a = pGenerator.fbeta * fQ_outg_g / pGenerator.feta_HN;
+            fW_el_CHP_a = Math.Min(pGenerator.feta_el_CHP / pGenerator.feta_th_CHP_m * fQ_outg_g, Math.Min(pGenerator.fd_CHP * 365, 8700) * pGenerator.fP_el_CHP) - pGenerator.fW_f_CHP_a;
+            pGenerator.fQ_h_outg_CHP_a = pGenerator.fbeta * fQ_outg_g;
             pGenerator.fQ_h_f_CHP_a = (pGenerator.fQ_h_outg_CHP_a ) / pGenerator.feta_th_CHP_m;
             pGenerator.fQ_h_f_a = (pGenerator.fQ_h_outg_CHP_a) / pGenerator.feta_th_CHP_m;
 
-            var sourceToUseHeat = pBuilding.GetEnergySource(pGenerator.strEnergySource);
+            var sourceToUseHeat = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
             P1EnergySource sourceToUseCHPProd;
             if (pGenerator.strEnergySourceProd != null && pGenerator.strEnergySourceProd != "")
             {
@@ -704,10 +704,10 @@ namespace VelteVo.P9Calculator2025
                 f_p_mixForCHPEnh = sourceToUseHeat.ff_p_total;
                 f_p_srcForCHPProd = sourceToUseCHPProd.ff_p_total;
             }
-            // The credit divides by fQ_outg_g, and the feed-in credit subtracts fW_f_CHP_a a
-            // second time, on top of the subtraction already made at line 610.
-            pGenerator.ff_p = (f_p_mixForCHPEnh * pGenerator.fQ_h_f_CHP_a - f_p_srcForCHPProd * (fW_el_CHP_a - pGenerator.fW_f_CHP_a)) / fQ_outg_g;
-            pGenerator.fCO2 = (sourceToUseHeat.fCO2 * pGenerator.fQ_h_f_CHP_a - sourceToUseCHPProd.fCO2 * (fW_el_CHP_a - pGenerator.fW_f_CHP_a)) / fQ_outg_g;
+            // The credit divides by fQ_outg_g, and the feed-in credit uses the electricity from
+            // which fW_f_CHP_a has already been subtracted above.
+            pGenerator.ff_p = (f_p_mixForCHPEnh * pGenerator.fQ_h_f_CHP_a - f_p_srcForCHPProd * fW_el_CHP_a) / fQ_outg_g;
+            pGenerator.fCO2 = (sourceToUseHeat.fCO2 * pGenerator.fQ_h_f_CHP_a - sourceToUseCHPProd.fCO2 * fW_el_CHP_a) / fQ_outg_g;
 
             // A large electricity credit can make the factors negative, so both are floored at 0.
             pGenerator.ff_p = Math.Max(pGenerator.ff_p, 0);
