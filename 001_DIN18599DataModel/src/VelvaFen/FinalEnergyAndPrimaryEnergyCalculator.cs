@@ -871,14 +871,14 @@ namespace VelvaFen
             existingResidential.Q_p_max.fProd = referenceResidential.Q_p_max.fProd;
 
             referenceResidential.Qf_tot.fHeating = existingResidential.Qf_tot.fHeating;
+            referenceResidential.Qf_tot.fCooling = existingResidential.Qf_tot.fCooling;
             referenceResidential.Qf_tot.fDHW = existingResidential.Qf_tot.fDHW;
             referenceResidential.Qf_tot.fAux_Heating = existingResidential.Qf_tot.fAux_Heating;
             referenceResidential.Qf_tot.fAux_DHW = existingResidential.Qf_tot.fAux_DHW;
             referenceResidential.Qf_tot.fAux_Ventilation = existingResidential.Qf_tot.fAux_Ventilation;
             referenceResidential.Qf_tot.fAux_Cooling = existingResidential.Qf_tot.fAux_Cooling;
             referenceResidential.Qf_tot.fQ_prod_x = existingResidential.Qf_tot.fQ_prod_x;
-            // Qf_tot is re-summed because only its parts were copied. Qf_tot.fCooling is not among
-            // the copied fields, so the reference keeps its own value for it.
+            // Qf_tot is re-summed because only its parts were copied.
             referenceResidential.Qf_tot.AddUp();
 
             EnEV.ResultsEnEVFinalEnergyMonthly temp;
