@@ -100,14 +100,14 @@ namespace VelvaFen.P4CalculatorEnEV13
                 pLD.ResultsParameterLightingDomain.fF_KL = 1f;
             }
             // This overwrites the illuminance set above: a design value wins, otherwise the
-            // lighting domain's own profile is looked up again, or 300 is used if there is none.
+            // profile chosen above is looked up again, or 300 is used if there is none.
             if ((double)pLD.fE_m_design > 0.0)
             {
                 pLD.ResultsParameterLightingDomain.fE_m = pLD.fE_m_design;
             }
             else
             {
-                pUserProfile = pBuilding.GetUserProfile(pLD.strIDUserProfile);
+                pUserProfile = pBuilding.GetUserProfile(str1);
                 if ((P0BaseClass)pUserProfile == (P0BaseClass)null)
                     pLD.ResultsParameterLightingDomain.fE_m = 300f;
                 else
