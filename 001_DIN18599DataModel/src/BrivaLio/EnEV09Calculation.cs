@@ -779,9 +779,10 @@ namespace BrivaLio
 
 
             // Only the actual building has residential final energy, so the reference building's
-            // Qf_tot is filled from it. fCooling and the monthly arrays are not part of this field
-            // copy. The per-source table is copied separately below.
+            // Qf_tot is filled from it. The monthly arrays are not part of this field copy. The
+            // per-source table is copied separately below.
             theResultsEnEV09ResidentialMax.Qf_tot.fHeating = theResultsEnEV09ResidentialEx.Qf_tot.fHeating;
+            theResultsEnEV09ResidentialMax.Qf_tot.fCooling = theResultsEnEV09ResidentialEx.Qf_tot.fCooling;
             theResultsEnEV09ResidentialMax.Qf_tot.fDHW = theResultsEnEV09ResidentialEx.Qf_tot.fDHW;
             theResultsEnEV09ResidentialMax.Qf_tot.fAux_Heating = theResultsEnEV09ResidentialEx.Qf_tot.fAux_Heating;
             theResultsEnEV09ResidentialMax.Qf_tot.fAux_DHW = theResultsEnEV09ResidentialEx.Qf_tot.fAux_DHW;
