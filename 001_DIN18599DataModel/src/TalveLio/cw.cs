@@ -3438,6 +3438,7 @@ namespace TalveLio
             OriginalResultsGEG20Residential.Q_p_max.fDeductionPVFromAdditionalCalculationOfGEG = ReferenceResultsGEG20Residential.Q_p_max.fDeductionPVFromAdditionalCalculationOfGEG;
 
             ReferenceResultsGEG20Residential.Qf_tot.fHeating = OriginalResultsGEG20Residential.Qf_tot.fHeating;
+            ReferenceResultsGEG20Residential.Qf_tot.fCooling = OriginalResultsGEG20Residential.Qf_tot.fCooling;
             ReferenceResultsGEG20Residential.Qf_tot.fDHW = OriginalResultsGEG20Residential.Qf_tot.fDHW;
             ReferenceResultsGEG20Residential.Qf_tot.fAux_Heating = OriginalResultsGEG20Residential.Qf_tot.fAux_Heating;
             ReferenceResultsGEG20Residential.Qf_tot.fAux_DHW = OriginalResultsGEG20Residential.Qf_tot.fAux_DHW;
