@@ -1236,5 +1236,26 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(reference);
             Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_c.fValue > 0f);
         }
+
+        // The 2011 edition sums the lighting of both domains of the office into its zone (the zone kept the last
+        // domain's only).
+        [Fact]
+        public void Navigator2011CountsBothLightingDomainsOfTheOfficeInItsZone()
+        {
+            var kernel = new BeldeRen.KernelNavigator2011();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P4Lighting.P4LightingDomain first = AddOfficeLighting(b, false);
+            first.fA = 75f;
+            var second = new P4Lighting.P4LightingDomain("LD2", "Büro 2") { fA = 75f, enumRoomIndex = 1, fk_AL = 1.25f, fh_Br = 0.9f, fh_St = 2.4f,
+                ArtificialLighting = first.ArtificialLighting, LightingControl = first.LightingControl };
+            P0Zone z = b.GetZone("Z1");
+            z.LightingDomains.Add(second.strObjectID, second);
+
+            Assert.True(kernel.CalculateForDIN18599Ver2011(b) >= 0);
+            float fFirst = first.ResultsParameterLightingDomain.ResultEnergy.Q_l_b.fValue, fSecond = second.ResultsParameterLightingDomain.ResultEnergy.Q_l_b.fValue;
+            Assert.True(fFirst > 0f && fSecond > 0f);
+            Assert.Equal(fFirst + fSecond, z.P4LightingResults.Q_l_b.fValue, 0);
+            Assert.Equal(fFirst + fSecond, z.NetEnergy.Q_l_b.fValue, 0);
+        }
     }
 }
