@@ -1517,16 +1517,16 @@ namespace DIN18599P2Calculator
                     lTransmissionCE_FS.Cooling.Q_T.AddUp();
                     lTransmissionCE_FS.Cooling.Q_T_we.AddUp();
                 }
-                // Totals are formed for the element and for the combined result after all parts
-                // are in.
-                lCETransmissionCE.Cooling.Q_T.AddUp();
-                lCETransmissionCE.Cooling.Q_T_op.AddUp();
-                lCETransmissionCE.Cooling.Q_T_we.AddUp();
-
-                lCETransmissionCE_FS.Cooling.Q_T.AddUp();
-                lCETransmissionCE_FS.Cooling.Q_T_op.AddUp();
-                lCETransmissionCE_FS.Cooling.Q_T_we.AddUp();
             }
+            // Totals are formed for the element and for the combined result after all parts
+            // are in, with or without non-operating times.
+            lCETransmissionCE.Cooling.Q_T.AddUp();
+            lCETransmissionCE.Cooling.Q_T_op.AddUp();
+            lCETransmissionCE.Cooling.Q_T_we.AddUp();
+
+            lCETransmissionCE_FS.Cooling.Q_T.AddUp();
+            lCETransmissionCE_FS.Cooling.Q_T_op.AddUp();
+            lCETransmissionCE_FS.Cooling.Q_T_we.AddUp();
         }
 
         /// <summary>
