@@ -584,7 +584,7 @@ namespace DIN18599P2Calculator
                         if (pBuilding.IsReferenceBuilding)
                             B_T_SO.fH_T_net = B_T_SO.fH_T_tot = B_T_SO.Cooling.fH_T_s = pCE.HeatTransferToGroundProperty_ReferenceBuilding.fL_s;
 
-                        B_T_SO.fH_T_net = B_T_SO.fH_T_tot = B_T_SO.Heating.fH_T_s;
+                        B_T_SO.fH_T_net = B_T_SO.fH_T_tot = B_T_SO.Cooling.fH_T_s;
                     }
                     else
                         B_T_SO.Cooling.fH_T_s = B_T_SO.fH_T_tot;
