@@ -54,9 +54,9 @@ namespace SyraTia.P2Calculator2018
                 {
                     // H_V_ue for maximum heating power
                     zoneResultsHeating.H_V_ue[monthcounter] = (zoneResultsHeating.n_ue[monthcounter] * Qdot_heatingUnheatedZone);
+                    zoneResultsHeating.theta_u_h[monthcounter].fSum_theta_i_mult_H = 0.0F;
                 }
-                // Sums are reset before the element loop adds to them; the monthly
-                // fSum_theta_i_mult_H arrays are not reset here and keep earlier contributions.
+                // Sums are reset before the element loop adds to them.
                 zoneResultsHeating.fH_T_ue = 0.0F;
                 zoneResultsHeating.fH_T_iu = 0.0F;
                 zoneResultsHeating.fLs = 0.0F;
@@ -209,6 +209,10 @@ namespace SyraTia.P2Calculator2018
             // As in the design case, sums are rebuilt only on the first run.
             if (pFirstRun == true)
             {
+                for (monthcounter = 0; monthcounter < 12; monthcounter++)
+                {
+                    zoneResultsHeating.theta_u_h[monthcounter].fSum_theta_i_mult_H = 0.0F;
+                }
                 zoneResultsHeating.fH_T_ue = 0.0F;
                 zoneResultsHeating.fH_T_iu = 0.0F;
                 zoneResultsHeating.fLs = 0.0F;
@@ -595,6 +599,8 @@ namespace SyraTia.P2Calculator2018
             zoneResultsCooling.fH_T_us = 0.0F;
             zoneResultsCooling.theta_u_c_Max_CoolingPower_July.fSum_theta_i_mult_H = 0.0F;
             zoneResultsCooling.theta_u_c_Max_CoolingPower_September.fSum_theta_i_mult_H = 0.0F;
+            zoneResultsCooling.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m = 0.0F;
+            zoneResultsCooling.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m = 0.0F;
 
             foreach (P0ConstructionElement constructionElement in pZone.ConstructionElements.Values)
             {
@@ -652,10 +658,9 @@ namespace SyraTia.P2Calculator2018
                                 // add high losses to H_Ts
                                 zoneResultsCooling.fLs = zoneResultsCooling.fLs + heatTransferToGround.fL_s;
                                 // add Phi_G to Phi_u for the two month used for maximum cooling power calculation
-                                zoneResultsCooling.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m = heatTransferToGround.fPhi_G_jul;
-                                // The design ground flows are assigned, not added, so with several
-                                // high-loss elements only the last one remains.
-                                zoneResultsCooling.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m = heatTransferToGround.fPhi_G_sept;
+                                zoneResultsCooling.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m = zoneResultsCooling.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m + heatTransferToGround.fPhi_G_jul;
+                                // The design ground flows of all high-loss elements are added up.
+                                zoneResultsCooling.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m = zoneResultsCooling.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m + heatTransferToGround.fPhi_G_sept;
                             }
                             else
                             {
