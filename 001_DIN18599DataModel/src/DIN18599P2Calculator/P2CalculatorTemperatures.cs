@@ -122,6 +122,7 @@ namespace DIN18599P2Calculator
                 for (wiIndex = 0; wiIndex < 12; wiIndex++)
                 {
                     wResults_theta_u_h.H_V_ue[wiIndex] = wResults_theta_u_h.n_ue[wiIndex] * wf;
+                    wResults_theta_u_h.theta_u_h[wiIndex].fSum_theta_i_mult_H = 0;
                 }
 
                 wResults_theta_u_h.fH_T_ue = 0;
@@ -249,6 +250,10 @@ namespace DIN18599P2Calculator
             // the stored sums and only redo the monthly balance.
             if (pFirstRun)
             {
+                for (wiIndex = 0; wiIndex < 12; wiIndex++)
+                {
+                    wResults_theta_u_h.theta_u_h[wiIndex].fSum_theta_i_mult_H = 0;
+                }
                 wResults_theta_u_h.fH_T_ue = 0;
                 wResults_theta_u_h.fH_T_iu = 0;
                 wResults_theta_u_h.fLs = 0;
@@ -601,6 +606,8 @@ namespace DIN18599P2Calculator
             wResults_theta_u_c.fH_T_us = 0;
             wResults_theta_u_c.theta_u_c_Max_CoolingPower_July.fSum_theta_i_mult_H = 0;
             wResults_theta_u_c.theta_u_c_Max_CoolingPower_September.fSum_theta_i_mult_H = 0;
+            wResults_theta_u_c.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m = 0;
+            wResults_theta_u_c.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m = 0;
 
             P2ResultsParameterConstructionElement wCE_Results = null;
             P2ResultsTransmissionAndSolar wCE_FS_Results = null;
@@ -661,8 +668,8 @@ namespace DIN18599P2Calculator
                             if (wCE.DIN13370Ground.bHasHighLosses)
                             {
                                 wResults_theta_u_c.fLs += wTemperatureFactors.fL_s;
-                                wResults_theta_u_c.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m = wTemperatureFactors.fPhi_G_jul;
-                                wResults_theta_u_c.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m = wTemperatureFactors.fPhi_G_sept;
+                                wResults_theta_u_c.theta_u_c_Max_CoolingPower_July.Phi_U.fPhi_m += wTemperatureFactors.fPhi_G_jul;
+                                wResults_theta_u_c.theta_u_c_Max_CoolingPower_September.Phi_U.fPhi_m += wTemperatureFactors.fPhi_G_sept;
                             }
                             else
                             {
