@@ -1257,5 +1257,25 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(fFirst + fSecond, z.P4LightingResults.Q_l_b.fValue, 0);
             Assert.Equal(fFirst + fSecond, z.NetEnergy.Q_l_b.fValue, 0);
         }
+
+        // The cooled office's roof taken by Fx as a wall to an Abseite (a space under the roof at 35 °C in summer)
+        // brings the same heat into the cooling as a ceiling to an unheated attic (the Abseite brought none).
+        [Fact]
+        public void AnAbseiteWallHeatsTheCooledOfficeLikeACeilingToAnUnheatedAttic()
+        {
+            var fQ_c = new float[2];
+            foreach (P2Enums.ConstructionElementType type in new[] { P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic, P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite })
+            {
+                var kernel = new BeldeRen.KernelNavigator2018();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                AddChiller(b, false);
+                b.GetZone("Z1").GetConstructionElement("Dach").Fx.enumConstructionElementType = (short)type;
+
+                Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+                fQ_c[type == P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite ? 1 : 0] = b.GetZone("Z1").NetEnergy.Q_c_b.fValue;
+            }
+            Assert.True(fQ_c[0] > 0f);
+            Assert.Equal(fQ_c[0], fQ_c[1], 1);
+        }
     }
 }
