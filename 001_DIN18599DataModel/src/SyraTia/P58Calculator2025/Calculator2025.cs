@@ -414,7 +414,7 @@ namespace SyraTia.P58Calculator2025
 
 				if ( pHeatPump.bCombinedHeatPump && pHeatPump.enumCombinedOperation == (short)P8Enums.HpCombinedOperation.Blocked )
 				{
-					pHeatPump.binDHW.t_w_gen_op_combi[ i ] = ( pOP.Monthly[ i ].fQ_w_outg - pHeatPump.fQ_w_outg_bu[ i ] ) / pHeatPump.binDHW.P_gen_combi[ i ];
+					pHeatPump.binDHW.t_w_gen_op_combi[ i ] = ( pOP.Monthly[ i ].fQ_w_outg - pHeatPump.fQ_w_outg_bu[ i ] ) / pHeatPump.binDHW.Phi_gen_combi_corr[ i ];
 
 					float sum = 0;
 					// Heating bins must already hold their combined-mode maximum times; this
@@ -437,12 +437,12 @@ namespace SyraTia.P58Calculator2025
 					{
 						float combiCalc;
 
-						combiCalc = ( pOP.Monthly[ i ].fQ_w_outg - pHeatPump.fQ_w_outg_bu[ i ] - pHeatPump.binDHW.P_gen_sng[ i ] * pHeatPump.binDHW.t_op_max[ i ] ) / ( pHeatPump.binDHW.P_gen_combi[ i ] - pHeatPump.binDHW.P_gen_sng[ i ] );
+						combiCalc = ( pOP.Monthly[ i ].fQ_w_outg - pHeatPump.fQ_w_outg_bu[ i ] - pHeatPump.binDHW.Phi_gen_sng_corr[ i ] * pHeatPump.binDHW.t_op_max[ i ] ) / ( pHeatPump.binDHW.Phi_gen_combi_corr[ i ] - pHeatPump.binDHW.Phi_gen_sng_corr[ i ] );
 						
 						pHeatPump.binDHW.t_w_gen_op_combi[ i ] = Math.Min( Math.Max( combiCalc , 0 ) , sum );
 					}
 
-					float altCalc = ( pOP.Monthly[ i ].fQ_w_outg - pHeatPump.fQ_w_outg_bu[ i ] - pHeatPump.binDHW.P_gen_combi[ i ] * pHeatPump.binDHW.t_w_gen_op_combi[ i ] ) / pHeatPump.binDHW.P_gen_sng[ i ];
+					float altCalc = ( pOP.Monthly[ i ].fQ_w_outg - pHeatPump.fQ_w_outg_bu[ i ] - pHeatPump.binDHW.Phi_gen_combi_corr[ i ] * pHeatPump.binDHW.t_w_gen_op_combi[ i ] ) / pHeatPump.binDHW.Phi_gen_sng_corr[ i ];
 					// Tiny or negative remaining hours are treated as none, so single operation
 					// never gets negative time.
 					if ( altCalc < 0.0001f )
@@ -477,7 +477,7 @@ namespace SyraTia.P58Calculator2025
 				switch ( Type.enumHeatPumpDrive )
 				{
 					case (short)P58Enums.HpHeatPumpDrive.ElectricDriven:
-						pHeatPump.fQ_w_f_1[ i ] = ( pHeatPump.binDHW.Phi_gen_sng_corr[ i ] * pHeatPump.binDHW.t_w_gen_op_sng[ i ] / pHeatPump.binDHW.fCOP_sin_i[ i ] + pHeatPump.binDHW.P_gen_combi[ i ] * pHeatPump.binDHW.t_w_gen_op_combi[ i ] / pHeatPump.binDHW.fCOP_combi_i[ i ] );
+						pHeatPump.fQ_w_f_1[ i ] = ( pHeatPump.binDHW.Phi_gen_sng_corr[ i ] * pHeatPump.binDHW.t_w_gen_op_sng[ i ] / pHeatPump.binDHW.fCOP_sin_i[ i ] + pHeatPump.binDHW.Phi_gen_combi_corr[ i ] * pHeatPump.binDHW.t_w_gen_op_combi[ i ] / pHeatPump.binDHW.fCOP_combi_i[ i ] );
 						break;
 
 					case (short)P58Enums.HpHeatPumpDrive.GasEngineDriven:
@@ -1171,9 +1171,9 @@ namespace SyraTia.P58Calculator2025
 					else
 					{
 						float fAFactor = ( pHeatPump.fTheta_VL_minus10 - 35 ) / 20;
-						// Division binds only to the difference term, so the first absolute power
-						// is not scaled by fPhi_100.
-						beta = result.P( str ).beta = Math.Min( get_Datapoint( pHeatPump , true , str ).fPhi_abs + fAFactor * ( get_Datapoint( pHeatPump , false , str ).fPhi_abs - get_Datapoint( pHeatPump , true , str ).fPhi_abs ) / result.fPhi_100 , 1 );
+						// The interpolated absolute power is divided by fPhi_100 to give the
+						// load ratio.
+						beta = result.P( str ).beta = Math.Min( ( get_Datapoint( pHeatPump , true , str ).fPhi_abs + fAFactor * ( get_Datapoint( pHeatPump , false , str ).fPhi_abs - get_Datapoint( pHeatPump , true , str ).fPhi_abs ) ) / result.fPhi_100 , 1 );
 					}
 
 					if ( !pHeatPump.bControllable )
@@ -1490,7 +1490,7 @@ namespace SyraTia.P58Calculator2025
 									}
 									else if ( lvalue < result.ftheta_oG )
 									{
-										result.fKappa_bu_h[ windex ] = ( ioHDH[ windex ] - result.HDH_theta_uG[ windex ] - ( pOP.ftheta_i_h_soll - pHeatPump.ftheta_bp ) * ( ioIH[ windex ] - fiTime1[ windex ] ) ) / pHeatPump.fHDH_theta_HG[ windex ];
+										result.fKappa_bu_h[ windex ] = ( ioHDH[ windex ] - result.HDH_theta_uG[ windex ] - ( pOP.ftheta_i_h_soll - lvalue ) * ( ioIH[ windex ] - fiTime1[ windex ] ) ) / pHeatPump.fHDH_theta_HG[ windex ];
 									}
 									else
 									{
