@@ -34,8 +34,8 @@ namespace SyraTia.P7Calculator2018
         /// </summary>
         protected internal override void CalcColdGenerationUnit(DIN18599Building pBuilding)
         {
-            // The share arrays start at zero. A month with no output therefore hands none of the
-            // chiller, storage or pump energy to any circuit kind.
+            // The shares are set to zero for each month first. A month with no output therefore
+            // hands none of the chiller, storage or pump energy to any circuit kind.
             float fQ_C_outg_tot;
             float[] fCooling_Water_share = new float[12];
             float[] fCooling_Water_share_AC = new float[12];
@@ -126,6 +126,7 @@ namespace SyraTia.P7Calculator2018
                 {
                     fQ_C_outg_tot = CurrentUnit.ResultsEnergy.Monthly[i].fQ_c.outg + CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac.outg + CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_rc.outg;
 
+                    fCooling_Water_share[i] = fCooling_Water_share_AC[i] = fCooling_Water_share_RV[i] = 0;
                     // Guards the divisions below against a month with no output.
                     if (fQ_C_outg_tot > 0)
                     {
@@ -208,6 +209,7 @@ namespace SyraTia.P7Calculator2018
                         CurrentUnit.fQ_d_aux_PRI_a += Pump.fQ_Z_d_aux[i];
                         CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share[i];
                         CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share_AC[i];
+                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_rc_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share_RV[i];
                     }
                     
                 }
@@ -229,6 +231,7 @@ namespace SyraTia.P7Calculator2018
                         CurrentUnit.fQ_d_aux_RKK_a += Pump.fQ_Z_d_aux[i];
                         CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share[i];
                         CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share_AC[i];
+                        CurrentUnit.ResultsEnergy.Monthly[i].fQ_c_rc_aux.g_aux += Pump.fQ_Z_d_aux[i] * fCooling_Water_share_RV[i];
                     }
 
                 }
