@@ -54,8 +54,8 @@ namespace QuavoNix.P7Calculator2011
         protected internal override void CalcColdGenerationUnit(DIN18599Building pBuilding)
         {
             float totalOutput;
-            // These arrays are created once per call and reused for every generation unit, not
-            // reset for each one.
+            // These arrays are created once per call and reused for every generation unit; each
+            // month's fractions are reset to zero before they are worked out.
             float[] fraction_op = new float[12];
             float[] fraction_op_ac = new float[12];
             float[] fraction_rc = new float[12];
@@ -154,9 +154,8 @@ namespace QuavoNix.P7Calculator2011
                     // 30 and 10 give fractions 0.6, 0.3 and 0.1.
                     totalOutput = coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c.outg + coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_ac.outg +
                         coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_rc.outg;
-                    // With no output in a month the fractions are left unchanged. They start at
-                    // zero but are shared across generation units, so a later unit with zero
-                    // output keeps the fractions of the previous unit for that month.
+                    // With no output in a month the fractions stay at zero.
+                    fraction_op[i] = fraction_op_ac[i] = fraction_rc[i] = 0;
                     if (totalOutput > 0) // calculate relations
                     {
                         fraction_op[i] = coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c.outg / totalOutput;
@@ -236,10 +235,9 @@ namespace QuavoNix.P7Calculator2011
                         coldGenerationUnit.fQ_d_aux_PRI[i] += pump.fQ_Z_d_aux[i];
                         coldGenerationUnit.fQ_d_aux_PRI_a += pump.fQ_Z_d_aux[i];
 
-                        // Primary and recooling pump energy is shared only between cooling and AC
-                        // cooling, never with the ventilation-cooling fraction.
                         coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += pump.fQ_Z_d_aux[i] * fraction_op[i];
                         coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += pump.fQ_Z_d_aux[i] * fraction_op_ac[i];
+                        coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_rc_aux.g_aux += pump.fQ_Z_d_aux[i] * fraction_rc[i];
                     }
                 }
                 // use different operating data for recooling circuits
@@ -258,6 +256,7 @@ namespace QuavoNix.P7Calculator2011
 
                         coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_aux.g_aux += pump.fQ_Z_d_aux[i] * fraction_op[i];
                         coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_ac_aux.g_aux += pump.fQ_Z_d_aux[i] * fraction_op_ac[i];
+                        coldGenerationUnit.ResultsEnergy.Monthly[i].fQ_c_rc_aux.g_aux += pump.fQ_Z_d_aux[i] * fraction_rc[i];
                     }
                 }
                 
