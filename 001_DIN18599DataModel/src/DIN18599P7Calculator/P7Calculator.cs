@@ -503,8 +503,8 @@ namespace DIN18599P7Calculator
 		protected internal virtual void CalcColdGenerationUnit(DIN18599Building pBuilding)
 		{
 			float fTmp;
-			// These arrays are created once for all units. A month whose combined output is zero
-			// keeps whatever share an earlier unit left in it.
+			// These arrays are created once for all units. Each month's shares are reset to zero
+			// before they are worked out.
 			float[] fhilf_a_cw = new float[12];	//Anteil der Energiebedarfe, der an Kühlanlage Kühlwasser übergeben wird
 			float[] fhilf_a_cwa = new float[12]; // Anteil an Kühlwasser for AC
 
@@ -558,10 +558,9 @@ namespace DIN18599P7Calculator
 					// Splits each month's combined output between the cold-water share and the
 					// cold-water-for-AC share, so generator energy is later booked to each side in
 					// proportion. For example, outputs of 300 and 100 give shares of 0.75 and
-					// 0.25. When the combined output is zero, the month keeps the share from the
-					// previous unit, or zero for the first unit, because the arrays are created
-					// once outside the unit loop.
+					// 0.25. When the combined output is zero, both shares stay zero.
 					fTmp = unit.ResultsEnergy.Monthly[i].fQ_c.outg + unit.ResultsEnergy.Monthly[i].fQ_c_ac.outg;
+					fhilf_a_cw[i] = fhilf_a_cwa[i] = 0;
 					if (fTmp > 0)
 					{
 						fhilf_a_cw[i] = unit.ResultsEnergy.Monthly[i].fQ_c.outg / fTmp;
