@@ -371,6 +371,7 @@ namespace DIN18599P2Calculator {
 				theHeatTransferProperty = pCE.HeatTransferToGroundProperty;
 				if (theHeatTransferProperty == null) {
 					theAdditionalInterfaces.theEvents?.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 25, "P2_Calculator_Error_0001", true);
+					return;
 				}
 
 				if (theHeatTransferProperty.fL_s < 0.0001F && !pCE.DIN13370Ground.bNotNecessaryToBeConsidered) {
