@@ -441,6 +441,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Error_0001, "P2_Calculator_Error_0001", true);
                     }
+                    return;
                 }
                 if ((p2htd.fL_s < 0.0001F) && (!cpto.DIN13370Ground.bNotNecessaryToBeConsidered))
                 {
