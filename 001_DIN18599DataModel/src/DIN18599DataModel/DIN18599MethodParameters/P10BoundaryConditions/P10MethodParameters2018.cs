@@ -68,7 +68,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 
             foreach (P0Zone P0Zone in pBuilding.Zones.Values)
             {
-                P0Zone.BoundaryCondition.strUserProfileID = P0Zone.BoundaryCondition.strUserProfileID;
+                P0Zone.BoundaryCondition.strUserProfileID = CheckForUserProfileIDsToBeReplaced(P0Zone.BoundaryCondition.strUserProfileID);
 
                 // Each lighting domain is looked up again by ID so it holds the new profile
                 // object. When no profile is found, the old reference stays.
