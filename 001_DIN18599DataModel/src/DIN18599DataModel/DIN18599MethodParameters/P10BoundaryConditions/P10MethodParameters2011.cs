@@ -68,9 +68,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
             //--  prüfe ob es in allen Zonen des Geb. und in allen darunter liegenden Objekten die Refernezen auf Benutzerpr. aktualisiert sind ---
             foreach (P0Zone currentZone in pBuilding.Zones.Values)
             {
-                // Assigning the ID to itself is kept so that the property setter runs again and
-                // binds the zone to the newly added profile object.
-                currentZone.BoundaryCondition.strUserProfileID = currentZone.BoundaryCondition.strUserProfileID;
+                // Assigning the replacement ID runs the property setter again and binds the zone
+                // to the newly added profile object.
+                currentZone.BoundaryCondition.strUserProfileID = CheckForUserProfileIDsToBeReplaced(currentZone.BoundaryCondition.strUserProfileID);
                 // beruecksichtige auch referenzen auf Benutzerprofile bei Beleuchtungszonen
                 foreach (DIN18599DataModel.P4Lighting.P4LightingDomain d in currentZone.LightingDomains.Values)
                 {
