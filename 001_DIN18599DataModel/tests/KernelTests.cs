@@ -1362,5 +1362,24 @@ namespace DIN18599DataModel.Tests
                 Assert.Equal((f_p_fuel * cell.fQ_h_f_CHP_a - f_p_feedIn * credit) / (12000f / 0.9f), cell.ff_p, 3);
             }
         }
+
+        // A zone whose user profile carries a standard profile's ID in other letter case, as an older database
+        // edition spelt it, is bound to the current standard profile and calculates as the house does, through
+        // the 2025 and the 2018 edition.
+        [Fact]
+        public void AZonesProfileIDInOtherLetterCaseIsBoundToTheStandardProfile()
+        {
+            void Check(DIN18599Building b, Func<DIN18599Building, short> calculate)
+            {
+                b.GetZone("Z1").BoundaryCondition.strUserProfileID = "W01_ResidentialBuilding_EFH";
+                Assert.True(calculate(b) >= 0);
+                Assert.Equal("w01_ResidentialBuilding_EFH", b.GetZone("Z1").BoundaryCondition.strUserProfileID);
+                AssertPlausibleNetEnergy(b);
+            }
+            var kernel2025 = new BeldeRen.KernelNavigator2025();
+            Check(SmallHouse(kernel2025.NewBuilding), kernel2025.CalculateForDIN18599Ver2025);
+            var kernel2018 = new BeldeRen.KernelNavigator2018();
+            Check(SmallHouse(kernel2018.NewBuilding), kernel2018.CalculateForDIN18599Ver2018);
+        }
     }
 }
