@@ -391,15 +391,16 @@ namespace VelvaFen
         {
             if (pCircuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.ColdWater)
             {
-                // Both circuit types get 14/18; any other type is left unchanged.
+                // The cold water circuit gets 14/18 and the AC cold water circuit 6/12, as the
+                // unit feeding it; any other type is left unchanged.
                 pCircuit.ftheta_VL = 14f;
                 pCircuit.ftheta_RL = 18f;
                 return;
             }
             if (pCircuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.ColdWaterForAC)
             {
-                pCircuit.ftheta_VL = 14f;
-                pCircuit.ftheta_RL = 18f;
+                pCircuit.ftheta_VL = 6f;
+                pCircuit.ftheta_RL = 12f;
             }
         }
 
