@@ -475,8 +475,8 @@ namespace BrivaLio
         // parameters for cold water circuit or cold water circuit for RLT
         internal void SetCircuitParameters(DIN18599DataModel.P7Cooling.P7Circuit circuit, DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType circuitType)
         {
-            // Both cold water circuit types use 14/18; any other circuit type leaves its
-            // temperatures unchanged.
+            // The cold water circuit uses 14/18 and the cold water circuit for RLT 6/12, as the
+            // unit feeding it; any other circuit type leaves its temperatures unchanged.
             if (circuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.ColdWater)
             {
                 circuit.ftheta_VL = 14f;
@@ -484,8 +484,8 @@ namespace BrivaLio
             }
             else if (circuitType == DIN18599DataModel.DIN18599Enumerations.P0Enums.CircuitType.ColdWaterForAC)
             {
-                circuit.ftheta_VL = 14f;
-                circuit.ftheta_RL = 18f;
+                circuit.ftheta_VL = 6f;
+                circuit.ftheta_RL = 12f;
             }
         }
 
