@@ -376,7 +376,8 @@ namespace IxroVex
 
         internal void SetCircuitTemperatures(P7Circuit circuit, CircuitType circuitType)
         {
-            // Both circuit types get 14/18 °C, a 4 K spread. Any other type is left unchanged.
+            // The cold-water circuit gets 14/18 °C and the AC cold-water circuit 6/12 °C, as the
+            // unit feeding it. Any other type is left unchanged.
             if (circuitType == CircuitType.ColdWater)
             {
                 circuit.ftheta_VL = 14.00f;
@@ -386,8 +387,8 @@ namespace IxroVex
             {
                 if (circuitType == CircuitType.ColdWaterForAC)
                 {
-                    circuit.ftheta_VL = 14.00f;
-                    circuit.ftheta_RL = 18.00f;
+                    circuit.ftheta_VL = 6.00f;
+                    circuit.ftheta_RL = 12.00f;
                 }
             }
         }
