@@ -1295,9 +1295,9 @@ namespace TalveLio.P1CalculatorGEG20
                 return;
             }
 
-            // Only a negative entered room height falls back to h_G. An entry of exactly 0 is used
-            // as is and cannot exceed 4 m.
-            float fRoomHeight = pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem < -0.01f ? pZone.Geometry.fh_G : pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem;
+            // A room height entered as zero or less falls back to h_G, as in the heating-mode
+            // selection.
+            float fRoomHeight = pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem < 0.0001f ? pZone.Geometry.fh_G : pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem;
             float fContributionDirectHallHeating = 0f;
 
             if (fRoomHeight > 4f)
