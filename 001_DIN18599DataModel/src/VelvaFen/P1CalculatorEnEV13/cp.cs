@@ -636,8 +636,8 @@ namespace VelvaFen.P1CalculatorEnEV13
           }
           else
           {//[Wh/Pers,Fac,Pc]
-            // Without a multiplier an error is raised, but fQ_w_d still holds the previous
-            // demand's value and is added again below.
+            // Without a multiplier an error is raised, and fQ_w_d is 0, so nothing is added below.
+            fQ_w_d = 0.0f;
             if (DHWDemand.fMultiplier > 0.0001f)
               fQ_w_d = (DHWDemand.ApproxDHWDemand.fValueBasedOnUse * DHWDemand.fMultiplier);
             else
@@ -712,6 +712,7 @@ namespace VelvaFen.P1CalculatorEnEV13
 
             default:
               {//Wh/Pers,Fac,Pc]
+                fQ_w_d = 0.0f;
                 if (DHWDemand.fMultiplier > 0.0001f)
                   fQ_w_d = DHWDemand.ApproxDHWDemand.fValueBasedOnUse * DHWDemand.fMultiplier;
                 else
@@ -845,9 +846,10 @@ namespace VelvaFen.P1CalculatorEnEV13
       if (!pZone.ResultsParameterZone.bIsNonResidentialZone)
         return;
 
-      // A height below -0.01 means none was given, so the clear height is used. Only zones over 4
-      // m with direct hall heating contributing in total at least 0.9999 are flagged.
-      float h = (pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem < -0.01f) ? pZone.Geometry.fh_G : pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem;
+      // A height of zero or less means none was given, so the clear height is used, as in the
+      // heating-mode selection. Only zones over 4 m with direct hall heating contributing in total
+      // at least 0.9999 are flagged.
+      float h = (pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem < 0.0001f) ? pZone.Geometry.fh_G : pZone.InputForEnEV.fRoomHeightToDetermineReferenceHeatingSystem;
       float fRadHeatingDirect = 0.0f;
 
       if (h > 4)
