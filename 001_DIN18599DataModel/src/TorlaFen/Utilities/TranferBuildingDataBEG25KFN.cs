@@ -48,9 +48,9 @@ namespace TorlaFen.Utilities
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.trinkwasserbereitung = new KfWMarch2025KFN.TrinkwasserbereitungType() { deckungsanteil = 0m };
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizungsunterstuetzung = new KfWMarch2025KFN.HeizungsunterstuetzungsType() { deckungsanteil = 0m };
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren = new KfWMarch2025KFN.KollektorenType() { kollektorenart = KfWMarch2025KFN.KollektorenArtType.FLACHKOLLEKTOREN, kollektorengroesse = 0m };
-                // Heat output starts at 1 and the solar generators' yields are added on top of it
+                // Heat output starts at 0 and the solar generators' yields are added on top of it
                 // in SetSolarenergySupportedAnlage.
-                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = 1m;
+                oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.waermeabgabe = 0m;
                 oantragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.heizkreistemperatur = KfWMarch2025KFN.HeizkreistemperaturType.FUSSBODEN_WAND_35_28;
 
                 oantragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.photovoltaikanlage = new KfWMarch2025KFN.PhotovoltaikanlageType() { jahresertrag = 0m, flaeche = 0m, peakleistung = 0m };
