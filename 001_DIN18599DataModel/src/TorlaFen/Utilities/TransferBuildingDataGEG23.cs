@@ -14,8 +14,8 @@ namespace TorlaFen.Utilities
         public static void SetGEGDataObjectFromDIN1899Building_NonResidential(Kontrollsystem_GEG_2023.GEGDaten pDataObject, DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding)
         {
             DIN18599DataModel.EnEV.ResultsGEG20Building pResults = pBuilding.ResultsGEG20;
-            // Every exception is caught and only its message is printed. The caller gets back a
-            // partly filled object and no error.
+            // Every exception is caught, its message is printed and it is rethrown, so the caller
+            // gets no partly filled object.
             try
             {
                 pDataObject.GebaeudebezogeneDaten = new Kontrollsystem_GEG_2023.GebaeudebezDaten();
@@ -47,6 +47,7 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 Console.WriteLine(e.Message);
+                throw;
             }
         }
 
@@ -1200,10 +1201,8 @@ namespace TorlaFen.Utilities
         /// </summary>
         private static int GetLocalElectrictyResidential(DIN18599DataModel.EnEV.ResultsGEG20Building pGEGResults, bool bIsResidential=false)
         {
-            // Presence is checked only in the residential table, even when non-residential values
-            // are requested. The non-residential lookup then assumes the same key exists in its
-            // own table.
-            if (pGEGResults.Residential.htQfByEnergySource.ContainsKey("id_Electrical"))
+            // Presence is checked in the table that is read.
+            if (bIsResidential ? pGEGResults.Residential.htQfByEnergySource.ContainsKey("id_Electrical") : pGEGResults.NonResidential.htFinalEnergyByEnergySource_Exist.ContainsKey("id_Electrical"))
             {
                 if(bIsResidential)
                     return (int)Math.Round((pGEGResults.Residential.htQfByEnergySource["id_Electrical"] as DIN18599DataModel.EnEV.ResultsEnEVFinalEnergyMonthly).fQ_prod_x.fValue);
@@ -1500,7 +1499,7 @@ namespace TorlaFen.Utilities
             {
                 case "u01_Single_Office":
                     return Kontrollsystem_GEG_2023.Nutzungenum.Item1Einzelbuero;
-                case "u02_office_small:":
+                case "u02_office_small":
                     return Kontrollsystem_GEG_2023.Nutzungenum.Item2GruppenbuerozweibissechsArbeitsplaetze;
                 case "u03_office_big":
                     return Kontrollsystem_GEG_2023.Nutzungenum.Item3GrossraumbueroabsiebenArbeitsplaetze;
@@ -2099,7 +2098,7 @@ namespace TorlaFen.Utilities
                 (int)DIN18599DataModel.DIN18599Enumerations.P7Enums.ChillerCompression.RoomACSystem )
                 return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.direktverdampfend;
             if (pUnit.ftheta_VL > 8f) return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.ueber612;
-            if (pUnit.ftheta_VL > 6f) return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.direktverdampfend;
+            if (pUnit.ftheta_VL > 6f) return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.ueber612;
             return Kontrollsystem_GEG_2023.KaelteTemperaturniveauenum.Item612oderkaelter;
         }
 
