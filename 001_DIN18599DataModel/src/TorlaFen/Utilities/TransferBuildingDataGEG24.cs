@@ -25,8 +25,9 @@ namespace TorlaFen.Utilities
         /// </summary>
         public static void SetGEGDataObjectFromDIN1899Building_NonResidential(GEGDaten pDataObject, DIN18599Building pBuilding)
         {
-            // Both entry points write into pDataObject step by step; an exception stops partway,
-            // is written to the console, and leaves whatever was set up to then.
+            // Both entry points write into pDataObject step by step; an exception stops partway
+            // and is written to the console. Here it is rethrown; the residential entry point
+            // leaves whatever was set up to then.
             var gegResult = pBuilding.ResultsGEG20;
             try
             {
@@ -57,6 +58,7 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 System.Console.WriteLine(e.Message);
+                throw;
             }
         }
 
@@ -1350,13 +1352,12 @@ namespace TorlaFen.Utilities
         /// <returns></returns>
         private static int GetPVResult(DIN18599DataModel.EnEV.ResultsGEG20Building pBuildingResults, bool pIsResidential)
         {
-            // The presence of the grid-electricity key in the residential table decides whether
-            // any PV credit is returned at all, for both building types. Without it the result is
-            // 0.
-            if (pBuildingResults.Residential.htQfByEnergySource.ContainsKey("id_Electrical"))
+            // The presence of the grid-electricity key in the table that is read decides whether
+            // any PV credit is returned at all. Without it the result is 0.
+            if (pIsResidential ? pBuildingResults.Residential.htQfByEnergySource.ContainsKey("id_Electrical") : pBuildingResults.NonResidential.htFinalEnergyByEnergySource_Exist.ContainsKey("id_Electrical"))
             {
-                // For non-residential buildings the value is read from the non-residential table
-                // under the same key. The cast returns null if the entry is of another type.
+                // For non-residential buildings the value is read from the non-residential table.
+                // The cast returns null if the entry is of another type.
                 if (pIsResidential)
                     return (int)Math.Round((pBuildingResults.Residential.htQfByEnergySource["id_Electrical"] as ResultsEnEVFinalEnergyMonthly).fQ_prod_x.fValue);
                 else
@@ -1805,7 +1806,7 @@ namespace TorlaFen.Utilities
             switch (pObjectID)
             {
                 case "u01_Single_Office": return Nutzungenum.Item1Einzelbuero;
-                case "u02_office_small:": return Nutzungenum.Item2GruppenbuerozweibissechsArbeitsplaetze;
+                case "u02_office_small": return Nutzungenum.Item2GruppenbuerozweibissechsArbeitsplaetze;
                 case "u03_office_big": return Nutzungenum.Item3GrossraumbueroabsiebenArbeitsplaetze;
                 case "u04_meeting_room": return Nutzungenum.Item4BesprechungSitzungSeminar;
                 case "u05_counter_area": return Nutzungenum.Item5Schalterhalle;
@@ -2399,8 +2400,7 @@ namespace TorlaFen.Utilities
             DIN18599DataModel.P7Cooling.P7ColdGeneratorComponent pGenComp)
         {
             // DX units are always reported as direct evaporating. Otherwise a flow temperature
-            // above 8 °C gives "above 6/12", above 6 °C gives direct evaporating, and anything
-            // else gives "6/12 or colder".
+            // above 6 °C gives "above 6/12", and anything else gives "6/12 or colder".
             if (pGenComp.Generator.enumCompressionChiller == (short)P7Enums.ChillerCompression.RoomACSystem)
             {
                 return Kontrollsystem_GEG_2024.KaelteTemperaturniveauenum.direktverdampfend;
@@ -2413,7 +2413,7 @@ namespace TorlaFen.Utilities
             
             if (pUnit.ftheta_VL > 6.0f)
             {
-                return Kontrollsystem_GEG_2024.KaelteTemperaturniveauenum.direktverdampfend;
+                return Kontrollsystem_GEG_2024.KaelteTemperaturniveauenum.ueber612;
             }
 
             return Kontrollsystem_GEG_2024.KaelteTemperaturniveauenum.Item612oderkaelter;
