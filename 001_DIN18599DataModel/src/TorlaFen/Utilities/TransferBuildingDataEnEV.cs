@@ -81,9 +81,10 @@ namespace TorlaFen.Utilities
 			}
 			catch (Exception ex)
 			{
-				// Any failure inside the try is only written to the console. pDataObject then
-				// stays partly filled, holding whatever was assigned before the exception.
+				// Any failure inside the try is written to the console and rethrown, so no
+				// partly filled pDataObject reaches the caller.
 				Console.WriteLine(ex.Message);
+				throw;
 			}
 		}
 
