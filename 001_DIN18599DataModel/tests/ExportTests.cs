@@ -242,5 +242,64 @@ namespace DIN18599DataModel.Tests
             string[] lines = report.Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
             Assert.Equal(",Jan = 744.000", lines[Array.IndexOf(lines, "[Laufzeit_RE_h]") + 1]);
         }
+
+        // The BEG confirmations of the house with a 10 m² collector under the solar keymark report its area once and
+        // its heat as the collector's yield (the renewable check's total area was added to the units' area a second
+        // time, and the heat started at 1).
+        [Fact]
+        public void BEGConfirmationsReportTheCollectorsAreaOnceAndItsHeat()
+        {
+            var kernel = new TalveLio.KernelGEG20();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            var solar = KernelTests.AddSolarHotWater(b);
+            solar.bA_c_Standard = false; solar.fA_c = 10f;
+            b.InputEnEV.Supplement2.bSolarKeymark = true;
+            Assert.NotNull(kernel.CalculateForGEG20AndUseOfRenewables(b));
+            decimal heat = Math.Round((decimal)solar.fQ_w_sol.fValue);
+            Assert.True(heat > 0m);
+
+            var beg25 = new TorlaFen.CreateCertificateBEG25().CreateCertificateDataObjectFromBuildingBEG(b).energieeffizienzangaben.solarthermischeanlage;
+            Assert.Equal(10m, beg25.kollektoren.kollektorengroesse);
+            Assert.Equal(heat, beg25.waermeabgabe);
+            var beg = new TorlaFen.CreateCertificateBEG().CreateCertificateDataObjectFromBuilding(b).energieeffizienzangaben.solarthermischeanlage;
+            Assert.Equal(10m, beg.kollektoren.kollektorengroesse);
+            Assert.Equal(heat, beg.waermeabgabe);
+            var beg23 = new TorlaFen.CreateCertificateBEG23().CreateCertificateDataObjectFromBuilding(b).energieeffizienzangaben.solarthermischeanlage;
+            Assert.Equal(10m, beg23.kollektoren.kollektorengroesse);
+            Assert.Equal(heat, beg23.waermeabgabe);
+        }
+
+        // A chiller's cold water at 7/13 °C is "über 6/12" in the GEG 2020 and GEG 2024 control files of the office
+        // (a flow above 6 up to 8 °C was reported as direct evaporating).
+        [Fact]
+        public void GEG20AndGEG24ControlFilesReportA7DegreeChillerAsAbove6To12()
+        {
+            DIN18599Building Office(Func<string, string, DIN18599Building> newBuilding)
+            {
+                DIN18599Building b = KernelTests.SmallHouse(newBuilding);
+                KernelTests.AddOfficeLighting(b, true);
+                KernelTests.AddChiller(b, false);
+                var unit = (P7Cooling.P7ColdGenerationUnit)b.UnitCooling["KU1"];
+                unit.ftheta_VL = 7f; unit.ftheta_RL = 13f;
+                return b;
+            }
+            var kernel20 = new TalveLio.KernelGEG20();
+            DIN18599Building b20 = Office(kernel20.NewBuilding);
+            Assert.NotNull(kernel20.CalculateForGEG20AndUseOfRenewables(b20));
+            var export20 = new TorlaFen.CreateCertificateGEG();
+            Kontrollsystem_GEG_2020.GEGDaten data20 = export20.CreateCertificateDataObjectFromBuildingNonResidential(b20);
+            Assert.NotNull(data20);
+            XDocument doc20 = WriteAndValidate(f => export20.WriteCertificateXML(data20, f), export20.ValidateCertificateXml, export20.GetDetailErrors);
+            Assert.Equal("über 6/12", (string)doc20.Descendants().Single(e => e.Name.LocalName == "Kaelteverteilung-Primaerkreis-Temperatur"));
+
+            var kernel24 = new TalveLio.KernelGEG24();
+            DIN18599Building b24 = Office(kernel24.NewBuilding);
+            Assert.NotNull(kernel24.CalculateForGEG24(b24));
+            var export24 = new TorlaFen.CreateCertificateGEG24();
+            Kontrollsystem_GEG_2024.GEGDaten data24 = export24.CreateCertificateDataObjectFromBuildingNonResidential(b24);
+            Assert.NotNull(data24);
+            XDocument doc24 = WriteAndValidate(f => export24.WriteCertificateXML(data24, f), export24.ValidateCertificateXml, export24.GetDetailErrors);
+            Assert.Equal("über 6/12", (string)doc24.Descendants().Single(e => e.Name.LocalName == "Kaelteverteilung-Primaerkreis-Temperatur"));
+        }
     }
 }

@@ -804,7 +804,7 @@ namespace DIN18599DataModel.Tests
 
         // Solar: the house's hot water with a flat-plate collector on standard values in its unit, the storage as bivalent
         // solar storage.
-        private static P58HeatGeneratorSolarComponent AddSolarHotWater(DIN18599Building b)
+        internal static P58HeatGeneratorSolarComponent AddSolarHotWater(DIN18599Building b)
         {
             AddHotWater(b, false);
             b.NewHeatGeneratorSolar("HS1", "Flachkollektor");
