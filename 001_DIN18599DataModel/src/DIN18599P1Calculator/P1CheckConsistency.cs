@@ -1863,14 +1863,14 @@ namespace DIN18599P1Calculator
 						}
 						else
 						{
+							tempQWB = 0f;
 							if (therow.fMultiplier > 0.0001f)
 							{
 								tempQWB = therow.ApproxDHWDemand.fValueBasedOnUse * therow.fMultiplier;
 							}
 							else if (theAdditionalInterfaces.theEvents != null)
 							{
-								// With no multiplier, tempQWB keeps the value of the previous
-								// demand, and that value is added again below.
+								// With no multiplier, tempQWB is 0, so nothing is added below.
 								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0004", therow.strObjectID, true);
 							}
 						}
@@ -1940,6 +1940,7 @@ namespace DIN18599P1Calculator
 							}
 							else
 							{
+								tempQWB = 0f;
 								if (otherDHWDemand.fMultiplier > 0.0001f)
 								{
 									tempQWB = otherDHWDemand.ApproxDHWDemand.fValueBasedOnUse * otherDHWDemand.fMultiplier;
