@@ -397,6 +397,7 @@ namespace VelteVo.P1Calculator2025
                         }
                         else
                         {
+                            fValue = 0;
                             if (dhw.fMultiplier > 0.0001f)
                                 fValue = AD.fValueBasedOnUse * dhw.fMultiplier;
                             else if (theAdditionalInterfaces.theEvents != null)
@@ -495,6 +496,7 @@ namespace VelteVo.P1Calculator2025
                         }
                         else
                         {
+                            fValue = 0;
                             if (dhw.fMultiplier > 0.0001f)
                                 fValue = AD.fValueBasedOnUse * dhw.fMultiplier;
                             else if (theAdditionalInterfaces.theEvents != null)
