@@ -879,8 +879,8 @@ namespace BrivaLio.P1CalculatorEnEV09
 							else			// dhw.enBasedOn==DIN18599DataModel.DIN18599Enumerations.P10Enums.DHWDemandBasedOn.Use
 							{
 								// A use-based demand with no multiplier raises an error.
-								// fq_w_b_Local then keeps its previous value and is still added on
-								// the lines below.
+								// fq_w_b_Local is then 0, so nothing is added on the lines below.
+								fq_w_b_Local=0f;
 								if( dhw.fMultiplier > 0.0001f)
 								{
 									fq_w_b_Local=dhw.ApproxDHWDemand.fValueBasedOnUse * dhw.fMultiplier;
@@ -956,6 +956,7 @@ namespace BrivaLio.P1CalculatorEnEV09
 									}
 									else
 									{
+										fq_w_b_Local=0f;
 										if( dhw.fMultiplier > 0.0001f)
 										{
 											fq_w_b_Local=dhw.ApproxDHWDemand.fValueBasedOnUse * dhw.fMultiplier;
