@@ -350,10 +350,8 @@ namespace UseOfRenewableEnergies
                         m_ListSummaryResourceEfficiency_GEG74.bSimpleSolarthermal = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biomass:
-                        // These are plain assignments, not ORs, so with several biomass generators
-                        // the last one in the list decides both flags.
-                        m_ListSummaryResourceEfficiency_GEG74.bSimpleBiomassHeating = (HeatGen.fQ_outg_renewable_h > 0.0f);
-                        m_ListSummaryResourceEfficiency_GEG74.bSimpleBiomassDHW     = (HeatGen.fQ_outg_renewable_w > 0.0f);
+                        m_ListSummaryResourceEfficiency_GEG74.bSimpleBiomassHeating |= (HeatGen.fQ_outg_renewable_h > 0.0f);
+                        m_ListSummaryResourceEfficiency_GEG74.bSimpleBiomassDHW     |= (HeatGen.fQ_outg_renewable_w > 0.0f);
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biogas:
                         if (HeatGen.fQ_outg_h > 0.0f)
