@@ -59,6 +59,8 @@ namespace FenraRio.Calculation
 			// only the copy. The original keeps its heat recovery and serves as the "with
 			// measures" case.
 			m_Building = CloneBuilding(m_BuildingOriginal);
+			if (m_Building == null)
+				return false;
 			// The copy is calculated once before it is changed, so that its AC units carry result
 			// data when heat recovery is stripped.
 			CalculateBuildingAccordingEnEV(m_Building, pCalculateAccordingToEnEV16);
