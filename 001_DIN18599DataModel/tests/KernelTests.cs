@@ -1381,5 +1381,49 @@ namespace DIN18599DataModel.Tests
             var kernel2018 = new BeldeRen.KernelNavigator2018();
             Check(SmallHouse(kernel2018.NewBuilding), kernel2018.CalculateForDIN18599Ver2018);
         }
+
+        // A wood boiler heating the house and a second one heating its water: GEG 2024's report names biomass for
+        // heating and for hot water (the second boiler's entry reset the heating flag).
+        [Fact]
+        public void GEG24ReportsBiomassForHeatingAndHotWaterFromTwoWoodBoilers()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            ((P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0]).strEnergySource = "id_Wood";
+            ((P58HeatGeneratorComponent)b.GetUnitDHW("WU1").Generators[0]).strEnergySource = "id_Wood";
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var renewables = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
+            Assert.True(renewables.bSupplement2Fulfilled);
+            Assert.True(renewables.ResultsGEG24.bSimpleBiomassHeating);
+            Assert.True(renewables.ResultsGEG24.bSimpleBiomassDHW);
+        }
+
+        // The office with an air handling unit heating it, and a second, residential zone heated by radiators:
+        // GModG 2026's reference building heats the residential zone on the temperatures of its residential
+        // generator, 55/45 °C (its circuit took the 70/55 °C meant for the unit's coil).
+        [Fact]
+        public void GModG26HeatsTheResidentialZoneOfAMixedBuildingOnItsGeneratorsTemperatures()
+        {
+            var kernel = new VelsaNex.KernelGModG26();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddAirHandlingUnit(b, true);
+            foreach (P0Geometry g in new[] { b.InputEnEV.GeometryHeatSupply, b.InputEnEV.GeometryDHWSupply })
+            { g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; }
+            P0Zone z = b.NewZone("Z2", "Wohnen");
+            z.Geometry.fA_NGF = 150f; z.Geometry.fV_e = 600f; z.Geometry.fV_design = 450f; z.Geometry.fh_G = 2.5f; z.Geometry.sn_G = 2;
+            z.BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
+            z.ZoneVentilation.enumAirTightness = (short)P2Enums.AirTightness.Category_II;
+            P58EmissionComponent emission = b.GetCircuitHeatWater("HC1").NewEmissionHeatWater("HC1_E2", "Übergabe Wohnen");
+            emission.strEmissionID = "HE1"; emission.strIDLink = "Z2";
+
+            DIN18599Building reference = kernel.CalculateForGModG26(b);
+            Assert.NotNull(reference);
+            var generator = (P58HeatGeneratorDistrictComponent)reference.GetUnitHeating("GModG_HeatingUnit_Residential_Central").Generators[0];
+            P5HeatWaterCircuit circuit = reference.GetCircuitHeatWater("GModG_HeatCircuit_Residential_Central");
+            Assert.Equal(55f, generator.ftheta_VA);
+            Assert.Equal(generator.ftheta_VA, circuit.ftheta_VA);
+            Assert.Equal(generator.ftheta_RA, circuit.ftheta_RA);
+        }
     }
 }
