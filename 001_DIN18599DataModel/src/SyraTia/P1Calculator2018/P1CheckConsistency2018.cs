@@ -970,8 +970,8 @@ namespace SyraTia.P1Calculator2018
 					}
 					else
 					{
-						// Without a positive multiplier only an error is raised, and fValue keeps
-						// its previous value.
+						// Without a positive multiplier only an error is raised, and fValue is 0.
+						fValue = 0;
 						if (tempDHWDemand.fMultiplier > 0.0001f)
 							fValue = tempDHWDemand.ApproxDHWDemand.fValueBasedOnUse * tempDHWDemand.fMultiplier;
 						else
@@ -1063,6 +1063,7 @@ namespace SyraTia.P1Calculator2018
 								}
 								else
 								{
+									fValue = 0;
 									if (tempDHWDemand.fMultiplier > 0.0001f)
 										fValue = tempDHWDemand.ApproxDHWDemand.fValueBasedOnUse * tempDHWDemand.fMultiplier;
 									else
