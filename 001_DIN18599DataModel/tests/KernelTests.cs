@@ -804,7 +804,7 @@ namespace DIN18599DataModel.Tests
 
         // Solar: the house's hot water with a flat-plate collector on standard values in its unit, the storage as bivalent
         // solar storage.
-        private static P58HeatGeneratorSolarComponent AddSolarHotWater(DIN18599Building b)
+        internal static P58HeatGeneratorSolarComponent AddSolarHotWater(DIN18599Building b)
         {
             AddHotWater(b, false);
             b.NewHeatGeneratorSolar("HS1", "Flachkollektor");
@@ -1235,6 +1235,195 @@ namespace DIN18599DataModel.Tests
             DIN18599Building reference = kernel.CalculateForEnEV09(b);
             Assert.NotNull(reference);
             Assert.True(reference.FinalEnergy.TotalFinalEnergy.Q_f.Q_c.fValue > 0f);
+        }
+
+        // The 2011 edition sums the lighting of both domains of the office into its zone (the zone kept the last
+        // domain's only).
+        [Fact]
+        public void Navigator2011CountsBothLightingDomainsOfTheOfficeInItsZone()
+        {
+            var kernel = new BeldeRen.KernelNavigator2011();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P4Lighting.P4LightingDomain first = AddOfficeLighting(b, false);
+            first.fA = 75f;
+            var second = new P4Lighting.P4LightingDomain("LD2", "Büro 2") { fA = 75f, enumRoomIndex = 1, fk_AL = 1.25f, fh_Br = 0.9f, fh_St = 2.4f,
+                ArtificialLighting = first.ArtificialLighting, LightingControl = first.LightingControl };
+            P0Zone z = b.GetZone("Z1");
+            z.LightingDomains.Add(second.strObjectID, second);
+
+            Assert.True(kernel.CalculateForDIN18599Ver2011(b) >= 0);
+            float fFirst = first.ResultsParameterLightingDomain.ResultEnergy.Q_l_b.fValue, fSecond = second.ResultsParameterLightingDomain.ResultEnergy.Q_l_b.fValue;
+            Assert.True(fFirst > 0f && fSecond > 0f);
+            Assert.Equal(fFirst + fSecond, z.P4LightingResults.Q_l_b.fValue, 0);
+            Assert.Equal(fFirst + fSecond, z.NetEnergy.Q_l_b.fValue, 0);
+        }
+
+        // The cooled office's roof taken by Fx as a wall to an Abseite (a space under the roof at 35 °C in summer)
+        // brings the same heat into the cooling as a ceiling to an unheated attic (the Abseite brought none).
+        [Fact]
+        public void AnAbseiteWallHeatsTheCooledOfficeLikeACeilingToAnUnheatedAttic()
+        {
+            var fQ_c = new float[2];
+            foreach (P2Enums.ConstructionElementType type in new[] { P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic, P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite })
+            {
+                var kernel = new BeldeRen.KernelNavigator2018();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                AddChiller(b, false);
+                b.GetZone("Z1").GetConstructionElement("Dach").Fx.enumConstructionElementType = (short)type;
+
+                Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+                fQ_c[type == P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite ? 1 : 0] = b.GetZone("Z1").NetEnergy.Q_c_b.fValue;
+            }
+            Assert.True(fQ_c[0] > 0f);
+            Assert.Equal(fQ_c[0], fQ_c[1], 1);
+        }
+
+        // Hourly test reference year temperatures whose lowest value is -0.5 °C: the hours are sorted into the
+        // temperature classes of DIN V 18599-5 appendix B, the rounded -0.5 °C in the column of -1 °C.
+        [Fact]
+        public void HeatPumpWeatherDataSortsAllHoursWhenTheLowestTemperatureIsMinusAHalfDegree()
+        {
+            float[] hourly = new float[8760];
+            for (int hour = 0; hour < 8760; hour++)
+            {
+                hourly[hour] = 10f;
+            }
+            hourly[100] = -0.5f;
+            var climate = new DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions.P10ClimaticZoneHeatPumpData();
+
+            new SyraTia.P58Calculator2018.P58Calc2018AppB(new BeldeRen.AdditionalInterfaces()).PrepareWeatherDataFromTry(hourly, climate);
+
+            float hours = 0f;
+            foreach (float[] monthly in climate.HoursPerMonthAndTemperatureClass)
+            {
+                foreach (float value in monthly)
+                {
+                    hours += value;
+                }
+            }
+            Assert.Equal(8760f, hours, 1);
+            Assert.True(climate.HoursPerMonthAndTemperatureClass[1][0] > 0f);
+        }
+
+        private sealed class P9Calc2018AsTheKernelCallsIt : SyraTia.P9Calculator2018.P9Calc2018
+        {
+            public P9Calc2018AsTheKernelCallsIt(BeldeRen.AdditionalInterfaces pInterfaces) : base(pInterfaces) { }
+            public void CalculateCHP(P9CombinedHeatPowerGeneration pCHP, P5HeatGenerationUnit pUnit, DIN18599Building pBuilding)
+            { CalculateCombinedHeatPowerGeneration(pCHP, pUnit.OperatingData, pBuilding, P58Enums.HeatingDHW.Heating, pUnit); }
+        }
+
+        private sealed class P9Calc2025AsTheKernelCallsIt : VelteVo.P9Calculator2025.P9Calc2025
+        {
+            public P9Calc2025AsTheKernelCallsIt(BeldeRen.AdditionalInterfaces pInterfaces) : base(pInterfaces) { }
+            public void CalculateCHP(P9CombinedHeatPowerGeneration pCHP, P5HeatGenerationUnit pUnit, DIN18599Building pBuilding)
+            { CalculateCombinedHeatPowerGeneration(pCHP, pUnit.OperatingData, pBuilding, P58Enums.HeatingDHW.Heating, pUnit); }
+        }
+
+        // A fuel cell without an energy source of its own burns the building's heating fuel (2018 and 2025 editions):
+        // with a network efficiency of 0.9 it delivers its share beta of the heat at the generator, the peak boiler
+        // the rest, and its electricity credit is its daily running hours times 365 times its electrical power less
+        // its own consumption.
+        [Fact]
+        public void FuelCellWithoutEnergySourceSharesTheHeatAndCreditsItsRunningHoursElectricity()
+        {
+            for (int edition = 0; edition < 2; edition++)
+            {
+                var interfaces = new BeldeRen.AdditionalInterfaces();
+                interfaces.theIIO = new DIN18599IO.IO(interfaces);
+                interfaces.theMethodParameters = new DIN18599MethodParameters.MethodParameters2018(interfaces);
+                interfaces.theMethodParameters.SetDataBaseobject((DIN18599MethodParameters.DataTablesAndStructures)interfaces.theIIO.ReadObjectFromStream(
+                    new System.IO.MemoryStream(SyraTia.Properties.Resources.DataBase), true));
+                var b = new DIN18599Building("B1", "Haus", interfaces);
+                b.ResultsParameterBuilding.EnergySourceIDForHeating = b.GetEnergySource("id_NaturalGas");
+                P5HeatGenerationUnit unit = b.NewUnitHeating("HU1", "Heizung");
+                for (int month = 0; month < 12; month++)
+                {
+                    unit.OperatingData.Monthly[month].fQ_x_outg = 1000f;
+                }
+                unit.OperatingData.fd_h_rB = 250f;
+                var cell = (P9CombinedHeatPowerGeneration)Activator.CreateInstance(typeof(P9CombinedHeatPowerGeneration),
+                    BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { "HU1_BZ", "Brennstoffzelle", b }, null);
+                cell.enumCHPType = (short)P58Enums.HgCHPType.FuelCell;
+                cell.feta_el_CHP_BOL = 0.35f; cell.feta_CHP_BOL = 0.9f; cell.fP_el_CHP_BOL = 0.75f; cell.fP_w_th_CHP_BOL = 1.1f;
+                cell.fd_CHP = 10f; cell.fV_PS = 300f; cell.ftheta_RA = 30f; cell.fTheta_Grenz = 30f; cell.fW_f_CHP = 0.5f;
+                cell.feta_HN_design = 0.9f;
+
+                if (edition == 0)
+                    new P9Calc2018AsTheKernelCallsIt(interfaces).CalculateCHP(cell, unit, b);
+                else
+                    new P9Calc2025AsTheKernelCallsIt(interfaces).CalculateCHP(cell, unit, b);
+
+                Assert.InRange(cell.fbeta, 0.01f, 0.99f);
+                Assert.Equal(cell.fbeta * 12000f / 0.9f, cell.fQ_h_outg_CHP_a, 0);
+                Assert.Equal((1f - cell.fbeta) * 12000f / 0.9f, cell.fQ_h_outg_HP_a, 0);
+                float credit = 10f * 365f * 0.75f - 365f * 0.5f;
+                float f_p_fuel = b.GetEnergySource("id_NaturalGas").ff_p_notRenewable;
+                float f_p_feedIn = b.GetEnergySource("id_FeedIn_MicroCHP").ff_p_notRenewable;
+                Assert.Equal((f_p_fuel * cell.fQ_h_f_CHP_a - f_p_feedIn * credit) / (12000f / 0.9f), cell.ff_p, 3);
+            }
+        }
+
+        // A zone whose user profile carries a standard profile's ID in other letter case, as an older database
+        // edition spelt it, is bound to the current standard profile and calculates as the house does, through
+        // the 2025 and the 2018 edition.
+        [Fact]
+        public void AZonesProfileIDInOtherLetterCaseIsBoundToTheStandardProfile()
+        {
+            void Check(DIN18599Building b, Func<DIN18599Building, short> calculate)
+            {
+                b.GetZone("Z1").BoundaryCondition.strUserProfileID = "W01_ResidentialBuilding_EFH";
+                Assert.True(calculate(b) >= 0);
+                Assert.Equal("w01_ResidentialBuilding_EFH", b.GetZone("Z1").BoundaryCondition.strUserProfileID);
+                AssertPlausibleNetEnergy(b);
+            }
+            var kernel2025 = new BeldeRen.KernelNavigator2025();
+            Check(SmallHouse(kernel2025.NewBuilding), kernel2025.CalculateForDIN18599Ver2025);
+            var kernel2018 = new BeldeRen.KernelNavigator2018();
+            Check(SmallHouse(kernel2018.NewBuilding), kernel2018.CalculateForDIN18599Ver2018);
+        }
+
+        // A wood boiler heating the house and a second one heating its water: GEG 2024's report names biomass for
+        // heating and for hot water (the second boiler's entry reset the heating flag).
+        [Fact]
+        public void GEG24ReportsBiomassForHeatingAndHotWaterFromTwoWoodBoilers()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddHotWater(b, false);
+            ((P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0]).strEnergySource = "id_Wood";
+            ((P58HeatGeneratorComponent)b.GetUnitDHW("WU1").Generators[0]).strEnergySource = "id_Wood";
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var renewables = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
+            Assert.True(renewables.bSupplement2Fulfilled);
+            Assert.True(renewables.ResultsGEG24.bSimpleBiomassHeating);
+            Assert.True(renewables.ResultsGEG24.bSimpleBiomassDHW);
+        }
+
+        // The office with an air handling unit heating it, and a second, residential zone heated by radiators:
+        // GModG 2026's reference building heats the residential zone on the temperatures of its residential
+        // generator, 55/45 °C (its circuit took the 70/55 °C meant for the unit's coil).
+        [Fact]
+        public void GModG26HeatsTheResidentialZoneOfAMixedBuildingOnItsGeneratorsTemperatures()
+        {
+            var kernel = new VelsaNex.KernelGModG26();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            AddAirHandlingUnit(b, true);
+            foreach (P0Geometry g in new[] { b.InputEnEV.GeometryHeatSupply, b.InputEnEV.GeometryDHWSupply })
+            { g.fL = 10f; g.fB = 8f; g.fh_G = 2.5f; g.sn_G = 2; g.fA_NGF = 150f; }
+            P0Zone z = b.NewZone("Z2", "Wohnen");
+            z.Geometry.fA_NGF = 150f; z.Geometry.fV_e = 600f; z.Geometry.fV_design = 450f; z.Geometry.fh_G = 2.5f; z.Geometry.sn_G = 2;
+            z.BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
+            z.ZoneVentilation.enumAirTightness = (short)P2Enums.AirTightness.Category_II;
+            P58EmissionComponent emission = b.GetCircuitHeatWater("HC1").NewEmissionHeatWater("HC1_E2", "Übergabe Wohnen");
+            emission.strEmissionID = "HE1"; emission.strIDLink = "Z2";
+
+            DIN18599Building reference = kernel.CalculateForGModG26(b);
+            Assert.NotNull(reference);
+            var generator = (P58HeatGeneratorDistrictComponent)reference.GetUnitHeating("GModG_HeatingUnit_Residential_Central").Generators[0];
+            P5HeatWaterCircuit circuit = reference.GetCircuitHeatWater("GModG_HeatCircuit_Residential_Central");
+            Assert.Equal(55f, generator.ftheta_VA);
+            Assert.Equal(generator.ftheta_VA, circuit.ftheta_VA);
+            Assert.Equal(generator.ftheta_RA, circuit.ftheta_RA);
         }
     }
 }
