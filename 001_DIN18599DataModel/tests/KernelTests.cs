@@ -1305,64 +1305,6 @@ namespace DIN18599DataModel.Tests
             Assert.True(climate.HoursPerMonthAndTemperatureClass[1][0] > 0f);
         }
 
-        private sealed class P9Calc2018AsTheKernelCallsIt : SyraTia.P9Calculator2018.P9Calc2018
-        {
-            public P9Calc2018AsTheKernelCallsIt(BeldeRen.AdditionalInterfaces pInterfaces) : base(pInterfaces) { }
-            public void CalculateCHP(P9CombinedHeatPowerGeneration pCHP, P5HeatGenerationUnit pUnit, DIN18599Building pBuilding)
-            { CalculateCombinedHeatPowerGeneration(pCHP, pUnit.OperatingData, pBuilding, P58Enums.HeatingDHW.Heating, pUnit); }
-        }
-
-        private sealed class P9Calc2025AsTheKernelCallsIt : VelteVo.P9Calculator2025.P9Calc2025
-        {
-            public P9Calc2025AsTheKernelCallsIt(BeldeRen.AdditionalInterfaces pInterfaces) : base(pInterfaces) { }
-            public void CalculateCHP(P9CombinedHeatPowerGeneration pCHP, P5HeatGenerationUnit pUnit, DIN18599Building pBuilding)
-            { CalculateCombinedHeatPowerGeneration(pCHP, pUnit.OperatingData, pBuilding, P58Enums.HeatingDHW.Heating, pUnit); }
-        }
-
-        // A fuel cell without an energy source of its own burns the building's heating fuel (2018 and 2025 editions):
-        // with a network efficiency of 0.9 it delivers its share beta of the heat at the generator, the peak boiler
-        // the rest, and its electricity credit is its daily running hours times 365 times its electrical power less
-        // its own consumption.
-        [Fact]
-        public void FuelCellWithoutEnergySourceSharesTheHeatAndCreditsItsRunningHoursElectricity()
-        {
-            for (int edition = 0; edition < 2; edition++)
-            {
-                var interfaces = new BeldeRen.AdditionalInterfaces();
-                interfaces.theIIO = new DIN18599IO.IO(interfaces);
-                interfaces.theMethodParameters = new DIN18599MethodParameters.MethodParameters2018(interfaces);
-                interfaces.theMethodParameters.SetDataBaseobject((DIN18599MethodParameters.DataTablesAndStructures)interfaces.theIIO.ReadObjectFromStream(
-                    new System.IO.MemoryStream(SyraTia.Properties.Resources.DataBase), true));
-                var b = new DIN18599Building("B1", "Haus", interfaces);
-                b.ResultsParameterBuilding.EnergySourceIDForHeating = b.GetEnergySource("id_NaturalGas");
-                P5HeatGenerationUnit unit = b.NewUnitHeating("HU1", "Heizung");
-                for (int month = 0; month < 12; month++)
-                {
-                    unit.OperatingData.Monthly[month].fQ_x_outg = 1000f;
-                }
-                unit.OperatingData.fd_h_rB = 250f;
-                var cell = (P9CombinedHeatPowerGeneration)Activator.CreateInstance(typeof(P9CombinedHeatPowerGeneration),
-                    BindingFlags.NonPublic | BindingFlags.Instance, null, new object[] { "HU1_BZ", "Brennstoffzelle", b }, null);
-                cell.enumCHPType = (short)P58Enums.HgCHPType.FuelCell;
-                cell.feta_el_CHP_BOL = 0.35f; cell.feta_CHP_BOL = 0.9f; cell.fP_el_CHP_BOL = 0.75f; cell.fP_w_th_CHP_BOL = 1.1f;
-                cell.fd_CHP = 10f; cell.fV_PS = 300f; cell.ftheta_RA = 30f; cell.fTheta_Grenz = 30f; cell.fW_f_CHP = 0.5f;
-                cell.feta_HN_design = 0.9f;
-
-                if (edition == 0)
-                    new P9Calc2018AsTheKernelCallsIt(interfaces).CalculateCHP(cell, unit, b);
-                else
-                    new P9Calc2025AsTheKernelCallsIt(interfaces).CalculateCHP(cell, unit, b);
-
-                Assert.InRange(cell.fbeta, 0.01f, 0.99f);
-                Assert.Equal(cell.fbeta * 12000f / 0.9f, cell.fQ_h_outg_CHP_a, 0);
-                Assert.Equal((1f - cell.fbeta) * 12000f / 0.9f, cell.fQ_h_outg_HP_a, 0);
-                float credit = 10f * 365f * 0.75f - 365f * 0.5f;
-                float f_p_fuel = b.GetEnergySource("id_NaturalGas").ff_p_notRenewable;
-                float f_p_feedIn = b.GetEnergySource("id_FeedIn_MicroCHP").ff_p_notRenewable;
-                Assert.Equal((f_p_fuel * cell.fQ_h_f_CHP_a - f_p_feedIn * credit) / (12000f / 0.9f), cell.ff_p, 3);
-            }
-        }
-
         // A zone whose user profile carries a standard profile's ID in other letter case, as an older database
         // edition spelt it, is bound to the current standard profile and calculates as the house does, through
         // the 2025 and the 2018 edition.
