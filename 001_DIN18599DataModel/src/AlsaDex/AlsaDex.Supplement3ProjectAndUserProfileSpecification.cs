@@ -384,22 +384,22 @@ namespace AlsaDex {
             }
         }
 
-        private static string FixXML(string fof)
+        private static string FixXML(string pXml)
         {
-            if (fof.Contains("xmlns=\"http://www.18599siegel.de/schema/Beiblatt3\""))
+            if (pXml.Contains("xmlns=\"http://www.18599siegel.de/schema/Beiblatt3\""))
             {
-                if (!fof.Contains("xmlns:gg3=\"http://www.18599siegel.de/schema/Beiblatt3\""))
+                if (!pXml.Contains("xmlns:gg3=\"http://www.18599siegel.de/schema/Beiblatt3\""))
                 {
-                    fof = fof.Replace("xmlns=\"http://www.18599siegel.de/schema/Beiblatt3\"", "xmlns:gg3=\"http://www.18599siegel.de/schema/Beiblatt3\"");
+                    pXml = pXml.Replace("xmlns=\"http://www.18599siegel.de/schema/Beiblatt3\"", "xmlns:gg3=\"http://www.18599siegel.de/schema/Beiblatt3\"");
                 }
                 else
                 {
-                    fof = fof.Replace("xmlns=\"http://www.18599siegel.de/schema/Beiblatt3\"", "");
+                    pXml = pXml.Replace("xmlns=\"http://www.18599siegel.de/schema/Beiblatt3\"", "");
                 }
             }
-            fof = fof.Replace("<Supplement3Project", "<gg3:Supplement3Project");
-            fof = fof.Replace("</Supplement3Project", "</gg3:Supplement3Project");
-            return fof;
+            pXml = pXml.Replace("<Supplement3Project", "<gg3:Supplement3Project");
+            pXml = pXml.Replace("</Supplement3Project", "</gg3:Supplement3Project");
+            return pXml;
         }
 
         /// <summary>
