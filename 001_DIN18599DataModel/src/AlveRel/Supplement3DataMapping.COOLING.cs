@@ -18,17 +18,17 @@ namespace AlveRel
         /// </summary>
         void MapCoolingEnergyBalanceAC()
         {
-            fcd.Building.CoolingSystem_AC = new HVACSystem();
-            HVACEnergyBalanceAtBuildingLevel hvacEBL = fcd.Building.CoolingSystem_AC.EnergyBalanceAirNonRes = new HVACEnergyBalanceAtBuildingLevel();
+            reportProject.Building.CoolingSystem_AC = new HVACSystem();
+            HVACEnergyBalanceAtBuildingLevel hvacEBL = reportProject.Building.CoolingSystem_AC.EnergyBalanceAirNonRes = new HVACEnergyBalanceAtBuildingLevel();
 
             hvacEBL.EnergyAbsolute = new HVACEnergyForConditionedAreas();
             // The conditioned area is the whole thermally conditioned net floor area. The serviced
             // area counts only zones cooled by an AC system.
-            hvacEBL.TotalConditionedArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvacEBL.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             float totalServicedArea = 0;
 
-            foreach (P0Zone P0Zone in fce.Zones.Values)
+            foreach (P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
                 if (P0Zone.ResultsParameterZone.IsCooledByACSystem)
                 {
@@ -39,7 +39,7 @@ namespace AlveRel
             hvacEBL.TotalServicedArea = totalServicedArea;
 
             // Every unit's fQ_c_ac results are passed into the same EnergyAbsolute object.
-            foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit dinColdGen in calculatedBuilding.UnitCooling.Values)
             {
                 AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_ac, hvacEBL.EnergyAbsolute);
             }
@@ -50,18 +50,18 @@ namespace AlveRel
         /// </summary>
         void MapCoolingEnergyBalanceResAC()
         {
-            if (fcd.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
-                fcd.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
-            HVACEnergyBalanceAtBuildingLevel hvacEBL = fcd.Building.CoolingSystem_AC.EnergyBalanceAirRes = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel hvacEBL = reportProject.Building.CoolingSystem_AC.EnergyBalanceAirRes = new HVACEnergyBalanceAtBuildingLevel();
 
             hvacEBL.EnergyAbsolute = new HVACEnergyForConditionedAreas();
-            hvacEBL.TotalConditionedArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvacEBL.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             float totalServicedArea = 0;
 
-            foreach (P0Zone P0Zone in fce.Zones.Values)
+            foreach (P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
                 // Counts zones not flagged non-residential and heated by an AC system.
                 if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsHeatedByACSystem)
@@ -72,7 +72,7 @@ namespace AlveRel
 
             hvacEBL.TotalServicedArea = totalServicedArea;
 
-            foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit dinColdGen in calculatedBuilding.UnitCooling.Values)
             {
                 // This balance uses fQ_c_rc, whereas the non-residential air balance uses fQ_c_ac.
                 AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_rc, hvacEBL.EnergyAbsolute);
@@ -85,18 +85,18 @@ namespace AlveRel
         /// </summary>
         void MapCoolingEnergyBalanceWaterForACNonRes()
         {
-            if (fcd.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
-                fcd.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
-            HVACEnergyBalanceAtBuildingLevel hvacEBL = fcd.Building.CoolingSystem_AC.EnergyBalanceWaterForACNonRes = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel hvacEBL = reportProject.Building.CoolingSystem_AC.EnergyBalanceWaterForACNonRes = new HVACEnergyBalanceAtBuildingLevel();
 
             hvacEBL.EnergyAbsolute = new HVACEnergyForConditionedAreas();
-            hvacEBL.TotalConditionedArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvacEBL.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             float totalServicedArea = 0;
 
-            foreach (P0Zone P0Zone in fce.Zones.Values)
+            foreach (P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
                 if (P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsCooledByACSystem)
                 {
@@ -106,7 +106,7 @@ namespace AlveRel
 
             hvacEBL.TotalServicedArea = totalServicedArea;
 
-            foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit dinColdGen in calculatedBuilding.UnitCooling.Values)
             {
                 AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_ac, hvacEBL.EnergyAbsolute);
             }
@@ -118,18 +118,18 @@ namespace AlveRel
         /// </summary>
         void MapCoolingEnergyBalanceWaterForACRes()
         {
-            if (fcd.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
-                fcd.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
-            HVACEnergyBalanceAtBuildingLevel hvacEBL = fcd.Building.CoolingSystem_AC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel hvacEBL = reportProject.Building.CoolingSystem_AC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
 
             hvacEBL.EnergyAbsolute = new HVACEnergyForConditionedAreas();
-            hvacEBL.TotalConditionedArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvacEBL.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             float totalServicedArea = 0;
 
-            foreach (P0Zone P0Zone in fce.Zones.Values)
+            foreach (P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
                 if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsHeatedByACSystem)
                 {
@@ -139,7 +139,7 @@ namespace AlveRel
 
             hvacEBL.TotalServicedArea = totalServicedArea;
 
-            foreach (P7ColdGenerationUnit dinColdGen in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit dinColdGen in calculatedBuilding.UnitCooling.Values)
             {
                 AddCoolingResultsC(dinColdGen.ResultsEnergy.Annual.fQ_c_rc, hvacEBL.EnergyAbsolute);
             }
@@ -151,18 +151,18 @@ namespace AlveRel
         /// </summary>
         void MapCoolingACControlAndEmissionAndDistributionNonRes()
         {
-            if (fcd.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
-                fcd.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
-            HVACSystem hvacSys = fcd.Building.CoolingSystem_AC;
+            HVACSystem hvacSys = reportProject.Building.CoolingSystem_AC;
 
             int cceCount = 1;
             int cdCount = 1;
 
             hvacSys.ListControlAndEmissionNonRes = new List<ControlAndEmission>();
             hvacSys.ListDistributionNonRes = new List<Distribution>();
-            foreach (P7AirCircuit dinAirCircuit in fce.CircuitAir.Values)
+            foreach (P7AirCircuit dinAirCircuit in calculatedBuilding.CircuitAir.Values)
             {
                 hvacSys.ListDistributionNonRes.Add(new Distribution()
                 {
@@ -175,7 +175,7 @@ namespace AlveRel
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dinAirCircuit.ResultsEnergy.Annual.fQ_vh.d * fcf,
+                        HeatLoss = dinAirCircuit.ResultsEnergy.Annual.fQ_vh.d * inverseConditionedArea,
                         ExpenditureNumber = dinAirCircuit.ExpenditureNumbers.e_d.fe
                     },
                     TechnicalCharacteristic = dinAirCircuit.Distributions.Count <= 0 ? null : new TechnicalCharacteristic()
@@ -201,14 +201,14 @@ namespace AlveRel
                         Integration = new Integration()
                         {
                             EnergyFrom = hvacSys.ListDistributionNonRes.LastOrDefault().Link(),
-                            SupplyTo = fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null 
-                            ? fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
+                            SupplyTo = reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null 
+                            ? reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
                             Contribution = dinEmissionComponent.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = dinEmissionComponent.ResultsEnergyHeat.fQ_x.fValue * fcf,
-                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergyHeat.fQ_x_aux.fValue * fcf,
+                            HeatLoss = dinEmissionComponent.ResultsEnergyHeat.fQ_x.fValue * inverseConditionedArea,
+                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergyHeat.fQ_x_aux.fValue * inverseConditionedArea,
                             ExpenditureNumber = (dinEmissionComponent.ResultsEnergyHeat.fQ_x.fValue + dinEmissionComponent.OperatingData.fQ_h_ac_b) / dinEmissionComponent.OperatingData.fQ_h_ac_b
                         }
                     });
@@ -222,11 +222,11 @@ namespace AlveRel
         /// </summary>
         void MapCoolingACControlAndEmissionAndDistributionRes()
         {
-            if (fcd.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
-                fcd.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
-            HVACSystem hvacSys = fcd.Building.CoolingSystem_AC;
+            HVACSystem hvacSys = reportProject.Building.CoolingSystem_AC;
 
             int cceCount = 1;
             int cdCount = 1;
@@ -234,7 +234,7 @@ namespace AlveRel
             hvacSys.ListControlAndEmissionRes = new List<ControlAndEmission>();
             hvacSys.ListDistributionRes = new List<Distribution>();
 
-            foreach (P6HeatAirCircuit dinHeatAirCircuit in fce.CircuitHeatAirRV.Values)
+            foreach (P6HeatAirCircuit dinHeatAirCircuit in calculatedBuilding.CircuitHeatAirRV.Values)
             {
                 hvacSys.ListDistributionRes.Add(new Distribution()
                 {
@@ -247,8 +247,8 @@ namespace AlveRel
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dinHeatAirCircuit.ResultsEnergy.Annual.fQ_rv.d * fcf,
-                        AuxiliaryEnergy = dinHeatAirCircuit.ResultsEnergy.Annual.fQ_rv_aux.d_aux * fcf,
+                        HeatLoss = dinHeatAirCircuit.ResultsEnergy.Annual.fQ_rv.d * inverseConditionedArea,
+                        AuxiliaryEnergy = dinHeatAirCircuit.ResultsEnergy.Annual.fQ_rv_aux.d_aux * inverseConditionedArea,
                         ExpenditureNumber = dinHeatAirCircuit.ExpenditureNumbers.e_d.fe
                     }
                 });
@@ -268,14 +268,14 @@ namespace AlveRel
                         Integration = new Integration()
                         {
                             EnergyFrom = hvacSys.ListDistributionRes.LastOrDefault().Link(),
-                            SupplyTo = fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null 
-                            ? fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
+                            SupplyTo = reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null 
+                            ? reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
                             Contribution = dinEmissionComponent.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = dinEmissionComponent.ResultsEnergy.fQ_x.fValue * fcf,
-                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergy.fQ_x_aux.fValue * fcf,
+                            HeatLoss = dinEmissionComponent.ResultsEnergy.fQ_x.fValue * inverseConditionedArea,
+                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergy.fQ_x_aux.fValue * inverseConditionedArea,
                             ExpenditureNumber = (dinEmissionComponent.ResultsEnergy.fQ_x.fValue + dinEmissionComponent.OperatingData.fQ_rv_b) / dinEmissionComponent.OperatingData.fQ_rv_b,
                             DifferenceInTemperature = dinEmissionComponent.fDeltaTheta.fValue
                         }
@@ -291,11 +291,11 @@ namespace AlveRel
         /// </summary>
         void MapCoolingACGenerationAndStorage()
         {
-            if (fcd.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
-                fcd.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
-            HVACSystem hvacSys = fcd.Building.CoolingSystem_AC;
+            HVACSystem hvacSys = reportProject.Building.CoolingSystem_AC;
 
             int cgCount = 1;
             int csCount = 1;
@@ -303,10 +303,10 @@ namespace AlveRel
 
             hvacSys.ListGeneration = new List<Generation>();
             hvacSys.ListStorage = new List<Storage>();
-            foreach (P7ColdGenerationUnit dinGenerationUnit in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit dinGenerationUnit in calculatedBuilding.UnitCooling.Values)
             {
                 // Because this is 0, GeneratorLoss and HeatLoss are 0 and FinalEnergyIn equals
-                // (outg − reg) * fcf. For example, outg 900 and reg 300 give a COP of 1.5 and an
+                // (outg − reg) * inverseConditionedArea. For example, outg 900 and reg 300 give a COP of 1.5 and an
                 // expenditure number of 0.667.
                 int recoolingEnergy = 0;
 
@@ -334,15 +334,15 @@ namespace AlveRel
                     BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                     {
                         GeneratorLoss = recoolingEnergy,
-                        EnergyOutput = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg * fcf,
-                        TotalFinalEnergy = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg + recoolingEnergy) * fcf,
-                        ProducedEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.reg * fcf,
-                        FinalEnergyIn = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.reg) * fcf
+                        EnergyOutput = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg * inverseConditionedArea,
+                        TotalFinalEnergy = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg + recoolingEnergy) * inverseConditionedArea,
+                        ProducedEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.reg * inverseConditionedArea,
+                        FinalEnergyIn = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.reg) * inverseConditionedArea
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = recoolingEnergy * fcf,
-                        AuxiliaryEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * fcf,
+                        HeatLoss = recoolingEnergy * inverseConditionedArea,
+                        AuxiliaryEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * inverseConditionedArea,
                         COP = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.reg) > 0.1f
                             ? dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg / (dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c_ac.reg)
                             : 0,
@@ -352,7 +352,7 @@ namespace AlveRel
                     },
                     TechnicalCharacteristic = new TechnicalCharacteristic()
                     {
-                        EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource)?.strName : null,
+                        EnergyCarrier = (dinGenerator.strEnergySource != null) ? calculatedBuilding.GetEnergySource(dinGenerator.strEnergySource)?.strName : null,
                         Power = dinGenerator.fQ_C_outg.fValue,
                     }
                 });
@@ -374,8 +374,8 @@ namespace AlveRel
                                 Prefix = enumCodePrefix.C,
                                 Name = dinGenerationUnit.strName } },
                         EnergyResults = new HVACEnergyResults() {
-                            HeatLoss = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.s*fcf,
-                            AuxiliaryEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_aux.s_aux * fcf,
+                            HeatLoss = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.s*inverseConditionedArea,
+                            AuxiliaryEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_aux.s_aux * inverseConditionedArea,
                             ExpenditureNumber = dinGenerationUnit.ExpenditureNumbers.e_s.fe }
                     });
                 }
@@ -388,7 +388,7 @@ namespace AlveRel
 
             hvacSys.ListDistribution = new List<Distribution>();
             hvacSys.ListControlAndEmission = new List<ControlAndEmission>();
-            foreach (P7ColdWaterForACCircuit dinWaterCircuit in fce.CircuitColdWaterAC.Values)
+            foreach (P7ColdWaterForACCircuit dinWaterCircuit in calculatedBuilding.CircuitColdWaterAC.Values)
             {
                 // Unlike the plain cooling circuits, Specification is left without supply or
                 // return temperatures.
@@ -403,8 +403,8 @@ namespace AlveRel
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_rc.d * fcf,
-                        AuxiliaryEnergy = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * fcf,
+                        HeatLoss = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_rc.d * inverseConditionedArea,
+                        AuxiliaryEnergy = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * inverseConditionedArea,
                         ExpenditureNumber = dinWaterCircuit.ExpenditureNumbers.e_d.fe
                     },
                     SuppliedAreaGeometry = FillCharacteristicGeometry(new CharacteristicGeometry(), dinWaterCircuit.Geometry),
@@ -444,14 +444,14 @@ namespace AlveRel
                         Integration = new Integration()
                         {
                             EnergyFrom = cdOfAcs.Link(),
-                            EnergyTo = fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null 
-                            ? fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
+                            EnergyTo = reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null 
+                            ? reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
                             Contribution = dinEmissionComponent.fContribution
                         },                       
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = dinEmissionComponent.ResultsEnergyCold.fQ_x.fValue * fcf,
-                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergyCold.fQ_x_aux.fValue * fcf
+                            HeatLoss = dinEmissionComponent.ResultsEnergyCold.fQ_x.fValue * inverseConditionedArea,
+                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergyCold.fQ_x_aux.fValue * inverseConditionedArea
                         }
                     });
                 }
@@ -464,16 +464,16 @@ namespace AlveRel
         /// </summary>
         void MapCoolingEnergyBalanceMoistenerAC()
         {
-            fcd.Building.MoistenerSystem = new HVACSystem();
-            fcd.Building.MoistenerSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
-            HVACEnergyBalanceAtBuildingLevel hvacEBL = fcd.Building.MoistenerSystem.EnergyBalance;
+            reportProject.Building.MoistenerSystem = new HVACSystem();
+            reportProject.Building.MoistenerSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel hvacEBL = reportProject.Building.MoistenerSystem.EnergyBalance;
 
             hvacEBL.EnergyAbsolute = new HVACEnergyForConditionedAreas();
-            hvacEBL.TotalConditionedArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvacEBL.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             float totalServicedArea = 0;
 
-            foreach (P0Zone p0Z in fce.Zones.Values)
+            foreach (P0Zone p0Z in calculatedBuilding.Zones.Values)
             {
                 if (p0Z.NetEnergy.Q_st_ac_b.fValue > 0)
                 {
@@ -483,7 +483,7 @@ namespace AlveRel
 
             hvacEBL.TotalServicedArea = totalServicedArea;
 
-            foreach (P7ACSystemUnit unitAC in fce.UnitAC.Values)
+            foreach (P7ACSystemUnit unitAC in calculatedBuilding.UnitAC.Values)
             {
                 AddCoolingResultsM(unitAC.ResultsEnergy.Annual.fQ_m_ac, hvacEBL.EnergyAbsolute);
             }

@@ -26,11 +26,11 @@ namespace AlveRel
             // The flags are only ever set to true here and never cleared, so each one means "at
             // least one generator or circuit matched". In a mixed plant both flags of a pair, such
             // as Standard and FromProductValues, can end up set together.
-            BuildingCharacteristics ch = fcd.Building.Characteristics;
+            BuildingCharacteristics ch = reportProject.Building.Characteristics;
 
             //heat generation system parameters
 
-            foreach (P5HeatGenerationUnit unit_Heat in fce.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit unit_Heat in calculatedBuilding.UnitHeating.Values)
             {
                 foreach (P58HeatGeneratorComponent gen in unit_Heat.Generators)
                 {
@@ -177,7 +177,7 @@ namespace AlveRel
             }
 
             //heat distribution parameters
-            foreach (P5HeatWaterCircuit circuit in fce.CircuitHeatWater.Values)
+            foreach (P5HeatWaterCircuit circuit in calculatedBuilding.CircuitHeatWater.Values)
             {
                 // A heating circuit without any distribution counts as decentral.
                 if (circuit.Distributions.Count == 0)
@@ -201,9 +201,9 @@ namespace AlveRel
 
             // A contribution below 1.0 means this heating unit shares its circuit with others. For
             // example, 0.6 marks detailed planning, while exactly 1.0 marks nothing.
-            foreach (P0UnitCircuitInterrelationElement element in fce.UnitCircuitInterrelation.Interrelations.Values)
+            foreach (P0UnitCircuitInterrelationElement element in calculatedBuilding.UnitCircuitInterrelation.Interrelations.Values)
             {
-                if ((fce.GetUnitSafe(element.strIDUnit) is P5HeatGenerationUnit) && (element.fContribution < 1.0f))
+                if ((calculatedBuilding.GetUnitSafe(element.strIDUnit) is P5HeatGenerationUnit) && (element.fContribution < 1.0f))
                 {
                     ch.AreHeatingContributionFactorsForMultiGeneratorSystemsFromDetailedPlanning = true;
                 }
@@ -217,10 +217,10 @@ namespace AlveRel
         {
             // As in heating, flags only accumulate, so mixed DHW plants can set both flags of a
             // pair.
-            BuildingCharacteristics ch = fcd.Building.Characteristics;
+            BuildingCharacteristics ch = reportProject.Building.Characteristics;
 
             //DHW generation system
-            foreach (P8DHWGenerationUnit unit_DHW in fce.UnitDHW.Values)
+            foreach (P8DHWGenerationUnit unit_DHW in calculatedBuilding.UnitDHW.Values)
             {
                 foreach (P58HeatGeneratorComponent gen in unit_DHW.Generators)
                 {
@@ -238,7 +238,7 @@ namespace AlveRel
 
 
             //DHW distribution
-            foreach (P8DHWCircuit circuit in fce.CircuitDHW.Values)
+            foreach (P8DHWCircuit circuit in calculatedBuilding.CircuitDHW.Values)
             {
                 // A DHW circuit without any distribution counts as decentral.
                 if (circuit.Distributions.Count == 0)
@@ -281,9 +281,9 @@ namespace AlveRel
 
             // A DHW unit with a contribution below 1.0 shares its circuit, which marks
             // detailed-planning contribution factors.
-            foreach (P0UnitCircuitInterrelationElement element in fce.UnitCircuitInterrelation.Interrelations.Values)
+            foreach (P0UnitCircuitInterrelationElement element in calculatedBuilding.UnitCircuitInterrelation.Interrelations.Values)
             {
-                if ((fce.GetUnitSafe(element.strIDUnit) is P8DHWGenerationUnit) && (element.fContribution < 1.0f))
+                if ((calculatedBuilding.GetUnitSafe(element.strIDUnit) is P8DHWGenerationUnit) && (element.fContribution < 1.0f))
                 {
                     ch.AreDHWContributionFactorsForMultiGeneratorSystemsFromDetailedPlanning = true;
                 }
@@ -296,10 +296,10 @@ namespace AlveRel
         private void mapCooling()
         {
             // Cooling flags also only accumulate across all units and generators.
-            BuildingCharacteristics ch = fcd.Building.Characteristics;
+            BuildingCharacteristics ch = reportProject.Building.Characteristics;
 
             //cold generation system
-            foreach (P7ColdGenerationUnit unit_cold in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit unit_cold in calculatedBuilding.UnitCooling.Values)
             {
                 foreach (P7ColdGeneratorComponent gen in unit_cold.Generators)
                 {
@@ -377,7 +377,7 @@ namespace AlveRel
             }
 
             //AC-Unit => Cooling with AC Unit?
-            foreach (P7ACSystemUnit unit_ac in fce.UnitAC.Values)
+            foreach (P7ACSystemUnit unit_ac in calculatedBuilding.UnitAC.Values)
             {
                 // Both checks read the same field, so one AC unit sets at most one of the two
                 // flags.
@@ -390,7 +390,7 @@ namespace AlveRel
 
 
             //Cold distribution system
-            foreach (P7ColdWaterCircuit ccircuit in fce.CircuitColdWater.Values)
+            foreach (P7ColdWaterCircuit ccircuit in calculatedBuilding.CircuitColdWater.Values)
             {
                 // A cold-water circuit counts as central when it has any distribution.
                 if (ccircuit.Distributions.Count == 0)
@@ -427,7 +427,7 @@ namespace AlveRel
         private void mapVentilation()
         {
             //AHUs
-            foreach (P0Zone zone in fce.Zones.Values)
+            foreach (P0Zone zone in calculatedBuilding.Zones.Values)
             {
                 // Zones with NoAC are skipped entirely, so their ventilation mode and
                 // humidification are never reported.
@@ -435,59 +435,59 @@ namespace AlveRel
                 {
                     // Ventilation modes other than these three set no system flag.
                     if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.ExtractionOnly)
-                        fcd.Building.Characteristics.HasACSystemsWithOnlyExhaustAir = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithOnlyExhaustAir = true;
                     else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.ProvidingOnlySupplyAir)
-                        fcd.Building.Characteristics.HasACSystemsWithOnlySupplyAir = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithOnlySupplyAir = true;
                     else if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enMechanicalVentilationInZone == DIN18599DataModel.DIN18599Enumerations.P2Enums.MechanicalVentilationInZone.VentilationSystemWithSupplyAndExhaustAir)
-                        fcd.Building.Characteristics.HasACSystemsWithExhaustAndSupplyAir = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithExhaustAndSupplyAir = true;
 
 
                     // Heating-only AC sets only the heating flags. The combined mode below sets
                     // heating and cooling flags, and other AC modes set neither.
                     if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.ACTemperaturControlledWithHeatingFunction)
                     {
-                        fcd.Building.Characteristics.HasACConditioningWithCentralHeating = true;
-                        fcd.Building.Characteristics.HasACSystemsWithCentralAirHeating = true;
+                        reportProject.Building.Characteristics.HasACConditioningWithCentralHeating = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithCentralAirHeating = true;
                     }
 
                     if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == DIN18599DataModel.DIN18599Enumerations.P2Enums.AirConditioning.ACTemperaturControlledWithHeatingAndCoolingFunction)
                     {
-                        fcd.Building.Characteristics.HasACConditioningWithCentralHeating = true;
-                        fcd.Building.Characteristics.HasACConditioningWithCentralCooling = true;
+                        reportProject.Building.Characteristics.HasACConditioningWithCentralHeating = true;
+                        reportProject.Building.Characteristics.HasACConditioningWithCentralCooling = true;
 
-                        fcd.Building.Characteristics.HasACSystemsWithCentralAirHeating = true;
-                        fcd.Building.Characteristics.HasACSystemsWithCentralAirCooling = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithCentralAirHeating = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithCentralAirCooling = true;
                     }
 
                     //check whether humidification exists
                     if (zone.ZoneVentilation.MechanicalVentilationForNonResZone.bHasHumidification)
                     {
-                        fcd.Building.Characteristics.HasACConditioningWithCentralHumidification = true;
+                        reportProject.Building.Characteristics.HasACConditioningWithCentralHumidification = true;
 
-                        fcd.Building.Characteristics.HasACSystemsWithCentralHumidification = true;
+                        reportProject.Building.Characteristics.HasACSystemsWithCentralHumidification = true;
                     }
                 }
             }
 
             // Any AC unit at all marks central AC distribution.
-            foreach (P7ACSystemUnit acUnit in fce.UnitAC.Values)
+            foreach (P7ACSystemUnit acUnit in calculatedBuilding.UnitAC.Values)
             {
-                fcd.Building.Characteristics.HasACDistributionCentral = true;
+                reportProject.Building.Characteristics.HasACDistributionCentral = true;
 
                 // Any heat recovery type also marks detailed-planning recovery rates. No
                 // standard-rate flag is set here.
                 if (acUnit.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange)
-                    fcd.Building.Characteristics.HasACSystemsWithHeatRecovery = true;
+                    reportProject.Building.Characteristics.HasACSystemsWithHeatRecovery = true;
 
                 if (acUnit.enTypeHeatRecovery != P3Enums.HeatRecovery.NoHeatExchange)
-                    fcd.Building.Characteristics.AreHeatRecoveryRatesFromDetailedPlanning = true;
+                    reportProject.Building.Characteristics.AreHeatRecoveryRatesFromDetailedPlanning = true;
 
                 // A negative minimum design volume flow means none was entered. Zero or more
                 // counts as detailed planning.
                 if (acUnit.fVdot_mech_min_design < 0)
-                    fcd.Building.Characteristics.AreACVolumeFlowsStandard = true;
+                    reportProject.Building.Characteristics.AreACVolumeFlowsStandard = true;
                 else
-                    fcd.Building.Characteristics.AreACVolumeFlowsFromDetailedPlanning = true;
+                    reportProject.Building.Characteristics.AreACVolumeFlowsFromDetailedPlanning = true;
             }
         }
 
@@ -498,13 +498,13 @@ namespace AlveRel
         {
             // Only energy sources with positive final energy are considered, so a defined but
             // unused district source leaves the factors untouched.
-            BuildingCharacteristics ch = fcd.Building.Characteristics;
+            BuildingCharacteristics ch = reportProject.Building.Characteristics;
 
-            foreach (P1FinalEnergyValues fe in fce.FinalEnergyHs.FinalEnergyByEnergySource.Values)
+            foreach (P1FinalEnergyValues fe in calculatedBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
                 if(fe.Q_f_in.fValue > 0.0)
                 {
-                    P1EnergySource es = fce.GetEnergySource(fe.strEnergySourceID);
+                    P1EnergySource es = calculatedBuilding.GetEnergySource(fe.strEnergySourceID);
 
                     if (es.enCategory == P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration ||
                         es.enCategory == P1Enums.CategoryEnergySource.DistrictHeating_HeatPlant)
@@ -536,10 +536,10 @@ namespace AlveRel
         /// </summary>
         private void mapRenewables()
         {
-            BuildingCharacteristics ch = fcd.Building.Characteristics;
+            BuildingCharacteristics ch = reportProject.Building.Characteristics;
 
             // Generators other than wind and PV are ignored. Each type check is independent.
-            foreach (P9RenewableGenerator gen in fce.UnitRenewable.Generators)
+            foreach (P9RenewableGenerator gen in calculatedBuilding.UnitRenewable.Generators)
             {
                 if (gen is P9RenewableGeneratorWind)
                     ch.HasRenewableGeneratorWind = true;
@@ -555,7 +555,7 @@ namespace AlveRel
         /// </summary>
         private void mapLinkedDHW(P58HeatGeneratorComponent gen)
         {
-            BuildingCharacteristics ch = fcd.Building.Characteristics;
+            BuildingCharacteristics ch = reportProject.Building.Characteristics;
             // Heating-only types such as ElectricHeating, DecentralFuelSystem and
             // HallHeatingDecentral match no case here and only reach the rated-power check.
             switch (gen.enGenerationType)

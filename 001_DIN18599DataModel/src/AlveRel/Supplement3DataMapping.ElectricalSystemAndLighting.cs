@@ -16,15 +16,15 @@ namespace AlveRel
     {
         private void MapCHPUnit()
         {
-            if (fcd.Building.ElectricalSystem == null)
+            if (reportProject.Building.ElectricalSystem == null)
             {
-                fcd.Building.ElectricalSystem = new ElectricalSystem();
+                reportProject.Building.ElectricalSystem = new ElectricalSystem();
             }
             // Always replaces any earlier CHP unit, so the building gets an empty
             // CHPUnitInBuilding even when no CHP generator exists.
-            var chpUnit = fcd.Building.ElectricalSystem.CHPUnitInBuilding = new CHPUnitInBuilding();
+            var chpUnit = reportProject.Building.ElectricalSystem.CHPUnitInBuilding = new CHPUnitInBuilding();
 
-            foreach (P5HeatGenerationUnit heatingUnit in fce.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit heatingUnit in calculatedBuilding.UnitHeating.Values)
                 {
                 foreach (P58HeatGeneratorComponent generator in heatingUnit.Generators)
                 {
@@ -55,9 +55,9 @@ namespace AlveRel
         {
             // ElectricalSystem is dereferenced without a null check here, so it must already
             // exist; MapCHPUnit creates it.
-            var renewableResults = fce.UnitRenewable.ResultsEnergy;
+            var renewableResults = calculatedBuilding.UnitRenewable.ResultsEnergy;
 
-            fcd.Building.ElectricalSystem.Balance = new ElectricityBalance()
+            reportProject.Building.ElectricalSystem.Balance = new ElectricityBalance()
                 {
                     Supply = new ElectricalEnergy()
                     {
@@ -80,46 +80,46 @@ namespace AlveRel
 
         private void MapBatteryStorage()
         {
-            if (fce.UnitRenewable.bHasBattery)
+            if (calculatedBuilding.UnitRenewable.bHasBattery)
             {
-                if (fcd.Building.ElectricalSystem == null)
+                if (reportProject.Building.ElectricalSystem == null)
                 {
-                    fcd.Building.ElectricalSystem = new ElectricalSystem();
+                    reportProject.Building.ElectricalSystem = new ElectricalSystem();
                 }
-                fcd.Building.ElectricalSystem.BatteryStorage = new BatteryStorage();
-                fcd.Building.ElectricalSystem.BatteryStorage.BatteryEfficiency = fce.UnitRenewable.Battery.feta;
-                fcd.Building.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = fce.UnitRenewable.Battery.fC_eff;
+                reportProject.Building.ElectricalSystem.BatteryStorage = new BatteryStorage();
+                reportProject.Building.ElectricalSystem.BatteryStorage.BatteryEfficiency = calculatedBuilding.UnitRenewable.Battery.feta;
+                reportProject.Building.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = calculatedBuilding.UnitRenewable.Battery.fC_eff;
             }
             else
             {
                 // This branch requires ElectricalSystem to exist, unlike the battery branch, which
                 // creates it.
-                fcd.Building.ElectricalSystem.BatteryStorage = null;
+                reportProject.Building.ElectricalSystem.BatteryStorage = null;
             }
         }
 
         private void MapSystemIntegration()
         {
-            fcd.Building.SystemIntegration = new SystemIntegration();
+            reportProject.Building.SystemIntegration = new SystemIntegration();
 
             // Only the heating list is created here. CoolingNetworkConnection must already be
             // non-null when the first district-cooling chiller is reached.
-            fcd.Building.SystemIntegration.HeatingNetworkConnection = new List<NetworkConnectionCharacteristic>();
+            reportProject.Building.SystemIntegration.HeatingNetworkConnection = new List<NetworkConnectionCharacteristic>();
 
-            foreach (P5HeatGenerationUnit heatingUnit in fce.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit heatingUnit in calculatedBuilding.UnitHeating.Values)
             {
                 foreach (P58HeatGeneratorComponent generator in heatingUnit.Generators)
                 {
                     if (generator is P58HeatGeneratorDistrictComponent)
                     {
                         P58HeatGeneratorDistrictComponent districtGenerator = generator as P58HeatGeneratorDistrictComponent;
-                        P1EnergySource energySource = fce.GetEnergySource(districtGenerator.strEnergySource);
+                        P1EnergySource energySource = calculatedBuilding.GetEnergySource(districtGenerator.strEnergySource);
                         // District generators whose energy source cannot be resolved are left out.
                         // Each remaining generator adds its own entry, even when several share a
                         // source.
                         if (energySource != null)
                         {
-                            fcd.Building.SystemIntegration.HeatingNetworkConnection.Add
+                            reportProject.Building.SystemIntegration.HeatingNetworkConnection.Add
                             (
                                 new NetworkConnectionCharacteristic()
                                 {
@@ -136,7 +136,7 @@ namespace AlveRel
                 }
             }
 
-            foreach (P7ColdGenerationUnit coolingUnit in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit coolingUnit in calculatedBuilding.UnitCooling.Values)
             {
                 foreach (P7ColdGeneratorComponent coldGenerator in coolingUnit.Generators)
                 {
@@ -146,10 +146,10 @@ namespace AlveRel
                         // network connections.
                         if ((coldGenerator as P7ColdGeneratorComponentCompressionChiller).bIsDistrictCooling)
                         {
-                            P1EnergySource energySource = fce.GetEnergySource(coldGenerator.strEnergySource);
+                            P1EnergySource energySource = calculatedBuilding.GetEnergySource(coldGenerator.strEnergySource);
                             if (energySource != null)
                             {
-                                fcd.Building.SystemIntegration.CoolingNetworkConnection.Add
+                                reportProject.Building.SystemIntegration.CoolingNetworkConnection.Add
                                 (
                                     new NetworkConnectionCharacteristic()
                                     {
@@ -225,7 +225,7 @@ namespace AlveRel
                 CombinedGenerationRLT = IsCombinedWithAirHandling(dhwUnit),
                 CombinedGenerationCooling = IsCombinedWithCooling(dhwUnit),
                 CombinedGenerationHeating = IsCombinedWithHeating(dhwUnit),
-                EnergyCarrier = (fce.GetEnergySource(generator.strEnergySource) != null) ? fce.GetEnergySource(generator.strEnergySource).strName : null,
+                EnergyCarrier = (calculatedBuilding.GetEnergySource(generator.strEnergySource) != null) ? calculatedBuilding.GetEnergySource(generator.strEnergySource).strName : null,
                 Power = generator.fQdot_N,
                 CollectorArea = (generator is P58HeatGeneratorSolarComponent) ? (generator as P58HeatGeneratorSolarComponent).fA_c : 0,
             };
@@ -437,7 +437,7 @@ namespace AlveRel
         /// </summary>
         private P5HeatGenerationUnit FindLinkedHeatingUnit(P8DHWGenerationUnit dhwUnit)
         {
-            foreach (P5HeatGenerationUnit heatingUnit in fce.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit heatingUnit in calculatedBuilding.UnitHeating.Values)
             {
                 foreach (P58HeatGeneratorComponent generator in heatingUnit.Generators)
                 {
@@ -528,7 +528,7 @@ namespace AlveRel
 
         private string GetEnergySourceName(string energySourceID)
         {
-            var energySource = fce.GetEnergySource(energySourceID);
+            var energySource = calculatedBuilding.GetEnergySource(energySourceID);
             if (energySource == null)
             {
                 // An unknown source gives an empty name rather than null.
@@ -539,7 +539,7 @@ namespace AlveRel
 
         private void MapLighting()
         {
-            CyvaNo.Building building = fcd.Building;
+            CyvaNo.Building building = reportProject.Building;
 
             Lighting newLighting = new Lighting()
             {
@@ -565,7 +565,7 @@ namespace AlveRel
 
             int areaIndex = 1;
 
-            foreach (P0Zone zone in fce.Zones.Values)
+            foreach (P0Zone zone in calculatedBuilding.Zones.Values)
             {
                 if (zone.P4LightingResults != null)
                 {
@@ -582,11 +582,11 @@ namespace AlveRel
                         lighting.Characteristics.LightingMaintenanceValue += domain.ResultsParameterLightingDomain.fE_m * domain.fA;
                         lighting.Characteristics.RatedElectricalEfficiency += domain.fp * domain.fA;
 
-                        if (fcd.Building.GetZoneByID(zone.strObjectID) != null)
+                        if (reportProject.Building.GetZoneByID(zone.strObjectID) != null)
                         {
                             LightingArea area = new LightingArea()
                             {
-                                ContainingZone = fcd.Building.GetZoneByID(zone.strObjectID).Link(),
+                                ContainingZone = reportProject.Building.GetZoneByID(zone.strObjectID).Link(),
                                 Description = domain.strName,
                                 Name = domain.strName,
                             };
@@ -697,7 +697,7 @@ namespace AlveRel
                 // Runs before the division by 1000 below, so the sum is still in watts.
                 // Kilowatt-hours over watts times 1000 gives hours, e.g. 2000 / 1000 W * 1000 =
                 // 2000 h. The cast truncates.
-                lighting.FullOperatingTimeOfLighting = (int)(fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue / lighting.Characteristics.RatedElectricalEfficiency * 1000);
+                lighting.FullOperatingTimeOfLighting = (int)(calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue / lighting.Characteristics.RatedElectricalEfficiency * 1000);
             }
 
             if (lighting.EnergyBalance.TotalServicedArea > 0)
@@ -717,18 +717,18 @@ namespace AlveRel
 
         private void MapLightingEnergyBalance()
         {
-            // Requires fcd.Building.Lighting to be set already, as MapLighting does just before
+            // Requires reportProject.Building.Lighting to be set already, as MapLighting does just before
             // calling this.
-            LightingEnergyBalance balance = fcd.Building.Lighting.EnergyBalance;
+            LightingEnergyBalance balance = reportProject.Building.Lighting.EnergyBalance;
 
-            balance.TotalConditionedArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            balance.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             balance.EnergyAbsolute = new BaseEnergyForConditionedAreas()
                 {
-                    b = fce.NetEnergy.Lighting.fValue,
-                    f = fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
-                    OverheadOfSystem = fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue - fce.NetEnergy.Lighting.fValue,
-                    f_in = fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
+                    b = calculatedBuilding.NetEnergy.Lighting.fValue,
+                    f = calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
+                    OverheadOfSystem = calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue - calculatedBuilding.NetEnergy.Lighting.fValue,
+                    f_in = calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
                     f_self = 0,
                 };
 

@@ -3,13 +3,13 @@ namespace AlveRel
     public partial class Supplement3DataMapping
     {
         /// <summary>
-        /// The envelope elements being built for one conditioned zone: fds the opaque element,
-        /// fdt the transparent one (null while none is being built).
+        /// The envelope elements being built for one conditioned zone: the opaque element and the
+        /// transparent one (null while none is being built).
         /// </summary>
-        internal class eqq
+        internal class ElementContext
         {
-            internal CyvaNo.EnvelopeElement fds;
-            internal CyvaNo.EnvelopeElement fdt;
+            internal CyvaNo.EnvelopeElement OpaqueElement;
+            internal CyvaNo.EnvelopeElement TransparentElement;
         }
     }
 }

@@ -7,15 +7,15 @@ namespace AlveRel
     public partial class Supplement3DataMapping : IAlveRel
     {
         /// <summary>
-        /// fcd is the report model being filled, and fce is the building calculation read from.
+        /// The report model being filled, and the building calculation it is read from.
         /// </summary>
-        Supplement3Project fcd;
-        DIN18599Building fce;
+        Supplement3Project reportProject;
+        DIN18599Building calculatedBuilding;
 
         /// <summary>
         /// Scales annual energy results. COP and expenditure ratios are computed from the unscaled
         /// values.
         /// </summary>
-        float fcf;  //final energy correction factor
+        float inverseConditionedArea;  //final energy correction factor
     }
 }

@@ -10,18 +10,18 @@ namespace AlveRel
     {
         /// <summary>
         /// Keeps an existing ElectricalSystem but replaces its PV list, so repeated calls do not
-        /// duplicate fields. Yields are taken as they are, without the fcf scaling used for
+        /// duplicate fields. Yields are taken as they are, without the inverseConditionedArea scaling used for
         /// cooling.
         /// </summary>
         void MapRenewableElectricalSystemPhotovoltaicField()
         {
-            if (fcd.Building.ElectricalSystem == null)
+            if (reportProject.Building.ElectricalSystem == null)
             {
-                fcd.Building.ElectricalSystem = new ElectricalSystem();
+                reportProject.Building.ElectricalSystem = new ElectricalSystem();
             }
-            fcd.Building.ElectricalSystem.PhotovoltaicField = new List<PhotovoltaicField>();
+            reportProject.Building.ElectricalSystem.PhotovoltaicField = new List<PhotovoltaicField>();
 
-            foreach (P9RenewableGeneratorPV generatorPV in fce.UnitRenewable.GetPVGenerators())
+            foreach (P9RenewableGeneratorPV generatorPV in calculatedBuilding.UnitRenewable.GetPVGenerators())
             {
                 PhotovoltaicField photovoltaicField = new PhotovoltaicField();
 
@@ -33,7 +33,7 @@ namespace AlveRel
                 photovoltaicField.PeakPower = generatorPV.fP_pk;
                 photovoltaicField.YieldsOfPlant = generatorPV.Q_f_prod_PV.fValue;
 
-                fcd.Building.ElectricalSystem.PhotovoltaicField.Add(photovoltaicField);
+                reportProject.Building.ElectricalSystem.PhotovoltaicField.Add(photovoltaicField);
             }
         }
 
@@ -43,15 +43,15 @@ namespace AlveRel
         /// </summary>
         void MapRenewableElectricalSystemMicroWindPower()
         {
-            if (fcd.Building.ElectricalSystem == null)
+            if (reportProject.Building.ElectricalSystem == null)
             {
-                fcd.Building.ElectricalSystem = new ElectricalSystem();
+                reportProject.Building.ElectricalSystem = new ElectricalSystem();
             }
-            fcd.Building.ElectricalSystem.MicroWindPower = new List<MicroWindPower>();
+            reportProject.Building.ElectricalSystem.MicroWindPower = new List<MicroWindPower>();
 
-            foreach (P9RenewableGeneratorWind generatorWind in fce.UnitRenewable.GetWindGenerators())
+            foreach (P9RenewableGeneratorWind generatorWind in calculatedBuilding.UnitRenewable.GetWindGenerators())
             {
-                fcd.Building.ElectricalSystem.MicroWindPower.Add(new MicroWindPower()
+                reportProject.Building.ElectricalSystem.MicroWindPower.Add(new MicroWindPower()
                 {
                     Description = generatorWind.strName,
                     HubHeightOfWindTurbine = generatorWind.fHubHeight,

@@ -18,12 +18,12 @@ namespace AlveRel
         /// </summary>
         void MapCoolingGenerationAndStorage()
         {
-            HVACSystem cs = fcd.Building.CoolingSystem;
+            HVACSystem cs = reportProject.Building.CoolingSystem;
             // Creates the cooling system if it is missing, so the list assignments below always
             // have a target.
             if (cs == null)
             {
-                cs = fcd.Building.CoolingSystem = new HVACSystem();
+                cs = reportProject.Building.CoolingSystem = new HVACSystem();
             }
 
             // cgCount runs across all units. csCount numbers the units from 1 and becomes the
@@ -36,13 +36,13 @@ namespace AlveRel
             // duplicate entries.
             cs.ListGeneration = new List<Generation>();
             cs.ListStorage = new List<Storage>();
-            foreach (P7ColdGenerationUnit dinGenerationUnit in fce.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit dinGenerationUnit in calculatedBuilding.UnitCooling.Values)
             {
                 foreach (P7ColdGeneratorComponent dinGenerator in dinGenerationUnit.Generators)
                 {
                     int recoolingEnergy = 0;
 
-                    // COP = outg / (outg + recooling − reg) is taken before the fcf scaling. For
+                    // COP = outg / (outg + recooling − reg) is taken before the inverseConditionedArea scaling. For
                     // example, outg 1000 and reg 200 give 1000 / 800 = 1.25, and the expenditure
                     // number is then 1 / 1.25 = 0.8. A denominator of 0.1 or less sets both to 0
                     // instead of dividing.
@@ -69,15 +69,15 @@ namespace AlveRel
                         BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                         {
                             GeneratorLoss = recoolingEnergy,
-                            EnergyOutput = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg * fcf,
-                            TotalFinalEnergy = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg + recoolingEnergy) * fcf,
-                            ProducedEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.reg * fcf,
-                            FinalEnergyIn = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c.reg) * fcf
+                            EnergyOutput = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg * inverseConditionedArea,
+                            TotalFinalEnergy = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg + recoolingEnergy) * inverseConditionedArea,
+                            ProducedEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.reg * inverseConditionedArea,
+                            FinalEnergyIn = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c.reg) * inverseConditionedArea
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
                             HeatLoss = recoolingEnergy,
-                            AuxiliaryEnergy = dinGenerator.Q_aux_C_f_therm.fValue * fcf,
+                            AuxiliaryEnergy = dinGenerator.Q_aux_C_f_therm.fValue * inverseConditionedArea,
                             COP = (dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c.reg) > 0.1f
                             ? dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg / (dinGenerationUnit.ResultsEnergy.Annual.fQ_c.outg + recoolingEnergy - dinGenerationUnit.ResultsEnergy.Annual.fQ_c.reg)
                             : 0,
@@ -87,7 +87,7 @@ namespace AlveRel
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = (dinGenerator.strEnergySource != null) ? fce.GetEnergySource(dinGenerator.strEnergySource)?.strName : null,
+                            EnergyCarrier = (dinGenerator.strEnergySource != null) ? calculatedBuilding.GetEnergySource(dinGenerator.strEnergySource)?.strName : null,
                             Power = dinGenerationUnit.OperatingData.fQdot_c_x_max,
                             TypeOfRecooling = dinGenerator.Generator == null ? null : GetRecoolingText(dinGenerator.Generator.enumRecooling)
                         },
@@ -126,8 +126,8 @@ namespace AlveRel
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.s * fcf,
-                            AuxiliaryEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_aux.s_aux * fcf,
+                            HeatLoss = dinGenerationUnit.ResultsEnergy.Annual.fQ_c.s * inverseConditionedArea,
+                            AuxiliaryEnergy = dinGenerationUnit.ResultsEnergy.Annual.fQ_c_aux.s_aux * inverseConditionedArea,
                             ExpenditureNumber = dinGenerationUnit.ExpenditureNumbers.e_s.fe
                         }
                     };
@@ -144,11 +144,11 @@ namespace AlveRel
             int cdCount = 1;
             int cceCount = 1;
 
-            fcd.Building.CoolingSystem.ListDistribution = new List<Distribution>();
-            fcd.Building.CoolingSystem.ListControlAndEmission = new List<ControlAndEmission>();
-            foreach (P7ColdWaterCircuit dinWaterCircuit in fce.CircuitColdWater.Values)
+            reportProject.Building.CoolingSystem.ListDistribution = new List<Distribution>();
+            reportProject.Building.CoolingSystem.ListControlAndEmission = new List<ControlAndEmission>();
+            foreach (P7ColdWaterCircuit dinWaterCircuit in calculatedBuilding.CircuitColdWater.Values)
             {
-                fcd.Building.CoolingSystem.ListDistribution.Add(new Distribution()
+                reportProject.Building.CoolingSystem.ListDistribution.Add(new Distribution()
                 {
                     Name = dinWaterCircuit.strName,
                     Index = cdCount++,
@@ -159,8 +159,8 @@ namespace AlveRel
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dinWaterCircuit.ResultsEnergy.Annual.fQ_c.d * fcf,
-                        AuxiliaryEnergy = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_aux.d_aux * fcf,
+                        HeatLoss = dinWaterCircuit.ResultsEnergy.Annual.fQ_c.d * inverseConditionedArea,
+                        AuxiliaryEnergy = dinWaterCircuit.ResultsEnergy.Annual.fQ_c_aux.d_aux * inverseConditionedArea,
                         ExpenditureNumber = dinWaterCircuit.ExpenditureNumbers.e_d.fe
                     },
                     SuppliedAreaGeometry = FillCharacteristicGeometry(new CharacteristicGeometry(), dinWaterCircuit.Geometry),
@@ -178,7 +178,7 @@ namespace AlveRel
 
                 // This is the distribution added just above. Later changes and the emission links
                 // below refer to this object.
-                Distribution cdOfAcs = fcd.Building.CoolingSystem.ListDistribution.LastOrDefault();
+                Distribution cdOfAcs = reportProject.Building.CoolingSystem.ListDistribution.LastOrDefault();
 
                 // Network is read after this call, so it has to stay ahead of the LengthPerArea
                 // step.
@@ -198,7 +198,7 @@ namespace AlveRel
                     // EnergyTo stays null when no zone matches strIDLink. The expenditure number
                     // is (loss + demand) / demand: a loss of 50 and fQ_c_b of 1000 give 1.05. A
                     // zero demand gives infinity or NaN.
-                    fcd.Building.CoolingSystem.ListControlAndEmission.Add(new ControlAndEmission()
+                    reportProject.Building.CoolingSystem.ListControlAndEmission.Add(new ControlAndEmission()
                     {
                         Name = dinEmissionComponent.strName,
                         Prefix = enumCodePrefix.Cce,
@@ -210,13 +210,13 @@ namespace AlveRel
                         Integration = new Integration()
                         {
                             EnergyFrom = cdOfAcs.Link(),
-                            EnergyTo = fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null ? fcd.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
+                            EnergyTo = reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink) != null ? reportProject.Building.GetZoneByID(dinEmissionComponent.strIDLink).Link() : null,
                             Contribution = dinEmissionComponent.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = dinEmissionComponent.ResultsEnergyCold.fQ_x.fValue * fcf,
-                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergyCold.fQ_x_aux.fValue * fcf,
+                            HeatLoss = dinEmissionComponent.ResultsEnergyCold.fQ_x.fValue * inverseConditionedArea,
+                            AuxiliaryEnergy = dinEmissionComponent.ResultsEnergyCold.fQ_x_aux.fValue * inverseConditionedArea,
                             ExpenditureNumber = (dinEmissionComponent.ResultsEnergyCold.fQ_x.fValue + dinEmissionComponent.OperatingData.fQ_c_b) / dinEmissionComponent.OperatingData.fQ_c_b
                         }
                     });

@@ -24,91 +24,91 @@ namespace AlveRel
     public partial class Supplement3DataMapping : IAlveRel
     {
         /// <summary>
-        /// Fills the report model (fcd and the given building) from the calculation results in fce.
-        /// It does nothing when fce has no building results, so fcd keeps whatever it held before.
+        /// Fills the report model (reportProject and the given building) from the calculation results in calculatedBuilding.
+        /// It does nothing when calculatedBuilding has no building results, so reportProject keeps whatever it held before.
         /// </summary>
         void GetSupplement3Data(Building building)
         {
-            if (fce.ResultsParameterBuilding == null)
+            if (calculatedBuilding.ResultsParameterBuilding == null)
                 return;
 
-            fcd.Name = fce.strName;
-            fcd.FullName = fce.strName;
+            reportProject.Name = calculatedBuilding.strName;
+            reportProject.FullName = calculatedBuilding.strName;
 
 
-            fcd.Variant = new ProjectVariant();
-            // The chained assignment sets both the variant name and fcd.FullName to fce.strName.
-            fcd.Variant.Name = fcd.FullName = fce.strName;
+            reportProject.Variant = new ProjectVariant();
+            // The chained assignment sets both the variant name and reportProject.FullName to calculatedBuilding.strName.
+            reportProject.Variant.Name = reportProject.FullName = calculatedBuilding.strName;
 
-            fcd.TypeOfProject = new TypeOfProject();
+            reportProject.TypeOfProject = new TypeOfProject();
 
             // The rule text decides the project type. If it names EnEV or GEG, the project is an
             // energy performance certificate; otherwise it is energy advice.
-            if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV") || fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
+            if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV") || calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
             {
-                fcd.TypeOfProject.EPC = true;
-                if (fce.IsReferenceBuilding)
+                reportProject.TypeOfProject.EPC = true;
+                if (calculatedBuilding.IsReferenceBuilding)
                 {
-                    fcd.Variant.IsReferenceBuilding = true;
+                    reportProject.Variant.IsReferenceBuilding = true;
                 }
 
                 // The two checks are independent. If the text contains both EnEV and GEG, the
                 // later GEG check wins and the 2018-09 edition is reported.
-                if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
                 {
-                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
                 }
 
-                if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
                 {
-                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
                 }
             }
             else
             {
-                fcd.TypeOfProject.EnergyAdvice = true;
-                fcd.Variant.IsReferenceBuilding = false;
-                fcd.Variant.IsBuildingAssessment = true;
+                reportProject.TypeOfProject.EnergyAdvice = true;
+                reportProject.Variant.IsReferenceBuilding = false;
+                reportProject.Variant.IsBuildingAssessment = true;
 
                 // The later checks overwrite the earlier ones. If the text contains several of the
                 // years, 2007 wins over 2018, and 2018 wins over 2011. With none of them, the
                 // edition is left unset here.
-                if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
                 {
-                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
                 }
-                if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
                 {
-                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
                 }
-                if (fce.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
                 {
-                    fcd.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
                 }
             }
 
             // A reference building is always also flagged as a building assessment. In the EPC
             // branch, this is the only place that flag can become true.
-            if (fcd.Variant.IsReferenceBuilding)
+            if (reportProject.Variant.IsReferenceBuilding)
             {
-                fcd.Variant.IsBuildingAssessment = fcd.Variant.IsReferenceBuilding;
+                reportProject.Variant.IsBuildingAssessment = reportProject.Variant.IsReferenceBuilding;
             }
 
             // The new-building and existing-building flags are always set as opposites.
-            if (fce.InputEnEV.bIsExistingBuilding)
+            if (calculatedBuilding.InputEnEV.bIsExistingBuilding)
             {
-                fcd.TypeOfProject.NewBuilding = false;
-                fcd.TypeOfProject.ExistingBuilding = true;
+                reportProject.TypeOfProject.NewBuilding = false;
+                reportProject.TypeOfProject.ExistingBuilding = true;
             }
             else
             {
-                fcd.TypeOfProject.NewBuilding = true;
-                fcd.TypeOfProject.ExistingBuilding = false;
+                reportProject.TypeOfProject.NewBuilding = true;
+                reportProject.TypeOfProject.ExistingBuilding = false;
             }
 
             // The version is read from the executing assembly, so the report carries the version
             // of the assembly that holds this code.
-            fcd.Software = new ProjectSoftware()
+            reportProject.Software = new ProjectSoftware()
             {
                 Name = "evdania - Rechenkern zur DIN 18599",
                 SoftwareManufacturer = "Example Energy Lab",
@@ -116,24 +116,24 @@ namespace AlveRel
             };
 
 
-            fcd.BuildingContext = new BuildingContext();
+            reportProject.BuildingContext = new BuildingContext();
 
-            if (fce.ResultsParameterBuilding.ClimaticZone != null)
+            if (calculatedBuilding.ResultsParameterBuilding.ClimaticZone != null)
             {
-                fcd.BuildingContext.NameOfClimate = fce.ResultsParameterBuilding.ClimaticZone.strName;
+                reportProject.BuildingContext.NameOfClimate = calculatedBuilding.ResultsParameterBuilding.ClimaticZone.strName;
                 // string.Contains is ordinal and case-sensitive, so only names holding exactly
                 // "Referenz" count as a reference climate.
-                fcd.BuildingContext.IsReferenceClimate = fce.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
+                reportProject.BuildingContext.IsReferenceClimate = calculatedBuilding.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
             }
             else
             {
-                fcd.BuildingContext.NameOfClimate = "";
-                fcd.BuildingContext.IsReferenceClimate = false;
+                reportProject.BuildingContext.NameOfClimate = "";
+                reportProject.BuildingContext.IsReferenceClimate = false;
             }
 
-            fcd.Building.NumberOfFullFloors = fce.BuildingGeometry.sn_G;
+            reportProject.Building.NumberOfFullFloors = calculatedBuilding.BuildingGeometry.sn_G;
 
-            fcd.Building.Utilization = new Utilization()
+            reportProject.Building.Utilization = new Utilization()
             {
                 TypeOfBuildingUse = new TypeOfBuildingUse(),
                 ModelType = new ModelType()
@@ -143,15 +143,15 @@ namespace AlveRel
             // this method all hang off this new instance.
             building.Geometry = new BuildingGeometry()
             {
-                NetFloorAreaTotal = fce.BuildingAreaAndVolume.AreaVolume_total.fA_NGF,
-                NetFloorAreaOnlyThermallyConditioned = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF
+                NetFloorAreaTotal = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fA_NGF,
+                NetFloorAreaOnlyThermallyConditioned = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF
             };
 
 
 
             // The unconditioned area is derived as total minus conditioned net floor area. For
             // example, 250.0 - 200.0 gives 50.0.
-            float? fa_ngf_not = fce.BuildingAreaAndVolume.AreaVolume_total.fA_NGF - fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            float? fa_ngf_not = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fA_NGF - calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // Differences below 0.01, including negative ones from rounding, are clamped to 0. For
             // example, 200.004 - 200.0 gives 0.
@@ -159,16 +159,16 @@ namespace AlveRel
 
             building.Geometry.TotalAreas = new ConditionedAreaQuantities()
             {
-                NetArea = fce.BuildingAreaAndVolume.AreaVolume_total.fA_NGF
+                NetArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fA_NGF
             };
 
             // The conditioned-area block is created only when that area exceeds 0.01. It is the
             // one marked as the reference area.
-            if (fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF > 0.01f)
+            if (calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF > 0.01f)
             {
                 building.Geometry.ThermalConditionedAreas = new ConditionedAreaQuantities()
                 {
-                    NetArea = fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF,
+                    NetArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF,
                     IsReferenceArea = true
                 };
             }
@@ -180,15 +180,15 @@ namespace AlveRel
 
             // CalculatedArea is set only when GEG residential results exist and A_N exceeds 0.1.
             // Otherwise it stays as the constructor left it.
-            if (fce.ResultsGEG20 != null)
+            if (calculatedBuilding.ResultsGEG20 != null)
             {
-                if (fce.ResultsGEG20.Residential != null)
+                if (calculatedBuilding.ResultsGEG20.Residential != null)
                 {
-                    if (fce.ResultsGEG20.Residential.fA_N > 0.1f)
+                    if (calculatedBuilding.ResultsGEG20.Residential.fA_N > 0.1f)
                     {
                         building.Geometry.CalculatedArea = new ConditionedAreaQuantities()
                         {
-                            NetArea = fce.ResultsGEG20.Residential.fA_N
+                            NetArea = calculatedBuilding.ResultsGEG20.Residential.fA_N
                         };
                     }
                 }
@@ -197,7 +197,7 @@ namespace AlveRel
             float livingArea = 0;
             // The LivingArea block and the unit count are written only when at least one zone
             // counts as living area.
-            if (fce.Zones.Values.Cast<P0Zone>().Select(p0z => p0z).Where(p0z => fce.IsLivingArea(p0z)).Any())
+            if (calculatedBuilding.Zones.Values.Cast<P0Zone>().Select(p0z => p0z).Where(p0z => calculatedBuilding.IsLivingArea(p0z)).Any())
             {
                 building.Geometry.LivingArea = new ConditionedAreaQuantities()
                 {
@@ -214,10 +214,10 @@ namespace AlveRel
             // Keep the simplified entry above the detailed one, or detailed is always true.
             building.Characteristics = new BuildingCharacteristics()
             {
-                IsSimplifiedEntryOfConstructionElements = (fce.SimplifiedGeometryAssigningFromBuilding != null && fce.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Count > 0) ? bIsSimplified = true : false,
+                IsSimplifiedEntryOfConstructionElements = (calculatedBuilding.SimplifiedGeometryAssigningFromBuilding != null && calculatedBuilding.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Count > 0) ? bIsSimplified = true : false,
                 IsDetailedEntryOfConstructionElements = !bIsSimplified,
-                IsCharacteristicLengthAndWidthApproximation = fce.BuildingGeometry.bGetLandBFromSimplificationP1,
-                IsCharacteristicLengthAndWidthStandard = !fce.BuildingGeometry.bGetLandBFromSimplificationP1,
+                IsCharacteristicLengthAndWidthApproximation = calculatedBuilding.BuildingGeometry.bGetLandBFromSimplificationP1,
+                IsCharacteristicLengthAndWidthStandard = !calculatedBuilding.BuildingGeometry.bGetLandBFromSimplificationP1,
 
 
             };
@@ -234,7 +234,7 @@ namespace AlveRel
 
             // The energy need is mapped from the net energy results before any delivered-energy
             // categories are built.
-            MapEnergyResults(building.EnergyResults.EnergyNeed.Absolute, fce.NetEnergy);
+            MapEnergyResults(building.EnergyResults.EnergyNeed.Absolute, calculatedBuilding.NetEnergy);
 
             building.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
             building.EnergyResults.PrimaryEnergy = new EnergyResultPrimaryEnergyCO2();
@@ -256,14 +256,14 @@ namespace AlveRel
             // Each final-energy source is sorted into a report category by its type, plus its
             // category (for fed-in sources) or its object ID (for produced sources). Sources whose
             // ID does not resolve to an energy source are skipped.
-            foreach (P1FinalEnergyValues fEnergyHSSource in fce.FinalEnergyHs.FinalEnergyByEnergySource.Values)
+            foreach (P1FinalEnergyValues fEnergyHSSource in calculatedBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
                 ergys = null;
                 pEns = null;
                 Co2 = null;
                 primaryConversionFactor = 1;
                 CO2ConversionFactor = 1;
-                energySource = fce.GetEnergySource(fEnergyHSSource.strEnergySourceID);
+                energySource = calculatedBuilding.GetEnergySource(fEnergyHSSource.strEnergySourceID);
 
                 if (energySource == null)
                     continue;
@@ -420,34 +420,34 @@ namespace AlveRel
 
             // The "without environmental" delivered entries are mapped from Q_f_in, and the
             // "including environmental" entries from Q_f.
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
             building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
 
             building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
 
             building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new CyvaNo.EnergyResult()
             {
                 Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             // Only this entry gets a MonthlyValues list created up front, before the mapping call.
             building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new CyvaNo.EnergyResult()
@@ -458,7 +458,7 @@ namespace AlveRel
                 }
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, fce.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
             {
@@ -466,21 +466,21 @@ namespace AlveRel
             };
 
             // The primary energy entries are all mapped from the non-renewable Q_p_in.
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.PrimaryEnergyNonRenewable.Q_p_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, calculatedBuilding.PrimaryEnergyNonRenewable.Q_p_in);
 
             building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fce.PrimaryEnergyNonRenewable.Q_p_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, calculatedBuilding.PrimaryEnergyNonRenewable.Q_p_in);
 
             building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult()
             {
                 Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers()
             };
 
-            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fce.PrimaryEnergyNonRenewable.Q_p_in);
+            PelviTix.Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, calculatedBuilding.PrimaryEnergyNonRenewable.Q_p_in);
 
             building.EnvelopeElements = new LisOfElementsAndTotals();
 
@@ -496,11 +496,11 @@ namespace AlveRel
 
             // Envelope elements are listed only from the simplified geometry. Without it,
             // EnvelopeElements stays empty.
-            if (fce.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements!=null)
+            if (calculatedBuilding.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements!=null)
             {
-                if (fce.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements.Count > 0)
+                if (calculatedBuilding.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements.Count > 0)
                 {
-                    foreach (P0ConstructionElement p0ce in fce.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Values)
+                    foreach (P0ConstructionElement p0ce in calculatedBuilding.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Values)
                     {
                         envelopeElementConstructionElemennt = new EnvelopeElement();
                         envelopeElementConstructionElemennt.ReferenceID = p0ce.strObjectID;
@@ -519,7 +519,7 @@ namespace AlveRel
 
                         // Results are looked up by object ID. If no result exists, U-value and Fx
                         // are reported as 0.
-                        resConstructionElement = PelviTix.Lorrevio.GetP2HeatingCoolingFromConstructionElementsWithStringReference(fce, p0ce.strObjectID);
+                        resConstructionElement = PelviTix.Lorrevio.GetP2HeatingCoolingFromConstructionElementsWithStringReference(calculatedBuilding, p0ce.strObjectID);
 
                         if (resConstructionElement != null)
                         {
@@ -536,7 +536,7 @@ namespace AlveRel
                         // windows of a zero-area element are still processed below.
                         if (p0ce.fA > 0)
                         {
-                            ElementCollection = PelviTix.Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, fce, false, p0ce);
+                            ElementCollection = PelviTix.Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, calculatedBuilding, false, p0ce);
                             if (ElementCollection != null)
                             {
                                 // The index counts only entries that have a ReferenceID, plus 1.
@@ -569,7 +569,7 @@ namespace AlveRel
                             envelopeElementWindowElemennt.Orientiation = envelopeElementConstructionElemennt.Orientiation;
                             envelopeElementWindowElemennt.Inclination = envelopeElementConstructionElemennt.Inclination;
 
-                            resFenestrationSystem = PelviTix.Lorrevio.GetP2HeatingCoolingFromFenestrationSystemsWithStringReference(fce, p0fw.strObjectID);
+                            resFenestrationSystem = PelviTix.Lorrevio.GetP2HeatingCoolingFromFenestrationSystemsWithStringReference(calculatedBuilding, p0fw.strObjectID);
 
                             if (resFenestrationSystem != null)
                             {
@@ -620,7 +620,7 @@ namespace AlveRel
 
                             // The collection is chosen with the window passed along, so windows
                             // can land in a different collection than their construction element.
-                            ElementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, fce, false, p0ce, p0fw);
+                            ElementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, calculatedBuilding, false, p0ce, p0fw);
                             if (ElementCollection != null)
                             {
                                 envelopeElementWindowElemennt.Index = ElementCollection.ListOfElements.Where(ecd => ecd.ReferenceID != null).Count() + 1;
@@ -635,7 +635,7 @@ namespace AlveRel
 
                     // This is a second pass over the same elements. Ground elements therefore
                     // appear both in the regular collections above and in the ground lists below.
-                    foreach (P0ConstructionElement p0ce in fce.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Values)
+                    foreach (P0ConstructionElement p0ce in calculatedBuilding.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Values)
                     {
                         if (p0ce.DIN13370Ground != null)
                         {

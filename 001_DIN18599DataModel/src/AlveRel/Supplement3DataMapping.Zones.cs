@@ -11,19 +11,19 @@ namespace AlveRel
         /// areas and characteristic flags to the building. Envelope, demand balances and energy
         /// results are filled only for heated or cooled zones.
         /// </summary>
-        private void bu()
+        private void MapZones()
         {
             // Without building results, or before at least one calculation iteration, the method
             // returns without touching the building, including its use flags.
-            if (this.fce.ResultsParameterBuilding == null)
+            if (this.calculatedBuilding.ResultsParameterBuilding == null)
             {
                 return;
             }
-            if (this.fce.ResultsParameterBuilding.StatusOfCalculation.sNumberOfIterations < 1)
+            if (this.calculatedBuilding.ResultsParameterBuilding.StatusOfCalculation.sNumberOfIterations < 1)
             {
                 return;
             }
-            if (this.fce.Zones.Count < 0)
+            if (this.calculatedBuilding.Zones.Count < 0)
             {
                 return;
             }
@@ -31,9 +31,9 @@ namespace AlveRel
             List<CyvaNo.EnvelopeElement> opaqueElements = new List<CyvaNo.EnvelopeElement>();
             List<CyvaNo.EnvelopeElement> transparentElements = new List<CyvaNo.EnvelopeElement>();
             CyvaNo.Zone zone = null;
-            // This is the same object as this.fcd.Building. Zone counts and area sums are added on
+            // This is the same object as this.reportProject.Building. Zone counts and area sums are added on
             // top of whatever it already holds; only the use flags are cleared here.
-            CyvaNo.Building building = this.fcd.Building;
+            CyvaNo.Building building = this.reportProject.Building;
             int zoneIndex = 1;
             float netFloorArea = 0f;
             float inverseNetFloorArea = 1f;
@@ -47,7 +47,7 @@ namespace AlveRel
             float mechanicalAirChangeUsage = 0f;
             float mechanicalAirChangeNonUsage = 0f;
             int conditionedZoneCount = 0;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone zoneToCount in this.fce.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone zoneToCount in this.calculatedBuilding.Zones.Values)
             {
                 if (!zoneToCount.ResultsParameterZone.IsNeitherHeatedNorCooled)
                 {
@@ -63,7 +63,7 @@ namespace AlveRel
             // true. A building with both kinds of zone is turned into the mixed flag at the end.
             building.Utilization.TypeOfBuildingUse.NonResidential = false;
             building.Utilization.TypeOfBuildingUse.Residential = false;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone dinZone in this.fce.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone dinZone in this.calculatedBuilding.Zones.Values)
             {
                 // Fresh lists for each zone keep one zone's elements out of the next. The same
                 // element objects may also be added to building-level collections below.
@@ -130,7 +130,7 @@ namespace AlveRel
                 {
                     // A fresh context for each conditioned zone carries the opaque and transparent
                     // element currently being built.
-                    Supplement3DataMapping.eqq elementContext = new Supplement3DataMapping.eqq();
+                    Supplement3DataMapping.ElementContext elementContext = new Supplement3DataMapping.ElementContext();
                     building.Geometry.NumberOfZonesThermallyConditioned++;
                     zone.Charateristics.notConditioned = false;
                     if (dinZone.ResultsParameterZone.IsHeated)
@@ -292,9 +292,9 @@ namespace AlveRel
                         // area and number of living units, so the last residential zone processed
                         // decides these values.
                         building.Geometry.LivingArea.NetArea = dinZone.ResultsParameterZone.fA_NGF;
-                        if (this.fce.ResultsGEG20 != null)
+                        if (this.calculatedBuilding.ResultsGEG20 != null)
                         {
-                            building.Geometry.CalculatedArea.NetArea = this.fce.ResultsGEG20.fA_N;
+                            building.Geometry.CalculatedArea.NetArea = this.calculatedBuilding.ResultsGEG20.fA_N;
                         }
                         building.Geometry.NumberOfLivingUnits = dinZone.Geometry.sn_we;
                     }
@@ -431,22 +431,22 @@ namespace AlveRel
                         }
                     }
                     float windowArea = 0f;
-                    elementContext.fds = null;
-                    elementContext.fdt = null;
+                    elementContext.OpaqueElement = null;
+                    elementContext.TransparentElement = null;
                     CyvaNo.ElementCollection elementCollection = null;
                     foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement constructionElement in dinZone.ConstructionElements.Values)
                     {
                         // The opaque element is built first in every pass because its windows copy
                         // its orientation, inclination and temperature-correction factor.
-                        elementContext.fds = new CyvaNo.EnvelopeElement();
-                        elementContext.fds.ReferenceID = constructionElement.strObjectID;
-                        elementContext.fds.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(constructionElement, null);
-                        elementContext.fds.Name = constructionElement.strName;
-                        elementContext.fds.Area = constructionElement.fA;
-                        elementContext.fds.Orientiation = PelviTix.Lorrevio.GetOrientationAbbreviation(constructionElement.enOrientation);
-                        elementContext.fds.Inclination = PelviTix.Lorrevio.GetInclineText(constructionElement.enIncline);
-                        elementContext.fds.UValue = constructionElement.ResultsParameter.fU;
-                        elementContext.fds.TemperatureCorrectionFactor = constructionElement.ResultsParameter.fFx;
+                        elementContext.OpaqueElement = new CyvaNo.EnvelopeElement();
+                        elementContext.OpaqueElement.ReferenceID = constructionElement.strObjectID;
+                        elementContext.OpaqueElement.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(constructionElement, null);
+                        elementContext.OpaqueElement.Name = constructionElement.strName;
+                        elementContext.OpaqueElement.Area = constructionElement.fA;
+                        elementContext.OpaqueElement.Orientiation = PelviTix.Lorrevio.GetOrientationAbbreviation(constructionElement.enOrientation);
+                        elementContext.OpaqueElement.Inclination = PelviTix.Lorrevio.GetInclineText(constructionElement.enIncline);
+                        elementContext.OpaqueElement.UValue = constructionElement.ResultsParameter.fU;
+                        elementContext.OpaqueElement.TemperatureCorrectionFactor = constructionElement.ResultsParameter.fFx;
                         if (constructionElement.Fx.bCalculateCaseHeatingWithFx)
                         {
                             building.Characteristics.IsHeatFlowToSoilWithTemperatureCorrectionFactors = true;
@@ -460,35 +460,35 @@ namespace AlveRel
                         // area.
                         if (constructionElement.fA > 0f)
                         {
-                            elementCollection = PelviTix.Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, this.fce, true, constructionElement);
+                            elementCollection = PelviTix.Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, this.calculatedBuilding, true, constructionElement);
                             if (elementCollection != null)
                             {
                                 // The index is one past the number of entries already in the
                                 // target list that pass the filter, giving a 1-based running
                                 // number within that group.
-                                elementContext.fds.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
-                                elementCollection.ListOfElements.Add(elementContext.fds);
+                                elementContext.OpaqueElement.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementCollection.ListOfElements.Add(elementContext.OpaqueElement);
                             }
                             else
                             {
-                                elementContext.fds.Index = opaqueElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.OpaqueElement.Index = opaqueElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
                             }
-                            opaqueElements.Add(elementContext.fds);
+                            opaqueElements.Add(elementContext.OpaqueElement);
                         }
                         foreach (DIN18599DataModel.P0GeneralModel.P0FenestrationSystem fenestration in constructionElement.FenestrationSystems)
                         {
-                            elementContext.fdt = new CyvaNo.EnvelopeElement();
-                            elementContext.fdt.ReferenceID = fenestration.strObjectID;
-                            elementContext.fdt.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(fenestration, constructionElement);
-                            elementContext.fdt.Name = fenestration.strName;
-                            elementContext.fdt.Area = fenestration.fA;
+                            elementContext.TransparentElement = new CyvaNo.EnvelopeElement();
+                            elementContext.TransparentElement.ReferenceID = fenestration.strObjectID;
+                            elementContext.TransparentElement.Prefix = PelviTix.Lorrevio.GetPrefixByIfcType(fenestration, constructionElement);
+                            elementContext.TransparentElement.Name = fenestration.strName;
+                            elementContext.TransparentElement.Area = fenestration.fA;
                             windowArea += fenestration.fA;
-                            elementContext.fdt.Orientiation = elementContext.fds.Orientiation;
-                            elementContext.fdt.Inclination = elementContext.fds.Inclination;
-                            elementContext.fdt.UValue = fenestration.ResultsParameter.fU;
-                            elementContext.fdt.TemperatureCorrectionFactor = elementContext.fds.TemperatureCorrectionFactor;
-                            elementContext.fdt.TotalSolarTransmission = fenestration.ResultsParameter.fg;
-                            elementContext.fdt.taud65 = fenestration.ResultsParameter.ftau_D_65_SNA;
+                            elementContext.TransparentElement.Orientiation = elementContext.OpaqueElement.Orientiation;
+                            elementContext.TransparentElement.Inclination = elementContext.OpaqueElement.Inclination;
+                            elementContext.TransparentElement.UValue = fenestration.ResultsParameter.fU;
+                            elementContext.TransparentElement.TemperatureCorrectionFactor = elementContext.OpaqueElement.TemperatureCorrectionFactor;
+                            elementContext.TransparentElement.TotalSolarTransmission = fenestration.ResultsParameter.fg;
+                            elementContext.TransparentElement.taud65 = fenestration.ResultsParameter.ftau_D_65_SNA;
                             DIN18599DataModel.DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings calculationModeShadingByBuildings;
                             calculationModeShadingByBuildings = (DIN18599DataModel.DIN18599Enumerations.P2Enums.CalculationModeShadingByBuildings)fenestration.enumCalculationShadingByBuildings;
                             // Simplified shading sets the standard-values flag and the detailed
@@ -504,28 +504,28 @@ namespace AlveRel
                             {
                                 building.Characteristics.AreShadingCorrectionFactorsForLightingFromStandardValues = true;
                             }
-                            elementContext.fdt.TotalSolarTransmissionWinter = fenestration.ResultsParameter.g_eff_winter_heating.fg_tot;
+                            elementContext.TransparentElement.TotalSolarTransmissionWinter = fenestration.ResultsParameter.g_eff_winter_heating.fg_tot;
                             // Without separate winter and summer shading, the summer value repeats
                             // the winter one.
                             if (fenestration.bDifferentShadingSystemsForWinterAndSummer)
                             {
-                                elementContext.fdt.TotalSolarTransmissionSummer = fenestration.ResultsParameter.g_eff_summer_heating.fg_tot;
+                                elementContext.TransparentElement.TotalSolarTransmissionSummer = fenestration.ResultsParameter.g_eff_summer_heating.fg_tot;
                             }
                             else
                             {
-                                elementContext.fdt.TotalSolarTransmissionSummer = elementContext.fdt.TotalSolarTransmissionWinter;
+                                elementContext.TransparentElement.TotalSolarTransmissionSummer = elementContext.TransparentElement.TotalSolarTransmissionWinter;
                             }
-                            elementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, this.fce, true, constructionElement, fenestration);
+                            elementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, this.calculatedBuilding, true, constructionElement, fenestration);
                             if (elementCollection != null)
                             {
-                                elementContext.fdt.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
-                                elementCollection.ListOfElements.Add(elementContext.fdt);
+                                elementContext.TransparentElement.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementCollection.ListOfElements.Add(elementContext.TransparentElement);
                             }
                             else
                             {
-                                elementContext.fdt.Index = transparentElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.TransparentElement.Index = transparentElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
                             }
-                            transparentElements.Add(elementContext.fdt);
+                            transparentElements.Add(elementContext.TransparentElement);
                         }
                     }
                     foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement groundElement in dinZone.ConstructionElements.Values)
@@ -535,24 +535,24 @@ namespace AlveRel
                         // building lists; other types get no entry.
                         if (groundElement.DIN13370Ground != null && groundElement.DIN13370Ground.enConstructionElementToGroundType != DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.NotDefined)
                         {
-                            elementContext.fds = new CyvaNo.EnvelopeElement();
-                            elementContext.fds.ReferenceID = groundElement.strObjectID;
-                            elementContext.fds.Prefix = CyvaNo.enumCodePrefix.C;
-                            elementContext.fds.Name = groundElement.strName;
-                            elementContext.fds.TemperatureCorrectionFactor = groundElement.ResultsParameter.fFx;
-                            elementContext.fds.ExposedPerimeter = groundElement.DIN13370Ground.fP;
-                            elementContext.fds.AreaToGround = groundElement.fA;
-                            elementContext.fds.SlabMeasurement = groundElement.Fx.fB;
+                            elementContext.OpaqueElement = new CyvaNo.EnvelopeElement();
+                            elementContext.OpaqueElement.ReferenceID = groundElement.strObjectID;
+                            elementContext.OpaqueElement.Prefix = CyvaNo.enumCodePrefix.C;
+                            elementContext.OpaqueElement.Name = groundElement.strName;
+                            elementContext.OpaqueElement.TemperatureCorrectionFactor = groundElement.ResultsParameter.fFx;
+                            elementContext.OpaqueElement.ExposedPerimeter = groundElement.DIN13370Ground.fP;
+                            elementContext.OpaqueElement.AreaToGround = groundElement.fA;
+                            elementContext.OpaqueElement.SlabMeasurement = groundElement.Fx.fB;
                             DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType enConstructionElementToGroundType = groundElement.DIN13370Ground.enConstructionElementToGroundType;
                             if (enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.FloorToGround)
                             {
-                                building.EnvelopeElements.SlabToGround.ListOfElements.Add(elementContext.fds);
+                                building.EnvelopeElements.SlabToGround.ListOfElements.Add(elementContext.OpaqueElement);
                             }
                             else
                             {
                                 if (enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementFloorToGround || enConstructionElementToGroundType == DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.BasementWallToGround)
                                 {
-                                    building.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(elementContext.fds);
+                                    building.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(elementContext.OpaqueElement);
                                 }
                             }
                         }
@@ -858,7 +858,7 @@ namespace AlveRel
                         primaryFactor = 1f;
                         co2Factor = 1f;
                         // The carrier's source is looked up by its ID in the building results.
-                        p1EnergySource = this.fce.GetEnergySource(energySummary.strEnergySourceID);
+                        p1EnergySource = this.calculatedBuilding.GetEnergySource(energySummary.strEnergySourceID);
                         // A carrier whose source ID is not found produces no delivered, primary or
                         // CO2 entry for this zone.
                         if (p1EnergySource != null)
@@ -1018,11 +1018,11 @@ namespace AlveRel
             // Zones are re-sorted by the eqo.fch.ab key and then renumbered. The final Index is
             // 1-based in sorted order, so the indices assigned inside the main loop do not
             // survive, and nothing should keep them.
-            this.fcd.Building.Zones = (from x in zones
+            this.reportProject.Building.Zones = (from x in zones
                                        orderby x.Name
                                        select x).ToList<CyvaNo.Zone>();
             zoneIndex = 1;
-            foreach (CyvaNo.Zone sortedZone in this.fcd.Building.Zones)
+            foreach (CyvaNo.Zone sortedZone in this.reportProject.Building.Zones)
             {
                 sortedZone.Prefix = CyvaNo.enumCodePrefix.Z;
                 sortedZone.Index = zoneIndex++;

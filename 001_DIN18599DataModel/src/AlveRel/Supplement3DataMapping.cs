@@ -26,8 +26,8 @@ namespace AlveRel
                 // can write into them directly.
                 ivSupplement3Project = new Supplement3Project {Building = new Building {Utilization = new Utilization()}};
                 ivDin18599Building = pBuilding;
-                fcd = ivSupplement3Project;
-                fce = ivDin18599Building;
+                reportProject = ivSupplement3Project;
+                calculatedBuilding = ivDin18599Building;
                 // A missing result set means no calculation exists, so there is nothing to report.
                 if (ivDin18599Building.ResultsParameterBuilding == null) {return null;}
                 // Fewer than one iteration means the calculation never completed. Values from it
@@ -35,13 +35,13 @@ namespace AlveRel
                 if (ivDin18599Building.ResultsParameterBuilding.StatusOfCalculation.sNumberOfIterations < 1) {return null;}
                 ivSupplement3Project.DoVisibilitiesCheck();
                 // The energy results of the system parts are reported per m² of conditioned net floor area.
-                fcf = 1f / fce.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+                inverseConditionedArea = 1f / calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
                 // Order matters here. The general part and table values are filled before the zone
                 // parts, and all data is in place before the final calculate-and-validate call
                 // runs over it.
                 GetSupplement3Data(ivSupplement3Project.Building);
                 fillTableValues();
-                bu();
+                MapZones();
                 transferThermalZonePart();
                 getParametersForEnergytransferAndDemand();
                 // Runs last so that the checks see the fully populated model.
