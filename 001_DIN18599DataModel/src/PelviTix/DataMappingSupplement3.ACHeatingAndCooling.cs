@@ -15,28 +15,28 @@ namespace PelviTix
         private void F11_Output_Heating_AC_Water_Res()
         {
             //Initialize output variance
-            fse.Building.HeatingSystemAC = new HVACSystem();
+            reportProject.Building.HeatingSystemAC = new HVACSystem();
 
             //Annual energy balance at building level
             HVACEnergyBalanceAtBuildingLevel hvac_aebl =
-                fse.Building.HeatingSystemAC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
+                reportProject.Building.HeatingSystemAC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
             hvac_aebl.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 
             // The conditioned area covers every thermally conditioned zone. The serviced area
             // below covers only the residential zones heated by the AC system, so the serviced
             // area can be smaller than this value.
-            hvac_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_conho = 0;
             // Each zone adds its net floor area at most once. With no matching zones, the serviced
             // area stays 0.
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
                 if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
                     a_conho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_conho;
 
             // Every heating unit adds its annual fQ_rv balance into the same EnergyAbsolute
             // object, so the building total is the sum over all units.
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit u in this.fsf.UnitHeating.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit u in this.calculatedBuilding.UnitHeating.Values)
             {
                 // Energy of the heating unit
                 this.ajAuxSetResultL(u.ResultsEnergy.Annual.fQ_rv, hvac_aebl.EnergyAbsolute);
@@ -50,7 +50,7 @@ namespace PelviTix
         {
             // This reads the system created by F11 without a null check. F11 must have run first,
             // or the list assignments below fail.
-            HVACSystem hvac_aebl = fse.Building.HeatingSystemAC;
+            HVACSystem hvac_aebl = reportProject.Building.HeatingSystemAC;
 
             // Distribution and emission indices are numbered from 1 across the whole building, not
             // restarted per circuit.
@@ -60,9 +60,9 @@ namespace PelviTix
             hvac_aebl.ListDistributionNonRes = new List<Distribution>();
             hvac_aebl.ListControlAndEmissionNonRes = new List<ControlAndEmission>();
 
-            foreach (DIN18599DataModel.P7Cooling.P7AirCircuit dist in this.fsf.CircuitAir.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7AirCircuit dist in this.calculatedBuilding.CircuitAir.Values)
             {
-                // The reported heat loss is the distribution part of fQ_vh, scaled by fsg. The
+                // The reported heat loss is the distribution part of fQ_vh, scaled by inverseConditionedArea. The
                 // same factor is applied to every energy value in this file, so all report figures
                 // share one unit.
                 hvac_aebl.ListDistributionNonRes.Add(new Distribution()
@@ -76,7 +76,7 @@ namespace PelviTix
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dist.ResultsEnergy.Annual.fQ_vh.d * this.fsg,
+                        HeatLoss = dist.ResultsEnergy.Annual.fQ_vh.d * this.inverseConditionedArea,
                         ExpenditureNumber = dist.ExpenditureNumbers.e_d.fe
                     },
                     TechnicalCharacteristic = dist.Distributions.Count > 0 ?
@@ -105,14 +105,14 @@ namespace PelviTix
                         Integration = new Integration()
                         {
                             EnergyFrom = hvac_aebl.ListDistributionNonRes.LastOrDefault().Link(),
-                            SupplyTo = this.fse.Building.GetZoneByID(emission.strIDLink) != null ?
-                                this.fse.Building.GetZoneByID(emission.strIDLink).Link() : null,
+                            SupplyTo = this.reportProject.Building.GetZoneByID(emission.strIDLink) != null ?
+                                this.reportProject.Building.GetZoneByID(emission.strIDLink).Link() : null,
                             Contribution = emission.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = emission.ResultsEnergyHeat.fQ_x.fValue * this.fsg,
-                            AuxiliaryEnergy = emission.ResultsEnergyHeat.fQ_x_aux.fValue * this.fsg,
+                            HeatLoss = emission.ResultsEnergyHeat.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = emission.ResultsEnergyHeat.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (emission.ResultsEnergyHeat.fQ_x.fValue + emission.OperatingData.fQ_h_ac_b) / emission.OperatingData.fQ_h_ac_b
                         }
 
@@ -127,7 +127,7 @@ namespace PelviTix
         private void F13_Output_Heating_AC_Air_Res()
         {
             // Like F12, this needs the HeatingSystemAC created by F11.
-            HVACSystem hvac_aebl = fse.Building.HeatingSystemAC;
+            HVACSystem hvac_aebl = reportProject.Building.HeatingSystemAC;
 
             // The residential lists keep their own numbering from 1, separate from the
             // non-residential lists.
@@ -137,7 +137,7 @@ namespace PelviTix
             hvac_aebl.ListDistributionRes = new List<Distribution>();
             hvac_aebl.ListControlAndEmissionRes = new List<ControlAndEmission>();
 
-            foreach (DIN18599DataModel.P6ResidentialVentilation.P6HeatAirCircuit dist in this.fsf.CircuitHeatAirRV.Values)
+            foreach (DIN18599DataModel.P6ResidentialVentilation.P6HeatAirCircuit dist in this.calculatedBuilding.CircuitHeatAirRV.Values)
             {
                 hvac_aebl.ListDistributionRes.Add(new Distribution()
                 {
@@ -150,8 +150,8 @@ namespace PelviTix
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dist.ResultsEnergy.Annual.fQ_rv.d * this.fsg,
-                        AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.fsg,
+                        HeatLoss = dist.ResultsEnergy.Annual.fQ_rv.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = dist.ExpenditureNumbers.e_d.fe
                     }
                 });
@@ -174,14 +174,14 @@ namespace PelviTix
                         Integration = new Integration()
                         {
                             EnergyFrom = hvac_aebl.ListDistributionRes.LastOrDefault().Link(),
-                            SupplyTo = this.fse.Building.GetZoneByID(emission.strIDLink) != null ?
-                                this.fse.Building.GetZoneByID(emission.strIDLink).Link() : null,
+                            SupplyTo = this.reportProject.Building.GetZoneByID(emission.strIDLink) != null ?
+                                this.reportProject.Building.GetZoneByID(emission.strIDLink).Link() : null,
                             Contribution = emission.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = emission.ResultsEnergy.fQ_x.fValue * this.fsg,
-                            AuxiliaryEnergy = emission.ResultsEnergy.fQ_x_aux.fValue * this.fsg,
+                            HeatLoss = emission.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = emission.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (emission.ResultsEnergy.fQ_x.fValue + emission.OperatingData.fQ_rv_b) / emission.OperatingData.fQ_rv_b,
                             DifferenceInTemperature = emission.fDeltaTheta.fValue
                         }
@@ -198,7 +198,7 @@ namespace PelviTix
         {
             // Needs the HeatingSystemAC created by F11. The generation, storage and distribution
             // lists are replaced, not appended to.
-            HVACSystem hvac_u = fse.Building.HeatingSystemAC;
+            HVACSystem hvac_u = reportProject.Building.HeatingSystemAC;
 
             // u_source numbers generators across all units. u_unit numbers only the units that
             // pass the demand check, so a skipped unit takes no index.
@@ -210,7 +210,7 @@ namespace PelviTix
             // A unit counts as serving AC only if its AC heating demand plus its residential
             // ventilation demand reach 0.0001. Otherwise it adds no generators or storages, and
             // u_unit is not advanced.
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit u in this.fsf.UnitHeating.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit u in this.calculatedBuilding.UnitHeating.Values)
             {
                 //Units without heating demand for AC are skipped
                 if (u.ResultsEnergy.Annual.fQ_h_ac.b + u.ResultsEnergy.Annual.fQ_rv.b < 0.0001f)
@@ -243,16 +243,16 @@ namespace PelviTix
                         },
                         BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                         {
-                            GeneratorLoss = g.ResultsEnergy.fQ_x.fValue * this.fsg,
-                            EnergyOutput = g.fQ_outg_w_g.fValue * this.fsg,
-                            TotalFinalEnergy = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue) * this.fsg,
-                            ProducedEnergy = g.ResultsEnergy.fQ_x_prod.fValue * this.fsg,
-                            FinalEnergyIn = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) * this.fsg
+                            GeneratorLoss = g.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            EnergyOutput = g.fQ_outg_w_g.fValue * this.inverseConditionedArea,
+                            TotalFinalEnergy = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
+                            ProducedEnergy = g.ResultsEnergy.fQ_x_prod.fValue * this.inverseConditionedArea,
+                            FinalEnergyIn = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = g.ResultsEnergy.fQ_x.fValue * this.fsg,
-                            AuxiliaryEnergy = g.ResultsEnergy.fQ_x_aux.fValue * this.fsg,
+                            HeatLoss = g.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = g.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             COP = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (g.fQ_outg_w_g.fValue / (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue)) : 0,
                             ExpenditureNumber = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (1 / (g.fQ_outg_w_g.fValue / (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue))) : 0
                         },
@@ -295,8 +295,8 @@ namespace PelviTix
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = s.ResultsEnergy.fQ_x.fValue * this.fsg,
-                            AuxiliaryEnergy = s.ResultsEnergy.fQ_x_aux.fValue * this.fsg,
+                            HeatLoss = s.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = s.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = u.ExpenditureNumbers.e_s.fe
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
@@ -324,7 +324,7 @@ namespace PelviTix
             hvac_u.ListDistribution = new List<Distribution>();
             hvac_u.ListControlAndEmission = new List<ControlAndEmission>();
 
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterForACCircuit dist in this.fsf.CircuitHeatWaterAC.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterForACCircuit dist in this.calculatedBuilding.CircuitHeatWaterAC.Values)
             {
                 hvac_u.ListDistribution.Add(new Distribution()
                 {
@@ -337,8 +337,8 @@ namespace PelviTix
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dist.ResultsEnergy.Annual.fQ_rv.d * this.fsg,
-                        AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.fsg,
+                        HeatLoss = dist.ResultsEnergy.Annual.fQ_rv.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = dist.ExpenditureNumbers.e_d.fe
                     },
                     SuppliedAreaGeometry = this.GetCharacteristicGeometryOfMSR(
@@ -384,14 +384,14 @@ namespace PelviTix
                         Integration = new Integration()
                         {
                             EnergyFrom = hvac_u.ListDistribution.LastOrDefault().Link(),
-                            SupplyTo = this.fse.Building.GetZoneByID(emission.strIDLink) != null ?
-                                this.fse.Building.GetZoneByID(emission.strIDLink).Link() : null,
+                            SupplyTo = this.reportProject.Building.GetZoneByID(emission.strIDLink) != null ?
+                                this.reportProject.Building.GetZoneByID(emission.strIDLink).Link() : null,
                             Contribution = emission.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = emission.ResultsEnergy.fQ_x.fValue * this.fsg,
-                            AuxiliaryEnergy = emission.ResultsEnergy.fQ_x_aux.fValue * this.fsg
+                            HeatLoss = emission.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = emission.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea
                         }
 
                     }); //Add control and emission component
@@ -409,14 +409,14 @@ namespace PelviTix
         private void F15_Output_Cooling()
         {
             //Initialize output variance
-            fse.Building.CoolingSystem = new HVACSystem();
+            reportProject.Building.CoolingSystem = new HVACSystem();
 
             //Annual energy balance at building level
             HVACEnergyBalanceAtBuildingLevel vvc_aebl =
-                fse.Building.CoolingSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
+                reportProject.Building.CoolingSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
             // The conditioned area again covers all thermally conditioned zones. The serviced area
             // counts only zones cooled by the static system.
-            vvc_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            vvc_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             vvc_aebl.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 
             //Total Serviced Area
@@ -424,7 +424,7 @@ namespace PelviTix
             // The number of serviced zones is reported next to the area. Both are 0 when no zone
             // is cooled statically.
             int numberOfCooledZones = 0;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
                 if (z.ResultsParameterZone.IsCooledByStaticSystem)
                 {
                     a_cool += z.Geometry.fA_NGF; //Zone must be conditioned
@@ -434,7 +434,7 @@ namespace PelviTix
             vvc_aebl.NumberOfServicedZones = numberOfCooledZones;
 
             // Every cooling unit adds its fQ_c balance into the shared EnergyAbsolute object.
-            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.calculatedBuilding.UnitCooling.Values)
             {
                 // Energy of the cooling unit
                 this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c, vvc_aebl.EnergyAbsolute);
@@ -447,12 +447,12 @@ namespace PelviTix
         private void F16_Output_Cooling_Units()
         {
             //DTO Initialization
-            HVACSystem hvac_u = fse.Building.CoolingSystem;
+            HVACSystem hvac_u = reportProject.Building.CoolingSystem;
             // Creates the system if F15 has not run. If F15 has run, its energy balance is kept
             // and only the lists are replaced.
             if (hvac_u == null)
             {
-                hvac_u = fse.Building.CoolingSystem = new HVACSystem();
+                hvac_u = reportProject.Building.CoolingSystem = new HVACSystem();
             }
             //Generation Set
             int u_source = 1;
@@ -463,7 +463,7 @@ namespace PelviTix
             hvac_u.ListGeneration = new List<Generation>();
             hvac_u.ListStorage = new List<Storage>();
 
-            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.calculatedBuilding.UnitCooling.Values)
             {
                 //DTO Output generation units
                 foreach (DIN18599DataModel.P7Cooling.P7ColdGeneratorComponent g in u.Generators)
@@ -497,21 +497,21 @@ namespace PelviTix
                         BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                         {
                             GeneratorLoss = n_gen,
-                            EnergyOutput = u.ResultsEnergy.Annual.fQ_c.outg * this.fsg,
-                            TotalFinalEnergy = (u.ResultsEnergy.Annual.fQ_c.outg + n_gen) * this.fsg,
-                            ProducedEnergy = u.ResultsEnergy.Annual.fQ_c.reg * this.fsg,
-                            FinalEnergyIn = (u.ResultsEnergy.Annual.fQ_c.outg + n_gen - u.ResultsEnergy.Annual.fQ_c.reg) * this.fsg
+                            EnergyOutput = u.ResultsEnergy.Annual.fQ_c.outg * this.inverseConditionedArea,
+                            TotalFinalEnergy = (u.ResultsEnergy.Annual.fQ_c.outg + n_gen) * this.inverseConditionedArea,
+                            ProducedEnergy = u.ResultsEnergy.Annual.fQ_c.reg * this.inverseConditionedArea,
+                            FinalEnergyIn = (u.ResultsEnergy.Annual.fQ_c.outg + n_gen - u.ResultsEnergy.Annual.fQ_c.reg) * this.inverseConditionedArea
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
                             HeatLoss = n_gen,
-                            AuxiliaryEnergy = g.Q_aux_C_f_therm.fValue * this.fsg,
+                            AuxiliaryEnergy = g.Q_aux_C_f_therm.fValue * this.inverseConditionedArea,
                             COP = (u.ResultsEnergy.Annual.fQ_c.outg + n_gen - u.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? (u.ResultsEnergy.Annual.fQ_c.outg / (u.ResultsEnergy.Annual.fQ_c.outg + n_gen - u.ResultsEnergy.Annual.fQ_c.reg)) : 0,
                             ExpenditureNumber = (u.ResultsEnergy.Annual.fQ_c.outg + n_gen - u.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? (1 / (u.ResultsEnergy.Annual.fQ_c.outg / (u.ResultsEnergy.Annual.fQ_c.outg + n_gen - u.ResultsEnergy.Annual.fQ_c.reg))) : 0,
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = g.strEnergySource != null ? this.fsf.GetEnergySource(g.strEnergySource)?.strName : null,
+                            EnergyCarrier = g.strEnergySource != null ? this.calculatedBuilding.GetEnergySource(g.strEnergySource)?.strName : null,
                             Power = u.OperatingData.fQdot_c_x_max,
                             TypeOfRecooling = g.Generator != null ? this.GetRecoolingTypeAsString(g.Generator.enumRecooling) : null
                         },
@@ -548,8 +548,8 @@ namespace PelviTix
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = u.ResultsEnergy.Annual.fQ_c.s * this.fsg,
-                            AuxiliaryEnergy = u.ResultsEnergy.Annual.fQ_c_aux.s_aux * this.fsg,
+                            HeatLoss = u.ResultsEnergy.Annual.fQ_c.s * this.inverseConditionedArea,
+                            AuxiliaryEnergy = u.ResultsEnergy.Annual.fQ_c_aux.s_aux * this.inverseConditionedArea,
                             ExpenditureNumber = u.ExpenditureNumbers.e_s.fe
                         }
                     });
@@ -563,7 +563,7 @@ namespace PelviTix
             hvac_u.ListDistribution = new List<Distribution>();
             hvac_u.ListControlAndEmission = new List<ControlAndEmission>();
 
-            foreach (DIN18599DataModel.P7Cooling.P7ColdWaterCircuit dist in this.fsf.CircuitColdWater.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdWaterCircuit dist in this.calculatedBuilding.CircuitColdWater.Values)
             {
                 hvac_u.ListDistribution.Add(new Distribution()
                 {
@@ -576,8 +576,8 @@ namespace PelviTix
                     },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dist.ResultsEnergy.Annual.fQ_c.d * this.fsg,
-                        AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_c_aux.d_aux * this.fsg,
+                        HeatLoss = dist.ResultsEnergy.Annual.fQ_c.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = dist.ResultsEnergy.Annual.fQ_c_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = dist.ExpenditureNumbers.e_d.fe
                     },
                     SuppliedAreaGeometry = this.GetCharacteristicGeometryOfMSR(
@@ -628,14 +628,14 @@ namespace PelviTix
                         Integration = new Integration()
                         {
                             EnergyFrom = d.Link(),
-                            EnergyTo = this.fse.Building.GetZoneByID(emission.strIDLink) != null ?
-                                this.fse.Building.GetZoneByID(emission.strIDLink).Link() : null,
+                            EnergyTo = this.reportProject.Building.GetZoneByID(emission.strIDLink) != null ?
+                                this.reportProject.Building.GetZoneByID(emission.strIDLink).Link() : null,
                             Contribution = emission.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = emission.ResultsEnergyCold.fQ_x.fValue * this.fsg,
-                            AuxiliaryEnergy = emission.ResultsEnergyCold.fQ_x_aux.fValue * this.fsg,
+                            HeatLoss = emission.ResultsEnergyCold.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = emission.ResultsEnergyCold.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (emission.ResultsEnergyCold.fQ_x.fValue + emission.OperatingData.fQ_c_b) / emission.OperatingData.fQ_c_b
                         }
 
@@ -650,23 +650,23 @@ namespace PelviTix
         private void F23_Output_AC_Cooling_Nonres()
         {
             //Initialize output variance
-            fse.Building.CoolingSystem_AC = new HVACSystem();
+            reportProject.Building.CoolingSystem_AC = new HVACSystem();
 
             //Annual energy balance at building level
             HVACEnergyBalanceAtBuildingLevel hvac_aebl =
-                fse.Building.CoolingSystem_AC.EnergyBalanceAirNonRes = new HVACEnergyBalanceAtBuildingLevel();
+                reportProject.Building.CoolingSystem_AC.EnergyBalanceAirNonRes = new HVACEnergyBalanceAtBuildingLevel();
             // Builds the AC cooling balance from each unit's fQ_c_ac values.
             hvac_aebl.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 
-            hvac_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             // Counts every zone cooled by the AC system, residential or not.
             float a_coho = 0;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
                 if (z.ResultsParameterZone.IsCooledByACSystem)
                     a_coho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_coho;
 
-            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.calculatedBuilding.UnitCooling.Values)
             {
                 // Energy of the cooling unit
                 this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_ac, hvac_aebl.EnergyAbsolute);
@@ -679,26 +679,26 @@ namespace PelviTix
         private void F24_Output_AC_Cooling_Res()
         {
             //Initialize output variance
-            if (fse.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
                 // Created here only if F23 has not run, so balances set earlier on the same system
                 // are kept.
-                fse.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
 
             //Annual energy balance at building level
             HVACEnergyBalanceAtBuildingLevel hvac_aebl =
-                fse.Building.CoolingSystem_AC.EnergyBalanceAirRes = new HVACEnergyBalanceAtBuildingLevel();
+                reportProject.Building.CoolingSystem_AC.EnergyBalanceAirRes = new HVACEnergyBalanceAtBuildingLevel();
             hvac_aebl.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 
-            hvac_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_conho = 0;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
                 if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
                     a_conho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_conho;
 
-            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.calculatedBuilding.UnitCooling.Values)
             {
                 // Energy of the cooling unit
                 this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_rc, hvac_aebl.EnergyAbsolute);
@@ -711,26 +711,26 @@ namespace PelviTix
         private void F25_Output_AC_Water_Cooling_Nonres()
         {
             //Initialize output variance
-            if (fse.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
                 // Kept if it already exists, so this balance is added next to those of F23 and
                 // F24.
-                fse.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
 
             //Annual energy balance at building level
             HVACEnergyBalanceAtBuildingLevel hvac_aebl =
-                fse.Building.CoolingSystem_AC.EnergyBalanceWaterForACNonRes = new HVACEnergyBalanceAtBuildingLevel();
+                reportProject.Building.CoolingSystem_AC.EnergyBalanceWaterForACNonRes = new HVACEnergyBalanceAtBuildingLevel();
             hvac_aebl.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 
-            hvac_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_coho = 0;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
                 if (z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsCooledByACSystem)
                     a_coho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_coho;
 
-            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.calculatedBuilding.UnitCooling.Values)
             {
                 // Energy of the cooling unit
                 this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_ac, hvac_aebl.EnergyAbsolute);
@@ -743,26 +743,26 @@ namespace PelviTix
         private void F26_Output_AC_Cooling_Water_Res()
         {
             //Initialize output variance
-            if (fse.Building.CoolingSystem_AC == null)
+            if (reportProject.Building.CoolingSystem_AC == null)
             {
                 // Kept if it already exists, so this balance is added next to the other AC cooling
                 // balances.
-                fse.Building.CoolingSystem_AC = new HVACSystem();
+                reportProject.Building.CoolingSystem_AC = new HVACSystem();
             }
 
             //Annual energy balance at building level
             HVACEnergyBalanceAtBuildingLevel hvac_aebl =
-                fse.Building.CoolingSystem_AC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
+                reportProject.Building.CoolingSystem_AC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
             hvac_aebl.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 
-            hvac_aebl.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_conho = 0;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
                 if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
                     a_conho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_conho;
 
-            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.fsf.UnitCooling.Values)
+            foreach (DIN18599DataModel.P7Cooling.P7ColdGenerationUnit u in this.calculatedBuilding.UnitCooling.Values)
             {
                 // Energy of the cooling unit
                 this.ajAuxSetResultC(u.ResultsEnergy.Annual.fQ_c_rc, hvac_aebl.EnergyAbsolute);

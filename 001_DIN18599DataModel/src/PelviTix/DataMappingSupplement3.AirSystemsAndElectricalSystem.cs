@@ -16,11 +16,11 @@ namespace PelviTix
     {
 		private void MapAirCoolingNonResidential()
 		{
-			if (this.fse.Building.CoolingSystem_AC == null)
+			if (this.reportProject.Building.CoolingSystem_AC == null)
 			{
-				this.fse.Building.CoolingSystem_AC = new HVACSystem();
+				this.reportProject.Building.CoolingSystem_AC = new HVACSystem();
 			}
-			HVACSystem hVACSystem = this.fse.Building.CoolingSystem_AC;
+			HVACSystem hVACSystem = this.reportProject.Building.CoolingSystem_AC;
 			int item = 1;
 			// Distribution and emission indexes are one-based. The emission index runs on across
 			// all circuits and is not reset per circuit.
@@ -30,7 +30,7 @@ namespace PelviTix
 			// replaces only its own lists.
 			hVACSystem.ListControlAndEmissionNonRes = new List<ControlAndEmission>();
 			hVACSystem.ListDistributionNonRes = new List<Distribution>();
-			foreach (P7AirCircuit value in this.fsf.CircuitAir.Values)
+			foreach (P7AirCircuit value in this.calculatedBuilding.CircuitAir.Values)
 			{
 				List<Distribution> listDistributionNonRes = hVACSystem.ListDistributionNonRes;
 				Distribution distribution = new Distribution();
@@ -43,7 +43,7 @@ namespace PelviTix
 				};
 				distribution.EnergyResults = new HVACEnergyResults
 				{
-					HeatLoss = value.ResultsEnergy.Annual.fQ_vh.d * fsg,
+					HeatLoss = value.ResultsEnergy.Annual.fQ_vh.d * inverseConditionedArea,
 					ExpenditureNumber = value.ExpenditureNumbers.e_d.fe
 				};
 				// This is null when the circuit has no distributions. Otherwise only the first
@@ -68,13 +68,13 @@ namespace PelviTix
 						Integration = new Integration
 						{
 							EnergyFrom = hVACSystem.ListDistributionNonRes.LastOrDefault().Link(),
-							SupplyTo = ((this.fse.Building.GetZoneByID(emission.strIDLink) == null) ? null : this.fse.Building.GetZoneByID(emission.strIDLink).Link()),
+							SupplyTo = ((this.reportProject.Building.GetZoneByID(emission.strIDLink) == null) ? null : this.reportProject.Building.GetZoneByID(emission.strIDLink).Link()),
 							Contribution = emission.fContribution
 						},
 						EnergyResults = new HVACEnergyResults
 						{
-							HeatLoss = (emission.ResultsEnergyHeat.fQ_x.fValue * fsg),
-							AuxiliaryEnergy = (emission.ResultsEnergyHeat.fQ_x_aux.fValue * fsg),
+							HeatLoss = (emission.ResultsEnergyHeat.fQ_x.fValue * inverseConditionedArea),
+							AuxiliaryEnergy = (emission.ResultsEnergyHeat.fQ_x_aux.fValue * inverseConditionedArea),
 							ExpenditureNumber = (emission.ResultsEnergyHeat.fQ_x.fValue + emission.OperatingData.fQ_h_ac_b) / emission.OperatingData.fQ_h_ac_b
 						}
 					});
@@ -84,16 +84,16 @@ namespace PelviTix
 
 		private void MapAirHeatingResidential()
 		{
-			if (this.fse.Building.CoolingSystem_AC == null)
+			if (this.reportProject.Building.CoolingSystem_AC == null)
 			{
-				this.fse.Building.CoolingSystem_AC = new HVACSystem();
+				this.reportProject.Building.CoolingSystem_AC = new HVACSystem();
 			}
-			HVACSystem hVACSystem = this.fse.Building.CoolingSystem_AC;
+			HVACSystem hVACSystem = this.reportProject.Building.CoolingSystem_AC;
 			int item = 1;
 			int num = 1;
 			hVACSystem.ListControlAndEmissionRes = new List<ControlAndEmission>();
 			hVACSystem.ListDistributionRes = new List<Distribution>();
-			foreach (P6HeatAirCircuit value in this.fsf.CircuitHeatAirRV.Values)
+			foreach (P6HeatAirCircuit value in this.calculatedBuilding.CircuitHeatAirRV.Values)
 			{
 				hVACSystem.ListDistributionRes.Add(new Distribution
 				{
@@ -106,8 +106,8 @@ namespace PelviTix
 					},
 					EnergyResults = new HVACEnergyResults
 					{
-						HeatLoss = value.ResultsEnergy.Annual.fQ_rv.d * fsg,
-						AuxiliaryEnergy = value.ResultsEnergy.Annual.fQ_rv_aux.d_aux * fsg,
+						HeatLoss = value.ResultsEnergy.Annual.fQ_rv.d * inverseConditionedArea,
+						AuxiliaryEnergy = value.ResultsEnergy.Annual.fQ_rv_aux.d_aux * inverseConditionedArea,
 						ExpenditureNumber = value.ExpenditureNumbers.e_d.fe
 					}
 				});
@@ -126,13 +126,13 @@ namespace PelviTix
 						Integration = new Integration
 						{
 							EnergyFrom = hVACSystem.ListDistributionRes.LastOrDefault().Link(),
-							SupplyTo = ((this.fse.Building.GetZoneByID(emission.strIDLink) == null) ? null : this.fse.Building.GetZoneByID(emission.strIDLink).Link()),
+							SupplyTo = ((this.reportProject.Building.GetZoneByID(emission.strIDLink) == null) ? null : this.reportProject.Building.GetZoneByID(emission.strIDLink).Link()),
 							Contribution = emission.fContribution
 						},
 						EnergyResults = new HVACEnergyResults
 						{
-							HeatLoss = (emission.ResultsEnergy.fQ_x.fValue * fsg),
-							AuxiliaryEnergy = (emission.ResultsEnergy.fQ_x_aux.fValue * fsg),
+							HeatLoss = (emission.ResultsEnergy.fQ_x.fValue * inverseConditionedArea),
+							AuxiliaryEnergy = (emission.ResultsEnergy.fQ_x_aux.fValue * inverseConditionedArea),
 							ExpenditureNumber = (emission.ResultsEnergy.fQ_x.fValue + emission.OperatingData.fQ_rv_b) / emission.OperatingData.fQ_rv_b,
 							DifferenceInTemperature = emission.fDeltaTheta.fValue
 						}
@@ -143,17 +143,17 @@ namespace PelviTix
 
 		private void MapCoolingGenerationAndDistribution()
 		{
-			if (this.fse.Building.CoolingSystem_AC == null)
+			if (this.reportProject.Building.CoolingSystem_AC == null)
 			{
-				this.fse.Building.CoolingSystem_AC = new HVACSystem();
+				this.reportProject.Building.CoolingSystem_AC = new HVACSystem();
 			}
-			HVACSystem hVACSystem = this.fse.Building.CoolingSystem_AC;
+			HVACSystem hVACSystem = this.reportProject.Building.CoolingSystem_AC;
 			int num = 1;
 			int designationIndex = 1;
 			int designationIndex2 = 1;
 			hVACSystem.ListGeneration = new List<Generation>();
 			hVACSystem.ListStorage = new List<Storage>();
-			foreach (P7ColdGenerationUnit item in this.fsf.UnitCooling.Values)
+			foreach (P7ColdGenerationUnit item in this.calculatedBuilding.UnitCooling.Values)
 			{
 				// Stays 0, so GeneratorLoss and HeatLoss are 0 and TotalFinalEnergy equals the
 				// scaled output.
@@ -182,21 +182,21 @@ namespace PelviTix
 					BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy
 					{
 						GeneratorLoss = num2,
-						EnergyOutput = item.ResultsEnergy.Annual.fQ_c_ac.outg * fsg,
-						TotalFinalEnergy = ((item.ResultsEnergy.Annual.fQ_c_ac.outg + num2) * fsg),
-						ProducedEnergy = item.ResultsEnergy.Annual.fQ_c_ac.reg * fsg,
-						FinalEnergyIn = ((item.ResultsEnergy.Annual.fQ_c_ac.outg + num2 - item.ResultsEnergy.Annual.fQ_c_ac.reg) * fsg)
+						EnergyOutput = item.ResultsEnergy.Annual.fQ_c_ac.outg * inverseConditionedArea,
+						TotalFinalEnergy = ((item.ResultsEnergy.Annual.fQ_c_ac.outg + num2) * inverseConditionedArea),
+						ProducedEnergy = item.ResultsEnergy.Annual.fQ_c_ac.reg * inverseConditionedArea,
+						FinalEnergyIn = ((item.ResultsEnergy.Annual.fQ_c_ac.outg + num2 - item.ResultsEnergy.Annual.fQ_c_ac.reg) * inverseConditionedArea)
 					},
 					EnergyResults = new HVACEnergyResults
 					{
-						HeatLoss = (num2 * fsg),
-						AuxiliaryEnergy = (item.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * fsg),
+						HeatLoss = (num2 * inverseConditionedArea),
+						AuxiliaryEnergy = (item.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * inverseConditionedArea),
 						COP = ((item.ResultsEnergy.Annual.fQ_c_ac.outg + num2 - item.ResultsEnergy.Annual.fQ_c_ac.reg > 0.1f) ? (item.ResultsEnergy.Annual.fQ_c_ac.outg / (item.ResultsEnergy.Annual.fQ_c_ac.outg + num2 - item.ResultsEnergy.Annual.fQ_c_ac.reg)) : 0f),
 						ExpenditureNumber = ((item.ResultsEnergy.Annual.fQ_c_ac.outg + num2 - item.ResultsEnergy.Annual.fQ_c_ac.reg > 0.1f) ? (1f / (item.ResultsEnergy.Annual.fQ_c_ac.outg / (item.ResultsEnergy.Annual.fQ_c_ac.outg + num2 - item.ResultsEnergy.Annual.fQ_c_ac.reg))) : 0f)
 					},
 					TechnicalCharacteristic = new TechnicalCharacteristic
 					{
-						EnergyCarrier = ((p7ColdGeneratorComponent.strEnergySource != null) ? fsf.GetEnergySource(p7ColdGeneratorComponent.strEnergySource)?.strName : null),
+						EnergyCarrier = ((p7ColdGeneratorComponent.strEnergySource != null) ? calculatedBuilding.GetEnergySource(p7ColdGeneratorComponent.strEnergySource)?.strName : null),
 						Power = p7ColdGeneratorComponent.fQ_C_outg.fValue
 					}
 				});
@@ -222,8 +222,8 @@ namespace PelviTix
 						},
 						EnergyResults = new HVACEnergyResults
 						{
-							HeatLoss = item.ResultsEnergy.Annual.fQ_c.s * fsg,
-							AuxiliaryEnergy = item.ResultsEnergy.Annual.fQ_c_aux.s_aux * fsg,
+							HeatLoss = item.ResultsEnergy.Annual.fQ_c.s * inverseConditionedArea,
+							AuxiliaryEnergy = item.ResultsEnergy.Annual.fQ_c_aux.s_aux * inverseConditionedArea,
 							ExpenditureNumber = item.ExpenditureNumbers.e_s.fe
 						}
 					});
@@ -236,7 +236,7 @@ namespace PelviTix
 			int designationIndex3 = 1;
 			hVACSystem.ListDistribution = new List<Distribution>();
 			hVACSystem.ListControlAndEmission = new List<ControlAndEmission>();
-			foreach (P7ColdWaterForACCircuit value in this.fsf.CircuitColdWaterAC.Values)
+			foreach (P7ColdWaterForACCircuit value in this.calculatedBuilding.CircuitColdWaterAC.Values)
 			{
 				hVACSystem.ListDistribution.Add(new Distribution
 				{
@@ -249,8 +249,8 @@ namespace PelviTix
 					},
 					EnergyResults = new HVACEnergyResults
 					{
-						HeatLoss = value.ResultsEnergy.Annual.fQ_c_rc.d * fsg,
-						AuxiliaryEnergy = value.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * fsg,
+						HeatLoss = value.ResultsEnergy.Annual.fQ_c_rc.d * inverseConditionedArea,
+						AuxiliaryEnergy = value.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * inverseConditionedArea,
 						ExpenditureNumber = value.ExpenditureNumbers.e_d.fe
 					},
 					SuppliedAreaGeometry = GetCharacteristicGeometryOfMSR(new CharacteristicGeometry(), value.Geometry),
@@ -286,13 +286,13 @@ namespace PelviTix
 						Integration = new Integration
 						{
 							EnergyFrom = dis.Link(),
-							EnergyTo = ((this.fse.Building.GetZoneByID(emission.strIDLink) == null) ? null : this.fse.Building.GetZoneByID(emission.strIDLink).Link()),
+							EnergyTo = ((this.reportProject.Building.GetZoneByID(emission.strIDLink) == null) ? null : this.reportProject.Building.GetZoneByID(emission.strIDLink).Link()),
 							Contribution = emission.fContribution
 						},
 						EnergyResults = new HVACEnergyResults
 						{
-							HeatLoss = (emission.ResultsEnergyCold.fQ_x.fValue * fsg),
-							AuxiliaryEnergy = (emission.ResultsEnergyCold.fQ_x_aux.fValue * fsg)
+							HeatLoss = (emission.ResultsEnergyCold.fQ_x.fValue * inverseConditionedArea),
+							AuxiliaryEnergy = (emission.ResultsEnergyCold.fQ_x_aux.fValue * inverseConditionedArea)
 						}
 					});
 				}
@@ -303,13 +303,13 @@ namespace PelviTix
 		{
 			// A new object is created on every call, so sums from a previous run do not carry over
 			// into the accumulation below.
-			fse.Building.MoistenerSystem = new HVACSystem();
-			fse.Building.MoistenerSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
-			HVACEnergyBalanceAtBuildingLevel energyBalance = fse.Building.MoistenerSystem.EnergyBalance;
+			reportProject.Building.MoistenerSystem = new HVACSystem();
+			reportProject.Building.MoistenerSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
+			HVACEnergyBalanceAtBuildingLevel energyBalance = reportProject.Building.MoistenerSystem.EnergyBalance;
 			energyBalance.EnergyAbsolute = new HVACEnergyForConditionedAreas();
-			energyBalance.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+			energyBalance.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 			float num = 0f;
-			foreach (P0Zone value in fsf.Zones.Values)
+			foreach (P0Zone value in calculatedBuilding.Zones.Values)
 			{
 				// Only zones with a positive Q_st_ac_b count toward the serviced area.
 				if (value.NetEnergy.Q_st_ac_b.fValue > 0f)
@@ -318,7 +318,7 @@ namespace PelviTix
 				}
 			}
 			energyBalance.TotalServicedArea = num;
-			foreach (P7ACSystemUnit value2 in fsf.UnitAC.Values)
+			foreach (P7ACSystemUnit value2 in calculatedBuilding.UnitAC.Values)
 			{
 				// The results of all AC units are summed into one building-level total.
 				ajAuxSetResultM(value2.ResultsEnergy.Annual.fQ_m_ac, energyBalance.EnergyAbsolute);
@@ -327,14 +327,14 @@ namespace PelviTix
 
 		private void MapPhotovoltaicFields()
 		{
-			if (fse.Building.ElectricalSystem == null)
+			if (reportProject.Building.ElectricalSystem == null)
 			{
-				fse.Building.ElectricalSystem = new ElectricalSystem();
+				reportProject.Building.ElectricalSystem = new ElectricalSystem();
 			}
-			fse.Building.ElectricalSystem.PhotovoltaicField = new List<PhotovoltaicField>();
-			foreach (P9RenewableGeneratorPV pVGenerator in fsf.UnitRenewable.GetPVGenerators())
+			reportProject.Building.ElectricalSystem.PhotovoltaicField = new List<PhotovoltaicField>();
+			foreach (P9RenewableGeneratorPV pVGenerator in calculatedBuilding.UnitRenewable.GetPVGenerators())
 			{
-				fse.Building.ElectricalSystem.PhotovoltaicField.Add(new PhotovoltaicField
+				reportProject.Building.ElectricalSystem.PhotovoltaicField.Add(new PhotovoltaicField
 				{
 					Description = pVGenerator.strName,
 					Inclination = $"{pVGenerator.fIncline:f0}",
@@ -347,14 +347,14 @@ namespace PelviTix
 
 		private void MapMicroWindPower()
 		{
-			if (fse.Building.ElectricalSystem == null)
+			if (reportProject.Building.ElectricalSystem == null)
 			{
-				fse.Building.ElectricalSystem = new ElectricalSystem();
+				reportProject.Building.ElectricalSystem = new ElectricalSystem();
 			}
-			fse.Building.ElectricalSystem.MicroWindPower = new List<MicroWindPower>();
-			foreach (P9RenewableGeneratorWind windGenerator in fsf.UnitRenewable.GetWindGenerators())
+			reportProject.Building.ElectricalSystem.MicroWindPower = new List<MicroWindPower>();
+			foreach (P9RenewableGeneratorWind windGenerator in calculatedBuilding.UnitRenewable.GetWindGenerators())
 			{
-				fse.Building.ElectricalSystem.MicroWindPower.Add(new MicroWindPower
+				reportProject.Building.ElectricalSystem.MicroWindPower.Add(new MicroWindPower
 				{
 					Description = windGenerator.strName,
 					HubHeightOfWindTurbine = windGenerator.fHubHeight,
@@ -370,15 +370,15 @@ namespace PelviTix
 
 		private void MapCHPUnit()
 		{
-			if (this.fse.Building.ElectricalSystem == null)
+			if (this.reportProject.Building.ElectricalSystem == null)
 			{
-				this.fse.Building.ElectricalSystem = new ElectricalSystem();
+				this.reportProject.Building.ElectricalSystem = new ElectricalSystem();
 			}
 			// A CHP entry is always created, even when no CHP generator exists. If there are
 			// several CHP generators, the last one found overwrites the values of the earlier
 			// ones.
-			CHPUnitInBuilding cHPUnitInBuilding = this.fse.Building.ElectricalSystem.CHPUnitInBuilding = new CHPUnitInBuilding();
-			foreach (P5HeatGenerationUnit value in this.fsf.UnitHeating.Values)
+			CHPUnitInBuilding cHPUnitInBuilding = this.reportProject.Building.ElectricalSystem.CHPUnitInBuilding = new CHPUnitInBuilding();
+			foreach (P5HeatGenerationUnit value in this.calculatedBuilding.UnitHeating.Values)
 			{
 				foreach (P58HeatGeneratorComponent generator in value.Generators)
 				{
@@ -403,8 +403,8 @@ namespace PelviTix
 
 		private void MapElectricityBalance()
 		{
-			P9ResultsEnergyRenewable resultsEnergy = fsf.UnitRenewable.ResultsEnergy;
-			fse.Building.ElectricalSystem.Balance = new ElectricityBalance
+			P9ResultsEnergyRenewable resultsEnergy = calculatedBuilding.UnitRenewable.ResultsEnergy;
+			reportProject.Building.ElectricalSystem.Balance = new ElectricityBalance
 			{
 				Supply = new ElectricalEnergy
 				{
@@ -428,27 +428,27 @@ namespace PelviTix
 		private void MapBatteryStorage()
 		{
 			// Without a battery, any battery from an earlier mapping is removed.
-			if (fsf.UnitRenewable.bHasBattery)
+			if (calculatedBuilding.UnitRenewable.bHasBattery)
 			{
-				if (fse.Building.ElectricalSystem == null)
+				if (reportProject.Building.ElectricalSystem == null)
 				{
-					fse.Building.ElectricalSystem = new ElectricalSystem();
+					reportProject.Building.ElectricalSystem = new ElectricalSystem();
 				}
-				fse.Building.ElectricalSystem.BatteryStorage = new BatteryStorage();
-				fse.Building.ElectricalSystem.BatteryStorage.BatteryEfficiency = fsf.UnitRenewable.Battery.feta;
-				fse.Building.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = fsf.UnitRenewable.Battery.fC_eff;
+				reportProject.Building.ElectricalSystem.BatteryStorage = new BatteryStorage();
+				reportProject.Building.ElectricalSystem.BatteryStorage.BatteryEfficiency = calculatedBuilding.UnitRenewable.Battery.feta;
+				reportProject.Building.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = calculatedBuilding.UnitRenewable.Battery.fC_eff;
 			}
 			else
 			{
-				fse.Building.ElectricalSystem.BatteryStorage = null;
+				reportProject.Building.ElectricalSystem.BatteryStorage = null;
 			}
 		}
 
 		private void MapSystemIntegration()
 		{
-			fse.Building.SystemIntegration = new SystemIntegration();
-			fse.Building.SystemIntegration.HeatingNetworkConnection = new List<NetworkConnectionCharacteristic>();
-			foreach (P5HeatGenerationUnit value in fsf.UnitHeating.Values)
+			reportProject.Building.SystemIntegration = new SystemIntegration();
+			reportProject.Building.SystemIntegration.HeatingNetworkConnection = new List<NetworkConnectionCharacteristic>();
+			foreach (P5HeatGenerationUnit value in calculatedBuilding.UnitHeating.Values)
 			{
 				foreach (P58HeatGeneratorComponent generator in value.Generators)
 				{
@@ -457,12 +457,12 @@ namespace PelviTix
 						continue;
 					}
 					P58HeatGeneratorDistrictComponent p58HeatGeneratorDistrictComponent = generator as P58HeatGeneratorDistrictComponent;
-					P1EnergySource energySource = fsf.GetEnergySource(p58HeatGeneratorDistrictComponent.strEnergySource);
+					P1EnergySource energySource = calculatedBuilding.GetEnergySource(p58HeatGeneratorDistrictComponent.strEnergySource);
 					// Only district-heating generators whose energy source can be resolved are
 					// listed. Generators that share a source each add their own entry.
 					if (energySource != null)
 					{
-						fse.Building.SystemIntegration.HeatingNetworkConnection.Add(new NetworkConnectionCharacteristic
+						reportProject.Building.SystemIntegration.HeatingNetworkConnection.Add(new NetworkConnectionCharacteristic
 						{
 							NetworkOperator = energySource.strName,
 							UtilityEnergy = new UtilityEnergy
@@ -474,7 +474,7 @@ namespace PelviTix
 					}
 				}
 			}
-			foreach (P7ColdGenerationUnit value2 in fsf.UnitCooling.Values)
+			foreach (P7ColdGenerationUnit value2 in calculatedBuilding.UnitCooling.Values)
 			{
 				foreach (P7ColdGeneratorComponent generator2 in value2.Generators)
 				{
@@ -482,10 +482,10 @@ namespace PelviTix
 					// network connections.
 					if (generator2 is P7ColdGeneratorComponentCompressionChiller && (generator2 as P7ColdGeneratorComponentCompressionChiller).bIsDistrictCooling)
 					{
-						P1EnergySource energySource2 = fsf.GetEnergySource(generator2.strEnergySource);
+						P1EnergySource energySource2 = calculatedBuilding.GetEnergySource(generator2.strEnergySource);
 						if (energySource2 != null)
 						{
-							fse.Building.SystemIntegration.CoolingNetworkConnection.Add(new NetworkConnectionCharacteristic
+							reportProject.Building.SystemIntegration.CoolingNetworkConnection.Add(new NetworkConnectionCharacteristic
 							{
 								NetworkOperator = energySource2.strName,
 								UtilityEnergy = new UtilityEnergy
@@ -554,7 +554,7 @@ namespace PelviTix
 				CombinedGenerationRLT = GenerationUnitDHWrelevant(dw),
 				CombinedGenerationCooling = GenerationUnitSystemRelevant(dw),
 				CombinedGenerationHeating = GenerationUnitAvailable(dw),
-				EnergyCarrier = ((fsf.GetEnergySource(hwg.strEnergySource) != null) ? fsf.GetEnergySource(hwg.strEnergySource).strName : null),
+				EnergyCarrier = ((calculatedBuilding.GetEnergySource(hwg.strEnergySource) != null) ? calculatedBuilding.GetEnergySource(hwg.strEnergySource).strName : null),
 				Power = hwg.fQdot_N,
 				CollectorArea = ((hwg is P58HeatGeneratorSolarComponent) ? (hwg as P58HeatGeneratorSolarComponent).fA_c : 0f)
 			};

@@ -19,9 +19,9 @@ namespace PelviTix
 		private void MapHeatingBalanceCharacteristics()
 		{
 
-			BuildingCharacteristics bc = fse.Building.Characteristics;
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
 
-			foreach (P5HeatGenerationUnit heatGenUnit in this.fsf.UnitHeating.Values)
+			foreach (P5HeatGenerationUnit heatGenUnit in this.calculatedBuilding.UnitHeating.Values)
 			{
 				foreach (P58HeatGeneratorComponent heatGenComponent in heatGenUnit.Generators)
 				{
@@ -212,7 +212,7 @@ namespace PelviTix
 
 			//Distribution
 
-			foreach (P5HeatWaterCircuit circuit in fsf.CircuitHeatWater.Values)
+			foreach (P5HeatWaterCircuit circuit in calculatedBuilding.CircuitHeatWater.Values)
 			{
 				if (circuit.Distributions.Count == 0)
 				{
@@ -244,12 +244,12 @@ namespace PelviTix
 			}
 
 			//This hold also for Heating                         
-			foreach (P0UnitCircuitInterrelationElement interrelationElement in this.fsf.UnitCircuitInterrelation.Interrelations.Values)
+			foreach (P0UnitCircuitInterrelationElement interrelationElement in this.calculatedBuilding.UnitCircuitInterrelation.Interrelations.Values)
 			{
 				// Any link from a heating unit with a contribution below 1 marks the factors as
 				// planned, independent of the standard flag set for units with more than one
 				// generator, so both flags can end up true.
-				if (this.fsf.GetUnitSafe(interrelationElement.strIDUnit) is P5HeatGenerationUnit &&
+				if (this.calculatedBuilding.GetUnitSafe(interrelationElement.strIDUnit) is P5HeatGenerationUnit &&
 				   interrelationElement.fContribution < 1)
 				{
 					bc.AreHeatingContributionFactorsForMultiGeneratorSystemsFromDetailedPlanning = true;
@@ -260,8 +260,8 @@ namespace PelviTix
 
 		private void MapDHWBalanceCharacteristics()
 		{
-			BuildingCharacteristics bc = fse.Building.Characteristics;
-			foreach (P8DHWGenerationUnit dhwGenUnit in this.fsf.UnitDHW.Values)
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
+			foreach (P8DHWGenerationUnit dhwGenUnit in this.calculatedBuilding.UnitDHW.Values)
 			{
 				foreach (P58HeatGeneratorComponent heatGenComponent in dhwGenUnit.Generators)
 				{
@@ -275,7 +275,7 @@ namespace PelviTix
 				}
 			}
 
-			foreach (P8DHWCircuit circuit in this.fsf.CircuitDHW.Values)
+			foreach (P8DHWCircuit circuit in this.calculatedBuilding.CircuitDHW.Values)
 			{
 				if (circuit.Distributions.Count == 0)
 				{
@@ -326,11 +326,11 @@ namespace PelviTix
 			}
 
 			//This hold also for Heating                         
-			foreach (P0UnitCircuitInterrelationElement interrelationElement in this.fsf.UnitCircuitInterrelation.Interrelations.Values)
+			foreach (P0UnitCircuitInterrelationElement interrelationElement in this.calculatedBuilding.UnitCircuitInterrelation.Interrelations.Values)
 			{
 				// Same rule as for heating: a DHW unit linked with a contribution below 1 marks
 				// the multi-generator factors as planned.
-				if (this.fsf.GetUnitSafe(interrelationElement.strIDUnit) is P8DHWGenerationUnit &&
+				if (this.calculatedBuilding.GetUnitSafe(interrelationElement.strIDUnit) is P8DHWGenerationUnit &&
 				   interrelationElement.fContribution < 1)
 				{
 					bc.AreDHWContributionFactorsForMultiGeneratorSystemsFromDetailedPlanning = true;
@@ -340,10 +340,10 @@ namespace PelviTix
 
 		private void MapCoolingBalanceCharacteristics()
 		{
-			BuildingCharacteristics bc = fse.Building.Characteristics;
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
 
 			//Generation
-			foreach (P7ColdGenerationUnit coldGenUnit in this.fsf.UnitCooling.Values)
+			foreach (P7ColdGenerationUnit coldGenUnit in this.calculatedBuilding.UnitCooling.Values)
 			{
 				//In DIN18599, P7ColdGeneratorComponent was realized. In order to have the corresponding characteristics always as family member (and not just max value), all characteristics are in at least Standard type
 
@@ -446,7 +446,7 @@ namespace PelviTix
 
 			//Also found at the AC unit: indirect evaporative chiller
 
-			foreach (P7ACSystemUnit acUnit in this.fsf.UnitAC.Values)
+			foreach (P7ACSystemUnit acUnit in this.calculatedBuilding.UnitAC.Values)
 			{
 				//Look at AC
 				if (acUnit.enAlternativeCoolingProcesses == P3Enums.AlternativeCoolingProcesses.IndirectEvaporativeChiller)
@@ -460,7 +460,7 @@ namespace PelviTix
 			}
 
 			//Distribution (at circuit level)
-			foreach (P7ColdWaterCircuit circuit in this.fsf.CircuitColdWater.Values)
+			foreach (P7ColdWaterCircuit circuit in this.calculatedBuilding.CircuitColdWater.Values)
 			{
 				//Distribution (no pipes with lengths included, but used for central / decentral and pumps)
 				if (circuit.Distributions.Count == 0)
@@ -502,11 +502,11 @@ namespace PelviTix
 
 		private void MapLightingVentilationBalanceCharacteristics()
 		{
-			BuildingCharacteristics bc = fse.Building.Characteristics;
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
 
 			//Residential buildings are not ventilated and air-conditioned in DIN18599 -> assigned in 7-30 if Non-Res-Building
 			foreach (
-				P0Zone zone in this.fsf.Zones.Values)
+				P0Zone zone in this.calculatedBuilding.Zones.Values)
 			{
 				// Zones without air conditioning are skipped completely, so their ventilation type
 				// never reaches the flags.
@@ -558,7 +558,7 @@ namespace PelviTix
 			}
 
 			// Every AC unit present marks central AC distribution, without any further check.
-			foreach (P7ACSystemUnit acSystem in this.fsf.UnitAC.Values)
+			foreach (P7ACSystemUnit acSystem in this.calculatedBuilding.UnitAC.Values)
 			{
 				//Look at AC-Distribution
 				bc.HasACDistributionCentral = true;
@@ -589,15 +589,15 @@ namespace PelviTix
 
 		private void MapFinalEnergyCharacteristics()
 		{
-			BuildingCharacteristics bc = fse.Building.Characteristics;
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
 
-			foreach (P1FinalEnergyValues q_f in fsf.FinalEnergyHs.FinalEnergyByEnergySource.Values)
+			foreach (P1FinalEnergyValues q_f in calculatedBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
 			{
 				// Only sources with positive final energy are examined; if several grid sources
 				// qualify, the factor of the last one in the loop remains.
 				if (q_f.Q_f_in.fValue > 0)
 				{
-					P1EnergySource energySource = fsf.GetEnergySource(q_f.strEnergySourceID);
+					P1EnergySource energySource = calculatedBuilding.GetEnergySource(q_f.strEnergySourceID);
 
 					//Look heating for grid
 					if (energySource.enCategory == P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration ||
@@ -630,9 +630,9 @@ namespace PelviTix
 		/// </summary>          
 		private void MapRenewableCharacteristics()
 		{
-			BuildingCharacteristics bc = fse.Building.Characteristics;
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
 
-			foreach (P9RenewableGenerator generator in this.fsf.UnitRenewable.Generators)
+			foreach (P9RenewableGenerator generator in this.calculatedBuilding.UnitRenewable.Generators)
 			{
 				//PV and Wind. Rest not yet included
 				if (generator is P9RenewableGeneratorWind)
@@ -648,7 +648,7 @@ namespace PelviTix
 
 		private void MapDHWGeneratorComponentCharacteristics(P58HeatGeneratorComponent genComponent)
 		{
-			BuildingCharacteristics bc = fse.Building.Characteristics;
+			BuildingCharacteristics bc = reportProject.Building.Characteristics;
 
 			switch (genComponent.enGenerationType)
 			{
@@ -804,14 +804,14 @@ namespace PelviTix
 
 		private void MapBalanceVentilationOverall()
 		{
-			VentilationSystem vc = fse.Building.Ventilation;
+			VentilationSystem vc = reportProject.Building.Ventilation;
 
 			//Initialise total area and total volume                  
 			float totalArea = 0;
 			float totalVolume = 0;
 			// Area and volume are summed over all zones, but the totals are not used later in this
 			// method.
-			foreach (P0Zone zone in this.fsf.Zones.Values)
+			foreach (P0Zone zone in this.calculatedBuilding.Zones.Values)
 			{
 				float area = zone.Geometry.fA_NGF;
 				totalArea += area;
@@ -826,7 +826,7 @@ namespace PelviTix
 			//Initialization only                  
 			float operatingTime = 0;
 
-			foreach (P7ACSystemUnit acSystem in this.fsf.UnitAC.Values)
+			foreach (P7ACSystemUnit acSystem in this.calculatedBuilding.UnitAC.Values)
 			{
 				// Fan powers and flows are added onto whatever the ventilation object already
 				// holds, so running this twice counts every unit twice.
@@ -842,7 +842,7 @@ namespace PelviTix
 				operatingTime += acSystem.P3ResultsForUnit.ft_v_op_d * acSystem.P3ResultsForUnit.fd_op_a;
 			}
 			// Calculate mean values and check 
-			vc.MeanFullOperatingTime = this.fsf.UnitAC.Count > 0 ? (int)(operatingTime / this.fsf.UnitAC.Count) : 0;
+			vc.MeanFullOperatingTime = this.calculatedBuilding.UnitAC.Count > 0 ? (int)(operatingTime / this.calculatedBuilding.UnitAC.Count) : 0;
 
 			// The threshold avoids dividing by a zero or tiny flow; below it FanPowerPerFlow keeps
 			// its earlier value.
@@ -859,7 +859,7 @@ namespace PelviTix
 
 			//Read for all areas the lighting and generalized L_VAC values
 			int counter = 1;
-			foreach (P0Zone zone in this.fsf.Zones.Values)
+			foreach (P0Zone zone in this.calculatedBuilding.Zones.Values)
 			{
 				//Only if ventilated and Non-residential we can do something here      
 				if (zone.ResultsParameterZone.IsVentilated && zone.ResultsParameterZone.bIsNonResidentialZone)
@@ -876,19 +876,19 @@ namespace PelviTix
 		{
 			// A new DHW system and energy balance replace any earlier ones, so the unit energies
 			// added below start from an empty balance.
-			fse.Building.DHWSystem = new HVACSystem();
+			reportProject.Building.DHWSystem = new HVACSystem();
 
-            HVACEnergyBalanceAtBuildingLevel eb = fse.Building.DHWSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel eb = reportProject.Building.DHWSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
 
             //Initialize TotalConditionedArea
-            eb.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            eb.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
 			//Read DHW energy balance 
 			eb.EnergyAbsolute = new HVACEnergyForConditionedAreas();
 			float ATotal = 0;
 			int serviceCounter = 0;
 			// Sum up serviced Area
-			foreach (P0Zone zone in this.fsf.Zones.Values)
+			foreach (P0Zone zone in this.calculatedBuilding.Zones.Values)
 			{
 				//Add area of groups that are serviced
 				if (zone.NetEnergy.DHW.fValue > 0)
@@ -900,7 +900,7 @@ namespace PelviTix
 			eb.TotalServicedArea = ATotal;
 			eb.NumberOfServicedZones = serviceCounter;
 			// Add Units of dhw
-			foreach (P8DHWGenerationUnit unit in this.fsf.UnitDHW.Values)
+			foreach (P8DHWGenerationUnit unit in this.calculatedBuilding.UnitDHW.Values)
 			{
 				// Each DHW unit's annual fQ_w is added into the same absolute-energy object, so
 				// the result is the total over all units.

@@ -18,111 +18,111 @@ namespace PelviTix
 {
     public partial class DataMappingSupplement3 : IDataMappingSupplement3
     {
-        private void MapBuilding(CyvaNo.Building erc)
+        private void MapBuilding(CyvaNo.Building building)
         {
-            if (fsf.ResultsParameterBuilding == null) return;
+            if (calculatedBuilding.ResultsParameterBuilding == null) return;
 
-            fse.Name = fsf.strName;
-            fse.FullName = fsf.strName;
-            fse.Variant = new ProjectVariant();
-            fse.Variant.Name = fse.FullName = fsf.strName;
+            reportProject.Name = calculatedBuilding.strName;
+            reportProject.FullName = calculatedBuilding.strName;
+            reportProject.Variant = new ProjectVariant();
+            reportProject.Variant.Name = reportProject.FullName = calculatedBuilding.strName;
 
-            fse.TypeOfProject = new TypeOfProject();
+            reportProject.TypeOfProject = new TypeOfProject();
             // The calculation basis text decides the project kind. Any basis containing "EnEV" or
             // "GEG" is treated as an energy performance certificate. Every other basis is treated
             // as energy advice, where the reference-building flag is forced to false.
-            if ((fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV")) ||
-                (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG")))
+            if ((calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV")) ||
+                (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG")))
             {
-                fse.TypeOfProject.EPC = true;
-                if (fsf.IsReferenceBuilding)
+                reportProject.TypeOfProject.EPC = true;
+                if (calculatedBuilding.IsReferenceBuilding)
                 {
-                    fse.Variant.IsReferenceBuilding = true;
+                    reportProject.Variant.IsReferenceBuilding = true;
                 }
 
-                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
                 {
-                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
                 }
 
                 // This check comes after the EnEV check, so if both markers appear, the 2018
                 // edition wins.
-                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
                 {
-                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
                 }
             }
             else
             {
-                fse.TypeOfProject.EnergyAdvice = true;
-                fse.Variant.IsReferenceBuilding = false;
-                fse.Variant.IsBuildingAssessment = true;
+                reportProject.TypeOfProject.EnergyAdvice = true;
+                reportProject.Variant.IsReferenceBuilding = false;
+                reportProject.Variant.IsBuildingAssessment = true;
 
                 // These checks run in order and the last match wins. A text holding "2007" ends as
                 // the 2007 edition even if it also contains "2011" or "2018". If none match, the
                 // edition is left as it was.
-                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
                 {
-                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2011-12";
                 }
-                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
                 {
-                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2018-09";
                 }
-                if (fsf.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
+                if (calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
                 {
-                    fse.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
+                    reportProject.CalculatedBasedOn18599Edition = "DIN V 18599:2007-02";
                 }
             }
 
             // A reference building is always flagged as a building assessment too. This can only
             // be true on the certificate path.
-            if (fse.Variant.IsReferenceBuilding)
+            if (reportProject.Variant.IsReferenceBuilding)
             {
-                fse.Variant.IsBuildingAssessment = fse.Variant.IsReferenceBuilding;
+                reportProject.Variant.IsBuildingAssessment = reportProject.Variant.IsReferenceBuilding;
             }
 
-            if (fsf.InputEnEV.bIsExistingBuilding)
+            if (calculatedBuilding.InputEnEV.bIsExistingBuilding)
             {
-                fse.TypeOfProject.NewBuilding = false;
-                fse.TypeOfProject.ExistingBuilding = true;
+                reportProject.TypeOfProject.NewBuilding = false;
+                reportProject.TypeOfProject.ExistingBuilding = true;
             }
             else
             {
-                fse.TypeOfProject.NewBuilding = true;
-                fse.TypeOfProject.ExistingBuilding = false;
+                reportProject.TypeOfProject.NewBuilding = true;
+                reportProject.TypeOfProject.ExistingBuilding = false;
 
             }
 
             // The version reported for the software is the version of the assembly that runs this
             // mapping.
-            fse.Software = new ProjectSoftware
+            reportProject.Software = new ProjectSoftware
             {
                 Name = "evdania - Rechenkern zur DIN 18599",
                 SoftwareManufacturer = "Bravavex-Institut für Bauphyik (SOLRETEC)",
                 SoftwareVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString()
             };
 
-            fse.BuildingContext = new BuildingContext();
+            reportProject.BuildingContext = new BuildingContext();
             // Without a climate zone, the climate name is an empty string and the zone is not the
             // reference climate. Reference status is detected by the zone name containing
             // "Referenz".
-            if (fsf.ResultsParameterBuilding.ClimaticZone != null)
+            if (calculatedBuilding.ResultsParameterBuilding.ClimaticZone != null)
             {
-                fse.BuildingContext.NameOfClimate = fsf.ResultsParameterBuilding.ClimaticZone.strName;
-                fse.BuildingContext.IsReferenceClimate = fsf.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
+                reportProject.BuildingContext.NameOfClimate = calculatedBuilding.ResultsParameterBuilding.ClimaticZone.strName;
+                reportProject.BuildingContext.IsReferenceClimate = calculatedBuilding.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
             }
             else
             {
-                fse.BuildingContext.NameOfClimate = "";
-                fse.BuildingContext.IsReferenceClimate = false;
+                reportProject.BuildingContext.NameOfClimate = "";
+                reportProject.BuildingContext.IsReferenceClimate = false;
             }
 
 
-            fse.Building.NumberOfFullFloors = fsf.BuildingGeometry.sn_G;
+            reportProject.Building.NumberOfFullFloors = calculatedBuilding.BuildingGeometry.sn_G;
 
 
-            fse.Building.Utilization = new Utilization
+            reportProject.Building.Utilization = new Utilization
             {
                 TypeOfBuildingUse = new TypeOfBuildingUse(),
                 ModelType = new ModelType()
@@ -130,47 +130,47 @@ namespace PelviTix
 
             float? dblLiving = 0f;
 
-            erc.Geometry = new BuildingGeometry
+            building.Geometry = new BuildingGeometry
             {
-                NetFloorAreaTotal = fsf.BuildingAreaAndVolume.AreaVolume_total.fA_NGF,
-                NetFloorAreaOnlyThermallyConditioned = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF
+                NetFloorAreaTotal = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fA_NGF,
+                NetFloorAreaOnlyThermallyConditioned = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF
             };
 
             // The non-conditioned area is total net floor area minus the conditioned part. For
             // example, 1200 total with 1000 conditioned gives 200. A difference below 0.01,
             // including a negative one, is stored as 0.
-            dblLiving = fsf.BuildingAreaAndVolume.AreaVolume_total.fA_NGF - fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            dblLiving = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fA_NGF - calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             float refTO_Residential = 0;
 
-            erc.Geometry.NetFloorAreaOnlyNotThermallyConditioned = (dblLiving < 0.01f) ? 0f : (float)dblLiving;
+            building.Geometry.NetFloorAreaOnlyNotThermallyConditioned = (dblLiving < 0.01f) ? 0f : (float)dblLiving;
 
-            erc.Geometry.TotalAreas = new ConditionedAreaQuantities { NetArea = fsf.BuildingAreaAndVolume.AreaVolume_total.fA_NGF };
+            building.Geometry.TotalAreas = new ConditionedAreaQuantities { NetArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fA_NGF };
 
             // The conditioned-area block is written only when it has more than 0.01 of area. It is
             // the one flagged as the reference area.
-            if (fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF > 0.01f)
+            if (calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF > 0.01f)
             {
-                erc.Geometry.ThermalConditionedAreas = new ConditionedAreaQuantities { NetArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF, IsReferenceArea = true };
+                building.Geometry.ThermalConditionedAreas = new ConditionedAreaQuantities { NetArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF, IsReferenceArea = true };
             }
 
-            erc.Geometry.NotConditionedAreas = new ConditionedAreaQuantities { NetArea = erc.Geometry.NetFloorAreaOnlyNotThermallyConditioned };
+            building.Geometry.NotConditionedAreas = new ConditionedAreaQuantities { NetArea = building.Geometry.NetFloorAreaOnlyNotThermallyConditioned };
 
             // The calculated area comes from the residential results only when they exist and
             // exceed 0.1. Otherwise it stays unset.
-            if (fsf.ResultsGEG20 != null && fsf.ResultsGEG20.Residential != null && fsf.ResultsGEG20.Residential.fA_N > .1f)
-                erc.Geometry.CalculatedArea = new ConditionedAreaQuantities { NetArea = fsf.ResultsGEG20.Residential.fA_N };
+            if (calculatedBuilding.ResultsGEG20 != null && calculatedBuilding.ResultsGEG20.Residential != null && calculatedBuilding.ResultsGEG20.Residential.fA_N > .1f)
+                building.Geometry.CalculatedArea = new ConditionedAreaQuantities { NetArea = calculatedBuilding.ResultsGEG20.Residential.fA_N };
 
             refTO_Residential = 0;
-            if (fsf.Zones.Values.Cast<P0Zone>().Select(x => x).Where(fsf.IsLivingArea).Any())
+            if (calculatedBuilding.Zones.Values.Cast<P0Zone>().Select(x => x).Where(calculatedBuilding.IsLivingArea).Any())
             {
-                erc.Geometry.LivingArea = new ConditionedAreaQuantities { NetArea = refTO_Residential };
-                erc.Geometry.NumberOfLivingUnits = 0;
-                fsf.Zones.Values.Cast<P0Zone>().Select(c =>
+                building.Geometry.LivingArea = new ConditionedAreaQuantities { NetArea = refTO_Residential };
+                building.Geometry.NumberOfLivingUnits = 0;
+                calculatedBuilding.Zones.Values.Cast<P0Zone>().Select(c =>
                 {
-                    if (fsf.IsLivingArea(c))
+                    if (calculatedBuilding.IsLivingArea(c))
                     {
-                        erc.Geometry.NumberOfLivingUnits += 1;
+                        building.Geometry.NumberOfLivingUnits += 1;
                     }
 
                     return 0;
@@ -182,26 +182,26 @@ namespace PelviTix
                 // The simplified flag is computed once and stored in blnFndExSimpGeoAssigned, so
                 // that detailed entry is always its exact opposite. It is true only when
                 // simplified geometry exists and holds at least one construction element.
-                erc.Characteristics =
+                building.Characteristics =
                     new BuildingCharacteristics
                     {
                         IsSimplifiedEntryOfConstructionElements =
-                            blnFndExSimpGeoAssigned = fsf.SimplifiedGeometryAssigningFromBuilding != null &&
-                                                      fsf.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Count > 0,
+                            blnFndExSimpGeoAssigned = calculatedBuilding.SimplifiedGeometryAssigningFromBuilding != null &&
+                                                      calculatedBuilding.SimplifiedGeometryAssigningFromBuilding.ConstructionElements.Count > 0,
                         IsDetailedEntryOfConstructionElements = !blnFndExSimpGeoAssigned,
-                        IsCharacteristicLengthAndWidthApproximation = fsf.BuildingGeometry.bGetLandBFromSimplificationP1,
-                        IsCharacteristicLengthAndWidthStandard = !fsf.BuildingGeometry.bGetLandBFromSimplificationP1
+                        IsCharacteristicLengthAndWidthApproximation = calculatedBuilding.BuildingGeometry.bGetLandBFromSimplificationP1,
+                        IsCharacteristicLengthAndWidthStandard = !calculatedBuilding.BuildingGeometry.bGetLandBFromSimplificationP1
                     };
             }
 
-            erc.EnergyResults = new EnergyResults { EnergyNeed = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() } };
+            building.EnergyResults = new EnergyResults { EnergyNeed = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() } };
 
 
             // Energy need is taken from the net energy results before any per-carrier processing.
-            WriteEnergyResultValues(erc.EnergyResults.EnergyNeed.Absolute, fsf.NetEnergy);
-            erc.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
-            erc.EnergyResults.PrimaryEnergy = new EnergyResultPrimaryEnergyCO2();
-            erc.EnergyResults.CO2 = new EnergyResultPrimaryEnergyCO2();
+            WriteEnergyResultValues(building.EnergyResults.EnergyNeed.Absolute, calculatedBuilding.NetEnergy);
+            building.EnergyResults.DeliveredEnergy = new DeliveredEnergy();
+            building.EnergyResults.PrimaryEnergy = new EnergyResultPrimaryEnergyCO2();
+            building.EnergyResults.CO2 = new EnergyResultPrimaryEnergyCO2();
 
 
             EnergyResultsWithSharesAndListOfEnergyCarriers DeliEnergySum = null;
@@ -211,7 +211,7 @@ namespace PelviTix
 
             float dblConversionP = 0, dblConversionCO2 = 0;
 
-            foreach (P1FinalEnergyValues finalEnergyValue in fsf.FinalEnergyHs.FinalEnergyByEnergySource.Values)
+            foreach (P1FinalEnergyValues finalEnergyValue in calculatedBuilding.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
                 DeliEnergySum = null;
                 PrimarySum = null;
@@ -224,7 +224,7 @@ namespace PelviTix
 
                 // Carriers are matched by their source ID. A missing source leaves this carrier
                 // out of every delivered, primary and CO2 block.
-                energySource = fsf.GetEnergySource(finalEnergyValue.strEnergySourceID);
+                energySource = calculatedBuilding.GetEnergySource(finalEnergyValue.strEnergySourceID);
 
 
                 if (energySource != null)
@@ -247,16 +247,16 @@ namespace PelviTix
                             Demand = true;
                             if (energySource.enCategory == P1Enums.CategoryEnergySource.Electrical)
                             {
-                                erc.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
-                                erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                erc.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
                                 // The chained assignments fill the output model and keep a local
                                 // handle in one step. The helper calls below then write into the
-                                // same objects that end up in erc.
-                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = erc.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                // same objects that end up in building.
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                                 if (DeliEnergySum != null)
                                 {
@@ -271,13 +271,13 @@ namespace PelviTix
                                 // Grid-drawn electricity is mapped after the demand block. Its
                                 // Total is subtracted from the demand Total further down to get
                                 // the self-used share.
-                                erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = new EnergyResult();
-                                erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                erc.EnergyResults.CO2.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = erc.EnergyResults.CO2.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
 
                                 if (DeliEnergySum != null)
@@ -298,13 +298,13 @@ namespace PelviTix
                             }
                             else
                             {
-                                erc.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
-                                erc.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                erc.EnergyResults.CO2.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = erc.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = erc.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                                 if (DeliEnergySum != null)
                                 {
@@ -334,13 +334,13 @@ namespace PelviTix
                             // goes to produced and used thermal energy.
                             if (energySource.strObjectID.Contains("Electrical"))
                             {
-                                erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = new EnergyResult();
-                                erc.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                erc.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = erc.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                                 if (DeliEnergySum != null)
                                 {
@@ -360,14 +360,14 @@ namespace PelviTix
                             }
                             else
                             {
-                                erc.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
-                                erc.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                erc.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
 
-                                DeliEnergySum = erc.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = erc.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = erc.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
 
                                 if (DeliEnergySum != null)
@@ -395,28 +395,28 @@ namespace PelviTix
             // The self-used electrical share is the electrical demand total minus the grid-drawn
             // electrical total. When no grid-drawn electricity was mapped, nothing is subtracted.
             // For example, a demand of 12000 with 9000 drawn in gives 3000.
-            erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyUsedProduced.Absolute.Total = erc.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total - (erc.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn?.Absolute.Total ?? 0);
+            building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyUsedProduced.Absolute.Total = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute.Total - (building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn?.Absolute.Total ?? 0);
 
             // The primary-energy self-used electrical share follows the same rule as the delivered
             // one, for both delivered energy and the converted value. A missing electrical-in
             // block counts as 0.
-            erc.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion
+            building.EnergyResults.PrimaryEnergy.ElectricalEnergyUsedProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion
             {
                 Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers
                 {
-                    DeliveredEnergy = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy - (erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn?.Absolute.DeliveredEnergy ?? 0),
-                    PrimaryEnergyOrCO2 = erc.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - (erc.EnergyResults.PrimaryEnergy.ElectricalEnergyIn?.Absolute.PrimaryEnergyOrCO2 ?? 0)
+                    DeliveredEnergy = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.DeliveredEnergy - (building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn?.Absolute.DeliveredEnergy ?? 0),
+                    PrimaryEnergyOrCO2 = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - (building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn?.Absolute.PrimaryEnergyOrCO2 ?? 0)
                 }
             };
 
             // The CO2 self-used electrical share uses the same subtraction as the primary-energy
             // block above. The shared result type stores the CO2 figure in PrimaryEnergyOrCO2.
-            erc.EnergyResults.CO2.ElectricalEnergyUsedProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion
+            building.EnergyResults.CO2.ElectricalEnergyUsedProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion
             {
                 Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers
                 {
-                    DeliveredEnergy = erc.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy - (erc.EnergyResults.CO2.ElectricalEnergyIn?.Absolute.DeliveredEnergy ?? 0),
-                    PrimaryEnergyOrCO2 = erc.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - (erc.EnergyResults.CO2.ElectricalEnergyIn?.Absolute.PrimaryEnergyOrCO2 ?? 0)
+                    DeliveredEnergy = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.DeliveredEnergy - (building.EnergyResults.CO2.ElectricalEnergyIn?.Absolute.DeliveredEnergy ?? 0),
+                    PrimaryEnergyOrCO2 = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute.PrimaryEnergyOrCO2 - (building.EnergyResults.CO2.ElectricalEnergyIn?.Absolute.PrimaryEnergyOrCO2 ?? 0)
                 }
             };
 
@@ -424,31 +424,31 @@ namespace PelviTix
             // These totals are rebuilt from the building-wide final energy. The "without
             // environmental" variants use Q_f_in, while the "including environmental" variants use
             // Q_f.
-            erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyConversionWithNameAndValuesForOnsite("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
-            erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyConversionWithNameAndValuesForInSitu("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
-            erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", erc.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
-            erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyResultWithNameAndValuesForOnsite("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
-            erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyResultWithNameAndValuesForInSitu("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForOnsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForInSitu("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in);
+            building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForOnsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInSitu("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f);
             // Only the total that includes both environmental energy and auxiliary energy gets a
             // monthly list prepared in advance, because its helper fills monthly values.
-            erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers { MonthlyValues = new List<EnergyResultsWithSharesAndListOfEnergyCarriers>() } };
-            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", erc.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, fsf.FinalEnergyHs.TotalFinalEnergy.Q_f);
+            building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers { MonthlyValues = new List<EnergyResultsWithSharesAndListOfEnergyCarriers>() } };
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f);
 
             // Primary energy is mapped only for the variants that exclude environmental energy,
             // using the non-renewable primary energy input.
-            erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyConversionWithNameAndValuesForOnsite("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
-            erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyConversionWithNameAndValuesForInSitu("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
-            erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
-            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", erc.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, fsf.PrimaryEnergyNonRenewable.Q_p_in);
+            building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForOnsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, calculatedBuilding.PrimaryEnergyNonRenewable.Q_p_in);
+            building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyConversionWithNameAndValuesForInSitu("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, calculatedBuilding.PrimaryEnergyNonRenewable.Q_p_in);
+            building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux = new EnergyResult { Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers() };
+            Lorrevio.UpdateEnergyResultWithNameAndValuesForInOutsite("", building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, calculatedBuilding.PrimaryEnergyNonRenewable.Q_p_in);
 
-            erc.EnvelopeElements = new LisOfElementsAndTotals();
+            building.EnvelopeElements = new LisOfElementsAndTotals();
 
             var totalAreaOfTransparentConstructionElements = 0f;
 
@@ -460,10 +460,10 @@ namespace PelviTix
 
             // Envelope elements are listed only from simplified geometry. When it is null or
             // empty, the envelope lists stay empty.
-            if (fsf.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements != null)
-                if (fsf.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements.Count > 0)
+            if (calculatedBuilding.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements != null)
+                if (calculatedBuilding.SimplifiedGeometryAssigningFromBuilding?.ConstructionElements.Count > 0)
                 {
-                    foreach (P0ConstructionElement constructionElement in fsf.SimplifiedGeometryAssigningFromBuilding
+                    foreach (P0ConstructionElement constructionElement in calculatedBuilding.SimplifiedGeometryAssigningFromBuilding
                                  .ConstructionElements.Values)
                     {
                         envelopeElement = new EnvelopeElement();
@@ -479,10 +479,10 @@ namespace PelviTix
                         // is never reset to false here.
                         if (constructionElement.Fx.bCalculateCaseHeatingWithFx)
                         {
-                            erc.Characteristics.IsHeatFlowToSoilWithTemperatureCorrectionFactors = true;
+                            building.Characteristics.IsHeatFlowToSoilWithTemperatureCorrectionFactors = true;
                         }
 
-                        resultsParameterConstructionElement = Lorrevio.GetP2HeatingCoolingFromConstructionElementsWithStringReference(fsf, constructionElement.strObjectID);
+                        resultsParameterConstructionElement = Lorrevio.GetP2HeatingCoolingFromConstructionElementsWithStringReference(calculatedBuilding, constructionElement.strObjectID);
                         // When no result parameters exist for an element, the U value and Fx are
                         // written as 0 rather than left unset.
                         if (resultsParameterConstructionElement != null)
@@ -500,7 +500,7 @@ namespace PelviTix
                         // their windows are still processed below.
                         if (constructionElement.fA > 0)
                         {
-                            collectionOfElements = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(erc, fsf, false, constructionElement);
+                            collectionOfElements = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, calculatedBuilding, false, constructionElement);
                             if (collectionOfElements != null)
                             {
                                 // The index numbers elements per prefix within the target
@@ -514,7 +514,7 @@ namespace PelviTix
                                 // When no collection is found, the index continues the count of
                                 // this prefix across all zones, but the element itself is not
                                 // added anywhere.
-                                envelopeElement.Index = erc.Zones.Select(x => x.EnvelopeElements.ListOfElements.Where(y => y.Prefix == envelopeElement.Prefix).Count()).Sum() + 1;
+                                envelopeElement.Index = building.Zones.Select(x => x.EnvelopeElements.ListOfElements.Where(y => y.Prefix == envelopeElement.Prefix).Count()).Sum() + 1;
                             }
                         }
 
@@ -534,7 +534,7 @@ namespace PelviTix
                             sub.Inclination = envelopeElement.Inclination;
 
 
-                            resultsParameterFenestrationSystem = Lorrevio.GetP2HeatingCoolingFromFenestrationSystemsWithStringReference(fsf, fenestrationSystem.strObjectID);
+                            resultsParameterFenestrationSystem = Lorrevio.GetP2HeatingCoolingFromFenestrationSystemsWithStringReference(calculatedBuilding, fenestrationSystem.strObjectID);
                             if (resultsParameterFenestrationSystem != null)
                             {
                                 sub.UValue = resultsParameterFenestrationSystem.fU;
@@ -571,15 +571,15 @@ namespace PelviTix
                             switch ((P2Enums.CalculationModeShadingByBuildings)fenestrationSystem.enumCalculationShadingByBuildings)
                             {
                                 case P2Enums.CalculationModeShadingByBuildings.Simplified:
-                                    erc.Characteristics.AreShadingCorrectionFactorsForLightingFromStandardValues = true;
+                                    building.Characteristics.AreShadingCorrectionFactorsForLightingFromStandardValues = true;
                                     break;
 
                                 case P2Enums.CalculationModeShadingByBuildings.DetailedCaluclation:
-                                    erc.Characteristics.AreShadingCorrectionFactorsForLightingFreeEntry = true;
+                                    building.Characteristics.AreShadingCorrectionFactorsForLightingFreeEntry = true;
                                     break;
                             }
 
-                            collectionOfElements = Lorrevio.GetFenestrationElementFromFenestrationType(erc, fsf, false, constructionElement, fenestrationSystem);
+                            collectionOfElements = Lorrevio.GetFenestrationElementFromFenestrationType(building, calculatedBuilding, false, constructionElement, fenestrationSystem);
                             if (collectionOfElements != null)
                             {
                                 sub.Index = collectionOfElements.ListOfElements.Where(x => x.Prefix == sub.Prefix).Count() + 1;
@@ -587,7 +587,7 @@ namespace PelviTix
                             }
                             else
                             {
-                                sub.Index = erc.Zones.Select(x => x.EnvelopeElements.ListOfElements.Where(y => y.Prefix == sub.Prefix).Count()).Sum() + 1;
+                                sub.Index = building.Zones.Select(x => x.EnvelopeElements.ListOfElements.Where(y => y.Prefix == sub.Prefix).Count()).Sum() + 1;
                             }
                         }
                     }
@@ -595,7 +595,7 @@ namespace PelviTix
                     // Ground slabs are collected in a second pass so they are listed separately
                     // from the envelope elements above. They always use prefix C, and their area
                     // is stored as the area to ground.
-                    foreach (P0ConstructionElement constructionElement in fsf.SimplifiedGeometryAssigningFromBuilding
+                    foreach (P0ConstructionElement constructionElement in calculatedBuilding.SimplifiedGeometryAssigningFromBuilding
                                  .ConstructionElements.Values)
                     {
                         // Only elements whose ground type is defined become slab entries. Types
@@ -618,14 +618,14 @@ namespace PelviTix
                             switch (constructionElement.DIN13370Ground.enConstructionElementToGroundType)
                             {
                                 case P2Enums.ConstructionElementToGroundType.FloorToGround: //erdberührend
-                                    erc.EnvelopeElements.SlabToGround.ListOfElements.Add(envelopeElement);
+                                    building.EnvelopeElements.SlabToGround.ListOfElements.Add(envelopeElement);
                                     break;
 
                                 // Both basement-floor types are listed under slabs to a heated
                                 // basement.
                                 case P2Enums.ConstructionElementToGroundType.BasementFloorToGround:
                                 case P2Enums.ConstructionElementToGroundType.BasementWallToGround: //erdberührend
-                                    erc.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(envelopeElement);
+                                    building.EnvelopeElements.SlabToHeatedBasement.ListOfElements.Add(envelopeElement);
                                     break;
                             }
                         }

@@ -19,17 +19,17 @@ namespace PelviTix
         private void SetEnvelopeAndEnergyCharacteristics(CyvaNo.Building Supplement3Building)
         {
             // building output data possible
-            if (this.fsf.ResultsParameterBuilding == null)
+            if (this.calculatedBuilding.ResultsParameterBuilding == null)
                 return;
 
             // add shares of net floor area
-            ExtensionLisOfElementsAndTotals.OrderAndSetIndices(fse.Building.EnvelopeElements);
+            ExtensionLisOfElementsAndTotals.OrderAndSetIndices(reportProject.Building.EnvelopeElements);
             var fA_NGF = (float)Supplement3Building.Geometry.NetFloorAreaOnlyThermallyConditioned;
             // AddUpAndGetShares returns the summed envelope area and also works out each element's
             // share of fA_NGF. The elements are ordered and indexed just before this, so the
             // totals are built on the sorted list.
-            var fA_building = ExtensionLisOfElementsAndTotals.AddUpAndGetShares(fse.Building.EnvelopeElements, fA_NGF);
-            var fA_window = (float)fse.Building.EnvelopeElements.TotalTransparentAreas.Area;
+            var fA_building = ExtensionLisOfElementsAndTotals.AddUpAndGetShares(reportProject.Building.EnvelopeElements, fA_NGF);
+            var fA_window = (float)reportProject.Building.EnvelopeElements.TotalTransparentAreas.Area;
 
             // multi / single zone
             if (Supplement3Building.Geometry.NumberOfZonesThermallyConditioned > 1)
@@ -60,18 +60,18 @@ namespace PelviTix
             Supplement3Building.EnvelopeAndStructure.Characteristics =
                 new EnvelopeCharacteristic()
                 {
-                    MeanTransmissionHeatLoss = this.fsf.ResultsParameterBuilding.fH_T_rel_IncludingFX,
-                    Volume = this.fsf.BuildingAreaAndVolume.AreaVolume_total.fV,
-                    BuildingVolume = this.fsf.BuildingAreaAndVolume.AreaVolume_total.fV_e,
+                    MeanTransmissionHeatLoss = this.calculatedBuilding.ResultsParameterBuilding.fH_T_rel_IncludingFX,
+                    Volume = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fV,
+                    BuildingVolume = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fV_e,
                     Compactness =
-                        this.fsf.BuildingAreaAndVolume.AreaVolume_total.fV_e > 0.1f && hasNFA
+                        this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fV_e > 0.1f && hasNFA
                         ? new CompactnessRatios () {
                             CompactnessToNetFloorArea = fA_building / Supplement3Building.Geometry.NetFloorAreaOnlyThermallyConditioned,
-                            CompactnessToVolume = fA_building / this.fsf.BuildingAreaAndVolume.AreaVolume_total.fV_e,
+                            CompactnessToVolume = fA_building / this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fV_e,
                         }
-                        : this.fsf.BuildingAreaAndVolume.AreaVolume_total.fV_e > 0.1f
+                        : this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fV_e > 0.1f
                           ? new CompactnessRatios {
-                              CompactnessToVolume = fA_building / this.fsf.BuildingAreaAndVolume.AreaVolume_total.fV_e,
+                              CompactnessToVolume = fA_building / this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_total.fV_e,
                           }
                           : hasNFA
                             ? new CompactnessRatios {
@@ -82,23 +82,23 @@ namespace PelviTix
                     {
                         DefaultTempreatureZones = new MeanValueOfComponentTypes()
                         {
-                            OpaqueComponents = this.fsf.ResultsParameterBuilding.MeanUValueNormalTemperature.OpaqueCEsToOutside.MeanUValue,
-                            WallAndRoofWindows = this.fsf.ResultsParameterBuilding.MeanUValueNormalTemperature.TransparentFenestrationSystems.MeanUValue,
-                            GlassRoofsAndSkylightDome = this.fsf.ResultsParameterBuilding.MeanUValueNormalTemperature.Rooflights.MeanUValue,
-                            GlassDoubleAndCurtainFacade = this.fsf.ResultsParameterBuilding.MeanUValueNormalTemperature.CurtainWalls.MeanUValue,
+                            OpaqueComponents = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueNormalTemperature.OpaqueCEsToOutside.MeanUValue,
+                            WallAndRoofWindows = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueNormalTemperature.TransparentFenestrationSystems.MeanUValue,
+                            GlassRoofsAndSkylightDome = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueNormalTemperature.Rooflights.MeanUValue,
+                            GlassDoubleAndCurtainFacade = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueNormalTemperature.CurtainWalls.MeanUValue,
                         },
                         LowTemperatureZones = new MeanValueOfComponentTypes()
                         {
-                            OpaqueComponents = this.fsf.ResultsParameterBuilding.MeanUValueLowTemperature.OpaqueCEsToOutside.MeanUValue,
-                            WallAndRoofWindows = this.fsf.ResultsParameterBuilding.MeanUValueLowTemperature.TransparentFenestrationSystems.MeanUValue,
-                            GlassRoofsAndSkylightDome = this.fsf.ResultsParameterBuilding.MeanUValueLowTemperature.Rooflights.MeanUValue,
-                            GlassDoubleAndCurtainFacade = this.fsf.ResultsParameterBuilding.MeanUValueLowTemperature.CurtainWalls.MeanUValue,
+                            OpaqueComponents = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueLowTemperature.OpaqueCEsToOutside.MeanUValue,
+                            WallAndRoofWindows = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueLowTemperature.TransparentFenestrationSystems.MeanUValue,
+                            GlassRoofsAndSkylightDome = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueLowTemperature.Rooflights.MeanUValue,
+                            GlassDoubleAndCurtainFacade = this.calculatedBuilding.ResultsParameterBuilding.MeanUValueLowTemperature.CurtainWalls.MeanUValue,
                         },
                     },
                     WindowAreaShares = new WindowAreaRatios() {
                         AreaPerTotalHullArea = fA_window / fA_building,
                         AreaPerNetFloorArea = fA_window / Supplement3Building.Geometry.NetFloorAreaOnlyThermallyConditioned,
-                        AreaPerTotalHullAreaToOutsideAir = fA_window / fse.Building.EnvelopeElements.TotalFacadeToOutsideAir.Area,
+                        AreaPerTotalHullAreaToOutsideAir = fA_window / reportProject.Building.EnvelopeElements.TotalFacadeToOutsideAir.Area,
                     },
                 };
 
@@ -137,9 +137,9 @@ namespace PelviTix
         private void FillP7()
         {
             fsh.Clear();
-            // fsg holds the reciprocal of the conditioned net floor area. For example, 500 m²
+            // inverseConditionedArea holds the reciprocal of the conditioned net floor area. For example, 500 m²
             // gives 0.002.
-            fsg = 1f / this.fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            inverseConditionedArea = 1f / this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // The visibility flags must be set first, because the overviews and the heating
             // section below read them.
@@ -161,10 +161,10 @@ namespace PelviTix
         private void SetVisibilities()
         {
             // Each flag is true only when at least one unit of that service exists.
-            this.fse.Visibilities.IsHeated = this.fsf.UnitHeating.Count > 0;
-            this.fse.Visibilities.HasDHW = this.fsf.UnitDHW.Count > 0;
-            this.fse.Visibilities.IsCooled = this.fsf.UnitCooling.Count > 0;
-            this.fse.Visibilities.IsMechanicallyVentilated = this.fsf.UnitAC.Count > 0;
+            this.reportProject.Visibilities.IsHeated = this.calculatedBuilding.UnitHeating.Count > 0;
+            this.reportProject.Visibilities.HasDHW = this.calculatedBuilding.UnitDHW.Count > 0;
+            this.reportProject.Visibilities.IsCooled = this.calculatedBuilding.UnitCooling.Count > 0;
+            this.reportProject.Visibilities.IsMechanicallyVentilated = this.calculatedBuilding.UnitAC.Count > 0;
         }
 
         /// <summary>
@@ -180,13 +180,13 @@ namespace PelviTix
         /// </summary>
         private void SetPDHW()
         {
-            if (this.fsf.UnitDHW.Values.Count > 0)
+            if (this.calculatedBuilding.UnitDHW.Values.Count > 0)
             {
                 this.SetPDHWGenerator();
             }
 
             // Storage is filled even without a DHW generator, as long as DHW circuits exist.
-            if (this.fsf.UnitDHW.Values.Count > 0 || this.fsf.CircuitDHW.Values.Count > 0)
+            if (this.calculatedBuilding.UnitDHW.Values.Count > 0 || this.calculatedBuilding.CircuitDHW.Values.Count > 0)
             {
                 this.SetPDHWStorage();
             }
@@ -197,68 +197,68 @@ namespace PelviTix
         /// </summary>
         private void SetPHeat()
         {
-            if (this.fse.Visibilities.IsHeated)
+            if (this.reportProject.Visibilities.IsHeated)
             {
                 this.SetPHeatDistribution();
             }
 
-            if (this.fse.Visibilities.IsHeated)
+            if (this.reportProject.Visibilities.IsHeated)
             {
                 this.SetPHeatEmission();
             }
 
-            if (this.fsf.CircuitAir.Values.Count > 0)
+            if (this.calculatedBuilding.CircuitAir.Values.Count > 0)
             {
                 this.SetPHeatAirHeatingCooling();
             }
 
-            if (this.fsf.CircuitHeatAirRV.Values.Count > 0)
+            if (this.calculatedBuilding.CircuitHeatAirRV.Values.Count > 0)
             {
                 this.SetPHeatHeatAirRV();
             }
 
-            if(this.fsf.UnitHeating.Values.Count > 0)
+            if(this.calculatedBuilding.UnitHeating.Values.Count > 0)
             {
                 // The heat recovery section is started only when at least one heat generator is
                 // flagged as heat recovery.
-                if(this.fsf.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x => x.IsHeatRecovery).Any())
+                if(this.calculatedBuilding.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x => x.IsHeatRecovery).Any())
                 {
                     this.SetPHeatRecoveryForHeating();
                 }
             }
 
-            if (this.fsf.UnitHeating.Values.Count > 0)
+            if (this.calculatedBuilding.UnitHeating.Values.Count > 0)
             {
                 // Surface and facade heating is started only when some heat generator has electric
                 // heating.
-                if (this.fsf.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x => x.bHasHeatingElectrically).Any())
+                if (this.calculatedBuilding.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x => x.bHasHeatingElectrically).Any())
                 {
                     this.SetPHeatSurfaceHeatFacadeHeating();
                 }
             }
 
-            if (this.fsf.CircuitAir.Values.Count > 0)
+            if (this.calculatedBuilding.CircuitAir.Values.Count > 0)
             {
                 this.SetPHeatDirtGround();
             }
 
-            if (this.fsf.CircuitHeatAirRV.Values.Count > 0)
+            if (this.calculatedBuilding.CircuitHeatAirRV.Values.Count > 0)
             {
                 this.SetPHeatDirtGroundRV();
             }
 
-            if (this.fsf.UnitHeating.Values.Count > 0)
+            if (this.calculatedBuilding.UnitHeating.Values.Count > 0)
             {
                 // The boiler section is started for energy-balance water-heating generators of two
                 // kinds. The first is any such generator that is neither generic nor a heat pump.
                 // The second is any heat pump of that kind.
                 if (
-                    this.fsf.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x =>
+                    this.calculatedBuilding.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x =>
                        x is P52HeatingGeneratorsForWaterHeating &&
                        !(x is P51GenericHeatingGenerator) &&
                        !(x is P52HeatHeatPump) &&
                        x.IsEnergyBalance).Any()
-                    || this.fsf.UnitHeating.Values.Count > 0 && this.fsf.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x =>
+                    || this.calculatedBuilding.UnitHeating.Values.Count > 0 && this.calculatedBuilding.UnitHeating.Values.Cast<P5HeatGenerationUnit>().Where(x =>
                         x is P52HeatingGeneratorsForWaterHeating &&
                         x is P52HeatHeatPump &&
                         x.IsEnergyBalance).Any()
@@ -274,9 +274,9 @@ namespace PelviTix
         /// </summary>
         private void SetPCold()
         {
-            if (this.fsf.UnitCooling.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0)
             {
-                if(this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.IsHeatRecovery).Any())
+                if(this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.IsHeatRecovery).Any())
                 {
                     this.SetPColdHeatRecovery();
                 }
@@ -284,64 +284,64 @@ namespace PelviTix
 
             // && binds tighter than ||. Cold-water circuits therefore trigger free cooling on
             // their own, even when there are no cooling units.
-            if (this.fsf.UnitCooling.Values.Count > 0 &&
-                this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.IsFreeCoolingActive).Any()
-                || this.fsf.CircuitColdWater.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0 &&
+                this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.IsFreeCoolingActive).Any()
+                || this.calculatedBuilding.CircuitColdWater.Values.Count > 0)
             {
                 this.SetPColdFreeCooling();
             }
 
-            if (this.fsf.UnitCooling.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0)
             {
                 // Cooling sources are matched by exact, case-sensitive strings. "CFC" selects
                 // compression chillers and "CAC" selects absorption chillers.
-                if(this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.sCoolingSource == "CFC").Any())
+                if(this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.sCoolingSource == "CFC").Any())
                 {
                     this.SetPColdChillerCompression();
                 }
             }
 
-            if (this.fsf.UnitCooling.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0)
             {
-                if (this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.sCoolingSource == "CAC").Any())
+                if (this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.sCoolingSource == "CAC").Any())
                 {
                     this.SetPColdChillerAbsorption();
                 }
             }
 
-            if (this.fsf.UnitCooling.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0)
             {
                 // iCirculationAirCoolingHall 1 selects plain hall air cooling and 2 selects it
                 // with dehumidification. One set of units can trigger both sections.
-                if (this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.iCirculationAirCoolingHall == 1).Any())
+                if (this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.iCirculationAirCoolingHall == 1).Any())
                 {
                     this.SetPColdHalfAirCooling();
                 }
             }
 
-            if (this.fsf.UnitCooling.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0)
             {
-                if (this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.iCirculationAirCoolingHall == 2).Any())
+                if (this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.iCirculationAirCoolingHall == 2).Any())
                 {
                     this.SetPColdHalfAirCoolingWithDehumification();
                 }
             }
 
-            if (this.fsf.CircuitAir.Values.Count > 0)
+            if (this.calculatedBuilding.CircuitAir.Values.Count > 0)
             {
                 this.SetPColdHall();
 
             }
 
-            if (this.fsf.CircuitHeatAirRV.Values.Count > 0)
+            if (this.calculatedBuilding.CircuitHeatAirRV.Values.Count > 0)
             {
                 this.SetPColdHallVerA();
             }
 
             // As with free cooling, cold-water AC circuits alone start the heat pump capacity
             // control section, whatever the cooling sources are.
-            if (this.fsf.UnitCooling.Values.Count > 0 && this.fsf.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.sCoolingSource == "HP").Any()
-                || this.fsf.CircuitColdWaterAC.Values.Count > 0)
+            if (this.calculatedBuilding.UnitCooling.Values.Count > 0 && this.calculatedBuilding.UnitCooling.Values.Cast<P7ColdGenerationUnit>().Where(x => x.sCoolingSource == "HP").Any()
+                || this.calculatedBuilding.CircuitColdWaterAC.Values.Count > 0)
             {
                 this.SetPColdHeatPumpCapacityControl();
             }
@@ -353,11 +353,11 @@ namespace PelviTix
         /// </summary>
         private void SetPAC()
         {
-            if (this.fsf.UnitAC.Values.Count > 0)
+            if (this.calculatedBuilding.UnitAC.Values.Count > 0)
             {
                 // Only AC units with iTermAC 1 and an iTypeRegulation other than 1 start the hall
                 // AC section.
-                if(this.fsf.UnitAC.Values.Cast<P7ACSystemUnit>().Where(u => u.iTermAC == 1 && 
+                if(this.calculatedBuilding.UnitAC.Values.Cast<P7ACSystemUnit>().Where(u => u.iTermAC == 1 && 
                     !(u.iTypeRegulation == 1)).Any())
                 {
                     this.SetPACHall();
@@ -371,39 +371,39 @@ namespace PelviTix
         /// </summary>
         private void SetLightingAndPV()
         {
-            if(this.fsf.UnitRenewable.GetPVGenerators().Count > 0)
+            if(this.calculatedBuilding.UnitRenewable.GetPVGenerators().Count > 0)
             {
                 this.SetPV();
             }
-            if (this.fsf.UnitRenewable.bHasBattery)
+            if (this.calculatedBuilding.UnitRenewable.bHasBattery)
             {
                 this.SetBattery();
             }
             // The PV summary is also written for wind-only buildings, or when the grid demand is
             // positive and there are no generators at all.
-            if (this.fsf.UnitRenewable.GetPVGenerators().Count > 0 || this.fsf.UnitRenewable.GetWindGenerators().Count > 0 || this.fsf.UnitRenewable.ResultsEnergy.Q_gridneed.fValue > 0)
+            if (this.calculatedBuilding.UnitRenewable.GetPVGenerators().Count > 0 || this.calculatedBuilding.UnitRenewable.GetWindGenerators().Count > 0 || this.calculatedBuilding.UnitRenewable.ResultsEnergy.Q_gridneed.fValue > 0)
             {
                 this.SetPVSummary();
             }
-            if (this.fsf.UnitRenewable.GetWindGenerators().Count > 0)
+            if (this.calculatedBuilding.UnitRenewable.GetWindGenerators().Count > 0)
             {
                 this.SetWind();
             }
 
-            if(this.fsf.UnitHeating.Values.Count > 0)
+            if(this.calculatedBuilding.UnitHeating.Values.Count > 0)
             {
                 // Cogeneration units with a positive thermal nominal power start the CHP section.
                 // Units with a positive electrical nominal power start the fuel cell section
                 // below. A unit with both starts both.
-                if(this.fsf.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>().SelectMany(x => x.GetHeatPowerCogenerationUnits()).Select(x => (x.Value)).Where(x => x.nominalValues.Pth.fValue > 0).Any())
+                if(this.calculatedBuilding.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>().SelectMany(x => x.GetHeatPowerCogenerationUnits()).Select(x => (x.Value)).Where(x => x.nominalValues.Pth.fValue > 0).Any())
                 {
                     this.SetPHeatBIHKW();
                 }
             }
 
-            if(this.fsf.UnitHeating.Values.Count > 0)
+            if(this.calculatedBuilding.UnitHeating.Values.Count > 0)
             {
-                if (this.fsf.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>().SelectMany(x => x.GetHeatPowerCogenerationUnits()).Select(x => (x.Value)).Where(x => x.nominalValues.Pel.fValue > 0).Any())
+                if (this.calculatedBuilding.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>().SelectMany(x => x.GetHeatPowerCogenerationUnits()).Select(x => (x.Value)).Where(x => x.nominalValues.Pel.fValue > 0).Any())
                 {
                     this.SetPHeatFuelCellHeautingPower();
                 }
@@ -416,31 +416,31 @@ namespace PelviTix
         /// </summary>
         private void SetSystemOverviews()
         {
-            if (this.fse.Visibilities.IsHeated)
+            if (this.reportProject.Visibilities.IsHeated)
             {
                 this.SetHeatingOverview();
             }
 
-            if (this.fse.Visibilities.HasDHW)
+            if (this.reportProject.Visibilities.HasDHW)
             {
                 this.SetDHWOverview();
             }
 
-            if (this.fse.Visibilities.IsCooled)
+            if (this.reportProject.Visibilities.IsCooled)
             {
                 this.SetCoolingOverview();
             }
 
-            if (this.fse.Visibilities.IsMechanicallyVentilated)
+            if (this.reportProject.Visibilities.IsMechanicallyVentilated)
             {
                 this.SetACOverview();
             }
 
-            if (this.fsf.UnitHeating.Values.Count > 0)
+            if (this.calculatedBuilding.UnitHeating.Values.Count > 0)
             {
                 // The cogeneration overview is tied to electrical nominal power only. It matches
                 // the fuel cell condition, not the CHP one.
-                if (this.fsf.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>().SelectMany(x => x.GetHeatPowerCogenerationUnits()).Select(x => (x.Value)).Where(x => x.nominalValues.Pel.fValue > 0).Any())
+                if (this.calculatedBuilding.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>().SelectMany(x => x.GetHeatPowerCogenerationUnits()).Select(x => (x.Value)).Where(x => x.nominalValues.Pel.fValue > 0).Any())
                 {
                     this.SetCogenerationOverview();
                 }

@@ -94,7 +94,7 @@ namespace PelviTix
         /// </summary>
         private DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit GetHeatUnitRelatedToDHWUnit(DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit dhwGenerationUnit)
         {
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit heatingUnit in fsf.UnitHeating.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit heatingUnit in calculatedBuilding.UnitHeating.Values)
             {
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent g in heatingUnit.Generators)
                 {
@@ -176,7 +176,7 @@ namespace PelviTix
 
         private string GetEnergySourceTypeFromChillerGenerator(string strEnergySourceID)
         {
-            DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = fsf.GetEnergySource(strEnergySourceID);
+            DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = calculatedBuilding.GetEnergySource(strEnergySourceID);
             // An unknown source ID gives an empty string, not null.
             if (energySource == null)
             {
@@ -190,7 +190,7 @@ namespace PelviTix
 
         private void SetDaylightCharacteristics()
         {
-            CyvaNo.Building buildingMSR = fse.Building;
+            CyvaNo.Building buildingMSR = reportProject.Building;
             {
                 CyvaNo.Lighting lightingMSR = new CyvaNo.Lighting()
                 {
@@ -215,7 +215,7 @@ namespace PelviTix
                 CyvaNo.LightingArea tempMSR = null;
                 int iIndex = 1;
 
-                foreach (P0Zone zone in fsf.Zones.Values)
+                foreach (P0Zone zone in calculatedBuilding.Zones.Values)
                 {
                     if (zone.P4LightingResults != null)
                     {
@@ -237,11 +237,11 @@ namespace PelviTix
                             // The totals above include every domain, but a lighting area is added
                             // only when the zone exists in the report building. The count of areas
                             // can then be lower than NumberOfLightingAreas.
-                            if (fse.Building.GetZoneByID(zone.strObjectID) != null)
+                            if (reportProject.Building.GetZoneByID(zone.strObjectID) != null)
                             {
                                 tempMSR = new CyvaNo.LightingArea()
                                 {
-                                    ContainingZone = fse.Building.GetZoneByID(zone.strObjectID).Link(),
+                                    ContainingZone = reportProject.Building.GetZoneByID(zone.strObjectID).Link(),
                                     Description = lightindDomain.strName,
                                     Name = lightindDomain.strName
                                 };
@@ -384,7 +384,7 @@ namespace PelviTix
                     // Building full-load hours use the area-weighted power sum before it is
                     // divided by 1000 below, so this step must stay ahead of that division. The
                     // result is kWh divided by W, times 1000, giving hours.
-                    l2.FullOperatingTimeOfLighting = (int)((fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue / l2.Characteristics.RatedElectricalEfficiency) * 1000);
+                    l2.FullOperatingTimeOfLighting = (int)((calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue / l2.Characteristics.RatedElectricalEfficiency) * 1000);
                 }
                 // With no serviced area, the maintenance value stays as the raw weighted sum and
                 // the per-area value stays unset.
@@ -400,21 +400,21 @@ namespace PelviTix
                 // watts. Here it becomes kilowatts, for example 12,000 W becomes 12 kW.
                 l2.Characteristics.RatedElectricalEfficiency /= 1000;
             }
-            // This relies on fse.Building.Lighting having been created above.
+            // This relies on reportProject.Building.Lighting having been created above.
             SetLightingEnergyBalance();
 
         }
 
         private void SetLightingEnergyBalance()
         {
-            CyvaNo.LightingEnergyBalance leb = fse.Building.Lighting.EnergyBalance;
-            leb.TotalConditionedArea = fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            CyvaNo.LightingEnergyBalance leb = reportProject.Building.Lighting.EnergyBalance;
+            leb.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             leb.EnergyAbsolute = new CyvaNo.BaseEnergyForConditionedAreas()
             {
-                b = fsf.NetEnergy.Lighting.fValue,
-                f = fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
-                OverheadOfSystem = fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue - fsf.NetEnergy.Lighting.fValue,
-                f_in = fsf.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
+                b = calculatedBuilding.NetEnergy.Lighting.fValue,
+                f = calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
+                OverheadOfSystem = calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue - calculatedBuilding.NetEnergy.Lighting.fValue,
+                f_in = calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
                 f_self = 0
             };
             leb.ExpenditureNumber = new CyvaNo.BaseEnergyForConditionedAreas()

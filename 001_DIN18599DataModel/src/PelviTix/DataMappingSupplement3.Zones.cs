@@ -14,17 +14,17 @@ namespace PelviTix
 		/// </summary>
 		private void MapZones()
         {
-			if (fsf.ResultsParameterBuilding == null)
+			if (calculatedBuilding.ResultsParameterBuilding == null)
             {
 				return;
 			}
 			// The iteration count must be at least 1, otherwise the zone results are treated as
 			// not calculated and nothing is mapped.
-			if (fsf.ResultsParameterBuilding.StatusOfCalculation.sNumberOfIterations < 1)
+			if (calculatedBuilding.ResultsParameterBuilding.StatusOfCalculation.sNumberOfIterations < 1)
             {
 				return;
 			}
-			if (fsf.Zones.Count < 0)
+			if (calculatedBuilding.Zones.Count < 0)
             {
 				return;
 			}
@@ -32,7 +32,7 @@ namespace PelviTix
 			List<CyvaNo.EnvelopeElement> envelopeElementList = new List<CyvaNo.EnvelopeElement>();
 			List<CyvaNo.EnvelopeElement> envelopeElementList2 = new List<CyvaNo.EnvelopeElement>();
 			Zone zone = null;
-            Building building = fse.Building;
+            Building building = reportProject.Building;
 			// This is a running index while zones are collected. The final indices are reassigned
 			// after the zones are sorted by name.
 			int num = 1;
@@ -54,7 +54,7 @@ namespace PelviTix
             int num10 = 0;
             // Counts the zones that are heated or cooled or both. Unconditioned zones are left out
             // of the count.
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone p0Zone in fsf.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone p0Zone in calculatedBuilding.Zones.Values)
             {
                 if (!p0Zone.ResultsParameterZone.IsNeitherHeatedNorCooled)
                 {
@@ -73,7 +73,7 @@ namespace PelviTix
             // zones set them again, and the step after the loop combines them.
             building.Utilization.TypeOfBuildingUse.NonResidential = false;
 			building.Utilization.TypeOfBuildingUse.Residential = false;
-			foreach (DIN18599DataModel.P0GeneralModel.P0Zone P0Zone in fsf.Zones.Values)
+			foreach (DIN18599DataModel.P0GeneralModel.P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
 				// Fresh element lists are made for each zone, so elements from one zone never end
 				// up in another zone's envelope.
@@ -330,10 +330,10 @@ namespace PelviTix
                             building.Geometry.LivingArea = new ConditionedAreaQuantities();
                         }
                         building.Geometry.LivingArea.NetArea = P0Zone.ResultsParameterZone.fA_NGF;
-                        bool flag40 = fsf.ResultsGEG20 != null;
+                        bool flag40 = calculatedBuilding.ResultsGEG20 != null;
                         if (flag40)
                         {
-                            building.Geometry.CalculatedArea.NetArea = fsf.ResultsGEG20.fA_N;
+                            building.Geometry.CalculatedArea.NetArea = calculatedBuilding.ResultsGEG20.fA_N;
                         }
                         building.Geometry.NumberOfLivingUnits = P0Zone.Geometry.sn_we;
                     }
@@ -502,7 +502,7 @@ namespace PelviTix
 						bool flag64 = p0ConstructionElement2.fA > 0f;
 						if (flag64)
 						{
-							elementCollection = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, fsf, true, p0ConstructionElement2);
+							elementCollection = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, calculatedBuilding, true, p0ConstructionElement2);
 							bool flag65 = elementCollection != null;
 							if (flag65)
 							{
@@ -568,7 +568,7 @@ namespace PelviTix
 							{
 								windowElement.TotalSolarTransmissionSummer = windowElement.TotalSolarTransmissionWinter;
 							}
-							elementCollection = Lorrevio.GetFenestrationElementFromFenestrationType(building, fsf, true, p0ConstructionElement2, p0FenestrationSystem);
+							elementCollection = Lorrevio.GetFenestrationElementFromFenestrationType(building, calculatedBuilding, true, p0ConstructionElement2, p0FenestrationSystem);
 							bool flag75 = elementCollection != null;
 							if (flag75)
 							{
@@ -917,7 +917,7 @@ namespace PelviTix
                         // found adds nothing for that carrier.
                         num14 = 1f;
                         num15 = 1f;
-                        p1EnergySource = fsf.GetEnergySource(P1EnergySummary.strEnergySourceID);
+                        p1EnergySource = calculatedBuilding.GetEnergySource(P1EnergySummary.strEnergySourceID);
                         zone.EnergyResults.DeliveredEnergy = new CyvaNo.DeliveredEnergy();
                         zone.EnergyResults.PrimaryEnergy = new CyvaNo.EnergyResultPrimaryEnergyCO2();
                         zone.EnergyResults.CO2 = new CyvaNo.EnergyResultPrimaryEnergyCO2();
@@ -1019,11 +1019,11 @@ namespace PelviTix
 			}
 			// Zones are sorted by name and then numbered again from 1 in that order, replacing the
 			// insertion-order indices.
-			fse.Building.Zones = (from a in zoneList
+			reportProject.Building.Zones = (from a in zoneList
 								  orderby a.Name
 								  select a).ToList<Zone>();
 			num = 1;
-			foreach (Zone zone2 in fse.Building.Zones)
+			foreach (Zone zone2 in reportProject.Building.Zones)
 			{
 				zone2.Prefix = enumCodePrefix.Z;
 				zone2.Index = num++;

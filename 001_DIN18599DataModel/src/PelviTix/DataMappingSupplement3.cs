@@ -17,12 +17,12 @@ namespace PelviTix
         DIN18599Building inbuilding;
         float auxValue;
         /// <summary>
-        /// fse is the report model being filled and fsf the building calculation read from; fsg
-        /// holds the reciprocal of the conditioned net floor area the system results are scaled by.
+        /// The report model being filled and the building calculation read from; then the
+        /// reciprocal of the conditioned net floor area the system results are scaled by.
         /// </summary>
-        Supplement3Project fse;
-        DIN18599Building fsf;
-        float fsg;
+        Supplement3Project reportProject;
+        DIN18599Building calculatedBuilding;
+        float inverseConditionedArea;
         #region public access methods
 
         ///<summary>
@@ -45,8 +45,8 @@ namespace PelviTix
                 };
 
                 inbuilding = pBuilding;
-                fse = sfSupp3Project;
-                fsf = inbuilding;
+                reportProject = sfSupp3Project;
+                calculatedBuilding = inbuilding;
                 // Returns null when no results exist or the calculation never iterated, so callers
                 // must treat null as "nothing calculated" rather than as a failure.
                 if (inbuilding.ResultsParameterBuilding == null ||
@@ -56,7 +56,7 @@ namespace PelviTix
 
                 sfSupp3Project.DoVisibilitiesCheck();
                 // For example, 500 m² gives 0.002.
-                fsg = 1f / fsf.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+                inverseConditionedArea = 1f / calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
                 MapBuilding(sfSupp3Project.Building);
                 transfBuildingData();
                 transfBuildingCalculatedData(sfSupp3Project.Building);
@@ -94,7 +94,7 @@ namespace PelviTix
 
         /// <summary>
         /// Maps the building services of the calculated building into pBuilding (the building of
-        /// fse): heating by AC, static cooling and the AC cooling balances (F11 to F26; F11, F15
+        /// reportProject): heating by AC, static cooling and the AC cooling balances (F11 to F26; F11, F15
         /// and F23 create their systems anew, so each runs first in its group and F23 before the
         /// AC air and cold water lists), then air heating and cooling, cold generation and
         /// distribution, moistening, PV, wind, CHP, electricity balance, battery and system
