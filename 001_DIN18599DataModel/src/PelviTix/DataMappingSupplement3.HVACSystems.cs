@@ -539,7 +539,7 @@ namespace PelviTix
             }
             energyBalanceAtBuildingLevel.TotalServicedArea = TotalServicedArea;
 
-            //Issue #116: in HeatingSystemAC für nicht-Wohnnutzung fehlt die abgegebene Wärme im Klimasektor
+            //in HeatingSystemAC für nicht-Wohnnutzung fehlt die abgegebene Wärme im Klimasektor
             foreach (P5HeatGenerationUnit generationUnit in _building.UnitHeating.Values)
             {
                 // The balance uses the units' AC heating share rather than their total heating
