@@ -22,11 +22,11 @@ namespace DalveDex
         private void MapAC()
         {
             // Systemgrenzen
-            if( gjq.CoolingSystemAC == null )
-                gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+            if( reportBuilding.CoolingSystemAC == null )
+                reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
 
             // Abkürzung
-            AlsaDex.HVACSystem thisL = gjq.CoolingSystemAC;
+            AlsaDex.HVACSystem thisL = reportBuilding.CoolingSystemAC;
 
             /// F9.02 - Zählwerk Grundindex (hier der Code im SOLRETEC-Berechnungskern)
             int theIndex = 1;
@@ -40,7 +40,7 @@ namespace DalveDex
 
 
             // Auswertung der AC-Einheiten
-            foreach( DIN18599DataModel.P7Cooling.P7ColdGenerationUnit units in gjr.UnitCooling.Values )
+            foreach( DIN18599DataModel.P7Cooling.P7ColdGenerationUnit units in calculatedBuilding.UnitCooling.Values )
             {
                 // Wärmerückgewinnung ist nicht Teilbestandteil des Versuchs
                 float Q_c_rec = 0;
@@ -99,14 +99,14 @@ namespace DalveDex
                             // F9.16-20 -- Verknüpfung Erzeugungsanlage B.3 (AC)
                             GeneratorLoss = Q_c_rec,
                             // F9.21-24 -- Qgg,an
-                            EnergyOutput = units.ResultsEnergy.Annual.fQ_c_ac.outg * gjt,
+                            EnergyOutput = units.ResultsEnergy.Annual.fQ_c_ac.outg * inverseConditionedArea,
                             // F9.39-42 -- Qgg,an + Verluste
-                            TotalFinalEnergy = (units.ResultsEnergy.Annual.fQ_c_ac.outg + Q_c_rec) * gjt,
+                            TotalFinalEnergy = (units.ResultsEnergy.Annual.fQ_c_ac.outg + Q_c_rec) * inverseConditionedArea,
                             // F9.43-46 -- Energiedeckung durch Systeme
-                            ProducedEnergy = units.ResultsEnergy.Annual.fQ_c_ac.reg * gjt,
+                            ProducedEnergy = units.ResultsEnergy.Annual.fQ_c_ac.reg * inverseConditionedArea,
                             // F9.65-68 -- Qfg,in
                             FinalEnergyIn = (units.ResultsEnergy.Annual.fQ_c_ac.outg + Q_c_rec
-                            - units.ResultsEnergy.Annual.fQ_c_ac.reg) * gjt,
+                            - units.ResultsEnergy.Annual.fQ_c_ac.reg) * inverseConditionedArea,
                         },
 
                         /////////////////////////////////////
@@ -115,9 +115,9 @@ namespace DalveDex
                         EnergyResults = new AlsaDex.HVACEnergyResults()
                         {
                             // F9.112-115 -- QRV
-                            HeatLoss = Q_c_rec * gjt,
+                            HeatLoss = Q_c_rec * inverseConditionedArea,
                             // F9.116-119 -- HTand
-                            AuxiliaryEnergy = units.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * gjt,
+                            AuxiliaryEnergy = units.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * inverseConditionedArea,
                             // F9.128-131 -- epsilon - Arbeitszahl
                             COP = units.ResultsEnergy.Annual.fQ_c_ac.outg + Q_c_rec
                             - units.ResultsEnergy.Annual.fQ_c_ac.reg > 0.1f ?
@@ -138,7 +138,7 @@ namespace DalveDex
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
                             // F9.28-54 -- Energieträger
-                            EnergyCarrier = thisG.strEnergySource != null ? gjr.GetEnergySource(thisG.strEnergySource)?.strName : null,
+                            EnergyCarrier = thisG.strEnergySource != null ? calculatedBuilding.GetEnergySource(thisG.strEnergySource)?.strName : null,
                             // F9.72-75 -- Kälteleistung
                             Power = thisG.fQ_C_outg.fValue,
                         },
@@ -187,9 +187,9 @@ namespace DalveDex
                             EnergyResults = new AlsaDex.HVACEnergyResults
                             {
                                 // F9.112-115 -- QRV
-                                HeatLoss = units.ResultsEnergy.Annual.fQ_c.s * gjt,
+                                HeatLoss = units.ResultsEnergy.Annual.fQ_c.s * inverseConditionedArea,
                                 // F9.116-119 -- HTand
-                                AuxiliaryEnergy = units.ResultsEnergy.Annual.fQ_c_aux.s_aux * gjt,
+                                AuxiliaryEnergy = units.ResultsEnergy.Annual.fQ_c_aux.s_aux * inverseConditionedArea,
                                 // F9.144-147 -- e - Aufwandszahl
                                 ExpenditureNumber = units.ExpenditureNumbers.e_s.fe,
                             },
@@ -209,7 +209,7 @@ namespace DalveDex
             thisL.ListControlAndEmission = new List<AlsaDex.ControlAndEmission>();
 
             // Auswertung der Kaltwasserkreise
-            foreach( DIN18599DataModel.P7Cooling.P7ColdWaterForACCircuit lc in gjr.CircuitColdWaterAC.Values )
+            foreach( DIN18599DataModel.P7Cooling.P7ColdWaterForACCircuit lc in calculatedBuilding.CircuitColdWaterAC.Values )
             {
                 /////////////////////////////////////
                 // WP F9.B - Auflistung 
@@ -241,9 +241,9 @@ namespace DalveDex
                             // WP F9.D - Ergebnisse
                             /////////////////////////////////////
                             // F9.112-115 -- QRV
-                            HeatLoss = lc.ResultsEnergy.Annual.fQ_c_rc.d * gjt,
+                            HeatLoss = lc.ResultsEnergy.Annual.fQ_c_rc.d * inverseConditionedArea,
                             // F9.116-119 -- HTand
-                            AuxiliaryEnergy = lc.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * gjt,
+                            AuxiliaryEnergy = lc.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * inverseConditionedArea,
                             // F9.144-147 -- e - Aufwandszahl
                             ExpenditureNumber = lc.ExpenditureNumbers.e_d.fe,
                         },
@@ -313,7 +313,7 @@ namespace DalveDex
                             // F3.19-30 - wird von diesem Anlagenteil G.2 bezogen (AC)
                             EnergyFrom = lltmp.Link(),
                             // F3.31-42  - Energie geht an die Zone Gkl.1 (AC)
-                            EnergyTo = gjq.GetZoneByID(ec.strIDLink) != null ? gjq.GetZoneByID(ec.strIDLink).Link() : null,
+                            EnergyTo = reportBuilding.GetZoneByID(ec.strIDLink) != null ? reportBuilding.GetZoneByID(ec.strIDLink).Link() : null,
                             // F3.E2-3 - Anteil des Bauwerks
                             Contribution = ec.fContribution,
                         },
@@ -324,9 +324,9 @@ namespace DalveDex
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
                             // F9.112-115 -- QRV
-                            HeatLoss = ec.ResultsEnergyCold.fQ_x.fValue * gjt,
+                            HeatLoss = ec.ResultsEnergyCold.fQ_x.fValue * inverseConditionedArea,
                             // F9.116-119 -- HTand
-                            AuxiliaryEnergy = ec.ResultsEnergyCold.fQ_x_aux.fValue * gjt
+                            AuxiliaryEnergy = ec.ResultsEnergyCold.fQ_x_aux.fValue * inverseConditionedArea
                         },
                     });
                 }
@@ -341,23 +341,23 @@ namespace DalveDex
         private void MapMoistener()
         {
             // Zwischenknoten
-            gjq.MoistenerSystem = new AlsaDex.HVACSystem();
+            reportBuilding.MoistenerSystem = new AlsaDex.HVACSystem();
 
             // Zwischenknoten
-            gjq.MoistenerSystem.EnergyBalance = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
+            reportBuilding.MoistenerSystem.EnergyBalance = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
 
             // Abkürzung
-            AlsaDex.HVACEnergyBalanceAtBuildingLevel thisG = gjq.MoistenerSystem.EnergyBalance;
+            AlsaDex.HVACEnergyBalanceAtBuildingLevel thisG = reportBuilding.MoistenerSystem.EnergyBalance;
 
             // Zwischenknoten
             thisG.EnergyAbsolute = new AlsaDex.HVACEnergyForConditionedAreas();
 
             // Gesamte Bezugsfläche
-            thisG.TotalConditionedArea = gjr.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            thisG.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // Fläche Lüftungsversorgung
             float helpTet = 0f;
-            foreach( DIN18599DataModel.P0GeneralModel.P0Zone vent in gjr.Zones.Values )
+            foreach( DIN18599DataModel.P0GeneralModel.P0Zone vent in calculatedBuilding.Zones.Values )
             {
                 // Thermisch aktiv - innere Last - 7.4.1.3
                 if( vent.NetEnergy.Q_st_ac_b.fValue > 0 )
@@ -366,12 +366,12 @@ namespace DalveDex
             thisG.TotalServicedArea = helpTet;
 
             // Wiederholung Zeit- und Zonensumme
-            foreach( DIN18599DataModel.P7Cooling.P7ACSystemUnit v in gjr.UnitAC.Values )
+            foreach( DIN18599DataModel.P7Cooling.P7ACSystemUnit v in calculatedBuilding.UnitAC.Values )
             {
                 // Auswertung
                 Add(v.ResultsEnergy.Annual.fQ_m_ac, thisG.EnergyAbsolute );
 
-                gjq.MoistenerSystem.ListDistribution.Add(
+                reportBuilding.MoistenerSystem.ListDistribution.Add(
                     new AlsaDex.Distribution()
                     {
                         classifiedAs = "Number=QNG@" + v.theLCACalculationData.strQNGCode,
@@ -393,14 +393,14 @@ namespace DalveDex
         private void MapPhotovoltaic()
         {
             // Abkürzung (es wird verwendet, da hier sind alle Daten zur QNG)
-            if( gjq.ElectricalSystem == null )
-                gjq.ElectricalSystem = new AlsaDex.ElectricalSystem();
+            if( reportBuilding.ElectricalSystem == null )
+                reportBuilding.ElectricalSystem = new AlsaDex.ElectricalSystem();
 
             // Liste von PV-Anlagen anlegen
-            gjq.ElectricalSystem.PhotovoltaicField = new List<AlsaDex.PhotovoltaicField>();
+            reportBuilding.ElectricalSystem.PhotovoltaicField = new List<AlsaDex.PhotovoltaicField>();
 
             // PV-Liste durchlaufen
-            foreach( DIN18599DataModel.P9Renewable.P9RenewableGeneratorPV g in gjr.UnitRenewable.GetPVGenerators() )
+            foreach( DIN18599DataModel.P9Renewable.P9RenewableGeneratorPV g in calculatedBuilding.UnitRenewable.GetPVGenerators() )
             {
                 // Zuordnung
                 AlsaDex.PhotovoltaicField help =
@@ -425,7 +425,7 @@ namespace DalveDex
                 help.YieldsOfPlant = g.Q_f_prod_PV.fValue;
 
                 // Hinzufügen
-                gjq.ElectricalSystem.PhotovoltaicField.Add(help);
+                reportBuilding.ElectricalSystem.PhotovoltaicField.Add(help);
             }
         }
 
@@ -434,17 +434,17 @@ namespace DalveDex
         private void MapWEA()
         {
             // Abkürzung
-            if( gjq.ElectricalSystem == null )
-                gjq.ElectricalSystem = new AlsaDex.ElectricalSystem();
+            if( reportBuilding.ElectricalSystem == null )
+                reportBuilding.ElectricalSystem = new AlsaDex.ElectricalSystem();
 
             // Liste von Kleinstwindeanlagen
-            gjq.ElectricalSystem.MicroWindPower = new List<AlsaDex.MicroWindPower>();
+            reportBuilding.ElectricalSystem.MicroWindPower = new List<AlsaDex.MicroWindPower>();
 
             // Windanlagen-Liste durchlaufen
-            foreach( DIN18599DataModel.P9Renewable.P9RenewableGeneratorWind g in gjr.UnitRenewable.GetWindGenerators() )
+            foreach( DIN18599DataModel.P9Renewable.P9RenewableGeneratorWind g in calculatedBuilding.UnitRenewable.GetWindGenerators() )
             {
                 // Zuordnung
-                gjq.ElectricalSystem.MicroWindPower.Add(new AlsaDex.MicroWindPower
+                reportBuilding.ElectricalSystem.MicroWindPower.Add(new AlsaDex.MicroWindPower
                 {
                     /// Bezeichnung der Windenergieanlage
                     Description = g.strName,
@@ -469,15 +469,15 @@ namespace DalveDex
         private void MapKWK()
         {
             // Abkürzung
-            if( gjq.ElectricalSystem == null )
-                gjq.ElectricalSystem = new AlsaDex.ElectricalSystem();
+            if( reportBuilding.ElectricalSystem == null )
+                reportBuilding.ElectricalSystem = new AlsaDex.ElectricalSystem();
 
             // keine Liste, Zwischenknoten
             AlsaDex.CHPUnitInBuilding thisL =
-                gjq.ElectricalSystem.CHPUnitInBuilding = new AlsaDex.CHPUnitInBuilding();
+                reportBuilding.ElectricalSystem.CHPUnitInBuilding = new AlsaDex.CHPUnitInBuilding();
 
             // Gerät durchsuchen
-            foreach( DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit unitL in gjr.UnitHeating.Values )
+            foreach( DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit unitL in calculatedBuilding.UnitHeating.Values )
             {
                 // Einzelnes Gerät
                 foreach( DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gen in unitL.Generators )
@@ -524,10 +524,10 @@ namespace DalveDex
         private void MapBalance()
         {
             // Abkürzung
-            DIN18599DataModel.P9Renewable.P9ResultsEnergyRenewable hresults = gjr.UnitRenewable.ResultsEnergy;
+            DIN18599DataModel.P9Renewable.P9ResultsEnergyRenewable hresults = calculatedBuilding.UnitRenewable.ResultsEnergy;
 
             // Abkürzung
-            gjq.ElectricalSystem.Balance = new AlsaDex.ElectricityBalance
+            reportBuilding.ElectricalSystem.Balance = new AlsaDex.ElectricityBalance
             {
                 Supply = new AlsaDex.ElectricalEnergy
                 {
@@ -561,26 +561,26 @@ namespace DalveDex
         private void MapBattery()
         {
             // Baustein Batteriespeicher
-            if( gjr.UnitRenewable.bHasBattery == true )
+            if( calculatedBuilding.UnitRenewable.bHasBattery == true )
             {
                 // Abkürzung (es wird verwendet, da hier sind alle Daten zur QNG)
-                if( gjq.ElectricalSystem == null )
-                    gjq.ElectricalSystem = new AlsaDex.ElectricalSystem();
+                if( reportBuilding.ElectricalSystem == null )
+                    reportBuilding.ElectricalSystem = new AlsaDex.ElectricalSystem();
 
                 // Erzeugung
-                gjq.ElectricalSystem.BatteryStorage = new AlsaDex.BatteryStorage();
+                reportBuilding.ElectricalSystem.BatteryStorage = new AlsaDex.BatteryStorage();
 
                 /// F9.05-08 - Batteriwirkungsgrad
-                gjq.ElectricalSystem.BatteryStorage.BatteryEfficiency = gjr.UnitRenewable.Battery.feta;
+                reportBuilding.ElectricalSystem.BatteryStorage.BatteryEfficiency = calculatedBuilding.UnitRenewable.Battery.feta;
 
                 /// F9.33-36 - nutzbare Kapazität einer Batterie
-                gjq.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = gjr.UnitRenewable.Battery.fC_eff;
+                reportBuilding.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = calculatedBuilding.UnitRenewable.Battery.fC_eff;
 
             }
             else
             {
                 // Baustein Batteriespeicher entfernen (nicht vorhanden)
-                gjq.ElectricalSystem.BatteryStorage = null;
+                reportBuilding.ElectricalSystem.BatteryStorage = null;
             }
         }
 
@@ -592,13 +592,13 @@ namespace DalveDex
         private void MapNetwork()
         {
             // Systemknoten 
-            gjq.ThermalGridIntegration = new AlsaDex.ThermalGridIntegration();
+            reportBuilding.ThermalGridIntegration = new AlsaDex.ThermalGridIntegration();
 
             // Liste
-            gjq.ThermalGridIntegration.HeatingNetworkConnection = new List<AlsaDex.NetworkConnectionCharacteristic>();
+            reportBuilding.ThermalGridIntegration.HeatingNetworkConnection = new List<AlsaDex.NetworkConnectionCharacteristic>();
 
             // Einzelne Anlage 
-            foreach( DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit gunit in gjr.UnitHeating.Values )
+            foreach( DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit gunit in calculatedBuilding.UnitHeating.Values )
             {
                 // Komponente in der Anlage
                 foreach( DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gen in gunit.Generators )
@@ -611,13 +611,13 @@ namespace DalveDex
                             gen as DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorDistrictComponent;
 
                         // Abkürzung
-                        DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource ES = gjr.GetEnergySource(help.strEnergySource);
+                        DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource ES = calculatedBuilding.GetEnergySource(help.strEnergySource);
 
                         // gefunden?
                         if( ES != null )
                         {
                             // in Abhängigkeit von der verwendeten Fernwärmebauweise
-                            gjq.ThermalGridIntegration.HeatingNetworkConnection.Add(
+                            reportBuilding.ThermalGridIntegration.HeatingNetworkConnection.Add(
                                 new AlsaDex.NetworkConnectionCharacteristic()
                                 {
                                     NetworkOperator = ES.strName,
@@ -634,7 +634,7 @@ namespace DalveDex
 
 
             // Einzelne Anlage 
-            foreach( DIN18599DataModel.P7Cooling.P7ColdGenerationUnit cunit in gjr.UnitCooling.Values )
+            foreach( DIN18599DataModel.P7Cooling.P7ColdGenerationUnit cunit in calculatedBuilding.UnitCooling.Values )
             {
                 // Komponente in der Anlage
                 foreach( DIN18599DataModel.P7Cooling.P7ColdGeneratorComponent gen in cunit.Generators )
@@ -644,12 +644,12 @@ namespace DalveDex
                         ( gen as DIN18599DataModel.P7Cooling.P7ColdGeneratorComponentCompressionChiller ).bIsDistrictCooling )
                     {
                         // Abkürzung
-                        DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource ES = gjr.GetEnergySource(gen.strEnergySource);
+                        DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource ES = calculatedBuilding.GetEnergySource(gen.strEnergySource);
 
                         // gefunden?
                         if( ES != null )
                         {
-                            gjq.ThermalGridIntegration.CoolingNetworkConnection.Add(
+                            reportBuilding.ThermalGridIntegration.CoolingNetworkConnection.Add(
                                 new AlsaDex.NetworkConnectionCharacteristic()
                                 {
                                     NetworkOperator = ES.strName,
@@ -779,7 +779,7 @@ namespace DalveDex
 
                 // False, wird bei FErnwärme nicht verwendet, bzw wäre hier Strom
                 // F9.28-54 -- Energieträger
-                EnergyCarrier = gjr.GetEnergySource(thisG.strEnergySource) != null ? gjr.GetEnergySource(thisG.strEnergySource).strName : null,
+                EnergyCarrier = calculatedBuilding.GetEnergySource(thisG.strEnergySource) != null ? calculatedBuilding.GetEnergySource(thisG.strEnergySource).strName : null,
 
                 // F9.72-75 -- Wärmeleistung
                 Power = thisG.fQdot_N,
@@ -1077,7 +1077,7 @@ namespace DalveDex
         private DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit GetHeating(DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit u)
         {
             // nach der ID passende finden
-            foreach( DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit unitH in gjr.UnitHeating.Values )
+            foreach( DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit unitH in calculatedBuilding.UnitHeating.Values )
             {
                 foreach( DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent gt in unitH.Generators )
                     if( gt.strLinkedDHWUnitID == u.strObjectID )

@@ -66,7 +66,7 @@ namespace DalveDex
         {
             // from solretecZone extract the surrounding building fabrics and map as objectIDs in each DIN18599-zone
 
-            A.idgOverlaps.RawBuildingFabrics_Aggregate(solretecZone.BuildingFabric, gjq.BuildingFabric.RawElements);
+            A.idgOverlaps.RawBuildingFabrics_Aggregate(solretecZone.BuildingFabric, reportBuilding.BuildingFabric.RawElements);
         }
     }
 }

@@ -12,35 +12,35 @@ namespace DalveDex
         {
             // The cooling collections are scanned once per emission type or feature. Each check
             // below adds one mapping on its own, so several can apply to the same building.
-            if (gjr.UnitCooling.Values.Count > 0)
-                if (gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.CoolCeiling).Any())
+            if (calculatedBuilding.UnitCooling.Values.Count > 0)
+                if (calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.CoolCeiling).Any())
                 { this.CircuitLDSC(); }  
             // The cold-water circuit mapping applies with a cooling ceiling or with any cold-water
             // circuit at all, even when there are no cooling units.
-            if ((gjr.UnitCooling.Values.Count > 0
+            if ((calculatedBuilding.UnitCooling.Values.Count > 0
             && 
-            gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.CoolCeiling).Any()) || gjr.CircuitColdWater.Values.Count >0)
+            calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.CoolCeiling).Any()) || calculatedBuilding.CircuitColdWater.Values.Count >0)
             { this.CircuitCW(); }   
-            if (gjr.UnitCooling.Values.Count > 0)
-                if (gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.CoolFloor).Any())
+            if (calculatedBuilding.UnitCooling.Values.Count > 0)
+                if (calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.CoolFloor).Any())
                 { this.UnitCFloor(); }      
-            if (gjr.UnitCooling.Values.Count > 0)
-                if (gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.bHasCoolWheel == true).Any())
+            if (calculatedBuilding.UnitCooling.Values.Count > 0)
+                if (calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.bHasCoolWheel == true).Any())
                 { this.UnitCRecup(); }      
-            if (gjr.UnitCooling.Values.Count > 0)
-                if (gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.bHasCoolWin == true).Any())
+            if (calculatedBuilding.UnitCooling.Values.Count > 0)
+                if (calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.bHasCoolWin == true).Any())
                 { this.UnitCoolWinSec(); }   
-            if (gjr.UnitCooling.Values.Count > 0)
-                if (gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.bHasCoolDryer == true).Any())
+            if (calculatedBuilding.UnitCooling.Values.Count > 0)
+                if (calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.bHasCoolDryer == true).Any())
                 { this.UnitCoolDryer(); }   
-            if (gjr.CircuitAir.Values.Count>0)
+            if (calculatedBuilding.CircuitAir.Values.Count>0)
                 { this.CircuitAHU(); }  
-            if (gjr.CircuitHeatAirRV.Values.Count >0)
+            if (calculatedBuilding.CircuitHeatAirRV.Values.Count >0)
                { this.CircuitHAirRV(); }
             // The AC circuit mapping follows the same rule: a convector AC unit or any AC
             // cold-water circuit is enough.
-            if ((gjr.UnitCooling.Values.Count > 0 
-                && gjr.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.ConvectorAC).Any()) || gjr.CircuitColdWaterAC.Values.Count >0)
+            if ((calculatedBuilding.UnitCooling.Values.Count > 0 
+                && calculatedBuilding.UnitCooling.Values.Cast<DIN18599DataModel.P7Cooling.P7ColdGenerationUnit>().Where(m => m.enCoolemissionstype == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEmissionsType.ConvectorAC).Any()) || calculatedBuilding.CircuitColdWaterAC.Values.Count >0)
             { this.CircuitAC();  } 
         }
 
@@ -50,8 +50,8 @@ namespace DalveDex
         /// </summary>
         private void Filter3C5CUnitAC()
         {
-            if (gjr.UnitAC.Values.Count > 0)
-                if (gjr.UnitAC.Values.Cast<DIN18599DataModel.P7Cooling.P7ACSystemUnit>().Where(m =>
+            if (calculatedBuilding.UnitAC.Values.Count > 0)
+                if (calculatedBuilding.UnitAC.Values.Cast<DIN18599DataModel.P7Cooling.P7ACSystemUnit>().Where(m =>
                 (
                 (m.eCoolEquipmentType == DIN18599DataModel.DIN18599Enumerations.P7Enums.CoolEquipmentType.AirCooledSplitEvaporator)
                 ||
@@ -67,28 +67,28 @@ namespace DalveDex
 
         private void Filter3C4RenewabelEnergy()
         {
-            if (gjr.UnitRenewable.GetPVGenerators().Count > 0)
+            if (calculatedBuilding.UnitRenewable.GetPVGenerators().Count > 0)
             { this.AddParamPV();  } 
-            if (gjr.UnitRenewable.bHasBattery)
+            if (calculatedBuilding.UnitRenewable.bHasBattery)
             { this.AddParamBattery();  } 
             // The grid mapping applies with any PV or wind generator, or when the grid need is
             // positive, even with no generators at all.
-            if (gjr.UnitRenewable.GetPVGenerators().Count > 0 
-                || gjr.UnitRenewable.GetWindGenerators().Count > 0 
-                || (double)gjr.UnitRenewable.ResultsEnergy.Q_gridneed.fValue > 0)
+            if (calculatedBuilding.UnitRenewable.GetPVGenerators().Count > 0 
+                || calculatedBuilding.UnitRenewable.GetWindGenerators().Count > 0 
+                || (double)calculatedBuilding.UnitRenewable.ResultsEnergy.Q_gridneed.fValue > 0)
             { this.AddParamElectricityGrid();  } 
-            if (gjr.UnitRenewable.GetWindGenerators().Count > 0)
+            if (calculatedBuilding.UnitRenewable.GetWindGenerators().Count > 0)
             { this.AddParamWindTurbine();  } 
-            if (gjr.UnitHeating.Values.Count > 0)
-               if (gjr.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>()
+            if (calculatedBuilding.UnitHeating.Values.Count > 0)
+               if (calculatedBuilding.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>()
                         .SelectMany(x => x.Generators, (x, c) => new { Unit = x, Generator = c })
                         .Where(g => g.Generator.GetGenerator().GetParameter<DIN18599DataModel.P0GeneralParameters.P0ParameterInt>("Energy_Source") != null
                             && g.Generator.GetGenerator().GetParameter<DIN18599DataModel.P0GeneralParameters.P0ParameterInt>("Energy_Source").iValueNonConvertional == (int)DIN18599DataModel.P0GeneralModel.enumENERGY_SOURCE.WOOD)
                         .Select(g => g.Unit).Any()
             )
             { this.AddParamBoilerWood();  } 
-            if (gjr.UnitHeating.Values.Count > 0)
-               if (gjr.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>()
+            if (calculatedBuilding.UnitHeating.Values.Count > 0)
+               if (calculatedBuilding.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>()
                         .SelectMany(x => x.Generators, (x, c) => new { Unit = x, Generator = c })
                         .Where(g => g.Generator.GetGenerator().GetParameter<DIN18599DataModel.P0GeneralParameters.P0ParameterInt>("Energy_Source") != null
                             && g.Generator.GetGenerator().GetParameter<DIN18599DataModel.P0GeneralParameters.P0ParameterInt>("Energy_Source").iValueNonConvertional == (int)DIN18599DataModel.P0GeneralModel.enumENERGY_SOURCE.CHIPS)
@@ -103,18 +103,18 @@ namespace DalveDex
         /// </summary>
         private void FilterVisibilities()
         {
-            if (gjp.Visibilities.IsHeated)
+            if (reportProject.Visibilities.IsHeated)
             { this.Heating();  } 
-            if (gjp.Visibilities.HasDHW)
+            if (reportProject.Visibilities.HasDHW)
             { this.DHW();  } 
-            if (gjp.Visibilities.IsCooled)
+            if (reportProject.Visibilities.IsCooled)
             { this.Cooling();  } 
-            if (gjp.Visibilities.IsMechanicallyVentilated)
+            if (reportProject.Visibilities.IsMechanicallyVentilated)
             { this.MechanicallyVentilatedSM();  } 
             // The pellet boiler mapping sits here rather than in the renewable filter, so it
             // depends on this method being called.
-            if (gjr.UnitHeating.Values.Count > 0)
-               if (gjr.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>()
+            if (calculatedBuilding.UnitHeating.Values.Count > 0)
+               if (calculatedBuilding.UnitHeating.Values.Cast<DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit>()
                         .SelectMany(x => x.Generators, (x, c) => new { Unit = x, Generator = c })
                         .Where(g => g.Generator.GetGenerator().GetParameter<DIN18599DataModel.P0GeneralParameters.P0ParameterInt>("Energy_Source") != null
                             && g.Generator.GetGenerator().GetParameter<DIN18599DataModel.P0GeneralParameters.P0ParameterInt>("Energy_Source").iValueNonConvertional == (int)DIN18599DataModel.P0GeneralModel.enumENERGY_SOURCE.PELLETS)
@@ -131,9 +131,9 @@ namespace DalveDex
         /// </summary>
         private void Heating()
         {
-            AlsaDex.BuildingCharacteristics characteristics = gjq.Characteristics;
+            AlsaDex.BuildingCharacteristics characteristics = reportBuilding.Characteristics;
 
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit unit in gjr.UnitHeating.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit unit in calculatedBuilding.UnitHeating.Values)
             {
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent generator in unit.Generators)
                 {
@@ -287,7 +287,7 @@ namespace DalveDex
                 }
             }
 
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterCircuit circuit in gjr.CircuitHeatWater.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatWaterCircuit circuit in calculatedBuilding.CircuitHeatWater.Values)
             {
                 // A circuit with no distribution counts as decentral heating.
                 if (circuit.Distributions.Count == 0)
@@ -314,12 +314,12 @@ namespace DalveDex
                 }
             }
 
-            foreach (DIN18599DataModel.P0GeneralModel.P0UnitCircuitInterrelationElement interrelation in gjr.UnitCircuitInterrelation.Interrelations.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0UnitCircuitInterrelationElement interrelation in calculatedBuilding.UnitCircuitInterrelation.Interrelations.Values)
             {
                 // Any interrelation whose contribution is below 1 marks the shares as planned. A
                 // unit with one generator at 0.6 and another at 0.4 sets this flag, and can set
                 // the standard-share flag from the loop above as well.
-                if (gjr.GetUnitSafe(interrelation.strIDUnit) is DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit 
+                if (calculatedBuilding.GetUnitSafe(interrelation.strIDUnit) is DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit 
                     && interrelation.fContribution < 1)
                 {
                     characteristics.Heating.AreHeatingContributionFactorsForMultiGeneratorSystemsFromDetailedPlanning = true;
@@ -333,9 +333,9 @@ namespace DalveDex
         /// </summary>
         private void DHW()
         {
-            AlsaDex.BuildingCharacteristics characteristics = gjq.Characteristics;
+            AlsaDex.BuildingCharacteristics characteristics = reportBuilding.Characteristics;
 
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit unit in gjr.UnitDHW.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit unit in calculatedBuilding.UnitDHW.Values)
             {
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent generator in unit.Generators)
                 {
@@ -348,7 +348,7 @@ namespace DalveDex
                 }
             }
 
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P8DHWCircuit circuit in gjr.CircuitDHW.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P8DHWCircuit circuit in calculatedBuilding.CircuitDHW.Values)
             {
                 if (circuit.Distributions.Count == 0)
                 {
@@ -407,11 +407,11 @@ namespace DalveDex
                 }
             }
 
-            foreach (DIN18599DataModel.P0GeneralModel.P0UnitCircuitInterrelationElement interrelation in gjr.UnitCircuitInterrelation.Interrelations.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0UnitCircuitInterrelationElement interrelation in calculatedBuilding.UnitCircuitInterrelation.Interrelations.Values)
             {
                 // Only units that resolve to a DHW generation unit count here. Interrelations
                 // pointing to heating units are handled in Heating().
-                if (gjr.GetUnitSafe(interrelation.strIDUnit) is DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit 
+                if (calculatedBuilding.GetUnitSafe(interrelation.strIDUnit) is DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit 
                     && interrelation.fContribution < 1)
                 {
                     characteristics.DHW.AreDHWContributionFactorsForMultiGeneratorSystemsFromDetailedPlanning = true;

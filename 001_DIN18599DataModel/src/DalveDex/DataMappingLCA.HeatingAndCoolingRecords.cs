@@ -18,7 +18,7 @@ namespace DalveDex
             // Every heating list is rebuilt from scratch on each call, so earlier generation,
             // storage, distribution and emission entries for HeatingSystemAC are always replaced,
             // never appended to.
-            var outputSystem = this.gjq.HeatingSystemAC;
+            var outputSystem = this.reportBuilding.HeatingSystemAC;
             // Generator indices run across all heating units and are never reset, so each
             // generator gets a unique index within ListGeneration.
             var outputGeneratorCounter = 1;
@@ -28,7 +28,7 @@ namespace DalveDex
             var unitCounter = 1;
             outputSystem.ListGeneration = new List<AlsaDex.Generation>();
             outputSystem.ListStorage = new List<AlsaDex.Storage>();
-            foreach (var inputUnit in this.gjr.UnitHeating.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitHeating.Values)
             {
                 // A unit whose combined annual demand (fQ_h_ac.b plus fQ_rv.b) is below 0.0001 is
                 // treated as unused. Its generators and storages are left out and unitCounter is
@@ -38,7 +38,7 @@ namespace DalveDex
                     continue;
                 }
 
-                // Generator loss, output and produced energy are multiplied by this.gjt. COP and
+                // Generator loss, output and produced energy are multiplied by this.inverseConditionedArea. COP and
                 // ExpenditureNumber are ratios and stay unweighted. Example: output 90, loss 15,
                 // produced 5 gives final energy in 100, COP 0.9 and expenditure number about 1.11.
                 // Both ratios are set to 0 when final energy in is 0.1 or less, which avoids
@@ -68,16 +68,16 @@ namespace DalveDex
                         },
                         BalancingOfGeneratedEnergy = new AlsaDex.BalancingOfGeneratedEnergy
                         {
-                            GeneratorLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.gjt,
-                            EnergyOutput = inputGenerator.fQ_outg_w_g.fValue * this.gjt,
-                            TotalFinalEnergy = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue) * this.gjt,
-                            ProducedEnergy = inputGenerator.ResultsEnergy.fQ_x_prod.fValue * this.gjt,
-                            FinalEnergyIn = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) * this.gjt
+                            GeneratorLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            EnergyOutput = inputGenerator.fQ_outg_w_g.fValue * this.inverseConditionedArea,
+                            TotalFinalEnergy = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
+                            ProducedEnergy = inputGenerator.ResultsEnergy.fQ_x_prod.fValue * this.inverseConditionedArea,
+                            FinalEnergyIn = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.gjt,
-                            AuxiliaryEnergy = inputGenerator.ResultsEnergy.fQ_x_aux.fValue * this.gjt,
+                            HeatLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputGenerator.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             COP = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (inputGenerator.fQ_outg_w_g.fValue) / (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0f,
                             ExpenditureNumber = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (inputGenerator.fQ_outg_w_g.fValue / (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0f
                         },
@@ -121,8 +121,8 @@ namespace DalveDex
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputStorage.ResultsEnergy.fQ_x.fValue * this.gjt,
-                            AuxiliaryEnergy = inputStorage.ResultsEnergy.fQ_x_aux.fValue * this.gjt,
+                            HeatLoss = inputStorage.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputStorage.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = inputUnit.ExpenditureNumbers.e_s.fe
                         },
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
@@ -151,7 +151,7 @@ namespace DalveDex
             var controlAndEmissionCounter = 1;
             outputSystem.ListDistribution = new List<AlsaDex.Distribution>();
             outputSystem.ListControlAndEmission = new List<AlsaDex.ControlAndEmission>();
-            foreach (var inputDistribution in this.gjr.CircuitHeatWaterAC.Values)
+            foreach (var inputDistribution in this.calculatedBuilding.CircuitHeatWaterAC.Values)
             {
                 outputSystem.ListDistribution.Add(new AlsaDex.Distribution
                 {
@@ -161,8 +161,8 @@ namespace DalveDex
                     SystemInfo = new AlsaDex.SystemInfo { Description = inputDistribution.strName },
                     EnergyResults = new AlsaDex.HVACEnergyResults
                     {
-                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_rv.d * this.gjt,
-                        AuxiliaryEnergy = inputDistribution.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.gjt,
+                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_rv.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = inputDistribution.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = inputDistribution.ExpenditureNumbers.e_d.fe
                     },
                     SuppliedAreaGeometry = this.TranslateCharacteristicGeometry(new AlsaDex.CharacteristicGeometry(), inputDistribution.Geometry),
@@ -198,13 +198,13 @@ namespace DalveDex
                         Integration = new AlsaDex.Integration
                         {
                             EnergyFrom = outputSystem.ListDistribution.LastOrDefault().Link(),
-                            SupplyTo = this.gjq.GetZoneByID(inputEmission.strIDLink) != null ? this.gjq.GetZoneByID(inputEmission.strIDLink).Link() : null,
+                            SupplyTo = this.reportBuilding.GetZoneByID(inputEmission.strIDLink) != null ? this.reportBuilding.GetZoneByID(inputEmission.strIDLink).Link() : null,
                             Contribution = inputEmission.fContribution
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputEmission.ResultsEnergy.fQ_x.fValue * this.gjt,
-                            AuxiliaryEnergy = inputEmission.ResultsEnergy.fQ_x_aux.fValue * this.gjt
+                            HeatLoss = inputEmission.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputEmission.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea
                         }
                     });
                 }
@@ -222,17 +222,17 @@ namespace DalveDex
             // This assigns a fresh HVACSystem, which discards anything already in CoolingSystem.
             // RecordCoolingGeneratorsAndProducers reuses an existing CoolingSystem, so it has to
             // run after this method for both parts to end up on one object.
-            this.gjq.CoolingSystem = new AlsaDex.HVACSystem();
-            var outputEnergyBalance = this.gjq.CoolingSystem.EnergyBalance = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
+            this.reportBuilding.CoolingSystem = new AlsaDex.HVACSystem();
+            var outputEnergyBalance = this.reportBuilding.CoolingSystem.EnergyBalance = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
             // The conditioned area covers every thermally conditioned zone. The serviced area
             // below counts only the zones with static cooling.
-            outputEnergyBalance.TotalConditionedArea = this.gjr.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            outputEnergyBalance.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             outputEnergyBalance.EnergyAbsolute = new AlsaDex.HVACEnergyForConditionedAreas();
             var totalServicedArea = 0.0f;
             var numberOfServicedZones = 0;
             // Only zones with IsCooledByStaticSystem add their fA_NGF and count as serviced. With
             // no such zones, both totals stay 0.
-            foreach (var zone in this.gjr.Zones.Values)
+            foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
                 if (!zone.ResultsParameterZone.IsCooledByStaticSystem)
                 {
@@ -248,7 +248,7 @@ namespace DalveDex
             // Each cooling unit's annual fQ_c result is merged into the same EnergyAbsolute
             // object. The result therefore depends on how TranslateEnergyResultToP0EnergyResult
             // combines repeated calls.
-            foreach (var inputUnit in this.gjr.UnitCooling.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitCooling.Values)
             {
                 TranslateEnergyResultToP0EnergyResult(inputUnit.ResultsEnergy.Annual.fQ_c, outputEnergyBalance.EnergyAbsolute);
             }
@@ -261,10 +261,10 @@ namespace DalveDex
         {
             // Reuses the system created by RecordCoolingEnergyForNonResidentialAll when present,
             // so its EnergyBalance is kept. Only the lists below are replaced.
-            var outputSystem = this.gjq.CoolingSystem;
+            var outputSystem = this.reportBuilding.CoolingSystem;
             if (outputSystem == null)
             {
-                outputSystem = this.gjq.CoolingSystem = new AlsaDex.HVACSystem();
+                outputSystem = this.reportBuilding.CoolingSystem = new AlsaDex.HVACSystem();
             }
 
             var outputGeneratorCounter = 1;
@@ -272,7 +272,7 @@ namespace DalveDex
             var storageCounter = 1;
             outputSystem.ListGeneration = new List<AlsaDex.Generation>();
             outputSystem.ListStorage = new List<AlsaDex.Storage>();
-            foreach (var inputUnit in this.gjr.UnitCooling.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitCooling.Values)
             {
                 // Energy figures come from the unit, not the generator. When a unit has several
                 // generators, each one repeats the unit's full output, regeneration and power,
@@ -307,21 +307,21 @@ namespace DalveDex
                         BalancingOfGeneratedEnergy = new AlsaDex.BalancingOfGeneratedEnergy
                         {
                             GeneratorLoss = gCostAndEnvirFactor,
-                            EnergyOutput = inputUnit.ResultsEnergy.Annual.fQ_c.outg * this.gjt,
-                            TotalFinalEnergy = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor) * this.gjt,
-                            ProducedEnergy = inputUnit.ResultsEnergy.Annual.fQ_c.reg * this.gjt,
-                            FinalEnergyIn = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) * this.gjt
+                            EnergyOutput = inputUnit.ResultsEnergy.Annual.fQ_c.outg * this.inverseConditionedArea,
+                            TotalFinalEnergy = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor) * this.inverseConditionedArea,
+                            ProducedEnergy = inputUnit.ResultsEnergy.Annual.fQ_c.reg * this.inverseConditionedArea,
+                            FinalEnergyIn = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) * this.inverseConditionedArea
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
                             HeatLoss = gCostAndEnvirFactor,
-                            AuxiliaryEnergy = inputGenerator.Q_aux_C_f_therm.fValue * this.gjt,
+                            AuxiliaryEnergy = inputGenerator.Q_aux_C_f_therm.fValue * this.inverseConditionedArea,
                             COP = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? inputUnit.ResultsEnergy.Annual.fQ_c.outg / (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) : 0f,
                             ExpenditureNumber = (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg) > 0.1f ? 1 / (inputUnit.ResultsEnergy.Annual.fQ_c.outg / (inputUnit.ResultsEnergy.Annual.fQ_c.outg + gCostAndEnvirFactor - inputUnit.ResultsEnergy.Annual.fQ_c.reg)) : 0f
                         },
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
-                            EnergyCarrier = inputGenerator.strEnergySource != null ? this.gjr.GetEnergySource(inputGenerator.strEnergySource)?.strName : null,
+                            EnergyCarrier = inputGenerator.strEnergySource != null ? this.calculatedBuilding.GetEnergySource(inputGenerator.strEnergySource)?.strName : null,
                             Power = inputUnit.OperatingData.fQdot_c_x_max,
                             TypeOfRecooling = inputGenerator.Generator == null ? default : TranslateTypeOfRecooling(inputGenerator.Generator.enumRecooling)
                         },
@@ -348,8 +348,8 @@ namespace DalveDex
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputUnit.ResultsEnergy.Annual.fQ_c.s * this.gjt,
-                            AuxiliaryEnergy = inputUnit.ResultsEnergy.Annual.fQ_c_aux.s_aux * this.gjt,
+                            HeatLoss = inputUnit.ResultsEnergy.Annual.fQ_c.s * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputUnit.ResultsEnergy.Annual.fQ_c_aux.s_aux * this.inverseConditionedArea,
                             ExpenditureNumber = inputUnit.ExpenditureNumbers.e_s.fe
                         }
                     });
@@ -365,7 +365,7 @@ namespace DalveDex
             outputSystem.ListControlAndEmission = new List<AlsaDex.ControlAndEmission>();
             // Cooling circuits carry supply and return temperatures in a Specification that is
             // created here, before TranslateComponentData receives the distribution.
-            foreach (var inputDistribution in this.gjr.CircuitColdWater.Values)
+            foreach (var inputDistribution in this.calculatedBuilding.CircuitColdWater.Values)
             {
                 outputSystem.ListDistribution.Add(new AlsaDex.Distribution
                 {
@@ -375,8 +375,8 @@ namespace DalveDex
                     SystemInfo = new AlsaDex.SystemInfo { Description = inputDistribution.strName },
                     EnergyResults = new AlsaDex.HVACEnergyResults
                     {
-                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_c.d * this.gjt,
-                        AuxiliaryEnergy = inputDistribution.ResultsEnergy.Annual.fQ_c_aux.d_aux * this.gjt,
+                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_c.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = inputDistribution.ResultsEnergy.Annual.fQ_c_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = inputDistribution.ExpenditureNumbers.e_d.fe
                     },
                     Specification = new AlsaDex.Specification
@@ -416,13 +416,13 @@ namespace DalveDex
                         Integration = new AlsaDex.Integration
                         {
                             EnergyFrom = distribution.Link(),
-                            EnergyTo = this.gjq.GetZoneByID(inputEmission.strIDLink) != null ? this.gjq.GetZoneByID(inputEmission.strIDLink).Link() : null,
+                            EnergyTo = this.reportBuilding.GetZoneByID(inputEmission.strIDLink) != null ? this.reportBuilding.GetZoneByID(inputEmission.strIDLink).Link() : null,
                             Contribution = inputEmission.fContribution
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputEmission.ResultsEnergyCold.fQ_x.fValue * this.gjt,
-                            AuxiliaryEnergy = inputEmission.ResultsEnergyCold.fQ_x_aux.fValue * this.gjt,
+                            HeatLoss = inputEmission.ResultsEnergyCold.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputEmission.ResultsEnergyCold.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (inputEmission.ResultsEnergyCold.fQ_x.fValue + inputEmission.OperatingData.fQ_c_b) / inputEmission.OperatingData.fQ_c_b
                         }
                     });
@@ -437,12 +437,12 @@ namespace DalveDex
         {
             // Creates CoolingSystemAC only when it is missing, so the energy balances and other
             // lists already stored there are kept.
-            if (this.gjq.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
             }
 
-            var outputSystem = this.gjq.CoolingSystemAC;
+            var outputSystem = this.reportBuilding.CoolingSystemAC;
             var controlAndEmissionCounter = 1;
             var distributionCounter = 1;
             // Only the NonRes lists are replaced here. The Res lists belong to
@@ -451,7 +451,7 @@ namespace DalveDex
             outputSystem.ListDistributionNonRes = new List<AlsaDex.Distribution>();
             // OutdoorDuctSurface is read from the first entry in Distributions. When there are
             // none, TechnicalCharacteristic stays null.
-            foreach (var inputDistribution in this.gjr.CircuitAir.Values)
+            foreach (var inputDistribution in this.calculatedBuilding.CircuitAir.Values)
             {
                 outputSystem.ListDistributionNonRes.Add(new AlsaDex.Distribution
                 {
@@ -461,7 +461,7 @@ namespace DalveDex
                     SystemInfo = new AlsaDex.SystemInfo { Description = inputDistribution.strName },
                     EnergyResults = new AlsaDex.HVACEnergyResults
                     {
-                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_vh.d * this.gjt,
+                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_vh.d * this.inverseConditionedArea,
                         ExpenditureNumber = inputDistribution.ExpenditureNumbers.e_d.fe
                     },
                     TechnicalCharacteristic = inputDistribution.Distributions.Count > 0 ? new AlsaDex.TechnicalCharacteristic { OutdoorDuctSurface = (inputDistribution.Distributions[0] as DIN18599DataModel.P7Cooling.P7AirDistribution).fA_K_A } : null
@@ -481,13 +481,13 @@ namespace DalveDex
                         Integration = new AlsaDex.Integration
                         {
                             EnergyFrom = outputSystem.ListDistributionNonRes.LastOrDefault().Link(),
-                            SupplyTo = this.gjq.GetZoneByID(inputEmission.strIDLink) != null ? this.gjq.GetZoneByID(inputEmission.strIDLink).Link() : null,
+                            SupplyTo = this.reportBuilding.GetZoneByID(inputEmission.strIDLink) != null ? this.reportBuilding.GetZoneByID(inputEmission.strIDLink).Link() : null,
                             Contribution = inputEmission.fContribution
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputEmission.ResultsEnergyHeat.fQ_x.fValue * this.gjt,
-                            AuxiliaryEnergy = inputEmission.ResultsEnergyHeat.fQ_x_aux.fValue * this.gjt,
+                            HeatLoss = inputEmission.ResultsEnergyHeat.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputEmission.ResultsEnergyHeat.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (inputEmission.ResultsEnergyHeat.fQ_x.fValue + inputEmission.OperatingData.fQ_h_ac_b) / inputEmission.OperatingData.fQ_h_ac_b
                         }
                     });
@@ -501,18 +501,18 @@ namespace DalveDex
         private void RecordCoolingCirculationWater()
         {
             // Shares CoolingSystemAC with the air path; only the Res lists are replaced.
-            if (this.gjq.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
             }
 
-            var outputSystem = this.gjq.CoolingSystemAC;
+            var outputSystem = this.reportBuilding.CoolingSystemAC;
 
             var controlAndEmissionCounter = 1;
             var distributionCounter = 1;
             outputSystem.ListControlAndEmissionRes = new List<AlsaDex.ControlAndEmission>();
             outputSystem.ListDistributionRes = new List<AlsaDex.Distribution>();
-            foreach (var inputDistribution in this.gjr.CircuitHeatAirRV.Values)
+            foreach (var inputDistribution in this.calculatedBuilding.CircuitHeatAirRV.Values)
             {
                 outputSystem.ListDistributionRes.Add(new AlsaDex.Distribution
                 {
@@ -522,8 +522,8 @@ namespace DalveDex
                     SystemInfo = new AlsaDex.SystemInfo { Description = inputDistribution.strName },
                     EnergyResults = new AlsaDex.HVACEnergyResults
                     {
-                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_rv.d * this.gjt,
-                        AuxiliaryEnergy = inputDistribution.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.gjt,
+                        HeatLoss = inputDistribution.ResultsEnergy.Annual.fQ_rv.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = inputDistribution.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = inputDistribution.ExpenditureNumbers.e_d.fe
                     }
                 });
@@ -542,13 +542,13 @@ namespace DalveDex
                         Integration = new AlsaDex.Integration
                         {
                             EnergyFrom = outputSystem.ListDistributionRes.LastOrDefault().Link(),
-                            SupplyTo = this.gjq.GetZoneByID(inputEmission.strIDLink) != null ? this.gjq.GetZoneByID(inputEmission.strIDLink).Link() : null,
+                            SupplyTo = this.reportBuilding.GetZoneByID(inputEmission.strIDLink) != null ? this.reportBuilding.GetZoneByID(inputEmission.strIDLink).Link() : null,
                             Contribution = inputEmission.fContribution
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
-                            HeatLoss = inputEmission.ResultsEnergy.fQ_x.fValue * this.gjt,
-                            AuxiliaryEnergy = inputEmission.ResultsEnergy.fQ_x_aux.fValue * this.gjt,
+                            HeatLoss = inputEmission.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = inputEmission.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (inputEmission.ResultsEnergy.fQ_x.fValue + inputEmission.OperatingData.fQ_rv_b) / inputEmission.OperatingData.fQ_rv_b,
                             DifferenceInTemperature = inputEmission.fDeltaTheta.fValue
                         }
@@ -565,17 +565,17 @@ namespace DalveDex
             // Unlike the other CoolingSystemAC methods, this one always assigns a new HVACSystem.
             // Any balances or lists stored earlier are lost, so it has to run before the other
             // methods that fill CoolingSystemAC.
-            this.gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+            this.reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
 
-            var outputEnergyBalance = this.gjq.CoolingSystemAC.EnergyBalanceAirNonRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
+            var outputEnergyBalance = this.reportBuilding.CoolingSystemAC.EnergyBalanceAirNonRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
             outputEnergyBalance.EnergyAbsolute = new AlsaDex.HVACEnergyForConditionedAreas();
-            outputEnergyBalance.TotalConditionedArea = this.gjr.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            outputEnergyBalance.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // Determination of total area of all conditioned zones the cooling system services
             var totalServicedArea = 0.0f;
             // Only zones with IsCooledByACSystem count, whether residential or not. The serviced
             // area stays 0 when there are none.
-            foreach (var zone in this.gjr.Zones.Values)
+            foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
                 if (!zone.ResultsParameterZone.IsCooledByACSystem)
                 {
@@ -589,7 +589,7 @@ namespace DalveDex
             outputEnergyBalance.TotalServicedArea = totalServicedArea;
 
             // Merges fQ_c_ac of every cooling unit into EnergyAbsolute.
-            foreach (var inputUnit in this.gjr.UnitCooling.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitCooling.Values)
             {
                 TranslateEnergyResultToP0EnergyResult(inputUnit.ResultsEnergy.Annual.fQ_c_ac, outputEnergyBalance.EnergyAbsolute);
             }
@@ -603,18 +603,18 @@ namespace DalveDex
             // The four balance methods fill separate properties (AirNonRes, AirRes,
             // WaterForACNonRes and WaterForACRes), so after RecordCoolingEnergyNonResidentialAir
             // has run they can follow in any order.
-            if (this.gjq.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
             }
 
-            var outputEnergyBalance = this.gjq.CoolingSystemAC.EnergyBalanceAirRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
+            var outputEnergyBalance = this.reportBuilding.CoolingSystemAC.EnergyBalanceAirRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
             outputEnergyBalance.EnergyAbsolute = new AlsaDex.HVACEnergyForConditionedAreas();
-            outputEnergyBalance.TotalConditionedArea = this.gjr.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            outputEnergyBalance.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // Determination of total area of all conditioned zones the cooling system services
             var totalServicedArea = 0.0f;
-            foreach (var zone in this.gjr.Zones.Values)
+            foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
                 // Counts residential zones heated by the AC system, and merges the unit
                 // results from fQ_c_rc.
@@ -629,7 +629,7 @@ namespace DalveDex
 
             outputEnergyBalance.TotalServicedArea = totalServicedArea;
 
-            foreach (var inputUnit in this.gjr.UnitCooling.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitCooling.Values)
             {
                 TranslateEnergyResultToP0EnergyResult(inputUnit.ResultsEnergy.Annual.fQ_c_rc, outputEnergyBalance.EnergyAbsolute);
             }
@@ -640,18 +640,18 @@ namespace DalveDex
         /// </summary>
         private void RecordCoolingEnergyNonResidentialWater()
         {
-            if (this.gjq.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
             }
 
-            var outputEnergyBalance = this.gjq.CoolingSystemAC.EnergyBalanceWaterForACNonRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
+            var outputEnergyBalance = this.reportBuilding.CoolingSystemAC.EnergyBalanceWaterForACNonRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
             outputEnergyBalance.EnergyAbsolute = new AlsaDex.HVACEnergyForConditionedAreas();
-            outputEnergyBalance.TotalConditionedArea = this.gjr.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            outputEnergyBalance.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // Determination of total area of all conditioned zones the cooling system services
             var totalServicedArea = 0.0f;
-            foreach (var zone in this.gjr.Zones.Values)
+            foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
                 // Counts non-residential zones cooled by the AC system, and merges the unit
                 // results from fQ_c_ac.
@@ -666,7 +666,7 @@ namespace DalveDex
 
             outputEnergyBalance.TotalServicedArea = totalServicedArea;
 
-            foreach (var inputUnit in this.gjr.UnitCooling.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitCooling.Values)
             {
                 TranslateEnergyResultToP0EnergyResult(inputUnit.ResultsEnergy.Annual.fQ_c_ac, outputEnergyBalance.EnergyAbsolute);
             }
@@ -677,18 +677,18 @@ namespace DalveDex
         /// </summary>
         private void RecordCoolingEnergyNonResidentialWater2()
         {
-            if (this.gjq.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.gjq.CoolingSystemAC = new AlsaDex.HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new AlsaDex.HVACSystem();
             }
 
-            var outputEnergyBalance = this.gjq.CoolingSystemAC.EnergyBalanceWaterForACRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
+            var outputEnergyBalance = this.reportBuilding.CoolingSystemAC.EnergyBalanceWaterForACRes = new AlsaDex.HVACEnergyBalanceAtBuildingLevel();
             outputEnergyBalance.EnergyAbsolute = new AlsaDex.HVACEnergyForConditionedAreas();
-            outputEnergyBalance.TotalConditionedArea = this.gjr.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            outputEnergyBalance.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
 
             // Determination of total area of all conditioned zones the cooling system services
             var totalServicedArea = 0.0f;
-            foreach (var zone in this.gjr.Zones.Values)
+            foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
                 // Counts zones that are not non-residential and are heated by the AC system, and
                 // merges the unit results from fQ_c_rc.
@@ -703,7 +703,7 @@ namespace DalveDex
 
             outputEnergyBalance.TotalServicedArea = totalServicedArea;
 
-            foreach (var inputUnit in this.gjr.UnitCooling.Values)
+            foreach (var inputUnit in this.calculatedBuilding.UnitCooling.Values)
             {
                 TranslateEnergyResultToP0EnergyResult(inputUnit.ResultsEnergy.Annual.fQ_c_rc, outputEnergyBalance.EnergyAbsolute);
             }

@@ -15,17 +15,17 @@ namespace GarvoZa
     {
         private void CoolingSummaryDataToHVAC()
         {
-            if (this.fdx.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.fdx.CoolingSystemAC = new HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new HVACSystem();
             }
-            HVACEnergyBalanceAtBuildingLevel balanceBuildingCooling = this.fdx.CoolingSystemAC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel balanceBuildingCooling = this.reportBuilding.CoolingSystemAC.EnergyBalanceWaterForACRes = new HVACEnergyBalanceAtBuildingLevel();
             balanceBuildingCooling.EnergyAbsolute = new HVACEnergyForConditionedAreas();
             // The conditioned area covers the whole building. The serviced area below counts only
             // residential zones heated by the AC system.
-            balanceBuildingCooling.TotalConditionedArea = this.fdy.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            balanceBuildingCooling.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float fA_NGF = 0.0f;
-            foreach (P0Zone zo in this.fdy.Zones.Values)
+            foreach (P0Zone zo in this.calculatedBuilding.Zones.Values)
             {
                 if (!zo.ResultsParameterZone.bIsNonResidentialZone)
                 {
@@ -38,24 +38,24 @@ namespace GarvoZa
             balanceBuildingCooling.TotalServicedArea = fA_NGF;
             // The loop adds every cooling unit's results into one building-level total. The target
             // is freshly created above, so repeated calls don't double-count.
-            foreach (P7ColdGenerationUnit cgu in this.fdy.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit cgu in this.calculatedBuilding.UnitCooling.Values)
             {
                 this.CoolingResultsEnergy(cgu.ResultsEnergy.Annual.fQ_c_rc, balanceBuildingCooling.EnergyAbsolute);
             }
         }
         private void CoolingDistributionDataToHVAC()
         {
-            if (this.fdx.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.fdx.CoolingSystemAC = new HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new HVACSystem();
             }
-            HVACSystem hvacCooling = this.fdx.CoolingSystemAC;
+            HVACSystem hvacCooling = this.reportBuilding.CoolingSystemAC;
 
             int iCouplingPart = 1;
             int iGenerationPart = 1;
             hvacCooling.ListControlAndEmissionNonRes = new List<ControlAndEmission>();
             hvacCooling.ListDistributionNonRes = new List<Distribution>();
-            foreach (P7AirCircuit dc in this.fdy.CircuitAir.Values)
+            foreach (P7AirCircuit dc in this.calculatedBuilding.CircuitAir.Values)
             {
                 Distribution dist = new Distribution()
                 {
@@ -63,7 +63,7 @@ namespace GarvoZa
                     Index = iGenerationPart++,
                     Prefix = enumCodePrefix.VCd,
                     SystemInfo = new SystemInfo() { Description = dc.strName },
-                    EnergyResults = new HVACEnergyResults() { HeatLoss = dc.ResultsEnergy.Annual.fQ_vh.d * this.fdz, ExpenditureNumber = dc.ExpenditureNumbers.e_d.fe },
+                    EnergyResults = new HVACEnergyResults() { HeatLoss = dc.ResultsEnergy.Annual.fQ_vh.d * this.inverseConditionedArea, ExpenditureNumber = dc.ExpenditureNumbers.e_d.fe },
                     TechnicalCharacteristic = dc.Distributions.Count <= 0 ? null : new TechnicalCharacteristic() { OutdoorDuctSurface = (dc.Distributions[0] as P7AirDistribution).fA_K_A }
                 };
                 hvacCooling.ListDistributionNonRes.Add(dist);
@@ -81,13 +81,13 @@ namespace GarvoZa
                         Integration = new Integration()
                         {
                             EnergyFrom = hvacCooling.ListDistributionNonRes.LastOrDefault().Link(),
-                            SupplyTo = this.fdx.GetZoneByID(ec.strIDLink) != null ? this.fdx.GetZoneByID(ec.strIDLink).Link() : null,
+                            SupplyTo = this.reportBuilding.GetZoneByID(ec.strIDLink) != null ? this.reportBuilding.GetZoneByID(ec.strIDLink).Link() : null,
                             Contribution = ec.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = ec.ResultsEnergyHeat.fQ_x.fValue * this.fdz,
-                            AuxiliaryEnergy = ec.ResultsEnergyHeat.fQ_x_aux.fValue * this.fdz,
+                            HeatLoss = ec.ResultsEnergyHeat.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = ec.ResultsEnergyHeat.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (ec.ResultsEnergyHeat.fQ_x.fValue + ec.OperatingData.fQ_h_ac_b) / ec.OperatingData.fQ_h_ac_b
                         }
                     }
@@ -97,17 +97,17 @@ namespace GarvoZa
         }
         private void HeatingDistributionDataToHVAC()
         {
-            if (this.fdx.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.fdx.CoolingSystemAC = new HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new HVACSystem();
             }
-            HVACSystem hvacCooling = this.fdx.CoolingSystemAC;
+            HVACSystem hvacCooling = this.reportBuilding.CoolingSystemAC;
 
             int iCouplingPart = 1;
             int iGenerationPart = 1;
             hvacCooling.ListControlAndEmissionRes = new List<ControlAndEmission>();
             hvacCooling.ListDistributionRes = new List<Distribution>();
-            foreach (P6HeatAirCircuit dc in this.fdy.CircuitHeatAirRV.Values)
+            foreach (P6HeatAirCircuit dc in this.calculatedBuilding.CircuitHeatAirRV.Values)
             {
                 Distribution dist = new Distribution()
                 {
@@ -117,8 +117,8 @@ namespace GarvoZa
                     SystemInfo = new SystemInfo() { Description = dc.strName },
                     EnergyResults = new HVACEnergyResults()
                     {
-                        HeatLoss = dc.ResultsEnergy.Annual.fQ_rv.d * this.fdz,
-                        AuxiliaryEnergy = dc.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.fdz,
+                        HeatLoss = dc.ResultsEnergy.Annual.fQ_rv.d * this.inverseConditionedArea,
+                        AuxiliaryEnergy = dc.ResultsEnergy.Annual.fQ_rv_aux.d_aux * this.inverseConditionedArea,
                         ExpenditureNumber = dc.ExpenditureNumbers.e_d.fe
                     }
                 };
@@ -137,13 +137,13 @@ namespace GarvoZa
                         Integration = new Integration()
                         {
                             EnergyFrom = hvacCooling.ListDistributionRes.LastOrDefault().Link(),
-                            SupplyTo = this.fdx.GetZoneByID(ec.strIDLink) != null ? this.fdx.GetZoneByID(ec.strIDLink).Link() : null,
+                            SupplyTo = this.reportBuilding.GetZoneByID(ec.strIDLink) != null ? this.reportBuilding.GetZoneByID(ec.strIDLink).Link() : null,
                             Contribution = ec.fContribution
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = ec.ResultsEnergy.fQ_x.fValue * this.fdz,
-                            AuxiliaryEnergy = ec.ResultsEnergy.fQ_x_aux.fValue * this.fdz,
+                            HeatLoss = ec.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
+                            AuxiliaryEnergy = ec.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
                             ExpenditureNumber = (ec.ResultsEnergy.fQ_x.fValue + ec.OperatingData.fQ_rv_b) / ec.OperatingData.fQ_rv_b,
                             DifferenceInTemperature = ec.fDeltaTheta.fValue
                         }
@@ -154,18 +154,18 @@ namespace GarvoZa
         }
         private void CoolingGenerationDataToHVAC()
         {
-            if (this.fdx.CoolingSystemAC == null)
+            if (this.reportBuilding.CoolingSystemAC == null)
             {
-                this.fdx.CoolingSystemAC = new HVACSystem();
+                this.reportBuilding.CoolingSystemAC = new HVACSystem();
             }
-            HVACSystem hvacCooling = this.fdx.CoolingSystemAC;
+            HVACSystem hvacCooling = this.reportBuilding.CoolingSystemAC;
 
             int iCouplingPart = 1;
             int iGenerationPart = 1;
             int iStoragePart = 1;
             hvacCooling.ListGeneration = new List<Generation>();
             hvacCooling.ListStorage = new List<Storage>();
-            foreach (P7ColdGenerationUnit cgu in this.fdy.UnitCooling.Values)
+            foreach (P7ColdGenerationUnit cgu in this.calculatedBuilding.UnitCooling.Values)
             {
                 // The generator loss is fixed at zero for cooling generation, so TotalFinalEnergy
                 // reduces to outg and FinalEnergyIn reduces to outg minus reg.
@@ -184,21 +184,21 @@ namespace GarvoZa
                         BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                         {
                             GeneratorLoss = fQ_l,
-                            EnergyOutput = cgu.ResultsEnergy.Annual.fQ_c_ac.outg * this.fdz,
-                            TotalFinalEnergy = (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l) * this.fdz,
-                            ProducedEnergy = cgu.ResultsEnergy.Annual.fQ_c_ac.reg * this.fdz,
-                            FinalEnergyIn = (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l - cgu.ResultsEnergy.Annual.fQ_c_ac.reg) * this.fdz
+                            EnergyOutput = cgu.ResultsEnergy.Annual.fQ_c_ac.outg * this.inverseConditionedArea,
+                            TotalFinalEnergy = (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l) * this.inverseConditionedArea,
+                            ProducedEnergy = cgu.ResultsEnergy.Annual.fQ_c_ac.reg * this.inverseConditionedArea,
+                            FinalEnergyIn = (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l - cgu.ResultsEnergy.Annual.fQ_c_ac.reg) * this.inverseConditionedArea
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = fQ_l * this.fdz,
-                            AuxiliaryEnergy = cgu.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * this.fdz,
+                            HeatLoss = fQ_l * this.inverseConditionedArea,
+                            AuxiliaryEnergy = cgu.ResultsEnergy.Annual.fQ_c_ac_aux.g_aux * this.inverseConditionedArea,
                             COP = (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l - cgu.ResultsEnergy.Annual.fQ_c_ac.reg) > 0.1f ? cgu.ResultsEnergy.Annual.fQ_c_ac.outg / (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l - cgu.ResultsEnergy.Annual.fQ_c_ac.reg) : 0.0f,
                             ExpenditureNumber = (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l - cgu.ResultsEnergy.Annual.fQ_c_ac.reg) > 0.1f ? 1.0f / (cgu.ResultsEnergy.Annual.fQ_c_ac.outg / (cgu.ResultsEnergy.Annual.fQ_c_ac.outg + fQ_l - cgu.ResultsEnergy.Annual.fQ_c_ac.reg)) : 0.0f
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {
-                            EnergyCarrier = cgc.strEnergySource != null ? this.fdy.GetEnergySource(cgc.strEnergySource)?.strName : null,
+                            EnergyCarrier = cgc.strEnergySource != null ? this.calculatedBuilding.GetEnergySource(cgc.strEnergySource)?.strName : null,
                             Power = cgc.fQ_C_outg.fValue
                         }
                     }
@@ -216,8 +216,8 @@ namespace GarvoZa
                             Integration = new Integration() { EnergyFrom = new Designation() { Index = iCouplingPart, Prefix = enumCodePrefix.C, Name = cgu.strName } },
                             EnergyResults = new HVACEnergyResults()
                             {
-                                HeatLoss = cgu.ResultsEnergy.Annual.fQ_c.s * this.fdz,
-                                AuxiliaryEnergy = cgu.ResultsEnergy.Annual.fQ_c_aux.s_aux * this.fdz,
+                                HeatLoss = cgu.ResultsEnergy.Annual.fQ_c.s * this.inverseConditionedArea,
+                                AuxiliaryEnergy = cgu.ResultsEnergy.Annual.fQ_c_aux.s_aux * this.inverseConditionedArea,
                                 ExpenditureNumber = cgu.ExpenditureNumbers.e_s.fe
                             }
                         }
@@ -230,7 +230,7 @@ namespace GarvoZa
             int iControlPart = 1;
             hvacCooling.ListDistribution = new List<Distribution>();
             hvacCooling.ListControlAndEmission = new List<ControlAndEmission>();
-            foreach (P7ColdWaterForACCircuit cwfac in this.fdy.CircuitColdWaterAC.Values)
+            foreach (P7ColdWaterForACCircuit cwfac in this.calculatedBuilding.CircuitColdWaterAC.Values)
             {
                 hvacCooling.ListDistribution.Add(
                     new Distribution()
@@ -241,8 +241,8 @@ namespace GarvoZa
                         SystemInfo = new SystemInfo() { Description = cwfac.strName },
                         EnergyResults = new HVACEnergyResults()
                         {
-                            HeatLoss = cwfac.ResultsEnergy.Annual.fQ_c_rc.d * this.fdz,
-                            AuxiliaryEnergy = cwfac.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * this.fdz,
+                            HeatLoss = cwfac.ResultsEnergy.Annual.fQ_c_rc.d * this.inverseConditionedArea,
+                            AuxiliaryEnergy = cwfac.ResultsEnergy.Annual.fQ_c_rc_aux.d_aux * this.inverseConditionedArea,
                             ExpenditureNumber = cwfac.ExpenditureNumbers.e_d.fe
                         },
                         SuppliedAreaGeometry = this.SetHvacGeometry(new CharacteristicGeometry(), cwfac.Geometry),
@@ -277,13 +277,13 @@ namespace GarvoZa
                             Integration = new Integration()
                             {
                                 EnergyFrom = distCWAC.Link(),
-                                EnergyTo = this.fdx.GetZoneByID(ecwfac.strIDLink) != null ? this.fdx.GetZoneByID(ecwfac.strIDLink).Link() : null,
+                                EnergyTo = this.reportBuilding.GetZoneByID(ecwfac.strIDLink) != null ? this.reportBuilding.GetZoneByID(ecwfac.strIDLink).Link() : null,
                                 Contribution = ecwfac.fContribution
                             },
                             EnergyResults = new HVACEnergyResults()
                             {
-                                HeatLoss = ecwfac.ResultsEnergyCold.fQ_x.fValue * this.fdz,
-                                AuxiliaryEnergy = ecwfac.ResultsEnergyCold.fQ_x_aux.fValue * this.fdz
+                                HeatLoss = ecwfac.ResultsEnergyCold.fQ_x.fValue * this.inverseConditionedArea,
+                                AuxiliaryEnergy = ecwfac.ResultsEnergyCold.fQ_x_aux.fValue * this.inverseConditionedArea
                             }
                         }
                     );
@@ -294,13 +294,13 @@ namespace GarvoZa
         {
             // This replaces the whole moistener system on every call, unlike the null-checked
             // CoolingSystemAC.
-            this.fdx.MoistenerSystem = new HVACSystem();
-            this.fdx.MoistenerSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
-            HVACEnergyBalanceAtBuildingLevel balanceBuildingCooling = this.fdx.MoistenerSystem.EnergyBalance;
+            this.reportBuilding.MoistenerSystem = new HVACSystem();
+            this.reportBuilding.MoistenerSystem.EnergyBalance = new HVACEnergyBalanceAtBuildingLevel();
+            HVACEnergyBalanceAtBuildingLevel balanceBuildingCooling = this.reportBuilding.MoistenerSystem.EnergyBalance;
             balanceBuildingCooling.EnergyAbsolute = new HVACEnergyForConditionedAreas();
-            balanceBuildingCooling.TotalConditionedArea = this.fdy.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            balanceBuildingCooling.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float fA_NGF = 0.0f;
-            foreach (P0Zone zo in this.fdy.Zones.Values)
+            foreach (P0Zone zo in this.calculatedBuilding.Zones.Values)
             {
                 // Only zones with a positive humidification demand count as serviced area.
                 if (zo.NetEnergy.Q_st_ac_b.fValue > 0.0f)
@@ -309,7 +309,7 @@ namespace GarvoZa
                 }
             }
             balanceBuildingCooling.TotalServicedArea = fA_NGF;
-            foreach (P7ACSystemUnit cgu in this.fdy.UnitAC.Values)
+            foreach (P7ACSystemUnit cgu in this.calculatedBuilding.UnitAC.Values)
             {
                 // Annual humidification results of all AC units are summed into the single
                 // building balance.
@@ -319,13 +319,13 @@ namespace GarvoZa
 
         private void SetPhotovoltaicToSupp()
         {
-            if (this.fdx.ElectricalSystem == null)
+            if (this.reportBuilding.ElectricalSystem == null)
             {
-                this.fdx.ElectricalSystem = new ElectricalSystem();
+                this.reportBuilding.ElectricalSystem = new ElectricalSystem();
             }
-            this.fdx.ElectricalSystem.PhotovoltaicField = new List<PhotovoltaicField>();
+            this.reportBuilding.ElectricalSystem.PhotovoltaicField = new List<PhotovoltaicField>();
 
-            foreach (P9RenewableGeneratorPV genPV in this.fdy.UnitRenewable.GetPVGenerators())
+            foreach (P9RenewableGeneratorPV genPV in this.calculatedBuilding.UnitRenewable.GetPVGenerators())
             {
                 PhotovoltaicField phVol = new PhotovoltaicField();
                 phVol.Description = genPV.strName;
@@ -334,17 +334,17 @@ namespace GarvoZa
                 phVol.Orientation = genPV.enumOrientation.ToString();
                 phVol.PeakPower = genPV.fP_pk;
                 phVol.YieldsOfPlant = genPV.Q_f_prod_PV.fValue;
-                this.fdx.ElectricalSystem.PhotovoltaicField.Add(phVol);
+                this.reportBuilding.ElectricalSystem.PhotovoltaicField.Add(phVol);
             }
         }
         private void SetWindToSupp()
         {
-            if (this.fdx.ElectricalSystem == null)
+            if (this.reportBuilding.ElectricalSystem == null)
             {
-                this.fdx.ElectricalSystem = new ElectricalSystem();
+                this.reportBuilding.ElectricalSystem = new ElectricalSystem();
             }
-            this.fdx.ElectricalSystem.MicroWindPower = new List<MicroWindPower>();
-            var genWindList = this.fdy.UnitRenewable.GetWindGenerators();
+            this.reportBuilding.ElectricalSystem.MicroWindPower = new List<MicroWindPower>();
+            var genWindList = this.calculatedBuilding.UnitRenewable.GetWindGenerators();
             foreach (DIN18599DataModel.P9Renewable.P9RenewableGeneratorWind genWind in genWindList)
             {
                 MicroWindPower mWind = new MicroWindPower();
@@ -356,17 +356,17 @@ namespace GarvoZa
                     Amount = genWind.Q_f_prod_WEA.fValue,
                     UsefulCountableAmount = genWind.Q_f_prod_WEA.fValue
                 };
-                this.fdx.ElectricalSystem.MicroWindPower.Add(mWind);
+                this.reportBuilding.ElectricalSystem.MicroWindPower.Add(mWind);
             }
         }
         private void SetCHPToSupp()
         {
-            if (this.fdx.ElectricalSystem == null)
+            if (this.reportBuilding.ElectricalSystem == null)
             {
-                this.fdx.ElectricalSystem = new ElectricalSystem();
+                this.reportBuilding.ElectricalSystem = new ElectricalSystem();
             }
-            CHPUnitInBuilding CHPUnit = this.fdx.ElectricalSystem.CHPUnitInBuilding = new CHPUnitInBuilding();
-            var P5Units = this.fdy.UnitHeating;
+            CHPUnitInBuilding CHPUnit = this.reportBuilding.ElectricalSystem.CHPUnitInBuilding = new CHPUnitInBuilding();
+            var P5Units = this.calculatedBuilding.UnitHeating;
             // Every CHP generator overwrites the same single CHPUnit, so only the last one found
             // is kept.
             for (int count = 0; count < P5Units.Count; count++)
@@ -399,9 +399,9 @@ namespace GarvoZa
         {
             // This method assumes ElectricalSystem already exists, because unlike its siblings it
             // does not create one.
-            P9ResultsEnergyRenewable renew = this.fdy.UnitRenewable.ResultsEnergy;
+            P9ResultsEnergyRenewable renew = this.calculatedBuilding.UnitRenewable.ResultsEnergy;
             //Setzen der Bilanz
-            this.fdx.ElectricalSystem.Balance = new ElectricityBalance()
+            this.reportBuilding.ElectricalSystem.Balance = new ElectricityBalance()
             {
                 Supply = new ElectricalEnergy()
                 {
@@ -423,42 +423,42 @@ namespace GarvoZa
         }
         private void SetBatteryToSupp()
         {
-            if (this.fdy.UnitRenewable.bHasBattery)
+            if (this.calculatedBuilding.UnitRenewable.bHasBattery)
             {
-                if (this.fdx.ElectricalSystem == null)
+                if (this.reportBuilding.ElectricalSystem == null)
                 {
-                    this.fdx.ElectricalSystem = new ElectricalSystem();
+                    this.reportBuilding.ElectricalSystem = new ElectricalSystem();
                 }
-                this.fdx.ElectricalSystem.BatteryStorage = new BatteryStorage();
-                P9BatteryStorage storage = this.fdy.UnitRenewable.Battery;
-                this.fdx.ElectricalSystem.BatteryStorage.BatteryEfficiency = storage.feta;
-                this.fdx.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = storage.fC_eff;
+                this.reportBuilding.ElectricalSystem.BatteryStorage = new BatteryStorage();
+                P9BatteryStorage storage = this.calculatedBuilding.UnitRenewable.Battery;
+                this.reportBuilding.ElectricalSystem.BatteryStorage.BatteryEfficiency = storage.feta;
+                this.reportBuilding.ElectricalSystem.BatteryStorage.EffectiveStorageCapacity = storage.fC_eff;
             }
             else
             {
                 // This branch has no null check on ElectricalSystem, so it relies on an earlier
                 // setter having created it.
-                this.fdx.ElectricalSystem.BatteryStorage = null;
+                this.reportBuilding.ElectricalSystem.BatteryStorage = null;
             }
         }
         private void InternalDHNetworkToSupp()
         {
-            this.fdx.ThermalGridIntegration = new ThermalGridIntegration();
-            this.fdx.ThermalGridIntegration.HeatingNetworkConnection = new List<NetworkConnectionCharacteristic>();
-            for (int count = 0; count < this.fdy.UnitHeating.Values.Count; count++)
+            this.reportBuilding.ThermalGridIntegration = new ThermalGridIntegration();
+            this.reportBuilding.ThermalGridIntegration.HeatingNetworkConnection = new List<NetworkConnectionCharacteristic>();
+            for (int count = 0; count < this.calculatedBuilding.UnitHeating.Values.Count; count++)
             {
-                P5HeatGenerationUnit unitHeating = this.fdy.UnitHeating.Values.ElementAt(count);
+                P5HeatGenerationUnit unitHeating = this.calculatedBuilding.UnitHeating.Values.ElementAt(count);
                 foreach (P58HeatGeneratorComponent gener in unitHeating.Generators)
                 {
                     if (gener is P58HeatGeneratorDistrictComponent)
                     {
                         P58HeatGeneratorDistrictComponent dgc = gener as P58HeatGeneratorDistrictComponent;
-                        P1EnergySource energySource = this.fdy.GetEnergySource(dgc.strEnergySource);
+                        P1EnergySource energySource = this.calculatedBuilding.GetEnergySource(dgc.strEnergySource);
                         // Generators whose energy source cannot be resolved are skipped without an
                         // entry.
                         if (energySource != null)
                         {
-                            this.fdx.ThermalGridIntegration.HeatingNetworkConnection.Add(
+                            this.reportBuilding.ThermalGridIntegration.HeatingNetworkConnection.Add(
                                 new NetworkConnectionCharacteristic()
                                 {
                                     NetworkOperator = energySource.strName,
@@ -473,9 +473,9 @@ namespace GarvoZa
                     }
                 }
             }
-            for (int count = 0; count < this.fdy.UnitCooling.Values.Count; count++)
+            for (int count = 0; count < this.calculatedBuilding.UnitCooling.Values.Count; count++)
             {
-                P7ColdGenerationUnit unitCooling = this.fdy.UnitCooling.Values.ElementAt(count);
+                P7ColdGenerationUnit unitCooling = this.calculatedBuilding.UnitCooling.Values.ElementAt(count);
                 foreach (P7ColdGeneratorComponent gener in unitCooling.Generators)
                 {
                     if (gener is P7ColdGeneratorComponentCompressionChiller)
@@ -483,12 +483,12 @@ namespace GarvoZa
                         P7ColdGeneratorComponentCompressionChiller cc = gener as P7ColdGeneratorComponentCompressionChiller;
                         if (cc.bIsDistrictCooling)
                         {
-                            P1EnergySource energySource = this.fdy.GetEnergySource(gener.strEnergySource);
+                            P1EnergySource energySource = this.calculatedBuilding.GetEnergySource(gener.strEnergySource);
                             if (energySource != null)
                             {
                                 // CoolingNetworkConnection is never initialised here, even though
                                 // the ThermalGridIntegration above is new.
-                                this.fdx.ThermalGridIntegration.CoolingNetworkConnection.Add(
+                                this.reportBuilding.ThermalGridIntegration.CoolingNetworkConnection.Add(
                                 new NetworkConnectionCharacteristic()
                                 {
                                     NetworkOperator = energySource.strName,
@@ -552,7 +552,7 @@ namespace GarvoZa
                     CombinedGenerationRLT = this.GetCombinedGenerationRLT(unitDHW),
                     CombinedGenerationCooling = this.GetCombinedGenerationCooling(unitDHW),
                     CombinedGenerationHeating = this.GetCombinedGenerationHeating(unitDHW),
-                    EnergyCarrier = this.fdy.GetEnergySource(gener.strEnergySource) != null ? this.fdy.GetEnergySource(gener.strEnergySource).strName : null,
+                    EnergyCarrier = this.calculatedBuilding.GetEnergySource(gener.strEnergySource) != null ? this.calculatedBuilding.GetEnergySource(gener.strEnergySource).strName : null,
                     Power = gener.fQdot_N,
                     CollectorArea = gener is P58HeatGeneratorSolarComponent ? (gener as P58HeatGeneratorSolarComponent).fA_c : 0.0f
                 },

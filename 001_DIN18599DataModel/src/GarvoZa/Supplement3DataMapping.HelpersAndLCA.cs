@@ -146,14 +146,14 @@ namespace GarvoZa
         
         /// <summary>
         /// Searches in two steps and returns the first match. First it looks for a heating unit
-        /// with a generator pointing at this DHW unit's ID, in the order fdy.UnitHeating
+        /// with a generator pointing at this DHW unit's ID, in the order calculatedBuilding.UnitHeating
         /// enumerates. Then it looks for a DHW generator of this unit that is linked to heating.
         /// The second step can also return null if LinkedUnit is null.
         /// </summary>
         private DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit getLinkedHeatingUnit(DIN18599DataModel.P58HeatingDHWSystems.P8DHWGenerationUnit theUnit)
         {
             //find all heating unit generator which has our DHW unit id
-            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit aHeatingUnit in fdy.UnitHeating.Values)
+            foreach (DIN18599DataModel.P58HeatingDHWSystems.P5HeatGenerationUnit aHeatingUnit in calculatedBuilding.UnitHeating.Values)
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorComponent aHeatingGenerator in aHeatingUnit.Generators)
                     if (aHeatingGenerator.strLinkedDHWUnitID == theUnit.strObjectID)
                         return aHeatingUnit;
@@ -238,7 +238,7 @@ namespace GarvoZa
         /// An unknown ID gives an empty name instead of null.
         /// </summary>
         private string getNameOfEnergyCarrier(string strObjectID) {
-            DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource source = fdy.GetEnergySource(strObjectID);
+            DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource source = calculatedBuilding.GetEnergySource(strObjectID);
             if (source == null)
                 return "";
 
@@ -250,22 +250,22 @@ namespace GarvoZa
         
         // shortcuts
         private DIN18599DataModel.LCA.ResultsLCABuilding d_ {
-            // Re-reads fdy on every access, so a change to fdy.EnergyResultsLCA during the
+            // Re-reads calculatedBuilding on every access, so a change to calculatedBuilding.EnergyResultsLCA during the
             // transfer is seen by later reads.
             get {
-                return fdy.EnergyResultsLCA;
+                return calculatedBuilding.EnergyResultsLCA;
             }
         }
         
         private DIN18599DataModel.LCA.AdditionalInputLCA e_ {
             get {
-                return fdy.theAdditionalInputLCA;
+                return calculatedBuilding.theAdditionalInputLCA;
             }
         }
         
         /// <summary>
-        /// Builds the complete LCA block and attaches it to fdw only at the end. If either input is
-        /// null it returns early, and fdw.LCA stays as it was.
+        /// Builds the complete LCA block and attaches it to reportProject only at the end. If either input is
+        /// null it returns early, and reportProject.LCA stays as it was.
         /// </summary>
         public void TransferLCAData()
         {
@@ -274,7 +274,7 @@ namespace GarvoZa
             if (d_ == null || e_ == null)
                 return;
             
-            FenreRia.Supplement3Project newSupplement3Data = fdw;
+            FenreRia.Supplement3Project newSupplement3Data = reportProject;
             FenreRia.LCA newLCA = new FenreRia.LCA();
 
             // Building classes fall back to a single entry from enumLCAClass when no usages exist.
@@ -632,8 +632,8 @@ namespace GarvoZa
                 }
             };
 
-            // The only write to fdw: any previous LCA is replaced as a whole, and if an exception
-            // is thrown above, fdw keeps its old LCA.
+            // The only write to reportProject: any previous LCA is replaced as a whole, and if an exception
+            // is thrown above, reportProject keeps its old LCA.
             newSupplement3Data.LCA = newLCA;
         }
 

@@ -22,7 +22,7 @@ namespace GarvoZa
     {
         private void Q_Lighting()
         {
-            FenreRia.Building cBuilding = this.fdw.Building;
+            FenreRia.Building cBuilding = this.reportProject.Building;
             FenreRia.Lighting cLighting = cBuilding.Lighting = new FenreRia.Lighting
             {
                 NumberOfZones = 0,
@@ -42,7 +42,7 @@ namespace GarvoZa
             FenreRia.Lighting Lightning = cLighting;
             LightingArea sCalculatedLightingArea = null;
             int sLightingAreaIndex = 1;
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone cZone in this.fdy.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone cZone in this.calculatedBuilding.Zones.Values)
             {
                 if (cZone.P4LightingResults != null)
                 {
@@ -62,11 +62,11 @@ namespace GarvoZa
                         // Only domains whose zone exists in the export model get an area entry.
                         // Counts and sums above still include domains without a matching zone, so
                         // the totals can cover more than the listed areas.
-                        if (this.fdw.Building.GetZoneByID(cZone.strObjectID) != null)
+                        if (this.reportProject.Building.GetZoneByID(cZone.strObjectID) != null)
                         {
                             LightingArea LA = new LightingArea
                             {
-                                ContainingZone = this.fdw.Building.GetZoneByID(cZone.strObjectID).Link(),
+                                ContainingZone = this.reportProject.Building.GetZoneByID(cZone.strObjectID).Link(),
                                 Description = sLightingDomain.strName,
                                 Name = sLightingDomain.strName
                             };
@@ -173,7 +173,7 @@ namespace GarvoZa
             // run before the division by 1000 below turns that sum into kilowatts.
             if (Lightning.Characteristics.RatedElectricalEfficiency > 0)
             {
-                Lightning.FullOperatingTimeOfLighting = (int)(this.fdy.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue / Lightning.Characteristics.RatedElectricalEfficiency * 1000);
+                Lightning.FullOperatingTimeOfLighting = (int)(this.calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue / Lightning.Characteristics.RatedElectricalEfficiency * 1000);
             }
 
             if (Lightning.EnergyBalance.TotalServicedArea > 0)
@@ -203,14 +203,14 @@ namespace GarvoZa
         /// </summary>
         private void Q_Lighting_EnergyBalance()
         {
-            LightingEnergyBalance le = this.fdw.Building.Lighting.EnergyBalance;
-            le.TotalConditionedArea = this.fdy.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
+            LightingEnergyBalance le = this.reportProject.Building.Lighting.EnergyBalance;
+            le.TotalConditionedArea = this.calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             le.EnergyAbsolute = new BaseEnergyForConditionedAreas()
             {
-                b = this.fdy.NetEnergy.Lighting.fValue,
-                f = this.fdy.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
-                OverheadOfSystem = this.fdy.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue - this.fdy.NetEnergy.Lighting.fValue,
-                f_in = this.fdy.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
+                b = this.calculatedBuilding.NetEnergy.Lighting.fValue,
+                f = this.calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
+                OverheadOfSystem = this.calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue - this.calculatedBuilding.NetEnergy.Lighting.fValue,
+                f_in = this.calculatedBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_in.Lighting.fValue,
                 f_self = 0
             };
             
@@ -247,102 +247,102 @@ namespace GarvoZa
         private void Q_Project()
         {
             // Without building results no project metadata is written at all, not even the name.
-            if (this.fdy.ResultsParameterBuilding == null)
+            if (this.calculatedBuilding.ResultsParameterBuilding == null)
             {
                 return;
             }
-            this.fdw.Name = this.fdy.strName;
-            this.fdw.FullName = this.fdy.strName;
-            this.fdw.Variant = new ProjectVariant();
+            this.reportProject.Name = this.calculatedBuilding.strName;
+            this.reportProject.FullName = this.calculatedBuilding.strName;
+            this.reportProject.Variant = new ProjectVariant();
 
-            this.fdw.Variant.Name 
-                = this.fdw.FullName 
-                = this.fdy.strName;
+            this.reportProject.Variant.Name 
+                = this.reportProject.FullName 
+                = this.calculatedBuilding.strName;
 
-            this.fdw.TypeOfProject = new TypeOfProject();
+            this.reportProject.TypeOfProject = new TypeOfProject();
             
             // The calculation mode is matched by substring. EnEV or GEG makes this an energy
             // certificate, and anything else is treated as energy advice.
-            if (this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV") || this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG")) // EPC, Energieausweis
+            if (this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV") || this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG")) // EPC, Energieausweis
             { 
-                this.fdw.TypeOfProject.EPC = true;
+                this.reportProject.TypeOfProject.EPC = true;
             
-                if (this.fdy.IsReferenceBuilding)
+                if (this.calculatedBuilding.IsReferenceBuilding)
                 {
-                    this.fdw.Variant.IsNotionalBuilding = true;
+                    this.reportProject.Variant.IsNotionalBuilding = true;
                 }
 
-                if (this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
+                if (this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("EnEV"))
                 {
-                    this.fdw.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2011-12";
+                    this.reportProject.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2011-12";
                 }
 
                 // When both markers appear, the GEG edition wins because it is assigned last.
-                if (this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
+                if (this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("GEG"))
                 {
-                    this.fdw.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2018-09";
+                    this.reportProject.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2018-09";
                 }
 
             }
             else
             {
-                this.fdw.TypeOfProject.EnergyAdvice = true;
-                this.fdw.Variant.IsNotionalBuilding = false;
-                this.fdw.Variant.IsBuildingAssessment = true;
+                this.reportProject.TypeOfProject.EnergyAdvice = true;
+                this.reportProject.Variant.IsNotionalBuilding = false;
+                this.reportProject.Variant.IsBuildingAssessment = true;
 
-                if (this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
+                if (this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2011"))
                 {
-                    this.fdw.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2011-12";
+                    this.reportProject.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2011-12";
                 }
 
-                if (this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
+                if (this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2018"))
                 {
-                    this.fdw.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2018-09";
+                    this.reportProject.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2018-09";
                 }
 
                 // These checks run in sequence, so when several year markers appear the last match
                 // wins, in the order 2011, 2018, 2007.
-                if (this.fdy.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
+                if (this.calculatedBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo.Contains("2007"))
                 {
-                    this.fdw.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2007-02";
+                    this.reportProject.CalculatedBasedOnEditionOfRegulation = "DIN V 18599:2007-02";
                 }
             }
 
             // A notional building is always flagged as a building assessment too.
-            if (this.fdw.Variant.IsNotionalBuilding)
+            if (this.reportProject.Variant.IsNotionalBuilding)
             {
-                this.fdw.Variant.IsBuildingAssessment = this.fdw.Variant.IsNotionalBuilding;
+                this.reportProject.Variant.IsBuildingAssessment = this.reportProject.Variant.IsNotionalBuilding;
             }
 
-            if (this.fdy.InputEnEV.bIsExistingBuilding)
+            if (this.calculatedBuilding.InputEnEV.bIsExistingBuilding)
             {
-                this.fdw.TypeOfProject.NewBuilding = false;
-                this.fdw.TypeOfProject.ExistingBuilding = true;
+                this.reportProject.TypeOfProject.NewBuilding = false;
+                this.reportProject.TypeOfProject.ExistingBuilding = true;
             }
             else
             {
-                this.fdw.TypeOfProject.NewBuilding = true;
-                this.fdw.TypeOfProject.ExistingBuilding = false;
+                this.reportProject.TypeOfProject.NewBuilding = true;
+                this.reportProject.TypeOfProject.ExistingBuilding = false;
             }
 
-            this.fdw.Software = new ProjectSoftware
+            this.reportProject.Software = new ProjectSoftware
             {
                 Name = "evdania - Rechenkern zur DIN 18599",
                 SoftwareManufacturer = "Bravavex-Institut für Bauphyik (SOLRETEC)",
                 SoftwareVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString()
             };
 
-            this.fdw.BuildingContext = new BuildingContext();
-            if (this.fdy.ResultsParameterBuilding.ClimaticZone != null)
+            this.reportProject.BuildingContext = new BuildingContext();
+            if (this.calculatedBuilding.ResultsParameterBuilding.ClimaticZone != null)
             {
-                this.fdw.BuildingContext.NameOfClimate = this.fdy.ResultsParameterBuilding.ClimaticZone.strName;
-                this.fdw.BuildingContext.IsReferenceClimate 
-                    = this.fdy.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
+                this.reportProject.BuildingContext.NameOfClimate = this.calculatedBuilding.ResultsParameterBuilding.ClimaticZone.strName;
+                this.reportProject.BuildingContext.IsReferenceClimate 
+                    = this.calculatedBuilding.ResultsParameterBuilding.ClimaticZone.strName.Contains("Referenz");
             }
             else
             {
-                this.fdw.BuildingContext.NameOfClimate = "";
-                this.fdw.BuildingContext.IsReferenceClimate = false;
+                this.reportProject.BuildingContext.NameOfClimate = "";
+                this.reportProject.BuildingContext.IsReferenceClimate = false;
             }
         }
     }
