@@ -57,7 +57,7 @@ namespace AlveRel
             float conditionedZoneShare = 1f;
             if (conditionedZoneCount > 0)
             {
-                conditionedZoneShare /= (float)conditionedZoneCount;
+                conditionedZoneShare /= conditionedZoneCount;
             }
             // Both use flags are cleared before the loop because the loop only ever sets them to
             // true. A building with both kinds of zone is turned into the mixed flag at the end.
@@ -466,12 +466,12 @@ namespace AlveRel
                                 // The index is one past the number of entries already in the
                                 // target list that pass the filter, giving a 1-based running
                                 // number within that group.
-                                elementContext.OpaqueElement.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.OpaqueElement.Index = elementCollection.ListOfElements.Where(e => !e.IsAdditionalFacade).Count() + 1;
                                 elementCollection.ListOfElements.Add(elementContext.OpaqueElement);
                             }
                             else
                             {
-                                elementContext.OpaqueElement.Index = opaqueElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.OpaqueElement.Index = opaqueElements.Where(e => !e.IsAdditionalFacade).Count() + 1;
                             }
                             opaqueElements.Add(elementContext.OpaqueElement);
                         }
@@ -518,12 +518,12 @@ namespace AlveRel
                             elementCollection = PelviTix.Lorrevio.GetFenestrationElementFromFenestrationType(building, this.calculatedBuilding, true, constructionElement, fenestration);
                             if (elementCollection != null)
                             {
-                                elementContext.TransparentElement.Index = elementCollection.ListOfElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.TransparentElement.Index = elementCollection.ListOfElements.Where(e => !e.IsAdditionalFacade).Count() + 1;
                                 elementCollection.ListOfElements.Add(elementContext.TransparentElement);
                             }
                             else
                             {
-                                elementContext.TransparentElement.Index = transparentElements.Where<CyvaNo.EnvelopeElement>(e => !e.IsAdditionalFacade).Count<CyvaNo.EnvelopeElement>() + 1;
+                                elementContext.TransparentElement.Index = transparentElements.Where(e => !e.IsAdditionalFacade).Count() + 1;
                             }
                             transparentElements.Add(elementContext.TransparentElement);
                         }
@@ -566,7 +566,7 @@ namespace AlveRel
                     // again after sorting.
                     zone.EnvelopeElements.OpaqueElements.ListOfElements = (from x in opaqueElements
                                                                            orderby x.Name
-                                                                           select x).ToList<CyvaNo.EnvelopeElement>();
+                                                                           select x).ToList();
                     zone.EnvelopeElements.OpaqueElements.Area = 0f;
                     foreach (CyvaNo.EnvelopeElement opaqueElement in zone.EnvelopeElements.OpaqueElements.ListOfElements)
                     {
@@ -574,7 +574,7 @@ namespace AlveRel
                     }
                     zone.EnvelopeElements.TransparentElements.ListOfElements = (from x in transparentElements
                                                                                 orderby x.Name
-                                                                                select x).ToList<CyvaNo.EnvelopeElement>();
+                                                                                select x).ToList();
                     foreach (CyvaNo.EnvelopeElement transparentElement in zone.EnvelopeElements.TransparentElements.ListOfElements)
                     {
                         zone.EnvelopeElements.TransparentElements.Area += transparentElement.Area;
@@ -1020,7 +1020,7 @@ namespace AlveRel
             // survive, and nothing should keep them.
             this.reportProject.Building.Zones = (from x in zones
                                        orderby x.Name
-                                       select x).ToList<CyvaNo.Zone>();
+                                       select x).ToList();
             zoneIndex = 1;
             foreach (CyvaNo.Zone sortedZone in this.reportProject.Building.Zones)
             {

@@ -513,7 +513,7 @@ namespace PelviTix
 								// per zone.
 								opaqueElement.Index = (from e2 in elementCollection.ListOfElements
 												 where !e2.IsAdditionalFacade
-												 select e2).Count<CyvaNo.EnvelopeElement>() + 1;
+												 select e2).Count() + 1;
 								elementCollection.ListOfElements.Add(opaqueElement);
 							}
 							else
@@ -522,7 +522,7 @@ namespace PelviTix
 								// zone's own list instead.
 								opaqueElement.Index = (from e2 in envelopeElementList
 												 where !e2.IsAdditionalFacade
-												 select e2).Count<CyvaNo.EnvelopeElement>() + 1;
+												 select e2).Count() + 1;
 							}
 							envelopeElementList.Add(opaqueElement);
                         }
@@ -574,14 +574,14 @@ namespace PelviTix
 							{
 								windowElement.Index = (from e in elementCollection.ListOfElements
 												 where !e.IsAdditionalFacade
-												 select e).Count<CyvaNo.EnvelopeElement>() + 1;
+												 select e).Count() + 1;
 								elementCollection.ListOfElements.Add(windowElement);
 							}
 							else
 							{
 								windowElement.Index = (from e in envelopeElementList2
 												 where !e.IsAdditionalFacade
-												 select e).Count<CyvaNo.EnvelopeElement>() + 1;
+												 select e).Count() + 1;
 							}
 							envelopeElementList2.Add(windowElement);
 						}
@@ -625,7 +625,7 @@ namespace PelviTix
 						{
 							ListOfElements = (from a in envelopeElementList
 											  orderby a.Name
-											  select a).ToList<CyvaNo.EnvelopeElement>()
+											  select a).ToList()
 						},
 						TransparentElements = new CyvaNo.ElementCollection()
 					};
@@ -636,7 +636,7 @@ namespace PelviTix
 					}
 					zone.EnvelopeElements.TransparentElements.ListOfElements = (from a in envelopeElementList2
 																				orderby a.Name
-																				select a).ToList<CyvaNo.EnvelopeElement>();
+																				select a).ToList();
 					foreach (CyvaNo.EnvelopeElement envelopeElement2 in zone.EnvelopeElements.TransparentElements.ListOfElements)
 					{
 						zone.EnvelopeElements.TransparentElements.Area += envelopeElement2.Area;
@@ -1021,7 +1021,7 @@ namespace PelviTix
 			// insertion-order indices.
 			reportProject.Building.Zones = (from a in zoneList
 								  orderby a.Name
-								  select a).ToList<Zone>();
+								  select a).ToList();
 			num = 1;
 			foreach (Zone zone2 in reportProject.Building.Zones)
 			{
