@@ -40,7 +40,7 @@ namespace DIN18599P58Calculator
             m_CalculatorDistribution = new P58CalculatorDistribution(pAdditionalInterfaces);
             m_CheckConsistency = new P58CheckConsistency(pAdditionalInterfaces);
             m_CalculatorStorage = new CalculatorStorage_DIN_V_18599_5_2007_12(pAdditionalInterfaces);
-            m_CalculatorGeneration = new am(pAdditionalInterfaces);
+            m_CalculatorGeneration = new P58CalculatorGenerationAmendment1(pAdditionalInterfaces);
             m_CalculatorOperatingData = new CalculatorOperating_DIN_V_18599_5_2007_12(pAdditionalInterfaces);
             m_CalculatorP9 = new DIN18599P9Calculator.P9Calculator(pAdditionalInterfaces);
         }

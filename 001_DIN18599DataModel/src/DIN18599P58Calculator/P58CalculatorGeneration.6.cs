@@ -12,7 +12,7 @@ namespace DIN18599P58Calculator
 {
     /// <summary>
     /// Standard values (DIN V 18599-5 / -8) of the heat generators and the heat pump steps that the
-    /// generation calculator and its editions (am, p58_generation_calc_2025) call or override.
+    /// generation calculator and its editions (P58CalculatorGenerationAmendment1, p58_generation_calc_2025) call or override.
     /// Each Standard_X returns the user value unless its standard flag is set.
     /// </summary>
     internal partial class P58CalculatorGeneration

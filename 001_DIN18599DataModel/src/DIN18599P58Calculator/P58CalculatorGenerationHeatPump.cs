@@ -7,7 +7,7 @@ using DIN18599Utilities = DIN18599DataModel.DIN18599Utilities;
 
 namespace DIN18599P58Calculator
 {
-    internal partial class am : P58CalculatorGeneration
+    internal partial class P58CalculatorGenerationAmendment1 : P58CalculatorGeneration
     {
         /// <summary>
         /// Heat pump calculation

@@ -5,7 +5,7 @@ using DIN18599DataModel.P58HeatingDHWSystems;
 
 namespace DIN18599P58Calculator
 {
-    internal partial class am : P58CalculatorGeneration
+    internal partial class P58CalculatorGenerationAmendment1 : P58CalculatorGeneration
 	{
         protected internal override void Calculate_Solar_DHW(P58HeatGeneratorSolarComponent pSolar
                                 , P8OperatingData pOP

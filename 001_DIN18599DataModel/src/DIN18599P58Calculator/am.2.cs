@@ -10,7 +10,7 @@ using static DIN18599DataModel.DIN18599Enumerations.P6Enums;
 namespace DIN18599P58Calculator
 {
     // Amendment 1
-    internal partial class am : P58CalculatorGeneration
+    internal partial class P58CalculatorGenerationAmendment1 : P58CalculatorGeneration
     {
         #region Heating Systems
 

@@ -4,11 +4,11 @@ namespace DIN18599P58Calculator
     using System;
     using P58HeatingDHWSystems = DIN18599DataModel.P58HeatingDHWSystems;
     /// <summary>
-    /// Summary description for am.
+    /// Summary description for P58CalculatorGenerationAmendment1.
     /// </summary>
-    internal partial class am : P58CalculatorGeneration
+    internal partial class P58CalculatorGenerationAmendment1 : P58CalculatorGeneration
     {
-        protected internal am(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
+        protected internal P58CalculatorGenerationAmendment1(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
             : base(pAdditionalInterfaces)
         {
         }

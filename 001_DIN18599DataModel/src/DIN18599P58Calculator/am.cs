@@ -15,9 +15,9 @@ namespace DIN18599P58Calculator
     /// <summary>
     /// Berechnungsfunktionen für die Wärmepumpe in der Lüftung
     /// </summary>
-    internal partial class am : P58CalculatorGeneration
+    internal partial class P58CalculatorGenerationAmendment1 : P58CalculatorGeneration
     {
-        protected internal am(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
+        protected internal P58CalculatorGenerationAmendment1(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
             : base(pAdditionalInterfaces)
         {
         }

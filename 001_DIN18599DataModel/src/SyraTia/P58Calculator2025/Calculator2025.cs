@@ -15,7 +15,7 @@ using DIN18599DataModel.P6ResidentialVentilation;
 
 namespace SyraTia.P58Calculator2025
 {
-	internal class p58_generation_calc_2025 : am
+	internal class p58_generation_calc_2025 : P58CalculatorGenerationAmendment1
 	{
 		protected internal p58_generation_calc_2025( AdditionalInterfaces pAdditionalInterfaces ) : base( pAdditionalInterfaces ) { }
 
