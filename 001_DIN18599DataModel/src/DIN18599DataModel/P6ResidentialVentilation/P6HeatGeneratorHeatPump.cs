@@ -10,7 +10,7 @@ namespace DIN18599DataModel.P6ResidentialVentilation
 {
     /// <summary>
     /// Control of a ventilation heat pump: multipoint (on/off) or speed controlled. Only
-    /// multipoint heat pumps have standard data per temperature bin (am.cs raises
+    /// multipoint heat pumps have standard data per temperature bin (P58CalculatorGenerationAmendment1.VentilationHeatPump.cs raises
     /// P58_Calculator_Error_0010 for speed controlled ones without own data).
     /// </summary>
     [ComVisible(true)]
