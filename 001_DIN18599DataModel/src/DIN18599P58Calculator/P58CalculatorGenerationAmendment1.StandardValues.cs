@@ -263,9 +263,9 @@ namespace DIN18599P58Calculator
             theSolarGenerator.fc = Standard_c(theSolarGenerator.bc_Standard, theSolarGenerator.fc, theSolarGenerator.enumCollectorType);
             pHeatGenSolarComponent.fSlope = Standard_Slope(pHeatGenSolarComponent.bSlope_Standard, pHeatGenSolarComponent.fSlope);
             pHeatGenSolarComponent.fOrientation = Standard_Orientation(pHeatGenSolarComponent.bOrientation_Standard, pHeatGenSolarComponent.fOrientation);
-            // Collector area comes from fhi; its last two arguments are passed into parameters
+            // Collector area comes from Standard_A_c; its last two arguments are passed into parameters
             // named pQdot_e_max and pQdot_K_max there.
-            pHeatGenSolarComponent.fA_c = fhi(pHeatGenSolarComponent.bA_c_Standard, pHeatGenSolarComponent.fA_c, theSolarGenerator.enumCollectorType, pHeatGenSolarComponent.Geometry, pVentilation, pFreeCooling, ptheta_e_Max, pMaximumInternalTemperature);
+            pHeatGenSolarComponent.fA_c = Standard_A_c(pHeatGenSolarComponent.bA_c_Standard, pHeatGenSolarComponent.fA_c, theSolarGenerator.enumCollectorType, pHeatGenSolarComponent.Geometry, pVentilation, pFreeCooling, ptheta_e_Max, pMaximumInternalTemperature);
             // An area at or below 0.001 m² is treated as not given and reported as error 31; the
             // method then returns without further action.
             if (pHeatGenSolarComponent.fA_c <= 0.001 && this.theAdditionalInterfaces.theEvents != null)
@@ -370,7 +370,7 @@ namespace DIN18599P58Calculator
 
 
 
-        public float fhi(bool bStandard, float pfi, short pEnumCollectorType, DIN18599DataModel.P0GeneralModel.P0Geometry geo, bool pVentilation, bool pFreeCooling, float pQdot_e_max, float pQdot_K_max) 
+        public float Standard_A_c(bool bStandard, float pA_c, short pEnumCollectorType, DIN18599DataModel.P0GeneralModel.P0Geometry geo, bool pVentilation, bool pFreeCooling, float pQdot_e_max, float pQdot_K_max) 
         {
             float fret = 0f;
             if (bStandard)
@@ -459,7 +459,7 @@ namespace DIN18599P58Calculator
             }
             else
             {
-                fret = pfi;
+                fret = pA_c;
             }
 
             return fret;
@@ -492,7 +492,7 @@ namespace DIN18599P58Calculator
         }
 
 
-        public float an(DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump pheatPump)
+        public float Standard_deltatheta_M(DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorHeatPump pheatPump)
         {
             if(pheatPump.bdeltatheta_M_Standard)
             {
