@@ -179,7 +179,7 @@ namespace DIN18599P58Calculator
         protected ArrayList Standard_DataPerBinRVDHW(P6Enums.RVSystem pSystem, short pHeatPumpRV, bool pHeatRecovery, string pID, string pName)
         {
             if (theAdditionalInterfaces.theEvents != null)
-                theAdditionalInterfaces.theEvents.TriggerError(pID, pName, (short)31, "P58_Calculator_Error_0010", "Wärmepumpe: keine Standard-Kennwerte für die Trinkwassererwärmung (DIN V 18599-6) vorhanden, bitte Datensätze angeben.", true);
+                theAdditionalInterfaces.theEvents.TriggerError(pID, pName, Event.SeverityLevel.Exception, "P58_Calculator_Error_0010", "Wärmepumpe: keine Standard-Kennwerte für die Trinkwassererwärmung (DIN V 18599-6) vorhanden, bitte Datensätze angeben.", true);
             return new ArrayList();
         }
 

@@ -286,7 +286,7 @@ namespace DIN18599P58Calculator
                 oList.Add(oPoint);
             }
             if (oList.Count == 0 && theAdditionalInterfaces.theEvents != null)
-                theAdditionalInterfaces.theEvents.TriggerError(pID, pName, (short)31, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
+                theAdditionalInterfaces.theEvents.TriggerError(pID, pName, Event.SeverityLevel.Exception, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
             return oList;
         }
 
@@ -380,7 +380,7 @@ namespace DIN18599P58Calculator
                 }
             }
             if (oList.Count == 0 && theAdditionalInterfaces.theEvents != null)
-                theAdditionalInterfaces.theEvents.TriggerError(pID, pName, (short)31, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
+                theAdditionalInterfaces.theEvents.TriggerError(pID, pName, Event.SeverityLevel.Exception, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
             return oList;
         }
 
@@ -560,7 +560,7 @@ namespace DIN18599P58Calculator
             if (theHeatPump.DataPerBinDHW == null || theHeatPump.DataPerBinDHW.Count == 0)
             {
                 if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(pHeatPump.strObjectID, pHeatPump.strName, (short)31, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
+                    theAdditionalInterfaces.theEvents.TriggerError(pHeatPump.strObjectID, pHeatPump.strName, Event.SeverityLevel.Exception, "P58_Calculator_Error_0010", "Wärmepumpe: keine Datensätze (Temperaturklassen) mit Kennwerten angegeben.", true);
                 return;
             }
 

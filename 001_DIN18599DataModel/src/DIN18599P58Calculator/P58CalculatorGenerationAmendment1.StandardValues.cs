@@ -270,7 +270,7 @@ namespace DIN18599P58Calculator
             // method then returns without further action.
             if (pHeatGenSolarComponent.fA_c <= 0.001 && this.theAdditionalInterfaces.theEvents != null)
             {
-                this.theAdditionalInterfaces.theEvents.TriggerError(pHeatGenSolarComponent.strObjectID, pHeatGenSolarComponent.strName, (short)31, "P58_Calculator_Error_0009", "Solaranlage: Kollektorfläche A_c nicht angegeben, notwendig für Berechnung.", true);
+                this.theAdditionalInterfaces.theEvents.TriggerError(pHeatGenSolarComponent.strObjectID, pHeatGenSolarComponent.strName, (short)TriggerErrorIDs.P58_Calculator_Error_0009, "P58_Calculator_Error_0009", "Solaranlage: Kollektorfläche A_c nicht angegeben, notwendig für Berechnung.", true);
             }
         }
 
