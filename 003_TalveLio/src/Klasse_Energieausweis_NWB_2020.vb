@@ -6,9 +6,9 @@ Public Class Klasse_Energieausweis_NWB_2020
         Try
             'Variablendefinition
             Dim datum As String = "08.08.2020"
-            ' x, y, z, i and j are reused across all tables. Each table sets them again before
+            ' x, Zeilen_pro_Seite, Versatz, Startzeile and Anzahl_Zeilen are reused across all tables. Each table sets them again before
             ' use.
-            Dim x, y, z, i, j As Integer
+            Dim x, Zeilen_pro_Seite, Versatz, Startzeile, Anzahl_Zeilen As Integer
             Dim AktuelleSeite As Integer = 0
             Dim Zeilenabstand As Single
 
@@ -271,18 +271,18 @@ Public Class Klasse_Energieausweis_NWB_2020
                                 .Energiebedarf_Anzahl = Anzahl_Energiebedarf()
                                 ' Page 2 has room for 3 energy carriers. The rest goes to the
                                 ' Endenergiebedarf overflow pages.
-                                j = 3
+                                Anzahl_Zeilen = 3
                                 ' Three rows of 98.666664 units span 2955 to 3251. Row 2, for
                                 ' example, runs from about 3053.7 to 3152.3.
                                 Zeilenabstand = 98.666664
                                 ' With fewer than 3 entries only those rows are filled. With 0
                                 ' entries the loop body does not run.
                                 If .Energiebedarf_Anzahl < 3 Then
-                                    j = .Energiebedarf_Anzahl
+                                    Anzahl_Zeilen = .Energiebedarf_Anzahl
                                 End If
 
                                 'Die Daten auslesen
-                                For x = 1 To j
+                                For x = 1 To Anzahl_Zeilen
 
                                     ' Two non-breaking spaces indent the label from the cell edge.
                                     PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Energietraeger(x).Energietraegerbezeichnung.Wert, 245, 1761, 2955 + (Zeilenabstand * (x - 1)), 2955 + (Zeilenabstand * x), 8, False)
@@ -327,14 +327,14 @@ Public Class Klasse_Energieausweis_NWB_2020
                                 .Zonen_Anzahl = Anzahl_Zonen()
                                 ' Page 2 shows up to 8 zones. Zones_Anzahl is kept for the zone
                                 ' overflow pages.
-                                j = 8
+                                Anzahl_Zeilen = 8
                                 ' Eight rows of 74.875 units span 3949 to 4548.
                                 Zeilenabstand = 74.875
                                 If .Zonen_Anzahl < 8 Then
-                                    j = .Zonen_Anzahl
+                                    Anzahl_Zeilen = .Zonen_Anzahl
                                 End If
 
-                                For x = 1 To j
+                                For x = 1 To Anzahl_Zeilen
                                     ' The row number also serves as the zone index. Zone(1) to
                                     ' Zone(8) appear here.
                                     PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(x), 0, "", 2189, 2299, 3949 + (Zeilenabstand * (x - 1)), 3949 + (Zeilenabstand * x), 8)
@@ -465,16 +465,16 @@ Public Class Klasse_Energieausweis_NWB_2020
                         Zusammenstellung_NWB_Verbrauchserfassung()
 
                         'Für den Verbrauchsausweis können bis zu drei Energiebedarfe dargestellt werden.
-                        j = 3
+                        Anzahl_Zeilen = 3
                         ' Three rows of 99.666664 units span 3780 to 4079.
                         Zeilenabstand = 99.666664
                         ' With fewer than 3 consumption entries only those rows are filled.
                         If .Verbrauchserfassung_Anzahl < 3 Then
-                            j = .Verbrauchserfassung_Anzahl
+                            Anzahl_Zeilen = .Verbrauchserfassung_Anzahl
                         End If
 
                         'Die Daten auslesen
-                        For x = 1 To j
+                        For x = 1 To Anzahl_Zeilen
                             ' Start and end dates of the consumption period fill the first two
                             ' columns.
                             PDF_Datum_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x).Startdatum.Wert, 249, 573, 3780 + (Zeilenabstand * (x - 1)), 3780 + (Zeilenabstand * x), 8)
@@ -532,14 +532,14 @@ Public Class Klasse_Energieausweis_NWB_2020
                         .Gebaeudenutzung_Anzahl = Anzahl_Gebaeudenutzung()
                         ' Page 3 shows up to 3 building uses. Entries 4 and 5 go to the
                         ' building-use overflow page.
-                        j = 3
+                        Anzahl_Zeilen = 3
                         ' Three rows of 109.333336 units span 4955 to 5283.
                         Zeilenabstand = 109.333336
                         If .Gebaeudenutzung_Anzahl < 3 Then
-                            j = .Gebaeudenutzung_Anzahl
+                            Anzahl_Zeilen = .Gebaeudenutzung_Anzahl
                         End If
 
-                        For x = 1 To j
+                        For x = 1 To Anzahl_Zeilen
                             PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Nutzung_Gebaeudekategorie(x).Gebaeudekategorie.Wert, 249, 1262, 4955 + (Zeilenabstand * (x - 1)), 4955 + (Zeilenabstand * x), 8, False)
                             If .Nutzung_Gebaeudekategorie(x).Flaechenanteil_Nutzung.Wert <> 0 Then
                                 PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Nutzung_Gebaeudekategorie(x).Flaechenanteil_Nutzung.Wert, 1, "", 1266, 1538, 4955 + (Zeilenabstand * (x - 1)), 4955 + (Zeilenabstand * x), 8)
@@ -603,13 +603,13 @@ Public Class Klasse_Energieausweis_NWB_2020
                     PDF_Auswahl_schreiben(pdf, True, 2440, 2474, 1143, 1177)
                     ' Page 4 has room for 5 recommendations. Five rows of 294 units span 1926 to
                     ' 3396.
-                    j = 5
+                    Anzahl_Zeilen = 5
                     Zeilenabstand = 294
                     If .Modernisierungsempfehlung_Anzahl < 5 Then
-                        j = .Modernisierungsempfehlung_Anzahl
+                        Anzahl_Zeilen = .Modernisierungsempfehlung_Anzahl
                     End If
 
-                    For x = 1 To j
+                    For x = 1 To Anzahl_Zeilen
 
                         PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(x).Nummer.Wert, 0, "", 239, 404, 1926 + (Zeilenabstand * (x - 1)), 1926 + (Zeilenabstand * x), 9)
                         PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x).Bauteil_Anlagenteil.Wert, 428, 912, 1926 + (Zeilenabstand * (x - 1)), 1926 + (Zeilenabstand * x), 9, False)
@@ -683,21 +683,21 @@ Public Class Klasse_Energieausweis_NWB_2020
                         Select Case .Berechnungsverfahren
                             Case "Bedarfsberechnung-18599"
                                 'Für den Bedarfsausweis können maximal 50 Endenergiebedarfe dargestellt werden.
-                                z = 3
+                                Versatz = 3
                                 x = 200
-                                y = 50
+                                Zeilen_pro_Seite = 50
 
                                 ' For loop bounds and step are evaluated once on entry, so the
-                                ' later reuse of x as the row counter and the shrinking of y on
-                                ' the last page change neither the end value nor the step. i runs
+                                ' later reuse of x as the row counter and the shrinking of Zeilen_pro_Seite on
+                                ' the last page change neither the end value nor the step. Startzeile runs
                                 ' 0, 50, 100, 150, 200, which gives at most five overflow pages of
                                 ' 50 rows each. That covers Energietraeger entries 4 to 253.
-                                For i = 0 To x Step y
+                                For Startzeile = 0 To x Step Zeilen_pro_Seite
                                     ' A page is produced only while entries remain beyond the 3
-                                    ' shown on page 2 plus the i already placed. Example with 60
-                                    ' entries: i=0 creates a page, i=50 creates a page, and i=100
+                                    ' shown on page 2 plus the Startzeile already placed. Example with 60
+                                    ' entries: Startzeile=0 creates a page, Startzeile=50 creates a page, and Startzeile=100
                                     ' stops.
-                                    If .Energiebedarf_Anzahl > i + z Then
+                                    If .Energiebedarf_Anzahl > Startzeile + Versatz Then
                                         'Überlauf Endenergiebedarf muss erstellt werden
                                         'Hintergrundseiten laden
                                         AktuelleSeite += 1
@@ -718,49 +718,49 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
                                         'Endenergiebedarf
-                                        Zeilenabstand = 4098 / y
-                                        ' On the last page y becomes the number of remaining rows.
-                                        ' With 60 entries and i=50, that is y = 60 - 3 - 50 = 7,
-                                        ' covering entries 54 to 60. With exactly 53 entries y
+                                        Zeilenabstand = 4098 / Zeilen_pro_Seite
+                                        ' On the last page Zeilen_pro_Seite becomes the number of remaining rows.
+                                        ' With 60 entries and Startzeile=50, that is Zeilen_pro_Seite = 60 - 3 - 50 = 7,
+                                        ' covering entries 54 to 60. With exactly 53 entries Zeilen_pro_Seite
                                         ' stays 50 and no further page follows.
-                                        If .Energiebedarf_Anzahl < i + y + z Then
-                                            y = .Energiebedarf_Anzahl - z - i
+                                        If .Energiebedarf_Anzahl < Startzeile + Zeilen_pro_Seite + Versatz Then
+                                            Zeilen_pro_Seite = .Energiebedarf_Anzahl - Versatz - Startzeile
                                         End If
 
-                                        For x = 1 To y
-                                            ' Entries on overflow pages are addressed as x + i +
-                                            ' z. With z = 3 and i = 0 the first overflow row shows
+                                        For x = 1 To Zeilen_pro_Seite
+                                            ' Entries on overflow pages are addressed as x + Startzeile +
+                                            ' Versatz. With Versatz = 3 and Startzeile = 0 the first overflow row shows
                                             ' entry 4, directly after the three rows of page 2.
-                                            PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Energietraeger(x + i + z).Energietraegerbezeichnung.Wert, 244, 1760, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8, False)
-                                            If .Energietraeger(x + i + z).Endenergiebedarf_Heizung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + i + z).Endenergiebedarf_Heizung_spezifisch.Wert), 1, "", 1764, 2054, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
+                                            PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Energietraeger(x + Startzeile + Versatz).Energietraegerbezeichnung.Wert, 244, 1760, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8, False)
+                                            If .Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Heizung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Heizung_spezifisch.Wert), 1, "", 1764, 2054, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
                                             End If
-                                            If .Energietraeger(x + i + z).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + i + z).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert), 1, "", 2058, 2455, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
+                                            If .Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert), 1, "", 2058, 2455, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
                                             End If
-                                            If .Energietraeger(x + i + z).Endenergiebedarf_Beleuchtung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + i + z).Endenergiebedarf_Beleuchtung_spezifisch.Wert), 1, "", 2459, 2859, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
+                                            If .Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Beleuchtung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Beleuchtung_spezifisch.Wert), 1, "", 2459, 2859, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
                                             End If
-                                            If .Energietraeger(x + i + z).Endenergiebedarf_Lueftung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + i + z).Endenergiebedarf_Lueftung_spezifisch.Wert), 1, "", 2863, 3183, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
+                                            If .Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Lueftung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Lueftung_spezifisch.Wert), 1, "", 2863, 3183, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
                                             End If
-                                            If .Energietraeger(x + i + z).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + i + z).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert), 1, "", 3187, 3651, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
+                                            If .Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert), 1, "", 3187, 3651, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
                                             End If
-                                            If .Energietraeger(x + i + z).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + i + z).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert), 1, "", 3654, 4033, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
+                                            If .Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(x + Startzeile + Versatz).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert), 1, "", 3654, 4033, 1310 + (Zeilenabstand * (x - 1)), 1310 + (Zeilenabstand * x), 8)
                                             End If
                                         Next
 
                                         ' Unlike the fixed tables on pages 2 to 4, only filled
                                         ' rows get a separator line here. The last page of a short
                                         ' overflow therefore ends its ruling after the last entry.
-                                        For x = 1 To y
+                                        For x = 1 To Zeilen_pro_Seite
                                             PDF_Linie(pdf, 244, 4033, 1310 + (Zeilenabstand * x), 1310 + (Zeilenabstand * x), True)
                                         Next
 
                                         'Sind mehr als 50 Endenergiebedarfe vorhanden?
-                                        If .Energiebedarf_Anzahl > i + y + z Then
+                                        If .Energiebedarf_Anzahl > Startzeile + Zeilen_pro_Seite + Versatz Then
                                             ' The "more entries" box is ticked only when entries
                                             ' remain after this page. On the final overflow page
                                             ' the box is explicitly cleared.
@@ -773,7 +773,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         End If
                                         pdf.EndPage()
                                     End If
-                                Next i
+                                Next Startzeile
 
                         End Select
 
@@ -787,17 +787,17 @@ Public Class Klasse_Energieausweis_NWB_2020
                         Select Case .Berechnungsverfahren
                             Case "Bedarfsberechnung-18599"
                                 'Für den Bedarfsausweis können maximal 50 Zonen dargestellt werden.
-                                z = 8
+                                Versatz = 8
                                 x = 200
-                                y = 50
+                                Zeilen_pro_Seite = 50
 
                                 ' This loop uses the same paging scheme as the Endenergiebedarf
                                 ' overflow. The 8 rows of page 2 come first, then up to five pages
                                 ' of 50 zones each, which covers zones 9 to 258.
-                                For i = 0 To x Step y
+                                For Startzeile = 0 To x Step Zeilen_pro_Seite
                                     ' Zonen_Anzahl was set on page 2 under the same Berechnungsart
                                     ' and Berechnungsverfahren condition, so it is current here.
-                                    If .Zonen_Anzahl > i + z Then
+                                    If .Zonen_Anzahl > Startzeile + Versatz Then
                                         'Überlauf Zonen muss erstellt werden
                                         'Hintergrundseiten laden
                                         AktuelleSeite += 1
@@ -815,33 +815,33 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3032, 3748, 718, 818, 10, False, 90)
 
                                         'Zonen
-                                        Zeilenabstand = 4200 / y
-                                        ' Row height comes from the full grid before y shrinks:
+                                        Zeilenabstand = 4200 / Zeilen_pro_Seite
+                                        ' Row height comes from the full grid before Zeilen_pro_Seite shrinks:
                                         ' 4200 / 50 = 84 units per row, starting at 1189.
-                                        If .Zonen_Anzahl < i + y + z Then
-                                            y = .Zonen_Anzahl - z - i
+                                        If .Zonen_Anzahl < Startzeile + Zeilen_pro_Seite + Versatz Then
+                                            Zeilen_pro_Seite = .Zonen_Anzahl - Versatz - Startzeile
                                         End If
 
-                                        For x = 1 To y
+                                        For x = 1 To Zeilen_pro_Seite
                                             ' The zone number printed is the overall position (x +
-                                            ' i + z), so numbering continues from 9 after the
+                                            ' Startzeile + Versatz), so numbering continues from 9 after the
                                             ' eight zones of page 2.
-                                            PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(x + i + z), 0, "", 244, 438, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8)
-                                            PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Energieausweis_Daten.Nichtwohngebaeude.Zone(x + i + z).Zonenbezeichnung.Wert, 442, 3318, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8, False)
-                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(x + i + z).Nettogrundflaeche_Zone.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(x + i + z).Nettogrundflaeche_Zone.Wert), 1, "", 3322, 3668, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8)
+                                            PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(x + Startzeile + Versatz), 0, "", 244, 438, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8)
+                                            PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Energieausweis_Daten.Nichtwohngebaeude.Zone(x + Startzeile + Versatz).Zonenbezeichnung.Wert, 442, 3318, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8, False)
+                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(x + Startzeile + Versatz).Nettogrundflaeche_Zone.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(x + Startzeile + Versatz).Nettogrundflaeche_Zone.Wert), 1, "", 3322, 3668, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8)
                                             End If
-                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(x + i + z).Nettogrundflaeche_Zone.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(x + i + z).Nettogrundflaeche_Zone.Wert / .Energieausweis_Daten.Nichtwohngebaeude.Nettogrundflaeche.Wert * 100), 2, "", 3672, 4032, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8)
+                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(x + Startzeile + Versatz).Nettogrundflaeche_Zone.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(x + Startzeile + Versatz).Nettogrundflaeche_Zone.Wert / .Energieausweis_Daten.Nichtwohngebaeude.Nettogrundflaeche.Wert * 100), 2, "", 3672, 4032, 1189 + (Zeilenabstand * (x - 1)), 1189 + (Zeilenabstand * x), 8)
                                             End If
                                         Next
 
-                                        For x = 1 To y
+                                        For x = 1 To Zeilen_pro_Seite
                                             PDF_Linie(pdf, 244, 4033, 1189 + (Zeilenabstand * x), 1189 + (Zeilenabstand * x), True)
                                         Next
 
                                         'Sind mehr als 50 Zonen vorhanden?
-                                        If .Zonen_Anzahl > i + y + z Then
+                                        If .Zonen_Anzahl > Startzeile + Zeilen_pro_Seite + Versatz Then
                                             ' Ticked only when zones remain after this page.
                                             PDF_Auswahl_schreiben(pdf, True, 308, 338, 5459, 5488)
                                         Else
@@ -852,7 +852,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         End If
                                         pdf.EndPage()
                                     End If
-                                Next i
+                                Next Startzeile
 
                         End Select
 
@@ -863,19 +863,19 @@ Public Class Klasse_Energieausweis_NWB_2020
             'Überläufe Energieverbrauchsausweis Endenergieverbräuche
             If (Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung) AndAlso (Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung) Then
                 'Für den Verbrauchsausweis können maximal 50 Energieverbräuche dargestellt werden.
-                z = 3
+                Versatz = 3
                 ' The end value 364 with step 50 gives start offsets 0, 50, ..., 350. That is up
                 ' to eight overflow pages, covering consumption entries 4 to 403.
                 x = 364
-                ' y is the row count per overflow page and also the step. It is reassigned to the
+                ' Zeilen_pro_Seite is the row count per overflow page and also the step. It is reassigned to the
                 ' remaining count only on the last page.
-                y = 50
+                Zeilen_pro_Seite = 50
 
                 ' This is the same condition as the page 3 block, so Verbrauchserfassung_Anzahl
                 ' has been read after Zusammenstellung_NWB_Verbrauchserfassung ran there.
-                For i = 0 To x Step y
+                For Startzeile = 0 To x Step Zeilen_pro_Seite
                     With Variable_XML_Import
-                        If .Verbrauchserfassung_Anzahl > i + z Then
+                        If .Verbrauchserfassung_Anzahl > Startzeile + Versatz Then
                             'Überlauf Endenergieverbrauch muss erstellt werden
                             'Hintergrundseiten laden
                             AktuelleSeite += 1
@@ -893,46 +893,46 @@ Public Class Klasse_Energieausweis_NWB_2020
                             PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
                             'Endenergieverbräuche
-                            Zeilenabstand = 3995 / y
+                            Zeilenabstand = 3995 / Zeilen_pro_Seite
                             ' Row height was fixed before this reduction: 3995 / 50 = 79.9 units
                             ' per row, starting at 1389.
-                            If .Verbrauchserfassung_Anzahl < i + y + z Then
-                                y = .Verbrauchserfassung_Anzahl - z - i
+                            If .Verbrauchserfassung_Anzahl < Startzeile + Zeilen_pro_Seite + Versatz Then
+                                Zeilen_pro_Seite = .Verbrauchserfassung_Anzahl - Versatz - Startzeile
                             End If
 
-                            For x = 1 To y
-                                PDF_Datum_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Startdatum.Wert, 249, 573, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
-                                PDF_Datum_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Enddatum.Wert, 577, 902, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
-                                PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Verbrauchserfassung(x + i + z).Energietraeger_Verbrauch.Wert, 906, 1793, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8, False)
-                                If .Verbrauchserfassung(x + i + z).Primaerenergiefaktor.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(x + i + z).Primaerenergiefaktor.Wert), 1, "", 1797, 2034, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                            For x = 1 To Zeilen_pro_Seite
+                                PDF_Datum_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Startdatum.Wert, 249, 573, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                PDF_Datum_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Enddatum.Wert, 577, 902, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Verbrauchserfassung(x + Startzeile + Versatz).Energietraeger_Verbrauch.Wert, 906, 1793, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8, False)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Primaerenergiefaktor.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(x + Startzeile + Versatz).Primaerenergiefaktor.Wert), 1, "", 1797, 2034, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
-                                If .Verbrauchserfassung(x + i + z).Energieverbrauch.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Energieverbrauch.Wert, 0, "", 2037, 2393, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauch.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauch.Wert, 0, "", 2037, 2393, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
-                                If .Verbrauchserfassung(x + i + z).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Energieverbrauchsanteil_Warmwasser_zentral.Wert, 0, "", 2397, 2753, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauchsanteil_Warmwasser_zentral.Wert, 0, "", 2397, 2753, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
-                                If .Verbrauchserfassung(x + i + z).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert, 0, "", 2757, 3113, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert, 0, "", 2757, 3113, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
-                                If .Verbrauchserfassung(x + i + z).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Energieverbrauchsanteil_Heizung.Wert, 0, "", 3117, 3474, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauchsanteil_Heizung.Wert, 0, "", 3117, 3474, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
-                                If .Verbrauchserfassung(x + i + z).Klimafaktor.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(x + i + z).Klimafaktor.Wert), 2, "", 3478, 3678, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Klimafaktor.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(x + Startzeile + Versatz).Klimafaktor.Wert), 2, "", 3478, 3678, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
-                                If .Verbrauchserfassung(x + i + z).Energieverbrauch_Strom.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + i + z).Energieverbrauch_Strom.Wert, 0, "", 3682, 4032, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
+                                If .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauch_Strom.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(x + Startzeile + Versatz).Energieverbrauch_Strom.Wert, 0, "", 3682, 4032, 1389 + (Zeilenabstand * (x - 1)), 1389 + (Zeilenabstand * x), 8)
                                 End If
                             Next
 
-                            For x = 1 To y
+                            For x = 1 To Zeilen_pro_Seite
                                 PDF_Linie(pdf, 249, 4032, 1389 + (Zeilenabstand * x), 1389 + (Zeilenabstand * x), True)
                             Next
 
                             'Sind mehr als 50 Endenergieverbräuche vorhanden?
-                            If .Verbrauchserfassung_Anzahl > i + y + z Then
+                            If .Verbrauchserfassung_Anzahl > Startzeile + Zeilen_pro_Seite + Versatz Then
                                 ' Ticked only when consumption entries remain after this page.
                                 PDF_Auswahl_schreiben(pdf, True, 300, 330, 5462, 5492)
                             Else
@@ -944,7 +944,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                             pdf.EndPage()
                         End If
                     End With
-                Next i
+                Next Startzeile
             End If
 
             'Überläufe Energieverbrauchsausweis Gebäudenutzung
@@ -976,16 +976,16 @@ Public Class Klasse_Energieausweis_NWB_2020
                                     PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
                                     'Gebäudenutzung
-                                    j = 2
+                                    Anzahl_Zeilen = 2
                                     ' Two rows of 80.02 units start at 1299.
                                     Zeilenabstand = 80.02
                                     ' Only entries 4 and 5 are placed on this page. With 4 entries
                                     ' one row is filled, and with 5 or more two rows are filled.
                                     If .Gebaeudenutzung_Anzahl < 5 Then
-                                        j = .Gebaeudenutzung_Anzahl - 3
+                                        Anzahl_Zeilen = .Gebaeudenutzung_Anzahl - 3
                                     End If
 
-                                    For x = 1 To j
+                                    For x = 1 To Anzahl_Zeilen
                                         ' The offset of 3 skips the three Gebaeudenutzung rows
                                         ' already placed on page 3.
                                         PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, Chr(160) & Chr(160) & .Nutzung_Gebaeudekategorie(x + 3).Gebaeudekategorie.Wert, 249, 2881, 1299 + (Zeilenabstand * (x - 1)), 1299 + (Zeilenabstand * x), 8, False)
@@ -1017,18 +1017,18 @@ Public Class Klasse_Energieausweis_NWB_2020
 
             'Überläufe Modernisierung
 
-            z = 5
+            Versatz = 5
             ' Offsets 0, 12 and 24 allow up to three overflow pages of 12 recommendations each.
             ' Together with the 5 rows on page 4, that covers recommendations 1 to 41.
             x = 30
             ' Twelve rows of 294 units fit one overflow page: 1882 + 12 × 294 = 5410.
-            y = 12
+            Zeilen_pro_Seite = 12
 
-            For i = 0 To x Step y
+            For Startzeile = 0 To x Step Zeilen_pro_Seite
                 With Variable_XML_Import
                     ' Modernisierungsempfehlung_Anzahl was set on page 4 and is not recounted
                     ' here.
-                    If .Modernisierungsempfehlung_Anzahl > i + z Then
+                    If .Modernisierungsempfehlung_Anzahl > Startzeile + Versatz Then
                         'Überlauf Modernisierung muss erstellt werden
                         'Hintergrundseiten laden
                         AktuelleSeite += 1
@@ -1059,19 +1059,19 @@ Public Class Klasse_Energieausweis_NWB_2020
                             ' 1882 instead of 1926.
                             Zeilenabstand = 294
                             ' On the last page only the remaining recommendations are placed.
-                            ' Example: 9 recommendations, i = 0 gives y = 9 - 5 - 0 = 4, showing
+                            ' Example: 9 recommendations, Startzeile = 0 gives Zeilen_pro_Seite = 9 - 5 - 0 = 4, showing
                             ' recommendations 6 to 9.
-                            If .Modernisierungsempfehlung_Anzahl < i + y + z Then
-                                y = .Modernisierungsempfehlung_Anzahl - z - i
+                            If .Modernisierungsempfehlung_Anzahl < Startzeile + Zeilen_pro_Seite + Versatz Then
+                                Zeilen_pro_Seite = .Modernisierungsempfehlung_Anzahl - Versatz - Startzeile
                             End If
 
-                            For x = 1 To y
-                                ' Overflow rows are addressed as x + i + z, so the first one shows
+                            For x = 1 To Zeilen_pro_Seite
+                                ' Overflow rows are addressed as x + Startzeile + Versatz, so the first one shows
                                 ' recommendation 6.
-                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(x + i + z).Nummer.Wert, 0, "", 245, 417, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9)
-                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + i + z).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
-                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + i + z).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
-                                Select Case .Modernisierungsempfehlungen(x + i + z).Modernisierungskombination.Wert
+                                PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(x + Startzeile + Versatz).Nummer.Wert, 0, "", 245, 417, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9)
+                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + Startzeile + Versatz).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
+                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + Startzeile + Versatz).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
+                                Select Case .Modernisierungsempfehlungen(x + Startzeile + Versatz).Modernisierungskombination.Wert
                                     Case "in Zusammenhang mit größerer Modernisierung"
                                         ' Checkboxes sit 40 units below the row top and are 47
                                         ' units tall. On page 4 the offset is 48 units and the
@@ -1082,11 +1082,11 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         PDF_Auswahl_schreiben(pdf, False, 2703, 2750, 1922 + (Zeilenabstand * (x - 1)), 1969 + (Zeilenabstand * (x - 1)))
                                         PDF_Auswahl_schreiben(pdf, True, 2951, 2998, 1922 + (Zeilenabstand * (x - 1)), 1969 + (Zeilenabstand * (x - 1)))
                                 End Select
-                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + i + z).Amortisation.Wert, 3106, 3412, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
-                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + i + z).spezifische_Kosten.Wert, 3439, 4032, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
+                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + Startzeile + Versatz).Amortisation.Wert, 3106, 3412, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
+                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(x + Startzeile + Versatz).spezifische_Kosten.Wert, 3439, 4032, 1882 + (Zeilenabstand * (x - 1)), 1882 + (Zeilenabstand * x), 9, False)
                             Next
                             ' Ticked only when recommendations remain after this page.
-                            If .Modernisierungsempfehlung_Anzahl > i + y + z Then
+                            If .Modernisierungsempfehlung_Anzahl > Startzeile + Zeilen_pro_Seite + Versatz Then
                                 PDF_Auswahl_schreiben(pdf, True, 317, 359, 5459, 5500)
                             Else
                                 PDF_Auswahl_schreiben(pdf, False, 317, 359, 5459, 5500)

@@ -12,7 +12,7 @@ Public Class Klasse_Energieausweis_NWB_2023
         Try
 
             Dim Ausstellungsdatum As String = "20.07.2022"
-            Dim Laufvariable_Seite, Hohe_Pfeil, Hohe_Balken As Integer
+            Dim Laufvariable_Seite, Versatz, Zeilen_pro_Seite As Integer
             Dim aktuelle_Seite As Integer = 0
             Dim Laufvariable, Laufzahl As Integer
             Dim Hohe_Linie As Single
@@ -680,19 +680,19 @@ Public Class Klasse_Energieausweis_NWB_2023
                 Case "Energiebedarfsausweis"
                     Select Case Variable_XML_Import.Berechnungsverfahren
                         Case "Bedarfsberechnung-18599"
-                            ' Hohe_Pfeil is the number of carrier rows page 2 already holds, so
+                            ' Versatz is the number of carrier rows page 2 already holds, so
                             ' overflow rows start after it. Both values are set here because each
                             ' overflow block below reuses the same two variables with its own
                             ' numbers.
-                            Hohe_Pfeil = 3
-                            Hohe_Balken = 50
-                            ' Each pass can add one overflow page holding up to Hohe_Balken energy
-                            ' carriers after the Hohe_Pfeil carriers already shown on page 2. VB
+                            Versatz = 3
+                            Zeilen_pro_Seite = 50
+                            ' Each pass can add one overflow page holding up to Zeilen_pro_Seite energy
+                            ' carriers after the Versatz carriers already shown on page 2. VB
                             ' evaluates the start, end and Step of a For loop once on entry, so
-                            ' the step stays 50 even when Hohe_Balken is lowered inside.
+                            ' the step stays 50 even when Zeilen_pro_Seite is lowered inside.
                             ' Laufvariable_Seite runs 0, 50, 100, 150, 200, which gives at most
                             ' five pages and covers carriers up to number 253.
-                            For Laufvariable_Seite = 0 To 200 Step Hohe_Balken
+                            For Laufvariable_Seite = 0 To 200 Step Zeilen_pro_Seite
                                 With Variable_XML_Import
                                     ' A page is added only while carriers remain past those
                                     ' already placed. With 60 carriers, Laufvariable_Seite 0
@@ -701,7 +701,7 @@ Public Class Klasse_Energieausweis_NWB_2023
                                     ' third page is made. Energiebedarf_Anzahl is filled on page 2
                                     ' under the same Berechnungsart and Berechnungsverfahren
                                     ' branch that guards this loop.
-                                    If .Energiebedarf_Anzahl > Laufvariable_Seite + Hohe_Pfeil Then
+                                    If .Energiebedarf_Anzahl > Laufvariable_Seite + Versatz Then
                                         ' The counter is raised before the import because the
                                         ' template is placed at that page number and the same
                                         ' number is printed as the page label below.
@@ -724,56 +724,56 @@ Public Class Klasse_Energieausweis_NWB_2023
                                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
                                         ' The row height comes from the full 50-row grid: 4098 /
-                                        ' 50 = 81.96. It is set before Hohe_Balken can shrink, so
+                                        ' 50 = 81.96. It is set before Zeilen_pro_Seite can shrink, so
                                         ' a short last page keeps the same row height and its rows
                                         ' are not stretched to fill the box.
-                                        Hohe_Linie = 4098 / Hohe_Balken
+                                        Hohe_Linie = 4098 / Zeilen_pro_Seite
                                         ' On the last page only the remaining rows are drawn.
                                         ' Example: 60 carriers on the page with Laufvariable_Seite
                                         ' 50 gives 60 - 3 - 50 = 7 rows, carriers 54 to 60. The
                                         ' next pass then fails the check above, so the lowered
                                         ' value never sizes a further page.
-                                        If .Energiebedarf_Anzahl < Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
-                                            Hohe_Balken = .Energiebedarf_Anzahl - Hohe_Pfeil - Laufvariable_Seite
+                                        If .Energiebedarf_Anzahl < Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
+                                            Zeilen_pro_Seite = .Energiebedarf_Anzahl - Versatz - Laufvariable_Seite
                                         End If
-                                        For Laufvariable = 1 To Hohe_Balken
+                                        For Laufvariable = 1 To Zeilen_pro_Seite
                                             ' Overflow row Laufvariable shows carrier Laufvariable
-                                            ' + Laufvariable_Seite + Hohe_Pfeil. Row 1 of the
+                                            ' + Laufvariable_Seite + Versatz. Row 1 of the
                                             ' first overflow page is carrier 4, and row 1 of the
                                             ' second is carrier 54.
-                                            PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energietraegerbezeichnung.Wert, 244, 1760, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, 100)
-                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Heizung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Heizung_spezifisch.Wert), 1, "", 1764, 2054, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Energietraegerbezeichnung.Wert, 244, 1760, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, 100)
+                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Heizung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Heizung_spezifisch.Wert), 1, "", 1764, 2054, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
-                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert), 1, "", 2058, 2455, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
-                                            End If
-
-                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Beleuchtung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Beleuchtung_spezifisch.Wert), 1, "", 2459, 2859, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Trinkwarmwasser_spezifisch.Wert), 1, "", 2058, 2455, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
 
-                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Lueftung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Lueftung_spezifisch.Wert), 1, "", 2863, 3183, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Beleuchtung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Beleuchtung_spezifisch.Wert), 1, "", 2459, 2859, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
 
-                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert), 1, "", 3187, 3651, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Lueftung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Lueftung_spezifisch.Wert), 1, "", 2863, 3183, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
 
-                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert), 1, "", 3654, 4033, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Kuehlung_Befeuchtung_spezifisch.Wert), 1, "", 3187, 3651, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            End If
+
+                                            If .Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energietraeger(Laufvariable + Laufvariable_Seite + Versatz).Endenergiebedarf_Energietraeger_Gesamtgebaeude_spezifisch.Wert), 1, "", 3654, 4033, 1310 + Hohe_Linie * (Laufvariable - 1), 1310 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
                                         Next
                                         ' On overflow pages a separator is drawn only under each
                                         ' filled row. Page 2 always draws all three.
-                                        For Laufvariable = 1 To Hohe_Balken
+                                        For Laufvariable = 1 To Zeilen_pro_Seite
                                             PDF_Linie(PDF_Datei_Energiebedarf, 244, 4033, 1310 + Hohe_Linie * Laufvariable, 1310 + Hohe_Linie * Laufvariable, True, 0)
                                         Next Laufvariable
 
                                         ' The continuation box is ticked only when another
                                         ' overflow page follows this one, and cleared on the last.
-                                        If .Energiebedarf_Anzahl > Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
+                                        If .Energiebedarf_Anzahl > Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
                                             PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, True, 300, 330, 5495, 5525)
                                         Else
                                             PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, False, 300, 330, 5495, 5525)
@@ -804,17 +804,17 @@ Public Class Klasse_Energieausweis_NWB_2023
                         Case "Bedarfsberechnung-18599"
 
                             ' Page 2 shows eight zones, so overflow zones start at number 9.
-                            ' Hohe_Balken is set back to 50 here because the carrier loop above
+                            ' Zeilen_pro_Seite is set back to 50 here because the carrier loop above
                             ' may have lowered it on its last page.
-                            Hohe_Pfeil = 8
-                            Hohe_Balken = 50
+                            Versatz = 8
+                            Zeilen_pro_Seite = 50
                             ' This uses the same paging as for carriers: at most five pages of 50
                             ' rows, covering zones up to number 258.
-                            For Laufvariable_Seite = 0 To 200 Step Hohe_Balken
+                            For Laufvariable_Seite = 0 To 200 Step Zeilen_pro_Seite
                                 With Variable_XML_Import
                                     ' Zonen_Anzahl is set on page 2 under the same branch that
                                     ' guards this block.
-                                    If .Zonen_Anzahl > Laufvariable_Seite + Hohe_Pfeil Then
+                                    If .Zonen_Anzahl > Laufvariable_Seite + Versatz Then
                                         aktuelle_Seite += 1
                                         If PDF_Datei_Energiebedarf.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GEG2023_NWB_Ueberlauf_Gebaeudezonen.pdf", DynaPDF.TPwdType.ptOpen, vbNullString) < 0 Then
                                             PDF_Datei_Energiebedarf = Nothing
@@ -831,34 +831,34 @@ Public Class Klasse_Energieausweis_NWB_2023
 
                                         ' Row height is 4200 / 50 = 84. It is computed before the
                                         ' last-page reduction for the same reason as for carriers.
-                                        Hohe_Linie = 4200 / Hohe_Balken
-                                        If .Zonen_Anzahl < Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
+                                        Hohe_Linie = 4200 / Zeilen_pro_Seite
+                                        If .Zonen_Anzahl < Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
                                             ' Example: with 70 zones, the first page shows zones 9
                                             ' to 58. The second shows 70 - 8 - 50 = 12 rows, zones
                                             ' 59 to 70.
-                                            Hohe_Balken = .Zonen_Anzahl - Hohe_Pfeil - Laufvariable_Seite
+                                            Zeilen_pro_Seite = .Zonen_Anzahl - Versatz - Laufvariable_Seite
                                         End If
-                                        For Laufvariable = 1 To Hohe_Balken
+                                        For Laufvariable = 1 To Zeilen_pro_Seite
                                             ' The printed zone number continues the numbering from
                                             ' page 2 instead of restarting at 1 on each page.
-                                            PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(Laufvariable + Laufvariable_Seite + Hohe_Pfeil), 0, "", 244, 438, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, True, 100)
-                                            PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Zonenbezeichnung.Wert, 442, 3318, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, 100)
+                                            PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(Laufvariable + Laufvariable_Seite + Versatz), 0, "", 244, 438, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Versatz).Zonenbezeichnung.Wert, 442, 3318, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, 100)
 
-                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Nettogrundflaeche_Zone.Wert <> 0 Then
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Nettogrundflaeche_Zone.Wert), 1, "", 3322, 3668, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Versatz).Nettogrundflaeche_Zone.Wert <> 0 Then
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Versatz).Nettogrundflaeche_Zone.Wert), 1, "", 3322, 3668, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
-                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Nettogrundflaeche_Zone.Wert <> 0 Then
+                                            If .Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Versatz).Nettogrundflaeche_Zone.Wert <> 0 Then
                                                 ' The share uses the same formula as page 2: zone
                                                 ' area divided by total net floor area, times 100.
-                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Nettogrundflaeche_Zone.Wert / .Energieausweis_Daten.Nichtwohngebaeude.Nettogrundflaeche.Wert * 100), 2, "", 3672, 4032, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Energieausweis_Daten.Nichtwohngebaeude.Zone(Laufvariable + Laufvariable_Seite + Versatz).Nettogrundflaeche_Zone.Wert / .Energieausweis_Daten.Nichtwohngebaeude.Nettogrundflaeche.Wert * 100), 2, "", 3672, 4032, 1189 + Hohe_Linie * (Laufvariable - 1), 1189 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                             End If
 
                                         Next
-                                        For Laufvariable = 1 To Hohe_Balken
+                                        For Laufvariable = 1 To Zeilen_pro_Seite
                                             PDF_Linie(PDF_Datei_Energiebedarf, 244, 4033, 1189 + Hohe_Linie * Laufvariable, 1189 + Hohe_Linie * Laufvariable, True, 0)
                                         Next Laufvariable
 
-                                        If .Zonen_Anzahl > Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
+                                        If .Zonen_Anzahl > Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
                                             PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, True, 308, 338, 5459, 5488)
                                         Else
                                             PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, False, 308, 338, 5459, 5488)
@@ -881,16 +881,16 @@ Public Class Klasse_Energieausweis_NWB_2023
             If (Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True) AndAlso (Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True) Then
                 ' Page 3 shows three consumption records, so overflow records start at number 4
                 ' with 50 rows per page.
-                Hohe_Pfeil = 3
-                Hohe_Balken = 50
+                Versatz = 3
+                Zeilen_pro_Seite = 50
                 ' 0 To 364 Step 50 yields Laufvariable_Seite 0 to 350, so at most eight pages are
                 ' added, covering records 4 to 403.
-                For Laufvariable_Seite = 0 To 364 Step Hohe_Balken
+                For Laufvariable_Seite = 0 To 364 Step Zeilen_pro_Seite
                     With Variable_XML_Import
                         ' Verbrauchserfassung_Anzahl is read on page 3 after
                         ' Zusammenstellung_NWB_Verbrauchserfassung runs. The condition above
                         ' matches the one that fills page 3.
-                        If .Verbrauchserfassung_Anzahl > Laufvariable_Seite + Hohe_Pfeil Then
+                        If .Verbrauchserfassung_Anzahl > Laufvariable_Seite + Versatz Then
                             aktuelle_Seite += 1
                             If PDF_Datei_Energiebedarf.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GEG2023_NWB_Ueberlauf_Verbrauch.pdf", DynaPDF.TPwdType.ptOpen, vbNullString) < 0 Then
                                 PDF_Datei_Energiebedarf = Nothing
@@ -904,44 +904,44 @@ Public Class Klasse_Energieausweis_NWB_2023
                             PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                             PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
-                            ' Row height is 3995 / 50 = 79.9. It is set before Hohe_Balken may be
+                            ' Row height is 3995 / 50 = 79.9. It is set before Zeilen_pro_Seite may be
                             ' lowered for the last page.
-                            Hohe_Linie = 3995 / Hohe_Balken
-                            If .Verbrauchserfassung_Anzahl < Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
-                                Hohe_Balken = .Verbrauchserfassung_Anzahl - Hohe_Pfeil - Laufvariable_Seite
+                            Hohe_Linie = 3995 / Zeilen_pro_Seite
+                            If .Verbrauchserfassung_Anzahl < Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
+                                Zeilen_pro_Seite = .Verbrauchserfassung_Anzahl - Versatz - Laufvariable_Seite
                             End If
-                            For Laufvariable = 1 To Hohe_Balken
-                                PDF_Datum_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Startdatum.Wert, 249, 573, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8)
-                                PDF_Datum_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Enddatum.Wert, 577, 902, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8)
-                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energietraeger_Verbrauch.Wert, 906, 1793, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, 100)
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Primaerenergiefaktor.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Primaerenergiefaktor.Wert), 1, "", 1797, 2034, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                            For Laufvariable = 1 To Zeilen_pro_Seite
+                                PDF_Datum_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Startdatum.Wert, 249, 573, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8)
+                                PDF_Datum_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Enddatum.Wert, 577, 902, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8)
+                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energietraeger_Verbrauch.Wert, 906, 1793, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Primaerenergiefaktor.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Primaerenergiefaktor.Wert), 1, "", 1797, 2034, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
 
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauch.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauch.Wert), 0, "", 2037, 2393, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauch.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauch.Wert), 0, "", 2037, 2393, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauchsanteil_Warmwasser_zentral.Wert), 0, "", 2397, 2753, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauchsanteil_Warmwasser_zentral.Wert), 0, "", 2397, 2753, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert), 0, "", 2757, 3113, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauchsanteil_thermisch_erzeugte_Kaelte.Wert), 0, "", 2757, 3113, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauchsanteil_Heizung.Wert), 0, "", 3117, 3474, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauchsanteil_Heizung.Wert), 0, "", 3117, 3474, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Klimafaktor.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Klimafaktor.Wert), 2, "", 3478, 3678, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Klimafaktor.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Klimafaktor.Wert), 2, "", 3478, 3678, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
-                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauch_Strom.Wert <> 0 Then
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Energieverbrauch_Strom.Wert), 0, "", 3682, 4032, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
+                                If .Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauch_Strom.Wert <> 0 Then
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Verbrauchserfassung(Laufvariable + Laufvariable_Seite + Versatz).Energieverbrauch_Strom.Wert), 0, "", 3682, 4032, 1389 + Hohe_Linie * (Laufvariable - 1), 1389 + Hohe_Linie * Laufvariable, 8, False, True, 100)
                                 End If
                             Next
-                            For Laufvariable = 1 To Hohe_Balken
+                            For Laufvariable = 1 To Zeilen_pro_Seite
                                 PDF_Linie(PDF_Datei_Energiebedarf, 249, 4032, 1389 + Hohe_Linie * Laufvariable, 1389 + Hohe_Linie * Laufvariable, True, 0)
                             Next
 
-                            If .Verbrauchserfassung_Anzahl > Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
+                            If .Verbrauchserfassung_Anzahl > Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
                                 PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, True, 300, 330, 5462, 5492)
                             Else
                                 PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, False, 300, 330, 5462, 5492)
@@ -1028,17 +1028,17 @@ Public Class Klasse_Energieausweis_NWB_2023
             '##############################################################
             'Seiten Modernisierungsempfehlungen Überlauf
 
-            Hohe_Pfeil = 5
+            Versatz = 5
             ' Page 4 shows five recommendations, and each overflow page holds up to 12.
-            Hohe_Balken = 12
+            Zeilen_pro_Seite = 12
             ' Step 12 over 0 To 30 gives Laufvariable_Seite 0, 12 and 24. That means at most three
             ' pages, covering recommendations 6 to 41.
-            For Laufvariable_Seite = 0 To 30 Step Hohe_Balken
+            For Laufvariable_Seite = 0 To 30 Step Zeilen_pro_Seite
                 With Variable_XML_Import
 
                     ' Modernisierungsempfehlung_Anzahl was set on page 4 regardless of
                     ' Empfehlungen_moeglich, so pages are added from the count alone.
-                    If .Modernisierungsempfehlung_Anzahl > Laufvariable_Seite + Hohe_Pfeil Then
+                    If .Modernisierungsempfehlung_Anzahl > Laufvariable_Seite + Versatz Then
                         aktuelle_Seite += 1
                         If PDF_Datei_Energiebedarf.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis + "/pdf/GEG2023_NWB_Ueberlauf_Modernisierung.pdf", DynaPDF.TPwdType.ptOpen, vbNullString) < 0 Then
                             PDF_Datei_Energiebedarf = Nothing
@@ -1068,18 +1068,18 @@ Public Class Klasse_Energieausweis_NWB_2023
                             Hohe_Linie = 294
                             ' Example: 20 recommendations. The first page has 20 ≥ 0 + 12 + 5, so
                             ' it shows a full 12 rows, numbers 6 to 17. The next page has 20 < 29,
-                            ' so Hohe_Balken becomes 20 - 5 - 12 = 3, numbers 18 to 20.
-                            If .Modernisierungsempfehlung_Anzahl < Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
-                                Hohe_Balken = .Modernisierungsempfehlung_Anzahl - Hohe_Pfeil - Laufvariable_Seite
+                            ' so Zeilen_pro_Seite becomes 20 - 5 - 12 = 3, numbers 18 to 20.
+                            If .Modernisierungsempfehlung_Anzahl < Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
+                                Zeilen_pro_Seite = .Modernisierungsempfehlung_Anzahl - Versatz - Laufvariable_Seite
                             End If
-                            For Laufvariable = 1 To Hohe_Balken
+                            For Laufvariable = 1 To Zeilen_pro_Seite
                                 ' Nummer
-                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Nummer.Wert), 0, "", 245, 417, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, True, 100)
+                                PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(.Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Versatz).Nummer.Wert), 0, "", 245, 417, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, True, 100)
                                 ' Bauteile
-                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
+                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Versatz).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
                                 ' Massnahmen
-                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
-                                Select Case .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Modernisierungskombination.Wert
+                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Versatz).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
+                                Select Case .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Versatz).Modernisierungskombination.Wert
                                     Case "in Zusammenhang mit größerer Modernisierung"
                                         ' The checkbox pair sits 40 below the top of its row and
                                         ' is offset by the same row height as the texts.
@@ -1090,13 +1090,13 @@ Public Class Klasse_Energieausweis_NWB_2023
                                         PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, True, 2951, 2998, 1922 + Hohe_Linie * (Laufvariable - 1), 1969 + Hohe_Linie * (Laufvariable - 1))
                                 End Select
                                 ' Kosten Amortisation
-                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).Amortisation.Wert, 3106, 3412, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
+                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Versatz).Amortisation.Wert, 3106, 3412, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
                                 ' spezifizierte Kosten 
-                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Hohe_Pfeil).spezifische_Kosten.Wert, 3439, 4032, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
+                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Laufvariable + Laufvariable_Seite + Versatz).spezifische_Kosten.Wert, 3439, 4032, 1882 + Hohe_Linie * (Laufvariable - 1), 1882 + Hohe_Linie * Laufvariable, 9, False, 100)
 
                             Next Laufvariable
 
-                            If .Modernisierungsempfehlung_Anzahl > Laufvariable_Seite + Hohe_Balken + Hohe_Pfeil Then
+                            If .Modernisierungsempfehlung_Anzahl > Laufvariable_Seite + Zeilen_pro_Seite + Versatz Then
                                 PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, True, 317, 359, 5459, 5500)
                             Else
                                 PDF_Auswahl_schreiben(PDF_Datei_Energiebedarf, False, 317, 359, 5459, 5500)

@@ -17,12 +17,12 @@ Public Class Klasse_Energieausweis_WB_2026
 #Region "Variablen"
 			Dim Gueltigkeitsdatum As String = "23.07.2026"
 			Dim Zaehler As Integer
-			Dim MaxVar As Integer
-			Dim ySpalte As Integer
+			Dim Versatz As Integer
+			Dim Max_Zeilen As Integer
 			Dim SeitenCnt As Integer = 0
-			Dim ScrollCount As Integer
-			Dim MaxCount As Integer
-			Dim RowWidth As Single
+			Dim Zeilen_pro_Seite As Integer
+			Dim Anzahl_Zeilen As Integer
+			Dim Zeilenhoehe As Single
 #End Region
 
 #Region "PDF-Dokument anlegen"
@@ -376,41 +376,41 @@ Public Class Klasse_Energieausweis_WB_2026
 							' This runs before Verbrauchserfassung_Anzahl and Verbrauchserfassung
 							' are read below.
 							Call Zusammenstellung_WB_Verbrauchserfassung()
-							MaxCount = 6
+							Anzahl_Zeilen = 6
 							' Six rows share 599 units, about 99.83 each. Row 1 spans 2815 to
 							' about 2914.8, and row 6 ends at 3414.
-							RowWidth = 599 / 6
+							Zeilenhoehe = 599 / 6
 							' At most six records go here. Records are indexed from 1, and a count
 							' of 0 prints no rows.
 							If .Verbrauchserfassung_Anzahl < 6 Then
-								MaxCount = .Verbrauchserfassung_Anzahl
+								Anzahl_Zeilen = .Verbrauchserfassung_Anzahl
 							End If
-							For Zaehler = 1 To MaxCount
-								Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Startdatum.Wert, 245, 572, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8)
-								Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Enddatum.Wert, 576, 902, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8)
+							For Zaehler = 1 To Anzahl_Zeilen
+								Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Startdatum.Wert, 245, 572, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8)
+								Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Enddatum.Wert, 576, 902, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8)
 								' Two non-breaking spaces indent the energy carrier from the left
 								' edge of the cell.
-								Call PDF_Text_schreiben(pdf_1, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Verbrauchserfassung(Zaehler).Energietraeger_Verbrauch.Wert, 906, 2469, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8, False, 100)
-								Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Primaerenergiefaktor.Wert, 1, "", 2473, 2709, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8, False, True, 100)
+								Call PDF_Text_schreiben(pdf_1, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Verbrauchserfassung(Zaehler).Energietraeger_Verbrauch.Wert, 906, 2469, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8, False, 100)
+								Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Primaerenergiefaktor.Wert, 1, "", 2473, 2709, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8, False, True, 100)
 								' Zero values are left blank rather than printed as 0. The same
 								' applies to the next three columns.
 								If .Verbrauchserfassung(Zaehler).Energieverbrauch.Wert <> 0 Then
-									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Energieverbrauch.Wert, 0, "", 2713, 3069, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8, False, True, 100)
+									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Energieverbrauch.Wert, 0, "", 2713, 3069, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8, False, True, 100)
 								End If
 								If .Verbrauchserfassung(Zaehler).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
-									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Energieverbrauchsanteil_Warmwasser_zentral.Wert, 0, "", 3073, 3429, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8, False, True, 100)
+									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Energieverbrauchsanteil_Warmwasser_zentral.Wert, 0, "", 3073, 3429, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8, False, True, 100)
 								End If
 								If .Verbrauchserfassung(Zaehler).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
-									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Energieverbrauchsanteil_Heizung.Wert, 0, "", 3433, 3789, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8, False, True, 100)
+									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Energieverbrauchsanteil_Heizung.Wert, 0, "", 3433, 3789, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8, False, True, 100)
 								End If
 								If .Verbrauchserfassung(Zaehler).Klimafaktor.Wert <> 0 Then
-									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Klimafaktor.Wert, 2, "", 3793, 4032, 2815 + RowWidth * (Zaehler - 1), 2815 + RowWidth * (Zaehler), 8, False, True, 100)
+									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Zaehler).Klimafaktor.Wert, 2, "", 3793, 4032, 2815 + Zeilenhoehe * (Zaehler - 1), 2815 + Zeilenhoehe * (Zaehler), 8, False, True, 100)
 								End If
 							Next
 							' All six separator lines are drawn whatever the record count, each 5
 							' units above the lower edge of its row.
 							For Zaehler = 1 To 6
-								Call PDF_Linie(PDF_1, 245, 4032, 2810 + RowWidth * (Zaehler), 2810 + RowWidth * (Zaehler), True, 0)
+								Call PDF_Linie(PDF_1, 245, 4032, 2810 + Zeilenhoehe * (Zaehler), 2810 + Zeilenhoehe * (Zaehler), True, 0)
 							Next
 							' A checked box tells the reader that more records follow on overflow
 							' pages.
@@ -461,28 +461,28 @@ Public Class Klasse_Energieausweis_WB_2026
 						Call PDF_Auswahl_schreiben(pdf_1, False, 2833, 2879, 1134, 1180)
 #Region "Vorschläge"
 						' There are up to five rows of 294 units, from 1882 to 3352.
-						MaxCount = 5
-						RowWidth = 294
+						Anzahl_Zeilen = 5
+						Zeilenhoehe = 294
 						If .Modernisierungsempfehlung_Anzahl < 5 Then
-							MaxCount = .Modernisierungsempfehlung_Anzahl
+							Anzahl_Zeilen = .Modernisierungsempfehlung_Anzahl
 						End If
-						For Zaehler = 1 To MaxCount
-							Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(Zaehler).Nummer.Wert, 0, "", 245, 416, 1882 + RowWidth * (Zaehler - 1), 1882 + RowWidth * (Zaehler), 9, False, True, 100)
-							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + RowWidth * (Zaehler - 1), 1882 + RowWidth * (Zaehler), 9, False, 100)
-							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + RowWidth * (Zaehler - 1), 1882 + RowWidth * (Zaehler), 9, False, 100)
+						For Zaehler = 1 To Anzahl_Zeilen
+							Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(Zaehler).Nummer.Wert, 0, "", 245, 416, 1882 + Zeilenhoehe * (Zaehler - 1), 1882 + Zeilenhoehe * (Zaehler), 9, False, True, 100)
+							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + Zeilenhoehe * (Zaehler - 1), 1882 + Zeilenhoehe * (Zaehler), 9, False, 100)
+							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + Zeilenhoehe * (Zaehler - 1), 1882 + Zeilenhoehe * (Zaehler), 9, False, 100)
 							' An unknown combination value leaves both boxes of the row unwritten.
 							Select Case .Modernisierungsempfehlungen(Zaehler).Modernisierungskombination.Wert
 								Case "in Zusammenhang mit größerer Modernisierung"
 									' The box sits 40 units below the top of its row and is 47
 									' units high.
-									Call PDF_Auswahl_schreiben(pdf_1, True, 2704, 2750, 1922 + RowWidth * (Zaehler - 1), 1969 + RowWidth * (Zaehler - 1))
-									Call PDF_Auswahl_schreiben(pdf_1, False, 2951, 2998, 1922 + RowWidth * (Zaehler - 1), 1969 + RowWidth * (Zaehler - 1))
+									Call PDF_Auswahl_schreiben(pdf_1, True, 2704, 2750, 1922 + Zeilenhoehe * (Zaehler - 1), 1969 + Zeilenhoehe * (Zaehler - 1))
+									Call PDF_Auswahl_schreiben(pdf_1, False, 2951, 2998, 1922 + Zeilenhoehe * (Zaehler - 1), 1969 + Zeilenhoehe * (Zaehler - 1))
 								Case "als Einzelmaßnahme"
-									Call PDF_Auswahl_schreiben(pdf_1, False, 2704, 2750, 1922 + RowWidth * (Zaehler - 1), 1969 + RowWidth * (Zaehler - 1))
-									Call PDF_Auswahl_schreiben(pdf_1, True, 2951, 2998, 1922 + RowWidth * (Zaehler - 1), 1969 + RowWidth * (Zaehler - 1))
+									Call PDF_Auswahl_schreiben(pdf_1, False, 2704, 2750, 1922 + Zeilenhoehe * (Zaehler - 1), 1969 + Zeilenhoehe * (Zaehler - 1))
+									Call PDF_Auswahl_schreiben(pdf_1, True, 2951, 2998, 1922 + Zeilenhoehe * (Zaehler - 1), 1969 + Zeilenhoehe * (Zaehler - 1))
 							End Select
-							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).Amortisation.Wert, 3106, 3412, 1882 + RowWidth * (Zaehler - 1), 1882 + RowWidth * (Zaehler), 9, False, 100)
-							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).spezifische_Kosten.Wert, 3438, 4032, 1882 + RowWidth * (Zaehler - 1), 1882 + RowWidth * (Zaehler), 9, False, 100)
+							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).Amortisation.Wert, 3106, 3412, 1882 + Zeilenhoehe * (Zaehler - 1), 1882 + Zeilenhoehe * (Zaehler), 9, False, 100)
+							Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Zaehler).spezifische_Kosten.Wert, 3438, 4032, 1882 + Zeilenhoehe * (Zaehler - 1), 1882 + Zeilenhoehe * (Zaehler), 9, False, 100)
 						Next
 						' A checked box tells the reader that more recommendations follow on
 						' overflow pages.
@@ -534,17 +534,17 @@ Public Class Klasse_Energieausweis_WB_2026
 				' pages only continue a table that was printed.
 				If ((Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis") Or (Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True)) AndAlso ((Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung") Or (Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True)) Then
 
-					MaxVar = 6
-					ySpalte = 324
-					ScrollCount = 50
+					Versatz = 6
+					Max_Zeilen = 324
+					Zeilen_pro_Seite = 50
 					' Page 3 holds records 1 to 6, and each overflow page holds up to 50 more.
 					' Zaehler takes the values 0, 50, …, 300, so at most seven overflow pages are
 					' made. Records past 6 + 7 × 50 = 356 appear on no page.
-					For Zaehler = 0 To ySpalte Step ScrollCount
+					For Zaehler = 0 To Max_Zeilen Step Zeilen_pro_Seite
 						With Variable_XML_Import
 							' A page is added only while records remain beyond the first six plus
 							' those already placed.
-							If .Verbrauchserfassung_Anzahl > Zaehler + MaxVar Then
+							If .Verbrauchserfassung_Anzahl > Zaehler + Versatz Then
 								SeitenCnt += 1
 								If (PDF_1.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GModG2026_WB_Ueberlauf_Verbrauch.pdf", TPwdType.ptOpen, Nothing) < 0) Then
 									PDF_1 = Nothing
@@ -564,44 +564,44 @@ Public Class Klasse_Energieausweis_WB_2026
 #Region "Registriernummer"
 								Call PDF_Text_schreiben(pdf_1, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3053, 3768, 722, 820, 10, False, 90)
 #End Region
-								' RowWidth is worked out while ScrollCount still holds the full
+								' Zeilenhoehe is worked out while Zeilen_pro_Seite still holds the full
 								' page size of 50, so every overflow page uses rows of 3876 / 50 =
 								' 77.52 units, including a shorter last page. Moving this line
 								' below the shrink that follows would stretch the rows of the last
 								' page.
-								RowWidth = 3876 / ScrollCount
-								If .Verbrauchserfassung_Anzahl < Zaehler + ScrollCount + MaxVar Then
-									' This shrinks ScrollCount only on the last needed page. The
+								Zeilenhoehe = 3876 / Zeilen_pro_Seite
+								If .Verbrauchserfassung_Anzahl < Zaehler + Zeilen_pro_Seite + Versatz Then
+									' This shrinks Zeilen_pro_Seite only on the last needed page. The
 									' For statement read its Step once at the start, so the step
 									' stays 50. For example, 60 records give a page for records 7
-									' to 56, then a page with ScrollCount = 60 - 6 - 50 = 4 for
+									' to 56, then a page with Zeilen_pro_Seite = 60 - 6 - 50 = 4 for
 									' records 57 to 60.
-									ScrollCount = .Verbrauchserfassung_Anzahl - MaxVar - Zaehler
+									Zeilen_pro_Seite = .Verbrauchserfassung_Anzahl - Versatz - Zaehler
 								End If
-								For Verbrauchscnt = 1 To ScrollCount
-									Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Startdatum.Wert, 245, 572, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8)
-									Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Enddatum.Wert, 576, 902, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8)
-									Call PDF_Text_schreiben(pdf_1, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energietraeger_Verbrauch.Wert, 906, 2469, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8, False, 100)
-									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Primaerenergiefaktor.Wert, 1, "", 2473, 2709, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8, False, True, 100)
-									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energieverbrauch.Wert <> 0 Then
-										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energieverbrauch.Wert, 0, "", 2713, 3069, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8, False, True, 100)
+								For Verbrauchscnt = 1 To Zeilen_pro_Seite
+									Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Startdatum.Wert, 245, 572, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8)
+									Call PDF_Datum_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Enddatum.Wert, 576, 902, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8)
+									Call PDF_Text_schreiben(pdf_1, Ausrichtung.EinzeiligLinks, ChrW(160) & ChrW(160) & .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energietraeger_Verbrauch.Wert, 906, 2469, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8, False, 100)
+									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Primaerenergiefaktor.Wert, 1, "", 2473, 2709, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8, False, True, 100)
+									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energieverbrauch.Wert <> 0 Then
+										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energieverbrauch.Wert, 0, "", 2713, 3069, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8, False, True, 100)
 									End If
-									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
-										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energieverbrauchsanteil_Warmwasser_zentral.Wert, 0, "", 3073, 3429, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8, False, True, 100)
+									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energieverbrauchsanteil_Warmwasser_zentral.Wert <> 0 Then
+										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energieverbrauchsanteil_Warmwasser_zentral.Wert, 0, "", 3073, 3429, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8, False, True, 100)
 									End If
-									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
-										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Energieverbrauchsanteil_Heizung.Wert, 0, "", 3433, 3789, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8, False, True, 100)
+									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energieverbrauchsanteil_Heizung.Wert <> 0 Then
+										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Energieverbrauchsanteil_Heizung.Wert, 0, "", 3433, 3789, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8, False, True, 100)
 									End If
-									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Klimafaktor.Wert <> 0 Then
-										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + MaxVar).Klimafaktor.Wert, 2, "", 3793, 4032, 1366 + RowWidth * (Verbrauchscnt - 1), 1366 + RowWidth * (Verbrauchscnt), 8, False, True, 100)
+									If .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Klimafaktor.Wert <> 0 Then
+										Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Verbrauchserfassung(Verbrauchscnt + Zaehler + Versatz).Klimafaktor.Wert, 2, "", 3793, 4032, 1366 + Zeilenhoehe * (Verbrauchscnt - 1), 1366 + Zeilenhoehe * (Verbrauchscnt), 8, False, True, 100)
 									End If
 								Next
 								' Unlike page 3, lines are drawn only under filled rows.
-								For Verbrauchscnt = 1 To ScrollCount
-									Call PDF_Linie(PDF_1, 245, 4032, 1366 + RowWidth * (Verbrauchscnt), 1366 + RowWidth * (Verbrauchscnt), True, 0)
+								For Verbrauchscnt = 1 To Zeilen_pro_Seite
+									Call PDF_Linie(PDF_1, 245, 4032, 1366 + Zeilenhoehe * (Verbrauchscnt), 1366 + Zeilenhoehe * (Verbrauchscnt), True, 0)
 								Next
 								' The box is checked only when records remain after this page.
-								If .Verbrauchserfassung_Anzahl > Zaehler + ScrollCount + MaxVar Then
+								If .Verbrauchserfassung_Anzahl > Zaehler + Zeilen_pro_Seite + Versatz Then
 									Call PDF_Auswahl_schreiben(pdf_1, True, 300, 330, 5312, 5342)
 								End If
 #Region "Wasserzeichen Entwurf"
@@ -619,18 +619,18 @@ Public Class Klasse_Energieausweis_WB_2026
 #End Region
 #Region "Modernisierungstabelle Überlauf"
 
-				MaxVar = 5
-				ySpalte = 30
-				ScrollCount = 12
+				Versatz = 5
+				Max_Zeilen = 30
+				Zeilen_pro_Seite = 12
 				' Page 4 holds recommendations 1 to 5, and each overflow page holds up to 12 more.
 				' Zaehler takes the values 0, 12 and 24, so recommendations past 5 + 3 × 12 = 41
 				' appear on no page.
-				For Zaehler = 0 To ySpalte Step ScrollCount
+				For Zaehler = 0 To Max_Zeilen Step Zeilen_pro_Seite
 					With Variable_XML_Import
 						' An overflow page depends on the count alone, not on
 						' Empfehlungen_moeglich. When that flag is False, the page carries only
 						' the header and the "not possible" box.
-						If .Modernisierungsempfehlung_Anzahl > Zaehler + MaxVar Then
+						If .Modernisierungsempfehlung_Anzahl > Zaehler + Versatz Then
 							SeitenCnt += 1
 							If (PDF_1.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GModG2026_WB_Ueberlauf_Modernisierung.pdf", TPwdType.ptOpen, Nothing) < 0) Then
 								PDF_1 = Nothing
@@ -652,27 +652,27 @@ Public Class Klasse_Energieausweis_WB_2026
 								Call PDF_Auswahl_schreiben(pdf_1, True, 2425, 2471, 1143, 1176)
 
 #Region "Vorschläge"
-								RowWidth = 294
-								If .Modernisierungsempfehlung_Anzahl < Zaehler + ScrollCount + MaxVar Then
-									' This shrinks ScrollCount only on the last needed page, while
+								Zeilenhoehe = 294
+								If .Modernisierungsempfehlung_Anzahl < Zaehler + Zeilen_pro_Seite + Versatz Then
+									' This shrinks Zeilen_pro_Seite only on the last needed page, while
 									' the Step stays 12. Rows keep their fixed 294 height, so a
 									' short page just ends higher.
-									ScrollCount = .Modernisierungsempfehlung_Anzahl - MaxVar - Zaehler
+									Zeilen_pro_Seite = .Modernisierungsempfehlung_Anzahl - Versatz - Zaehler
 								End If
-								For Modernisierungscnt = 1 To ScrollCount
-									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + MaxVar).Nummer.Wert, 0, "", 245, 417, 1882 + RowWidth * (Modernisierungscnt - 1), 1882 + RowWidth * (Modernisierungscnt), 9, False, True, 100)
-									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + MaxVar).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + RowWidth * (Modernisierungscnt - 1), 1882 + RowWidth * (Modernisierungscnt), 9, False, 100)
-									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + MaxVar).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + RowWidth * (Modernisierungscnt - 1), 1882 + RowWidth * (Modernisierungscnt), 9, False, 100)
-									Select Case .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + MaxVar).Modernisierungskombination.Wert
+								For Modernisierungscnt = 1 To Zeilen_pro_Seite
+									Call PDF_Zahl_schreiben(pdf_1, Ausrichtung.EinzeiligMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + Versatz).Nummer.Wert, 0, "", 245, 417, 1882 + Zeilenhoehe * (Modernisierungscnt - 1), 1882 + Zeilenhoehe * (Modernisierungscnt), 9, False, True, 100)
+									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + Versatz).Bauteil_Anlagenteil.Wert, 442, 925, 1882 + Zeilenhoehe * (Modernisierungscnt - 1), 1882 + Zeilenhoehe * (Modernisierungscnt), 9, False, 100)
+									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + Versatz).Massnahmenbeschreibung.Wert, 951, 2585, 1882 + Zeilenhoehe * (Modernisierungscnt - 1), 1882 + Zeilenhoehe * (Modernisierungscnt), 9, False, 100)
+									Select Case .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + Versatz).Modernisierungskombination.Wert
 										Case "in Zusammenhang mit größerer Modernisierung"
-											Call PDF_Auswahl_schreiben(pdf_1, True, 2703, 2750, 1922 + RowWidth * (Modernisierungscnt - 1), 1969 + RowWidth * (Modernisierungscnt - 1))
+											Call PDF_Auswahl_schreiben(pdf_1, True, 2703, 2750, 1922 + Zeilenhoehe * (Modernisierungscnt - 1), 1969 + Zeilenhoehe * (Modernisierungscnt - 1))
 										Case "als Einzelmaßnahme"
-											Call PDF_Auswahl_schreiben(pdf_1, True, 2951, 2998, 1922 + RowWidth * (Modernisierungscnt - 1), 1969 + RowWidth * (Modernisierungscnt - 1))
+											Call PDF_Auswahl_schreiben(pdf_1, True, 2951, 2998, 1922 + Zeilenhoehe * (Modernisierungscnt - 1), 1969 + Zeilenhoehe * (Modernisierungscnt - 1))
 									End Select
-									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + MaxVar).Amortisation.Wert, 3106, 3412, 1882 + RowWidth * (Modernisierungscnt - 1), 1882 + RowWidth * (Modernisierungscnt), 9, False, 100)
-									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + MaxVar).spezifische_Kosten.Wert, 3439, 4032, 1882 + RowWidth * (Modernisierungscnt - 1), 1882 + RowWidth * (Modernisierungscnt), 9, False, 100)
+									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + Versatz).Amortisation.Wert, 3106, 3412, 1882 + Zeilenhoehe * (Modernisierungscnt - 1), 1882 + Zeilenhoehe * (Modernisierungscnt), 9, False, 100)
+									Call PDF_Text_schreiben(pdf_1, Ausrichtung.MehrzeiligLinksMitte, .Modernisierungsempfehlungen(Modernisierungscnt + Zaehler + Versatz).spezifische_Kosten.Wert, 3439, 4032, 1882 + Zeilenhoehe * (Modernisierungscnt - 1), 1882 + Zeilenhoehe * (Modernisierungscnt), 9, False, 100)
 								Next
-								If .Modernisierungsempfehlung_Anzahl > Zaehler + ScrollCount + MaxVar Then
+								If .Modernisierungsempfehlung_Anzahl > Zaehler + Zeilen_pro_Seite + Versatz Then
 									Call PDF_Auswahl_schreiben(pdf_1, True, 317, 359, 5459, 5500)
 								End If
 #End Region
