@@ -1301,12 +1301,12 @@ Public Class Klasse_Energieausweis_NWB_2020
                         If PDF_offnen Then
                             ' Starting the file path opens it with the application associated with
                             ' PDF files.
-                            Dim e As New Process
-                            e.StartInfo.FileName = pdf_Dateiname
-                            e.Start()
+                            Dim Betrachter As New Process
+                            Betrachter.StartInfo.FileName = pdf_Dateiname
+                            Betrachter.Start()
                             ' The method waits, checking every second, until the started viewer
                             ' process has exited. The caller stays blocked until then.
-                            Do Until e.WaitForExit(1000)
+                            Do Until Betrachter.WaitForExit(1000)
                             Loop
                         End If
                     Else

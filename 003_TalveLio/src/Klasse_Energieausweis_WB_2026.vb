@@ -732,15 +732,15 @@ Public Class Klasse_Energieausweis_WB_2026
 							' Speicher_freigeben runs only after a successful save.
 							Call Speicher_freigeben()
 							If PDF_offnen = True Then
-								Dim p As New Process()
+								Dim Betrachter As New Process()
 								Dim fileName As String
 								fileName = Pfad
-								p.StartInfo.FileName = fileName
-								p.Start()
+								Betrachter.StartInfo.FileName = fileName
+								Betrachter.Start()
 								' This polls every second until the viewer process ends, which
 								' blocks the calling thread for that whole time.
 								Do
-								Loop Until p.WaitForExit(1000) = True
+								Loop Until Betrachter.WaitForExit(1000) = True
 							End If
 						Else
 							' Both save failures log the same message.

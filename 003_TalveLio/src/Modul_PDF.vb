@@ -160,8 +160,8 @@ Module Modul_PDF
                 pdf.InitExtGState(gs)
 
                 gs.FillAlpha = 0.35F
-                Dim IDnew As Integer = pdf.CreateExtGState(gs)
-                pdf.SetExtGState(IDnew)
+                Dim Grafikzustand_transparent As Integer = pdf.CreateExtGState(gs)
+                pdf.SetExtGState(Grafikzustand_transparent)
 
                 ' Light red at 35 % fill opacity.
                 pdf.SetFillColor(RGB(255, 180, 180))
@@ -170,8 +170,8 @@ Module Modul_PDF
 
                 ' A second state with full opacity is activated so later fills are opaque again.
                 gs.FillAlpha = 1.0
-                Dim IDnew2 As Integer = pdf.CreateExtGState(gs)
-                pdf.SetExtGState(IDnew2)
+                Dim Grafikzustand_deckend As Integer = pdf.CreateExtGState(gs)
+                pdf.SetExtGState(Grafikzustand_deckend)
 
             End If
 
