@@ -645,7 +645,7 @@ Module Modul_PDF
     ''' Fits the image file into the box, keeping its aspect ratio and centring it on the other
     ''' axis. The box values are Integers, so converted values are rounded to whole points.
     ''' </summary>
-    Public Sub PDF_Grafik_Projekt_schreiben(ByVal PDF As DynaPDF.Modul_DynaPDF, ByVal Bilddatei As String, ByVal Zeichenflaeche_X As Integer, ByVal Zeichenflaeche_Y As Integer, ByVal Zeichenflaeche_Widht As Integer, ByVal Zeichenflaeche_Height As Integer)
+    Public Sub PDF_Grafik_Projekt_schreiben(ByVal PDF As DynaPDF.Modul_DynaPDF, ByVal Bilddatei As String, ByVal Zeichenflaeche_X As Integer, ByVal Zeichenflaeche_Y As Integer, ByVal Zeichenflaeche_Width As Integer, ByVal Zeichenflaeche_Height As Integer)
 
         Try
 
@@ -655,7 +655,7 @@ Module Modul_PDF
 
             ' Example: 1000 layout units give 141.67, stored as 142 pt.
             Zeichenflaeche_X = Zeichenflaeche_X * Umrechnung_X
-            Zeichenflaeche_Widht = Zeichenflaeche_Widht * Umrechnung_X
+            Zeichenflaeche_Width = Zeichenflaeche_Width * Umrechnung_X
             Zeichenflaeche_Y = Zeichenflaeche_Y * Umrechnung_Y
             Zeichenflaeche_Height = Zeichenflaeche_Height * Umrechnung_Y
 
@@ -673,10 +673,10 @@ Module Modul_PDF
                     ' width and is centred vertically; otherwise it uses the full height and is
                     ' centred horizontally. Example: box 200 × 100 pt, image 400 × 100 px gives
                     ' 200 × 50 pt, 25 pt down.
-                    If Zeichenflaeche_Widht / Zeichenflaeche_Height < img_src.Width / img_src.Height Then
-                        PDF.InsertImageEx(Zeichenflaeche_X, Zeichenflaeche_Y + CInt((Zeichenflaeche_Height - Zeichenflaeche_Widht / img_src.Width * img_src.Height) / 2), Zeichenflaeche_Widht, CInt(Zeichenflaeche_Widht / img_src.Width * img_src.Height), Bilddatei, 1)
+                    If Zeichenflaeche_Width / Zeichenflaeche_Height < img_src.Width / img_src.Height Then
+                        PDF.InsertImageEx(Zeichenflaeche_X, Zeichenflaeche_Y + CInt((Zeichenflaeche_Height - Zeichenflaeche_Width / img_src.Width * img_src.Height) / 2), Zeichenflaeche_Width, CInt(Zeichenflaeche_Width / img_src.Width * img_src.Height), Bilddatei, 1)
                     Else
-                        PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Widht - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
+                        PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Width - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
                     End If
                     PDF.SetUseTransparency(True)
                 Else
@@ -693,7 +693,7 @@ Module Modul_PDF
     ''' Same fitting as PDF_Grafik_Projekt_schreiben, but the transparency setting is left
     ''' untouched.
     ''' </summary>
-    Public Sub PDF_Grafik_Unterschrift_schreiben(ByVal PDF As DynaPDF.Modul_DynaPDF, ByVal Bilddatei As String, ByVal Zeichenflaeche_X As Integer, ByVal Zeichenflaeche_Y As Integer, ByVal Zeichenflaeche_Widht As Integer, ByVal Zeichenflaeche_Height As Integer)
+    Public Sub PDF_Grafik_Unterschrift_schreiben(ByVal PDF As DynaPDF.Modul_DynaPDF, ByVal Bilddatei As String, ByVal Zeichenflaeche_X As Integer, ByVal Zeichenflaeche_Y As Integer, ByVal Zeichenflaeche_Width As Integer, ByVal Zeichenflaeche_Height As Integer)
 
         Try
 
@@ -703,7 +703,7 @@ Module Modul_PDF
 
 
             Zeichenflaeche_X = Zeichenflaeche_X * Umrechnung_X
-            Zeichenflaeche_Widht = Zeichenflaeche_Widht * Umrechnung_X
+            Zeichenflaeche_Width = Zeichenflaeche_Width * Umrechnung_X
             Zeichenflaeche_Y = Zeichenflaeche_Y * Umrechnung_Y
             Zeichenflaeche_Height = Zeichenflaeche_Height * Umrechnung_Y
 
@@ -712,10 +712,10 @@ Module Modul_PDF
                 If System.IO.File.Exists(Bilddatei) = True Then
                     Dim img_src As Image
                     img_src = Image.FromFile(Bilddatei)
-                    If Zeichenflaeche_Widht / Zeichenflaeche_Height < img_src.Width / img_src.Height Then
-                        PDF.InsertImageEx(Zeichenflaeche_X, Zeichenflaeche_Y + CInt((Zeichenflaeche_Height - Zeichenflaeche_Widht / img_src.Width * img_src.Height) / 2), Zeichenflaeche_Widht, CInt(Zeichenflaeche_Widht / img_src.Width * img_src.Height), Bilddatei, 1)
+                    If Zeichenflaeche_Width / Zeichenflaeche_Height < img_src.Width / img_src.Height Then
+                        PDF.InsertImageEx(Zeichenflaeche_X, Zeichenflaeche_Y + CInt((Zeichenflaeche_Height - Zeichenflaeche_Width / img_src.Width * img_src.Height) / 2), Zeichenflaeche_Width, CInt(Zeichenflaeche_Width / img_src.Width * img_src.Height), Bilddatei, 1)
                     Else
-                        PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Widht - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
+                        PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Width - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
                     End If
 
                 Else
@@ -729,7 +729,7 @@ Module Modul_PDF
     ''' <summary>
     ''' Writes the address text over the whole box and places the image in its right quarter.
     ''' </summary>
-    Public Sub PDF_Grafik_Aussteller_schreiben(ByVal PDF As DynaPDF.Modul_DynaPDF, ByVal Bilddatei As String, ByVal Aussteller_Bezeichnung As String, ByVal Ausstellervorname As String, ByVal Ausstellername As String, ByVal Aussteller_Strasse_Nr As String, ByVal Aussteller_PLZ As String, ByVal Aussteller_Ort As String, ByVal Zeichenflaeche_X As Integer, ByVal Zeichenflaeche_Y As Integer, ByVal Zeichenflaeche_Widht As Integer, ByVal Zeichenflaeche_Height As Integer)
+    Public Sub PDF_Grafik_Aussteller_schreiben(ByVal PDF As DynaPDF.Modul_DynaPDF, ByVal Bilddatei As String, ByVal Aussteller_Bezeichnung As String, ByVal Ausstellervorname As String, ByVal Ausstellername As String, ByVal Aussteller_Strasse_Nr As String, ByVal Aussteller_PLZ As String, ByVal Aussteller_Ort As String, ByVal Zeichenflaeche_X As Integer, ByVal Zeichenflaeche_Y As Integer, ByVal Zeichenflaeche_Width As Integer, ByVal Zeichenflaeche_Height As Integer)
 
         Try
 
@@ -749,20 +749,20 @@ Module Modul_PDF
 
             ' Passes the box in layout units because PDF_Text_schreiben converts them itself, so
             ' this call must come before the conversion below.
-            Call PDF_Text_schreiben(PDF, Ausrichtung.MehrzeiligLinksOben, Aussteller_Text, Zeichenflaeche_X, Zeichenflaeche_X + Zeichenflaeche_Widht, Zeichenflaeche_Y, Zeichenflaeche_Y + Zeichenflaeche_Height, 9)
+            Call PDF_Text_schreiben(PDF, Ausrichtung.MehrzeiligLinksOben, Aussteller_Text, Zeichenflaeche_X, Zeichenflaeche_X + Zeichenflaeche_Width, Zeichenflaeche_Y, Zeichenflaeche_Y + Zeichenflaeche_Height, 9)
 
             Dim Umrechnung_X As Double = 595 / 4200
             Dim Umrechnung_Y As Double = 842 / 5940
 
             Zeichenflaeche_X = Zeichenflaeche_X * Umrechnung_X
-            Zeichenflaeche_Widht = Zeichenflaeche_Widht * Umrechnung_X
+            Zeichenflaeche_Width = Zeichenflaeche_Width * Umrechnung_X
             Zeichenflaeche_Y = Zeichenflaeche_Y * Umrechnung_Y
             Zeichenflaeche_Height = Zeichenflaeche_Height * Umrechnung_Y
             ' The image area is the right quarter of the converted box. Example: X 2000 and width
             ' 1600 become 283 pt and 227 pt. The width becomes 57 pt (56.75 rounded) and X becomes
             ' 283 + 3 × 57 = 454 pt.
-            Zeichenflaeche_Widht = Zeichenflaeche_Widht / 4
-            Zeichenflaeche_X = Zeichenflaeche_X + (Zeichenflaeche_Widht * 3)
+            Zeichenflaeche_Width = Zeichenflaeche_Width / 4
+            Zeichenflaeche_X = Zeichenflaeche_X + (Zeichenflaeche_Width * 3)
 
 
             If Not Bilddatei = "" Then
@@ -770,10 +770,10 @@ Module Modul_PDF
                     PDF.SetUseTransparency(False)
                     Dim img_src As Image
                     img_src = Image.FromFile(Bilddatei)
-                    If Zeichenflaeche_Widht / Zeichenflaeche_Height < img_src.Width / img_src.Height Then
-                        PDF.InsertImageEx(Zeichenflaeche_X, Zeichenflaeche_Y + CInt((Zeichenflaeche_Height - Zeichenflaeche_Widht / img_src.Width * img_src.Height) / 2), Zeichenflaeche_Widht, CInt(Zeichenflaeche_Widht / img_src.Width * img_src.Height), Bilddatei, 1)
+                    If Zeichenflaeche_Width / Zeichenflaeche_Height < img_src.Width / img_src.Height Then
+                        PDF.InsertImageEx(Zeichenflaeche_X, Zeichenflaeche_Y + CInt((Zeichenflaeche_Height - Zeichenflaeche_Width / img_src.Width * img_src.Height) / 2), Zeichenflaeche_Width, CInt(Zeichenflaeche_Width / img_src.Width * img_src.Height), Bilddatei, 1)
                     Else
-                        PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Widht - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
+                        PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Width - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
                     End If
                     PDF.SetUseTransparency(True)
                 Else
