@@ -733,9 +733,7 @@ Public Class Klasse_Energieausweis_WB_2026
 							Call Speicher_freigeben()
 							If PDF_offnen = True Then
 								Dim Betrachter As New Process()
-								Dim fileName As String
-								fileName = Pfad
-								Betrachter.StartInfo.FileName = fileName
+								Betrachter.StartInfo.FileName = Pfad
 								Betrachter.Start()
 								' This polls every second until the viewer process ends, which
 								' blocks the calling thread for that whole time.

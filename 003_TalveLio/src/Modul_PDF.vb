@@ -151,7 +151,7 @@ Module Modul_PDF
                 Y1 = Y1 * Umrechnung_Y
                 Y2 = Y2 * Umrechnung_Y
 
-                Dim font As Integer = pdf.SetFont("Helvetica", DynaPDF.TFStyle.fsBold, Fontsize, True, DynaPDF.TCodepage.cp1252)
+                pdf.SetFont("Helvetica", DynaPDF.TFStyle.fsBold, Fontsize, True, DynaPDF.TCodepage.cp1252)
                 Dim gs As DynaPDF.TPDFExtGState
 
                 gs = Nothing
@@ -196,7 +196,7 @@ Module Modul_PDF
                 Y1 = Y1 * Umrechnung_Y
                 Y2 = Y2 * Umrechnung_Y
 
-                Dim font As Integer = pdf.SetFont("Helvetica", DynaPDF.TFStyle.fsBold, Fontsize, True, DynaPDF.TCodepage.cp1252)
+                pdf.SetFont("Helvetica", DynaPDF.TFStyle.fsBold, Fontsize, True, DynaPDF.TCodepage.cp1252)
 
                 pdf.SetFillColor(RGB(200, 200, 200))
                 ' WebLink takes X, Y, width and height in points, hence the converted box.
