@@ -10,8 +10,8 @@ namespace DibtService
     {
         static void Main()
         {
-            var s = ConfigurationManager.AppSettings;
-            using (var server = new Server(int.Parse(s["Port"]), s["Konten"], s["Benutzer"]))
+            var einstellungen = ConfigurationManager.AppSettings;
+            using (var server = new Server(int.Parse(einstellungen["Port"]), einstellungen["Konten"], einstellungen["Benutzer"]))
             {
                 Console.WriteLine("DIBt-Stand-in: " + server.Adresse);
                 Thread.Sleep(Timeout.Infinite);

@@ -89,7 +89,7 @@ namespace DibtService
             var nummer = Text(daten, "Registriernummer", ns);
             string fehler = null;
             if (string.IsNullOrEmpty(nummer)) fehler = "Registriernummer fehlt";
-            else if (!ausweise.TryGetValue(nummer, out var a) || a.Benutzer.Konto != konto) fehler = "Registriernummer " + nummer + " unbekannt";
+            else if (!ausweise.TryGetValue(nummer, out var ausweis) || ausweis.Benutzer.Konto != konto) fehler = "Registriernummer " + nummer + " unbekannt";
             else if (ausweisnummer != null && ausweisnummer != nummer) fehler = "Registriernummer " + nummer + " ist nicht die Ausweisnummer " + ausweisnummer;
             if (fehler != null) befunde.Add(new Befund("Registriernummer", "Inhalt", fehler, true, pfad + "Registriernummer"));
             if (!DateTime.TryParseExact(Text(daten, "Ausstellungsdatum", ns), "yyyy-MM-dd", CultureInfo.InvariantCulture, DateTimeStyles.None, out _))

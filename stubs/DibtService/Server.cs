@@ -38,13 +38,13 @@ namespace DibtService
         /// benutzerListe: "Name:Passwort@Konto;...".</summary>
         public Server(int port, string konten, string benutzerListe)
         {
-            var k = new Dictionary<string, Konto>();
-            foreach (var e in Liste(konten)) { var p = e.Split('='); k[p[0]] = new Konto { Kontingent = int.Parse(p[1]) }; }
-            foreach (var e in Liste(benutzerListe))
+            var kontoNachName = new Dictionary<string, Konto>();
+            foreach (var eintrag in Liste(konten)) { var teile = eintrag.Split('='); kontoNachName[teile[0]] = new Konto { Kontingent = int.Parse(teile[1]) }; }
+            foreach (var eintrag in Liste(benutzerListe))
             {
-                int a = e.IndexOf(':'), b = e.LastIndexOf('@');
-                var name = e.Substring(0, a);
-                benutzer[name] = new Benutzer { Name = name, Passwort = e.Substring(a + 1, b - a - 1), Konto = k[e.Substring(b + 1)] };
+                int doppelpunkt = eintrag.IndexOf(':'), klammeraffe = eintrag.LastIndexOf('@');
+                var name = eintrag.Substring(0, doppelpunkt);
+                benutzer[name] = new Benutzer { Name = name, Passwort = eintrag.Substring(doppelpunkt + 1, klammeraffe - doppelpunkt - 1), Konto = kontoNachName[eintrag.Substring(klammeraffe + 1)] };
             }
             Adresse = "http://127.0.0.1:" + port + "/";
             listener.Prefixes.Add(Adresse);
@@ -116,40 +116,40 @@ namespace DibtService
             System.Security.SecurityElement.Escape(text) + "</faultstring></s:Fault></s:Body></s:Envelope>";
 
         Benutzer Anmelden(string name, string passwort) =>
-            name != null && benutzer.TryGetValue(name, out var b) && b.Passwort == passwort ? b : null;
+            name != null && benutzer.TryGetValue(name, out var angemeldet) && angemeldet.Passwort == passwort ? angemeldet : null;
 
         void Datenregistratur(XmlElement doc, XmlWriter w)
         {
-            var b = Anmelden(Text(doc, "Username", ""), Text(doc, "Passwort", ""));
+            var angemeldet = Anmelden(Text(doc, "Username", ""), Text(doc, "Passwort", ""));
             w.WriteStartElement("Registrierung", "");
-            if (b == null) w.WriteElementString("Fehler", FalscheAnmeldung);
-            else if (b.Konto.Kontingent <= 0) w.WriteElementString("Fehler", "Kontingent erschöpft");
+            if (angemeldet == null) w.WriteElementString("Fehler", FalscheAnmeldung);
+            else if (angemeldet.Konto.Kontingent <= 0) w.WriteElementString("Fehler", "Kontingent erschöpft");
             else
             {
-                b.Konto.Kontingent--;
-                var a = new Ausweis { Nummer = "DE-" + DateTime.Now.Year + "-" + (++laufendeNummer).ToString("D9"), Benutzer = b, ErzeugtAm = DateTime.Now, Aussteller = Text(doc, "Aussteller", "") ?? b.Name };
-                ausweise[a.Nummer] = a;
-                w.WriteElementString("Registriernummer", a.Nummer);
+                angemeldet.Konto.Kontingent--;
+                var ausweis = new Ausweis { Nummer = "DE-" + DateTime.Now.Year + "-" + (++laufendeNummer).ToString("D9"), Benutzer = angemeldet, ErzeugtAm = DateTime.Now, Aussteller = Text(doc, "Aussteller", "") ?? angemeldet.Name };
+                ausweise[ausweis.Nummer] = ausweis;
+                w.WriteElementString("Registriernummer", ausweis.Nummer);
             }
             w.WriteEndElement();
         }
 
         void ZusatzdatenErfassung(XmlElement op, XmlWriter w)
         {
-            var b = Anmelden(Text(op, "username"), Text(op, "passwort"));
+            var angemeldet = Anmelden(Text(op, "username"), Text(op, "passwort"));
             var nummer = Text(op, "ausweisnummer");
             var doc = Kind(Kind(op, "doc"), null);
-            Ausweis a = null;
+            Ausweis ausweis = null;
             string fehler;
-            if (b == null) fehler = FalscheAnmeldung;
-            else if (nummer == null || !ausweise.TryGetValue(nummer, out a) || a.Benutzer != b) fehler = "Registriernummer " + nummer + " ist für " + b.Name + " nicht vergeben";
-            else if (a.Kontrolldatei != null) fehler = "Zusatzdaten zu " + nummer + " sind bereits erfasst";
-            else fehler = string.Join("; ", Pruefen(doc, nummer, b.Konto, true, true).Where(x => x.Fehler).Select(x => x.Ergebnis));
+            if (angemeldet == null) fehler = FalscheAnmeldung;
+            else if (nummer == null || !ausweise.TryGetValue(nummer, out ausweis) || ausweis.Benutzer != angemeldet) fehler = "Registriernummer " + nummer + " ist für " + angemeldet.Name + " nicht vergeben";
+            else if (ausweis.Kontrolldatei != null) fehler = "Zusatzdaten zu " + nummer + " sind bereits erfasst";
+            else fehler = string.Join("; ", Pruefen(doc, nummer, angemeldet.Konto, true, true).Where(x => x.Fehler).Select(x => x.Ergebnis));
             w.WriteStartElement("Zusatzdaten", "");
             if (fehler != "") w.WriteElementString("Fehler", fehler);
             else
             {
-                a.Kontrolldatei = doc;
+                ausweis.Kontrolldatei = doc;
                 w.WriteElementString("Registriernummer", nummer);
                 w.WriteElementString("Status", "erfasst");
             }
@@ -158,23 +158,23 @@ namespace DibtService
 
         void Restkontingent(XmlElement op, XmlWriter w)
         {
-            var b = Anmelden(Text(op, "Username"), Text(op, "Passwort"));
-            w.WriteElementString("Kontingent", NS, b == null ? "0" : XmlConvert.ToString(b.Konto.Kontingent));
-            if (b == null) w.WriteElementString("Fehler", NS, FalscheAnmeldung);
+            var angemeldet = Anmelden(Text(op, "Username"), Text(op, "Passwort"));
+            w.WriteElementString("Kontingent", NS, angemeldet == null ? "0" : XmlConvert.ToString(angemeldet.Konto.Kontingent));
+            if (angemeldet == null) w.WriteElementString("Fehler", NS, FalscheAnmeldung);
         }
 
         void OffeneKontrolldateien(XmlElement op, XmlWriter w)
         {
-            var b = Anmelden(Text(op, "Username"), Text(op, "Passwort"));
-            if (b == null) { w.WriteElementString("Fehler", NS, FalscheAnmeldung); return; }
+            var angemeldet = Anmelden(Text(op, "Username"), Text(op, "Passwort"));
+            if (angemeldet == null) { w.WriteElementString("Fehler", NS, FalscheAnmeldung); return; }
             var nurEigene = XmlConvert.ToBoolean(Text(op, "NurPersonenbezogeneAusweiseErmitteln") ?? "false");
             w.WriteStartElement("Ausweise", NS);
-            foreach (var a in ausweise.Values.Where(x => x.Kontrolldatei == null && (nurEigene ? x.Benutzer == b : x.Benutzer.Konto == b.Konto)))
+            foreach (var ausweis in ausweise.Values.Where(x => x.Kontrolldatei == null && (nurEigene ? x.Benutzer == angemeldet : x.Benutzer.Konto == angemeldet.Konto)))
             {
                 w.WriteStartElement("Ausweis", NS);
-                w.WriteElementString("Registriernummer", NS, a.Nummer);
-                w.WriteElementString("Aussteller", NS, a.Aussteller);
-                w.WriteElementString("NummerErzeugtAm", NS, XmlConvert.ToString(a.ErzeugtAm, XmlDateTimeSerializationMode.RoundtripKind));
+                w.WriteElementString("Registriernummer", NS, ausweis.Nummer);
+                w.WriteElementString("Aussteller", NS, ausweis.Aussteller);
+                w.WriteElementString("NummerErzeugtAm", NS, XmlConvert.ToString(ausweis.ErzeugtAm, XmlDateTimeSerializationMode.RoundtripKind));
                 w.WriteEndElement();
             }
             w.WriteEndElement();
@@ -183,8 +183,8 @@ namespace DibtService
         // Evaluation_Result_List has no Fehler member: wrong credentials answer with a SOAP fault.
         void KontrolldateiPruefen(XmlElement op, XmlWriter w)
         {
-            var b = Anmelden(Text(op, "Username"), Text(op, "Passwort")) ?? throw new FehlerException(FalscheAnmeldung);
-            var befunde = Pruefen(Kind(Kind(op, "Kontrolldatei"), null), Text(op, "Ausweisnummer"), b.Konto,
+            var angemeldet = Anmelden(Text(op, "Username"), Text(op, "Passwort")) ?? throw new FehlerException(FalscheAnmeldung);
+            var befunde = Pruefen(Kind(Kind(op, "Kontrolldatei"), null), Text(op, "Ausweisnummer"), angemeldet.Konto,
                 XmlConvert.ToBoolean(Text(op, "Schemapruefung")), XmlConvert.ToBoolean(Text(op, "Inhaltpruefung")));
             w.WriteStartElement("Evaluation_List", NS);
             foreach (var x in befunde)
