@@ -1276,14 +1276,14 @@ Public Class Klasse_Energieausweis_NWB_2020
             ' becomes "Ausweis_Energieausweis_<Registriernummer>.pdf". Without an extension, the
             ' suffix is appended to the whole name.
             If Variable_Steuerung.PDF_Registriernummer = True Then
-                Dim fi As System.IO.FileInfo = New System.IO.FileInfo(Variable_Steuerung.Ausgabedatei)
-                Dim fExtension As String = fi.Extension
-                ' The extension is cut from the end of the name. fi.Extension includes the dot, so
+                Dim DateiInfo As System.IO.FileInfo = New System.IO.FileInfo(Variable_Steuerung.Ausgabedatei)
+                Dim Endung As String = DateiInfo.Extension
+                ' The extension is cut from the end of the name. DateiInfo.Extension includes the dot, so
                 ' it is kept intact for the new name.
-                Dim fFilename As String = fi.Name.Remove(fi.Name.Length - fExtension.Length, fExtension.Length)
+                Dim Dateiname As String = DateiInfo.Name.Remove(DateiInfo.Name.Length - Endung.Length, Endung.Length)
                 ' The new name is written back into Variable_Steuerung.Ausgabedatei, so the error
                 ' messages below report the renamed file.
-                Variable_Steuerung.Ausgabedatei = fFilename & "_Energieausweis_" & Variable_Steuerung.Registriernummer & fExtension
+                Variable_Steuerung.Ausgabedatei = Dateiname & "_Energieausweis_" & Variable_Steuerung.Registriernummer & Endung
             End If
 
             ' Nothing is written unless a document is still open.
