@@ -11,17 +11,17 @@ using System.Linq;
 namespace VelsaNex.GModG26
 {
 	[System.Runtime.InteropServices.ComVisible(false)]
-    internal class dq
+    internal class ReferenceBuildingSystemsGModG26
     {
         private DIN18599Building m_referenceBuilding;
 
         private DIN18599Building m_SourceBuilding;
 
-        internal dp m_stBuildingCategory;
+        internal BuildingCategoryGModG26 m_stBuildingCategory;
 
         internal AdditionalInterfaces theAdditionalInterfaces;
 
-        public dq(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces calculatorsInterfaces2)
+        public ReferenceBuildingSystemsGModG26(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces calculatorsInterfaces2)
         {
              theAdditionalInterfaces=calculatorsInterfaces2;
         }
@@ -78,7 +78,7 @@ namespace VelsaNex.GModG26
         {
             // A fresh category object on each call, so flags from an earlier building never carry
             // over.
-            m_stBuildingCategory = new dp();
+            m_stBuildingCategory = new BuildingCategoryGModG26();
 
             float fA_N_R = 0;
             float fA_N_NR = 0;
