@@ -39,13 +39,13 @@ namespace VelsaNex.GModG26
             // reference gets systems that match the real building's zones.
             GatherBuildingInfo();
             ClearReferenceBuilding();
-            // Heating units must exist before AddHeatingUnit runs, because the circuits are
+            // Heating units must exist before AddHeatingCircuits runs, because the circuits are
             // related to units by the generated name ID, not by object reference.
-            AddZones();
+            AddHeatingUnits();
             // DHW units are added after the heating units so a district DHW generator can look up
             // and link the matching heating generator.
             AddDHWUnits();
-            AddHeatingUnit();
+            AddHeatingCircuits();
             AddDHWCircuits();
 
             // A mixed building sets both flags and gets both the cooling and AC adjustments and
@@ -56,7 +56,7 @@ namespace VelsaNex.GModG26
                 AddColdWaterCircuit();
                 AdjustACUnits();
                 AdjustAirCircuits();
-                // This runs after AddZones, which creates the non-residential central heating unit
+                // This runs after AddHeatingUnits, which creates the non-residential central heating unit
                 // that the AC heat water circuits are related to by name.
                 AssignHeatWaterForACCircuits();
                 // This runs after AddColdUnits, so the cold unit name it relates to already
@@ -279,7 +279,7 @@ namespace VelsaNex.GModG26
         /// Adds the heating units and generators. Each of the at most four cases uses a fixed name
         /// ID, so every combination can exist at most once.
         /// </summary>
-        internal void AddZones()
+        internal void AddHeatingUnits()
         {
             if (m_stBuildingCategory.m_bHasHeatedZonesRES)
             {
@@ -377,7 +377,7 @@ namespace VelsaNex.GModG26
             heatGenerator.strEnergySource = "id_Biomethane";
         }
 
-        internal void AddHeatingUnit()
+        internal void AddHeatingCircuits()
         {
             if (m_stBuildingCategory.m_bHasHeatedZonesRES)
                 AddSingleHeatingCircuitUnit(declgenType: true, isRes: true);
@@ -389,7 +389,7 @@ namespace VelsaNex.GModG26
 
         /// <summary>
         /// The relation is made by the name ID from GetGenerationUnitNameID, so it only works if
-        /// AddZones created a unit with the same flags.
+        /// AddHeatingUnits created a unit with the same flags.
         /// </summary>
         internal void AddSingleHeatingCircuitUnit(bool declgenType, bool isRes)
         {
@@ -464,7 +464,7 @@ namespace VelsaNex.GModG26
                 emission.bP_h_ce_aux_Standard = true;
             }
 
-            // The zone list chosen here must match the flags used in AddZones, or the emissions
+            // The zone list chosen here must match the flags used in AddHeatingUnits, or the emissions
             // would point at zones that belong to another unit.
             List<string> hsZoneIdList = isRadiator ? m_stBuildingCategory.m_hsHeatedZonesRES : isRes ? m_stBuildingCategory.m_hsHeatedZonesNonRes_LowerThan4m : m_stBuildingCategory.m_hsHeatedZonesNonRes_HigherThan4m;
             foreach (string idZone in hsZoneIdList)
@@ -882,7 +882,7 @@ namespace VelsaNex.GModG26
         {
             foreach (P5HeatWaterForACCircuit circuit in m_referenceBuilding.CircuitHeatWaterAC.Values)
             {
-                // Relies on the unit that AddZones creates when there are zones under 4 m or when
+                // Relies on the unit that AddHeatingUnits creates when there are zones under 4 m or when
                 // air heating is present.
                 m_referenceBuilding.UnitCircuitInterrelation.AddRelation(GetGenerationUnitNameID("HeatingUnit", false, true), circuit.strObjectID);
                 circuit.ftheta_VA = 70f;
