@@ -21,9 +21,9 @@ namespace VelsaNex.GModG26
 
         internal AdditionalInterfaces theAdditionalInterfaces;
 
-        public ReferenceBuildingSystemsGModG26(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces calculatorsInterfaces2)
+        public ReferenceBuildingSystemsGModG26(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces additionalInterfaces)
         {
-             theAdditionalInterfaces=calculatorsInterfaces2;
+             theAdditionalInterfaces=additionalInterfaces;
         }
 
         /// <summary>
@@ -283,8 +283,8 @@ namespace VelsaNex.GModG26
         {
             if (m_stBuildingCategory.m_bHasHeatedZonesRES)
             {
-                P5HeatGenerationUnit heatGenerationUnit15 = AddSingleHeatUnit(declgenType: true, isRes: true);
-                AddSingleHeatGenerator(heatGenerationUnit15, declgenType: true, isRes: true);
+                P5HeatGenerationUnit heatGenerationUnit = AddSingleHeatUnit(declgenType: true, isRes: true);
+                AddSingleHeatGenerator(heatGenerationUnit, declgenType: true, isRes: true);
             }
             if (m_stBuildingCategory.m_bHasHeatedZonesNonRes_LowerThan4m)
             {
@@ -293,16 +293,16 @@ namespace VelsaNex.GModG26
             }
             if (m_stBuildingCategory.m_bHasHeatedZonesNonRes_HigherThan4m)
             {
-                P5HeatGenerationUnit heatGenerationUnit14 = AddSingleHeatUnit(declgenType: false, isRes: false);
-                AddSingleHeatGenerator(heatGenerationUnit14, declgenType: false, isRes: false);
+                P5HeatGenerationUnit heatGenerationUnit = AddSingleHeatUnit(declgenType: false, isRes: false);
+                AddSingleHeatGenerator(heatGenerationUnit, declgenType: false, isRes: false);
             }
             // Air heating without static non-residential zones under 4 m still needs the
             // non-residential central unit, because the AC heat water circuits are linked to that
             // exact name.
             if (!m_stBuildingCategory.m_bHasHeatedZonesNonRes_LowerThan4m && m_stBuildingCategory.m_bHasAirHeating)
             {
-                P5HeatGenerationUnit heatGenerationUnit13 = AddSingleHeatUnit(declgenType: false, isRes: true);
-                AddSingleHeatGenerator(heatGenerationUnit13, declgenType: false, isRes: true);
+                P5HeatGenerationUnit heatGenerationUnit = AddSingleHeatUnit(declgenType: false, isRes: true);
+                AddSingleHeatGenerator(heatGenerationUnit, declgenType: false, isRes: true);
             }
         }
 
@@ -331,9 +331,9 @@ namespace VelsaNex.GModG26
 
         private void AddHeatGeneratorsPerUnit(P5HeatGenerationUnit heatGenUnit, bool declgenType, bool isRes)
         {
-            P58HeatGeneratorDistrict generatorTypeChiller = m_referenceBuilding.NewHeatGeneratorDistrict(GetGenerationUnitNameID("HeatingGeneratorType", declgenType, isRes), GetGenerationUnitKlarName("Heating Generator Type", declgenType, isRes));
+            P58HeatGeneratorDistrict generatorType = m_referenceBuilding.NewHeatGeneratorDistrict(GetGenerationUnitNameID("HeatingGeneratorType", declgenType, isRes), GetGenerationUnitKlarName("Heating Generator Type", declgenType, isRes));
             P58HeatGeneratorDistrictComponent heatGenerator = heatGenUnit.NewGeneratorDistrict(GetGenerationUnitNameID("HeatingGenerator", declgenType, isRes), GetGenerationUnitKlarName("Heating Generator", declgenType, isRes));
-            heatGenerator.strGeneratorID = generatorTypeChiller.strObjectID;
+            heatGenerator.strGeneratorID = generatorType.strObjectID;
             // For residential areas of 500 m² or less, the generator is placed inside the heated
             // residential zones, which are linked as its ambient zones.
             if (declgenType && !m_stBuildingCategory.m_bIs_A_N_above_500)
@@ -357,10 +357,10 @@ namespace VelsaNex.GModG26
                 heatGenerator.ftheta_VA = 55f;
                 heatGenerator.ftheta_RA = 45f;
             }
-            generatorTypeChiller.sGeneratorAge = 2026;
+            generatorType.sGeneratorAge = 2026;
             heatGenerator.strEnergySource = "id_TechnologieneutraleReferenzwaermeGModG";
-            generatorTypeChiller.enumStationType = 0;
-            generatorTypeChiller.enumInsulationLevel = 3;
+            generatorType.enumStationType = 0;
+            generatorType.enumInsulationLevel = 3;
             heatGenerator.bControlInsideStation = false;
         }
 
@@ -368,12 +368,12 @@ namespace VelsaNex.GModG26
         {
             // The hall generator is named with the Decentral suffix while its unit keeps the
             // Central suffix of the same flags, so the two never share a name.
-            P5HeatGeneratorHallHeatingDecentral generatorTypeChiller = m_referenceBuilding.NewHeatGeneratorHallDecentral(GetGenerationUnitNameID("HeatingGeneratorTypeHall", declgenType, isCentral: false), GetGenerationUnitKlarName("Heating Generator Type decentral", declgenType, isCentral: false));
+            P5HeatGeneratorHallHeatingDecentral generatorType = m_referenceBuilding.NewHeatGeneratorHallDecentral(GetGenerationUnitNameID("HeatingGeneratorTypeHall", declgenType, isCentral: false), GetGenerationUnitKlarName("Heating Generator Type decentral", declgenType, isCentral: false));
             P58HeatGeneratorHallHeatingComponent heatGenerator = heatGenerationUnit.NewGeneratorHallDecentral(GetGenerationUnitNameID("HeatingGeneratorHall", declgenType, isCentral: false), GetGenerationUnitKlarName("Heating Generator decentral", declgenType, isCentral: false));
-            heatGenerator.strGeneratorID = generatorTypeChiller.strObjectID;
-            generatorTypeChiller.enumHallDecentralType = 2;
-            generatorTypeChiller.enumNominalHeatOutput = 1;
-            generatorTypeChiller.enumHallDecentralTypeDetailed = 0;
+            heatGenerator.strGeneratorID = generatorType.strObjectID;
+            generatorType.enumHallDecentralType = 2;
+            generatorType.enumNominalHeatOutput = 1;
+            generatorType.enumHallDecentralTypeDetailed = 0;
             heatGenerator.strEnergySource = "id_Biomethane";
         }
 
