@@ -1024,7 +1024,7 @@ namespace VelsaNex.GModG26
                 acUnit.theta_ZUL_setpoint.SetConstantValues(18f);
             // Specific fan power grows with each extra component: for example, supply air with a
             // HEPA and a gas filter gives 1.5 + 1 + 0.3 = 2.8.
-            if ((short)acUnit.P3ResultsForUnit.enAirConditioning != 0)
+            if (acUnit.P3ResultsForUnit.enAirConditioning != P2Enums.AirConditioning.NotAirConditionioned)
             {
                 float fExtension = 0;
                 if (acUnit.bHasExtendedPower13779_HEPAFilter)
@@ -1053,7 +1053,7 @@ namespace VelsaNex.GModG26
             pump.bOverflowValve = true;
             // Circuit type 0 gets the controlled-pump values. Circuit types other than 0 and the
             // two named ones keep their existing values.
-            if ((short)circuitType == 0)
+            if (circuitType == P0Enums.CircuitType.ColdWater)
             {
                 pump.fRatioVdot_Z = 0.1f;
                 pump.bPumpControled = true;
