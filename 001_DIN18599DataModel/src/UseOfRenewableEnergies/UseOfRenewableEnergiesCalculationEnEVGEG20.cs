@@ -29,8 +29,8 @@ namespace UseOfRenewableEnergies
         // results of GEG according to §74 GEG
         private Supplement2ResultsForGEG24 m_ListSummaryResourceEfficiency_GEG74;
 
-        protected internal UseOfRenewableEnergiesCalculationEnEVGEG20(TalveLio.KernelGEG20 PPPP)
-            : base(PPPP)
+        protected internal UseOfRenewableEnergiesCalculationEnEVGEG20(TalveLio.KernelGEG20 kernel)
+            : base(kernel)
         {
         }
 

@@ -5,7 +5,7 @@ namespace UseOfRenewableEnergies
 {
     internal class UseOfRenewableEnergiesCalculator : UseOfRenewableEnergiesGeneral
     {
-        protected internal UseOfRenewableEnergiesCalculator(TalveLio.KernelGEG20 dbk) : base(dbk)
+        protected internal UseOfRenewableEnergiesCalculator(TalveLio.KernelGEG20 kernel) : base(kernel)
         {
         }
 
