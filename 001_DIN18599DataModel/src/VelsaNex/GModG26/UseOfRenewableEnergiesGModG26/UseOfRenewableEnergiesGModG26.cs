@@ -51,7 +51,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
         internal KernelGModG26 kernelGModG26;
 
 
-        private bool bIsPureResidential, bIsEffcubed;
+        private bool bIsPureResidential, bIsNewBuilding;
 
         private Supplement2ResultsForGEG24 localResultsGEG24;
 
@@ -74,7 +74,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
             // These two flags decide which result block is written and which thresholds apply
             // further down. They have to be set before any CollectData* method runs.
             bIsPureResidential = pBuilding.ResultsParameterBuilding.IsPureResidentialBuilding;
-            bIsEffcubed = !pBuilding.InputEnEV.bIsExistingBuilding;
+            bIsNewBuilding = !pBuilding.InputEnEV.bIsExistingBuilding;
 
             supplement2ResultValues = bIsPureResidential? localDIN18599Building.ResultsGEG20.Residential.UseOfRenewableEnergies
                 : localDIN18599Building.ResultsGEG20.NonResidential.UseOfRenewableEnergies;
@@ -327,7 +327,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                         // whether the building is purely residential.
                         if(bIsPureResidential)
                         {
-                            if(bIsEffcubed)
+                            if(bIsNewBuilding)
                             {
                                 localResultsGEG24.bSimpleElectricityResNewBuilding = true;
                             }
@@ -345,7 +345,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                         }
                         else
                         {
-                            if (bIsEffcubed)
+                            if (bIsNewBuilding)
                             {
                                 localResultsGEG24.bSimpleElectricityResNewBuilding = true;
                             }
@@ -920,7 +920,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                 fAHU = GetAHU(pBuilding);
             }
 
-            if(bIsEffcubed)
+            if(bIsNewBuilding)
             {
                 fAHU_KfW = 0.45f;
             }
@@ -1001,7 +1001,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
 
 	        float fMaxFactor = 1.0f;
 
-	        if (bIsEffcubed)
+	        if (bIsNewBuilding)
 	        {
                 fMaxFactor = uValueTemp.MeanUValue / uValueTemp.MaxMeanUValue;
 	        }
