@@ -205,7 +205,7 @@ namespace VelsaNex.GModG26
             }
 
             // The geometry checked here belongs to the reference building, while
-            // AssignEnergyToUnitHeat and AssignEnergyToUnitDHW copy the geometry from the source
+            // AssignSupplyGeometryToUnitHeat and AssignSupplyGeometryToUnitDHW copy the geometry from the source
             // building's input.
             RunErrorCheck(m_referenceBuilding.InputEnEV.GeometryHeatSupply, m_stBuildingCategory.m_bHasHeatedZonesNonRes_LowerThan4m, "Heizung");
             RunErrorCheck(m_referenceBuilding.InputEnEV.GeometryDHWSupply, m_stBuildingCategory.m_bHasZonesWithDHW_NonRes_GreaterThan02kWh, "Warmwasser");
@@ -307,7 +307,7 @@ namespace VelsaNex.GModG26
         }
 
         /// <summary>
-        /// The declgenType value is passed as the isRes argument of AssignEnergyToUnitHeat, so only
+        /// The declgenType value is passed as the isRes argument of AssignSupplyGeometryToUnitHeat, so only
         /// the residential case takes the residential supply geometry.
         /// </summary>
         private P5HeatGenerationUnit AddSingleHeatUnit(bool declgenType, bool isRes)
@@ -315,7 +315,7 @@ namespace VelsaNex.GModG26
             string generationUnitNameID = GetGenerationUnitNameID("HeatingUnit", declgenType, isRes);
             string obnameKlarName = GetGenerationUnitKlarName("HeatingUnit", declgenType, isRes);
             P5HeatGenerationUnit heatGenerationUnit = m_referenceBuilding.NewUnitHeating(generationUnitNameID, obnameKlarName);
-            AssignEnergyToUnitHeat(heatGenerationUnit, declgenType);
+            AssignSupplyGeometryToUnitHeat(heatGenerationUnit, declgenType);
             return heatGenerationUnit;
         }
 
@@ -608,7 +608,7 @@ namespace VelsaNex.GModG26
             string strUnitNameID = GetGenerationUnitNameID("DHWUnit", isResidential, isCentral);
             string strUnitKlarName = GetGenerationUnitKlarName("DHWUnit", isResidential, isCentral);
             P8DHWGenerationUnit dhwUnit = m_referenceBuilding.NewUnitDHW(strUnitNameID, strUnitKlarName);
-            AssignEnergyToUnitDHW(dhwUnit, isResidential);
+            AssignSupplyGeometryToUnitDHW(dhwUnit, isResidential);
             return dhwUnit;
         }
 
@@ -1068,7 +1068,7 @@ namespace VelsaNex.GModG26
             }
         }
 
-        internal void AssignEnergyToUnitHeat(P5HeatGenerationUnit unit, bool isRes)
+        internal void AssignSupplyGeometryToUnitHeat(P5HeatGenerationUnit unit, bool isRes)
         {
             unit.bAdoptGeometry = false;
             if (!isRes)
@@ -1089,7 +1089,7 @@ namespace VelsaNex.GModG26
             }
         }
 
-        internal void AssignEnergyToUnitDHW(P8DHWGenerationUnit unit, bool isRes)
+        internal void AssignSupplyGeometryToUnitDHW(P8DHWGenerationUnit unit, bool isRes)
         {
             unit.bAdoptGeometry = false;
             if (!isRes)
