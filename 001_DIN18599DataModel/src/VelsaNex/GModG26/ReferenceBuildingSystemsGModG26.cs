@@ -189,8 +189,8 @@ namespace VelsaNex.GModG26
                 }
                 // Picks the key with the largest summed heat; on a tie the earlier key wins, and
                 // with no circuits the result is 0.
-                short sBuildingGroup = dicBuildingGroup.Count > 0 ? (short)dicBuildingGroup.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
-                short sHeatNetworkType = dicHeatNetworkType.Count > 0 ? (short)dicHeatNetworkType.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
+                short sBuildingGroup = dicBuildingGroup.Count > 0 ? dicBuildingGroup.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
+                short sHeatNetworkType = dicHeatNetworkType.Count > 0 ? dicHeatNetworkType.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
 
                 // A value set explicitly by the user overrides the value derived from the source
                 // circuits.
