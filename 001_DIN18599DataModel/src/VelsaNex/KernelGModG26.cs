@@ -29,7 +29,7 @@ namespace VelsaNex
     public class KernelGModG26 : IVelsaNex, BeldeRen.IBeldeRenBase
     {
         internal TalveLio.db theReferenceBuildingPreparation;
-        internal ReferenceBuildingSystemsGModG26 theReferenceBuildingSystems;
+        internal ReferenceBuildingSystemsGModG26 theReferenceBuildingPV;
         internal EnvelopeEvaluation theEnEVCalc;
         internal GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26 theUseOfRenewableEnergies;
         internal BeldeRen.P1NavigatorCalulationControl theFullCalc = new BeldeRen.P1NavigatorCalulationControl();
@@ -73,7 +73,7 @@ namespace VelsaNex
             theUseOfRenewableEnergies = new VelsaNex.GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26(this);
             theEnEVCalc = new EnvelopeEvaluation(theAdditionalInterfaces);
             theReferenceBuildingPreparation = new TalveLio.db(theAdditionalInterfaces);
-            theReferenceBuildingSystems = new ReferenceBuildingSystemsGModG26(theCalculatorsInterfaces, theAdditionalInterfaces);
+            theReferenceBuildingPV = new ReferenceBuildingSystemsGModG26(theCalculatorsInterfaces, theAdditionalInterfaces);
         }
 
         /// <summary>
@@ -197,7 +197,7 @@ namespace VelsaNex
                     }
                 }
                 //added in ver 5.55
-                theReferenceBuildingSystems.CalculateGModG(_theReferenceBuilding, pOriginalBuilding);
+                theReferenceBuildingPV.CalculateGModG(_theReferenceBuilding, pOriginalBuilding);
 
                 theCalculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(_theReferenceBuilding, true);
             }
