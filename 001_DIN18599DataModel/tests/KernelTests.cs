@@ -62,7 +62,7 @@ namespace DIN18599DataModel.Tests
             return b;
         }
 
-        // The house's boiler type also heats its water, as GModG26's ReferenceBuildingSystemsGModG26.cs builds hot water: a unit with a
+        // The house's boiler type also heats its water, as GModG26's ReferenceBuildingPVGModG26.cs builds hot water: a unit with a
         // storage in the zone, taps in the zone and standard distribution, riser and connection pipes there,
         // with or without circulation and its pump.
         internal static P8DHWCircuit AddHotWater(DIN18599Building b, bool circulation)
@@ -89,7 +89,7 @@ namespace DIN18599DataModel.Tests
         }
 
         // Standard distribution, riser and connection pipes in the zone, their length from the building's
-        // geometry; insulated after 1995 as in ReferenceBuildingSystemsGModG26.cs (the table has no U for pipes before 1980).
+        // geometry; insulated after 1995 as in ReferenceBuildingPVGModG26.cs (the table has no U for pipes before 1980).
         private static void AddStandardPipes(DIN18599Building b, P58Distribution distribution)
         {
             P0Geometry g = b.BuildingGeometry;
@@ -477,7 +477,7 @@ namespace DIN18599DataModel.Tests
             Assert.True(circuit.ResultsEnergy.Annual.fQ_w_aux.d_aux > 0f);
         }
 
-        // The house's heating circuit with standard pipes and a pump, as ReferenceBuildingSystemsGModG26.cs gives the GModG 2026 reference
+        // The house's heating circuit with standard pipes and a pump, as ReferenceBuildingPVGModG26.cs gives the GModG 2026 reference
         // building, loses heat and uses electricity (the circuit had no load degree and no pump management).
         [Fact]
         public void AHeatingCircuitWithPipesAndAPumpLosesHeatAndUsesElectricity()
@@ -518,7 +518,7 @@ namespace DIN18599DataModel.Tests
         }
 
         // A residential ventilation unit for the house's zone, built as the GModG 2026 reference building
-        // builds one (VelsaNex ReferenceBuildingSystemsGModG26.cs): a domain over the whole zone and a heat air circuit whose emission
+        // builds one (VelsaNex ReferenceBuildingPVGModG26.cs): a domain over the whole zone and a heat air circuit whose emission
         // links the zone and the domain. An exhaust unit, or a supply-and-exhaust unit with the standard
         // heat recovery.
         internal static P6RVSystemUnit AddVentilationUnit(DIN18599Building b, bool bSupplyAndExhaust)

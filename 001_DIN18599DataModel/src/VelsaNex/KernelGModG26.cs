@@ -29,7 +29,7 @@ namespace VelsaNex
     public class KernelGModG26 : IVelsaNex, BeldeRen.IBeldeRenBase
     {
         internal TalveLio.db theReferenceBuildingPreparation;
-        internal ReferenceBuildingSystemsGModG26 theReferenceBuildingPV;
+        internal ReferenceBuildingPVGModG26 theReferenceBuildingPV;
         internal EnvelopeEvaluation theEnEVCalc;
         internal GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26 theUseOfRenewableEnergies;
         internal BeldeRen.P1NavigatorCalulationControl theFullCalc = new BeldeRen.P1NavigatorCalulationControl();
@@ -73,7 +73,7 @@ namespace VelsaNex
             theUseOfRenewableEnergies = new VelsaNex.GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26(this);
             theEnEVCalc = new EnvelopeEvaluation(theAdditionalInterfaces);
             theReferenceBuildingPreparation = new TalveLio.db(theAdditionalInterfaces);
-            theReferenceBuildingPV = new ReferenceBuildingSystemsGModG26(theCalculatorsInterfaces, theAdditionalInterfaces);
+            theReferenceBuildingPV = new ReferenceBuildingPVGModG26(theCalculatorsInterfaces, theAdditionalInterfaces);
         }
 
         /// <summary>

@@ -4,7 +4,7 @@ using System.Collections.Generic;
 namespace VelsaNex.GModG26
 {
     /// <summary>
-    /// Building category of the source building as gathered by ReferenceBuildingSystemsGModG26.GatherBuildingInfo: which kinds of
+    /// Building category of the source building as gathered by ReferenceBuildingPVGModG26.GatherBuildingInfo: which kinds of
     /// zones exist, the zone ID lists per kind and the values the reference systems are sized with.
     /// A fresh object is created for every building, so nothing carries over between buildings.
     /// </summary>

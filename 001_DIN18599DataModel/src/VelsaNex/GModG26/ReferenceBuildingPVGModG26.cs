@@ -11,7 +11,7 @@ using System.Linq;
 namespace VelsaNex.GModG26
 {
 	[System.Runtime.InteropServices.ComVisible(false)]
-    internal class ReferenceBuildingSystemsGModG26
+    internal class ReferenceBuildingPVGModG26
     {
         private DIN18599Building m_referenceBuilding;
 
@@ -21,7 +21,7 @@ namespace VelsaNex.GModG26
 
         internal AdditionalInterfaces theAdditionalInterfaces;
 
-        public ReferenceBuildingSystemsGModG26(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces additionalInterfaces)
+        public ReferenceBuildingPVGModG26(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces additionalInterfaces)
         {
              theAdditionalInterfaces=additionalInterfaces;
         }
