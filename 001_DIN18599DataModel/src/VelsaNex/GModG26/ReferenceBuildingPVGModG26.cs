@@ -11,19 +11,19 @@ using System.Linq;
 namespace VelsaNex.GModG26
 {
 	[System.Runtime.InteropServices.ComVisible(false)]
-    internal class dq
+    internal class ReferenceBuildingPVGModG26
     {
         private DIN18599Building m_referenceBuilding;
 
         private DIN18599Building m_SourceBuilding;
 
-        internal dp m_stBuildingCategory;
+        internal BuildingCategoryGModG26 m_stBuildingCategory;
 
         internal AdditionalInterfaces theAdditionalInterfaces;
 
-        public dq(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces calculatorsInterfaces2)
+        public ReferenceBuildingPVGModG26(CalculatorsInterfaces calculatorsInterfaces, AdditionalInterfaces additionalInterfaces)
         {
-             theAdditionalInterfaces=calculatorsInterfaces2;
+             theAdditionalInterfaces=additionalInterfaces;
         }
 
         /// <summary>
@@ -39,13 +39,13 @@ namespace VelsaNex.GModG26
             // reference gets systems that match the real building's zones.
             GatherBuildingInfo();
             ClearReferenceBuilding();
-            // Heating units must exist before AddHeatingUnit runs, because the circuits are
+            // Heating units must exist before AddHeatingCircuits runs, because the circuits are
             // related to units by the generated name ID, not by object reference.
-            AddZones();
+            AddHeatingUnits();
             // DHW units are added after the heating units so a district DHW generator can look up
             // and link the matching heating generator.
             AddDHWUnits();
-            AddHeatingUnit();
+            AddHeatingCircuits();
             AddDHWCircuits();
 
             // A mixed building sets both flags and gets both the cooling and AC adjustments and
@@ -56,7 +56,7 @@ namespace VelsaNex.GModG26
                 AddColdWaterCircuit();
                 AdjustACUnits();
                 AdjustAirCircuits();
-                // This runs after AddZones, which creates the non-residential central heating unit
+                // This runs after AddHeatingUnits, which creates the non-residential central heating unit
                 // that the AC heat water circuits are related to by name.
                 AssignHeatWaterForACCircuits();
                 // This runs after AddColdUnits, so the cold unit name it relates to already
@@ -78,7 +78,7 @@ namespace VelsaNex.GModG26
         {
             // A fresh category object on each call, so flags from an earlier building never carry
             // over.
-            m_stBuildingCategory = new dp();
+            m_stBuildingCategory = new BuildingCategoryGModG26();
 
             float fA_N_R = 0;
             float fA_N_NR = 0;
@@ -189,8 +189,8 @@ namespace VelsaNex.GModG26
                 }
                 // Picks the key with the largest summed heat; on a tie the earlier key wins, and
                 // with no circuits the result is 0.
-                short sBuildingGroup = dicBuildingGroup.Count > 0 ? (short)dicBuildingGroup.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
-                short sHeatNetworkType = dicHeatNetworkType.Count > 0 ? (short)dicHeatNetworkType.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
+                short sBuildingGroup = dicBuildingGroup.Count > 0 ? dicBuildingGroup.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
+                short sHeatNetworkType = dicHeatNetworkType.Count > 0 ? dicHeatNetworkType.Aggregate((r1, r2) => r1.Value > r2.Value ? r1 : r2).Key : (short)0;
 
                 // A value set explicitly by the user overrides the value derived from the source
                 // circuits.
@@ -205,7 +205,7 @@ namespace VelsaNex.GModG26
             }
 
             // The geometry checked here belongs to the reference building, while
-            // AssignEnergyToUnitHeat and AssignEnergyToUnitDHW copy the geometry from the source
+            // AssignSupplyGeometryToUnitHeat and AssignSupplyGeometryToUnitDHW copy the geometry from the source
             // building's input.
             RunErrorCheck(m_referenceBuilding.InputEnEV.GeometryHeatSupply, m_stBuildingCategory.m_bHasHeatedZonesNonRes_LowerThan4m, "Heizung");
             RunErrorCheck(m_referenceBuilding.InputEnEV.GeometryDHWSupply, m_stBuildingCategory.m_bHasZonesWithDHW_NonRes_GreaterThan02kWh, "Warmwasser");
@@ -279,12 +279,12 @@ namespace VelsaNex.GModG26
         /// Adds the heating units and generators. Each of the at most four cases uses a fixed name
         /// ID, so every combination can exist at most once.
         /// </summary>
-        internal void AddZones()
+        internal void AddHeatingUnits()
         {
             if (m_stBuildingCategory.m_bHasHeatedZonesRES)
             {
-                P5HeatGenerationUnit heatGenerationUnit15 = AddSingleHeatUnit(declgenType: true, isRes: true);
-                AddSingleHeatGenerator(heatGenerationUnit15, declgenType: true, isRes: true);
+                P5HeatGenerationUnit heatGenerationUnit = AddSingleHeatUnit(declgenType: true, isRes: true);
+                AddSingleHeatGenerator(heatGenerationUnit, declgenType: true, isRes: true);
             }
             if (m_stBuildingCategory.m_bHasHeatedZonesNonRes_LowerThan4m)
             {
@@ -293,21 +293,21 @@ namespace VelsaNex.GModG26
             }
             if (m_stBuildingCategory.m_bHasHeatedZonesNonRes_HigherThan4m)
             {
-                P5HeatGenerationUnit heatGenerationUnit14 = AddSingleHeatUnit(declgenType: false, isRes: false);
-                AddSingleHeatGenerator(heatGenerationUnit14, declgenType: false, isRes: false);
+                P5HeatGenerationUnit heatGenerationUnit = AddSingleHeatUnit(declgenType: false, isRes: false);
+                AddSingleHeatGenerator(heatGenerationUnit, declgenType: false, isRes: false);
             }
             // Air heating without static non-residential zones under 4 m still needs the
             // non-residential central unit, because the AC heat water circuits are linked to that
             // exact name.
             if (!m_stBuildingCategory.m_bHasHeatedZonesNonRes_LowerThan4m && m_stBuildingCategory.m_bHasAirHeating)
             {
-                P5HeatGenerationUnit heatGenerationUnit13 = AddSingleHeatUnit(declgenType: false, isRes: true);
-                AddSingleHeatGenerator(heatGenerationUnit13, declgenType: false, isRes: true);
+                P5HeatGenerationUnit heatGenerationUnit = AddSingleHeatUnit(declgenType: false, isRes: true);
+                AddSingleHeatGenerator(heatGenerationUnit, declgenType: false, isRes: true);
             }
         }
 
         /// <summary>
-        /// The declgenType value is passed as the isRes argument of AssignEnergyToUnitHeat, so only
+        /// The declgenType value is passed as the isRes argument of AssignSupplyGeometryToUnitHeat, so only
         /// the residential case takes the residential supply geometry.
         /// </summary>
         private P5HeatGenerationUnit AddSingleHeatUnit(bool declgenType, bool isRes)
@@ -315,7 +315,7 @@ namespace VelsaNex.GModG26
             string generationUnitNameID = GetGenerationUnitNameID("HeatingUnit", declgenType, isRes);
             string obnameKlarName = GetGenerationUnitKlarName("HeatingUnit", declgenType, isRes);
             P5HeatGenerationUnit heatGenerationUnit = m_referenceBuilding.NewUnitHeating(generationUnitNameID, obnameKlarName);
-            AssignEnergyToUnitHeat(heatGenerationUnit, declgenType);
+            AssignSupplyGeometryToUnitHeat(heatGenerationUnit, declgenType);
             return heatGenerationUnit;
         }
 
@@ -331,9 +331,9 @@ namespace VelsaNex.GModG26
 
         private void AddHeatGeneratorsPerUnit(P5HeatGenerationUnit heatGenUnit, bool declgenType, bool isRes)
         {
-            P58HeatGeneratorDistrict generatorTypeChiller = m_referenceBuilding.NewHeatGeneratorDistrict(GetGenerationUnitNameID("HeatingGeneratorType", declgenType, isRes), GetGenerationUnitKlarName("Heating Generator Type", declgenType, isRes));
+            P58HeatGeneratorDistrict generatorType = m_referenceBuilding.NewHeatGeneratorDistrict(GetGenerationUnitNameID("HeatingGeneratorType", declgenType, isRes), GetGenerationUnitKlarName("Heating Generator Type", declgenType, isRes));
             P58HeatGeneratorDistrictComponent heatGenerator = heatGenUnit.NewGeneratorDistrict(GetGenerationUnitNameID("HeatingGenerator", declgenType, isRes), GetGenerationUnitKlarName("Heating Generator", declgenType, isRes));
-            heatGenerator.strGeneratorID = generatorTypeChiller.strObjectID;
+            heatGenerator.strGeneratorID = generatorType.strObjectID;
             // For residential areas of 500 m² or less, the generator is placed inside the heated
             // residential zones, which are linked as its ambient zones.
             if (declgenType && !m_stBuildingCategory.m_bIs_A_N_above_500)
@@ -357,10 +357,10 @@ namespace VelsaNex.GModG26
                 heatGenerator.ftheta_VA = 55f;
                 heatGenerator.ftheta_RA = 45f;
             }
-            generatorTypeChiller.sGeneratorAge = 2026;
+            generatorType.sGeneratorAge = 2026;
             heatGenerator.strEnergySource = "id_TechnologieneutraleReferenzwaermeGModG";
-            generatorTypeChiller.enumStationType = 0;
-            generatorTypeChiller.enumInsulationLevel = 3;
+            generatorType.enumStationType = 0;
+            generatorType.enumInsulationLevel = 3;
             heatGenerator.bControlInsideStation = false;
         }
 
@@ -368,16 +368,16 @@ namespace VelsaNex.GModG26
         {
             // The hall generator is named with the Decentral suffix while its unit keeps the
             // Central suffix of the same flags, so the two never share a name.
-            P5HeatGeneratorHallHeatingDecentral generatorTypeChiller = m_referenceBuilding.NewHeatGeneratorHallDecentral(GetGenerationUnitNameID("HeatingGeneratorTypeHall", declgenType, isCentral: false), GetGenerationUnitKlarName("Heating Generator Type decentral", declgenType, isCentral: false));
+            P5HeatGeneratorHallHeatingDecentral generatorType = m_referenceBuilding.NewHeatGeneratorHallDecentral(GetGenerationUnitNameID("HeatingGeneratorTypeHall", declgenType, isCentral: false), GetGenerationUnitKlarName("Heating Generator Type decentral", declgenType, isCentral: false));
             P58HeatGeneratorHallHeatingComponent heatGenerator = heatGenerationUnit.NewGeneratorHallDecentral(GetGenerationUnitNameID("HeatingGeneratorHall", declgenType, isCentral: false), GetGenerationUnitKlarName("Heating Generator decentral", declgenType, isCentral: false));
-            heatGenerator.strGeneratorID = generatorTypeChiller.strObjectID;
-            generatorTypeChiller.enumHallDecentralType = 2;
-            generatorTypeChiller.enumNominalHeatOutput = 1;
-            generatorTypeChiller.enumHallDecentralTypeDetailed = 0;
+            heatGenerator.strGeneratorID = generatorType.strObjectID;
+            generatorType.enumHallDecentralType = 2;
+            generatorType.enumNominalHeatOutput = 1;
+            generatorType.enumHallDecentralTypeDetailed = 0;
             heatGenerator.strEnergySource = "id_Biomethane";
         }
 
-        internal void AddHeatingUnit()
+        internal void AddHeatingCircuits()
         {
             if (m_stBuildingCategory.m_bHasHeatedZonesRES)
                 AddSingleHeatingCircuitUnit(declgenType: true, isRes: true);
@@ -389,7 +389,7 @@ namespace VelsaNex.GModG26
 
         /// <summary>
         /// The relation is made by the name ID from GetGenerationUnitNameID, so it only works if
-        /// AddZones created a unit with the same flags.
+        /// AddHeatingUnits created a unit with the same flags.
         /// </summary>
         internal void AddSingleHeatingCircuitUnit(bool declgenType, bool isRes)
         {
@@ -464,7 +464,7 @@ namespace VelsaNex.GModG26
                 emission.bP_h_ce_aux_Standard = true;
             }
 
-            // The zone list chosen here must match the flags used in AddZones, or the emissions
+            // The zone list chosen here must match the flags used in AddHeatingUnits, or the emissions
             // would point at zones that belong to another unit.
             List<string> hsZoneIdList = isRadiator ? m_stBuildingCategory.m_hsHeatedZonesRES : isRes ? m_stBuildingCategory.m_hsHeatedZonesNonRes_LowerThan4m : m_stBuildingCategory.m_hsHeatedZonesNonRes_HigherThan4m;
             foreach (string idZone in hsZoneIdList)
@@ -608,7 +608,7 @@ namespace VelsaNex.GModG26
             string strUnitNameID = GetGenerationUnitNameID("DHWUnit", isResidential, isCentral);
             string strUnitKlarName = GetGenerationUnitKlarName("DHWUnit", isResidential, isCentral);
             P8DHWGenerationUnit dhwUnit = m_referenceBuilding.NewUnitDHW(strUnitNameID, strUnitKlarName);
-            AssignEnergyToUnitDHW(dhwUnit, isResidential);
+            AssignSupplyGeometryToUnitDHW(dhwUnit, isResidential);
             return dhwUnit;
         }
 
@@ -882,7 +882,7 @@ namespace VelsaNex.GModG26
         {
             foreach (P5HeatWaterForACCircuit circuit in m_referenceBuilding.CircuitHeatWaterAC.Values)
             {
-                // Relies on the unit that AddZones creates when there are zones under 4 m or when
+                // Relies on the unit that AddHeatingUnits creates when there are zones under 4 m or when
                 // air heating is present.
                 m_referenceBuilding.UnitCircuitInterrelation.AddRelation(GetGenerationUnitNameID("HeatingUnit", false, true), circuit.strObjectID);
                 circuit.ftheta_VA = 70f;
@@ -1024,7 +1024,7 @@ namespace VelsaNex.GModG26
                 acUnit.theta_ZUL_setpoint.SetConstantValues(18f);
             // Specific fan power grows with each extra component: for example, supply air with a
             // HEPA and a gas filter gives 1.5 + 1 + 0.3 = 2.8.
-            if ((short)acUnit.P3ResultsForUnit.enAirConditioning != 0)
+            if (acUnit.P3ResultsForUnit.enAirConditioning != P2Enums.AirConditioning.NotAirConditionioned)
             {
                 float fExtension = 0;
                 if (acUnit.bHasExtendedPower13779_HEPAFilter)
@@ -1053,7 +1053,7 @@ namespace VelsaNex.GModG26
             pump.bOverflowValve = true;
             // Circuit type 0 gets the controlled-pump values. Circuit types other than 0 and the
             // two named ones keep their existing values.
-            if ((short)circuitType == 0)
+            if (circuitType == P0Enums.CircuitType.ColdWater)
             {
                 pump.fRatioVdot_Z = 0.1f;
                 pump.bPumpControled = true;
@@ -1068,7 +1068,7 @@ namespace VelsaNex.GModG26
             }
         }
 
-        internal void AssignEnergyToUnitHeat(P5HeatGenerationUnit unit, bool isRes)
+        internal void AssignSupplyGeometryToUnitHeat(P5HeatGenerationUnit unit, bool isRes)
         {
             unit.bAdoptGeometry = false;
             if (!isRes)
@@ -1089,7 +1089,7 @@ namespace VelsaNex.GModG26
             }
         }
 
-        internal void AssignEnergyToUnitDHW(P8DHWGenerationUnit unit, bool isRes)
+        internal void AssignSupplyGeometryToUnitDHW(P8DHWGenerationUnit unit, bool isRes)
         {
             unit.bAdoptGeometry = false;
             if (!isRes)
