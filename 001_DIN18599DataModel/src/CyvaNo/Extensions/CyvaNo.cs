@@ -12,16 +12,13 @@ namespace CyvaNo.Extensions
 	{
 		public static void SumUpThermalDemandValues(this ThermalDemandCharacteristics pTargetObject, ThermalDemandCharacteristics pSourceObject, float fFactor)
 		{
-			bool num = pTargetObject == null;
-			if (num)
+			if (pTargetObject == null)
 			{
 				return;
 			}
-			bool num2 = pSourceObject.HeatingPeriod != null;
-			if (num2)
+			if (pSourceObject.HeatingPeriod != null)
 			{
-				bool num3 = pTargetObject.HeatingPeriod == null;
-				if (num3)
+				if (pTargetObject.HeatingPeriod == null)
 				{
 					pTargetObject.HeatingPeriod = new KeyBalanceSheetData();
 				}
@@ -29,11 +26,9 @@ namespace CyvaNo.Extensions
 				pTargetObject.HeatingPeriod.MeanInternalTemperature += pSourceObject.HeatingPeriod.MeanInternalTemperature;
 				pTargetObject.HeatingPeriod.MeanTotalAirChangeInPeriod += pSourceObject.HeatingPeriod.MeanTotalAirChangeInPeriod;
 			}
-			bool num4 = pSourceObject.CoolingPeriod != null;
-			if (num4)
+			if (pSourceObject.CoolingPeriod != null)
 			{
-				bool num5 = pTargetObject.CoolingPeriod == null;
-				if (num5)
+				if (pTargetObject.CoolingPeriod == null)
 				{
 					pTargetObject.CoolingPeriod = new KeyBalanceSheetData();
 				}
@@ -41,11 +36,9 @@ namespace CyvaNo.Extensions
 				pTargetObject.CoolingPeriod.MeanInternalTemperature += pSourceObject.CoolingPeriod.MeanInternalTemperature;
 				pTargetObject.CoolingPeriod.MeanTotalAirChangeInPeriod += pSourceObject.CoolingPeriod.MeanTotalAirChangeInPeriod;
 			}
-			bool num6 = pSourceObject.HeatingDemandPerYear != null;
-			if (num6)
+			if (pSourceObject.HeatingDemandPerYear != null)
 			{
-				bool num7 = pTargetObject.HeatingDemandPerYear == null;
-				if (num7)
+				if (pTargetObject.HeatingDemandPerYear == null)
 				{
 					pTargetObject.HeatingDemandPerYear = new ThermalDemandQuantities();
 				}
@@ -59,19 +52,16 @@ namespace CyvaNo.Extensions
 				pTargetObject.HeatingDemandPerYear.ExternalUtilizationFactor += pSourceObject.HeatingDemandPerYear.ExternalUtilizationFactor;
 				pTargetObject.HeatingDemandPerYear.AmountPerUsagePeriod += pSourceObject.HeatingDemandPerYear.AmountPerUsagePeriod;
 				pTargetObject.HeatingDemandPerYear.AmountPerNonUsagePeriod += pSourceObject.HeatingDemandPerYear.AmountPerNonUsagePeriod;
-				bool num8 = pTargetObject.HeatingDemandPerYear.ThermalLoad == null;
-				if (num8)
+				if (pTargetObject.HeatingDemandPerYear.ThermalLoad == null)
 				{
 					pTargetObject.HeatingDemandPerYear.ThermalLoad = new ThermalLoad();
 				}
 				pTargetObject.HeatingDemandPerYear.ThermalLoad.AbsoluteLoad += pSourceObject.HeatingDemandPerYear.ThermalLoad.AbsoluteLoad;
 				pTargetObject.HeatingDemandPerYear.ThermalLoad.LoadPerArea += pSourceObject.HeatingDemandPerYear.ThermalLoad.LoadPerArea * fFactor;
 			}
-			bool num9 = pSourceObject.CoolingDemandPerYear != null;
-			if (num9)
+			if (pSourceObject.CoolingDemandPerYear != null)
 			{
-				bool num10 = pTargetObject.CoolingDemandPerYear == null;
-				if (num10)
+				if (pTargetObject.CoolingDemandPerYear == null)
 				{
 					pTargetObject.CoolingDemandPerYear = new ThermalDemandQuantities();
 				}
@@ -85,8 +75,7 @@ namespace CyvaNo.Extensions
 				pTargetObject.CoolingDemandPerYear.ExternalUtilizationFactor += pSourceObject.CoolingDemandPerYear.ExternalUtilizationFactor;
 				pTargetObject.CoolingDemandPerYear.AmountPerUsagePeriod += pSourceObject.CoolingDemandPerYear.AmountPerUsagePeriod;
 				pTargetObject.CoolingDemandPerYear.AmountPerNonUsagePeriod += pSourceObject.CoolingDemandPerYear.AmountPerNonUsagePeriod;
-				bool num11 = pTargetObject.CoolingDemandPerYear.ThermalLoad == null;
-				if (num11)
+				if (pTargetObject.CoolingDemandPerYear.ThermalLoad == null)
 				{
 					pTargetObject.CoolingDemandPerYear.ThermalLoad = new ThermalLoad();
 				}
@@ -97,8 +86,7 @@ namespace CyvaNo.Extensions
 
 		public static void CalculateAverageDemandValues(this ThermalDemandCharacteristics pTargetObject, float pFactor, float pFactor2)
 		{
-			bool flag = pTargetObject == null;
-			if (!flag)
+			if (pTargetObject != null)
 			{
 				pTargetObject.HeatingPeriod.LenghtOfPeriod = (int)((float)pTargetObject.HeatingPeriod.LenghtOfPeriod * pFactor);
 				pTargetObject.HeatingPeriod.MeanInternalTemperature *= pFactor;
@@ -135,27 +123,23 @@ namespace CyvaNo.Extensions
 
 		public static void ResetThermalDemandValues(this ThermalDemandCharacteristics pTargetObject, float pResetVal = 0f)
 		{
-			bool flag = pTargetObject == null;
-			if (!flag)
+			if (pTargetObject != null)
 			{
-				bool flag2 = pTargetObject.HeatingPeriod == null;
-				if (flag2)
+				if (pTargetObject.HeatingPeriod == null)
 				{
 					pTargetObject.HeatingPeriod = new KeyBalanceSheetData();
 				}
 				pTargetObject.HeatingPeriod.LenghtOfPeriod = (int)pResetVal;
 				pTargetObject.HeatingPeriod.MeanInternalTemperature = pResetVal;
 				pTargetObject.HeatingPeriod.MeanTotalAirChangeInPeriod = pResetVal;
-				bool flag3 = pTargetObject.CoolingPeriod == null;
-				if (flag3)
+				if (pTargetObject.CoolingPeriod == null)
 				{
 					pTargetObject.CoolingPeriod = new KeyBalanceSheetData();
 				}
 				pTargetObject.CoolingPeriod.LenghtOfPeriod = (int)pResetVal;
 				pTargetObject.CoolingPeriod.MeanInternalTemperature = pResetVal;
 				pTargetObject.CoolingPeriod.MeanTotalAirChangeInPeriod = pResetVal;
-				bool flag4 = pTargetObject.HeatingDemandPerYear == null;
-				if (flag4)
+				if (pTargetObject.HeatingDemandPerYear == null)
 				{
 					pTargetObject.HeatingDemandPerYear = new ThermalDemandQuantities();
 				}
@@ -167,8 +151,7 @@ namespace CyvaNo.Extensions
 				pTargetObject.HeatingDemandPerYear.InternalSources = pResetVal;
 				pTargetObject.HeatingDemandPerYear.OtherSources = pResetVal;
 				pTargetObject.HeatingDemandPerYear.ExternalUtilizationFactor = pResetVal;
-				bool flag5 = pTargetObject.CoolingDemandPerYear == null;
-				if (flag5)
+				if (pTargetObject.CoolingDemandPerYear == null)
 				{
 					pTargetObject.CoolingDemandPerYear = new ThermalDemandQuantities();
 				}
@@ -184,15 +167,13 @@ namespace CyvaNo.Extensions
 				pTargetObject.HeatingDemandPerYear.AmountPerNonUsagePeriod = pResetVal;
 				pTargetObject.CoolingDemandPerYear.AmountPerUsagePeriod = pResetVal;
 				pTargetObject.CoolingDemandPerYear.AmountPerNonUsagePeriod = pResetVal;
-				bool flag6 = pTargetObject.HeatingDemandPerYear.ThermalLoad == null;
-				if (flag6)
+				if (pTargetObject.HeatingDemandPerYear.ThermalLoad == null)
 				{
 					pTargetObject.HeatingDemandPerYear.ThermalLoad = new ThermalLoad();
 				}
 				pTargetObject.HeatingDemandPerYear.ThermalLoad.AbsoluteLoad = pResetVal;
 				pTargetObject.HeatingDemandPerYear.ThermalLoad.LoadPerArea = pResetVal;
-				bool flag7 = pTargetObject.CoolingDemandPerYear.ThermalLoad == null;
-				if (flag7)
+				if (pTargetObject.CoolingDemandPerYear.ThermalLoad == null)
 				{
 					pTargetObject.CoolingDemandPerYear.ThermalLoad = new ThermalLoad();
 				}
@@ -205,11 +186,9 @@ namespace CyvaNo.Extensions
 	{
 		public static void ResetValues(this UsageWeightedAverages pTargetObject)
 		{
-			bool flag = pTargetObject == null;
-			if (!flag)
+			if (pTargetObject != null)
 			{
-				bool flag2 = pTargetObject.DHW.HeatDemandDHW == null;
-				if (flag2)
+				if (pTargetObject.DHW.HeatDemandDHW == null)
 				{
 					pTargetObject.DHW.HeatDemandDHW = new HeatDemandDHW();
 				}
@@ -225,70 +204,59 @@ namespace CyvaNo.Extensions
 
 		public static void SumUpZoneValues(this UsageWeightedAverages pTargetObject, Zone pZone)
 		{
-			bool flag = pTargetObject == null;
-			if (!flag)
+			if (pTargetObject != null)
 			{
 				UsageBoundaryCondition usageBoundaryCondition = pZone.UsageBoundaryCondition;
 				float num = (float)pZone.Geometry.NetFloorArea;
-				bool flag2 = pTargetObject.HoursOfUsage == null;
-				if (flag2)
+				if (pTargetObject.HoursOfUsage == null)
 				{
 					pTargetObject.HoursOfUsage = new UsageWeightedAverageValues();
 				}
 				pTargetObject.HoursOfUsage.AnnualPeriodOfUsage += usageBoundaryCondition.AnnualPeriodOfUsage * num;
 				pTargetObject.HoursOfUsage.DailyHoursOfUsage += usageBoundaryCondition.DailyHoursOfUsage * num;
 				pTargetObject.HoursOfUsage.Area += num;
-				bool flag3 = pTargetObject.RequiredTemperature == null;
-				if (flag3)
+				if (pTargetObject.RequiredTemperature == null)
 				{
 					pTargetObject.RequiredTemperature = new UsageWeightedAverageValues();
 				}
 				pTargetObject.RequiredTemperature.RoomSetTemperatureHeating += usageBoundaryCondition.RoomSetTemperatureHeating * num;
 				pTargetObject.RequiredTemperature.RoomSetTemperatureCooling += usageBoundaryCondition.RoomSetTemperatureCooling * num;
 				pTargetObject.RequiredTemperature.Area += num;
-				bool flag4 = pTargetObject.AirExchange == null;
-				if (flag4)
+				if (pTargetObject.AirExchange == null)
 				{
 					pTargetObject.AirExchange = new UsageWeightedAverageValues();
 				}
 				pTargetObject.AirExchange.MinimumOutsideAirVolumeFlowRelatedToArea += usageBoundaryCondition.MinimumOutsideAirVolumeFlowRelatedToArea * num;
 				pTargetObject.AirExchange.MinimumOutsideAirExchange += usageBoundaryCondition.MinimumOutsideAirExchange * num;
 				pTargetObject.AirExchange.Area += num;
-				bool flag5 = pTargetObject.DHW == null;
-				if (flag5)
+				if (pTargetObject.DHW == null)
 				{
 					pTargetObject.DHW = new UsageWeightedAverageValues();
 				}
 				pTargetObject.DHW.DHWDemand += usageBoundaryCondition.DHWDemand * num;
-				bool flag6 = pTargetObject.DHW.HeatDemandDHW == null;
-				if (flag6)
+				if (pTargetObject.DHW.HeatDemandDHW == null)
 				{
 					pTargetObject.DHW.HeatDemandDHW = new HeatDemandDHW();
 				}
-				bool flag7 = usageBoundaryCondition.HeatDemandDHW != null;
-				if (flag7)
+				if (usageBoundaryCondition.HeatDemandDHW != null)
 				{
 					pTargetObject.DHW.HeatDemandDHW.Wh_per_Ref_by_d += usageBoundaryCondition.HeatDemandDHW.Wh_per_Ref_by_d * num;
 				}
-				bool flag8 = usageBoundaryCondition.HeatDemandDHW != null;
-				if (flag8)
+				if (usageBoundaryCondition.HeatDemandDHW != null)
 				{
 					pTargetObject.DHW.HeatDemandDHW.Wh_per_m2_by_d += usageBoundaryCondition.HeatDemandDHW.Wh_per_m2_by_d * num;
 				}
-				bool flag9 = usageBoundaryCondition.HeatDemandDHW != null;
-				if (flag9)
+				if (usageBoundaryCondition.HeatDemandDHW != null)
 				{
 					pTargetObject.DHW.HeatDemandDHW.kWh_per_m2_by_a += usageBoundaryCondition.HeatDemandDHW.kWh_per_m2_by_a * num;
 				}
-				bool flag10 = pTargetObject.InternalLoads == null;
-				if (flag10)
+				if (pTargetObject.InternalLoads == null)
 				{
 					pTargetObject.InternalLoads = new UsageWeightedAverageValues();
 				}
 				pTargetObject.InternalLoads.HeatInputFromPersonsAndTechnicalDevices += usageBoundaryCondition.HeatInputFromPersonsAndTechnicalDevices * num;
 				pTargetObject.InternalLoads.Area += num;
-				bool flag11 = pTargetObject.Lighting == null;
-				if (flag11)
+				if (pTargetObject.Lighting == null)
 				{
 					pTargetObject.Lighting = new UsageWeightedAverageValues();
 				}
@@ -309,42 +277,35 @@ namespace CyvaNo.Extensions
 
 		public static void CalculateAverage(this UsageWeightedAverages pTargetObject, float pTotalArea)
 		{
-			bool flag = pTargetObject == null;
-			if (!flag)
+			if (pTargetObject != null)
 			{
-				bool flag2 = pTargetObject.HoursOfUsage.Area != 0f;
-				if (flag2)
+				if (pTargetObject.HoursOfUsage.Area != 0f)
 				{
 					pTargetObject.HoursOfUsage.AnnualPeriodOfUsage /= pTargetObject.HoursOfUsage.Area;
 					pTargetObject.HoursOfUsage.DailyHoursOfUsage /= pTargetObject.HoursOfUsage.Area;
 				}
-				bool flag3 = pTargetObject.RequiredTemperature.Area != 0f;
-				if (flag3)
+				if (pTargetObject.RequiredTemperature.Area != 0f)
 				{
 					pTargetObject.RequiredTemperature.RoomSetTemperatureHeating /= pTargetObject.RequiredTemperature.Area;
 					pTargetObject.RequiredTemperature.RoomSetTemperatureCooling /= pTargetObject.RequiredTemperature.Area;
 				}
-				bool flag4 = pTargetObject.AirExchange.Area != 0f;
-				if (flag4)
+				if (pTargetObject.AirExchange.Area != 0f)
 				{
 					pTargetObject.AirExchange.MinimumOutsideAirVolumeFlowRelatedToArea /= pTargetObject.AirExchange.Area;
 					pTargetObject.AirExchange.MinimumOutsideAirExchange /= pTargetObject.AirExchange.Area;
 				}
-				bool flag5 = pTotalArea != 0f;
-				if (flag5)
+				if (pTotalArea != 0f)
 				{
 					pTargetObject.DHW.DHWDemand /= pTotalArea;
 					pTargetObject.DHW.HeatDemandDHW.Wh_per_Ref_by_d /= pTotalArea;
 					pTargetObject.DHW.HeatDemandDHW.Wh_per_m2_by_d /= pTotalArea;
 					pTargetObject.DHW.HeatDemandDHW.kWh_per_m2_by_a /= pTotalArea;
 				}
-				bool flag6 = pTargetObject.InternalLoads.Area != 0f;
-				if (flag6)
+				if (pTargetObject.InternalLoads.Area != 0f)
 				{
 					pTargetObject.InternalLoads.HeatInputFromPersonsAndTechnicalDevices /= pTargetObject.InternalLoads.Area;
 				}
-				bool flag7 = pTargetObject.Lighting.Area != 0f;
-				if (flag7)
+				if (pTargetObject.Lighting.Area != 0f)
 				{
 					pTargetObject.Lighting.LightingMaintenanceValue /= pTargetObject.Lighting.Area;
 				}
