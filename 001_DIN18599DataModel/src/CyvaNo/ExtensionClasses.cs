@@ -46,8 +46,7 @@ namespace CyvaNo
     {
       get
       {
-        float tmp = ThermalHullArea;
-        return (float) tmp;
+        return ThermalHullArea;
       }
       set
       {
@@ -60,8 +59,7 @@ namespace CyvaNo
     {
       get
       {
-        float tmp = Volume;
-        return (float) tmp;
+        return Volume;
       }
       set
       {

@@ -124,12 +124,10 @@ namespace CyvaNo
               pSourceObject.DeliveredEnergy.ElectricalEnergyDemand.Absolute = deliveredElectricalIn =
                                                                               new
                                                                                   EnergyResultsWithSharesAndListOfEnergyCarriers();
-              EnergyResultConversionSharesAndListOfEnergyCarriers primaryElectricalIn;
-              EnergyResultConversionSharesAndListOfEnergyCarriers co2ElectricalIn;
-              pSourceObject.PrimaryEnergy.ElectricalEnergyDemand.Absolute = primaryElectricalIn =
+              pSourceObject.PrimaryEnergy.ElectricalEnergyDemand.Absolute =
                                                                             new
                                                                                 EnergyResultConversionSharesAndListOfEnergyCarriers();
-              pSourceObject.CO2.ElectricalEnergyDemand.Absolute = co2ElectricalIn = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+              pSourceObject.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
               // Only heating carries a value. The other shares add zero, which leaves them at
               // their initial values.
@@ -175,12 +173,10 @@ namespace CyvaNo
               pSourceObject.DeliveredEnergy.OtherEnergySources.Absolute = deliveredIn = otherDeliveredIn =
                                                                           otherDeliveredIn ?? new
                                                                               EnergyResultsWithSharesAndListOfEnergyCarriers();
-              EnergyResultConversionSharesAndListOfEnergyCarriers primaryIn;
-              EnergyResultConversionSharesAndListOfEnergyCarriers co2In;
-              pSourceObject.PrimaryEnergy.OtherEnergySources.Absolute = primaryIn =
+              pSourceObject.PrimaryEnergy.OtherEnergySources.Absolute =
                                                                         new
                                                                             EnergyResultConversionSharesAndListOfEnergyCarriers();
-              pSourceObject.CO2.OtherEnergySources.Absolute = co2In = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+              pSourceObject.CO2.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
               // This group takes DHW from Q_del_in. Humidification, ventilation and lighting are
               // not set here.
@@ -201,16 +197,13 @@ namespace CyvaNo
             {
               pSourceObject.DeliveredEnergy.ElectricalEnergyEnergyProduced = new EnergyResult();
 
-              EnergyResultsWithSharesAndListOfEnergyCarriers deliveredElectricalProduced;
               pSourceObject.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
               pSourceObject.CO2.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-              pSourceObject.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = deliveredElectricalProduced =
+              pSourceObject.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute =
                   new EnergyResultsWithSharesAndListOfEnergyCarriers();
-              EnergyResultConversionSharesAndListOfEnergyCarriers primaryElectricalProduced;
-              EnergyResultConversionSharesAndListOfEnergyCarriers co2ElectricalProduced;
-              pSourceObject.PrimaryEnergy.ElectricalEnergyProduced.Absolute = primaryElectricalProduced =
+              pSourceObject.PrimaryEnergy.ElectricalEnergyProduced.Absolute =
                   new EnergyResultConversionSharesAndListOfEnergyCarriers();
-              pSourceObject.CO2.ElectricalEnergyProduced.Absolute = co2ElectricalProduced = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+              pSourceObject.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
             }
 
             else
@@ -218,16 +211,13 @@ namespace CyvaNo
               // Weitere Energieträger
               pSourceObject.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
 
-              EnergyResultsWithSharesAndListOfEnergyCarriers deliveredProduced;
               pSourceObject.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
               pSourceObject.CO2.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-              pSourceObject.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = deliveredProduced =
+              pSourceObject.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute =
                   new EnergyResultsWithSharesAndListOfEnergyCarriers();
-              EnergyResultConversionSharesAndListOfEnergyCarriers primaryProduced;
-              EnergyResultConversionSharesAndListOfEnergyCarriers co2Produced;
-              pSourceObject.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = primaryProduced =
+              pSourceObject.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute =
                   new EnergyResultConversionSharesAndListOfEnergyCarriers();
-              pSourceObject.CO2.ProducedAndUsedThermalEnergies.Absolute = co2Produced = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+              pSourceObject.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
             }
 
             break;

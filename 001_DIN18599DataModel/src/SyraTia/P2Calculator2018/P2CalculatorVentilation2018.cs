@@ -454,8 +454,7 @@ namespace SyraTia.P2Calculator2018
               if ((double) num4 < 9.9999997473787516E-05)
                 num4 = 0.0f;
               pZone.ResultsParameterZone.A_GDF_areo[index1] = num4;
-              float num5 = num1 * num4;
-              p0MonthlyValue[index1] = num5;
+              p0MonthlyValue[index1] = num1 * num4;
             }
           }
           else
