@@ -24,24 +24,24 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected internal override void CalculateExhaustAirVolumeFlow_Residential(DIN18599Building pBuild, P0Zone pZone)
     {
-      float num1 = 0.0f;
-      float num2 = 0.0f;
-      if ((double) num1 > 9.9999997473787516E-05)
-        num2 = num1 / pZone.ResultsParameterZone.fV;
-      float num3 = 0.0f;
+      float fV_dotABL = 0.0f;
+      float fn_ABL = 0.0f;
+      if ((double) fV_dotABL > 9.9999997473787516E-05)
+        fn_ABL = fV_dotABL / pZone.ResultsParameterZone.fV;
+      float fn_ABL_design = 0.0f;
       foreach (P6RVDomain pRvDomain in pZone.ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones)
-        num3 += pRvDomain.ResultsParameterRVDomain.fn_mech_ABL;
+        fn_ABL_design += pRvDomain.ResultsParameterRVDomain.fn_mech_ABL;
       // The summed domain exhaust wins whenever it is larger than the volume-based value.
-      if ((double) num2 < (double) num3)
-        num2 = num3;
+      if ((double) fn_ABL < (double) fn_ABL_design)
+        fn_ABL = fn_ABL_design;
       // Rates below 0.01 1/h count as no mechanical exhaust, so tiny rounding leftovers never
       // create a supply/exhaust imbalance later.
-      if ((double) num2 < 0.0099999997764825821)
-        num2 = 0.0f;
-      for (short pyear = 0; pyear < (short) 12; ++pyear)
+      if ((double) fn_ABL < 0.0099999997764825821)
+        fn_ABL = 0.0f;
+      for (short month = 0; month < (short) 12; ++month)
       {
-        P2HeatTransferCoefficientVentilationMechanical pErgMechanischNutz = pZone.P2Results.H_V_mech_nutz[(int) pyear];
-        pErgMechanischNutz.fn_mech_ABL = num2;
+        P2HeatTransferCoefficientVentilationMechanical pErgMechanischNutz = pZone.P2Results.H_V_mech_nutz[(int) month];
+        pErgMechanischNutz.fn_mech_ABL = fn_ABL;
       }
     }
 
@@ -51,33 +51,33 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected internal override void CalculateSupplyAirVolumeFlow_Residential(DIN18599Building pBuild, P0Zone pZone)
     {
-      float num2 = 0.0f;
+      float fn_ZUL = 0.0f;
       foreach (P6RVDomain pRvDomain in pZone.ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones)
-        num2 += pRvDomain.ResultsParameterRVDomain.fn_mech_ZUL;
-      if ((double) num2 < 0.0099999997764825821)
-        num2 = 0.0f;
+        fn_ZUL += pRvDomain.ResultsParameterRVDomain.fn_mech_ZUL;
+      if ((double) fn_ZUL < 0.0099999997764825821)
+        fn_ZUL = 0.0f;
       // Volume flow is the air change times zone volume, and 0.34 turns that flow into a
       // coefficient in W/K. For example, 0.5 1/h in 300 m³ gives 150 m³/h and 51 W/K.
-      float num3 = num2 * pZone.ResultsParameterZone.fV;
-      float num4 = num2 * pZone.ResultsParameterZone.fV * 0.34f;
-      for (short pyear = 0; pyear < (short) 12; ++pyear)
+      float fV_dot_ZUL = fn_ZUL * pZone.ResultsParameterZone.fV;
+      float fH_V_mech = fn_ZUL * pZone.ResultsParameterZone.fV * 0.34f;
+      for (short month = 0; month < (short) 12; ++month)
       {
-        P2HeatTransferCoefficientVentilationMechanical pErgMechanischNutz = pZone.P2Results.H_V_mech_nutz[(int) pyear];
-        pErgMechanischNutz.fn_mech = num2;
-        pErgMechanischNutz.fn_mech_ZUL = num2;
-        pErgMechanischNutz.fValue = num4;
-        pErgMechanischNutz.fVdot_mech_b = num3;
+        P2HeatTransferCoefficientVentilationMechanical pErgMechanischNutz = pZone.P2Results.H_V_mech_nutz[(int) month];
+        pErgMechanischNutz.fn_mech = fn_ZUL;
+        pErgMechanischNutz.fn_mech_ZUL = fn_ZUL;
+        pErgMechanischNutz.fValue = fH_V_mech;
+        pErgMechanischNutz.fVdot_mech_b = fV_dot_ZUL;
         if (pZone.ResultsParameterZone.IsHeated)
         {
-          pZone.P2Results.Q_h_b_a.Q_b_mth[(int) pyear].Q_b_nutz.H_V.fH_V_mech = num4;
+          pZone.P2Results.Q_h_b_a.Q_b_mth[(int) month].Q_b_nutz.H_V.fH_V_mech = fH_V_mech;
           // The non-usage case gets no mechanical coefficient here. It is set to 0 so values from
           // an earlier run never remain.
-          pZone.P2Results.Q_h_b_a.Q_b_mth[(int) pyear].Q_b_we.H_V.fH_V_mech = 0.0f;
+          pZone.P2Results.Q_h_b_a.Q_b_mth[(int) month].Q_b_we.H_V.fH_V_mech = 0.0f;
         }
         if (pZone.ResultsParameterZone.IsCooled)
         {
-          pZone.P2Results.Q_c_b_a.Q_b_mth[(int) pyear].Q_b_nutz.H_V.fH_V_mech = num4;
-          pZone.P2Results.Q_c_b_a.Q_b_mth[(int) pyear].Q_b_we.H_V.fH_V_mech = 0.0f;
+          pZone.P2Results.Q_c_b_a.Q_b_mth[(int) month].Q_b_nutz.H_V.fH_V_mech = fH_V_mech;
+          pZone.P2Results.Q_c_b_a.Q_b_mth[(int) month].Q_b_we.H_V.fH_V_mech = 0.0f;
         }
       }
     }
@@ -88,7 +88,7 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected internal override void CalculateSpecificHeatTransferVentilationForInfiltration(DIN18599Building pBuild, P0Zone pZone)
     {
-      float num2 = 0.0f;
+      float fn_inf_0 = 0.0f;
       if (pZone.ZoneVentilation.bHasAirTransferDevice)
       {
         // Correction for air transfer devices: (n50 + 1.5) / n50. With n50 = 3 this is 1.5. The
@@ -100,9 +100,9 @@ namespace SyraTia.P2Calculator2018
       }
       else
         pZone.ResultsParameterZone.ff_ADT = 1f;
-      // num2 keeps the uncorrected infiltration n_inf_0, and num3 starts from the same value. Only
-      // the per-month fn_inf is then scaled by the mechanical factor.
-      float num3 = num2 = pZone.ResultsParameterZone.fn_50 * pZone.ResultsParameterZone.fe_wind * pZone.ResultsParameterZone.ff_ADT;
+      // fn_inf_0 keeps the uncorrected infiltration, and fn_inf starts from the same value. Only
+      // the per-month H_V_inf.fn_inf is then scaled by the mechanical factor.
+      float fn_inf = fn_inf_0 = pZone.ResultsParameterZone.fn_50 * pZone.ResultsParameterZone.fe_wind * pZone.ResultsParameterZone.ff_ADT;
       // Location value 2 gets no infiltration at all, in either case or any month.
       if ((int) pZone.ZoneVentilation.enumLocatedInBuilding == 2)
       {
@@ -112,14 +112,14 @@ namespace SyraTia.P2Calculator2018
       {
         if (!pZone.ResultsParameterZone.IsVentilated)
         {
-          this.SetInfiltrationForAllMonths(pZone, num3, num2);
+          this.SetInfiltrationForAllMonths(pZone, fn_inf, fn_inf_0);
         }
         else
         {
           // Share of the day the mechanical system runs. The factor f_V_mech applies only during
           // that share: with f = 0.5 and 12 h, infiltration becomes n_inf · (1 + (0.5 − 1) · 0.5)
           // = 0.75 · n_inf.
-          float num5 = pZone.BoundaryCondition.UserProfile.ft_v_op_d / 24f;
+          float ft_v_op = pZone.BoundaryCondition.UserProfile.ft_v_op_d / 24f;
           for (short index = 0; index < (short) 12; ++index)
           {
             P2HeatTransferCoefficientVentilation pErgHV;
@@ -127,12 +127,12 @@ namespace SyraTia.P2Calculator2018
             {
               pErgHV = pZone.P2Results.Q_h_b_a.Q_b_mth[(int) index].Q_b_nutz.H_V;
               pErgHV.H_V_inf.ff_V_mech = this.Determine_f_V_mech(pZone, pZone.P2Results.H_V_mech_nutz[(int) index].fn_mech_ZUL, pZone.P2Results.H_V_mech_nutz[(int) index].fn_mech_ABL);
-              pErgHV.H_V_inf.fn_inf = num3 * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) num5);
+              pErgHV.H_V_inf.fn_inf = fn_inf * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) ft_v_op);
               // A factor above 1 combined with a long runtime cannot go negative here, but any
               // negative result is clamped to 0 all the same.
               if ((double) pErgHV.H_V_inf.fn_inf < 0.0)
                 pErgHV.H_V_inf.fn_inf = 0.0f;
-              pErgHV.H_V_inf.fn_inf_0 = num2;
+              pErgHV.H_V_inf.fn_inf_0 = fn_inf_0;
               pErgHV.H_V_inf.fValue = pErgHV.H_V_inf.fn_inf * pZone.ResultsParameterZone.fV * 0.34f;
               pErgHV = pZone.P2Results.Q_h_b_a.Q_b_mth[(int) index].Q_b_we.H_V;
               // When the system is off outside operating hours, the non-usage case sees plain
@@ -140,35 +140,35 @@ namespace SyraTia.P2Calculator2018
               if (pZone.ResultsParameterZone.bMechanicalVentilationSwitchedOffWhileNonOperatingTimes)
               {
                 pErgHV.H_V_inf.ff_V_mech = 1f;
-                pErgHV.H_V_inf.fn_inf = num3;
+                pErgHV.H_V_inf.fn_inf = fn_inf;
               }
               else
               {
                 pErgHV.H_V_inf.ff_V_mech = this.Determine_f_V_mech(pZone, pZone.P2Results.H_V_mech_we[(int) index].fn_mech_ZUL, pZone.P2Results.H_V_mech_we[(int) index].fn_mech_ABL);
-                pErgHV.H_V_inf.fn_inf = num3 * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) num5);
+                pErgHV.H_V_inf.fn_inf = fn_inf * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) ft_v_op);
               }
-              pErgHV.H_V_inf.fn_inf_0 = num2;
+              pErgHV.H_V_inf.fn_inf_0 = fn_inf_0;
               pErgHV.H_V_inf.fValue = pErgHV.H_V_inf.fn_inf * pZone.ResultsParameterZone.fV * 0.34f;
             }
             if (pZone.ResultsParameterZone.IsCooled)
             {
               pErgHV = pZone.P2Results.Q_c_b_a.Q_b_mth[(int) index].Q_b_nutz.H_V;
               pErgHV.H_V_inf.ff_V_mech = this.Determine_f_V_mech(pZone, pZone.P2Results.H_V_mech_nutz[(int) index].fn_mech_ZUL, pZone.P2Results.H_V_mech_nutz[(int) index].fn_mech_ABL);
-              pErgHV.H_V_inf.fn_inf = num3 * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) num5);
-              pErgHV.H_V_inf.fn_inf_0 = num2;
+              pErgHV.H_V_inf.fn_inf = fn_inf * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) ft_v_op);
+              pErgHV.H_V_inf.fn_inf_0 = fn_inf_0;
               pErgHV.H_V_inf.fValue = pErgHV.H_V_inf.fn_inf * pZone.ResultsParameterZone.fV * 0.34f;
               pErgHV = pZone.P2Results.Q_c_b_a.Q_b_mth[(int) index].Q_b_we.H_V;
               if (pZone.ResultsParameterZone.bMechanicalVentilationSwitchedOffWhileNonOperatingTimes)
               {
                 pErgHV.H_V_inf.ff_V_mech = 1f;
-                pErgHV.H_V_inf.fn_inf = num3;
+                pErgHV.H_V_inf.fn_inf = fn_inf;
               }
               else
               {
                 pErgHV.H_V_inf.ff_V_mech = this.Determine_f_V_mech(pZone, pZone.P2Results.H_V_mech_we[(int) index].fn_mech_ZUL, pZone.P2Results.H_V_mech_we[(int) index].fn_mech_ABL);
-                pErgHV.H_V_inf.fn_inf = num3 * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) num5);
+                pErgHV.H_V_inf.fn_inf = fn_inf * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) ft_v_op);
               }
-              pErgHV.H_V_inf.fn_inf_0 = num2;
+              pErgHV.H_V_inf.fn_inf_0 = fn_inf_0;
               pErgHV.H_V_inf.fValue = pErgHV.H_V_inf.fn_inf * pZone.ResultsParameterZone.fV * 0.34f;
             }
           }
@@ -182,7 +182,7 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected void SetInfiltrationForAllMonths(P0Zone pZone, float pn_inf, float pn_inf_0)
     {
-      float num = pn_inf * pZone.ResultsParameterZone.fV * 0.34f;
+      float fH_V_inf = pn_inf * pZone.ResultsParameterZone.fV * 0.34f;
       for (short index = 0; index < (short) 12; ++index)
       {
         P2HeatTransferCoefficientVentilationInfiltration transferCoefficientVentilationInfiltration;
@@ -192,12 +192,12 @@ namespace SyraTia.P2Calculator2018
           transferCoefficientVentilationInfiltration.ff_V_mech = 1f;
           transferCoefficientVentilationInfiltration.fn_inf = pn_inf;
           transferCoefficientVentilationInfiltration.fn_inf_0 = pn_inf_0;
-          transferCoefficientVentilationInfiltration.fValue = num;
+          transferCoefficientVentilationInfiltration.fValue = fH_V_inf;
           transferCoefficientVentilationInfiltration = pZone.P2Results.Q_h_b_a.Q_b_mth[(int) index].Q_b_we.H_V.H_V_inf;
           transferCoefficientVentilationInfiltration.ff_V_mech = 1f;
           transferCoefficientVentilationInfiltration.fn_inf = pn_inf;
           transferCoefficientVentilationInfiltration.fn_inf_0 = pn_inf_0;
-          transferCoefficientVentilationInfiltration.fValue = num;
+          transferCoefficientVentilationInfiltration.fValue = fH_V_inf;
         }
         if (pZone.ResultsParameterZone.IsCooled)
         {
@@ -205,12 +205,12 @@ namespace SyraTia.P2Calculator2018
           transferCoefficientVentilationInfiltration.ff_V_mech = 1f;
           transferCoefficientVentilationInfiltration.fn_inf = pn_inf;
           transferCoefficientVentilationInfiltration.fn_inf_0 = pn_inf_0;
-          transferCoefficientVentilationInfiltration.fValue = num;
+          transferCoefficientVentilationInfiltration.fValue = fH_V_inf;
           transferCoefficientVentilationInfiltration = pZone.P2Results.Q_c_b_a.Q_b_mth[(int) index].Q_b_we.H_V.H_V_inf;
           transferCoefficientVentilationInfiltration.ff_V_mech = 1f;
           transferCoefficientVentilationInfiltration.fn_inf = pn_inf;
           transferCoefficientVentilationInfiltration.fn_inf_0 = pn_inf_0;
-          transferCoefficientVentilationInfiltration.fValue = num;
+          transferCoefficientVentilationInfiltration.fValue = fH_V_inf;
         }
       }
     }
@@ -228,9 +228,9 @@ namespace SyraTia.P2Calculator2018
         {
           // Envelope area of the whole building, unless the zone has its own design area above
           // 0.01.
-          float num1 = pBuilding.ResultsParameterBuilding.A.fValue;
+          float fA = pBuilding.ResultsParameterBuilding.A.fValue;
           if ((double) pZone.ZoneVentilation.fA_f_design > 0.0099999997764825821)
-            num1 = pZone.ZoneVentilation.fA_f_design;
+            fA = pZone.ZoneVentilation.fA_f_design;
           float airTightnessForBasedInF50 = this.theAdditionalInterfaces.theP2MethodParameters.Get_fq_50(pZone.ZoneVentilation.enumAirTightness, pZone.ResultsParameterZone.IsVentilated);
           if ((double) pZone.ZoneVentilation.fq_50_design > 0.0099999997764825821)
             airTightnessForBasedInF50 = pZone.ZoneVentilation.fq_50_design;
@@ -250,7 +250,7 @@ namespace SyraTia.P2Calculator2018
               this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short) 25, "P2_Calculator_Error_0009", true);
           }
           pZone.ResultsParameterZone.fq_50 = airTightnessForBasedInF50;
-          pZone.ResultsParameterZone.fn_50 = airTightnessForBasedInF50 * num1 / pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV;
+          pZone.ResultsParameterZone.fn_50 = airTightnessForBasedInF50 * fA / pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV;
         }
         else
         {
@@ -264,14 +264,14 @@ namespace SyraTia.P2Calculator2018
       }
       else if ((double) pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
       {
-        float num1 = pBuilding.ResultsParameterBuilding.A.fValue;
+        float fA = pBuilding.ResultsParameterBuilding.A.fValue;
         if ((double) pZone.ZoneVentilation.fA_f_design > 0.0099999997764825821)
-          num1 = pZone.ZoneVentilation.fA_f_design;
+          fA = pZone.ZoneVentilation.fA_f_design;
         float airTightnessForBasedInF50 = this.theAdditionalInterfaces.theP2MethodParameters.Get_fq_50(pZone.ZoneVentilation.enumAirTightness, pZone.ResultsParameterZone.IsVentilated);
         if ((double) pZone.ZoneVentilation.fq_50_design > 0.0099999997764825821)
           airTightnessForBasedInF50 = pZone.ZoneVentilation.fq_50_design;
         pZone.ResultsParameterZone.fq_50 = airTightnessForBasedInF50;
-        pZone.ResultsParameterZone.fn_50 = airTightnessForBasedInF50 * num1 / pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV;
+        pZone.ResultsParameterZone.fn_50 = airTightnessForBasedInF50 * fA / pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV;
       }
       else
       {
@@ -302,19 +302,19 @@ namespace SyraTia.P2Calculator2018
         return 1f;
       if ((double) pZone.ResultsParameterZone.fe_wind < 9.9999997473787516E-05)
         return 1f;
-      float f = (float) (1.0 / (1.0 + (double) pZone.ResultsParameterZone.ff_wind / (double) pZone.ResultsParameterZone.fe_wind * Math.Pow((double) (pn_ABL - pn_ZUL) / ((double) pZone.ResultsParameterZone.fn_50 * (double) pZone.ResultsParameterZone.ff_ADT), 2.0)));
-      if ((double) f < 9.9999997473787516E-05)
+      float ff_V_mech = (float) (1.0 / (1.0 + (double) pZone.ResultsParameterZone.ff_wind / (double) pZone.ResultsParameterZone.fe_wind * Math.Pow((double) (pn_ABL - pn_ZUL) / ((double) pZone.ResultsParameterZone.fn_50 * (double) pZone.ResultsParameterZone.ff_ADT), 2.0)));
+      if ((double) ff_V_mech < 9.9999997473787516E-05)
         return 0.0f;
-      return f;
+      return ff_V_mech;
     }
 
     /// <summary>
-    /// Window air change for one month and case. num is the same rate built from fn_win_min without
+    /// Window air change for one month and case. fn_win_withoutSeasonalCorrection is the same rate built from fn_win_min without
     /// the seasonal factor, and it is stored as its own coefficient.
     /// </summary>
     protected internal override void Determine_n_win(DIN18599Building pBuilding, P0Zone pZone, int pMonth, P2HeatTransferCoefficientVentilation pH_V, bool WithVentilation, float pn_nutz, float pt_nutz, float pt_nutz_24, float pt_V_mech, float pn_50, float pe_wind, float pf_V_mech, float pn_ZUL, float pn_ABL)
     {
-      float num = 0.0f;
+      float fn_win_withoutSeasonalCorrection = 0.0f;
       pH_V.H_V_win.fn_win_min = this.Determine_n_win_min(pBuilding, pZone);
       if (pZone.ResultsParameterZone.bIsNonResidentialZone)
         pH_V.H_V_win.f_win_seasonal = 1f;
@@ -331,12 +331,12 @@ namespace SyraTia.P2Calculator2018
         {
           pH_V.H_V_win.fdelta_n_win = this.Determine_delta_n_win(pn_nutz, pH_V);
           pH_V.H_V_win.fn_win = (float) ((double) pH_V.H_V_win.fn_win_min_mth + (double) pH_V.H_V_win.fdelta_n_win * ((double) pt_nutz - (double) pt_V_mech) / 24.0 + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
-          num = (float) ((double) pH_V.H_V_win.fn_win_min + (double) pH_V.H_V_win.fdelta_n_win * ((double) pt_nutz - (double) pt_V_mech) / 24.0 + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
+          fn_win_withoutSeasonalCorrection = (float) ((double) pH_V.H_V_win.fn_win_min + (double) pH_V.H_V_win.fdelta_n_win * ((double) pt_nutz - (double) pt_V_mech) / 24.0 + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
         }
         else
         {
           pH_V.H_V_win.fn_win = (float) ((double) pH_V.H_V_win.fn_win_min_mth + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
-          num = (float) ((double) pH_V.H_V_win.fn_win_min + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
+          fn_win_withoutSeasonalCorrection = (float) ((double) pH_V.H_V_win.fn_win_min + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
         }
         pH_V.H_V_win.fn_win_mth = pH_V.H_V_win.fn_win;
       }
@@ -346,14 +346,14 @@ namespace SyraTia.P2Calculator2018
         // Without mechanical ventilation, pt_nutz_24 is used directly as the usage share of the
         // day.
         pH_V.H_V_win.fn_win = pH_V.H_V_win.fn_win_min + pH_V.H_V_win.fdelta_n_win * pt_nutz_24;
-        num = pH_V.H_V_win.fn_win_min + pH_V.H_V_win.fdelta_n_win * pt_nutz_24;
+        fn_win_withoutSeasonalCorrection = pH_V.H_V_win.fn_win_min + pH_V.H_V_win.fdelta_n_win * pt_nutz_24;
         if (pZone.ResultsParameterZone.bIsNonResidentialZone)
           pH_V.H_V_win.fn_win_mth = pH_V.H_V_win.fn_win;
         else
           pH_V.H_V_win.fn_win_mth = pH_V.H_V_win.fn_win * pH_V.H_V_win.f_win_seasonal;
       }
       pH_V.H_V_win.fValue = pH_V.H_V_win.fn_win_mth * pZone.ResultsParameterZone.fV * 0.34f;
-      pH_V.H_V_win.fH_v_win_withoutSeasonalCorrection = num * pZone.ResultsParameterZone.fV * 0.34f;
+      pH_V.H_V_win.fH_v_win_withoutSeasonalCorrection = fn_win_withoutSeasonalCorrection * pZone.ResultsParameterZone.fV * 0.34f;
     }
 
     /// <summary>
@@ -363,14 +363,14 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected internal override float Determine_delta_n_win(float pn_nutz, P2HeatTransferCoefficientVentilation pH_V)
     {
-      float num = 0.0f;
+      float fdelta_n_win = 0.0f;
       if ((double) pn_nutz < 1.2000000476837158)
-        num = (float) ((double) pn_nutz - ((double) pn_nutz - 0.200000002980232) * (double) pH_V.H_V_inf.fn_inf - 0.100000001490116);
+        fdelta_n_win = (float) ((double) pn_nutz - ((double) pn_nutz - 0.200000002980232) * (double) pH_V.H_V_inf.fn_inf - 0.100000001490116);
       else
-        num = (float) ((double) pn_nutz - (double) pH_V.H_V_inf.fn_inf - 0.100000001490116);
-      if ((double) num < 0.0010000000474974513)
-        num = 0.0f;
-      return num;
+        fdelta_n_win = (float) ((double) pn_nutz - (double) pH_V.H_V_inf.fn_inf - 0.100000001490116);
+      if ((double) fdelta_n_win < 0.0010000000474974513)
+        fdelta_n_win = 0.0f;
+      return fdelta_n_win;
     }
 
     /// <summary>
@@ -379,37 +379,37 @@ namespace SyraTia.P2Calculator2018
     /// </summary>
     protected float CalculateDeltaNWinMech0(float pn_nutz, P2HeatTransferCoefficientVentilation pH_V)
     {
-      float num = 0.0f;
+      float fdelta_n_win_mech_0 = 0.0f;
       if ((double) pn_nutz < 1.2000000476837158)
-        num = (float) ((double) pn_nutz - ((double) pn_nutz - 0.200000002980232) * (double) pH_V.H_V_inf.fn_inf_0 * (double) pH_V.H_V_inf.ff_V_mech - 0.100000001490116);
+        fdelta_n_win_mech_0 = (float) ((double) pn_nutz - ((double) pn_nutz - 0.200000002980232) * (double) pH_V.H_V_inf.fn_inf_0 * (double) pH_V.H_V_inf.ff_V_mech - 0.100000001490116);
       else
-        num = (float) ((double) pn_nutz - (double) pH_V.H_V_inf.fn_inf_0 * (double) pH_V.H_V_inf.ff_V_mech - 0.100000001490116);
-      if ((double) num < 0.0010000000474974513)
-        num = 0.0f;
-      return num;
+        fdelta_n_win_mech_0 = (float) ((double) pn_nutz - (double) pH_V.H_V_inf.fn_inf_0 * (double) pH_V.H_V_inf.ff_V_mech - 0.100000001490116);
+      if ((double) fdelta_n_win_mech_0 < 0.0010000000474974513)
+        fdelta_n_win_mech_0 = 0.0f;
+      return fdelta_n_win_mech_0;
     }
 
     protected float CalculateDeltaNWinMech(P2HeatTransferCoefficientVentilation pH_V, float pn_ZUL, float pn_ABL)
     {
-      float num = 0.0f;
+      float fdelta_n_win_mech = 0.0f;
       // If the need is already covered by supply air, windows add only what exhaust extracts
       // beyond supply plus infiltration. Otherwise they add at least the gap between the need and
       // supply.
       if ((double) pH_V.H_V_win.fdelta_n_win_mech_0 <= (double) pn_ZUL)
       {
         if ((double) pn_ABL <= (double) pn_ZUL + (double) pH_V.H_V_inf.fn_inf_0)
-          num = 0.0f;
+          fdelta_n_win_mech = 0.0f;
         else
-          num = pn_ABL - pn_ZUL - pH_V.H_V_inf.fn_inf_0;
+          fdelta_n_win_mech = pn_ABL - pn_ZUL - pH_V.H_V_inf.fn_inf_0;
       }
       else if ((double) pn_ABL <= (double) pH_V.H_V_win.fdelta_n_win_mech_0 + (double) pH_V.H_V_inf.fn_inf_0)
-        num = pH_V.H_V_win.fdelta_n_win_mech_0 - pn_ZUL;
+        fdelta_n_win_mech = pH_V.H_V_win.fdelta_n_win_mech_0 - pn_ZUL;
       else
-        num = pn_ABL - pn_ZUL - pH_V.H_V_inf.fn_inf_0;
+        fdelta_n_win_mech = pn_ABL - pn_ZUL - pH_V.H_V_inf.fn_inf_0;
       // Results under 0.01 1/h are treated as no extra window ventilation.
-      if ((double) num < 0.0099999997764825821)
-        num = 0.0f;
-      return num;
+      if ((double) fdelta_n_win_mech < 0.0099999997764825821)
+        fdelta_n_win_mech = 0.0f;
+      return fdelta_n_win_mech;
     }
 
     /// <summary>
@@ -420,7 +420,7 @@ namespace SyraTia.P2Calculator2018
     {
       if (pZone.ResultsParameterZone.IsHeated && pZone.ResultsParameterZone.IsCooled)
         return;
-      int index1 = 0;
+      int month = 0;
       P0MonthlyValue p0MonthlyValue = new P0MonthlyValue();
       if ((int) pZone.ZoneVentilation.enumLocatedInBuilding != 2)
       {
@@ -429,12 +429,12 @@ namespace SyraTia.P2Calculator2018
         pZone.ZoneVentilation.n_ue_design.AddUp();
         if ((double) pZone.ZoneVentilation.n_ue_design.fValue > 0.10000000149011612)
         {
-          for (index1 = 0; index1 < 12; ++index1)
-            p0MonthlyValue[index1] = pZone.ZoneVentilation.n_ue_design[index1];
+          for (month = 0; month < 12; ++month)
+            p0MonthlyValue[month] = pZone.ZoneVentilation.n_ue_design[month];
         }
         else if (pZone.enumTypeUnconditionedZone == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.UnconditionedZoneType.Double_Skin_Facade)
         {
-          float num1 = 1500f;
+          float fz_GDF = 1500f;
           // The air gap must exceed about 0.5 m for the flow-coefficient method. Otherwise a fixed
           // 10 1/h is used.
           if ((double) pZone.ZoneVentilation.fDistanceLayersOfDoubleSkinFacades > 0.49899998307228088)
@@ -442,53 +442,53 @@ namespace SyraTia.P2Calculator2018
             if ((double) pZone.ZoneVentilation.fA_GDF < 0.0 && this.theAdditionalInterfaces.theEvents != null)
               this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short) 5, "P2_DataModel_Error_0002", true);
             if ((double) pZone.ZoneVentilation.fz_GDF_design > 9.9999997473787516E-05)
-              num1 = pZone.ZoneVentilation.fz_GDF_design;
-            for (index1 = 0; index1 < 12; ++index1)
+              fz_GDF = pZone.ZoneVentilation.fz_GDF_design;
+            for (month = 0; month < 12; ++month)
             {
-              float num3 = pZone.ZoneVentilation.c_v_GDF[index1];
-              if ((double) num3 < 9.9999997473787516E-05)
-                num3 = 0.0f;
+              float fc_v_GDF = pZone.ZoneVentilation.c_v_GDF[month];
+              if ((double) fc_v_GDF < 9.9999997473787516E-05)
+                fc_v_GDF = 0.0f;
               // Effective opening area per month is coefficient times area. Values under 0.0001
               // are stored as 0 and also kept as a zone result.
-              float num4 = num3 * pZone.ZoneVentilation.fA_GDF;
-              if ((double) num4 < 9.9999997473787516E-05)
-                num4 = 0.0f;
-              pZone.ResultsParameterZone.A_GDF_areo[index1] = num4;
-              p0MonthlyValue[index1] = num1 * num4;
+              float fA_GDF_areo = fc_v_GDF * pZone.ZoneVentilation.fA_GDF;
+              if ((double) fA_GDF_areo < 9.9999997473787516E-05)
+                fA_GDF_areo = 0.0f;
+              pZone.ResultsParameterZone.A_GDF_areo[month] = fA_GDF_areo;
+              p0MonthlyValue[month] = fz_GDF * fA_GDF_areo;
             }
           }
           else
           {
-            for (index1 = 0; index1 < 12; ++index1)
-              p0MonthlyValue[index1] = 10f;
+            for (month = 0; month < 12; ++month)
+              p0MonthlyValue[month] = 10f;
           }
         }
         else
         {
-          for (index1 = 0; index1 < 12; ++index1)
-            p0MonthlyValue[index1] = 0.6f;
+          for (month = 0; month < 12; ++month)
+            p0MonthlyValue[month] = 0.6f;
         }
       }
       else
       {
-        for (index1 = 0; index1 < 12; ++index1)
-          p0MonthlyValue[index1] = 0.0f;
+        for (month = 0; month < 12; ++month)
+          p0MonthlyValue[month] = 0.0f;
       }
       // Heating results are filled only for zones that are not heated and that have a heating
       // result object.
       if (!pZone.ResultsParameterZone.IsHeated && pZone.P2Results.Theta_u_h != null)
       {
         P2ResultsUnconditionedZoneCaseHeating zoneCaseHeating = pZone.P2Results.Theta_u_h;
-        for (index1 = 0; index1 < 12; ++index1)
-          zoneCaseHeating.n_ue[index1] = p0MonthlyValue[index1];
+        for (month = 0; month < 12; ++month)
+          zoneCaseHeating.n_ue[month] = p0MonthlyValue[month];
       }
       // Cooling results are filled only for uncooled zones flagged for that calculation that have
       // a result object.
       if (pZone.ResultsParameterZone.IsCooled || !pZone.ResultsParameterZone.IsConsideredForCalculationUncooledZones || pZone.P2Results.Theta_u_c == null)
         return;
       P2ResultsUnconditionedZoneCaseCooling zoneCaseCooling = pZone.P2Results.Theta_u_c;
-      for (index1 = 0; index1 < 12; ++index1)
-        zoneCaseCooling.n_ue[index1] = p0MonthlyValue[index1];
+      for (month = 0; month < 12; ++month)
+        zoneCaseCooling.n_ue[month] = p0MonthlyValue[month];
     }
   }
 }
