@@ -300,16 +300,16 @@ namespace BrivaLio
 				// existing. Example: reference heating of 100 gives a limit of 110 for a new
 				// building and 154 for an existing one.
 				float num = 1.1f;
-				float num2 = 1.1f;
+				float referenceFactor = 1.1f;
 				if (existingBuilding.InputEnEV.bIsExistingBuilding)
 				{
-					num2 *= 1.4f;
+					referenceFactor *= 1.4f;
 				}
 				if (pzone.ResultsEnEV09.bConsiderHeating)
 				{
 					value = primaryEnergyNonRenewable.GetTotalHeating() * num;
 					q_p_exist.fHeating = (q_p_zone.fHeating = value);
-					value = primaryEnergyNonRenewable2.GetTotalHeating() * num2;
+					value = primaryEnergyNonRenewable2.GetTotalHeating() * referenceFactor;
 					q_p_max.fHeating = (q_p_zone2.fHeating = value);
 				}
 				value = 0f;
@@ -331,27 +331,27 @@ namespace BrivaLio
 					value += existingBuilding.InputEnEV.fAreaOfCooledServiceArea * 50f;
 				}
 				q_p_exist.fCooling = (q_p_zone.fCooling = value * num);
-				q_p_max.fCooling = (q_p_zone2.fCooling = value * num2);
+				q_p_max.fCooling = (q_p_zone2.fCooling = value * referenceFactor);
 				value = primaryEnergyNonRenewable.GetTotalDHW() * num;
 				q_p_exist.fDHW = (q_p_zone.fDHW = value);
-				value = primaryEnergyNonRenewable2.GetTotalDHW() * num2;
+				value = primaryEnergyNonRenewable2.GetTotalDHW() * referenceFactor;
 				q_p_max.fDHW = (q_p_zone2.fDHW = value);
 				if (pzone.ResultsEnEV09.bConsiderLigthing)
 				{
 					value = primaryEnergyNonRenewable.GetTotalLighting() * num;
 					q_p_exist.fLighting = (q_p_zone.fLighting = value);
-					value = primaryEnergyNonRenewable2.GetTotalLighting() * num2;
+					value = primaryEnergyNonRenewable2.GetTotalLighting() * referenceFactor;
 					q_p_max.fLighting = (q_p_zone2.fLighting = value);
 				}
 				if (pzone.ResultsEnEV09.bConsiderAuxVentilation)
 				{
 					value = primaryEnergyNonRenewable.GetTotalVentilation() * num;
 					q_p_exist.fVentilation = (q_p_zone.fVentilation = value);
-					value = primaryEnergyNonRenewable2.GetTotalVentilation() * num2;
+					value = primaryEnergyNonRenewable2.GetTotalVentilation() * referenceFactor;
 					q_p_max.fVentilation = (q_p_zone2.fVentilation = value);
 				}
 				q_p_exist.fProd = existingBuilding.PrimaryEnergyNonRenewable.Q_p.Q_x.fValue * num;
-				q_p_max.fProd = referenceBuilding.PrimaryEnergyNonRenewable.Q_p.Q_x.fValue * num2;
+				q_p_max.fProd = referenceBuilding.PrimaryEnergyNonRenewable.Q_p.Q_x.fValue * referenceFactor;
 				// The totals are summed only after every part has been set. Heating, lighting and
 				// ventilation keep their previous values when their consider flag is off.
 				q_p_exist.AddUp();
