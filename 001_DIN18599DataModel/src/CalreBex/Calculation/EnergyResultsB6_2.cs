@@ -143,18 +143,18 @@ namespace CalreBex.Calculation
     /// </summary>
     public float CalculateElectricalEnergyDemandLowVoltageSystems(float pArea_nrf)
     {
-      float num;
+      float electricalEnergyDemand;
       if ((double) pArea_nrf < 0.0)
-        num = 0.0f;
+        electricalEnergyDemand = 0.0f;
       else if ((double) pArea_nrf > 1000.0)
       {
-        num = 0.7f * pArea_nrf;
+        electricalEnergyDemand = 0.7f * pArea_nrf;
       }
       else
       {
-        num = 0.95f * pArea_nrf;
+        electricalEnergyDemand = 0.95f * pArea_nrf;
       }
-      return num;
+      return electricalEnergyDemand;
     }
     /// <summary>
     /// Linear with no lower bound, so a negative area gives a negative demand.
@@ -172,75 +172,75 @@ namespace CalreBex.Calculation
       if (elevatorSpec.enumEfficiencyClass == LCAEnums.EfficiencyClass.NotSet || elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.NotSet || (elevatorSpec.enumVelocity == LCAEnums.Velocity.NotSet || elevatorSpec.enumCategory == LCAEnums.CategoryElevatorUsage.NotSet))
         return 0.0f;
       // Stays 0 for efficiency classes, loads or velocities that match no branch.
-      float num = 0.0f;
+      float electricalEnergyDemand = 0.0f;
       switch (elevatorSpec.enumEfficiencyClass)
       {
         case LCAEnums.EfficiencyClass.A:
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassALowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassALowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassALowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassALowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassAHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassAHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassAHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassAHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           break;
         case LCAEnums.EfficiencyClass.B:
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassBLowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassBLowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassBLowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassBLowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassBHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassBHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassBHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassBHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           break;
         case LCAEnums.EfficiencyClass.C:
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassCLowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassCLowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassCLowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassCLowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassCHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassCHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassCHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassCHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           break;
         case LCAEnums.EfficiencyClass.D:
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassDLowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassDLowNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassDLowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassDLowNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           if (elevatorSpec.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
           {
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.LowVelocity)
-              num = this.ElevatorClassDHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassDHighNominalLoadLowVelocity[(int) elevatorSpec.enumCategory - 1];
             if (elevatorSpec.enumVelocity == LCAEnums.Velocity.HighVelocity)
-              num = this.ElevatorClassDHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
+              electricalEnergyDemand = this.ElevatorClassDHighNominalLoadHighVelocity[(int) elevatorSpec.enumCategory - 1];
           }
           break;
       }
-      return num;
+      return electricalEnergyDemand;
     }
     /// <summary>
     /// Sum of all elevators, then the low-voltage figure once per entry in StairsOilTanks_Etc, then

@@ -207,61 +207,61 @@ namespace CyvaNo.Extensions
 			if (pTargetObject != null)
 			{
 				UsageBoundaryCondition usageBoundaryCondition = pZone.UsageBoundaryCondition;
-				float num = (float)pZone.Geometry.NetFloorArea;
+				float netFloorArea = pZone.Geometry.NetFloorArea;
 				if (pTargetObject.HoursOfUsage == null)
 				{
 					pTargetObject.HoursOfUsage = new UsageWeightedAverageValues();
 				}
-				pTargetObject.HoursOfUsage.AnnualPeriodOfUsage += usageBoundaryCondition.AnnualPeriodOfUsage * num;
-				pTargetObject.HoursOfUsage.DailyHoursOfUsage += usageBoundaryCondition.DailyHoursOfUsage * num;
-				pTargetObject.HoursOfUsage.Area += num;
+				pTargetObject.HoursOfUsage.AnnualPeriodOfUsage += usageBoundaryCondition.AnnualPeriodOfUsage * netFloorArea;
+				pTargetObject.HoursOfUsage.DailyHoursOfUsage += usageBoundaryCondition.DailyHoursOfUsage * netFloorArea;
+				pTargetObject.HoursOfUsage.Area += netFloorArea;
 				if (pTargetObject.RequiredTemperature == null)
 				{
 					pTargetObject.RequiredTemperature = new UsageWeightedAverageValues();
 				}
-				pTargetObject.RequiredTemperature.RoomSetTemperatureHeating += usageBoundaryCondition.RoomSetTemperatureHeating * num;
-				pTargetObject.RequiredTemperature.RoomSetTemperatureCooling += usageBoundaryCondition.RoomSetTemperatureCooling * num;
-				pTargetObject.RequiredTemperature.Area += num;
+				pTargetObject.RequiredTemperature.RoomSetTemperatureHeating += usageBoundaryCondition.RoomSetTemperatureHeating * netFloorArea;
+				pTargetObject.RequiredTemperature.RoomSetTemperatureCooling += usageBoundaryCondition.RoomSetTemperatureCooling * netFloorArea;
+				pTargetObject.RequiredTemperature.Area += netFloorArea;
 				if (pTargetObject.AirExchange == null)
 				{
 					pTargetObject.AirExchange = new UsageWeightedAverageValues();
 				}
-				pTargetObject.AirExchange.MinimumOutsideAirVolumeFlowRelatedToArea += usageBoundaryCondition.MinimumOutsideAirVolumeFlowRelatedToArea * num;
-				pTargetObject.AirExchange.MinimumOutsideAirExchange += usageBoundaryCondition.MinimumOutsideAirExchange * num;
-				pTargetObject.AirExchange.Area += num;
+				pTargetObject.AirExchange.MinimumOutsideAirVolumeFlowRelatedToArea += usageBoundaryCondition.MinimumOutsideAirVolumeFlowRelatedToArea * netFloorArea;
+				pTargetObject.AirExchange.MinimumOutsideAirExchange += usageBoundaryCondition.MinimumOutsideAirExchange * netFloorArea;
+				pTargetObject.AirExchange.Area += netFloorArea;
 				if (pTargetObject.DHW == null)
 				{
 					pTargetObject.DHW = new UsageWeightedAverageValues();
 				}
-				pTargetObject.DHW.DHWDemand += usageBoundaryCondition.DHWDemand * num;
+				pTargetObject.DHW.DHWDemand += usageBoundaryCondition.DHWDemand * netFloorArea;
 				if (pTargetObject.DHW.HeatDemandDHW == null)
 				{
 					pTargetObject.DHW.HeatDemandDHW = new HeatDemandDHW();
 				}
 				if (usageBoundaryCondition.HeatDemandDHW != null)
 				{
-					pTargetObject.DHW.HeatDemandDHW.Wh_per_Ref_by_d += usageBoundaryCondition.HeatDemandDHW.Wh_per_Ref_by_d * num;
+					pTargetObject.DHW.HeatDemandDHW.Wh_per_Ref_by_d += usageBoundaryCondition.HeatDemandDHW.Wh_per_Ref_by_d * netFloorArea;
 				}
 				if (usageBoundaryCondition.HeatDemandDHW != null)
 				{
-					pTargetObject.DHW.HeatDemandDHW.Wh_per_m2_by_d += usageBoundaryCondition.HeatDemandDHW.Wh_per_m2_by_d * num;
+					pTargetObject.DHW.HeatDemandDHW.Wh_per_m2_by_d += usageBoundaryCondition.HeatDemandDHW.Wh_per_m2_by_d * netFloorArea;
 				}
 				if (usageBoundaryCondition.HeatDemandDHW != null)
 				{
-					pTargetObject.DHW.HeatDemandDHW.kWh_per_m2_by_a += usageBoundaryCondition.HeatDemandDHW.kWh_per_m2_by_a * num;
+					pTargetObject.DHW.HeatDemandDHW.kWh_per_m2_by_a += usageBoundaryCondition.HeatDemandDHW.kWh_per_m2_by_a * netFloorArea;
 				}
 				if (pTargetObject.InternalLoads == null)
 				{
 					pTargetObject.InternalLoads = new UsageWeightedAverageValues();
 				}
-				pTargetObject.InternalLoads.HeatInputFromPersonsAndTechnicalDevices += usageBoundaryCondition.HeatInputFromPersonsAndTechnicalDevices * num;
-				pTargetObject.InternalLoads.Area += num;
+				pTargetObject.InternalLoads.HeatInputFromPersonsAndTechnicalDevices += usageBoundaryCondition.HeatInputFromPersonsAndTechnicalDevices * netFloorArea;
+				pTargetObject.InternalLoads.Area += netFloorArea;
 				if (pTargetObject.Lighting == null)
 				{
 					pTargetObject.Lighting = new UsageWeightedAverageValues();
 				}
-				pTargetObject.Lighting.LightingMaintenanceValue += usageBoundaryCondition.LightingMaintenanceValue * num;
-				pTargetObject.Lighting.Area += num;
+				pTargetObject.Lighting.LightingMaintenanceValue += usageBoundaryCondition.LightingMaintenanceValue * netFloorArea;
+				pTargetObject.Lighting.Area += netFloorArea;
 			}
 		}
 

@@ -85,7 +85,7 @@ namespace QuavoNix.P9Calculator2011
       P0MonthlyValue pQ_soll = new P0MonthlyValue();
       P0MonthlyValue pQ_soll_DHW = new P0MonthlyValue();
       float fRunTime = 0.0f;
-      float[] values = new float[12];
+      float[] fFactorMonth = new float[12];
       P1EnergySource energySourceOrDefault = pBuilding.GetEnergySourceOrDefault(pGenerator.strEnergySource, pBuilding.ResultsParameterBuilding.EnergySourceIDForHeating);
       pGenerator.ff_HsHi = energySourceOrDefault.ff_HS_HI;
       // Only heating adds both heating and linked DHW demand; a DHW-only call leaves the heating
@@ -130,7 +130,7 @@ namespace QuavoNix.P9Calculator2011
         // electricity over the months; with no demand they stay at zero and no electricity is
         // distributed.
         for (short index = 0; index < 12; ++index)
-          values[index] = (pQ_soll[index] + pQ_soll_DHW[index]) / fQ_soll_a;
+          fFactorMonth[index] = (pQ_soll[index] + pQ_soll_DHW[index]) / fQ_soll_a;
       }
       // A design grid efficiency of (near) zero means none was given, so it is derived from the
       // demand and the annual grid losses, for example 9000 / (9000 + 1000) = 0.9; zero demand
@@ -273,7 +273,7 @@ namespace QuavoNix.P9Calculator2011
           // so heating and DHW months add up to the annual totals.
           pGenerator.fQ_h_f[index] = pGenerator.fQ_h_f_a * pQ_soll[index] / fQ_outg_a / pGenerator.feta_HN;
           pGenerator.fQ_w_f[index] = pGenerator.fQ_h_f_a * pQ_soll_DHW[index] / fQ_outg_a / pGenerator.feta_HN;
-          pGenerator.Q_f_prod_CHP[index] = !pGenerator.bAccountElectricalEnergyCHPInP1 ? 0.0f : pGenerator.fE_CHP_a * values[index];
+          pGenerator.Q_f_prod_CHP[index] = !pGenerator.bAccountElectricalEnergyCHPInP1 ? 0.0f : pGenerator.fE_CHP_a * fFactorMonth[index];
           pGenerator.fQ_h_outg_CHP[index] = pGenerator.fQ_h_outg_CHP_a * pQ_soll[index] / fQ_outg_a / pGenerator.feta_HN;
           pGenerator.fQ_w_outg_CHP[index] = pGenerator.fQ_h_outg_CHP_a * pQ_soll_DHW[index] / fQ_outg_a / pGenerator.feta_HN;
           pGenerator.fQ_h_outg_HP[index] = pGenerator.fQ_h_outg_HP_a * pQ_soll[index] / fQ_outg_a / pGenerator.feta_HN;
