@@ -144,9 +144,9 @@ namespace CalreBex.Calculation
     public float CalculateElectricalEnergyDemandLowVoltageSystems(float pArea_nrf)
     {
       float electricalEnergyDemand;
-      if ((double) pArea_nrf < 0.0)
+      if (pArea_nrf < 0.0)
         electricalEnergyDemand = 0.0f;
-      else if ((double) pArea_nrf > 1000.0)
+      else if (pArea_nrf > 1000.0)
       {
         electricalEnergyDemand = 0.7f * pArea_nrf;
       }

@@ -26,19 +26,19 @@ namespace SyraTia.P2Calculator2018
     {
       float fV_dotABL = 0.0f;
       float fn_ABL = 0.0f;
-      if ((double) fV_dotABL > 9.9999997473787516E-05)
+      if (fV_dotABL > 9.9999997473787516E-05)
         fn_ABL = fV_dotABL / pZone.ResultsParameterZone.fV;
       float fn_ABL_design = 0.0f;
       foreach (P6RVDomain pRvDomain in pZone.ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones)
         fn_ABL_design += pRvDomain.ResultsParameterRVDomain.fn_mech_ABL;
       // The summed domain exhaust wins whenever it is larger than the volume-based value.
-      if ((double) fn_ABL < (double) fn_ABL_design)
+      if (fn_ABL < fn_ABL_design)
         fn_ABL = fn_ABL_design;
       // Rates below 0.01 1/h count as no mechanical exhaust, so tiny rounding leftovers never
       // create a supply/exhaust imbalance later.
-      if ((double) fn_ABL < 0.0099999997764825821)
+      if (fn_ABL < 0.0099999997764825821)
         fn_ABL = 0.0f;
-      for (short month = 0; month < (short) 12; ++month)
+      for (short month = 0; month < 12; ++month)
       {
         P2HeatTransferCoefficientVentilationMechanical pErgMechanischNutz = pZone.P2Results.H_V_mech_nutz[(int) month];
         pErgMechanischNutz.fn_mech_ABL = fn_ABL;
@@ -54,13 +54,13 @@ namespace SyraTia.P2Calculator2018
       float fn_ZUL = 0.0f;
       foreach (P6RVDomain pRvDomain in pZone.ZoneVentilation.DomainsForMechanicalVentilationForResidentialZones)
         fn_ZUL += pRvDomain.ResultsParameterRVDomain.fn_mech_ZUL;
-      if ((double) fn_ZUL < 0.0099999997764825821)
+      if (fn_ZUL < 0.0099999997764825821)
         fn_ZUL = 0.0f;
       // Volume flow is the air change times zone volume, and 0.34 turns that flow into a
       // coefficient in W/K. For example, 0.5 1/h in 300 m³ gives 150 m³/h and 51 W/K.
       float fV_dot_ZUL = fn_ZUL * pZone.ResultsParameterZone.fV;
       float fH_V_mech = fn_ZUL * pZone.ResultsParameterZone.fV * 0.34f;
-      for (short month = 0; month < (short) 12; ++month)
+      for (short month = 0; month < 12; ++month)
       {
         P2HeatTransferCoefficientVentilationMechanical pErgMechanischNutz = pZone.P2Results.H_V_mech_nutz[(int) month];
         pErgMechanischNutz.fn_mech = fn_ZUL;
@@ -95,7 +95,7 @@ namespace SyraTia.P2Calculator2018
         // factor reaches the cap of 16 once n50 drops to 0.1. With n50 = 0, float division gives
         // +Infinity, which the cap also turns into 16.
         pZone.ResultsParameterZone.ff_ADT = (pZone.ResultsParameterZone.fn_50 + 1.5f) / pZone.ResultsParameterZone.fn_50;
-        if ((double) pZone.ResultsParameterZone.ff_ADT > 16.0)
+        if (pZone.ResultsParameterZone.ff_ADT > 16.0)
           pZone.ResultsParameterZone.ff_ADT = 16.0f;
       }
       else
@@ -120,7 +120,7 @@ namespace SyraTia.P2Calculator2018
           // that share: with f = 0.5 and 12 h, infiltration becomes n_inf · (1 + (0.5 − 1) · 0.5)
           // = 0.75 · n_inf.
           float ft_v_op = pZone.BoundaryCondition.UserProfile.ft_v_op_d / 24f;
-          for (short index = 0; index < (short) 12; ++index)
+          for (short index = 0; index < 12; ++index)
           {
             P2HeatTransferCoefficientVentilation pErgHV;
             if (pZone.ResultsParameterZone.IsHeated)
@@ -130,7 +130,7 @@ namespace SyraTia.P2Calculator2018
               pErgHV.H_V_inf.fn_inf = fn_inf * (float) (1.0 + ((double) pErgHV.H_V_inf.ff_V_mech - 1.0) * (double) ft_v_op);
               // A factor above 1 combined with a long runtime cannot go negative here, but any
               // negative result is clamped to 0 all the same.
-              if ((double) pErgHV.H_V_inf.fn_inf < 0.0)
+              if (pErgHV.H_V_inf.fn_inf < 0.0)
                 pErgHV.H_V_inf.fn_inf = 0.0f;
               pErgHV.H_V_inf.fn_inf_0 = fn_inf_0;
               pErgHV.H_V_inf.fValue = pErgHV.H_V_inf.fn_inf * pZone.ResultsParameterZone.fV * 0.34f;
@@ -183,7 +183,7 @@ namespace SyraTia.P2Calculator2018
     protected void SetInfiltrationForAllMonths(P0Zone pZone, float pn_inf, float pn_inf_0)
     {
       float fH_V_inf = pn_inf * pZone.ResultsParameterZone.fV * 0.34f;
-      for (short index = 0; index < (short) 12; ++index)
+      for (short index = 0; index < 12; ++index)
       {
         P2HeatTransferCoefficientVentilationInfiltration transferCoefficientVentilationInfiltration;
         if (pZone.ResultsParameterZone.IsHeated)
@@ -224,19 +224,19 @@ namespace SyraTia.P2Calculator2018
     {
       if (pZone.ZoneVentilation.enumAirTightness == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Measured)
       {
-        if ((double) pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
+        if (pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
         {
           // Envelope area of the whole building, unless the zone has its own design area above
           // 0.01.
           float fA = pBuilding.ResultsParameterBuilding.A.fValue;
-          if ((double) pZone.ZoneVentilation.fA_f_design > 0.0099999997764825821)
+          if (pZone.ZoneVentilation.fA_f_design > 0.0099999997764825821)
             fA = pZone.ZoneVentilation.fA_f_design;
           float airTightnessForBasedInF50 = this.theAdditionalInterfaces.theP2MethodParameters.Get_fq_50(pZone.ZoneVentilation.enumAirTightness, pZone.ResultsParameterZone.IsVentilated);
-          if ((double) pZone.ZoneVentilation.fq_50_design > 0.0099999997764825821)
+          if (pZone.ZoneVentilation.fq_50_design > 0.0099999997764825821)
             airTightnessForBasedInF50 = pZone.ZoneVentilation.fq_50_design;
           else
           {
-            if ((double) pZone.ZoneVentilation.fn_50_design > 0.0099999997764825821)
+            if (pZone.ZoneVentilation.fn_50_design > 0.0099999997764825821)
             {
               // fq_50 = −1 marks an n50 taken straight from the design value. The early return
               // also skips the final clamp below.
@@ -258,17 +258,17 @@ namespace SyraTia.P2Calculator2018
           // missing, fn_50 stays below 0.01 and an error is reported.
           pZone.ResultsParameterZone.fq_50 = -1f;
           pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
-          if ((double) pZone.ResultsParameterZone.fn_50 < 0.0099999997764825821 && this.theAdditionalInterfaces.theEvents != null)
+          if (pZone.ResultsParameterZone.fn_50 < 0.0099999997764825821 && this.theAdditionalInterfaces.theEvents != null)
             this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short) 25, "P2_Calculator_Error_0010", true);
         }
       }
-      else if ((double) pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
+      else if (pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
       {
         float fA = pBuilding.ResultsParameterBuilding.A.fValue;
-        if ((double) pZone.ZoneVentilation.fA_f_design > 0.0099999997764825821)
+        if (pZone.ZoneVentilation.fA_f_design > 0.0099999997764825821)
           fA = pZone.ZoneVentilation.fA_f_design;
         float airTightnessForBasedInF50 = this.theAdditionalInterfaces.theP2MethodParameters.Get_fq_50(pZone.ZoneVentilation.enumAirTightness, pZone.ResultsParameterZone.IsVentilated);
-        if ((double) pZone.ZoneVentilation.fq_50_design > 0.0099999997764825821)
+        if (pZone.ZoneVentilation.fq_50_design > 0.0099999997764825821)
           airTightnessForBasedInF50 = pZone.ZoneVentilation.fq_50_design;
         pZone.ResultsParameterZone.fq_50 = airTightnessForBasedInF50;
         pZone.ResultsParameterZone.fn_50 = airTightnessForBasedInF50 * fA / pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV;
@@ -278,13 +278,13 @@ namespace SyraTia.P2Calculator2018
         // fq_50 = 0 marks n50 taken from the design value or from the category table, with no q50
         // conversion.
         pZone.ResultsParameterZone.fq_50 = 0.0f;
-        if ((double) pZone.ZoneVentilation.fn_50_design > 0.0099999997764825821)
+        if (pZone.ZoneVentilation.fn_50_design > 0.0099999997764825821)
           pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
         else
           pZone.ResultsParameterZone.fn_50 = this.theAdditionalInterfaces.theP2MethodParameters.Get_fn_50(pZone.ZoneVentilation.enumAirTightness, pZone.ResultsParameterZone.IsVentilated);
       }
       // Values under 0.0001 become exactly 0, so callers can test for zero.
-      if ((double) pZone.ResultsParameterZone.fn_50 >= 9.9999997473787516E-05)
+      if (pZone.ResultsParameterZone.fn_50 >= 9.9999997473787516E-05)
         return;
       pZone.ResultsParameterZone.fn_50 = 0.0f;
     }
@@ -300,10 +300,10 @@ namespace SyraTia.P2Calculator2018
       // avoids dividing by zero.
       if (Utilities.CompareFloats3(pn_ZUL, pn_ABL))
         return 1f;
-      if ((double) pZone.ResultsParameterZone.fe_wind < 9.9999997473787516E-05)
+      if (pZone.ResultsParameterZone.fe_wind < 9.9999997473787516E-05)
         return 1f;
       float ff_V_mech = (float) (1.0 / (1.0 + (double) pZone.ResultsParameterZone.ff_wind / (double) pZone.ResultsParameterZone.fe_wind * Math.Pow((double) (pn_ABL - pn_ZUL) / ((double) pZone.ResultsParameterZone.fn_50 * (double) pZone.ResultsParameterZone.ff_ADT), 2.0)));
-      if ((double) ff_V_mech < 9.9999997473787516E-05)
+      if (ff_V_mech < 9.9999997473787516E-05)
         return 0.0f;
       return ff_V_mech;
     }
@@ -327,7 +327,7 @@ namespace SyraTia.P2Calculator2018
         pH_V.H_V_win.fdelta_n_win_mech = this.CalculateDeltaNWinMech(pH_V, pn_ZUL, pn_ABL);
         // Outside the mechanical runtime but inside usage time, the window rate without mechanical
         // ventilation applies. Each part is weighted by its hours out of 24.
-        if ((double) pt_V_mech < (double) pt_nutz)
+        if (pt_V_mech < pt_nutz)
         {
           pH_V.H_V_win.fdelta_n_win = this.Determine_delta_n_win(pn_nutz, pH_V);
           pH_V.H_V_win.fn_win = (float) ((double) pH_V.H_V_win.fn_win_min_mth + (double) pH_V.H_V_win.fdelta_n_win * ((double) pt_nutz - (double) pt_V_mech) / 24.0 + (double) pH_V.H_V_win.fdelta_n_win_mech * (double) pt_V_mech / 24.0);
@@ -364,11 +364,11 @@ namespace SyraTia.P2Calculator2018
     protected internal override float Determine_delta_n_win(float pn_nutz, P2HeatTransferCoefficientVentilation pH_V)
     {
       float fdelta_n_win = 0.0f;
-      if ((double) pn_nutz < 1.2000000476837158)
+      if (pn_nutz < 1.2000000476837158)
         fdelta_n_win = (float) ((double) pn_nutz - ((double) pn_nutz - 0.200000002980232) * (double) pH_V.H_V_inf.fn_inf - 0.100000001490116);
       else
         fdelta_n_win = (float) ((double) pn_nutz - (double) pH_V.H_V_inf.fn_inf - 0.100000001490116);
-      if ((double) fdelta_n_win < 0.0010000000474974513)
+      if (fdelta_n_win < 0.0010000000474974513)
         fdelta_n_win = 0.0f;
       return fdelta_n_win;
     }
@@ -380,11 +380,11 @@ namespace SyraTia.P2Calculator2018
     protected float CalculateDeltaNWinMech0(float pn_nutz, P2HeatTransferCoefficientVentilation pH_V)
     {
       float fdelta_n_win_mech_0 = 0.0f;
-      if ((double) pn_nutz < 1.2000000476837158)
+      if (pn_nutz < 1.2000000476837158)
         fdelta_n_win_mech_0 = (float) ((double) pn_nutz - ((double) pn_nutz - 0.200000002980232) * (double) pH_V.H_V_inf.fn_inf_0 * (double) pH_V.H_V_inf.ff_V_mech - 0.100000001490116);
       else
         fdelta_n_win_mech_0 = (float) ((double) pn_nutz - (double) pH_V.H_V_inf.fn_inf_0 * (double) pH_V.H_V_inf.ff_V_mech - 0.100000001490116);
-      if ((double) fdelta_n_win_mech_0 < 0.0010000000474974513)
+      if (fdelta_n_win_mech_0 < 0.0010000000474974513)
         fdelta_n_win_mech_0 = 0.0f;
       return fdelta_n_win_mech_0;
     }
@@ -395,7 +395,7 @@ namespace SyraTia.P2Calculator2018
       // If the need is already covered by supply air, windows add only what exhaust extracts
       // beyond supply plus infiltration. Otherwise they add at least the gap between the need and
       // supply.
-      if ((double) pH_V.H_V_win.fdelta_n_win_mech_0 <= (double) pn_ZUL)
+      if (pH_V.H_V_win.fdelta_n_win_mech_0 <= pn_ZUL)
       {
         if ((double) pn_ABL <= (double) pn_ZUL + (double) pH_V.H_V_inf.fn_inf_0)
           fdelta_n_win_mech = 0.0f;
@@ -407,7 +407,7 @@ namespace SyraTia.P2Calculator2018
       else
         fdelta_n_win_mech = pn_ABL - pn_ZUL - pH_V.H_V_inf.fn_inf_0;
       // Results under 0.01 1/h are treated as no extra window ventilation.
-      if ((double) fdelta_n_win_mech < 0.0099999997764825821)
+      if (fdelta_n_win_mech < 0.0099999997764825821)
         fdelta_n_win_mech = 0.0f;
       return fdelta_n_win_mech;
     }
@@ -427,7 +427,7 @@ namespace SyraTia.P2Calculator2018
         // The monthly design values are summed first, so that fValue can decide whether any design
         // input exists at all.
         pZone.ZoneVentilation.n_ue_design.AddUp();
-        if ((double) pZone.ZoneVentilation.n_ue_design.fValue > 0.10000000149011612)
+        if (pZone.ZoneVentilation.n_ue_design.fValue > 0.10000000149011612)
         {
           for (month = 0; month < 12; ++month)
             p0MonthlyValue[month] = pZone.ZoneVentilation.n_ue_design[month];
@@ -437,21 +437,21 @@ namespace SyraTia.P2Calculator2018
           float fz_GDF = 1500f;
           // The air gap must exceed about 0.5 m for the flow-coefficient method. Otherwise a fixed
           // 10 1/h is used.
-          if ((double) pZone.ZoneVentilation.fDistanceLayersOfDoubleSkinFacades > 0.49899998307228088)
+          if (pZone.ZoneVentilation.fDistanceLayersOfDoubleSkinFacades > 0.49899998307228088)
           {
-            if ((double) pZone.ZoneVentilation.fA_GDF < 0.0 && this.theAdditionalInterfaces.theEvents != null)
+            if (pZone.ZoneVentilation.fA_GDF < 0.0 && this.theAdditionalInterfaces.theEvents != null)
               this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short) 5, "P2_DataModel_Error_0002", true);
-            if ((double) pZone.ZoneVentilation.fz_GDF_design > 9.9999997473787516E-05)
+            if (pZone.ZoneVentilation.fz_GDF_design > 9.9999997473787516E-05)
               fz_GDF = pZone.ZoneVentilation.fz_GDF_design;
             for (month = 0; month < 12; ++month)
             {
               float fc_v_GDF = pZone.ZoneVentilation.c_v_GDF[month];
-              if ((double) fc_v_GDF < 9.9999997473787516E-05)
+              if (fc_v_GDF < 9.9999997473787516E-05)
                 fc_v_GDF = 0.0f;
               // Effective opening area per month is coefficient times area. Values under 0.0001
               // are stored as 0 and also kept as a zone result.
               float fA_GDF_areo = fc_v_GDF * pZone.ZoneVentilation.fA_GDF;
-              if ((double) fA_GDF_areo < 9.9999997473787516E-05)
+              if (fA_GDF_areo < 9.9999997473787516E-05)
                 fA_GDF_areo = 0.0f;
               pZone.ResultsParameterZone.A_GDF_areo[month] = fA_GDF_areo;
               p0MonthlyValue[month] = fz_GDF * fA_GDF_areo;
