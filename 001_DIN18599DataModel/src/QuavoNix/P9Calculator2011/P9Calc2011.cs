@@ -160,22 +160,22 @@ namespace QuavoNix.P9Calculator2011
         // For every type other than the first residential one, these limits are checked before the
         // type-specific branch so both the fitted-formula and table types are validated.
         if (pGenerator.fV_PS < 0.3f && this.theAdditionalInterfaces.theEvents != null)
-          this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0035", "VPS", true);
+          this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0035", "VPS", true);
         if (pGenerator.fP_th_CHP > 20.0f && this.theAdditionalInterfaces.theEvents != null)
-          this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0035", "Pth,CHP", true);
+          this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0035", "Pth,CHP", true);
         if (pGenerator.enumCHPType == (short)DIN18599Enumerations.P58Enums.HgCHPType.MicroCHP)
         {
           if (fQ_outg_a > 50000.0f || fQ_outg_a < 4000.0f)
           {
             if (this.theAdditionalInterfaces.theEvents != null)
-              this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0034", "Qoutg,a", true);
+              this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Qoutg,a", true);
           }
           if (pQ_soll_DHW.fValue > 0.0f && (pQ_soll_DHW.fValue > 10000.0f || pQ_soll_DHW.fValue < 1000.0f) && this.theAdditionalInterfaces.theEvents != null)
-            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0034", "Qw,outg,a", true);
+            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Qw,outg,a", true);
           if ((pGenerator.fV_PS > 3.0f || pGenerator.fV_PS < 0.3f) && this.theAdditionalInterfaces.theEvents != null)
-            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0034", "VPS", true);
+            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "VPS", true);
           if ((pGenerator.fP_th_CHP > 20.0f || pGenerator.fP_th_CHP < 2.0f) && this.theAdditionalInterfaces.theEvents != null)
-            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0034", "Pth,CHP", true);
+            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0034", "Pth,CHP", true);
           // Demand is scaled to units of 10000 before entering the fitted beta formula, so a
           // Q_outg,a of 20000 becomes 2.0 here; P_th,CHP sits in a denominator and must be
           // non-zero.
@@ -202,7 +202,7 @@ namespace QuavoNix.P9Calculator2011
         }
       }
       if (pGenerator.fbeta > 1.0f && this.theAdditionalInterfaces.theEvents != null)
-        this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 30, "P58_Calculator_Warning_0007", "BHKW: der Nutzungsgrad ist zu hoch angegeben, d.h. es ergibt sich ein Belastungsgrad KWK-Anlage > 1.");
+        this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_WarningEvent_SingleError, "P58_Calculator_Warning_0007", "BHKW: der Nutzungsgrad ist zu hoch angegeben, d.h. es ergibt sich ein Belastungsgrad KWK-Anlage > 1.");
       // Splits the annual output between the peak load boiler (1 - beta) and the CHP (beta); the
       // two parts always add up to Q_outg,a.
       pGenerator.fQ_h_outg_HP_a = (1f - pGenerator.fbeta) * fQ_outg_a;
@@ -214,7 +214,7 @@ namespace QuavoNix.P9Calculator2011
         // the firing capacity; this only runs when a capacity was given instead of an efficiency.
         pGenerator.feta_CHP = (pGenerator.fE_CHP_a + pGenerator.fQ_h_outg_CHP_a) / fRunTime / pGenerator.fQ_h_f_CHP_a;
         if (pGenerator.feta_CHP > 1.0f && this.theAdditionalInterfaces.theEvents != null)
-          this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0021", "BHKW: die Feuerungsleistung ist zu niedrig angegeben, d.h. es ergibt sich ein Nutzungsgrad KWK-Anlage > 1.", true);
+          this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0021", "BHKW: die Feuerungsleistung ist zu niedrig angegeben, d.h. es ergibt sich ein Nutzungsgrad KWK-Anlage > 1.", true);
       }
       float fLoadingLevel = 0.0f;
       // fLoadingLevel stays 0 unless a capacity is used, so warning 0005 only fires in capacity
@@ -222,13 +222,13 @@ namespace QuavoNix.P9Calculator2011
       if ((1.0f - pGenerator.fC) * fQ_outg_a > 0.0f && pGenerator.bCapacityInsteadOfUtilisationLevel)
         fLoadingLevel = pGenerator.feta_CHP * pGenerator.fQ_h_f_CHP_a * fRunTime / ((1.0f + pGenerator.fC) * fQ_outg_a);
       if ((!pGenerator.bCapacityInsteadOfUtilisationLevel || pGenerator.bCalculateLoadingLevelCHP) && pGenerator.feta_CHP > 1.0f && this.theAdditionalInterfaces.theEvents != null)
-        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0004", "BHKW: die Feuerungsleistung ist zu niedrig angegeben bzw. passt nicht zum angegebenen Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta).", true);
+        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0004", "BHKW: die Feuerungsleistung ist zu niedrig angegeben bzw. passt nicht zum angegebenen Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta).", true);
       if ((!pGenerator.bCapacityInsteadOfUtilisationLevel || pGenerator.bCalculateLoadingLevelCHP) && pGenerator.feta_CHP <= 0.0f && this.theAdditionalInterfaces.theEvents != null)
-        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0005", "BHKW: der Nutzungsgrad (eta_CHP) ist nicht angegeben.", true);
+        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0005", "BHKW: der Nutzungsgrad (eta_CHP) ist nicht angegeben.", true);
       if ((pGenerator.bCapacityInsteadOfUtilisationLevel || pGenerator.bCalculateLoadingLevelCHP) && pGenerator.fQ_h_f_CHP_a <= 0.0f && this.theAdditionalInterfaces.theEvents != null)
-        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 31, "P58_Calculator_Error_0006", "BHKW: die Feuerungsleistung (Q_h_f_CHP) ist nicht angegeben.", true);
+        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_ErrorEvent_SingleError, "P58_Calculator_Error_0006", "BHKW: die Feuerungsleistung (Q_h_f_CHP) ist nicht angegeben.", true);
       if (fLoadingLevel > 1.0f && this.theAdditionalInterfaces.theEvents != null)
-        this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short) 30, "P58_Calculator_Warning_0005", "BHKW: der Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta) ist größer 100%.");
+        this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, DIN18599Enumerations.ErrWarnMessageType.P58_WarningEvent_SingleError, "P58_Calculator_Warning_0005", "BHKW: der Anteil, der mit der KWK-Anlage zu deckenden Wärme (beta) ist größer 100%.");
       // The feed-in factor is chosen as either the non-renewable or the total primary energy
       // factor, whichever the building uses, and must come from the same basis as the fuel factor
       // below.

@@ -103,8 +103,8 @@ namespace SyraTia.P2Calculator2018
       // fn_inf_0 keeps the uncorrected infiltration, and fn_inf starts from the same value. Only
       // the per-month H_V_inf.fn_inf is then scaled by the mechanical factor.
       float fn_inf = fn_inf_0 = pZone.ResultsParameterZone.fn_50 * pZone.ResultsParameterZone.fe_wind * pZone.ResultsParameterZone.ff_ADT;
-      // Location value 2 gets no infiltration at all, in either case or any month.
-      if ((int) pZone.ZoneVentilation.enumLocatedInBuilding == 2)
+      // A zone inside the building gets no infiltration at all, in either case or any month.
+      if (pZone.ZoneVentilation.enumLocatedInBuilding == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.LocatedInBuilding.Inside)
       {
         this.SetInfiltrationForAllMonths(pZone, 0.0f, 0.0f);
       }
@@ -247,7 +247,7 @@ namespace SyraTia.P2Calculator2018
             // Neither q50 nor n50 was entered. An error is raised, and the default q50 is still
             // used so the calculation can go on.
             if (this.theAdditionalInterfaces.theEvents != null)
-              this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short) 25, "P2_Calculator_Error_0009", true);
+              this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, DIN18599DataModel.DIN18599Enumerations.P0Enums.ErrorObject.P0ZoneProperties, "P2_Calculator_Error_0009", true);
           }
           pZone.ResultsParameterZone.fq_50 = airTightnessForBasedInF50;
           pZone.ResultsParameterZone.fn_50 = airTightnessForBasedInF50 * fA / pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV;
@@ -259,7 +259,7 @@ namespace SyraTia.P2Calculator2018
           pZone.ResultsParameterZone.fq_50 = -1f;
           pZone.ResultsParameterZone.fn_50 = pZone.ZoneVentilation.fn_50_design;
           if (pZone.ResultsParameterZone.fn_50 < 0.0099999997764825821 && this.theAdditionalInterfaces.theEvents != null)
-            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short) 25, "P2_Calculator_Error_0010", true);
+            this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, DIN18599DataModel.DIN18599Enumerations.P0Enums.ErrorObject.P0ZoneProperties, "P2_Calculator_Error_0010", true);
         }
       }
       else if (pBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fV > 1500.0)
@@ -422,7 +422,7 @@ namespace SyraTia.P2Calculator2018
         return;
       int month = 0;
       P0MonthlyValue p0MonthlyValue = new P0MonthlyValue();
-      if ((int) pZone.ZoneVentilation.enumLocatedInBuilding != 2)
+      if (pZone.ZoneVentilation.enumLocatedInBuilding != (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.LocatedInBuilding.Inside)
       {
         // The monthly design values are summed first, so that fValue can decide whether any design
         // input exists at all.
@@ -440,7 +440,7 @@ namespace SyraTia.P2Calculator2018
           if (pZone.ZoneVentilation.fDistanceLayersOfDoubleSkinFacades > 0.49899998307228088)
           {
             if (pZone.ZoneVentilation.fA_GDF < 0.0 && this.theAdditionalInterfaces.theEvents != null)
-              this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short) 5, "P2_DataModel_Error_0002", true);
+              this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, DIN18599DataModel.DIN18599Enumerations.P0Enums.ErrorObject.P2ZoneVentilation, "P2_DataModel_Error_0002", true);
             if (pZone.ZoneVentilation.fz_GDF_design > 9.9999997473787516E-05)
               fz_GDF = pZone.ZoneVentilation.fz_GDF_design;
             for (month = 0; month < 12; ++month)
