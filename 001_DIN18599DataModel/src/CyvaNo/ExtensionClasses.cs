@@ -299,21 +299,21 @@ namespace CyvaNo
         return;
 
       //calculation EnergyPerConditionedArea
-      calcStepOne(EnergyBalance.EnergyAbsolute,
+      calcPerArea(EnergyBalance.EnergyAbsolute,
                   EnergyBalance.EnergyPerConditionedArea = new BaseEnergyForConditionedAreas(),
-                  (float) energyBalanceField.TotalConditionedArea);
+                  energyBalanceField.TotalConditionedArea);
 
       // calculation EnvergyPerTotalArea
-      calcStepOne(EnergyBalance.EnergyAbsolute,
+      calcPerArea(EnergyBalance.EnergyAbsolute,
                   EnergyBalance.EnergyPerTotalArea = new BaseEnergyForConditionedAreas(),
-                  (float) EnergyBalance.TotalServicedArea);
+                  EnergyBalance.TotalServicedArea);
 
       // calculation ExpenditureNumber
       calcExpenditureNumber(EnergyBalance.EnergyAbsolute,
                             EnergyBalance.ExpenditureNumber = new BaseEnergyForConditionedAreas());
     }
 
-    private void calcStepOne(BaseEnergyForConditionedAreas source, BaseEnergyForConditionedAreas target, float pArea)
+    private void calcPerArea(BaseEnergyForConditionedAreas source, BaseEnergyForConditionedAreas target, float pArea)
     {
       if (pArea < 0.001f)
         return;
