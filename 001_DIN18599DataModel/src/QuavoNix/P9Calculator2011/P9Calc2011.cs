@@ -311,14 +311,14 @@ namespace QuavoNix.P9Calculator2011
           pGen.ff_perf = pGen.ff_perf_design;
         else
           pGen.ff_perf = this.theAdditionalInterfaces.theP58MethodParameters.Get_PV_f_perf(pGen.enumTechnology, pGen.enumVentilation);
-        P0MonthlyValue p0MonthlyValue = new P0MonthlyValue();
-        p0MonthlyValue.ImportFloatArray(pClimate.GetRadiation(pGen.enumOrientation, pGen.fIncline));
+        P0MonthlyValue I_rad_tilted_sol_m = new P0MonthlyValue();
+        I_rad_tilted_sol_m.ImportFloatArray(pClimate.GetRadiation(pGen.enumOrientation, pGen.fIncline));
         for (int index = 0; index < 12; ++index)
         {
           float fDays = DIN18599Utilities.Utilities.GetDaysPerMonth()[index];
           // Converts mean irradiance to monthly energy: for example 100 * 31 days * 24 h / 1000 =
           // 74.4 per month.
-          pGen.E_sol.fValues[index] = p0MonthlyValue.fValues[index] * fDays * 24f / 1000f;
+          pGen.E_sol.fValues[index] = I_rad_tilted_sol_m.fValues[index] * fDays * 24f / 1000f;
         }
         pGen.E_sol.AddUpAverage();
         for (int index = 0; index < 12; ++index)

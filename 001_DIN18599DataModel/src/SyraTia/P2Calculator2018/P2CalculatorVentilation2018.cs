@@ -421,7 +421,7 @@ namespace SyraTia.P2Calculator2018
       if (pZone.ResultsParameterZone.IsHeated && pZone.ResultsParameterZone.IsCooled)
         return;
       int month = 0;
-      P0MonthlyValue p0MonthlyValue = new P0MonthlyValue();
+      P0MonthlyValue fn_ue = new P0MonthlyValue();
       if (pZone.ZoneVentilation.enumLocatedInBuilding != (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.LocatedInBuilding.Inside)
       {
         // The monthly design values are summed first, so that fValue can decide whether any design
@@ -430,7 +430,7 @@ namespace SyraTia.P2Calculator2018
         if (pZone.ZoneVentilation.n_ue_design.fValue > 0.10000000149011612)
         {
           for (month = 0; month < 12; ++month)
-            p0MonthlyValue[month] = pZone.ZoneVentilation.n_ue_design[month];
+            fn_ue[month] = pZone.ZoneVentilation.n_ue_design[month];
         }
         else if (pZone.enumTypeUnconditionedZone == (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.UnconditionedZoneType.Double_Skin_Facade)
         {
@@ -454,25 +454,25 @@ namespace SyraTia.P2Calculator2018
               if (fA_GDF_areo < 9.9999997473787516E-05)
                 fA_GDF_areo = 0.0f;
               pZone.ResultsParameterZone.A_GDF_areo[month] = fA_GDF_areo;
-              p0MonthlyValue[month] = fz_GDF * fA_GDF_areo;
+              fn_ue[month] = fz_GDF * fA_GDF_areo;
             }
           }
           else
           {
             for (month = 0; month < 12; ++month)
-              p0MonthlyValue[month] = 10f;
+              fn_ue[month] = 10f;
           }
         }
         else
         {
           for (month = 0; month < 12; ++month)
-            p0MonthlyValue[month] = 0.6f;
+            fn_ue[month] = 0.6f;
         }
       }
       else
       {
         for (month = 0; month < 12; ++month)
-          p0MonthlyValue[month] = 0.0f;
+          fn_ue[month] = 0.0f;
       }
       // Heating results are filled only for zones that are not heated and that have a heating
       // result object.
@@ -480,7 +480,7 @@ namespace SyraTia.P2Calculator2018
       {
         P2ResultsUnconditionedZoneCaseHeating zoneCaseHeating = pZone.P2Results.Theta_u_h;
         for (month = 0; month < 12; ++month)
-          zoneCaseHeating.n_ue[month] = p0MonthlyValue[month];
+          zoneCaseHeating.n_ue[month] = fn_ue[month];
       }
       // Cooling results are filled only for uncooled zones flagged for that calculation that have
       // a result object.
@@ -488,7 +488,7 @@ namespace SyraTia.P2Calculator2018
         return;
       P2ResultsUnconditionedZoneCaseCooling zoneCaseCooling = pZone.P2Results.Theta_u_c;
       for (month = 0; month < 12; ++month)
-        zoneCaseCooling.n_ue[month] = p0MonthlyValue[month];
+        zoneCaseCooling.n_ue[month] = fn_ue[month];
     }
   }
 }
