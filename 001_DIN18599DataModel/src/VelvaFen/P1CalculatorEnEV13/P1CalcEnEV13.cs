@@ -13,7 +13,7 @@ namespace VelvaFen.P1CalculatorEnEV13
         public P1CalcEnEV13(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
           : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
-            CheckConsistency = new cp(pAdditionalInterfaces, pCalculatorsInterfaces);
+            CheckConsistency = new P1CheckConsistencyEnEV13(pAdditionalInterfaces, pCalculatorsInterfaces);
         }
 
         protected internal override float GetPrimaryEnergyFactor(DIN18599Building pBuilding, P1EnergySource pESrc, P1Enums.TypeOfPrimaryEnergyFactor pTypeOfPrimaryEnergyFactor)

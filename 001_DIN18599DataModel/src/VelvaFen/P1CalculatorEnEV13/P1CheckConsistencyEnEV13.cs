@@ -13,9 +13,9 @@ using System;
 
 namespace VelvaFen.P1CalculatorEnEV13
 {
-  internal class cp : QuavoNix.P1Calculator2011.P1CheckConsistency2011
+  internal class P1CheckConsistencyEnEV13 : QuavoNix.P1Calculator2011.P1CheckConsistency2011
   {
-    protected internal cp(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
+    protected internal P1CheckConsistencyEnEV13(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
       : base(pAdditionalInterfaces, pCalculatorsInterfaces)
     { }
 
