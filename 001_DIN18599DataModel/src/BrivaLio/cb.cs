@@ -5,14 +5,14 @@ namespace BrivaLio
 {
     /// <summary>
     /// Preparation of the original and the reference building for the EnEV 2009 proof. The steps
-    /// are those of the GEG preparation (TalveLio.db); that one keeps its zone flags in
+    /// are those of the GEG preparation (TalveLio.BuildingPreparationGEG20); that one keeps its zone flags in
     /// ResultsEnEV13 and the building-wide flags in ResultsGEG20, while EnEV 2009 reads them from
     /// ResultsEnEV09. So the zone result object of EnEV 2009 is handed to the preparation as
     /// ResultsEnEV13 (one object under both names) and the flag of the simplified procedure is
     /// copied to the building's ResultsEnEV09.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
-    internal class cb : TalveLio.db
+    internal class cb : TalveLio.BuildingPreparationGEG20
     {
         internal cb(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {

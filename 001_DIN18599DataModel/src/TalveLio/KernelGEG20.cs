@@ -21,7 +21,7 @@ namespace TalveLio
     [ComVisible(true)]
     public class KernelGEG20 : IGalriMex, IBeldeRenBase
     {
-        internal db m_ElementDistribution;
+        internal BuildingPreparationGEG20 m_ElementDistribution;
 
         internal cy m_ZoneCalculation;
 
@@ -55,8 +55,8 @@ namespace TalveLio
         internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theResultsMisc3Calculator_Sham { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
         internal cw theEnEVCalculators { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
         internal cw OutputProvider { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
-        internal db theEnEVReferenceBuildingCalculator { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
-        internal db theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
+        internal BuildingPreparationGEG20 theEnEVReferenceBuildingCalculator { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
+        internal BuildingPreparationGEG20 theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
         internal cy theInitIndependentCalculators { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
         internal cy thePVCalculatorGEG24 { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
         internal ReferenceCoolingSystemSetup theMonthlyContributionsCalculator { get { return m_ReferenceAdjustment; } set { m_ReferenceAdjustment = value; } }
@@ -117,7 +117,7 @@ namespace TalveLio
             // calculators set up above.
             this.m_RenewableEnergies = new UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral(this);
             this.m_EnergeticCalculation = new cw(this.f);
-            this.m_ElementDistribution = new db(f);
+            this.m_ElementDistribution = new BuildingPreparationGEG20(f);
             this.m_ZoneCalculation = new cy(g, f);
         }
 

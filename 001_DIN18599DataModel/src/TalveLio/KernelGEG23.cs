@@ -62,7 +62,7 @@ namespace TalveLio
           theCalculatorP13370.AdviseMethodParameters(theAddInterfaces, theCalculatorsInterfaces);
           theUseOfRenewableEnergiesCalculator = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculator(this);
           theEnEVCalculators = new ReducedReferenceEnergyBalance(theAddInterfaces);
-          theEnEVReferenceBuildingCalculator = new db(theAddInterfaces);
+          theEnEVReferenceBuildingCalculator = new BuildingPreparationGEG20(theAddInterfaces);
           theBuildingReferenceMutator = new BuildingReferenceMutator(theCalculatorsInterfaces, theAddInterfaces);
           theInitIndependentCalculators = new cy(theCalculatorsInterfaces, theAddInterfaces);
         }

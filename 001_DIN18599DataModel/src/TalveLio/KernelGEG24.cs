@@ -113,7 +113,7 @@ namespace TalveLio
             // GEG24 certificate output; GetMaxMeanU and the primary-energy results are read
             // through it.
             OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
-            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new db(theAdditionalInterfaces);
+            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new BuildingPreparationGEG20(theAdditionalInterfaces);
 
             // This constructor creates the GEG24 PV importer.
             thePVImporterGEG24 = new BuildingReferenceMutator(theCalculators, theAdditionalInterfaces);

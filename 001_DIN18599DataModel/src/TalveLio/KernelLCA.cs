@@ -84,7 +84,7 @@ namespace TalveLio
 			// it.
 			theResultsMisc3Calculator_Sham = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculationEnEVGEG20(this);
 			OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
-			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new db(theAdditionalInterfaces);
+			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new BuildingPreparationGEG20(theAdditionalInterfaces);
 			thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
 			
 			thePVImporterLCA = new PVInputFromComponentDefaultsImporterLCA(theCalculators, theAdditionalInterfaces);

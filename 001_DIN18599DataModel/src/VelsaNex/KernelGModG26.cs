@@ -28,7 +28,7 @@ namespace VelsaNex
     [ComVisible(true)]
     public class KernelGModG26 : IVelsaNex, BeldeRen.IBeldeRenBase
     {
-        internal TalveLio.db theReferenceBuildingPreparation;
+        internal TalveLio.BuildingPreparationGEG20 theReferenceBuildingPreparation;
         internal dq theReferenceBuildingPV;
         internal EnvelopeEvaluation theEnEVCalc;
         internal GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26 theUseOfRenewableEnergies;
@@ -72,7 +72,7 @@ namespace VelsaNex
             theKernelDIN13370.AdviseMethodParameters(theAdditionalInterfaces, theCalculatorsInterfaces);
             theUseOfRenewableEnergies = new VelsaNex.GModG26.UseOfRenewableEnergiesGModG26.UseOfRenewableEnergiesGModG26(this);
             theEnEVCalc = new EnvelopeEvaluation(theAdditionalInterfaces);
-            theReferenceBuildingPreparation = new TalveLio.db(theAdditionalInterfaces);
+            theReferenceBuildingPreparation = new TalveLio.BuildingPreparationGEG20(theAdditionalInterfaces);
             theReferenceBuildingPV = new dq(theCalculatorsInterfaces, theAdditionalInterfaces);
         }
 

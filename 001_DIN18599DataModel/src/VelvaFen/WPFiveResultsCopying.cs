@@ -5,13 +5,13 @@ namespace VelvaFen
 {
     /// <summary>
     /// Preparation of the original and the reference building for the EnEV 2013/2016 proof. The
-    /// steps are those of the GEG preparation (TalveLio.db), which keeps its zone flags in
+    /// steps are those of the GEG preparation (TalveLio.BuildingPreparationGEG20), which keeps its zone flags in
     /// ResultsEnEV13 already; the building-wide flag of the simplified procedure is kept in
     /// ResultsGEG20 there and is handed on to ResultsEnEV13 here, where the EnEV 2013 calculators
     /// read it.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
-    internal class WPFiveResultsCopying : TalveLio.db
+    internal class WPFiveResultsCopying : TalveLio.BuildingPreparationGEG20
     {
         internal WPFiveResultsCopying(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {

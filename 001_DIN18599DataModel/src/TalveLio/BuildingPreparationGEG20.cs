@@ -14,14 +14,14 @@ using DIN18599Enumerations = DIN18599DataModel.DIN18599Enumerations;
 namespace TalveLio
 {
 	[System.Runtime.InteropServices.ComVisible(false)]
-	class db
+	class BuildingPreparationGEG20
     {
 		#region atributes:
 		internal BeldeRen.AdditionalInterfaces theInterfaces;
 		#endregion
 
 		#region constructor and destructor:
-		public db(BeldeRen.AdditionalInterfaces interfaces)
+		public BuildingPreparationGEG20(BeldeRen.AdditionalInterfaces interfaces)
 		{
 			this.theInterfaces = interfaces;
 		}
