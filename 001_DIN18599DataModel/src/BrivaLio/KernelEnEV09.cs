@@ -30,7 +30,7 @@ namespace BrivaLio
 	[ComVisible(true)]
 	public class KernelEnEV09 : IBrivaLio, BeldeRen.IBeldeRenBase
 	{
-		private cb buildingPreparer;
+		private BuildingPreparationEnEV09 buildingPreparer;
 		private cc referenceParameterizer;
 		private BeldeRen.P1NavigatorCalulationControl calculationControl;
 		private EnEV09Calculation resultEvaluator;
@@ -86,7 +86,7 @@ namespace BrivaLio
 			// because both receive g.
 			calculationControl = new BeldeRen.P1NavigatorCalulationControl(f, g);
 			din13370Kernel.AdviseMethodParameters(f, g);  // notwending für die Berechnung der Jahresschichtlinien für das Erdreich (DIN13370)
-			buildingPreparer = new cb(f);
+			buildingPreparer = new BuildingPreparationEnEV09(f);
 			referenceParameterizer = new cc(f);
 			resultEvaluator = new EnEV09Calculation(f);
             // The supplement calculator is initialised last, since it receives this fully built
@@ -148,9 +148,9 @@ namespace BrivaLio
 			try
 			{
                 // From here on, every exit path calls buildingPreparer.RestoreOriginalUserProfiles on the original building.
-                // Without that call, changes made by buildingPreparer.a would remain on the
+                // Without that call, changes made by buildingPreparer.PrepareOriginalBuildingEnEV09 would remain on the
                 // caller's object.
-                buildingPreparer.a(originalBuilding);
+                buildingPreparer.PrepareOriginalBuildingEnEV09(originalBuilding);
 			}
 			catch (Exception ex)
 			{
@@ -192,14 +192,14 @@ namespace BrivaLio
 				g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(building, 10);
 				building.GenerateZoneHVACConfig();
 				g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(building);
-				// buildingPreparer.i is called both before and after the consistency checks,
+				// buildingPreparer.MarkExtensionZonesEnEV09 is called both before and after the consistency checks,
 				// because those checks can change the values it copies from the original building.
-				buildingPreparer.i(originalBuilding, building);
+				buildingPreparer.MarkExtensionZonesEnEV09(originalBuilding, building);
 				buildingPreparer.AdjustConditioningOfZones(building);
 				g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(building);
 				g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(building);
-				buildingPreparer.i(originalBuilding, building);
-				buildingPreparer.j(originalBuilding, building, isKfW);
+				buildingPreparer.MarkExtensionZonesEnEV09(originalBuilding, building);
+				buildingPreparer.PrepareReferenceBuildingEnEV09(originalBuilding, building, isKfW);
 				g.CalculatorP1.CheckConsistency.DetermineNetEnergyForDHWForRefBuilding(building);
 				bool considerCentralHVAC = true;
 				// For an extension under the named EnEV article, central HVAC is considered only

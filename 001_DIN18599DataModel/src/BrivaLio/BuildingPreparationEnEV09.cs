@@ -12,16 +12,16 @@ namespace BrivaLio
     /// copied to the building's ResultsEnEV09.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
-    internal class cb : TalveLio.BuildingPreparationGEG20
+    internal class BuildingPreparationEnEV09 : TalveLio.BuildingPreparationGEG20
     {
-        internal cb(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        internal BuildingPreparationEnEV09(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {
         }
 
         /// <summary>
         /// Services to consider and the simplified procedure for the original building.
         /// </summary>
-        internal void a(DIN18599Building pBuilding)
+        internal void PrepareOriginalBuildingEnEV09(DIN18599Building pBuilding)
         {
             ShareZoneResults(pBuilding);
             DetermineServicesToConsider(pBuilding, false);
@@ -32,7 +32,7 @@ namespace BrivaLio
         /// Extension zones of both buildings; the reference building has fresh zone results after
         /// its preparation, so both are shared again first.
         /// </summary>
-        internal void i(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding)
+        internal void MarkExtensionZonesEnEV09(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding)
         {
             ShareZoneResults(pOriginalBuilding);
             ShareZoneResults(pReferenceBuilding);
@@ -43,7 +43,7 @@ namespace BrivaLio
         /// Reference lighting, ventilation and envelope; the reference building takes the flags of
         /// the original building.
         /// </summary>
-        internal void j(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding, bool pWithOverrulingForKfW)
+        internal void PrepareReferenceBuildingEnEV09(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding, bool pWithOverrulingForKfW)
         {
             ShareZoneResults(pReferenceBuilding);
             if (pReferenceBuilding.ResultsGEG20 == null)
