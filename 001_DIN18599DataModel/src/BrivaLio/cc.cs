@@ -5,12 +5,12 @@ namespace BrivaLio
 {
     /// <summary>
     /// Reference technology of the EnEV 2009 reference building: the heat generation of the GEG
-    /// reference (TalveLio.cy), which the EnEV 2009 reference technology of Anlage 1 and 2 shares.
+    /// reference (TalveLio.ReferenceHeatGenerationSetup), which the EnEV 2009 reference technology of Anlage 1 and 2 shares.
     /// In the KfW mode the decentral electric DHW heaters of the building are replaced by the
     /// reference technology as well.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
-    internal class cc : TalveLio.cy
+    internal class cc : TalveLio.ReferenceHeatGenerationSetup
     {
         internal cc(AdditionalInterfaces pAdditionalInterfaces) : base(new CalculatorsInterfaces(), pAdditionalInterfaces)
         {

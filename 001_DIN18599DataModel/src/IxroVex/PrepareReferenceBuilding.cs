@@ -5,11 +5,11 @@ namespace IxroVex
 {
 	/// <summary>
 	/// Preparation of the reference building for the EnEV 2007 proof: it gets the heat generation
-	/// of the reference technology (TalveLio.cy). The reference building is a clone of the original
+	/// of the reference technology (TalveLio.ReferenceHeatGenerationSetup). The reference building is a clone of the original
 	/// building, so its own zones serve as the source of the zone data.
 	/// </summary>
 	[System.Runtime.InteropServices.ComVisible(false)]
-	internal class PrepareReferenceBuilding : TalveLio.cy
+	internal class PrepareReferenceBuilding : TalveLio.ReferenceHeatGenerationSetup
 	{
 		public PrepareReferenceBuilding()
 			: base(new CalculatorsInterfaces(), new AdditionalInterfaces())

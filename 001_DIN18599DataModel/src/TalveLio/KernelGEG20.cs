@@ -23,7 +23,7 @@ namespace TalveLio
     {
         internal BuildingPreparationGEG20 m_ElementDistribution;
 
-        internal cy m_ZoneCalculation;
+        internal ReferenceHeatGenerationSetup m_ZoneCalculation;
 
         internal cw m_EnergeticCalculation;
 
@@ -57,8 +57,8 @@ namespace TalveLio
         internal cw OutputProvider { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
         internal BuildingPreparationGEG20 theEnEVReferenceBuildingCalculator { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
         internal BuildingPreparationGEG20 theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
-        internal cy theInitIndependentCalculators { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
-        internal cy thePVCalculatorGEG24 { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
+        internal ReferenceHeatGenerationSetup theInitIndependentCalculators { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
+        internal ReferenceHeatGenerationSetup thePVCalculatorGEG24 { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
         internal ReferenceCoolingSystemSetup theMonthlyContributionsCalculator { get { return m_ReferenceAdjustment; } set { m_ReferenceAdjustment = value; } }
         internal ReferenceCoolingSystemSetup theReferenceBuildingCreatorGEG20 { get { return m_ReferenceAdjustment; } set { m_ReferenceAdjustment = value; } }
 
@@ -118,7 +118,7 @@ namespace TalveLio
             this.m_RenewableEnergies = new UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral(this);
             this.m_EnergeticCalculation = new cw(this.f);
             this.m_ElementDistribution = new BuildingPreparationGEG20(f);
-            this.m_ZoneCalculation = new cy(g, f);
+            this.m_ZoneCalculation = new ReferenceHeatGenerationSetup(g, f);
         }
 
         /// <summary>

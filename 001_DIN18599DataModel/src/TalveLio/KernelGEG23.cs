@@ -64,7 +64,7 @@ namespace TalveLio
           theEnEVCalculators = new ReducedReferenceEnergyBalance(theAddInterfaces);
           theEnEVReferenceBuildingCalculator = new BuildingPreparationGEG20(theAddInterfaces);
           theBuildingReferenceMutator = new BuildingReferenceMutator(theCalculatorsInterfaces, theAddInterfaces);
-          theInitIndependentCalculators = new cy(theCalculatorsInterfaces, theAddInterfaces);
+          theInitIndependentCalculators = new ReferenceHeatGenerationSetup(theCalculatorsInterfaces, theAddInterfaces);
         }
 
         public DIN18599DataModel.P0GeneralModel.DIN18599Building CalculateForGEG23(DIN18599DataModel.P0GeneralModel.DIN18599Building pOriginalBuilding)

@@ -119,7 +119,7 @@ namespace TalveLio
             thePVImporterGEG24 = new BuildingReferenceMutator(theCalculators, theAdditionalInterfaces);
 
             // Used on the reference building before its full calculation.
-            thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
+            thePVCalculatorGEG24 = new ReferenceHeatGenerationSetup(theCalculators, theAdditionalInterfaces);
         }
 
         /// <summary>

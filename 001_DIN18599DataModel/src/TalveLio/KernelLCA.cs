@@ -85,7 +85,7 @@ namespace TalveLio
 			theResultsMisc3Calculator_Sham = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculationEnEVGEG20(this);
 			OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
 			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new BuildingPreparationGEG20(theAdditionalInterfaces);
-			thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
+			thePVCalculatorGEG24 = new ReferenceHeatGenerationSetup(theCalculators, theAdditionalInterfaces);
 			
 			thePVImporterLCA = new PVInputFromComponentDefaultsImporterLCA(theCalculators, theAdditionalInterfaces);
 			

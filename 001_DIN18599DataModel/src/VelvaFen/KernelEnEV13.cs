@@ -39,7 +39,7 @@ namespace VelvaFen
 		#region Methods and Variables for Internal Steps
         private FinalEnergyAndPrimaryEnergyCalculator theBuildingComparison;
 		private WPFiveResultsCopying theBuildingCopying;
-		private TalveLio.cy thePrimaryEnergyHHandler;
+		private TalveLio.ReferenceHeatGenerationSetup thePrimaryEnergyHHandler;
 		private EnEV13ReferenceCoolingAdjustment thePrimaryEnergyPCalculation = new EnEV13ReferenceCoolingAdjustment();
 		#endregion
 
@@ -81,7 +81,7 @@ namespace VelvaFen
 			theSupplement2Calc.InitFenraRio(theAddedInterfaces, theCalcs, this);
 			theBuildingComparison = new FinalEnergyAndPrimaryEnergyCalculator(this.theAddedInterfaces);
 			theBuildingCopying = new WPFiveResultsCopying(this.theAddedInterfaces);
-			thePrimaryEnergyHHandler = new TalveLio.cy(this.theCalcs, this.theAddedInterfaces);
+			thePrimaryEnergyHHandler = new TalveLio.ReferenceHeatGenerationSetup(this.theCalcs, this.theAddedInterfaces);
 		}
 
         #region Normal functions. Entry point for Normal routines

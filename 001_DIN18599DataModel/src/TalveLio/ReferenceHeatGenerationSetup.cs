@@ -18,7 +18,7 @@ namespace TalveLio
     /// cooling (ReferenceCoolingSystemSetup) and before the reference PV system is set.
     /// </summary>
     [ComVisible(false)]
-    internal class cy
+    internal class ReferenceHeatGenerationSetup
     {
         internal AdditionalInterfaces theAdditionalInterfaces;
         internal CalculatorsInterfaces theCalculatorsInterfaces;
@@ -34,7 +34,7 @@ namespace TalveLio
         /// </summary>
         protected internal bool bKeepDecentralElectricDHW = true;
 
-        internal cy(CalculatorsInterfaces pCalculatorsInterfaces, AdditionalInterfaces pAdditionalInterfaces)
+        internal ReferenceHeatGenerationSetup(CalculatorsInterfaces pCalculatorsInterfaces, AdditionalInterfaces pAdditionalInterfaces)
         {
             theCalculatorsInterfaces = pCalculatorsInterfaces;
             theAdditionalInterfaces = pAdditionalInterfaces;
