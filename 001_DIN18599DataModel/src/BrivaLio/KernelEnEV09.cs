@@ -31,7 +31,7 @@ namespace BrivaLio
 	public class KernelEnEV09 : IBrivaLio, BeldeRen.IBeldeRenBase
 	{
 		private BuildingPreparationEnEV09 buildingPreparer;
-		private cc referenceParameterizer;
+		private ReferenceHeatGenerationSetupEnEV09 referenceParameterizer;
 		private BeldeRen.P1NavigatorCalulationControl calculationControl;
 		private EnEV09Calculation resultEvaluator;
 		private ReferenceCoolingCodeCreator airConditioningAdjuster = new ReferenceCoolingCodeCreator();
@@ -87,7 +87,7 @@ namespace BrivaLio
 			calculationControl = new BeldeRen.P1NavigatorCalulationControl(f, g);
 			din13370Kernel.AdviseMethodParameters(f, g);  // notwending für die Berechnung der Jahresschichtlinien für das Erdreich (DIN13370)
 			buildingPreparer = new BuildingPreparationEnEV09(f);
-			referenceParameterizer = new cc(f);
+			referenceParameterizer = new ReferenceHeatGenerationSetupEnEV09(f);
 			resultEvaluator = new EnEV09Calculation(f);
             // The supplement calculator is initialised last, since it receives this fully built
             // kernel.
@@ -115,7 +115,7 @@ namespace BrivaLio
 			// The KfW switch goes to the reference parameterizer before any other step. This
 			// happens even when the building is null, so the reference rules always match the
 			// latest call.
-			referenceParameterizer.a(isKfW);
+			referenceParameterizer.SetOverrulingForKfW(isKfW);
 			if (originalBuilding == null)
 			{
 				if (f.theEvents != null)
@@ -225,7 +225,7 @@ namespace BrivaLio
 						}
 					}
 					airConditioningAdjuster.CreateCoolingCodeLists(building);
-					referenceParameterizer.b(building, originalBuilding);
+					referenceParameterizer.SetUpReferenceHeatGeneration(building, originalBuilding);
 				}
 				g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(building, true);
 			}

@@ -10,21 +10,21 @@ namespace BrivaLio
     /// reference technology as well.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
-    internal class cc : TalveLio.ReferenceHeatGenerationSetup
+    internal class ReferenceHeatGenerationSetupEnEV09 : TalveLio.ReferenceHeatGenerationSetup
     {
-        internal cc(AdditionalInterfaces pAdditionalInterfaces) : base(new CalculatorsInterfaces(), pAdditionalInterfaces)
+        internal ReferenceHeatGenerationSetupEnEV09(AdditionalInterfaces pAdditionalInterfaces) : base(new CalculatorsInterfaces(), pAdditionalInterfaces)
         {
         }
 
         /// <summary>
         /// Set before every calculation, so the rules always match the latest call.
         /// </summary>
-        internal void a(bool pWithOverrulingForKfW)
+        internal void SetOverrulingForKfW(bool pWithOverrulingForKfW)
         {
             bKeepDecentralElectricDHW = !pWithOverrulingForKfW;
         }
 
-        internal void b(DIN18599Building pReferenceBuilding, DIN18599Building pOriginalBuilding)
+        internal void SetUpReferenceHeatGeneration(DIN18599Building pReferenceBuilding, DIN18599Building pOriginalBuilding)
         {
             BeforeMainCalculaitionForReferenceBuilding(pReferenceBuilding, pOriginalBuilding);
         }
