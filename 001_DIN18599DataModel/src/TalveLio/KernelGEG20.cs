@@ -25,7 +25,7 @@ namespace TalveLio
 
         internal ReferenceHeatGenerationSetup m_ZoneCalculation;
 
-        internal cw m_EnergeticCalculation;
+        internal ResultsCalculatorGEG20 m_EnergeticCalculation;
 
         internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral m_RenewableEnergies;
 
@@ -53,8 +53,8 @@ namespace TalveLio
         internal DIN13370ForEvdaNia.DIN13370ForKernel theMethodParametersInterface { get { return h; } set { h = value; } }
         internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theUseOfRenewableEnergiesCalculator { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
         internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theResultsMisc3Calculator_Sham { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
-        internal cw theEnEVCalculators { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
-        internal cw OutputProvider { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
+        internal ResultsCalculatorGEG20 theEnEVCalculators { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
+        internal ResultsCalculatorGEG20 OutputProvider { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
         internal BuildingPreparationGEG20 theEnEVReferenceBuildingCalculator { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
         internal BuildingPreparationGEG20 theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 { get { return m_ElementDistribution; } set { m_ElementDistribution = value; } }
         internal ReferenceHeatGenerationSetup theInitIndependentCalculators { get { return m_ZoneCalculation; } set { m_ZoneCalculation = value; } }
@@ -116,7 +116,7 @@ namespace TalveLio
             // The helper objects are created last because they depend on the interfaces and
             // calculators set up above.
             this.m_RenewableEnergies = new UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral(this);
-            this.m_EnergeticCalculation = new cw(this.f);
+            this.m_EnergeticCalculation = new ResultsCalculatorGEG20(this.f);
             this.m_ElementDistribution = new BuildingPreparationGEG20(f);
             this.m_ZoneCalculation = new ReferenceHeatGenerationSetup(g, f);
         }

@@ -7,11 +7,11 @@ namespace TalveLio
     /// Reference balance whose notional building is scaled with a reduction factor of 0.55, and
     /// which adds no PV bonus.
     /// </summary>
-    internal class ReducedReferenceEnergyBalance : cw
+    internal class ReducedReferenceEnergyBalance : ResultsCalculatorGEG20
     {
         internal ReducedReferenceEnergyBalance(BeldeRen.AdditionalInterfaces additionalInterfaces) : base(additionalInterfaces)
         {
-            this.fnx = additionalInterfaces;
+            this.theAdditionalInterfaces = additionalInterfaces;
         }
 
         /// <summary>

@@ -12,13 +12,13 @@ using P9Renewable = DIN18599DataModel.P9Renewable;
 
 namespace TalveLio
 {
-	internal class cw
+	internal class ResultsCalculatorGEG20
 	{
-        internal BeldeRen.AdditionalInterfaces fnx;
+        internal BeldeRen.AdditionalInterfaces theAdditionalInterfaces;
 
-        internal cw(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
+        internal ResultsCalculatorGEG20(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
         {
-            fnx = pAdditionalInterfaces;
+            theAdditionalInterfaces = pAdditionalInterfaces;
         }
 
 
@@ -225,8 +225,8 @@ namespace TalveLio
                             // A cooled area above 450.01 m² raises the error through the events
                             // interface, when one is present. The surcharge is still computed
                             // afterwards.
-                            if (pOriginalBuilding.InputEnEV.fAreaOfCooledServiceArea > (9.0f * 50 + 0.01f) && fnx.theEvents != null)
-                                fnx.theEvents.TriggerError(pOriginalBuilding.strObjectID,44, "EnEV_Error_0006", "",true);
+                            if (pOriginalBuilding.InputEnEV.fAreaOfCooledServiceArea > (9.0f * 50 + 0.01f) && theAdditionalInterfaces.theEvents != null)
+                                theAdditionalInterfaces.theEvents.TriggerError(pOriginalBuilding.strObjectID,44, "EnEV_Error_0006", "",true);
                             // Example: 200 m² cooled gives 10,000 added to the real building, and
                             // 6,750 for a new reference building at 0.675.
                             fAreaTotalPrimEnergy = pOriginalBuilding.InputEnEV.fAreaOfCooledServiceArea * 50f;
