@@ -14,14 +14,14 @@ namespace TalveLio
         DIN18599Building m_Building;
         DIN18599Building m_OriginalBuilding;
         P0Zone m_Zone;
-        internal AdditionalInterfaces d;
-        internal CalculatorsInterfaces e = new CalculatorsInterfaces();
+        internal AdditionalInterfaces additionalInterfaces;
+        internal CalculatorsInterfaces calculatorsInterfaces = new CalculatorsInterfaces();
         public BuildingReferenceMutator(CalculatorsInterfaces pCalculators, AdditionalInterfaces pAdditionalInterfaces) 
         {
             // The calculator set created by the field initializer is replaced by the one passed
             // in.
-            e = pCalculators;
-            d=pAdditionalInterfaces;
+            calculatorsInterfaces = pCalculators;
+            additionalInterfaces=pAdditionalInterfaces;
             }
         internal virtual void SetReferencePVSystem(DIN18599Building pBuild, DIN18599Building pOriginalBuilding)
         { }
