@@ -11,11 +11,11 @@ namespace TalveLio
 {
     internal class LCACalculatorGEG24
     {
-        internal AdditionalInterfaces fpy;
+        internal AdditionalInterfaces theAdditionalInterfaces;
 
         internal LCACalculatorGEG24(AdditionalInterfaces pAdditionalInterfaces)
         {
-            fpy = pAdditionalInterfaces;
+            theAdditionalInterfaces = pAdditionalInterfaces;
         }
 
         /// <summary>
@@ -82,17 +82,17 @@ namespace TalveLio
 
             foreach (LCAElevator elev in pInput.Elevators)
             {
-                sum += d(elev);
+                sum += GetElevatorEnergyDemand(elev);
             }
 
             // Each low-voltage system adds the full amount for the same net room area, so two
             // systems count twice.
             for (int i = 0; i < pInput.iNumberOfLowVoltageSystems; i++)
             {
-                sum += e(pInput.fArea_nrf);
+                sum += GetLowVoltageSystemEnergyDemand(pInput.fArea_nrf);
             }
 
-            sum += f(pInput.fVideoSurveilleidArea);
+            sum += GetVideoSurveillanceEnergyDemand(pInput.fVideoSurveilleidArea);
 
             for (int i = 0; i < 12; i++)
             {
@@ -125,7 +125,7 @@ namespace TalveLio
                         enumVelocity = elev.enumVelocity
                     };
 
-                    sum += d(pElevator);
+                    sum += GetElevatorEnergyDemand(pElevator);
                 }
                 if (pInput.enumLevelOfRequirement == LCAEnums.LevelQNG.Premium)
                 {
@@ -137,16 +137,16 @@ namespace TalveLio
                         enumVelocity = elev.enumVelocity
                     };
 
-                    sum += d(pElevator);
+                    sum += GetElevatorEnergyDemand(pElevator);
                 }
             }
 
             for (int i = 0; i < pInput.iNumberOfLowVoltageSystems; i++)
             {
-                sum += e(pInput.fArea_nrf);
+                sum += GetLowVoltageSystemEnergyDemand(pInput.fArea_nrf);
             }
 
-            sum += f(pInput.fVideoSurveilleidArea);
+            sum += GetVideoSurveillanceEnergyDemand(pInput.fVideoSurveilleidArea);
 
             for (int i = 0; i < 12; i++)
             {
@@ -159,119 +159,119 @@ namespace TalveLio
         /// <summary>
         /// um informative Höchstzahllasten (HöLa) des Aufzugs (wie in DIN EN 81-2)
         /// </summary>
-        public float d(LCAElevator dqq)
+        public float GetElevatorEnergyDemand(LCAElevator pElevator)
         {
-            if (dqq.enumEfficiencyClass == LCAEnums.EfficiencyClass.NotSet)
+            if (pElevator.enumEfficiencyClass == LCAEnums.EfficiencyClass.NotSet)
                 return 0;
 
-            if (dqq.enumNominalLoad == LCAEnums.NominalLoad.NotSet)
+            if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.NotSet)
                 return 0;
 
-            if (dqq.enumVelocity == LCAEnums.Velocity.NotSet)
+            if (pElevator.enumVelocity == LCAEnums.Velocity.NotSet)
                 return 0;
 
             // This check comes before indexing because category values are shifted down by one. A
             // category outside 1 to 5 would index past the five-entry tables.
-            if (dqq.enumCategory == LCAEnums.CategoryElevatorUsage.NotSet)
+            if (pElevator.enumCategory == LCAEnums.CategoryElevatorUsage.NotSet)
                 return 0;
 
-            switch (dqq.enumEfficiencyClass)
+            switch (pElevator.enumEfficiencyClass)
             {
                 case LCAEnums.EfficiencyClass.A:
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
                             // Example: class A, low load, low velocity, category 3 reads index 2,
                             // which is 1106.
-                            return fClassA_LowLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassA_LowLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassA_LowLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassA_LowLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassA_HighLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassA_HighLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassA_HighLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassA_HighLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
                     break;
                 case LCAEnums.EfficiencyClass.B:
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassB_LowLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassB_LowLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassB_LowLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassB_LowLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassB_HighLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassB_HighLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassB_HighLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassB_HighLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
                     break;
                 case LCAEnums.EfficiencyClass.C:
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassC_LowLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassC_LowLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassC_LowLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassC_LowLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassC_HighLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassC_HighLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassC_HighLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassC_HighLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
                     break;
                 case LCAEnums.EfficiencyClass.D:
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.LowNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassD_LowLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassD_LowLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassD_LowLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassD_LowLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
-                    if (dqq.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
+                    if (pElevator.enumNominalLoad == LCAEnums.NominalLoad.HighNominalLoad)
                     {
-                        if (dqq.enumVelocity == LCAEnums.Velocity.LowVelocity)
+                        if (pElevator.enumVelocity == LCAEnums.Velocity.LowVelocity)
                         {
-                            return fClassD_HighLoad_LowVelocity[(short)dqq.enumCategory - 1];
+                            return fClassD_HighLoad_LowVelocity[(short)pElevator.enumCategory - 1];
                         }
-                        else if (dqq.enumVelocity == LCAEnums.Velocity.HighVelocity)
+                        else if (pElevator.enumVelocity == LCAEnums.Velocity.HighVelocity)
                         {
-                            return fClassD_HighLoad_HighVelocity[(short)dqq.enumCategory - 1];
+                            return fClassD_HighLoad_HighVelocity[(short)pElevator.enumCategory - 1];
                         }
                     }
                     break;
@@ -286,25 +286,25 @@ namespace TalveLio
         /// um Hausanschluss
         /// </summary>
         /// <returns>kWh/m² NRF,a</returns>
-        public float e(float dqr)
+        public float GetLowVoltageSystemEnergyDemand(float pArea_nrf)
         {
-            if (dqr < 0)
+            if (pArea_nrf < 0)
                 return 0;
-            if (dqr > 1000)
-                return 0.7f * dqr;
+            if (pArea_nrf > 1000)
+                return 0.7f * pArea_nrf;
             else
-                return 0.95f * dqr;
+                return 0.95f * pArea_nrf;
         }
 
         /// <summary>
         /// um Videoüberwachung
         /// </summary>
-        public float f(float dqs)
+        public float GetVideoSurveillanceEnergyDemand(float pArea)
         {
-            if (dqs < 0)
+            if (pArea < 0)
                 return 0;
             else
-                return 0.6f * dqs;
+                return 0.6f * pArea;
         }
 
         /// <summary>
