@@ -17,27 +17,27 @@ namespace IxroVex
 	[System.Runtime.InteropServices.ComVisible(false)]
 	internal class PrepareVariantCalculation
 	{
-		internal AdditionalInterfaces fil;
-		public PrepareVariantCalculation(AdditionalInterfaces bzp)
+		internal AdditionalInterfaces theAdditionalInterfaces;
+		public PrepareVariantCalculation(AdditionalInterfaces pAdditionalInterfaces)
 		{
-			fil = bzp;
+			theAdditionalInterfaces = pAdditionalInterfaces;
 		}
-		internal void PrepareCalculation(DIN18599Building bzq)
+		internal void PrepareCalculation(DIN18599Building pBuilding)
 		{
 			// Define EnEV-Building
-			bzq.ResultsEnEV07 = new ResultsEnEVBuilding();
+			pBuilding.ResultsEnEV07 = new ResultsEnEVBuilding();
 
 			// Strom ist immer verfügbar
-			bzq.IsUsedEnergySourceAvailable(bzq.BuildingParameters.strEnergySourceIDForElectricalEnergy);
+			pBuilding.IsUsedEnergySourceAvailable(pBuilding.BuildingParameters.strEnergySourceIDForElectricalEnergy);
 
 			P10UserProfile usep;
-			P1EnergySource engs = bzq.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
+			P1EnergySource engs = pBuilding.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
 
 			// nicht erneurebarer Primärenergiefaktor wird ausgewertet
-			bzq.BuildingParameters.enTypeOfPrimaryEnergyFactor = TypeOfPrimaryEnergyFactor.NonRenewable;
+			pBuilding.BuildingParameters.enTypeOfPrimaryEnergyFactor = TypeOfPrimaryEnergyFactor.NonRenewable;
 
 			// ZonenParameter
-			foreach (P0Zone zone in bzq.Zones.Values)
+			foreach (P0Zone zone in pBuilding.Zones.Values)
 			{
 				// Only non-residential zones get flags; other zones keep the results they already
 				// had.
@@ -67,7 +67,7 @@ namespace IxroVex
 							zone.ResultsEnEV07.bConsiderHeating = true;
 							// Building-level flags are only ever set to true here, so any single
 							// qualifying zone switches the service on for the whole building.
-							bzq.ResultsEnEV07.bConsiderHeating = true;
+							pBuilding.ResultsEnEV07.bConsiderHeating = true;
 						}
 						else
 						{							
@@ -81,7 +81,7 @@ namespace IxroVex
 						if (((usep.fd_op_a/30f) > 2) && usep.ft_v_op_d > 2)
 						{
 							zone.ResultsEnEV07.bConsiderCooling = true;
-							bzq.ResultsEnEV07.bConsiderCooling = true;
+							pBuilding.ResultsEnEV07.bConsiderCooling = true;
 						}
 						else
 						{
@@ -92,7 +92,7 @@ namespace IxroVex
 						if (((usep.fd_op_a/30f) > 2) && usep.ft_v_op_d > 2)
 						{
 							zone.ResultsEnEV07.bConsiderSteam = true;
-							bzq.ResultsEnEV07.bConsiderSteam = true;
+							pBuilding.ResultsEnEV07.bConsiderSteam = true;
 						}
 						else
 						{
@@ -115,14 +115,14 @@ namespace IxroVex
 							if (dhw.fExternalDHWDemand > 0.2f)
 							{
 								zone.ResultsEnEV07.bConsiderDHW = true;
-								bzq.ResultsEnEV07.bConsiderDHW = true;
+								pBuilding.ResultsEnEV07.bConsiderDHW = true;
 								break;
 							}
 						}
 						else if (dhw.enumBasedOn == (short)P10Enums.DHWDemandBasedOn.Area)
 						{
 							zone.ResultsEnEV07.bConsiderDHW = true;
-							bzq.ResultsEnEV07.bConsiderDHW = true;
+							pBuilding.ResultsEnEV07.bConsiderDHW = true;
 						}
 						else
 						{
@@ -130,7 +130,7 @@ namespace IxroVex
 							if (dhw.ApproxDHWDemand.fValueBasedOnUse > 0.2f)
 							{
 								zone.ResultsEnEV07.bConsiderDHW = true;
-								bzq.ResultsEnEV07.bConsiderDHW = true;
+								pBuilding.ResultsEnEV07.bConsiderDHW = true;
 								break;
 							}
 						}
@@ -144,9 +144,9 @@ namespace IxroVex
 						{
 							// References to zones or demands that cannot be found are skipped
 							// rather than raising an error.
-							if (bzq.Zones.ContainsKey(dhw.strZoneIDWhereDemandIsDefined))
+							if (pBuilding.Zones.ContainsKey(dhw.strZoneIDWhereDemandIsDefined))
 							{
-								P0Zone defZone = bzq.GetZone(dhw.strZoneIDWhereDemandIsDefined);
+								P0Zone defZone = pBuilding.GetZone(dhw.strZoneIDWhereDemandIsDefined);
 								P10DHWDemand def = defZone.BoundaryCondition.GetDHWDemand(dhw.strDHWDemandID);
 								if (def != null)
 								{
@@ -155,7 +155,7 @@ namespace IxroVex
 									if (def.fExternalDHWDemand > 0.002)
 									{
 										zone.ResultsEnEV07.bConsiderDHW = true;
-										bzq.ResultsEnEV07.bConsiderDHW = true;
+										pBuilding.ResultsEnEV07.bConsiderDHW = true;
 										break;
 									}
 									else
@@ -163,7 +163,7 @@ namespace IxroVex
 										if (def.ApproxDHWDemand.fValueBasedOnUse > 0.2f)
 										{
 											zone.ResultsEnEV07.bConsiderDHW = true;
-											bzq.ResultsEnEV07.bConsiderDHW = true;
+											pBuilding.ResultsEnEV07.bConsiderDHW = true;
 											break;
 										}
 									}
@@ -183,7 +183,7 @@ namespace IxroVex
 						if ((usep.fE_m >= 75) && ((usep.fd_op_a/30f) > 2) && (usep.fd_nutz_a > 2))
 						{
 							zone.ResultsEnEV07.bConsiderLigthing = true;
-							bzq.ResultsEnEV07.bConsiderLigthing = true;
+							pBuilding.ResultsEnEV07.bConsiderLigthing = true;
 						}
 						else
 						{
@@ -194,7 +194,7 @@ namespace IxroVex
 						if (((usep.fd_op_a/30f) > 2) && usep.ft_v_op_d > 2)
 						{
 							zone.ResultsEnEV07.bConsiderAuxVentilation = true;
-							bzq.ResultsEnEV07.bConsiderAuxVentilation = true;
+							pBuilding.ResultsEnEV07.bConsiderAuxVentilation = true;
 						}
 						else
 						{
@@ -207,29 +207,29 @@ namespace IxroVex
 
 			// Reset first so the flag reflects only this run, even when the simplified method is
 			// not requested.
-			bzq.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied = false;
-			if (bzq.InputEnEV.bApplyIfPossibleSimplifiedCalculationForNRBuildings == true)
+			pBuilding.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied = false;
+			if (pBuilding.InputEnEV.bApplyIfPossibleSimplifiedCalculationForNRBuildings == true)
 			{
-				if (b(bzq) == true)
+				if (IsSimplifiedCalculationPossible(pBuilding) == true)
 				{
 					// Vereinfachte Berechnung für NGebäude wird angewendet
-					bzq.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied = true;
+					pBuilding.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied = true;
 				}
 			}
 
 
-			foreach (P0Zone zone in bzq.Zones.Values)
+			foreach (P0Zone zone in pBuilding.Zones.Values)
 			{
 				// Beleuchtung:  Rechenverfahren 2 (nutzungsspezifisch)
-				if (bzq.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied == true)
+				if (pBuilding.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied == true)
 				{
-					// The zone's own profile ID is saved before it is overwritten; method c writes
+					// The zone's own profile ID is saved before it is overwritten; Cleanup writes
 					// this saved ID back.
 					zone.ResultsEnEV07.strUserIDForSimplifiedCalculation = zone.BoundaryCondition.strUserProfileID;
 					
 					// The standard profile chosen depends only on the building type, so every zone
 					// gets the same profile.
-					switch (bzq.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
+					switch (pBuilding.InputEnEV.enumBuildingTypesForSimplifiedCalculation)
 					{
 						// BBR: Büro- und Verwaltungsgebäude
 						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding:
@@ -253,13 +253,13 @@ namespace IxroVex
 						case (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.Library:
 							// für diesen Gebäudetyp wurde keine Vorgabe für das vereinfachte Verfahren der
 							// EnEV-Berechnung definiert
-							if (fil.theEvents != null)
-								fil.theEvents.TriggerError(bzq.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0008", "", true);
+							if (theAdditionalInterfaces.theEvents != null)
+								theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0008", "", true);
 							break;
 						default:
 							// unbekannter Index stimmt nicht mit Enumeration überein
-							if (fil.theEvents != null)
-								fil.theEvents.TriggerError(bzq.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0004", "DIN18599Building.InputEnEV.enumBuildingTypesForSimplifiedCalculation", true);
+							if (theAdditionalInterfaces.theEvents != null)
+								theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0004", "DIN18599Building.InputEnEV.enumBuildingTypesForSimplifiedCalculation", true);
 							break;
 					}
 					// Lighting domains are linked to the profile again so they pick up the profile
@@ -275,13 +275,13 @@ namespace IxroVex
 		/// Checks whether the simplified method can be used. Returning false leaves the normal
 		/// calculation in place, and each refusal raises a warning.
 		/// </summary>
-		private bool b(DIN18599Building buil)
+		private bool IsSimplifiedCalculationPossible(DIN18599Building buil)
 		{
 			// Prüfen, ob das Gebäude genau eine Zone hat
 			if (buil.Zones.Count != 1)
 			{
-				if (fil.theEvents != null)
-					fil.theEvents.TriggerWarning(buil.strObjectID, buil.strObjectID, buil.strName, (short)43, "EnEV_Warning_0001");
+				if (theAdditionalInterfaces.theEvents != null)
+					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, buil.strObjectID, buil.strName, (short)43, "EnEV_Warning_0001");
 				return false;
 			}
 
@@ -293,8 +293,8 @@ namespace IxroVex
 			if ((zone.enumConditioningByStaticSystems > (short)ConditioningStatic.Only_Heated) ||
 				(zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingFunction))
 			{
-				if (fil.theEvents != null)
-					fil.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)43, "EnEV_Warning_0002");
+				if (theAdditionalInterfaces.theEvents != null)
+					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)43, "EnEV_Warning_0002");
 				return false;
 			}
 			// A restaurant building with no seats still qualifies; this case raises only a
@@ -305,8 +305,8 @@ namespace IxroVex
 				// Das vereinfachte Verfahren für nicht Wohngebäude basiert auf der Definition von Standardnutzungsprofilen.
 				// Für eine weitergehende Anpassung des vereinfachten Verfahrens ist zu beachten, dass einige Faktoren, insbesondere zur
 				// Festlegung der Warmwasserbereitung für den Anteil des Restaurants im Gebäude anzupassen sind.
-				if (fil.theEvents != null)
-					fil.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)43, "EnEV_Warning_0003");
+				if (theAdditionalInterfaces.theEvents != null)
+					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)43, "EnEV_Warning_0003");
 			}
 			return true;
 		}
@@ -477,8 +477,8 @@ namespace IxroVex
 								// H_T unset.
 								if (zone.ResultsParameterZone.ftheta_i_h_setpoint < 12)
 								{
-									if (fil.theEvents != null)
-										fil.theEvents.TriggerError(buil1.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0003", "", true);
+									if (theAdditionalInterfaces.theEvents != null)
+										theAdditionalInterfaces.theEvents.TriggerError(buil1.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0003", "", true);
 								}
 								else
 								{
@@ -778,8 +778,8 @@ namespace IxroVex
 					{
 						// A zone with no volume raises an error but is still processed.
 						if (zone.Geometry.fV_e < 0.0001f)
-							if (fil.theEvents != null)
-								fil.theEvents.TriggerError(buil.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0001", "", true);
+							if (theAdditionalInterfaces.theEvents != null)
+								theAdditionalInterfaces.theEvents.TriggerError(buil.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0001", "", true);
 
 						zoneRes = zone.ResultsEnEV07;
 
