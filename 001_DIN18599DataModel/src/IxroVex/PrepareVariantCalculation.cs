@@ -281,7 +281,7 @@ namespace IxroVex
 			if (buil.Zones.Count != 1)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, buil.strObjectID, buil.strName, (short)43, "EnEV_Warning_0001");
+					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, buil.strObjectID, buil.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0001");
 				return false;
 			}
 
@@ -294,7 +294,7 @@ namespace IxroVex
 				(zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingFunction))
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)43, "EnEV_Warning_0002");
+					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0002");
 				return false;
 			}
 			// A restaurant building with no seats still qualifies; this case raises only a
@@ -306,7 +306,7 @@ namespace IxroVex
 				// Für eine weitergehende Anpassung des vereinfachten Verfahrens ist zu beachten, dass einige Faktoren, insbesondere zur
 				// Festlegung der Warmwasserbereitung für den Anteil des Restaurants im Gebäude anzupassen sind.
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)43, "EnEV_Warning_0003");
+					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0003");
 			}
 			return true;
 		}

@@ -341,7 +341,7 @@ namespace TalveLio
             {
                 if (this.theInterfaces.theEvents != null)
                 {
-                    this.theInterfaces.theEvents.TriggerWarning(building.strObjectID, building.strObjectID, building.strName, (short)43, "EnEV_Warning_0001");
+                    this.theInterfaces.theEvents.TriggerWarning(building.strObjectID, building.strObjectID, building.strName, (short)DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0001");
                 }
 
                 return false;
@@ -357,7 +357,7 @@ namespace TalveLio
             {
                 if (this.theInterfaces.theEvents != null)
                 {
-                    this.theInterfaces.theEvents.TriggerWarning(building.strObjectID, tmpZone.strObjectID, tmpZone.strName, (short)43, "EnEV_Warning_0002");
+                    this.theInterfaces.theEvents.TriggerWarning(building.strObjectID, tmpZone.strObjectID, tmpZone.strName, (short)DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0002");
                 }
 
                 return false;
@@ -371,7 +371,7 @@ namespace TalveLio
                 {
                     if (this.theInterfaces.theEvents != null)
                     {
-                        this.theInterfaces.theEvents.TriggerWarning(building.strObjectID, tmpZone.strObjectID, tmpZone.strName, (short)43, "EnEV_Warning_0003");
+                        this.theInterfaces.theEvents.TriggerWarning(building.strObjectID, tmpZone.strObjectID, tmpZone.strName, (short)DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0003");
                     }
                 }
             }
