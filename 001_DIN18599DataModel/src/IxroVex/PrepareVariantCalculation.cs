@@ -320,18 +320,13 @@ namespace IxroVex
 			// Power is always available
 			buil.IsUsedEnergySourceAvailable(buil.BuildingParameters.strEnergySourceIDForElectricalEnergy);
 
-			string xch;
 			P1EnergySource esgl = buil.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
 
 			foreach (P0Zone zone in buil.Zones.Values)
 			{
 				if (buil.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied == true)
 				{
-					// The saved ID is kept in xch so the stored value is unchanged after it is
-					// copied into the profile ID.
-					xch = zone.ResultsEnEV07.strUserIDForSimplifiedCalculation;
 					zone.BoundaryCondition.strUserProfileID = zone.ResultsEnEV07.strUserIDForSimplifiedCalculation;
-					zone.ResultsEnEV07.strUserIDForSimplifiedCalculation = xch;
 
 					foreach (P4LightingDomain ld in zone.LightingDomains.Values)
 					{
