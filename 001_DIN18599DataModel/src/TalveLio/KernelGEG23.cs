@@ -62,9 +62,9 @@ namespace TalveLio
           theCalculatorP13370.AdviseMethodParameters(theAddInterfaces, theCalculatorsInterfaces);
           theUseOfRenewableEnergiesCalculator = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculator(this);
           theEnEVCalculators = new ReducedReferenceEnergyBalance(theAddInterfaces);
-          theEnEVReferenceBuildingCalculator = new db(theAddInterfaces);
+          theEnEVReferenceBuildingCalculator = new BuildingPreparationGEG20(theAddInterfaces);
           theBuildingReferenceMutator = new BuildingReferenceMutator(theCalculatorsInterfaces, theAddInterfaces);
-          theInitIndependentCalculators = new cy(theCalculatorsInterfaces, theAddInterfaces);
+          theInitIndependentCalculators = new ReferenceHeatGenerationSetup(theCalculatorsInterfaces, theAddInterfaces);
         }
 
         public DIN18599DataModel.P0GeneralModel.DIN18599Building CalculateForGEG23(DIN18599DataModel.P0GeneralModel.DIN18599Building pOriginalBuilding)

@@ -113,13 +113,13 @@ namespace TalveLio
             // GEG24 certificate output; GetMaxMeanU and the primary-energy results are read
             // through it.
             OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
-            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new db(theAdditionalInterfaces);
+            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new BuildingPreparationGEG20(theAdditionalInterfaces);
 
             // This constructor creates the GEG24 PV importer.
             thePVImporterGEG24 = new BuildingReferenceMutator(theCalculators, theAdditionalInterfaces);
 
             // Used on the reference building before its full calculation.
-            thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
+            thePVCalculatorGEG24 = new ReferenceHeatGenerationSetup(theCalculators, theAdditionalInterfaces);
         }
 
         /// <summary>

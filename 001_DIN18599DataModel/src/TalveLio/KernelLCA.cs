@@ -84,8 +84,8 @@ namespace TalveLio
 			// it.
 			theResultsMisc3Calculator_Sham = new UseOfRenewableEnergies.UseOfRenewableEnergiesCalculationEnEVGEG20(this);
 			OutputProvider = new ReducedReferenceEnergyBalance(theAdditionalInterfaces);
-			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new db(theAdditionalInterfaces);
-			thePVCalculatorGEG24 = new cy(theCalculators, theAdditionalInterfaces);
+			theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20 = new BuildingPreparationGEG20(theAdditionalInterfaces);
+			thePVCalculatorGEG24 = new ReferenceHeatGenerationSetup(theCalculators, theAdditionalInterfaces);
 			
 			thePVImporterLCA = new PVInputFromComponentDefaultsImporterLCA(theCalculators, theAdditionalInterfaces);
 			

@@ -5,23 +5,23 @@ namespace BrivaLio
 {
     /// <summary>
     /// Preparation of the original and the reference building for the EnEV 2009 proof. The steps
-    /// are those of the GEG preparation (TalveLio.db); that one keeps its zone flags in
+    /// are those of the GEG preparation (TalveLio.BuildingPreparationGEG20); that one keeps its zone flags in
     /// ResultsEnEV13 and the building-wide flags in ResultsGEG20, while EnEV 2009 reads them from
     /// ResultsEnEV09. So the zone result object of EnEV 2009 is handed to the preparation as
     /// ResultsEnEV13 (one object under both names) and the flag of the simplified procedure is
     /// copied to the building's ResultsEnEV09.
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
-    internal class cb : TalveLio.db
+    internal class BuildingPreparationEnEV09 : TalveLio.BuildingPreparationGEG20
     {
-        internal cb(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
+        internal BuildingPreparationEnEV09(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces)
         {
         }
 
         /// <summary>
         /// Services to consider and the simplified procedure for the original building.
         /// </summary>
-        internal void a(DIN18599Building pBuilding)
+        internal void PrepareOriginalBuildingEnEV09(DIN18599Building pBuilding)
         {
             ShareZoneResults(pBuilding);
             DetermineServicesToConsider(pBuilding, false);
@@ -32,7 +32,7 @@ namespace BrivaLio
         /// Extension zones of both buildings; the reference building has fresh zone results after
         /// its preparation, so both are shared again first.
         /// </summary>
-        internal void i(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding)
+        internal void MarkExtensionZonesEnEV09(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding)
         {
             ShareZoneResults(pOriginalBuilding);
             ShareZoneResults(pReferenceBuilding);
@@ -43,7 +43,7 @@ namespace BrivaLio
         /// Reference lighting, ventilation and envelope; the reference building takes the flags of
         /// the original building.
         /// </summary>
-        internal void j(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding, bool pWithOverrulingForKfW)
+        internal void PrepareReferenceBuildingEnEV09(DIN18599Building pOriginalBuilding, DIN18599Building pReferenceBuilding, bool pWithOverrulingForKfW)
         {
             ShareZoneResults(pReferenceBuilding);
             if (pReferenceBuilding.ResultsGEG20 == null)
