@@ -61,40 +61,40 @@ namespace DIN18599DataModel.DIN18599IO
         /// </summary>
         /// <param name="aui"></param>
         /// <returns></returns>
-        string RenameAssemblyTypeForxy2013(string aui)
+        string RenameAssemblyTypeForxy2013(string pTypeName)
         {
 
             // P7HeatAirCircuit aus DataModelXML V3.6
-            if (aui == "DIN18599DataModel.P7Cooling.P7HeatAirCircuit")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7HeatAirCircuit")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirCircuit";
             }
             // P7ColdAirCircuit aus DataModelXML V3.6
-            if (aui == "DIN18599DataModel.P7Cooling.P7ColdAirCircuit")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7ColdAirCircuit")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirCircuit";
             }
             // P7HeatAirDistribution aus DataModelXML V3.6
-            if (aui == "DIN18599DataModel.P7Cooling.P7HeatAirDistribution")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7HeatAirDistribution")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirDistribution";
             }
             // P7ColdAirDistribution aus DataModelXML V3.6
-            if (aui == "DIN18599DataModel.P7Cooling.P7ColdAirDistribution")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7ColdAirDistribution")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirDistribution";
             }
             // P7HeatAirEmission aus DataModelXML V3.6
-            if (aui == "DIN18599DataModel.P7Cooling.P7HeatAirEmission")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7HeatAirEmission")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirEmission";
             }
             // P7ColdAirEmission aus DataModelXML V3.6
-            if (aui == "DIN18599DataModel.P7Cooling.P7ColdAirEmission")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7ColdAirEmission")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirEmission";
             }
-            return aui;
+            return pTypeName;
         }
 
         /// <summary>
@@ -183,39 +183,39 @@ namespace DIN18599DataModel.DIN18599IO
         /// </summary>
         /// <param name="aul"></param>
         /// <returns></returns>
-        string RenameAssemblyTypeForxy2013(string aul)
+        string RenameAssemblyTypeForxy2013(string pTypeName)
         {
             // P7HeatAirCircuit aus DataModelXML V3.6
-            if (aul == "DIN18599DataModel.P7Cooling.P7HeatAirCircuit")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7HeatAirCircuit")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirCircuit";
             }
             // P7ColdAirCircuit aus DataModelXML V3.6
-            if (aul == "DIN18599DataModel.P7Cooling.P7ColdAirCircuit")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7ColdAirCircuit")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirCircuit";
             }
             // P7HeatAirDistribution aus DataModelXML V3.6
-            if (aul == "DIN18599DataModel.P7Cooling.P7HeatAirDistribution")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7HeatAirDistribution")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirDistribution";
             }
             // P7ColdAirDistribution aus DataModelXML V3.6
-            if (aul == "DIN18599DataModel.P7Cooling.P7ColdAirDistribution")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7ColdAirDistribution")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirDistribution";
             }
             // P7HeatAirEmission aus DataModelXML V3.6
-            if (aul == "DIN18599DataModel.P7Cooling.P7HeatAirEmission")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7HeatAirEmission")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirEmission";
             }
             // P7ColdAirEmission aus DataModelXML V3.6
-            if (aul == "DIN18599DataModel.P7Cooling.P7ColdAirEmission")
+            if (pTypeName == "DIN18599DataModel.P7Cooling.P7ColdAirEmission")
             {
                 return "DIN18599DataModel.P7Cooling.P7AirEmission";
             }
-            return aul;
+            return pTypeName;
         }
 
         /// <summary>

@@ -615,7 +615,7 @@ namespace DIN18599DataModel.LCA
             /// </summary>
             /// <param name="aon"></param>
             /// <param name="aoo"></param>
-            protected LCACalculationData(SerializationInfo aon, StreamingContext aoo) 
+            protected LCACalculationData(SerializationInfo info, StreamingContext context) 
             {
                 // Scans the entries first because GetInt32 throws SerializationException for a
                 // missing name. A stream without a version entry returns early, leaving every
@@ -625,7 +625,7 @@ namespace DIN18599DataModel.LCA
                 int intSerializationVersion;
 
                 // check if version info is there
-                foreach(SerializationEntry entry in aon)
+                foreach(SerializationEntry entry in info)
                 {
                     if(entry.Name == "m_SerVersionLCACalculationData")
                     {
@@ -643,7 +643,7 @@ namespace DIN18599DataModel.LCA
                 // The version is compared as a plain integer against each gate below. So 49902 to
                 // 49904 rank below 499045 and later values. For example, a stream at 49904 yields
                 // name and strAdditionalInfo but not strAdditionalInfo2 or the areas.
-                intSerializationVersion = aon.GetInt32("m_SerVersionLCACalculationData");
+                intSerializationVersion = info.GetInt32("m_SerVersionLCACalculationData");
 
 
                 // try the actual properties. if they do not exist in the subsequent overwriting method it will not be overwritten
@@ -653,17 +653,17 @@ namespace DIN18599DataModel.LCA
                     // Fields read before it keep their values; this one and all later ones in the
                     // block stay at their defaults. If strQNGCode_design is absent, fAmount and
                     // fWeight are not read even when present.
-                    this.iTechnicalLifetime = aon.GetInt32("iTechnicalLifetime");
-                    this.iTechnicalLifetime_design = aon.GetInt32("iTechnicalLifetime_design");
-                    this.strQNGCode = aon.GetString("strQNGCode");
-                    this.strQNGCode_design = aon.GetString("strQNGCode_design");
-                    this.fAmount = aon.GetSingle("fAmount");
+                    this.iTechnicalLifetime = info.GetInt32("iTechnicalLifetime");
+                    this.iTechnicalLifetime_design = info.GetInt32("iTechnicalLifetime_design");
+                    this.strQNGCode = info.GetString("strQNGCode");
+                    this.strQNGCode_design = info.GetString("strQNGCode_design");
+                    this.fAmount = info.GetSingle("fAmount");
 
                     // fWeight is written only from 49902 on. Reading it from an older stream would
                     // throw and be swallowed anyway, but the gate keeps that from happening.
                     if(intSerializationVersion >= 49902)
                     {
-                        this.fWeight = aon.GetSingle("fWeight");
+                        this.fWeight = info.GetSingle("fWeight");
                     }
                 }
                 catch
@@ -676,57 +676,57 @@ namespace DIN18599DataModel.LCA
                 // whole graph.
                 if(intSerializationVersion >= 49903)
                 {
-                    this.strObjectID = aon.GetString("strObjectID");
-                    this.strName = aon.GetString("strName");
+                    this.strObjectID = info.GetString("strObjectID");
+                    this.strName = info.GetString("strName");
                 }
                 if(intSerializationVersion >= 49904)
                 {
-                    this.strAdditionalInfo = aon.GetString("strAdditionalInfo");
+                    this.strAdditionalInfo = info.GetString("strAdditionalInfo");
                 }
                 if(intSerializationVersion >= 499045)
                 {
-                    this.strAdditionalInfo2 = aon.GetString("strAdditionalInfo2");
+                    this.strAdditionalInfo2 = info.GetString("strAdditionalInfo2");
                 }
                 if(intSerializationVersion >= 499046)
                 {
-                    this.fArea = aon.GetSingle("fArea");
-                    this.fThickness = aon.GetSingle("fThickness");
-                    this.fVolume = aon.GetSingle("fVolume");
+                    this.fArea = info.GetSingle("fArea");
+                    this.fThickness = info.GetSingle("fThickness");
+                    this.fVolume = info.GetSingle("fVolume");
                 }
                 if(intSerializationVersion >= 499047)
                 {
-                    this.strType = aon.GetString("strType");
+                    this.strType = info.GetString("strType");
                 }
                 if(intSerializationVersion >= 499048)
                 {
-                    this.strQNGName = aon.GetString("strQNGName");
+                    this.strQNGName = info.GetString("strQNGName");
                 }
                 if(intSerializationVersion >= 499049)
                 {
-                    this.strUnit= aon.GetString("strUnit");
+                    this.strUnit= info.GetString("strUnit");
                 }
                 if(intSerializationVersion >= 499050)
                 {
-                    this.strUUID= aon.GetString("strUUID");
+                    this.strUUID= info.GetString("strUUID");
                 }
                 if(intSerializationVersion >= 499051)
                 {
-                    this.sCostGroupDIN276 = aon.GetInt16("sCostGroupDIN276");
+                    this.sCostGroupDIN276 = info.GetInt16("sCostGroupDIN276");
                 }
                 // 499052 is the version this class currently writes, so these three entries are
                 // present in every stream produced by GetObjectData.
                 if(intSerializationVersion >= 499052)
                 {
-                    this.sNumberOfReplacements = aon.GetInt16("sNumberOfReplacements");
-                    this.strAdditionalInfo3 = aon.GetString("strAdditionalInfo3");
-                    this.strAdditionalInfo4 = aon.GetString("strAdditionalInfo4");
+                    this.sNumberOfReplacements = info.GetInt16("sNumberOfReplacements");
+                    this.strAdditionalInfo3 = info.GetString("strAdditionalInfo3");
+                    this.strAdditionalInfo4 = info.GetString("strAdditionalInfo4");
                     // A stream of this version without the three flags keeps the initial values:
                     // false, false and true.
                     try
                     {
-                        this.ConsideredAsNewForKG300_LCA = aon.GetBoolean("ConsideredAsNewForKG300_LCA");
-                        this.ConsideredAsExistingForKG300_LCA = aon.GetBoolean("ConsideredAsExistingForKG300_LCA");
-                        this.IsConsideredForBuildingMassOfRenewableRawMaterials = aon.GetBoolean("IsConsideredForBuildingMassOfRenewableRawMaterials");
+                        this.ConsideredAsNewForKG300_LCA = info.GetBoolean("ConsideredAsNewForKG300_LCA");
+                        this.ConsideredAsExistingForKG300_LCA = info.GetBoolean("ConsideredAsExistingForKG300_LCA");
+                        this.IsConsideredForBuildingMassOfRenewableRawMaterials = info.GetBoolean("IsConsideredForBuildingMassOfRenewableRawMaterials");
                     }
                     catch
                     {

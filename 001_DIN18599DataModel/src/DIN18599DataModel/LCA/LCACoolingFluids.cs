@@ -266,27 +266,27 @@ namespace DIN18599DataModel.LCA
             /// </summary>
             /// <param name="aop"></param>
             /// <param name="aoq"></param>
-            protected LCACoolingFluids(SerializationInfo aop, StreamingContext aoq) 
+            protected LCACoolingFluids(SerializationInfo info, StreamingContext context) 
             {
                 // No try block here: every entry read before the version gate must exist, or
                 // SerializationException aborts loading. Only the ID and name depend on the
                 // version.
-                int intSerializationVersion = aop.GetInt32("m_SerVersionLCACoolingFluids");
-                this.strGeneratorType = aop.GetString("strGeneratorType");
-                this.strCoolingFluid = aop.GetString("strCoolingFluid");
-                this.fAmountInKG = aop.GetSingle("fAmountInKG");
-                this.fGWP100 = aop.GetSingle("fGWP100");
-                this.fLeckageRate= aop.GetSingle("fLeckageRate");
-                this.fRecyclingRate= aop.GetSingle("fRecyclingRate");
-                this.fReplacements= aop.GetSingle("fReplacements");
-                this.fCalculationPeriod= aop.GetSingle("fCalculationPeriod");
+                int intSerializationVersion = info.GetInt32("m_SerVersionLCACoolingFluids");
+                this.strGeneratorType = info.GetString("strGeneratorType");
+                this.strCoolingFluid = info.GetString("strCoolingFluid");
+                this.fAmountInKG = info.GetSingle("fAmountInKG");
+                this.fGWP100 = info.GetSingle("fGWP100");
+                this.fLeckageRate= info.GetSingle("fLeckageRate");
+                this.fRecyclingRate= info.GetSingle("fRecyclingRate");
+                this.fReplacements= info.GetSingle("fReplacements");
+                this.fCalculationPeriod= info.GetSingle("fCalculationPeriod");
 
                 // Greater than 1 means version 2 and later. Version 1 streams keep the fresh GUID
                 // and the empty name from the field initializers.
                 if(intSerializationVersion >1)
                 {
-                    this.strObjectID = aop.GetString("strObjectID");
-                    this.strName= aop.GetString("strName");
+                    this.strObjectID = info.GetString("strObjectID");
+                    this.strName= info.GetString("strName");
                 }
             }
 

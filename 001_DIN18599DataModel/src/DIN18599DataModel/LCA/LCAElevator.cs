@@ -308,18 +308,18 @@ namespace DIN18599DataModel.LCA
             /// </summary>
             /// <param name="aor"></param>
             /// <param name="aos"></param>
-            protected LCAElevator(SerializationInfo aor, StreamingContext aos) 
+            protected LCAElevator(SerializationInfo info, StreamingContext context) 
             {
                 // The version entry is read outside the try, so a stream without it fails to load.
-                int intSerializationVersion = aor.GetInt32("m_SerVersionLCAElevator");
+                int intSerializationVersion = info.GetInt32("m_SerVersionLCAElevator");
                 try
                 {
                     // The four enums share one try. The first missing entry throws and is
                     // swallowed, and that enum and the ones after it stay NotSet.
-                    this.enumCategory = (DIN18599DataModel.LCA.LCAEnums.CategoryElevatorUsage)aor.GetValue("enumCategory", typeof(DIN18599DataModel.LCA.LCAEnums.CategoryElevatorUsage));
-                    this.enumEfficiencyClass = (DIN18599DataModel.LCA.LCAEnums.EfficiencyClass)aor.GetValue("enumEfficiencyClass", typeof(DIN18599DataModel.LCA.LCAEnums.EfficiencyClass));
-                    this.enumNominalLoad = (DIN18599DataModel.LCA.LCAEnums.NominalLoad)aor.GetValue("enumNominalLoad", typeof(DIN18599DataModel.LCA.LCAEnums.NominalLoad));
-                    this.enumVelocity = (DIN18599DataModel.LCA.LCAEnums.Velocity)aor.GetValue("enumVelocity", typeof(DIN18599DataModel.LCA.LCAEnums.Velocity));
+                    this.enumCategory = (DIN18599DataModel.LCA.LCAEnums.CategoryElevatorUsage)info.GetValue("enumCategory", typeof(DIN18599DataModel.LCA.LCAEnums.CategoryElevatorUsage));
+                    this.enumEfficiencyClass = (DIN18599DataModel.LCA.LCAEnums.EfficiencyClass)info.GetValue("enumEfficiencyClass", typeof(DIN18599DataModel.LCA.LCAEnums.EfficiencyClass));
+                    this.enumNominalLoad = (DIN18599DataModel.LCA.LCAEnums.NominalLoad)info.GetValue("enumNominalLoad", typeof(DIN18599DataModel.LCA.LCAEnums.NominalLoad));
+                    this.enumVelocity = (DIN18599DataModel.LCA.LCAEnums.Velocity)info.GetValue("enumVelocity", typeof(DIN18599DataModel.LCA.LCAEnums.Velocity));
                  }
                 catch
                 {                    
@@ -329,17 +329,17 @@ namespace DIN18599DataModel.LCA
                 // empty name.
                 if(intSerializationVersion > 2)
                 {
-                    this.strObjectID = aor.GetString("strObjectID");
-                    this.strName= aor.GetString("strName");
+                    this.strObjectID = info.GetString("strObjectID");
+                    this.strName= info.GetString("strName");
                 }
                 // From version 4 the report texts are read. Older streams leave them empty, even
                 // though the enums may be set.
                 if(intSerializationVersion > 3)
                 {
-                    this.strCategoryForReport = aor.GetString("strCategoryForReport");
-                    this.strEfficiencyClassForReport = aor.GetString("strEfficiencyClassForReport");
-                    this.strNominalLoadForReport= aor.GetString("strNominalLoadForReport");
-                    this.strVelocityForReport= aor.GetString("strVelocityForReport");             
+                    this.strCategoryForReport = info.GetString("strCategoryForReport");
+                    this.strEfficiencyClassForReport = info.GetString("strEfficiencyClassForReport");
+                    this.strNominalLoadForReport= info.GetString("strNominalLoadForReport");
+                    this.strVelocityForReport= info.GetString("strVelocityForReport");             
                 }
                 // From version 5 the nested records are read back through LCACalculationData's own
                 // deserialization constructor. For older streams both keep the empty instances
@@ -347,8 +347,8 @@ namespace DIN18599DataModel.LCA
                 // file.
                 if(intSerializationVersion > 4)
                 {
-                    this.theLCACalculationElements_BaseComponent = (LCACalculationData)aor.GetValue("theLCACalculationElements_BaseComponent", typeof(LCACalculationData));
-                    this.theLCACalculationElements_FloorDepending = (LCACalculationData)aor.GetValue("theLCACalculationElements_FloorDepending", typeof(LCACalculationData));
+                    this.theLCACalculationElements_BaseComponent = (LCACalculationData)info.GetValue("theLCACalculationElements_BaseComponent", typeof(LCACalculationData));
+                    this.theLCACalculationElements_FloorDepending = (LCACalculationData)info.GetValue("theLCACalculationElements_FloorDepending", typeof(LCACalculationData));
                 }
             }
 

@@ -101,7 +101,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// Reads nothing. The field initializers still run, so a loaded object starts with new,
         /// empty monthly values.
         /// </summary>
-        protected P58ResultsHeatPumpPerBinDHW(SerializationInfo tl, StreamingContext tm)
+        protected P58ResultsHeatPumpPerBinDHW(SerializationInfo info, StreamingContext context)
         {
 		}
 		#endregion

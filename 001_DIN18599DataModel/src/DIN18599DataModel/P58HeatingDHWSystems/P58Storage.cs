@@ -186,24 +186,24 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// The version is read first, because it decides which of the later keys exist in the
 		/// stored data.
 		/// </summary>
-		protected P58Storage(SerializationInfo tp, StreamingContext tq):base(tp,tq)
+		protected P58Storage(SerializationInfo info, StreamingContext context):base(info,context)
 		{
-			ObjectVersionInCurrentProgram	= tp.GetInt16("m_SerVersionP58Storage"	);
-			m_enumDHWStorageType	= tp.GetInt16	( "m_enumDHWStorageType"			);
-			m_enumDHWElectricStorageType	= tp.GetInt16	( "m_enumDHWElectricStorageType"	);
-			m_sAgeStorage		= tp.GetInt16	( "m_sAgeStorage"					);
-			m_fq_B_s	= tp.GetSingle	( "m_fq_B_s"						);
-			m_fUA_sb_s	= tp.GetSingle	( "m_fUA_sb_s"						);
-			m_fV_s	= tp.GetSingle	( "m_fV_s"							);
-			m_fV_s_sol	= tp.GetSingle	( "m_fV_s_sol"						);
-			m_fV_s_aux	= tp.GetSingle	( "m_fV_s_aux"						);
-			m_bCirculationPump	= tp.GetBoolean	( "m_bCirculationPump"				);
-			m_fP_Pumpe	= tp.GetSingle	( "m_fP_Pumpe"						);
+			ObjectVersionInCurrentProgram	= info.GetInt16("m_SerVersionP58Storage"	);
+			m_enumDHWStorageType	= info.GetInt16	( "m_enumDHWStorageType"			);
+			m_enumDHWElectricStorageType	= info.GetInt16	( "m_enumDHWElectricStorageType"	);
+			m_sAgeStorage		= info.GetInt16	( "m_sAgeStorage"					);
+			m_fq_B_s	= info.GetSingle	( "m_fq_B_s"						);
+			m_fUA_sb_s	= info.GetSingle	( "m_fUA_sb_s"						);
+			m_fV_s	= info.GetSingle	( "m_fV_s"							);
+			m_fV_s_sol	= info.GetSingle	( "m_fV_s_sol"						);
+			m_fV_s_aux	= info.GetSingle	( "m_fV_s_aux"						);
+			m_bCirculationPump	= info.GetBoolean	( "m_bCirculationPump"				);
+			m_fP_Pumpe	= info.GetSingle	( "m_fP_Pumpe"						);
 			// Files older than 30058 have no m_bCirculationPumpDHW entry, so the field keeps its
 			// initializer value of true.
 			if(ObjectVersionInCurrentProgram >= 30058)
 			{
-				m_bCirculationPumpDHW	= tp.GetBoolean	( "m_bCirculationPumpDHW"				);
+				m_bCirculationPumpDHW	= info.GetBoolean	( "m_bCirculationPumpDHW"				);
 			}
 			// After loading, the version is raised to the current one so that the next save writes
 			// the current layout.

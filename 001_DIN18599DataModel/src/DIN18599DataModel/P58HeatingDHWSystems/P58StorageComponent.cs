@@ -416,53 +416,53 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		#endregion
 
 		#region section of serialization methods
-		protected P58StorageComponent(SerializationInfo tv, StreamingContext tw):base(tv,tw)
+		protected P58StorageComponent(SerializationInfo info, StreamingContext context):base(info,context)
 		{
-			int version		= tv.GetInt32	( "m_SerVersionP58StorageComponent"	);
-			m_strStorageID	= tv.GetString	( "m_strStorageID"					);
-			m_bq_B_s_Standard	= tv.GetBoolean	( "m_bq_B_s_Standard"				);
-			m_fq_B_s	= tv.GetSingle	( "m_fq_B_s"						);
-			m_bUA_sb_s_Standard	= tv.GetBoolean	( "m_bUA_sb_s_Standard"				);
-			m_fUA_sb_s	= tv.GetSingle	( "m_fUA_sb_s"						);
-			m_bV_s_Standard	= tv.GetBoolean	( "m_bV_s_Standard"					);
-			m_fV_s	= tv.GetSingle	( "m_fV_s"							);
-			m_bV_s_sol_Standard	= tv.GetBoolean	( "m_bV_s_sol_Standard"				);
-			m_fV_s_sol	= tv.GetSingle	( "m_fV_s_sol"						);
-			m_bV_s_aux_Standard	= tv.GetBoolean	( "m_bV_s_aux_Standard"				);
-			m_fV_s_aux	= tv.GetSingle	( "m_fV_s_aux"						);
-			m_bP_Pumpe_Standard	= tv.GetBoolean	( "m_bP_Pumpe_Standard"				);
-			m_fP_Pumpe	= tv.GetSingle	( "m_fP_Pumpe"						);
-			m_enumPositioningType	= tv.GetInt16	( "m_enumPositioningType"			);
-			m_bAdoptGeometry	= tv.GetBoolean	( "m_bAdoptGeometry"				);
-			m_Geometry	= (P0Geometry)	 tv.GetValue		( "m_Geometry",	typeof(P0Geometry)	);
-			m_AmbientTemperature	= (DIN18599DataModel.P0GeneralModel.P0AmbientTemperature) tv.GetValue			( "m_AmbientTemperature", typeof(DIN18599DataModel.P0GeneralModel.P0AmbientTemperature)	);
-			m_bStorageGeneratorSameRoom	= tv.GetBoolean	( "m_bStorageGeneratorSameRoom"		);
-			m_ff_Verbindung	= tv.GetSingle	( "m_ff_Verbindung"					);
-			m_sn_s	= tv.GetInt16	( "m_sn_s"							);
-			m_fV_s_max	= tv.GetSingle	( "m_fV_s_max"						);
-			m_ff_N	= tv.GetSingle	( "m_ff_N"							);
-			m_ftheta_k	= tv.GetSingle	( "m_ftheta_k"						);
-			m_ftheta_w_m	= tv.GetSingle	( "m_ftheta_w_m"					);
-			m_feta_s	= tv.GetSingle	( "m_feta_s"						);
+			int version		= info.GetInt32	( "m_SerVersionP58StorageComponent"	);
+			m_strStorageID	= info.GetString	( "m_strStorageID"					);
+			m_bq_B_s_Standard	= info.GetBoolean	( "m_bq_B_s_Standard"				);
+			m_fq_B_s	= info.GetSingle	( "m_fq_B_s"						);
+			m_bUA_sb_s_Standard	= info.GetBoolean	( "m_bUA_sb_s_Standard"				);
+			m_fUA_sb_s	= info.GetSingle	( "m_fUA_sb_s"						);
+			m_bV_s_Standard	= info.GetBoolean	( "m_bV_s_Standard"					);
+			m_fV_s	= info.GetSingle	( "m_fV_s"							);
+			m_bV_s_sol_Standard	= info.GetBoolean	( "m_bV_s_sol_Standard"				);
+			m_fV_s_sol	= info.GetSingle	( "m_fV_s_sol"						);
+			m_bV_s_aux_Standard	= info.GetBoolean	( "m_bV_s_aux_Standard"				);
+			m_fV_s_aux	= info.GetSingle	( "m_fV_s_aux"						);
+			m_bP_Pumpe_Standard	= info.GetBoolean	( "m_bP_Pumpe_Standard"				);
+			m_fP_Pumpe	= info.GetSingle	( "m_fP_Pumpe"						);
+			m_enumPositioningType	= info.GetInt16	( "m_enumPositioningType"			);
+			m_bAdoptGeometry	= info.GetBoolean	( "m_bAdoptGeometry"				);
+			m_Geometry	= (P0Geometry)	 info.GetValue		( "m_Geometry",	typeof(P0Geometry)	);
+			m_AmbientTemperature	= (DIN18599DataModel.P0GeneralModel.P0AmbientTemperature) info.GetValue			( "m_AmbientTemperature", typeof(DIN18599DataModel.P0GeneralModel.P0AmbientTemperature)	);
+			m_bStorageGeneratorSameRoom	= info.GetBoolean	( "m_bStorageGeneratorSameRoom"		);
+			m_ff_Verbindung	= info.GetSingle	( "m_ff_Verbindung"					);
+			m_sn_s	= info.GetInt16	( "m_sn_s"							);
+			m_fV_s_max	= info.GetSingle	( "m_fV_s_max"						);
+			m_ff_N	= info.GetSingle	( "m_ff_N"							);
+			m_ftheta_k	= info.GetSingle	( "m_ftheta_k"						);
+			m_ftheta_w_m	= info.GetSingle	( "m_ftheta_w_m"					);
+			m_feta_s	= info.GetSingle	( "m_feta_s"						);
 
 			// Files older than 10901 stored t_P as a float array of 12 months, which is copied
 			// month by month into the monthly value.
 			if(version<10901)
 			{
-				float[] values=(float[])tv.GetValue("m_ft_P", typeof(float[]));
+				float[] values=(float[])info.GetValue("m_ft_P", typeof(float[]));
 				for(short i=0;i<12;i++)
 					m_ft_P[i]=values[i];
 			}
 			else
 			{
-				m_ft_P	= (P0MonthlyValue)tv.GetValue		( "m_ft_P", typeof(P0MonthlyValue)		);
+				m_ft_P	= (P0MonthlyValue)info.GetValue		( "m_ft_P", typeof(P0MonthlyValue)		);
 			}
 			// Keys missing from older files leave these fields at their defaults: false for the
 			// flag, and a new, empty monthly value for theta_h_s.
 			if(version>=30061)
-				m_bCombinedStorageUsedForSolarOnly= tv.GetBoolean	("m_bCombinedStorageUsedForSolarOnly");
+				m_bCombinedStorageUsedForSolarOnly= info.GetBoolean	("m_bCombinedStorageUsedForSolarOnly");
 			if(version>=30064)
-				m_ftheta_h_s	= (P0MonthlyValue)tv.GetValue		( "m_ftheta_h_s", typeof(P0MonthlyValue)		);
+				m_ftheta_h_s	= (P0MonthlyValue)info.GetValue		( "m_ftheta_h_s", typeof(P0MonthlyValue)		);
 
 			// The version is set to the current one so that a re-save writes all keys.
 			ObjectVersionInCurrentProgram	= 40099;
@@ -474,7 +474,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			}
 			else
 			{
-				m_enUnitType				= (P58Enums.HeatingDHW) tv.GetValue	( "m_enumUnitType"	,typeof(P58Enums.HeatingDHW));
+				m_enUnitType				= (P58Enums.HeatingDHW) info.GetValue	( "m_enumUnitType"	,typeof(P58Enums.HeatingDHW));
 
 			}
 

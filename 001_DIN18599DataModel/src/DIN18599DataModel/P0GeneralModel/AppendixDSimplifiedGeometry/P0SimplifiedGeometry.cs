@@ -65,36 +65,36 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
 		private string             m_strAdditionalInformation                         = "";
 
 		// deserialization constructor
-		protected P0SimplifiedGeometryAssigningDetailledSettingPerCEInZone(SerializationInfo aoc,
-		                                                                   StreamingContext aod)
+		protected P0SimplifiedGeometryAssigningDetailledSettingPerCEInZone(SerializationInfo info,
+		                                                                   StreamingContext context)
 		{  
 		    // Field initializers run before this body, so any field skipped for an older version
 		    // keeps its declared default. For example, shading values stay at -1 when the stream
 		    // has version 2 or lower.
-		    int SERIALIZATIONVERSION                              = aoc.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningDetailledSettingPerCEInZone"); 
-		    m_strIDOfLinkedCE                                     = aoc.GetString("m_strIDOfLinkedCE");
-		    m_strNameOfLinkedCE                                   = aoc.GetString("m_strNameOfLinkedCE");
-		    m_fAssignedAreaOfConstructionElementForThisZone       = aoc.GetSingle("m_fAssignedAreaOfConstructionElementForThisZone");
+		    int SERIALIZATIONVERSION                              = info.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningDetailledSettingPerCEInZone"); 
+		    m_strIDOfLinkedCE                                     = info.GetString("m_strIDOfLinkedCE");
+		    m_strNameOfLinkedCE                                   = info.GetString("m_strNameOfLinkedCE");
+		    m_fAssignedAreaOfConstructionElementForThisZone       = info.GetSingle("m_fAssignedAreaOfConstructionElementForThisZone");
             // Streams up to version 2 hold no horizontal or overhang shading keys.
             if (SERIALIZATIONVERSION > 2)
             {            
-		        m_fResSettingShadingHorizontal                    = aoc.GetSingle("m_fResSettingShadingHorizontal");
-                m_fOverwritingSettingShadingHorizontal = aoc.GetSingle("m_fOverwritingSettingShadingHorizontal");
-		        m_fResSettingShadingOverhang                      = aoc.GetSingle("m_fResSettingShadingOverhang");
-                m_fOverwritingSettingShadingOverhang = aoc.GetSingle("m_fOverwritingSettingShadingOverhang");
+		        m_fResSettingShadingHorizontal                    = info.GetSingle("m_fResSettingShadingHorizontal");
+                m_fOverwritingSettingShadingHorizontal = info.GetSingle("m_fOverwritingSettingShadingHorizontal");
+		        m_fResSettingShadingOverhang                      = info.GetSingle("m_fResSettingShadingOverhang");
+                m_fOverwritingSettingShadingOverhang = info.GetSingle("m_fOverwritingSettingShadingOverhang");
             }
 		    // Fin shading keys only exist from version 4 on.
 		    if (SERIALIZATIONVERSION>3)
 		    {
-		        m_fResSettingShadingFins                          = aoc.GetSingle("m_fResSettingShadingFins");
-                m_fOverwritingSettingShadingFins = aoc.GetSingle("m_fOverwritingSettingShadingFins");
+		        m_fResSettingShadingFins                          = info.GetSingle("m_fResSettingShadingFins");
+                m_fOverwritingSettingShadingFins = info.GetSingle("m_fOverwritingSettingShadingFins");
             }
             // The key here must match the one written in GetObjectData. It is
             // "strAdditionalInformation", without the m_ prefix, and renaming either side breaks
             // reading of stored data.
             if (SERIALIZATIONVERSION > 4)
             {
-                m_strAdditionalInformation = aoc.GetString("strAdditionalInformation");
+                m_strAdditionalInformation = info.GetString("strAdditionalInformation");
             }
         }
 
@@ -302,29 +302,29 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
      
 
 
-		protected P0SimplifiedGeometryAssigningFromBuildingSettings(SerializationInfo aoe, 
-		                                                            StreamingContext  aof)
+		protected P0SimplifiedGeometryAssigningFromBuildingSettings(SerializationInfo info, 
+		                                                            StreamingContext  context)
 		{  
-		    int SERIALIZATIONVERSION                              = aoe.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningFromBuildingSettings"); 
+		    int SERIALIZATIONVERSION                              = info.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningFromBuildingSettings"); 
 		    // The parent building was written only from version 2 on. For older streams it stays
 		    // null.
-		    m_ConstructionElements                                = (SOLRETECHashtable)aoe.GetValue("m_ConstructionElements", typeof(SOLRETECHashtable));
+		    m_ConstructionElements                                = (SOLRETECHashtable)info.GetValue("m_ConstructionElements", typeof(SOLRETECHashtable));
 
             if (SERIALIZATIONVERSION>1)
             {
-                m_ParentBuilding                                  = (DIN18599Building)aoe.GetValue("m_ParentBuilding", typeof(DIN18599Building));
+                m_ParentBuilding                                  = (DIN18599Building)info.GetValue("m_ParentBuilding", typeof(DIN18599Building));
             }
 
             // For streams before version 3, the shading settings keep the fresh default instances
             // from their field initializers.
             if (SERIALIZATIONVERSION>2)
             {
-                m_ShadingSettingsForHorizontalShading = (P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters)aoe.GetValue("m_ShadingSettingsForHorizontalShading", typeof(P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters));
-                m_ShadingSettingsForOverhangShading = (P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters)aoe.GetValue("m_ShadingSettingsForOverhangShading", typeof(P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters));
+                m_ShadingSettingsForHorizontalShading = (P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters)info.GetValue("m_ShadingSettingsForHorizontalShading", typeof(P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters));
+                m_ShadingSettingsForOverhangShading = (P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters)info.GetValue("m_ShadingSettingsForOverhangShading", typeof(P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters));
             }
 
             if (SERIALIZATIONVERSION>3)
-                m_ShadingSettingsForFinShading = (P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters)aoe.GetValue("m_ShadingSettingsForFinShading", typeof(P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters));
+                m_ShadingSettingsForFinShading = (P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters)info.GetValue("m_ShadingSettingsForFinShading", typeof(P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters));
 		}
 
 		public void GetObjectData(SerializationInfo info,
@@ -584,21 +584,21 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
 		private IntensityOfShading           m_enumShadingHorizontal = IntensityOfShading.None;
 
 		protected P0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters(
-			SerializationInfo aog,
-			StreamingContext aoh)
+			SerializationInfo info,
+			StreamingContext context)
 		{  
-		    int SERIALIZATIONVERSION = aog.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters"); 
+		    int SERIALIZATIONVERSION = info.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningFromBuildingSettingsShadingParameters"); 
             
-		    m_enumShadingNorth             = (IntensityOfShading)aog.GetValue("m_enumShadingNorth",typeof(IntensityOfShading));
-			m_enumShadingNorthEast         = (IntensityOfShading)aog.GetValue("m_enumShadingNorthEast", typeof(IntensityOfShading)); 
-			m_enumShadingEast              = (IntensityOfShading)aog.GetValue("m_enumShadingEast", typeof(IntensityOfShading)); 
-			m_enumShadingSouthEast         = (IntensityOfShading)aog.GetValue("m_enumShadingSouthEast", typeof(IntensityOfShading)); 
-			m_enumShadingSouth             = (IntensityOfShading)aog.GetValue("m_enumShadingSouth", typeof(IntensityOfShading)); 
-			m_enumShadingSouthWest         = (IntensityOfShading)aog.GetValue("m_enumShadingSouthWest", typeof(IntensityOfShading)); 
-			m_enumShadingWest              = (IntensityOfShading)aog.GetValue("m_enumShadingWest", typeof(IntensityOfShading)); 
-			m_enumShadingNorthWest         = (IntensityOfShading)aog.GetValue("m_enumShadingNorthWest", typeof(IntensityOfShading));
+		    m_enumShadingNorth             = (IntensityOfShading)info.GetValue("m_enumShadingNorth",typeof(IntensityOfShading));
+			m_enumShadingNorthEast         = (IntensityOfShading)info.GetValue("m_enumShadingNorthEast", typeof(IntensityOfShading)); 
+			m_enumShadingEast              = (IntensityOfShading)info.GetValue("m_enumShadingEast", typeof(IntensityOfShading)); 
+			m_enumShadingSouthEast         = (IntensityOfShading)info.GetValue("m_enumShadingSouthEast", typeof(IntensityOfShading)); 
+			m_enumShadingSouth             = (IntensityOfShading)info.GetValue("m_enumShadingSouth", typeof(IntensityOfShading)); 
+			m_enumShadingSouthWest         = (IntensityOfShading)info.GetValue("m_enumShadingSouthWest", typeof(IntensityOfShading)); 
+			m_enumShadingWest              = (IntensityOfShading)info.GetValue("m_enumShadingWest", typeof(IntensityOfShading)); 
+			m_enumShadingNorthWest         = (IntensityOfShading)info.GetValue("m_enumShadingNorthWest", typeof(IntensityOfShading));
 			
-			m_enumShadingHorizontal        = (IntensityOfShading)aog.GetValue("m_enumShadingHorizontal", typeof(IntensityOfShading)); 
+			m_enumShadingHorizontal        = (IntensityOfShading)info.GetValue("m_enumShadingHorizontal", typeof(IntensityOfShading)); 
 		    
 		}
 

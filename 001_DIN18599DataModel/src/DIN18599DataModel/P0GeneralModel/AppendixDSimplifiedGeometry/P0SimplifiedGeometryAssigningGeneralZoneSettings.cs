@@ -313,12 +313,12 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
         }
 
         #region Serialisierung
-        protected P0SimplifiedGeometryAssigningGeneralZoneSettings(SerializationInfo aoi, StreamingContext aoj)
+        protected P0SimplifiedGeometryAssigningGeneralZoneSettings(SerializationInfo info, StreamingContext context)
         {
             // GetInt32 throws a SerializationException if the version key is absent. Every stream
             // this class can read must therefore contain it, which GetObjectData always ensures by
             // writing it first.
-            int mnVersion = aoi.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningGeneralZoneSettings");
+            int mnVersion = info.GetInt32("m_SerVersionP0SimplifiedGeometryAssigningGeneralZoneSettings");
             // Streams older than version 2 carry no assignment fields, so the method returns at
             // once. The twelve enum fields then keep their zero value, and the detail table and
             // both result objects keep the fresh instances from the field initializers. Those
@@ -328,18 +328,18 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
             {
                 return;
             }
-            m_enumAssignConstructionElementsForExternalWalls = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForExternalWalls", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForExternalRoofs = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForExternalRoofs", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForFloors = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForFloors", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsNorth = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsNorth", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsNorthEast = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsNorthEast", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsEast = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsEast", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsSouthEast = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsSouthEast", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsSouth = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsSouth", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsSouthWest = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsSouthWest", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsWest = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsWest", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsNorthWest = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsNorthWest", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
-            m_enumAssignConstructionElementsForWindowsHorizontal = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)aoi.GetValue("m_enumAssignConstructionElementsForWindowsHorizontal", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForExternalWalls = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForExternalWalls", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForExternalRoofs = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForExternalRoofs", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForFloors = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForFloors", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsNorth = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsNorth", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsNorthEast = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsNorthEast", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsEast = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsEast", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsSouthEast = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsSouthEast", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsSouth = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsSouth", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsSouthWest = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsSouthWest", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsWest = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsWest", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsNorthWest = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsNorthWest", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
+            m_enumAssignConstructionElementsForWindowsHorizontal = (AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone)info.GetValue("m_enumAssignConstructionElementsForWindowsHorizontal", typeof(AppendixDSimplifiedGeometryEnums.SimplifiedGeometryWayOfAssigningCeInZone));
 
             // The detail table is only read from version 3 on. A version 2 stream carries the
             // twelve enums but no table, so the empty table from the field initializer stays in
@@ -350,7 +350,7 @@ namespace DIN18599DataModel.P0GeneralModel.AppendixDSimplifiedGeometry
                 // GetValue returns null if a null table was written, and that can happen because
                 // the property setter accepts null. GetDetailedDistributionForCE and the copy
                 // constructor both check for a null table, so a loaded null is tolerated there.
-                m_htDetailledAssigingOfCESFromBuilding = (SOLRETECHashtable)aoi.GetValue("m_htDetailledAssigingOfCESFromBuilding", typeof(SOLRETECHashtable));
+                m_htDetailledAssigingOfCESFromBuilding = (SOLRETECHashtable)info.GetValue("m_htDetailledAssigingOfCESFromBuilding", typeof(SOLRETECHashtable));
             }
         }
 
