@@ -15,90 +15,90 @@ namespace DIN18599DataModel.P1Navigator {
     [ClassInterface(ClassInterfaceType.AutoDual)] 
     [ComVisible(true)]
     public class P1EnergySummary : P0MonthlyValue, ICloneable {
-        private P1HeatingEnergy gd = new P1HeatingEnergy();
-        private P1CoolingEnergy ge = new P1CoolingEnergy();
-        private P0MonthlyValue gf = new P0MonthlyValue();
-        private P0MonthlyValue gg = new P0MonthlyValue();
-        private P0MonthlyValue gh = new P0MonthlyValue();
-        private P1AuxiliaryEnergies il = new P1AuxiliaryEnergies();
-        private P1RenewableEnergy im = new P1RenewableEnergy();
-        private P0MonthlyValue @in = new P0MonthlyValue();
-        private string hg = "";
-        private string hh = "";
-        private TypeOfEnergySource hi;
+        private P1HeatingEnergy m_Heating = new P1HeatingEnergy();
+        private P1CoolingEnergy m_Cooling = new P1CoolingEnergy();
+        private P0MonthlyValue m_Ventilation = new P0MonthlyValue();
+        private P0MonthlyValue m_DHW = new P0MonthlyValue();
+        private P0MonthlyValue m_Lighting = new P0MonthlyValue();
+        private P1AuxiliaryEnergies m_Aux = new P1AuxiliaryEnergies();
+        private P1RenewableEnergy m_Prod = new P1RenewableEnergy();
+        private P0MonthlyValue m_AdditionalPower = new P0MonthlyValue();
+        private string m_strEnergySourceID = "";
+        private string m_strEnergySourceName = "";
+        private TypeOfEnergySource m_enTypeOfEnergySource;
         /// <summary>
         /// A default of 1 for the factors and the calorific ratio makes them neutral until real
         /// data is set. fCO2 starts at 0.
         /// </summary>
-        private float hj = 1;
-        private float hk = 1;
-        private float hl = 1;
-        private float hm = 0;
+        private float m_fConversionFactor = 1;
+        private float m_fConversionFactorTotal = 1;
+        private float m_ff_HS_HI = 1;
+        private float m_fCO2 = 0;
 
         public P1HeatingEnergy Heating {
-            get { return this.gd; }
-            set { this.gd = value; }
+            get { return this.m_Heating; }
+            set { this.m_Heating = value; }
         }
 
         public P1CoolingEnergy Cooling {
-            get { return this.ge; }
-            set { this.ge = value; }
+            get { return this.m_Cooling; }
+            set { this.m_Cooling = value; }
         }
 
         public P0MonthlyValue Ventilation {
-            get { return this.gf; }
-            set { this.gf = value; }
+            get { return this.m_Ventilation; }
+            set { this.m_Ventilation = value; }
         }
 
         public P0MonthlyValue DHW {
-            get { return this.gg; }
-            set { this.gg = value; }
+            get { return this.m_DHW; }
+            set { this.m_DHW = value; }
         }
 
         public P0MonthlyValue Lighting {
-            get { return this.gh; }
-            set { this.gh = value; }
+            get { return this.m_Lighting; }
+            set { this.m_Lighting = value; }
         }
 
         public P1AuxiliaryEnergies Aux {
-            get { return this.il; }
-            set { this.il = value; }
+            get { return this.m_Aux; }
+            set { this.m_Aux = value; }
         }
 
         public P1RenewableEnergy Prod {
-            get { return this.im; }
-            set { this.im = value; }
+            get { return this.m_Prod; }
+            set { this.m_Prod = value; }
         }
 
         public P0MonthlyValue AdditionalPower {
-            get { return this.@in; }
-            set { this.@in = value; }
+            get { return this.m_AdditionalPower; }
+            set { this.m_AdditionalPower = value; }
         }
 
         public string strEnergySourceID {
-            get { return this.hg; }
-            set { this.hg = value; }
+            get { return this.m_strEnergySourceID; }
+            set { this.m_strEnergySourceID = value; }
         }
 
         public string strEnergySourceName {
-            get { return this.hh; }
-            set { this.hh = value; }
+            get { return this.m_strEnergySourceName; }
+            set { this.m_strEnergySourceName = value; }
         }
 
 
         public TypeOfEnergySource enTypeOfEnergySource {
-            get { return this.hi; }
-            set { this.hi = value; }
+            get { return this.m_enTypeOfEnergySource; }
+            set { this.m_enTypeOfEnergySource = value; }
         }
 
         public float fConversionFactor {
-            get { return this.hj; }
-            set { this.hj = value; }
+            get { return this.m_fConversionFactor; }
+            set { this.m_fConversionFactor = value; }
         }
 
         public float fConversionFactorTotal {
-            get { return this.hk; }
-            set { this.hk = value; }
+            get { return this.m_fConversionFactorTotal; }
+            set { this.m_fConversionFactorTotal = value; }
         }
 
         /// <summary>
@@ -106,13 +106,13 @@ namespace DIN18599DataModel.P1Navigator {
         /// conversions below, and values of 0.01 or less disable them.
         /// </summary>
         public float ff_HS_HI {
-            get { return this.hl; }
-            set { this.hl = value; }
+            get { return this.m_ff_HS_HI; }
+            set { this.m_ff_HS_HI = value; }
         }
 
         public float fCO2 {
-            get { return this.hm; }
-            set { this.hm = value; }
+            get { return this.m_fCO2; }
+            set { this.m_fCO2 = value; }
         }
 
         /// <summary>
