@@ -27,7 +27,7 @@ namespace DIN18599DataModel
                 /// Holds the additional interfaces; its events object is used for error reporting
                 /// in Get_f_c_ce_aux.
                 /// </summary>
-                internal AdditionalInterfaces fgu;
+                internal AdditionalInterfaces m_AdditionalInterfaces;
 
                 /// <summary>
                 /// Object containing the data access functions
@@ -45,7 +45,7 @@ namespace DIN18599DataModel
                 {
                     // Only the interfaces object is stored here. The data tables arrive later
                     // through SetDataTablesAndStructuresObject.
-                    this.fgu = pAdditionalInterfaces;
+                    this.m_AdditionalInterfaces = pAdditionalInterfaces;
                 } // endmethod public P7_CoolingMethodParameters() 
 
                 #endregion
@@ -228,8 +228,8 @@ namespace DIN18599DataModel
                             int n = m_Data.m_Part7_f_c_ce_aux_ColdWater[0].Length;
                             // The error is raised only when an events object is present. With no
                             // events object, no error is reported.
-                            if ( pEmissionType >= m_Data.m_Part7_f_c_ce_aux_ColdWater.Length && fgu.theEvents != null ) 
-                                fgu.theEvents.TriggerError( 15, "P7_DataModel_Error_0010", true );
+                            if ( pEmissionType >= m_Data.m_Part7_f_c_ce_aux_ColdWater.Length && m_AdditionalInterfaces.theEvents != null ) 
+                                m_AdditionalInterfaces.theEvents.TriggerError( 15, "P7_DataModel_Error_0010", true );
                             s20DPoint[] inter = new s20DPoint[n];
                             for (int i = 0; i < n; i++)
                             {

@@ -13,7 +13,7 @@ namespace DIN18599DataModel.DIN18599Utilities
         /// only within one thread, and two threads can both produce "id_0".
         /// </summary>
         [ThreadStatic]
-        private static int fgr;
+        private static int m_iIDCounter;
         //						************
         // Konstanten bzw. static. (global)
         // ******************************************************
@@ -134,7 +134,7 @@ namespace DIN18599DataModel.DIN18599Utilities
         public static string GetID()
         {
             // Post-increment, so the first call on a thread yields "id_0".
-            return "id_" + (fgr++).ToString();
+            return "id_" + (m_iIDCounter++).ToString();
         }
         #endregion
 

@@ -16,7 +16,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
     [ComVisible(true)]
     public class P58MethodParameters : IP58MethodParameters
     {
-        private DataTablesAndStructures fgv;
+        private DataTablesAndStructures m_Data;
 
         public P58MethodParameters() : base()
         {
@@ -24,7 +24,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public void SetDataTablesAndStructuresObject(DataTablesAndStructures pData)
         {
-            this.fgv = pData;
+            this.m_Data = pData;
         }
 
         #region Parameters for Energetic Calculations - Table 18 DIN 18599-5
@@ -33,8 +33,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P5Table18_f_M_P5
         {
-            get { return fgv.m_Part5_f_M_P5; }
-            set { fgv.m_Part5_f_M_P5 = value; }
+            get { return m_Data.m_Part5_f_M_P5; }
+            set { m_Data.m_Part5_f_M_P5 = value; }
         }
 
         #endregion
@@ -47,8 +47,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P8Table10_f_M_P8
         {
-            get { return fgv.m_Part5_f_M_P8; }
-            set { fgv.m_Part5_f_M_P8 = value; }
+            get { return m_Data.m_Part5_f_M_P8; }
+            set { m_Data.m_Part5_f_M_P8 = value; }
         }
 
         #endregion
@@ -61,8 +61,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public s22DPoint[] P5Table19_f_NA_P5
         {
-            get { return fgv.m_Part5_f_NA_P5; }
-            set { fgv.m_Part5_f_NA_P5 = value; }
+            get { return m_Data.m_Part5_f_NA_P5; }
+            set { m_Data.m_Part5_f_NA_P5 = value; }
         }
 
         #endregion
@@ -75,8 +75,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public s22DPoint[] P5Table20_f_slr
         {
-            get { return fgv.m_Part5_f_slr; }
-            set { fgv.m_Part5_f_slr = value; }
+            get { return m_Data.m_Part5_f_slr; }
+            set { m_Data.m_Part5_f_slr = value; }
         }
 
         #endregion
@@ -89,15 +89,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P5Table24_theta_e_1k
         {
-            get { return fgv.m_Part5_theta_e_1k; }
-            set { fgv.m_Part5_theta_e_1k = value; }
+            get { return m_Data.m_Part5_theta_e_1k; }
+            set { m_Data.m_Part5_theta_e_1k = value; }
         }
 
         [ComVisible(false)]
         public float[][] P5Table24_n_theta_1k
         {
-            get { return fgv.m_Part5_n_theta_1k; }
-            set { fgv.m_Part5_n_theta_1k = value; }
+            get { return m_Data.m_Part5_n_theta_1k; }
+            set { m_Data.m_Part5_n_theta_1k = value; }
         }
 
         #endregion
@@ -110,27 +110,27 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P5Table25_P8Table13_OperatingPointClass
         {
-            get { return fgv.m_Part5_OperatingPointClass; }
-            set { fgv.m_Part5_OperatingPointClass = value; }
+            get { return m_Data.m_Part5_OperatingPointClass; }
+            set { m_Data.m_Part5_OperatingPointClass = value; }
         }
 
         public float[] P5Table25_P8Table13_LowerClassLimit
         {
-            get { return fgv.m_Part5_LowerClassLimit; }
-            set { fgv.m_Part5_LowerClassLimit = value; }
+            get { return m_Data.m_Part5_LowerClassLimit; }
+            set { m_Data.m_Part5_LowerClassLimit = value; }
         }
 
         public float[] P5Table25_P8Table13_UpperClassLimit
         {
-            get { return fgv.m_Part5_UpperClassLimit; }
-            set { fgv.m_Part5_UpperClassLimit = value; }
+            get { return m_Data.m_Part5_UpperClassLimit; }
+            set { m_Data.m_Part5_UpperClassLimit = value; }
         }
 
         [ComVisible(false)]
         public float[][] P5Table25_P8Table13_n_theta_Classes
         {
-            get { return fgv.m_Part5_n_theta_Classes; }
-            set { fgv.m_Part5_n_theta_Classes = value; }
+            get { return m_Data.m_Part5_n_theta_Classes; }
+            set { m_Data.m_Part5_n_theta_Classes = value; }
         }
 
         #endregion
@@ -143,14 +143,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public s21DPoint[] P5Table26_P8Table14_theta_Brine_OutsideAir
         {
-            get { return fgv.m_Part5_theta_Brine_OutsideAir; }
-            set { fgv.m_Part5_theta_Brine_OutsideAir = value; }
+            get { return m_Data.m_Part5_theta_Brine_OutsideAir; }
+            set { m_Data.m_Part5_theta_Brine_OutsideAir = value; }
         }
 
         public s21DPoint[] P5Table26_P8Table14_theta_GroundWater_OutsideAir
         {
-            get { return fgv.m_Part5_theta_GroundWater_OutsideAir; }
-            set { fgv.m_Part5_theta_GroundWater_OutsideAir = value; }
+            get { return m_Data.m_Part5_theta_GroundWater_OutsideAir; }
+            set { m_Data.m_Part5_theta_GroundWater_OutsideAir = value; }
         }
 
         #endregion
@@ -163,26 +163,26 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P5Table27_P8Table15_theta_e_Monthly
         {
-            get { return fgv.m_Part5_theta_e_Monthly; }
-            set { fgv.m_Part5_theta_e_Monthly = value; }
+            get { return m_Data.m_Part5_theta_e_Monthly; }
+            set { m_Data.m_Part5_theta_e_Monthly = value; }
         }
 
         public float[] P5Table27_P8Table15_theta_Brine_Monthly
         {
-            get { return fgv.m_Part5_theta_Brine_Monthly; }
-            set { fgv.m_Part5_theta_Brine_Monthly = value; }
+            get { return m_Data.m_Part5_theta_Brine_Monthly; }
+            set { m_Data.m_Part5_theta_Brine_Monthly = value; }
         }
 
         public float[] P5Table27_P8Table15_theta_Brine_Downhole_Monthly
         {
-            get { return fgv.m_Part5_theta_Brine_Downhole_Monthly; }
-            set { fgv.m_Part5_theta_Brine_Downhole_Monthly = value; }
+            get { return m_Data.m_Part5_theta_Brine_Downhole_Monthly; }
+            set { m_Data.m_Part5_theta_Brine_Downhole_Monthly = value; }
         }
 
         public float[] P5Table27_P8Table15_theta_GroundWater_Monthly
         {
-            get { return fgv.m_Part5_theta_GroundWater_Monthly; }
-            set { fgv.m_Part5_theta_GroundWater_Monthly = value; }
+            get { return m_Data.m_Part5_theta_GroundWater_Monthly; }
+            set { m_Data.m_Part5_theta_GroundWater_Monthly = value; }
         }
 
         #endregion
@@ -195,14 +195,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P5Table37_P8Table21_theta_prim_DS
         {
-            get { return fgv.m_Part5_theta_prim_DS; }
-            set { fgv.m_Part5_theta_prim_DS = value; }
+            get { return m_Data.m_Part5_theta_prim_DS; }
+            set { m_Data.m_Part5_theta_prim_DS = value; }
         }
 
         public float[] P5Table37_P8Table21_D_DS
         {
-            get { return fgv.m_Part5_D_DS; }
-            set { fgv.m_Part5_D_DS = value; }
+            get { return m_Data.m_Part5_D_DS; }
+            set { m_Data.m_Part5_D_DS = value; }
         }
 
         #endregion
@@ -216,8 +216,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         [ComVisible(false)]
         public float[][] P5Table38_P8Table22_B_DS
         {
-            get { return fgv.m_Part5_B_DS; }
-            set { fgv.m_Part5_B_DS = value; }
+            get { return m_Data.m_Part5_B_DS; }
+            set { m_Data.m_Part5_B_DS = value; }
         }
 
         #endregion
@@ -230,8 +230,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float[] P8Table05_GeneralData
         {
-            get { return fgv.m_Part5_P8GeneralData; }
-            set { fgv.m_Part5_P8GeneralData = value; }
+            get { return m_Data.m_Part5_P8GeneralData; }
+            set { m_Data.m_Part5_P8GeneralData = value; }
         }
 
         #endregion
@@ -244,8 +244,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public s22DPoint[] P8Table11_f_NA_P8
         {
-            get { return fgv.m_Part5_f_NA_P8; }
-            set { fgv.m_Part5_f_NA_P8 = value; }
+            get { return m_Data.m_Part5_f_NA_P8; }
+            set { m_Data.m_Part5_f_NA_P8 = value; }
         }
 
         #endregion
@@ -259,8 +259,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         [ComVisible(false)]
         public float[][][] P8Table12_P8SolarGeneralData
         {
-            get { return fgv.m_Part5_P8SolarGeneralData; }
-            set { fgv.m_Part5_P8SolarGeneralData = value; }
+            get { return m_Data.m_Part5_P8SolarGeneralData; }
+            set { m_Data.m_Part5_P8SolarGeneralData = value; }
         }
 
         #endregion
@@ -293,12 +293,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // A zero entry means no value for this control type; the not-applicable value is then
             // used in its place.
-            if (this.fgv.m_Part5_eta_C_Radiator[pControlType] == 0)
+            if (this.m_Data.m_Part5_eta_C_Radiator[pControlType] == 0)
             {
                 pControlType = (short)P58EnumHeatingFluidHydronicCtrl.Hy_CtrlNotApplicable;
             }
 
-            return this.fgv.m_Part5_eta_C_Radiator[pControlType];
+            return this.m_Data.m_Part5_eta_C_Radiator[pControlType];
         }
 
         /// <summary>
@@ -310,12 +310,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // The table is copied element by element into a new array; the s21DPoint elements are
             // shared, not cloned.
-            s21DPoint[] lookupTable = new s21DPoint[this.fgv.m_Part5_eta_L1_Radiator.Length];
+            s21DPoint[] lookupTable = new s21DPoint[this.m_Data.m_Part5_eta_L1_Radiator.Length];
 
-            for (int i = 0; i < this.fgv.m_Part5_eta_L1_Radiator.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_eta_L1_Radiator.Length; i++)
             {
                 lookupTable[i] = new s21DPoint();
-                lookupTable[i] = this.fgv.m_Part5_eta_L1_Radiator[i];
+                lookupTable[i] = this.m_Data.m_Part5_eta_L1_Radiator[i];
             }
 
             return Interpolation.InterpolateNonAequidistantArray(lookupTable, pTemperatureRise);
@@ -328,12 +328,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_L1_Radiator_SinglePipeSystems(float pTemperatureRise)
         {
-            s21DPoint[] lookupTable = new s21DPoint[this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length];
+            s21DPoint[] lookupTable = new s21DPoint[this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length];
 
-            for (int i = 0; i < this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length; i++)
             {
                 lookupTable[i] = new s21DPoint();
-                lookupTable[i] = this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems[i];
+                lookupTable[i] = this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems[i];
             }
 
             return Interpolation.InterpolateNonAequidistantArray(lookupTable, pTemperatureRise);
@@ -346,7 +346,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_L2_Radiator(short pPositionCircuit)
         {
-            return this.fgv.m_Part5_eta_L2_Radiator[pPositionCircuit];
+            return this.m_Data.m_Part5_eta_L2_Radiator[pPositionCircuit];
         }
 
         /// <summary>
@@ -366,7 +366,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_C_PanelHeating(short pMediumType, short pControlType)
         {
-            return this.fgv.m_Part5_eta_C_Panel[pMediumType][pControlType];
+            return this.m_Data.m_Part5_eta_C_Panel[pMediumType][pControlType];
         }
 
         /// <summary>
@@ -376,7 +376,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_L_PanelHeating(short pConstructionSystem)
         {
-            return this.fgv.m_Part5_eta_L_Panel[pConstructionSystem];
+            return this.m_Data.m_Part5_eta_L_Panel[pConstructionSystem];
         }
 
         /// <summary>
@@ -386,7 +386,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_B1_PanelHeating(short pConstructionSystem)
         {
-            return this.fgv.m_Part5_eta_B1_Panel[pConstructionSystem];
+            return this.m_Data.m_Part5_eta_B1_Panel[pConstructionSystem];
         }
 
         /// <summary>
@@ -396,7 +396,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_B2_PanelHeating(short pInsulationLevel)
         {
-            return this.fgv.m_Part5_eta_B2_Panel[pInsulationLevel];
+            return this.m_Data.m_Part5_eta_B2_Panel[pInsulationLevel];
         }
 
         /// <summary>
@@ -408,7 +408,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_h_ce_ElectricHeating(short pPositionCircuit, short pElectricType, short pControlType)
         {
-            return this.fgv.m_Part5_eta_h_ce_Electric[pPositionCircuit][pElectricType][pControlType];
+            return this.m_Data.m_Part5_eta_h_ce_Electric[pPositionCircuit][pElectricType][pControlType];
         }
 
         /// <summary>
@@ -420,7 +420,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_h_ce_Air(short pHeaterType, short pControlVariable, short pPerformance)
         {
-            return this.fgv.m_Part5_eta_h_ce_Air[pHeaterType][pControlVariable][pPerformance];
+            return this.m_Data.m_Part5_eta_h_ce_Air[pHeaterType][pControlVariable][pPerformance];
         }
 
         /// <summary>
@@ -430,7 +430,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_C_HallHeating(short pControlType)
         {
-            return this.fgv.m_Part5_eta_C_Hall[pControlType];
+            return this.m_Data.m_Part5_eta_C_Hall[pControlType];
         }
 
         /// <summary>
@@ -485,7 +485,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     for (int i = 0; i < 7; i++)
                     {
                         lookupTable[i] = new s21DPoint();
-                        lookupTable[i] = this.fgv.m_Part5_eta_L_Hall[pHallEmissionType][airFlowType][airOutletPos][i];
+                        lookupTable[i] = this.m_Data.m_Part5_eta_L_Hall[pHallEmissionType][airFlowType][airOutletPos][i];
                     }
 
                     return Interpolation.InterpolateNonAequidistantArray(lookupTable, pRoomHeight);
@@ -494,9 +494,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     for (int i = 0; i < 7; i++)
                     {
                         lookupTable[i] = new s21DPoint();
-                        lookupTable[i] = this.fgv.m_Part5_eta_L_Hall[pHallEmissionType][airFlowType][0][i];
+                        lookupTable[i] = this.m_Data.m_Part5_eta_L_Hall[pHallEmissionType][airFlowType][0][i];
                         lookupTable2[i] = new s21DPoint();
-                        lookupTable2[i] = this.fgv.m_Part5_eta_L_Hall[pHallEmissionType][airFlowType][1][i];
+                        lookupTable2[i] = this.m_Data.m_Part5_eta_L_Hall[pHallEmissionType][airFlowType][1][i];
                     }
 
                     // Example: 0.90 and 0.94 at the same height give 0.92.
@@ -515,7 +515,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_B_HallHeating(short pHallEmissionType, short pFloorHeatingType)
         {
-            return this.fgv.m_Part5_eta_B_Hall[pHallEmissionType][pFloorHeatingType];
+            return this.m_Data.m_Part5_eta_B_Hall[pHallEmissionType][pFloorHeatingType];
         }
 
         /// <summary>
@@ -525,7 +525,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_P_C(short pActuator)
         {
-            return this.fgv.m_Part5_P_C[pActuator];
+            return this.m_Data.m_Part5_P_C[pActuator];
         }
 
         /// <summary>
@@ -542,7 +542,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pFanSystem = 2;
             }
 
-            return this.fgv.m_Part5_P_V[pFanSystem];
+            return this.m_Data.m_Part5_P_V[pFanSystem];
         }
 
         /// <summary>
@@ -569,7 +569,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             }
 
             // An unknown radiant type reads entry 0.
-            return this.fgv.m_Part5_P_h_aux_HallRadiant[pFanSystem];
+            return this.m_Data.m_Part5_P_h_aux_HallRadiant[pFanSystem];
         }
 
         /// <summary>
@@ -579,7 +579,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_P_h_aux_HallAir(short pBurnerType)
         {
-            return this.fgv.m_Part5_P_h_aux_HallAir[pBurnerType];
+            return this.m_Data.m_Part5_P_h_aux_HallAir[pBurnerType];
         }
 
         /// <summary>
@@ -611,7 +611,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             }
 
             // Other air types read entry 0.
-            return this.fgv.m_Part5_P_h_ce_aux_HallAir[pFanSystem];
+            return this.m_Data.m_Part5_P_h_ce_aux_HallAir[pFanSystem];
         }
 
         /// <summary>
@@ -650,7 +650,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pPipeRunning = 0;
             }
 
-            return this.fgv.m_Part5_U_Pipe_Insulated[pPipeType][pPipeRunning][pPipeInsulationIndex];
+            return this.m_Data.m_Part5_U_Pipe_Insulated[pPipeType][pPipeRunning][pPipeInsulationIndex];
         }
 
         /// <summary>
@@ -677,7 +677,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pPipeType = (short)P5Enum_PipeArea.Large;
             }
 
-            return this.fgv.m_Part5_U_Pipe_UnIsulated[pPipeType];
+            return this.m_Data.m_Part5_U_Pipe_UnIsulated[pPipeType];
         }
 
         /// <summary>
@@ -705,7 +705,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     break;
             }
 
-            return this.fgv.m_Part5_U_Pipe_OuterWall[pPipeType];
+            return this.m_Data.m_Part5_U_Pipe_OuterWall[pPipeType];
         }
 
 
@@ -734,7 +734,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     break;
             }
 
-            return this.fgv.m_Part5_U_Pipe_OuterWall_Usable[pPipeType];
+            return this.m_Data.m_Part5_U_Pipe_OuterWall_Usable[pPipeType];
         }
 
         /// <summary>
@@ -744,7 +744,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_C_P1_P5(short pPumpControl)
         {
-            return this.fgv.m_Part5_C_P_P5[pPumpControl][0];
+            return this.m_Data.m_Part5_C_P_P5[pPumpControl][0];
         }
 
         /// <summary>
@@ -754,7 +754,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_C_P2_P5(short pPumpControl)
         {
-            return this.fgv.m_Part5_C_P_P5[pPumpControl][1];
+            return this.m_Data.m_Part5_C_P_P5[pPumpControl][1];
         }
 
         /// <summary>
@@ -764,7 +764,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_C_P1_P8(short pPumpControl)
         {
-            return this.fgv.m_Part5_C_P_P8[pPumpControl][0];
+            return this.m_Data.m_Part5_C_P_P8[pPumpControl][0];
         }
 
         /// <summary>
@@ -774,7 +774,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_C_P2_P8(short pPumpControl)
         {
-            return this.fgv.m_Part5_C_P_P8[pPumpControl][1];
+            return this.m_Data.m_Part5_C_P_P8[pPumpControl][1];
         }
 
         /// <summary>
@@ -789,11 +789,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
             // Line 2 in Table DIN 18599-8, Table 5
             short line = 2;
-            thetaw_ref_13_0 = this.fgv.m_Part5_P8GeneralData[line];
+            thetaw_ref_13_0 = this.m_Data.m_Part5_P8GeneralData[line];
 
             // Line 3 in Table DIN 18599-8, Table 5
             line = 3;
-            exp = this.fgv.m_Part5_P8GeneralData[line];
+            exp = this.m_Data.m_Part5_P8GeneralData[line];
 
             // A zero or negative volume would make the power undefined, so the fixed 50 degrees is
             // returned.
@@ -852,7 +852,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // Line 4 in Table DIN 18599-8, Table 5
             short line = 4;
-            return this.fgv.m_Part5_P8GeneralData[line];
+            return this.m_Data.m_Part5_P8GeneralData[line];
         }
 
         /// <summary>
@@ -863,7 +863,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // Line 5 in Table DIN 18599-8, Table 5
             short line = 5;
-            return this.fgv.m_Part5_P8GeneralData[line];
+            return this.m_Data.m_Part5_P8GeneralData[line];
         }
 
         /// <summary>
@@ -876,7 +876,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             short line = 5;
             // Without circulation the storage setpoint is 5 K lower.
             float offset = bCirculation ? 0.0f : -5.0f;
-            return this.fgv.m_Part5_P8GeneralData[line] + offset;
+            return this.m_Data.m_Part5_P8GeneralData[line] + offset;
         }
 
         /// <summary>
@@ -887,7 +887,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // Line 6 in Table DIN 18599-8, Table 5
             short line = 6;
-            return this.fgv.m_Part5_P8GeneralData[line];
+            return this.m_Data.m_Part5_P8GeneralData[line];
         }
 
         /// <summary>
@@ -898,7 +898,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // Line 7 in Table DIN 18599-8, Table 5
             short line = 7;
-            return this.fgv.m_Part5_P8GeneralData[line];
+            return this.m_Data.m_Part5_P8GeneralData[line];
         }
 
         /// <summary>
@@ -908,7 +908,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_L_decentral(short pDHWDecentralType)
         {
-            return this.fgv.m_Part5_L_decentral[pDHWDecentralType];
+            return this.m_Data.m_Part5_L_decentral[pDHWDecentralType];
         }
 
         /// <summary>
@@ -1041,7 +1041,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             {
                 _age = 2;
             }
-            return this.fgv.m_Part5_P8SolarGeneralData[col][_age][line];
+            return this.m_Data.m_Part5_P8SolarGeneralData[col][_age][line];
         }
         #endregion
 
@@ -1053,7 +1053,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // Returns a copy, so callers cannot change the shared table; the property above hands
             // out the array itself.
-            return (float[])this.fgv.m_Part5_f_M_P5.Clone();
+            return (float[])this.m_Data.m_Part5_f_M_P5.Clone();
         }
 
 
@@ -1063,7 +1063,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float[] Get_f_M_P8()
         {
-            return (float[])this.fgv.m_Part5_f_M_P8.Clone();
+            return (float[])this.m_Data.m_Part5_f_M_P8.Clone();
         }
 
         /// <summary>
@@ -1072,7 +1072,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_f_NA_P5(float pSlope, float pOrientation)
         {
-            return Interpolation.Get_2DInterpolation(pSlope, pOrientation, this.fgv.m_Part5_f_NA_P5);
+            return Interpolation.Get_2DInterpolation(pSlope, pOrientation, this.m_Data.m_Part5_f_NA_P5);
         }
 
         /// <summary>
@@ -1081,7 +1081,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_f_NA_P8(float pSlope, float pOrientation)
         {
-            return Interpolation.Get_2DInterpolation(pSlope, pOrientation, this.fgv.m_Part5_f_NA_P8);
+            return Interpolation.Get_2DInterpolation(pSlope, pOrientation, this.m_Data.m_Part5_f_NA_P8);
         }
 
         /// <summary>
@@ -1090,7 +1090,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_f_slr(float pslr, float pf_K_w)
         {
-            return Interpolation.Get_2DInterpolation(pslr, pf_K_w, this.fgv.m_Part5_f_slr);
+            return Interpolation.Get_2DInterpolation(pslr, pf_K_w, this.m_Data.m_Part5_f_slr);
         }
 
         /// <summary>
@@ -1099,7 +1099,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_f_h_T(float ptheta_h, float pslr)
         {
-            return Interpolation.Get_2DInterpolation(ptheta_h, pslr, this.fgv.m_Part5_f_h_T);
+            return Interpolation.Get_2DInterpolation(ptheta_h, pslr, this.m_Data.m_Part5_f_h_T);
         }
 
         /// <summary>
@@ -1108,7 +1108,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_theta_g_test_100(short pBoilerType)
         {
-            return this.fgv.m_Part5_theta_g_test_100[pBoilerType];
+            return this.m_Data.m_Part5_theta_g_test_100[pBoilerType];
         }
 
         /// <summary>
@@ -1117,7 +1117,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_theta_g_test_pl(short pBoilerType)
         {
-            return this.fgv.m_Part5_theta_g_test_pl[pBoilerType];
+            return this.m_Data.m_Part5_theta_g_test_pl[pBoilerType];
         }
 
         /// <summary>
@@ -1149,7 +1149,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 }
             }
 
-            return this.fgv.m_Part5_Factor_G[pBoilerType][setLine];
+            return this.m_Data.m_Part5_Factor_G[pBoilerType][setLine];
         }
 
         /// <summary>
@@ -1179,7 +1179,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 }
             }
 
-            return this.fgv.m_Part5_Factor_H[pBoilerType][setLine];
+            return this.m_Data.m_Part5_Factor_H[pBoilerType][setLine];
         }
 
         /// <summary>
@@ -1202,7 +1202,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             for (short i = 0; i < 4; i++)
             {
                 checkUpperBoundaries[(int)i] = new s21DPoint();
-                checkUpperBoundaries[(int)i] = this.fgv.m_Part5_BoilerStandardBoundary[(int)pBoilerType][(int)pBoilerTypeAdditional][(int)i][n];
+                checkUpperBoundaries[(int)i] = this.m_Data.m_Part5_BoilerStandardBoundary[(int)pBoilerType][(int)pBoilerTypeAdditional][(int)i][n];
             }
             // check boundaries
             return this.CheckBoundaries(checkUpperBoundaries, pGeneratorAge);
@@ -1334,7 +1334,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 hi = 2;
             }
 
-            return this.fgv.m_Part5_f_HallHeating[hi];
+            return this.m_Data.m_Part5_f_HallHeating[hi];
         }
 
         /// <summary>
@@ -1344,7 +1344,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_theta_prim_DS(short pDistrictType)
         {
-            return this.fgv.m_Part5_theta_prim_DS[pDistrictType];
+            return this.m_Data.m_Part5_theta_prim_DS[pDistrictType];
         }
 
         /// <summary>
@@ -1354,7 +1354,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_D_DS(short pDistrictType)
         {
-            return this.fgv.m_Part5_D_DS[pDistrictType];
+            return this.m_Data.m_Part5_D_DS[pDistrictType];
         }
 
         /// <summary>
@@ -1365,7 +1365,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_B_DS(short pDistrictType, short pInsulationLevel)
         {
-            return this.fgv.m_Part5_B_DS[pDistrictType][pInsulationLevel];
+            return this.m_Data.m_Part5_B_DS[pDistrictType][pInsulationLevel];
         }
 
         /// <summary>
@@ -1424,10 +1424,10 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 return n_theta;
             }
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
                 // Do not summartize to values greater theta_x
-                if (!(this.fgv.m_Part5_theta_e_1k[i] <= ptheta_x))
+                if (!(this.m_Data.m_Part5_theta_e_1k[i] <= ptheta_x))
                 {
                     break;
                 }
@@ -1435,7 +1435,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
             }
@@ -1452,14 +1452,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             float[] n_theta = new float[12];
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
                 // Do not summartize to values greater theta_x
-                if (this.fgv.m_Part5_theta_e_1k[i] == theta_x)
+                if (this.m_Data.m_Part5_theta_e_1k[i] == theta_x)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
             }
@@ -1537,13 +1537,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             float[] HDH_summe = new float[12];
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                if (this.fgv.m_Part5_theta_e_1k[i] <= theta_x)
+                if (this.m_Data.m_Part5_theta_e_1k[i] <= theta_x)
                 {
                     // Each row at or below theta_x contributes its own degree hours (theta_i - row
                     // temperature), weighted by Get_HP2018_DH against theta_t.
-                    float[] temp = this.Get_HP2018_DH(this.fgv.m_Part5_theta_e_1k[i], theta_t, ftheta_i);
+                    float[] temp = this.Get_HP2018_DH(this.m_Data.m_Part5_theta_e_1k[i], theta_t, ftheta_i);
                     for (int m = 0; m < 12; m++)
                     {
                         HDH_summe[m] += temp[m];
@@ -1733,13 +1733,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             float[] n_theta = new float[12];
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                if (this.fgv.m_Part5_theta_e_1k[i] <= theta_x)
+                if (this.m_Data.m_Part5_theta_e_1k[i] <= theta_x)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
             }
@@ -1757,22 +1757,22 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             float[] n_theta = new float[12];
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
                 // Rows below the limit count in full and a row equal to the limit counts half;
                 // rows above are ignored.
-                if (this.fgv.m_Part5_theta_e_1k[i] < theta_HG)
+                if (this.m_Data.m_Part5_theta_e_1k[i] < theta_HG)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
-                if (this.fgv.m_Part5_theta_e_1k[i] == theta_HG)
+                if (this.m_Data.m_Part5_theta_e_1k[i] == theta_HG)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m] / 2;
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m] / 2;
                     }
                 }
             }
@@ -1790,27 +1790,27 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             float[] n_theta = new float[12];
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                if (this.fgv.m_Part5_theta_e_1k[i] < thetaLim)
+                if (this.m_Data.m_Part5_theta_e_1k[i] < thetaLim)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
                 // Separate from the "<" test above, so a row is never counted twice.
-                if (this.fgv.m_Part5_theta_e_1k[i] == thetaLim)
+                if (this.m_Data.m_Part5_theta_e_1k[i] == thetaLim)
                 {
                     for (int m = 0; m < 12; m++)
                     {
                         if (bLimitIsHalf)
                         {
-                            n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m] / 2;
+                            n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m] / 2;
                         }
                         else
                         {
-                            n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                            n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                         }
                     }
                 }
@@ -1836,22 +1836,22 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 return n_theta;
             }
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
                 //Include first value
-                if (pFirstBin && ptheta_lower <= this.fgv.m_Part5_theta_e_1k[i] && this.fgv.m_Part5_theta_e_1k[i] <= ptheta_upper)
+                if (pFirstBin && ptheta_lower <= this.m_Data.m_Part5_theta_e_1k[i] && this.m_Data.m_Part5_theta_e_1k[i] <= ptheta_upper)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
                 //Remove first value
-                else if (!pFirstBin && ptheta_lower < this.fgv.m_Part5_theta_e_1k[i] && this.fgv.m_Part5_theta_e_1k[i] <= ptheta_upper)
+                else if (!pFirstBin && ptheta_lower < this.m_Data.m_Part5_theta_e_1k[i] && this.m_Data.m_Part5_theta_e_1k[i] <= ptheta_upper)
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_theta[m] += this.fgv.m_Part5_n_theta_1k[i][m];
+                        n_theta[m] += this.m_Data.m_Part5_n_theta_1k[i][m];
                     }
                 }
             }
@@ -1876,9 +1876,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 return n_theta;
             }
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                float act_theta = this.fgv.m_Part5_theta_e_1k[i];
+                float act_theta = this.m_Data.m_Part5_theta_e_1k[i];
 
                 // weighting of interval limits
                 float abzug = 0;
@@ -1914,7 +1914,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 {
                     // Each weighted row is rounded to whole hours before it is summed. Example: 7
                     // h * 0.5 = 3.5 rounds to 4, using banker's rounding this gives 4.
-                    n_theta[m] += (float)System.Math.Round(this.fgv.m_Part5_n_theta_1k[i][m] * abzug, 0);
+                    n_theta[m] += (float)System.Math.Round(this.m_Data.m_Part5_n_theta_1k[i][m] * abzug, 0);
                 }
             }
 
@@ -1941,15 +1941,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 theta_unten = theta_oben;
             }
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                int actT = (int)this.fgv.m_Part5_theta_e_1k[i];
+                int actT = (int)this.m_Data.m_Part5_theta_e_1k[i];
                 // The upper limit is excluded, so the last slot of n_theta stays zero.
                 if (actT >= theta_unten && actT < theta_oben)
                 {
                     // Column 12 is read here, after the twelve monthly columns; this needs each
                     // row of m_Part5_n_theta_1k to have at least 13 entries.
-                    n_theta[actT - theta_unten] = this.fgv.m_Part5_n_theta_1k[i][12];
+                    n_theta[actT - theta_unten] = this.m_Data.m_Part5_n_theta_1k[i][12];
                 }
             }
 
@@ -1973,11 +1973,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 ptheta_x = ptheta_t;
             }
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
                 // Assumes ascending row temperatures, and stops at the first row above the
                 // (clamped) limit.
-                if (!(this.fgv.m_Part5_theta_e_1k[i] <= ptheta_x))
+                if (!(this.m_Data.m_Part5_theta_e_1k[i] <= ptheta_x))
                 {
                     break;
                 }
@@ -1985,7 +1985,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 {
                     for (int m = 0; m < 12; m++)
                     {
-                        n_DH_theta_x[m] += this.fgv.m_Part5_n_theta_1k[i][m] * (ptheta_i - this.fgv.m_Part5_theta_e_1k[i]);
+                        n_DH_theta_x[m] += this.m_Data.m_Part5_n_theta_1k[i][m] * (ptheta_i - this.m_Data.m_Part5_theta_e_1k[i]);
                     }
                 }
             }
@@ -2011,10 +2011,10 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 bLastBin = true;
             }
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
                 float faktor = 0;
-                float aktuell = this.fgv.m_Part5_theta_e_1k[i];
+                float aktuell = this.m_Data.m_Part5_theta_e_1k[i];
 
                 if (aktuell < ptheta_x)
                 {
@@ -2031,7 +2031,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
                 for (int m = 0; m < 12; m++)
                 {
-                    n_DH_theta_x[m] += this.fgv.m_Part5_n_theta_1k[i][m] * (ptheta_i - aktuell) * faktor;
+                    n_DH_theta_x[m] += this.m_Data.m_Part5_n_theta_1k[i][m] * (ptheta_i - aktuell) * faktor;
                 }
             }
             return n_DH_theta_x;
@@ -2050,12 +2050,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             float[] n_DH_theta_x = new float[12];
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                if (this.fgv.m_Part5_theta_e_1k[i] <= theta_x)
+                if (this.m_Data.m_Part5_theta_e_1k[i] <= theta_x)
                 {
                     //Get Summe(n*DH) for innere Klassen (< theta_x)
-                    float[] temp = this.Get_HP2018_DH(this.fgv.m_Part5_theta_e_1k[i], theta_t, theta_i);
+                    float[] temp = this.Get_HP2018_DH(this.m_Data.m_Part5_theta_e_1k[i], theta_t, theta_i);
                     for (short i1 = 0; i1 < 12; i1++)
                     {
                         n_DH_theta_x[i1] += temp[i1];
@@ -2082,12 +2082,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             // halved.
             float ftheta_x = Math.Min(theta_x, theta_t);
 
-            for (int i = 0; i < this.fgv.m_Part5_theta_e_1k.Length; i++)
+            for (int i = 0; i < this.m_Data.m_Part5_theta_e_1k.Length; i++)
             {
-                if (this.fgv.m_Part5_theta_e_1k[i] <= ftheta_x)
+                if (this.m_Data.m_Part5_theta_e_1k[i] <= ftheta_x)
                 {
                     //Get Summe(n*DH) for innere Klassen (< theta_x)
-                    float[] temp = this.Get_HP2025_DH(this.fgv.m_Part5_theta_e_1k[i], theta_i, (bHalf && this.fgv.m_Part5_theta_e_1k[i] == ftheta_x));
+                    float[] temp = this.Get_HP2025_DH(this.m_Data.m_Part5_theta_e_1k[i], theta_i, (bHalf && this.m_Data.m_Part5_theta_e_1k[i] == ftheta_x));
                     for (short i1 = 0; i1 < 12; i1++)
                     {
                         n_DH_theta_x[i1] += temp[i1];
@@ -2106,9 +2106,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_theta_OperatingPoint(short pBin)
         {
-            // fgv.m_Part5_OperatingPointClass[0] contains operating condition of class 1
-            // parameter for pBin runs from 0-4, fgv.m_Part5_OperatingPointClass from 0-3 
-            return this.fgv.m_Part5_OperatingPointClass[pBin];
+            // m_Data.m_Part5_OperatingPointClass[0] contains operating condition of class 1
+            // parameter for pBin runs from 0-4, m_Data.m_Part5_OperatingPointClass from 0-3 
+            return this.m_Data.m_Part5_OperatingPointClass[pBin];
         }
 
         /// <summary>
@@ -2118,9 +2118,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_theta_upper(short pBin)
         {
-            // fgv.m_Part5_UpperClassLimit[0] contains UpperLimit of class 1
-            // parameter for pBin runs from 0-4, fgv.m_Part5_UpperClassLimit from 0-3 
-            return this.fgv.m_Part5_UpperClassLimit[pBin];
+            // m_Data.m_Part5_UpperClassLimit[0] contains UpperLimit of class 1
+            // parameter for pBin runs from 0-4, m_Data.m_Part5_UpperClassLimit from 0-3 
+            return this.m_Data.m_Part5_UpperClassLimit[pBin];
         }
 
         /// <summary>
@@ -2130,7 +2130,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_theta_lower(short pBin)
         {
-            return this.fgv.m_Part5_LowerClassLimit[pBin];
+            return this.m_Data.m_Part5_LowerClassLimit[pBin];
         }
 
 
@@ -2189,7 +2189,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
             for (int i = 0; i < 12; i++)
             {
-                ret[i] = this.fgv.m_Part5_n_theta_Classes[pBin][i];
+                ret[i] = this.m_Data.m_Part5_n_theta_Classes[pBin][i];
             }
             return ret;
         }
@@ -2206,7 +2206,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             {
                 for (int m = 0; m < 12; m++)
                 {
-                    ret[m] += this.fgv.m_Part5_n_theta_Classes[i][m];
+                    ret[m] += this.m_Data.m_Part5_n_theta_Classes[i][m];
                 }
             }
             return ret;
@@ -2227,7 +2227,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             for (int i = 0; i < lookupTable.Length; i++)
             {
                 lookupTable[i] = new s21DPoint();
-                lookupTable[i] = this.fgv.m_Part5_theta_Brine_OutsideAir[i];
+                lookupTable[i] = this.m_Data.m_Part5_theta_Brine_OutsideAir[i];
             }
 
             return Interpolation.InterAndExtrapolateArray(lookupTable, ptheta_OutsideAir);
@@ -2246,7 +2246,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             for (int i = 0; i < lookupTable.Length; i++)
             {
                 lookupTable[i] = new s21DPoint();
-                lookupTable[i] = this.fgv.m_Part5_theta_GroundWater_OutsideAir[i];
+                lookupTable[i] = this.m_Data.m_Part5_theta_GroundWater_OutsideAir[i];
             }
 
             return Interpolation.InterAndExtrapolateArray(lookupTable, ptheta_OutsideAir);
@@ -2261,7 +2261,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // Returns the shared array itself, not a copy. A caller that changes it changes the
             // data for every user, unlike Get_f_M_P5, which clones.
-            return this.fgv.m_Part5_theta_e_Monthly;
+            return this.m_Data.m_Part5_theta_e_Monthly;
         }
 
         /// <summary>
@@ -2270,7 +2270,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float[] Get_theta_Brine_m()
         {
-            return this.fgv.m_Part5_theta_Brine_Monthly;
+            return this.m_Data.m_Part5_theta_Brine_Monthly;
         }
 
         /// <summary>
@@ -2279,7 +2279,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float[] Get_theta_Brine_Downhole_m()
         {
-            return this.fgv.m_Part5_theta_Brine_Downhole_Monthly;
+            return this.m_Data.m_Part5_theta_Brine_Downhole_Monthly;
         }
 
         /// <summary>
@@ -2288,7 +2288,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float[] Get_theta_GroundWater_m()
         {
-            return this.fgv.m_Part5_theta_GroundWater_Monthly;
+            return this.m_Data.m_Part5_theta_GroundWater_Monthly;
         }
 
         /// <summary>
@@ -2300,7 +2300,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_f_deltatheta(float pdeltatheta_B, float pdeltatheta_M)
         {
-            return Interpolation.Get_2DInterpolation(pdeltatheta_B, pdeltatheta_M, this.fgv.m_Part5_f_deltatheta);
+            return Interpolation.Get_2DInterpolation(pdeltatheta_B, pdeltatheta_M, this.m_Data.m_Part5_f_deltatheta);
         }
         
 
@@ -2345,11 +2345,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             // empty.
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 35))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_AirToWater35[i].fy[category]);
+                                liste.Add(this.m_Data.m_Part5_COP_i_AirToWater35[i].fy[category]);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_AirToWater50[i].fy[category]);
+                                liste.Add(this.m_Data.m_Part5_COP_i_AirToWater50[i].fy[category]);
                             }
                         }
                         break;
@@ -2359,11 +2359,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 35))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_BrineToWater35[i].fy[category]);
+                                liste.Add(this.m_Data.m_Part5_COP_i_BrineToWater35[i].fy[category]);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_BrineToWater50[i].fy[category]);
+                                liste.Add(this.m_Data.m_Part5_COP_i_BrineToWater50[i].fy[category]);
                             }
                         }
                         break;
@@ -2373,11 +2373,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 35))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_WaterToWater35[i].fy[category]);
+                                liste.Add(this.m_Data.m_Part5_COP_i_WaterToWater35[i].fy[category]);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_WaterToWater50[i].fy[category]);
+                                liste.Add(this.m_Data.m_Part5_COP_i_WaterToWater50[i].fy[category]);
                             }
                         }
                         break;
@@ -2393,15 +2393,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 40))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_AirToWaterGas40[i].fy);
+                                liste.Add(this.m_Data.m_Part5_COP_i_AirToWaterGas40[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_AirToWaterGas50[i].fy);
+                                liste.Add(this.m_Data.m_Part5_COP_i_AirToWaterGas50[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 55))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_AirToWaterGas55[i].fy);
+                                liste.Add(this.m_Data.m_Part5_COP_i_AirToWaterGas55[i].fy);
                             }
                         }
                         break;
@@ -2411,7 +2411,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 20))
                             {
-                                liste.Add(this.fgv.m_Part5_COP_i_AirToAirGas20[i].fy);
+                                liste.Add(this.m_Data.m_Part5_COP_i_AirToAirGas20[i].fy);
                             }
                         }
                         break;
@@ -2431,16 +2431,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             {
                                 if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 40))
                                 {
-                                    liste.Add(this.fgv.m_Part5_COP_i_NH3ToH2O40[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_COP_i_NH3ToH2O40[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                                 {
                                     // The 50 degree request reads the NH3/H2O 45 table.
-                                    liste.Add(this.fgv.m_Part5_COP_i_NH3ToH2O45[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_COP_i_NH3ToH2O45[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 55))
                                 {
-                                    liste.Add(this.fgv.m_Part5_COP_i_NH3ToH2O55[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_COP_i_NH3ToH2O55[i].fy);
                                 }
                             }
                             break;
@@ -2450,15 +2450,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             {
                                 if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 30))
                                 {
-                                    liste.Add(this.fgv.m_Part5_COP_i_H2OToLiBr30[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_COP_i_H2OToLiBr30[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 34))
                                 {
-                                    liste.Add(this.fgv.m_Part5_COP_i_H2OToLiBr34[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_COP_i_H2OToLiBr34[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 37))
                                 {
-                                    liste.Add(this.fgv.m_Part5_COP_i_H2OToLiBr37[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_COP_i_H2OToLiBr37[i].fy);
                                 }
                             }
                             break;
@@ -2489,11 +2489,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 35))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWater35[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWater35[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWater50[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWater50[i].fy);
                             }
                         }
                         break;
@@ -2503,11 +2503,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 35))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_BrineToWater35[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_BrineToWater35[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_BrineToWater50[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_BrineToWater50[i].fy);
                             }
                         }
                         break;
@@ -2517,11 +2517,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 35))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_WaterToWater35[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_WaterToWater35[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_WaterToWater50[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_WaterToWater50[i].fy);
                             }
                         }
                         break;
@@ -2537,15 +2537,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 40))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWaterGas40[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWaterGas40[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWaterGas50[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWaterGas50[i].fy);
                             }
                             else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 55))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWaterGas55[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWaterGas55[i].fy);
                             }
                         }
                         break;
@@ -2555,7 +2555,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         {
                             if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 20))
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_AirToAirGas20[i].fy);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToAirGas20[i].fy);
                             }
                         }
                         break;
@@ -2573,15 +2573,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             {
                                 if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 40))
                                 {
-                                    liste.Add(this.fgv.m_Part5_Phi_g_i_NH3ToH2O40[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_Phi_g_i_NH3ToH2O40[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 50))
                                 {
-                                    liste.Add(this.fgv.m_Part5_Phi_g_i_NH3ToH2O45[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_Phi_g_i_NH3ToH2O45[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 55))
                                 {
-                                    liste.Add(this.fgv.m_Part5_Phi_g_i_NH3ToH2O55[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_Phi_g_i_NH3ToH2O55[i].fy);
                                 }
                             }
                             break;
@@ -2591,15 +2591,15 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             {
                                 if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 30))
                                 {
-                                    liste.Add(this.fgv.m_Part5_Phi_g_i_H2OToLiBr30[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_Phi_g_i_H2OToLiBr30[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 34))
                                 {
-                                    liste.Add(this.fgv.m_Part5_Phi_g_i_H2OToLiBr34[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_Phi_g_i_H2OToLiBr34[i].fy);
                                 }
                                 else if (DIN18599Utilities.Utilities.CompareFloats3(pOutletSinkTemperature, 37))
                                 {
-                                    liste.Add(this.fgv.m_Part5_Phi_g_i_H2OToLiBr37[i].fy);
+                                    liste.Add(this.m_Data.m_Part5_Phi_g_i_H2OToLiBr37[i].fy);
                                 }
                             }
                             break;
@@ -2662,21 +2662,21 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             // The source temperatures are always taken from the first sink table
                             // of each type, so all sink tables of a type must share the same
                             // source points.
-                            liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWater35[i].fx);
+                            liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWater35[i].fx);
                         }
                         break;
                     case (short)P58EnumSourceType.Brine:
                         n = 3;
                         for (i = 0; i < n; i++)
                         {
-                            liste.Add(this.fgv.m_Part5_Phi_g_i_BrineToWater35[i].fx);
+                            liste.Add(this.m_Data.m_Part5_Phi_g_i_BrineToWater35[i].fx);
                         }
                         break;
                     case (short)P58EnumSourceType.Water:
                         n = 2;
                         for (i = 0; i < n; i++)
                         {
-                            liste.Add(this.fgv.m_Part5_Phi_g_i_WaterToWater35[i].fx);
+                            liste.Add(this.m_Data.m_Part5_Phi_g_i_WaterToWater35[i].fx);
                         }
                         break;
                 }
@@ -2689,14 +2689,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         n = 5;
                         for (i = 0; i < n; i++)
                         {
-                            liste.Add(this.fgv.m_Part5_Phi_g_i_AirToWaterGas40[i].fx);
+                            liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToWaterGas40[i].fx);
                         }
                         break;
                     case (short)P58EnumSourceType.Air_To_Air:
                         n = 6;
                         for (i = 0; i < n; i++)
                         {
-                            liste.Add(this.fgv.m_Part5_Phi_g_i_AirToAirGas20[i].fx);
+                            liste.Add(this.m_Data.m_Part5_Phi_g_i_AirToAirGas20[i].fx);
                         }
                         break;
                 }
@@ -2711,14 +2711,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                             n = 5;
                             for (i = 0; i < n; i++)
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_NH3ToH2O40[i].fx);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_NH3ToH2O40[i].fx);
                             }
                             break;
                         case (short)P5Enum_AbsorpMedium.H2OLiBr:
                             n = 3;
                             for (i = 0; i < n; i++)
                             {
-                                liste.Add(this.fgv.m_Part5_Phi_g_i_H2OToLiBr30[i].fx);
+                                liste.Add(this.m_Data.m_Part5_Phi_g_i_H2OToLiBr30[i].fx);
                             }
                             break;
                     }
@@ -2745,13 +2745,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     case (short)P58EnumFanCoilRadiatorLocation.FanCoils_Radiators_outside_Buffer_ViaWaterContent:
                         // The table values are in percent; 0.01 turns them into a factor, whereas
                         // Get_f_pl_2011 returns the raw table value.
-                        return 0.01f * Interpolation.Get_2DInterpolation(pFC, pWaterContent, this.fgv.m_Part5_f_pl_FanCoilRadiator);
+                        return 0.01f * Interpolation.Get_2DInterpolation(pFC, pWaterContent, this.m_Data.m_Part5_f_pl_FanCoilRadiator);
                     //Floor heating
                     case (short)P58EnumHeatpumpTypeHeatDistribution.FloorHeating:
                         for (int i = 0; i < 3; i++)
                         {
                             arrayT_y[i] = new s22DPoint();
-                            arrayT_y[i] = this.fgv.m_Part5_f_pl_FloorHeating[pSystemType][i];
+                            arrayT_y[i] = this.m_Data.m_Part5_f_pl_FloorHeating[pSystemType][i];
                         }
                         return 0.01f * Interpolation.Get_2DInterpolation(pFC, pDistancePipes, arrayT_y);
                     //Direct evaporation
@@ -2759,7 +2759,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         for (int i = 0; i < 10; i++)
                         {
                             arrayPaar[i] = new s21DPoint();
-                            arrayPaar[i] = this.fgv.m_Part5_f_pl_DirectEvaporation[pSystemType][i];
+                            arrayPaar[i] = this.m_Data.m_Part5_f_pl_DirectEvaporation[pSystemType][i];
                         }
                         return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
                     default:
@@ -2771,7 +2771,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 for (int i = 0; i < 10; i++)
                 {
                     arrayPaar[i] = new s21DPoint();
-                    arrayPaar[i] = this.fgv.m_Part5_C_dt_Absorption[i];
+                    arrayPaar[i] = this.m_Data.m_Part5_C_dt_Absorption[i];
                 }
                 return 0.01f * Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
             }
@@ -2811,7 +2811,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     for (int i = 0; i < 10; i++)
                     {
                         arrayPaar[i] = new s21DPoint();
-                        arrayPaar[i] = this.fgv.m_Part5_f_pl_DirectEvaporation[pTypeAirToAirHP][i];
+                        arrayPaar[i] = this.m_Data.m_Part5_f_pl_DirectEvaporation[pTypeAirToAirHP][i];
                     }
                     return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
                 }
@@ -2820,13 +2820,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 {
                     //Fan coils and radiators not inside storage tank
                     case (short)P58EnumFanCoilRadiatorLocation.FanCoils_Radiators_outside_Buffer_ViaWaterContent:
-                        return Interpolation.Get_2DInterpolation(pFC, pWaterContent, this.fgv.m_Part5_f_pl_FanCoilRadiator);
+                        return Interpolation.Get_2DInterpolation(pFC, pWaterContent, this.m_Data.m_Part5_f_pl_FanCoilRadiator);
                     //Floor heating
                     case (short)P58EnumHeatpumpTypeHeatDistribution.FloorHeating:
                         for (int i = 0; i < 3; i++)
                         {
                             arrayT_y[i] = new s22DPoint();
-                            arrayT_y[i] = this.fgv.m_Part5_f_pl_FloorHeating[pSystemType][i];
+                            arrayT_y[i] = this.m_Data.m_Part5_f_pl_FloorHeating[pSystemType][i];
                         }
                         return Interpolation.Get_2DInterpolation(pFC, pDistancePipes, arrayT_y);
                     //Direct evaporation
@@ -2834,7 +2834,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                         for (int i = 0; i < 10; i++)
                         {
                             arrayPaar[i] = new s21DPoint();
-                            arrayPaar[i] = this.fgv.m_Part5_f_pl_DirectEvaporation[pSystemType][i];
+                            arrayPaar[i] = this.m_Data.m_Part5_f_pl_DirectEvaporation[pSystemType][i];
                         }
                         return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
 
@@ -2849,7 +2849,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 for (int i = 0; i < 10; i++)
                 {
                     arrayPaar[i] = new s21DPoint();
-                    arrayPaar[i] = this.fgv.m_Part5_C_dt_Absorption[i];
+                    arrayPaar[i] = this.m_Data.m_Part5_C_dt_Absorption[i];
                 }
                 return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
             }
@@ -2889,11 +2889,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                     for (int i = 0; i < 10; i++)
                     {
                         arrayPaar[i] = new s21DPoint();
-                        arrayPaar[i] = this.fgv.m_Part5_f_pint_2018_Air[pTypeAirToAirHP][i];
+                        arrayPaar[i] = this.m_Data.m_Part5_f_pint_2018_Air[pTypeAirToAirHP][i];
                     }
                     return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
                 }
-                // Index for the selected heating distribution in fgv.m_Part5_f_pint
+                // Index for the selected heating distribution in m_Data.m_Part5_f_pint
                 // see "sheet_index P58 part 5.9 f_pint" in data_tables for index calculations
                 HpTypeHeatDistribution tempHPHD = (HpTypeHeatDistribution)pTypeHeatDistribution;
 
@@ -2919,7 +2919,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 for (int i = 0; i < 10; i++)
                 {
                     arrayPaar[i] = new s21DPoint();
-                    arrayPaar[i] = this.fgv.m_Part5_f_pint_2018_Water[index][i];
+                    arrayPaar[i] = this.m_Data.m_Part5_f_pint_2018_Water[index][i];
                 }
                 return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
             }
@@ -2930,10 +2930,10 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 {
                     // A missing absorption table gives a neutral factor of 1 instead of an
                     // exception.
-                    if (this.fgv.m_Part5_C_dt_Absorption == null)
+                    if (this.m_Data.m_Part5_C_dt_Absorption == null)
                         return 1.0f;
                     arrayPaar[i] = new s21DPoint();
-                    arrayPaar[i] = this.fgv.m_Part5_C_dt_Absorption[i];
+                    arrayPaar[i] = this.m_Data.m_Part5_C_dt_Absorption[i];
                 }
                 return Interpolation.InterpolateNonAequidistantArray(arrayPaar, pFC);
             }
@@ -2978,7 +2978,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pHydraulicBalance = 2;
             }
 
-            return this.fgv.m_Part5_f_hydr[pHydraulicBalance];
+            return this.m_Data.m_Part5_f_hydr[pHydraulicBalance];
         }
 
         /// <summary>
@@ -2988,7 +2988,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_h_ce_TABS(short pTABSControl)
         {
-            return this.fgv.m_Part5_eta_h_ce_TABS[pTABSControl];
+            return this.m_Data.m_Part5_eta_h_ce_TABS[pTABSControl];
         }
 
         #region Parameters for Energy Calculations - Table 16 DIN 18599-5
@@ -3004,7 +3004,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pAirOutlet = (short)P58EnumHallAirOutlet.Not_relevant;
             }
 
-            return this.fgv.m_Part5_Theta_L_Hall_WarmAir[pVentilation][pBlowOff][pAirOutlet];
+            return this.m_Data.m_Part5_Theta_L_Hall_WarmAir[pVentilation][pBlowOff][pAirOutlet];
         }
 
         #endregion
@@ -3031,7 +3031,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pRadiantSubType = 0;
             }
 
-            return this.fgv.m_Part5_Theta_L_Hall_Radiation[pRadiantType][pRadiantSubType];
+            return this.m_Data.m_Part5_Theta_L_Hall_Radiation[pRadiantType][pRadiantSubType];
         }
 
         /// <summary>
@@ -3054,7 +3054,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 pRadiantSubType = 0;
             }
 
-            return this.fgv.m_Part5_eta_b_Hall_Radiation[pRadiantType][pRadiantSubType];
+            return this.m_Data.m_Part5_eta_b_Hall_Radiation[pRadiantType][pRadiantSubType];
         }
 
         /// <summary>
@@ -3066,7 +3066,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         public float Get_eta_b_HallHeating_Floor(short pInsulationType, short pCoverType)
         {
 
-            return this.fgv.m_Part5_eta_b_Hall_Floor[pInsulationType][pCoverType];
+            return this.m_Data.m_Part5_eta_b_Hall_Floor[pInsulationType][pCoverType];
         }
 
         #endregion
@@ -3075,7 +3075,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float Get_R_F(short pEnumType)
         {
-            return this.fgv.m_Part5_R_F[pEnumType];
+            return this.m_Data.m_Part5_R_F[pEnumType];
         }
 
         #endregion
@@ -3084,7 +3084,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float Get_f_Radiant(short pEnumType)
         {
-            return this.fgv.m_Part5_f_Radiant[pEnumType];
+            return this.m_Data.m_Part5_f_Radiant[pEnumType];
         }
 
         #endregion
@@ -3107,7 +3107,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 return fDesign;
             }
 
-            return this.fgv.m_Part5_f_h_ce_aux_Decentral[pEnumType];
+            return this.m_Data.m_Part5_f_h_ce_aux_Decentral[pEnumType];
         }
 
         /// <summary>
@@ -3124,7 +3124,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 return fDesign;
             }
 
-            return this.fgv.m_Part5_f_h_ce_aux_Central[pEnumType];
+            return this.m_Data.m_Part5_f_h_ce_aux_Central[pEnumType];
         }
         #endregion
 
@@ -3145,9 +3145,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                                            ref float c3)
         {
 
-            c1 = this.fgv.m_Part5_c1[pNetworkType][pBuildingGroup][pPipeType];
-            c2 = this.fgv.m_Part5_c2[pNetworkType][pBuildingGroup][pPipeType];
-            c3 = this.fgv.m_Part5_c3[pNetworkType][pBuildingGroup][pPipeType];
+            c1 = this.m_Data.m_Part5_c1[pNetworkType][pBuildingGroup][pPipeType];
+            c2 = this.m_Data.m_Part5_c2[pNetworkType][pBuildingGroup][pPipeType];
+            c3 = this.m_Data.m_Part5_c3[pNetworkType][pBuildingGroup][pPipeType];
         }
         /// <summary>
         /// Getter 
@@ -3167,10 +3167,10 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
 
             // Building groups wrap modulo 4. Example: group 5 uses row 1.
-            c1 = this.fgv.m_Part8_c1[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
-            c2 = this.fgv.m_Part8_c2[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
-            c3 = this.fgv.m_Part8_c3[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
-            c4 = this.fgv.m_Part8_c4[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
+            c1 = this.m_Data.m_Part8_c1[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
+            c2 = this.m_Data.m_Part8_c2[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
+            c3 = this.m_Data.m_Part8_c3[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
+            c4 = this.m_Data.m_Part8_c4[pNetworkType][pZones][pBuildingGroup % 4][pPipeType];
         }
 
         #endregion
@@ -3183,7 +3183,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_eta_h_gen(short pHallHeatingType, short pHalHeatingTypeDetailed)
         {
-            return this.fgv.m_Part5_eta_h_gen[pHallHeatingType][pHalHeatingTypeDetailed];
+            return this.m_Data.m_Part5_eta_h_gen[pHallHeatingType][pHalHeatingTypeDetailed];
         }
 
         #endregion
@@ -3213,9 +3213,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             }
 
             // add values to indicated list
-            if (this.fgv.m_Part5_COP_Sinks[pHeatPumpType][pAirToAirType] != null)
+            if (this.m_Data.m_Part5_COP_Sinks[pHeatPumpType][pAirToAirType] != null)
             {
-                foreach (float temp in this.fgv.m_Part5_COP_Sinks[pHeatPumpType][pAirToAirType])
+                foreach (float temp in this.m_Data.m_Part5_COP_Sinks[pHeatPumpType][pAirToAirType])
                 {
                     pList.Add(temp);
                 }
@@ -3234,9 +3234,9 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             }
 
             // add values to indicated list
-            if (this.fgv.m_Part5_COP_Sources[pHeatPumpType][pAirToAirType] != null)
+            if (this.m_Data.m_Part5_COP_Sources[pHeatPumpType][pAirToAirType] != null)
             {
-                foreach (float temp in this.fgv.m_Part5_COP_Sources[pHeatPumpType][pAirToAirType])
+                foreach (float temp in this.m_Data.m_Part5_COP_Sources[pHeatPumpType][pAirToAirType])
                 {
                     pList.Add(temp);
                 }
@@ -3280,13 +3280,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             pSinkTemperature = (float)Math.Round(pSinkTemperature);
 
             // lookup proper table with sink temperature and category
-            int sinkTempNumber = fgv.m_Part5_COP_Sinks[pHeatPumpType][pAirToAirType].ToList().IndexOf(pSinkTemperature);
+            int sinkTempNumber = m_Data.m_Part5_COP_Sinks[pHeatPumpType][pAirToAirType].ToList().IndexOf(pSinkTemperature);
             for (int i = 0; i < 4; i++)
             {
                 // Zero entries mark points that do not exist and are skipped.
-                if (fgv.m_Part5_COP_Phi[pHeatPumpType][pAirToAirType][sinkTempNumber][i][category] > 0.0001f)
+                if (m_Data.m_Part5_COP_Phi[pHeatPumpType][pAirToAirType][sinkTempNumber][i][category] > 0.0001f)
                 {
-                    pList.Add(fgv.m_Part5_COP_Phi[pHeatPumpType][pAirToAirType][sinkTempNumber][i][category]);
+                    pList.Add(m_Data.m_Part5_COP_Phi[pHeatPumpType][pAirToAirType][sinkTempNumber][i][category]);
                 }
             }
         }
@@ -3337,7 +3337,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             bool bIsAirSource)
         {
             // create arrays needed and fill them
-            int count = fgv.m_Part5_eta_h_SorptionHeatPump.Length;
+            int count = m_Data.m_Part5_eta_h_SorptionHeatPump.Length;
             pEta_Test = new s21DPoint[count];
             pP_h_gen_aux_Test = new s21DPoint[count];
             pP_h_gen_aux_P0_Test = new s21DPoint[count];
@@ -3353,21 +3353,21 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             // add lookup values
             for (int i = 0; i < count; i++)
             {
-                pEta_Test[i].fx = fgv.m_Part5_eta_h_SorptionHeatPump[i].fx;
-                pEta_Test[i].fy = fgv.m_Part5_eta_h_SorptionHeatPump[i].fy;
-                pP_h_gen_aux_Test[i].fx = fgv.m_Part5_Paux_av_SorptionHeatPump[i].fx;
+                pEta_Test[i].fx = m_Data.m_Part5_eta_h_SorptionHeatPump[i].fx;
+                pEta_Test[i].fy = m_Data.m_Part5_eta_h_SorptionHeatPump[i].fy;
+                pP_h_gen_aux_Test[i].fx = m_Data.m_Part5_Paux_av_SorptionHeatPump[i].fx;
 
                 // lookup different values, depending on source type
                 if (bIsAirSource)
                 {
-                    pP_h_gen_aux_Test[i].fy = fgv.m_Part5_Paux_av_Air_SorptionHeatPump[i].fy;
+                    pP_h_gen_aux_Test[i].fy = m_Data.m_Part5_Paux_av_Air_SorptionHeatPump[i].fy;
                 }
                 else
                 {
-                    pP_h_gen_aux_Test[i].fy = fgv.m_Part5_Paux_av_SorptionHeatPump[i].fy;
+                    pP_h_gen_aux_Test[i].fy = m_Data.m_Part5_Paux_av_SorptionHeatPump[i].fy;
                 }
-                pP_h_gen_aux_P0_Test[i].fx = fgv.m_Part5_Paux_P0_SorptionHeatPump[i].fx;
-                pP_h_gen_aux_P0_Test[i].fy = fgv.m_Part5_Paux_P0_SorptionHeatPump[i].fy;
+                pP_h_gen_aux_P0_Test[i].fx = m_Data.m_Part5_Paux_P0_SorptionHeatPump[i].fx;
+                pP_h_gen_aux_P0_Test[i].fy = m_Data.m_Part5_Paux_P0_SorptionHeatPump[i].fy;
             }
         }
 
@@ -3377,12 +3377,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
 
         public float Get_PV_K_pk(short pType)
         {
-            return fgv.m_Part9_K_pk[pType];
+            return m_Data.m_Part9_K_pk[pType];
         }
 
         public float Get_PV_f_perf(short pType, short pVent)
         {
-            return fgv.m_Part9_f_perf[pType][pVent];
+            return m_Data.m_Part9_f_perf[pType][pVent];
         }
 
         #endregion
@@ -3393,12 +3393,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         public float Get_MicroCHP(short pType, short pVariable)
         {
             // Micro CHP types start at 2, so type 2 is row 0.
-            return fgv.m_Part9_MicroCHP[pType - 2][pVariable];
+            return m_Data.m_Part9_MicroCHP[pType - 2][pVariable];
         }
 
         public float Get_MicroCHP_2018(short pType, short pVariable)
         {
-            return fgv.m_Part9_MicroCHP[pType - 2][pVariable];
+            return m_Data.m_Part9_MicroCHP[pType - 2][pVariable];
         }
 
         #endregion
@@ -3415,7 +3415,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
             // More than 10 radiators select the second column.
             int radiatorIndex = (pNumberOfRadiators > 10) ? 1 : 0;
-            return fgv.m_Part5_deltaTheta_hydr[penumHydraulicBalance][penumNetworkType][radiatorIndex];
+            return m_Data.m_Part5_deltaTheta_hydr[penumHydraulicBalance][penumNetworkType][radiatorIndex];
         }
         /// <summary>
         /// Getter for control effectiveness value deltaTheta_ctr_Radiant - approximated from the offset-values in the DIN18599 amendements
@@ -3431,7 +3431,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 enumControlType = (short)P58EnumHeatingFluidHydronicCtrl.Hy_CtrlNotApplicable;
             }
             // value counts from 1.
-            return fgv.m_Part5_deltaTheta_ctr_Radiant[enumControlType][value - 1];
+            return m_Data.m_Part5_deltaTheta_ctr_Radiant[enumControlType][value - 1];
         }
 
         /// <summary>
@@ -3456,12 +3456,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             // spezialfall einrohr heizen
             else if (bSinglePipe)
             {
-                s21DPoint[] lookupTable = new s21DPoint[this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length];
+                s21DPoint[] lookupTable = new s21DPoint[this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length];
 
-                for (int i = 0; i < this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length; i++)
+                for (int i = 0; i < this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length; i++)
                 {
                     lookupTable[i] = new s21DPoint();
-                    lookupTable[i] = this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems[i];
+                    lookupTable[i] = this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems[i];
                 }
                 return Interpolation.InterpolateNonAequidistantArray(lookupTable, fTemperatureRise);
             }
@@ -3469,12 +3469,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             else
             {
 
-                s21DPoint[] lookupTable = new s21DPoint[this.fgv.m_Part5_eta_L1_Radiator.Length];
+                s21DPoint[] lookupTable = new s21DPoint[this.m_Data.m_Part5_eta_L1_Radiator.Length];
 
-                for (int i = 0; i < this.fgv.m_Part5_eta_L1_Radiator.Length; i++)
+                for (int i = 0; i < this.m_Data.m_Part5_eta_L1_Radiator.Length; i++)
                 {
                     lookupTable[i] = new s21DPoint();
-                    lookupTable[i] = this.fgv.m_Part5_eta_L1_Radiator[i];
+                    lookupTable[i] = this.m_Data.m_Part5_eta_L1_Radiator[i];
                 }
 
                 return Interpolation.InterpolateNonAequidistantArray(lookupTable, fTemperatureRise);
@@ -3504,12 +3504,12 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
             // spezialfall einrohr heizen
             else if (bSinglePipe)
             {
-                s21DPoint[] lookupTable = new s21DPoint[this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length];
+                s21DPoint[] lookupTable = new s21DPoint[this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length];
 
-                for (int i = 0; i < this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length; i++)
+                for (int i = 0; i < this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems.Length; i++)
                 {
                     lookupTable[i] = new s21DPoint();
-                    lookupTable[i] = this.fgv.m_Part5_eta_L1_Radiator_SinglePipeSystems[i];
+                    lookupTable[i] = this.m_Data.m_Part5_eta_L1_Radiator_SinglePipeSystems[i];
                 }
                 return Interpolation.InterpolateNonAequidistantArray(lookupTable, fTemperatureRise);
             }
@@ -3544,7 +3544,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         public float Get_DeltaTheta_ctr_Panel(short pNum, short pMediumType, short enumControlType)
         {
             // pNum counts from 1.
-            return fgv.m_Part5_deltaTheta_ctr_Panel[pNum - 1][pMediumType][enumControlType];
+            return m_Data.m_Part5_deltaTheta_ctr_Panel[pNum - 1][pMediumType][enumControlType];
         }
         /// <summary>
         /// Getter for control effectiveness value deltaTheta_ctr_Panel 
@@ -3554,7 +3554,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_DeltaTheta_ctr_Hall(short pNum, short enumControlType)
         {
-            return fgv.m_Part5_eta_ctr_Hall[pNum - 1][enumControlType];
+            return m_Data.m_Part5_eta_ctr_Hall[pNum - 1][enumControlType];
         }
         /// <summary>
         /// Getter for radiative share deltaTheta_str of panel heating
@@ -3563,7 +3563,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_DeltaTheta_str_Panel(short enumConstructionSystem)
         {
-            return fgv.m_Part5_eta_L_Panel[enumConstructionSystem];
+            return m_Data.m_Part5_eta_L_Panel[enumConstructionSystem];
         }
         /// <summary>
         /// Getter  for thermal inertia deltaTheta_em,1 of panel heating
@@ -3572,7 +3572,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_DeltaTheta_emb_1_Panel(short enumConstructionSystem)
         {
-            return fgv.m_Part5_eta_B1_Panel[enumConstructionSystem];
+            return m_Data.m_Part5_eta_B1_Panel[enumConstructionSystem];
         }
         /// <summary>
         /// Getter for deltaTheta_em,2 of panel heating
@@ -3581,7 +3581,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_DeltaTheta_emb_2_Panel(short enumInsulationLevel)
         {
-            return fgv.m_Part5_eta_B2_Panel[enumInsulationLevel];
+            return m_Data.m_Part5_eta_B2_Panel[enumInsulationLevel];
         }
 
         /// <summary>
@@ -3596,7 +3596,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         /// <returns></returns>
         public float Get_q_sol_horiz(short pHour, short pMonth)
         {
-            return this.fgv.m_Part5_q_sol_horiz[pHour][pMonth];
+            return this.m_Data.m_Part5_q_sol_horiz[pHour][pMonth];
         }
 
         /// <summary>
@@ -3613,7 +3613,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         {
 
             // Hour rows start at hour 5, so hour 5 reads row 1 and row 0 is never reached.
-            return this.fgv.m_Part5_q_sol_s45[pHour - 4][pMonth];
+            return this.m_Data.m_Part5_q_sol_s45[pHour - 4][pMonth];
         }
 
         /// <summary>
@@ -3629,7 +3629,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         public float Get_thetaDiff_solar(short pOri, short pMonth)
         {
 
-            return this.fgv.m_Part5_thetaDiff_solar[pOri][pMonth];
+            return this.m_Data.m_Part5_thetaDiff_solar[pOri][pMonth];
         }
 
         /// <summary>
@@ -3653,7 +3653,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
                 // orientation index.
                 pOri = (short)P5IncOpeningDegree.Horizontal;
             }
-            return this.fgv.m_Part5_f_HN_solar[pOri][pInc][pMonth];
+            return this.m_Data.m_Part5_f_HN_solar[pOri][pInc][pMonth];
         }
 
         #region Getter for minimum outside temperature
@@ -3664,7 +3664,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P58HeatingDHWSystems
         public float GetTheta_e_min()
         {
             // Row 0 is the lowest temperature only while the rows are in ascending order.
-            return this.fgv.m_Part5_theta_e_1k[0];
+            return this.m_Data.m_Part5_theta_e_1k[0];
         }
         #endregion
     }
