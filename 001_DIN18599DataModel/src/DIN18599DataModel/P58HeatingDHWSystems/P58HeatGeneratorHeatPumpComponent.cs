@@ -108,13 +108,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// </summary>
 		[field: NonSerialized()] //binary serialization
 		[field: XmlIgnore]
-		private P58ResultsHeatPumpPerBin[] fn;
+		private P58ResultsHeatPumpPerBin[] m_bin;
 		[field: NonSerialized()] //binary serialization
 		[field: XmlIgnore]
-		private P58ResultsHeatPumpPerBinDHW fp = new P58ResultsHeatPumpPerBinDHW();
+		private P58ResultsHeatPumpPerBinDHW m_binDHW = new P58ResultsHeatPumpPerBinDHW();
 		private float f_theta_i = 20f;
 		/// <summary>
-		/// Default number of bins. Changing sn_bin reallocates fn.
+		/// Default number of bins. Changing sn_bin reallocates m_bin.
 		/// </summary>
 		private Int16 fsn_bin = 5;
 		private float m_fk_rd_g;
@@ -321,9 +321,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			this.m_fThetaSource.ImportP0MonthlyValue(pExistingObject.m_fThetaSource);
 			// Bin results are not cloned. The copy gets fsn_bin fresh, empty entries of the
 			// source's length.
-			this.fn = new P58ResultsHeatPumpPerBin[fsn_bin];
-			for (short i = 0; i < fn.Length; i++)
-				this.fn[i] = new P58ResultsHeatPumpPerBin();
+			this.m_bin = new P58ResultsHeatPumpPerBin[fsn_bin];
+			for (short i = 0; i < m_bin.Length; i++)
+				this.m_bin[i] = new P58ResultsHeatPumpPerBin();
 			// The LCA pipe data is deep-copied when present, so the clone and the source do not
 			// share it.
 			if (pExistingObject.theLCACalculationDataPipes != null)
@@ -382,10 +382,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			// The third argument differs from the line above: true here for the air source, false
 			// for intermittent reduction.
 			m_AirSourceTemperature = new P0AmbientTemperature(m_Building, strObjectID, true);
-			// fn is sized from fsn_bin after SetDefaults, so a bin count set there is honored.
-			fn = new P58ResultsHeatPumpPerBin[fsn_bin];
-			for (short i = 0; i < fn.Length; i++)
-				this.fn[i] = new P58ResultsHeatPumpPerBin();
+			// m_bin is sized from fsn_bin after SetDefaults, so a bin count set there is honored.
+			m_bin = new P58ResultsHeatPumpPerBin[fsn_bin];
+			for (short i = 0; i < m_bin.Length; i++)
+				this.m_bin[i] = new P58ResultsHeatPumpPerBin();
 		}
 		#endregion
 		#region Befehl EvaluateLibraryData
@@ -464,9 +464,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fp_bu_w.Reset();
 			m_fSPF_h.Reset();
 			m_fSPF_w.Reset();
-			// fn must be non-null, which every constructor ensures.
-			for (short i = 0; i < fn.Length; i++)
-				this.fn[i].Reset();
+			// m_bin must be non-null, which every constructor ensures.
+			for (short i = 0; i < m_bin.Length; i++)
+				this.m_bin[i].Reset();
 			// The linked generator is reset only when it is a heat pump. The cast would fail for
 			// other types.
 			if (strGeneratorID != null && Generator != null)
@@ -481,7 +481,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				}
 			m_fQ_outg_h_WP.Reset();
 			m_fQ_outg_w_WP.Reset();
-			fp.Reset();
+			m_binDHW.Reset();
 			m_fGeneratorFractionDHWBackup.Reset();
 			m_fGeneratorFractionDHWHeatpumpOnly.Reset();
 			m_fGeneratorFractionHeatingBackup.Reset();
@@ -531,8 +531,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 			m_fp_bu_w.AddUpAverage();
 			m_fQ_h_g_WP.AddUp();
 			m_fQ_w_g_WP.AddUp();
-			for (short i = 0; i < fn.Length; i++)
-				this.fn[i].AddUp();
+			for (short i = 0; i < m_bin.Length; i++)
+				this.m_bin[i].AddUp();
 			// As in Reset, the generator is totalled only for the heat pump type.
 			if (strGeneratorID != null && Generator != null)
 				switch (this.enGenerationType)
@@ -546,7 +546,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				}
 			m_fQ_outg_h_WP.AddUp();
 			m_fQ_outg_w_WP.AddUp();
-			fp.AddUp();
+			m_binDHW.AddUp();
 			f_Pint.AddUpAverage();
 			m_fQ_outg_h_WP.AddUp();
 			m_fQ_outg_w_WP.AddUp();
@@ -2036,11 +2036,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		{
 			get
 			{
-				return fn;
+				return m_bin;
 			}
 			set
 			{
-				fn = value;
+				m_bin = value;
 			}
 		}
 		#endregion
@@ -2049,11 +2049,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		{
 			get
 			{
-				return fp;
+				return m_binDHW;
 			}
 			set
 			{
-				fp = value;
+				m_binDHW = value;
 			}
 		}
 		#endregion
@@ -2090,9 +2090,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				if (this.fsn_bin != value)
 				{
 					this.fsn_bin = value;
-					this.fn = new P58ResultsHeatPumpPerBin[fsn_bin];
-					for (short i = 0; i < fn.Length; i++)
-						this.fn[i] = new P58ResultsHeatPumpPerBin();
+					this.m_bin = new P58ResultsHeatPumpPerBin[fsn_bin];
+					for (short i = 0; i < m_bin.Length; i++)
+						this.m_bin[i] = new P58ResultsHeatPumpPerBin();
 				}
 			}
 		}
@@ -2675,11 +2675,11 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 				ftheta_e_WTOL = info.GetSingle("m_ftheta_WOL");
 			}
 			// The per-bin and DHW results are not serialized, so fresh, empty instances are always
-			// built here. fn gets fsn_bin entries, 5 unless the stream said otherwise.
-			fn = new P58ResultsHeatPumpPerBin[fsn_bin];
-			for (short i = 0; i < fn.Length; i++)
-				this.fn[i] = new P58ResultsHeatPumpPerBin();
-			fp = new P58ResultsHeatPumpPerBinDHW();
+			// built here. m_bin gets fsn_bin entries, 5 unless the stream said otherwise.
+			m_bin = new P58ResultsHeatPumpPerBin[fsn_bin];
+			for (short i = 0; i < m_bin.Length; i++)
+				this.m_bin[i] = new P58ResultsHeatPumpPerBin();
+			m_binDHW = new P58ResultsHeatPumpPerBinDHW();
 		}
 
 		#endregion
