@@ -82,10 +82,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// Sets the base name and object ID, then applies the defaults from Initialize. The public
 		/// parameterless constructor skips those defaults.
 		/// </summary>
-		internal P58Storage(string  pid, string  pstrObjectID)
+		internal P58Storage(string  pid, string  pstrName)
 		{
 			m_strObjectID					= pid;
-			m_strName			=pstrObjectID;
+			m_strName			=pstrName;
 			Initialize();
 		}
 		/// <summary>
