@@ -50,16 +50,16 @@ namespace DIN18599DataModel.P9Renewable
         #endregion //Member Variables
 
         //copy constructor
-          public P9ResultsRenewable(P9ResultsRenewable dt):base(dt)
+          public P9ResultsRenewable(P9ResultsRenewable pExistingObject):base(pExistingObject)
           {
             // The base copy runs before this check. A null source leaves the three values at zero.
-            if (dt == null) 
+            if (pExistingObject == null) 
                 return;
 
                 // copy the P9ResultsRenewable part 
-                m_fQ_f_prod_WEA = dt.m_fQ_f_prod_WEA;
-                m_fQ_f_prod_PV = dt.m_fQ_f_prod_PV;
-                m_fQ_f_prod_CHP = dt.m_fQ_f_prod_CHP;
+                m_fQ_f_prod_WEA = pExistingObject.m_fQ_f_prod_WEA;
+                m_fQ_f_prod_PV = pExistingObject.m_fQ_f_prod_PV;
+                m_fQ_f_prod_CHP = pExistingObject.m_fQ_f_prod_CHP;
           }
 
         public P9ResultsRenewable():base()

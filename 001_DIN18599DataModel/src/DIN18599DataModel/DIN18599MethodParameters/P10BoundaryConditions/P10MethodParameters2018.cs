@@ -85,11 +85,11 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
          * Helper
          *********************************/
 
-        private bool bIsDHW2018StandardUserProfile(string btt)
+        private bool bIsDHW2018StandardUserProfile(string pUserProfileID)
         {
             // The IDs are matched exactly and case-sensitively. Any other string, including null,
             // returns false.
-            switch (btt)
+            switch (pUserProfileID)
             {
                 case "u01_Single_Office":
                     return true;
@@ -142,7 +142,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P10BoundaryConditions
 
             return false;
 
-        } // private bool bIsDHW2018StandardUserProfile(string btt)
+        } // private bool bIsDHW2018StandardUserProfile(string pUserProfileID)
 
     } // class P10MethodParameters2018 : P10MethodParameters
 
