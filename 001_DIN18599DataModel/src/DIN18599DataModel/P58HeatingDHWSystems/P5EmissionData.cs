@@ -187,7 +187,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         {
             // Missing this key throws SerializationException, so every stored object must carry
             // it.
-            int vv = data.GetInt32("m_SerVersionP5EmissionData");
+            int iSerVersion = data.GetInt32("m_SerVersionP5EmissionData");
 
             m_enumControlType = data.GetInt16("m_enumControlType");
             m_fn = data.GetSingle("m_fn");
@@ -201,13 +201,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
             // Each field added later is read only from files whose version is at least the one
             // that introduced it; older files keep the default.
-            if (vv >= 30055)
+            if (iSerVersion >= 30055)
             {
                 m_bIntermittent = data.GetBoolean("m_bIntermittent");
             }
             // For example, a file of version 30055 gets the intermittence flag but no room height,
             // which stays 0.
-            if (vv >= 30056)
+            if (iSerVersion >= 30056)
             {
                 m_fRoomHeight = data.GetSingle("m_fRoomHeight");
                 m_bCertifiedProduct = data.GetBoolean("m_bCertifiedProduct");
@@ -215,7 +215,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
             // Raise m_SerVersion and add a new version check whenever a field is added, or older
             // files fail on the missing key.
-            if (vv >= 49901)
+            if (iSerVersion >= 49901)
             {
                 m_fDeltaTheta_ctr_design = data.GetSingle("m_fDeltaTheta_ctr_design");
             }

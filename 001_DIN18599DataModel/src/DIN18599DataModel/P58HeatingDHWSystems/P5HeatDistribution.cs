@@ -187,40 +187,40 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                                      System.Runtime.Serialization.StreamingContext pContext)
                 : base(data, pContext)
         {
-            int vv = data.GetInt32("m_SerVersionP5HeatDistribution");
-            if (vv >= 30045)
+            int iSerVersion = data.GetInt32("m_SerVersionP5HeatDistribution");
+            if (iSerVersion >= 30045)
             {
                 m_enumHydraulicBalance = data.GetInt16("m_enumHydraulicBalance");
                 m_bGamma_Standard = data.GetBoolean("m_bGamma_Standard");
                 m_fGamma = data.GetSingle("m_fGamma");
             }
-            if (vv >= 30046)
+            if (iSerVersion >= 30046)
             {
                 m_enumNetworkTypeHeating = data.GetInt16("m_enumNetworkTypeHeating");
                 m_bHasOverflowValveOrEqual = data.GetBoolean("m_bHasOverflowValveOrEqual");
                 m_enumFlowTemperatureAdaption = data.GetInt16("m_enumFlowTemperatureAdaption");
                 m_enumReturnTemperatureLimitation = data.GetInt16("m_enumReturnTemperatureLimitation");
             }
-            if (vv >= 40046)
+            if (iSerVersion >= 40046)
             {
                 m_sNumberOfRadiators = data.GetInt16("m_sNumberOfRadiators");
             }
             // Older files stored the network type as a short; from 40099 on it is stored as the
             // enum itself.
-            if (vv < 40099)
+            if (iSerVersion < 40099)
                 m_enNetworkType = (HdNetworkType)data.GetInt16("m_enumNetworkType");
             else
                 m_enNetworkType = (HdNetworkType)data.GetValue("m_enumNetworkType", typeof(HdNetworkType));
             // The building group switched from short to enum at 49901; files before 30046 have
             // none and keep the default.
-            if (vv >= 49901)
+            if (iSerVersion >= 49901)
                 m_enBuildingGroup = (BuildingGroup)data.GetValue("m_enumBuildingGroup", typeof(BuildingGroup));
-            else if (vv >= 30046)
+            else if (iSerVersion >= 30046)
                 m_enBuildingGroup = (BuildingGroup)data.GetInt16("m_enumBuildingGroup");
 
             // Without a stored design group the current group is used, so both start equal after
             // loading an old file.
-            if (vv >= 49902)
+            if (iSerVersion >= 49902)
                 m_enBuildingGroup_design = (BuildingGroup)data.GetInt16("m_enumBuildingGroup_design");
             else
                 m_enBuildingGroup_design = m_enBuildingGroup;
