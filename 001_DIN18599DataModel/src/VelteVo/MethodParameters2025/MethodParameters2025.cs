@@ -269,21 +269,21 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
 
             // These warnings do not stop the lookup. Missing values of 0 fall into the lowest
             // band.
-            if (bVerticalUpDown && pBuilding.ResultsParameterBuilding.f_B < 0.0001f && fha.theEvents != null)
-                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
+            if (bVerticalUpDown && pBuilding.ResultsParameterBuilding.f_B < 0.0001f && m_AdditionalInterfaces.theEvents != null)
+                m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: B charakteristisches Bodenplattenmaß, mit B = Ag / (0, 5⋅P)");
 
 
-            if (bHorizontal && fqf < 0.0001f && fha.theEvents != null)
-                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
+            if (bHorizontal && fqf < 0.0001f && m_AdditionalInterfaces.theEvents != null)
+                m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: Rf Wärmedurchlasswiderstand erdberührter Bodenflächen (ohne Randdämmung) des Gebäudes bzw. des bilanzierten Gebäudeteils");
 
-            if (bDirtLayer && fByn < 0.0001f && fha.theEvents != null)
-                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
+            if (bDirtLayer && fByn < 0.0001f && m_AdditionalInterfaces.theEvents != null)
+                m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: RWD,RD Wärmedurchlasswiderstand der zusätzlichen Randdämmung(zusätzlich zu Rf)");
 
-            if (bTwoFixedLayers && fByn < 0.0001f && fha.theEvents != null)
-                fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
+            if (bTwoFixedLayers && fByn < 0.0001f && m_AdditionalInterfaces.theEvents != null)
+                m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: Rub Wärmedurchlasswiderstand der Trenndecke und Trennwände zum unbeheizten Kellerraum (flächengewichtetes Mittel der Wärmedurchlasswiderstände von Trenndecken und Trennwänden).");
 
 

@@ -51,7 +51,7 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
             // leaves the heat flow unreduced, and a warning is raised.
             if (m_Data.m_P2Table3 == null)
             {
-                fha.theEvents?.TriggerWarning(40, "MethodParameters_Error_0004",
+                m_AdditionalInterfaces.theEvents?.TriggerWarning(40, "MethodParameters_Error_0004",
                     "P2MethodParameters.GetFx - Fx = 1 gesetzt.");
                 return 1.0f;
             }
@@ -152,14 +152,14 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
             {
                 // A negative Rx or a negative b returns fValue15, the cell for b of 10 or more and
                 // Rx above 3, after a warning.
-                fha.theEvents?.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24,
+                m_AdditionalInterfaces.theEvents?.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24,
                     "P2_Calculator_Warning_0027");
                 return foundTable.fValue15;
             }
 
             if (pB < 0.0f)
             {
-                fha.theEvents?.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24,
+                m_AdditionalInterfaces.theEvents?.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24,
                     "P2_Calculator_Warning_0005");
                 return foundTable.fValue15;
             }

@@ -15,13 +15,13 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         /// <summary>
         /// Event sink for warnings. Every use checks theEvents for null, so warnings are optional.
         /// </summary>
-        protected internal BeldeRen.AdditionalInterfaces fha;
+        protected internal BeldeRen.AdditionalInterfaces m_AdditionalInterfaces;
         public DataTablesAndStructures m_Data;
         #region constructor and destructor
 
         public P2MethodParameters(BeldeRen.AdditionalInterfaces pAdditionalInterfaces)
         {
-            fha = pAdditionalInterfaces;
+            m_AdditionalInterfaces = pAdditionalInterfaces;
         }
 
         /// <summary>
@@ -99,8 +99,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_arfn_50 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fn_50 - F_n_50 = 0 gesetzt." );
 
@@ -131,8 +131,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_arfq_50 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fq_50 - F_n_50 = 0 gesetzt.");
 
@@ -163,8 +163,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_P2TableA1 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fF_h - F_h = 0 gesetzt.");
 
@@ -267,8 +267,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_P2TableA2 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fF_0 - F_0 = 0 gesetzt.");
 
@@ -362,8 +362,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_P2TableA3 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fF_f - F_f = 0 gesetzt.");
 
@@ -473,8 +473,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
             //check if the tables are loaded
             if (m_Data.m_P2TableA4 == null || m_Data.m_P2TableA5 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fF_a - F_a = 0 gesetzt.");
 
@@ -607,8 +607,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_P2Table3 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.GetFx - Fx = 1 gesetzt.");
 
@@ -650,8 +650,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     // to a fixed factor with a warning.
                     if (pCE.Fx.fRx < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
 
                         return 0.45f;
                     }
@@ -661,8 +661,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     // back to a fixed factor.
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
 
                             return 0.45f;
                     }
@@ -691,16 +691,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     pCE.Fx.fRx = CalculateRx(pU, fRse, P2Enums.HeatFlowDirection.Horizontal, pCE.Fx.fRx_design, false);
                     if (pCE.Fx.fRx < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
 
                         return 0.6f;
                     }
 
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
                         return 0.6f;
                     }
                     else if (pB < 5)
@@ -728,16 +728,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     pCE.Fx.fRx = CalculateRx(pU, fRse, P2Enums.HeatFlowDirection.Down, pCE.Fx.fRx_design, false);
                     if (pCE.Fx.fRx < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
 
                         return 0.6f;
                     }
 
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
                         return 0.6f;
                     }
                     else if (pB < 5)
@@ -765,16 +765,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     pCE.Fx.fRx = CalculateRx(pU, fRse, P2Enums.HeatFlowDirection.Down, pCE.Fx.fRx_design, false);
                     if (pCE.Fx.fRx < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
 
                         return 0.69f;
                     }
 
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
 
                         return 0.69f;
                         
@@ -804,8 +804,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     // These types have no Rx split and use only the even columns 0, 2 and 4.
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
                         return 0.30f;
                     }
                     else if (pB < 5)
@@ -825,8 +825,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                 case (short)CEnums.ConstructionElementTypes.outsideWallAgainstConditionedRoomsNotVentilated:
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
                         return 0.3450f;
                     }
                     else if (pB < 5)
@@ -846,8 +846,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                 case (short)CEnums.ConstructionElementTypes.RetainingWallOrFloorAgainstConditionedRoomsVentiliert:
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
                         return 0.5500f;
                     }
                     else if (pB < 5)
@@ -867,8 +867,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                 case (short)CEnums.ConstructionElementTypes.wallOrCeilingTowardsUnconditionedBasement:
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
                         return 0.7f;
                     }
                     else if (pB < 5)
@@ -888,16 +888,16 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                     pCE.Fx.fRx = CalculateRx(pU, fRse, P2Enums.HeatFlowDirection.Down, pCE.Fx.fRx_design, false);
                     if (pCE.Fx.fRx < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0027");
 
                         return 0.55f;
                     }
 
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
 
                         return 0.55f;
                     }
@@ -926,8 +926,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                 case (short)CEnums.ConstructionElementTypes.floorOrCeilingAgainstOutdoor:
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
 
                         return 0.25f;
                     }
@@ -946,8 +946,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
                 case (short)CEnums.ConstructionElementTypes.floorOrCeilingTowardsLowTemperatureSpace:
                     if (pB < 0)
                     {
-                        if (fha.theEvents != null)
-                            fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
+                        if (m_AdditionalInterfaces.theEvents != null)
+                            m_AdditionalInterfaces.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, 24, "P2_Calculator_Warning_0005");
 
                         return 0.2875f;
                     }
@@ -1036,8 +1036,8 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling
         {
             if (m_Data.m_arfG_w_13370 == null)
             {
-                if (fha.theEvents != null)
-                    fha.theEvents.TriggerWarning(40,
+                if (m_AdditionalInterfaces.theEvents != null)
+                    m_AdditionalInterfaces.theEvents.TriggerWarning(40,
                         "MethodParameters_Error_0004",
                         "P2MethodParameters.Get_fQ_w - G_w = 1 gesetzt.");
 
