@@ -92,32 +92,32 @@ namespace DIN18599DataModel.P0GeneralModel
         /// <summary>
         /// copy constructor
         /// </summary>
-        internal P0Obstruction(P0Obstruction all)
-            : base(all)
+        internal P0Obstruction(P0Obstruction pExistingObject)
+            : base(pExistingObject)
         {
-            // This check comes after base(all) has already run with the same argument.
-            if (all == null)
+            // This check comes after base(pExistingObject) has already run with the same argument.
+            if (pExistingObject == null)
                 return;
-            this.m_fgamma_V_hA = all.m_fgamma_V_hA;
-            this.m_fgamma_V_lV = all.m_fgamma_V_lV;
-            this.m_fgamma_V_vA_left = all.m_fgamma_V_vA_left;
-            this.m_fgamma_V_vA_right = all.m_fgamma_V_vA_right;
+            this.m_fgamma_V_hA = pExistingObject.m_fgamma_V_hA;
+            this.m_fgamma_V_lV = pExistingObject.m_fgamma_V_lV;
+            this.m_fgamma_V_vA_left = pExistingObject.m_fgamma_V_vA_left;
+            this.m_fgamma_V_vA_right = pExistingObject.m_fgamma_V_vA_right;
             // Reference copy: the clone and the source share this P0Window, so a change to one
             // shows in both.
-            this.m_WindowDoubleSkinFacade = all.m_WindowDoubleSkinFacade;
-            this.m_fa_IN_AT = all.m_fa_IN_AT;
-            this.m_fb_IN_AT = all.m_fb_IN_AT;
-            this.m_fh_IN_AT = all.m_fh_IN_AT;
+            this.m_WindowDoubleSkinFacade = pExistingObject.m_WindowDoubleSkinFacade;
+            this.m_fa_IN_AT = pExistingObject.m_fa_IN_AT;
+            this.m_fb_IN_AT = pExistingObject.m_fb_IN_AT;
+            this.m_fh_IN_AT = pExistingObject.m_fh_IN_AT;
             // Reference copy like the double skin facade window; clone it on its own when an
             // independent copy is needed.
-            this.m_WindowAtrium = all.m_WindowAtrium;
-            this.m_fI_V = all.m_fI_V;
-            this.m_fI_V_hA = all.m_fI_V_hA;
-            this.m_fI_V_lV = all.m_fI_V_lV;
-            this.m_fI_V_vA = all.m_fI_V_vA;
-            this.m_fwi = all.m_fwi;
-            this.m_fI_V_GDF = all.m_fI_V_GDF;
-            this.m_fI_V_In_At = all.m_fI_V_In_At;
+            this.m_WindowAtrium = pExistingObject.m_WindowAtrium;
+            this.m_fI_V = pExistingObject.m_fI_V;
+            this.m_fI_V_hA = pExistingObject.m_fI_V_hA;
+            this.m_fI_V_lV = pExistingObject.m_fI_V_lV;
+            this.m_fI_V_vA = pExistingObject.m_fI_V_vA;
+            this.m_fwi = pExistingObject.m_fwi;
+            this.m_fI_V_GDF = pExistingObject.m_fI_V_GDF;
+            this.m_fI_V_In_At = pExistingObject.m_fI_V_In_At;
         }
         #endregion
         #endregion

@@ -746,45 +746,45 @@ namespace DIN18599DataModel.DIN18599MethodParameters.P4Lighting
         /// <summary>
         /// Ermittelt die Stützstelle des Raumindex in den SIA-Tabellen
         /// </summary>
-        /// <param name="art">Raumindex als float</param>
+        /// <param name="pk">Raumindex als float</param>
         /// <returns></returns>
-        private short RoomIndexPosition(float art)
+        private short RoomIndexPosition(float pk)
         {
             // The thresholds lie between the tabulated room index support points, so this snaps to
             // the nearest of 10 columns. Everything from 4.5 upward lands in position 9.
-            if (art < 0.7f)//144)
+            if (pk < 0.7f)//144)
             {
                 return (0);
             }
-            else if (art < 0.9f)//145)
+            else if (pk < 0.9f)//145)
             {
                 return (1);
             }
-            else if (art < 1.125f)//146)
+            else if (pk < 1.125f)//146)
             {
                 return (2);
             }
-            else if (art < 1.375f)//148)
+            else if (pk < 1.375f)//148)
             {
                 return (3);
             }
-            else if (art < 1.75f)//149)
+            else if (pk < 1.75f)//149)
             {
                 return (4);
             }
-            else if (art < 2.25f)//150)
+            else if (pk < 2.25f)//150)
             {
                 return (5);
             }
-            else if (art < 2.75f)//151)
+            else if (pk < 2.75f)//151)
             {
                 return (6);
             }
-            else if (art < 3.5f)//153)
+            else if (pk < 3.5f)//153)
             {
                 return (7);
             }
-            else if (art < 4.5f)//155)
+            else if (pk < 4.5f)//155)
             {
                 return (8);
             }
