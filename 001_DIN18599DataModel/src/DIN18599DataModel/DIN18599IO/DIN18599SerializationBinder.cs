@@ -59,7 +59,7 @@ namespace DIN18599DataModel.DIN18599IO
         /// <summary>
         /// Benennt einen Typnamen entsprechend der Entwicklung von Versions 3 auf Version 4 um
         /// </summary>
-        /// <param name="aui"></param>
+        /// <param name="pTypeName"></param>
         /// <returns></returns>
         string RenameAssemblyTypeForxy2013(string pTypeName)
         {
@@ -181,7 +181,7 @@ namespace DIN18599DataModel.DIN18599IO
         /// <summary>
         /// Benennt einen Typnamen entsprechend der Entwicklung von Versions 3 auf Version 4 um
         /// </summary>
-        /// <param name="aul"></param>
+        /// <param name="pTypeName"></param>
         /// <returns></returns>
         string RenameAssemblyTypeForxy2013(string pTypeName)
         {

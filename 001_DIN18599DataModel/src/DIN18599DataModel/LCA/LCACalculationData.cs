@@ -613,8 +613,8 @@ namespace DIN18599DataModel.LCA
             /// <summary>
             /// constructor for deserialisation
             /// </summary>
-            /// <param name="aon"></param>
-            /// <param name="aoo"></param>
+            /// <param name="info"></param>
+            /// <param name="context"></param>
             protected LCACalculationData(SerializationInfo info, StreamingContext context) 
             {
                 // Scans the entries first because GetInt32 throws SerializationException for a

@@ -264,8 +264,8 @@ namespace DIN18599DataModel.LCA
             /// <summary>
             /// constructor for deserialisation
             /// </summary>
-            /// <param name="aop"></param>
-            /// <param name="aoq"></param>
+            /// <param name="info"></param>
+            /// <param name="context"></param>
             protected LCACoolingFluids(SerializationInfo info, StreamingContext context) 
             {
                 // No try block here: every entry read before the version gate must exist, or

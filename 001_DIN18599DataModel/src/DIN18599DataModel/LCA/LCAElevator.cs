@@ -306,8 +306,8 @@ namespace DIN18599DataModel.LCA
             /// <summary>
             /// constructor for deserialisation
             /// </summary>
-            /// <param name="aor"></param>
-            /// <param name="aos"></param>
+            /// <param name="info"></param>
+            /// <param name="context"></param>
             protected LCAElevator(SerializationInfo info, StreamingContext context) 
             {
                 // The version entry is read outside the try, so a stream without it fails to load.
