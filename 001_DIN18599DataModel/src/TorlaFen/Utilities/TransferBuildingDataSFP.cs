@@ -108,40 +108,40 @@ namespace TorlaFen.Utilities
             pDataObject.anlagen = GetAnlagenFromEnevModel(pBuilding);
         }
 
-        private static TAnlagenIst GetAnlagenFromEnevModel(DIN18599Building epm)
+        private static TAnlagenIst GetAnlagenFromEnevModel(DIN18599Building pBuilding)
         {
             return null;
         }
 
-        private static TEnergietraegerHeuteZukunft GetEnergietraegerFromEnevModel(DIN18599Building epn, ResultsGEG20Building epo)
+        private static TEnergietraegerHeuteZukunft GetEnergietraegerFromEnevModel(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
             TEnergietraegerHeuteZukunft energietraeger = new TEnergietraegerHeuteZukunft();
-            energietraeger.energietraegerStromHeute = GetEnergiestraegerStromHeuteFromEnevModel(epn, epo);
-            energietraeger.energietraegerHeute = GetEnergiestraegerHeuteFromEnevModel(epn, epo);
+            energietraeger.energietraegerStromHeute = GetEnergiestraegerStromHeuteFromEnevModel(pBuilding, pEnEVResults);
+            energietraeger.energietraegerHeute = GetEnergiestraegerHeuteFromEnevModel(pBuilding, pEnEVResults);
             return energietraeger;
         }
 
-        private static TEnergietr GetEnergiestraegerStromHeuteFromEnevModel(DIN18599Building epp, ResultsGEG20Building epq)
+        private static TEnergietr GetEnergiestraegerStromHeuteFromEnevModel(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
             TEnergietr strom = new TEnergietr();
-            strom = GetStromFromEnevModel(epp, epq);
+            strom = GetStromFromEnevModel(pBuilding, pEnEVResults);
             return strom;
         }
-        private static List<TEnergietr> GetEnergiestraegerHeuteFromEnevModel(DIN18599Building epr, ResultsGEG20Building eps)
+        private static List<TEnergietr> GetEnergiestraegerHeuteFromEnevModel(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
-            TEnergietr[] threeEnergietr = GetThreeEnergietraegerFromEnev(epr, eps);
+            TEnergietr[] threeEnergietr = GetThreeEnergietraegerFromEnev(pBuilding, pEnEVResults);
 
             return threeEnergietr.ToList();
         }
 
-        private static TEnergietr GetStromFromEnevModel(DIN18599Building ept, ResultsGEG20Building epu)
+        private static TEnergietr GetStromFromEnevModel(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
             TEnergietr strom = new TEnergietr();
             // The final energy results are read from the NonResidential part of the GEG results,
             // even though this class fills the residential roadmap.
-            foreach (ResultsEnEVEnergySummaryFinalEnergy resultFinalEnergy in epu.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
+            foreach (ResultsEnEVEnergySummaryFinalEnergy resultFinalEnergy in pEnEVResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
             {
-                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = ept.GetEnergySource(resultFinalEnergy.strObjectID);
+                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = pBuilding.GetEnergySource(resultFinalEnergy.strObjectID);
                 if (energySource != null)
                 {
                     // Electricity is found by the fixed object ID "id_Electrical". If no source
@@ -155,13 +155,13 @@ namespace TorlaFen.Utilities
             }
             return strom;
         }
-        private static TEnergietr[] GetThreeEnergietraegerFromEnev(DIN18599Building epv, ResultsGEG20Building epw)
+        private static TEnergietr[] GetThreeEnergietraegerFromEnev(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
             List<TEnergietr> energietr = new List<TEnergietr>();
 
-            foreach (ResultsEnEVEnergySummaryFinalEnergy resultFinalEnergy in epw.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
+            foreach (ResultsEnEVEnergySummaryFinalEnergy resultFinalEnergy in pEnEVResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
             {
-                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = epv.GetEnergySource(resultFinalEnergy.strObjectID);
+                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource energySource = pBuilding.GetEnergySource(resultFinalEnergy.strObjectID);
                 if (energySource != null)
                 {
                     energietr.Add(new TEnergietr() { name = energySource.strName });
@@ -177,83 +177,83 @@ namespace TorlaFen.Utilities
         }
 
 
-        private static TObjekt GetObjektFromEnevModel(ResultsGEG20Building epx)
+        private static TObjekt GetObjektFromEnevModel(ResultsGEG20Building pEnEVResults)
         {
             TObjekt obj = new TObjekt();
-            obj.A_wohnflaeche = (int)Math.Round(epx.Residential.fA_N);
+            obj.A_wohnflaeche = (int)Math.Round(pEnEVResults.Residential.fA_N);
             return obj;
         }
 
 
-        private static TBilanzKennwerteIst GetBilanzFromEnevModel(DIN18599Building epy, P0Zone epz, ResultsGEG20Building eqa)
+        private static TBilanzKennwerteIst GetBilanzFromEnevModel(DIN18599Building pBuilding, P0Zone pZone, ResultsGEG20Building pEnEVResults)
         {
             TBilanzKennwerteIst tbilanz = new TBilanzKennwerteIst();
-            tbilanz.allgemein = GetTBilanzAllgemeinFromEnevModel(epy, epz, eqa);
-            tbilanz.bauteile = GetTBilanzBauteileFromEnevModel(epz);
-            tbilanz.energie = GetEnergyDetailsFromEnevModel(epy, epz);
-            tbilanz.enev_ref = GetEnEVRefFromEnevModel(epy, epz, eqa);
+            tbilanz.allgemein = GetTBilanzAllgemeinFromEnevModel(pBuilding, pZone, pEnEVResults);
+            tbilanz.bauteile = GetTBilanzBauteileFromEnevModel(pZone);
+            tbilanz.energie = GetEnergyDetailsFromEnevModel(pBuilding, pZone);
+            tbilanz.enev_ref = GetEnEVRefFromEnevModel(pBuilding, pZone, pEnEVResults);
             return tbilanz;
         }
 
-        private static TSFPKennwerteIst GetKennwerteFromEnevModel(DIN18599Building eqb, P0Zone eqc, ResultsGEG20Building eqd)
+        private static TSFPKennwerteIst GetKennwerteFromEnevModel(DIN18599Building pBuilding, P0Zone pZone, ResultsGEG20Building pEnEVResults)
         {
             TSFPKennwerteIst kenw = new TSFPKennwerteIst();
             kenw.anlagen_technik = new TSFPKennwerteAnlagentechnik();
-            kenw.anlagen_technik.verteil_effizienz = Calculate_Verteileffizienz(eqb);
-            kenw.anlagen_technik.tww_erzeugereffizienz = Calculate_dhw_generator_efficiency(eqb);
-            kenw.anlagen_technik.heizung_erzeugereffizienz = Calculate_heat_generator_efficiency(eqb);
-            kenw.anlagen_technik.luft_eff_klasse = GetLuftAnlageKlasse(eqb);
+            kenw.anlagen_technik.verteil_effizienz = Calculate_Verteileffizienz(pBuilding);
+            kenw.anlagen_technik.tww_erzeugereffizienz = Calculate_dhw_generator_efficiency(pBuilding);
+            kenw.anlagen_technik.heizung_erzeugereffizienz = Calculate_heat_generator_efficiency(pBuilding);
+            kenw.anlagen_technik.luft_eff_klasse = GetLuftAnlageKlasse(pBuilding);
             return kenw;
         }
 
-        private static float Calculate_Verteileffizienz(DIN18599Building eqe)
+        private static float Calculate_Verteileffizienz(DIN18599Building pBuilding)
         {
             float vEffizient = 0f;
             float vTemp;
             int cStuff = 0;
-            vTemp = Calculate_heizung_speichereffizienz(eqe);
+            vTemp = Calculate_heizung_speichereffizienz(pBuilding);
             if (vTemp > 0)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_heizung_rohrdaemmung(eqe);
+            vTemp = Calculate_heizung_rohrdaemmung(pBuilding);
             if (vTemp > 0)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_heizung_pumpen(eqe);
+            vTemp = Calculate_heizung_pumpen(pBuilding);
             if (vTemp > 0)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_heizung_uebergaben(eqe);
+            vTemp = Calculate_heizung_uebergaben(pBuilding);
             if (vTemp > 0)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_heizung_vorlauf(eqe);
+            vTemp = Calculate_heizung_vorlauf(pBuilding);
             if (vTemp > 0f)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_brauchwasser_rohrdaemmung(eqe);
+            vTemp = Calculate_brauchwasser_rohrdaemmung(pBuilding);
             if (vTemp > 0f)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_brauchwasser_speichereffizienz(eqe);
+            vTemp = Calculate_brauchwasser_speichereffizienz(pBuilding);
             if (vTemp > 0f)
             {
                 vEffizient += vTemp;
                 cStuff++;
             }
-            vTemp = Calculate_brauchwasser_pumpen(eqe);
+            vTemp = Calculate_brauchwasser_pumpen(pBuilding);
             if (vTemp > 0f)
             {
                 vEffizient += vTemp;
@@ -684,15 +684,15 @@ namespace TorlaFen.Utilities
             #endregion
         }
 
-        private static float Calculate_dhw_generator_efficiency(DIN18599Building eqf)
+        private static float Calculate_dhw_generator_efficiency(DIN18599Building pBuilding)
         {
-            float q_p_dhw_including_aux_part = eqf.PrimaryEnergyTotal.Q_p_in.DHW.fValue;
-            float q_w_dhw = GetQwDHW(eqf);
+            float q_p_dhw_including_aux_part = pBuilding.PrimaryEnergyTotal.Q_p_in.DHW.fValue;
+            float q_w_dhw = GetQwDHW(pBuilding);
             // Ratio of DHW primary energy including auxiliary energy to the summed DHW losses from
             // GetQwDHW. It is infinity or NaN when those losses sum to 0.
             return q_p_dhw_including_aux_part / q_w_dhw;
         }
-        private static TLueftungsEffKlasse GetLuftAnlageKlasse(DIN18599Building eqg)
+        private static TLueftungsEffKlasse GetLuftAnlageKlasse(DIN18599Building pBuilding)
         {
             float lowestWRG = -1f;
             float highestPLX = -1f;
@@ -706,7 +706,7 @@ namespace TorlaFen.Utilities
             bool hasUnitWRG = false;
 
 
-            foreach (DIN18599DataModel.P0GeneralModel.P0Zone pZone in eqg.Zones.Values)
+            foreach (DIN18599DataModel.P0GeneralModel.P0Zone pZone in pBuilding.Zones.Values)
             {
                 // A zone with no mechanical ventilation domain forces the whole building to
                 // LEK_FREI, because this flag is checked first below.
@@ -748,7 +748,7 @@ namespace TorlaFen.Utilities
                 }
             }
 
-            foreach (DIN18599DataModel.P6ResidentialVentilation.P6RVSystemUnit rVSystem in eqg.UnitRV.Values)
+            foreach (DIN18599DataModel.P6ResidentialVentilation.P6RVSystemUnit rVSystem in pBuilding.UnitRV.Values)
             {
                 // -1 marks "not yet set", so the first unit seeds the minimum heat recovery and
                 // the maximum electric power. With no units, both stay at -1; with hasUnitWRG set,
@@ -818,39 +818,39 @@ namespace TorlaFen.Utilities
             }
             return TLueftungsEffKlasse.LEK_FREI;
         }
-        private static float Calculate_heat_generator_efficiency(DIN18599Building eqh)
+        private static float Calculate_heat_generator_efficiency(DIN18599Building pBuilding)
         {
-            float q_p_heating_incl_aux_part = eqh.PrimaryEnergyTotal.Q_p_in.Heating.fValue;
-            float q_h_heating = GetQhHeating(eqh);
+            float q_p_heating_incl_aux_part = pBuilding.PrimaryEnergyTotal.Q_p_in.Heating.fValue;
+            float q_h_heating = GetQhHeating(pBuilding);
             // Same ratio for heating; it is infinity or NaN when GetQhHeating returns 0.
             return q_p_heating_incl_aux_part / q_h_heating;
         }
 
-        private static TBilanzKennwerteAllgemein GetTBilanzAllgemeinFromEnevModel(DIN18599Building eqi, P0Zone eqj, ResultsGEG20Building eqk)
+        private static TBilanzKennwerteAllgemein GetTBilanzAllgemeinFromEnevModel(DIN18599Building pBuilding, P0Zone pZone, ResultsGEG20Building pEnEVResults)
         {
             TBilanzKennwerteAllgemein basicStats = new TBilanzKennwerteAllgemein();
-            basicStats.AN = (int)Math.Round(eqk.Residential.fA_N);   //Wohneinheits Fläche insgesamt.
-            basicStats.anzahl_geschosse = eqi.BuildingGeometry.sn_G.ToString();
+            basicStats.AN = (int)Math.Round(pEnEVResults.Residential.fA_N);   //Wohneinheits Fläche insgesamt.
+            basicStats.anzahl_geschosse = pBuilding.BuildingGeometry.sn_G.ToString();
             basicStats.anzahl_WE = null;
-            basicStats.A_huelle = eqk.Residential.fA;
-            basicStats.luftwechselrate = eqj.ResultsParameterZone.fn_50;
-            basicStats.Ve = (int)Math.Round(eqk.Residential.fV_e);
+            basicStats.A_huelle = pEnEVResults.Residential.fA;
+            basicStats.luftwechselrate = pZone.ResultsParameterZone.fn_50;
+            basicStats.Ve = (int)Math.Round(pEnEVResults.Residential.fV_e);
 
-            basicStats.wbrueckenzuschlag = GetHeatBridgeSurcharge(eqi);
+            basicStats.wbrueckenzuschlag = GetHeatBridgeSurcharge(pBuilding);
 
             return basicStats;
         }
 
-        private static TBilanzKennwerteBauteile GetTBilanzBauteileFromEnevModel(P0Zone eql)
+        private static TBilanzKennwerteBauteile GetTBilanzBauteileFromEnevModel(P0Zone pZone)
         {
             TBilanzKennwerteBauteile core = new TBilanzKennwerteBauteile();
-            foreach (P0ConstructionElement pCe in eql.ConstructionElements.Values)
+            foreach (P0ConstructionElement pCe in pZone.ConstructionElements.Values)
             {
                 // The branches are checked in order and each element lands in the first matching
                 // one. Every element that is neither a flat one matching the first branch nor
                 // internal_vert goes to the wall branch, so the window and DFF branches below are
                 // never reached and those areas stay at 0.
-                if (pCe.Fx.enumConstructionElementType == (short)P2Enums.ConstructionElementType.Roof_SystemBoundary && (pCe.GetResultsForCe(eql.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneOutside))
+                if (pCe.Fx.enumConstructionElementType == (short)P2Enums.ConstructionElementType.Roof_SystemBoundary && (pCe.GetResultsForCe(pZone.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneOutside))
                 {
                     core.A_dach += pCe.fA;
                     core.U_dach += pCe.ResultsParameter.fU * pCe.fA;
@@ -860,7 +860,7 @@ namespace TorlaFen.Utilities
                     core.A_wand += pCe.fA;
                     core.U_wand += pCe.ResultsParameter.fU * pCe.fA;
                 }
-                else if (pCe.GetResultsForCe(eql.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneGround)
+                else if (pCe.GetResultsForCe(pZone.strObjectID).enAdjacentToCaseHeating != P2Enums.AdjacentTo.ZoneGround)
                 {
                     core.A_boden += pCe.fA;
                     core.U_boden += pCe.ResultsParameter.fU * pCe.fA;
@@ -895,12 +895,12 @@ namespace TorlaFen.Utilities
             return core;
         }
 
-        private static TBilanzKennwerteEnergieIst GetEnergyDetailsFromEnevModel(DIN18599Building eqm, P0Zone eqn)
+        private static TBilanzKennwerteEnergieIst GetEnergyDetailsFromEnevModel(DIN18599Building pBuilding, P0Zone pZone)
         {
             TBilanzKennwerteEnergieIst tBKEnergie = new TBilanzKennwerteEnergieIst();
             return tBKEnergie;
         }
-        private static float GetMEnergyTotalHeating(DIN18599Building eqo)
+        private static float GetMEnergyTotalHeating(DIN18599Building pBuilding)
         {
             return 0f;
         }
@@ -945,30 +945,30 @@ namespace TorlaFen.Utilities
             return (int)q_value;
         }
 
-        private static TBilanzKennwerteEnEVRef GetEnEVRefFromEnevModel(DIN18599Building eqp, P0Zone eqq, ResultsGEG20Building eqr)
+        private static TBilanzKennwerteEnEVRef GetEnEVRefFromEnevModel(DIN18599Building pBuilding, P0Zone pZone, ResultsGEG20Building pEnEVResults)
         {
             TBilanzKennwerteEnEVRef enevref = new TBilanzKennwerteEnEVRef();
             // The new-build transmission reference is only set for EnEV16 new buildings; otherwise
             // it keeps its default. The entry methods accept only GEG20 and GEG23, so this branch
             // is not reached through them.
-            if (eqp.ResultsParameterBuilding.enumCalculationDoneAccordingTo == "EnEV16" && !(eqp.InputEnEV.bIsExistingBuilding))  //wir wollen nur bei Neubauten die Werte von der anderen weg.
+            if (pBuilding.ResultsParameterBuilding.enumCalculationDoneAccordingTo == "EnEV16" && !(pBuilding.InputEnEV.bIsExistingBuilding))  //wir wollen nur bei Neubauten die Werte von der anderen weg.
             {
-                enevref.HT_spez_neubau = Math.Min(eqr.Residential.fH_T_max, eqr.Residential.fH_T_Ref_KfW);
+                enevref.HT_spez_neubau = Math.Min(pEnEVResults.Residential.fH_T_max, pEnEVResults.Residential.fH_T_Ref_KfW);
             }
-            enevref.HT_spez_bestand = eqr.Residential.fH_T_max;
+            enevref.HT_spez_bestand = pEnEVResults.Residential.fH_T_max;
             // Divides the limit values by A_N to get per-area figures, so an A_N of 0 gives
             // infinity or NaN in the float division.
-            enevref.qp_spez_neubau = eqr.Residential.fQ_p_max_NewBuildings / eqr.Residential.fA_N;
-            enevref.qp_spez_bestand = eqr.Residential.fQ_p_max / eqr.Residential.fA_N;
+            enevref.qp_spez_neubau = pEnEVResults.Residential.fQ_p_max_NewBuildings / pEnEVResults.Residential.fA_N;
+            enevref.qp_spez_bestand = pEnEVResults.Residential.fQ_p_max / pEnEVResults.Residential.fA_N;
             return enevref;
         }
 
-        private static TBilanzKennwerteAnlageHzIst GetHeatingDetails(DIN18599Building eqs)
+        private static TBilanzKennwerteAnlageHzIst GetHeatingDetails(DIN18599Building pBuilding)
         {
             float _tempWQHeat = 0f;
             float _tempMostPower = 0f;
             TBilanzKennwerteAnlageHzIst tbair = new TBilanzKennwerteAnlageHzIst();
-            foreach (P5HeatGenerationUnit unit in eqs.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit unit in pBuilding.UnitHeating.Values)
             {
                 // Only a unit whose annual value is above the largest seen so far overwrites the
                 // fields; other units are only listed by name. _tempMostPower is never raised, so
@@ -984,7 +984,7 @@ namespace TorlaFen.Utilities
                         {
                             if (generator.fQ_outg_g.fValue > _tempWQHeat)
                             {
-                                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource _tempEnergySource = eqs.GetEnergySource(generator.strEnergySource);
+                                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource _tempEnergySource = pBuilding.GetEnergySource(generator.strEnergySource);
                                 tbair.baujahr = generator.Generator.sGeneratorAge.ToString();
                                 tbair.baujahr_ergaenzung = "";
                                 tbair.energietraegerName = _tempEnergySource.strName;
@@ -998,11 +998,11 @@ namespace TorlaFen.Utilities
             return tbair;
         }
 
-        private static float GetDHWSolarPart(DIN18599Building eqt)
+        private static float GetDHWSolarPart(DIN18599Building pBuilding)
         {
             float _tempHEating = 0f;
             float _tempSolar = 0f;
-            foreach (P5HeatGenerationUnit unit in eqt.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit unit in pBuilding.UnitHeating.Values)
             {
                 bool hasSolar = false;
                 foreach (P58HeatGeneratorComponent generator in unit.Generators)
@@ -1018,7 +1018,7 @@ namespace TorlaFen.Utilities
                     _tempHEating +=  unit.ResultsEnergy.Annual.fQ_w.outg;
                 }
             }
-            foreach (P8DHWGenerationUnit unit in eqt.UnitDHW.Values)
+            foreach (P8DHWGenerationUnit unit in pBuilding.UnitDHW.Values)
             {
                 foreach (P58HeatGeneratorComponent generator in unit.Generators)
                 {
@@ -1038,15 +1038,15 @@ namespace TorlaFen.Utilities
             return _tempSolar / _tempHEating;
         }
 
-        private static TBilanzKennwerteLueftung GetLuftKK(DIN18599Building equ, P0Zone eqv)
+        private static TBilanzKennwerteLueftung GetLuftKK(DIN18599Building pBuilding, P0Zone pZone)
         {
             TBilanzKennwerteLueftung tbkVent = new TBilanzKennwerteLueftung();
-            foreach (P6RVSystemUnit ventsys in equ.UnitRV.Values)
+            foreach (P6RVSystemUnit ventsys in pBuilding.UnitRV.Values)
             {
                 // The ratio is shown as a percent with three decimals. Each unit overwrites the
                 // last, so only the last unit in the loop is kept.
                 tbkVent.WRG_Grad = string.Format("{0:n3}",ventsys.feta_WRG * 100); 
-                tbkVent.anlagenTyp = GetLuftAnlageKlasse(equ);                      //ist eigentlich nicht TKG aber halt. Es ist auch in der Energieklasse.
+                tbkVent.anlagenTyp = GetLuftAnlageKlasse(pBuilding);                      //ist eigentlich nicht TKG aber halt. Es ist auch in der Energieklasse.
             }
             return tbkVent;
         }
@@ -1064,19 +1064,19 @@ namespace TorlaFen.Utilities
             return null;
         }
 
-        private static float GetQhHeating(DIN18599Building eqw)
+        private static float GetQhHeating(DIN18599Building pBuilding)
         {
             float q_h_heating_inc_aux = 0.0f;
-            foreach (var heatgenerationunit in eqw.GetAllHeatGenerationUnits())
+            foreach (var heatgenerationunit in pBuilding.GetAllHeatGenerationUnits())
             {
                 q_h_heating_inc_aux += heatgenerationunit.ResultsEnergy.Annual.fQ_h.b + heatgenerationunit.ResultsEnergy.Annual.fQ_h.d + heatgenerationunit.ResultsEnergy.Annual.fQ_h.ce + heatgenerationunit.ResultsEnergy.Annual.fQ_h.s + heatgenerationunit.ResultsEnergy.Annual.fQ_h_r.outg + heatgenerationunit.ResultsEnergy.Annual.fQ_h_ac.b + heatgenerationunit.ResultsEnergy.Annual.fQ_h_ac.d + heatgenerationunit.ResultsEnergy.Annual.fQ_h_ac.ce + heatgenerationunit.ResultsEnergy.Annual.fQ_h_ac.s + heatgenerationunit.ResultsEnergy.Annual.fQ_rv.b + heatgenerationunit.ResultsEnergy.Annual.fQ_rv.d + heatgenerationunit.ResultsEnergy.Annual.fQ_rv.ce + heatgenerationunit.ResultsEnergy.Annual.fQ_rv.s;
             }
             return q_h_heating_inc_aux;
         }
-        private static float GetQwDHW(DIN18599Building eqx)  //This is needed to Calculate the real efficiency to damn DIN. (Q_w - DHW + the inefficiencies, plus PHs!, distributions etc.)
+        private static float GetQwDHW(DIN18599Building pBuilding)  //This is needed to Calculate the real efficiency to damn DIN. (Q_w - DHW + the inefficiencies, plus PHs!, distributions etc.)
         {
             float q_w_dhw_including_aux_part = 0.0f;
-            foreach (var dhwgenerationunit in eqx.GetAllDHWGenerationUnits())
+            foreach (var dhwgenerationunit in pBuilding.GetAllDHWGenerationUnits())
             {
                 q_w_dhw_including_aux_part += dhwgenerationunit.ResultsEnergy.Annual.fQ_w.b + dhwgenerationunit.ResultsEnergy.Annual.fQ_w.d + dhwgenerationunit.ResultsEnergy.Annual.fQ_w.ce + dhwgenerationunit.ResultsEnergy.Annual.fQ_w.s;
             }
