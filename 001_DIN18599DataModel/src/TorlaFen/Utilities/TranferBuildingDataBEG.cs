@@ -329,11 +329,11 @@ namespace TorlaFen.Utilities
 
 
 
-        private static HeizkreistemperaturType GetHeizungsTemperatur(DIN18599Building efo)
+        private static HeizkreistemperaturType GetHeizungsTemperatur(DIN18599Building pBuilding)
         {
             // Returns on the first panel, TABS or radiator emission found, so the order of
             // circuits and emissions decides the result when several circuits differ.
-            foreach (P5HeatWaterCircuit aHeatingCircuit in efo.CircuitHeatWater.Values)
+            foreach (P5HeatWaterCircuit aHeatingCircuit in pBuilding.CircuitHeatWater.Values)
             {
                 foreach (P58EmissionComponent aComponent in aHeatingCircuit.Emissions)
                 {
@@ -360,9 +360,9 @@ namespace TorlaFen.Utilities
 
         /// <summary>
         /// Sums solar-thermal output and collector area over all DHW and heating generation units
-        /// into efq, which must already hold its sub-objects and its defaults.
+        /// into pSTA, which must already hold its sub-objects and its defaults.
         /// </summary>
-        private static void CollectAllGenerators(DIN18599Building efp, SolarthermischeAnlageType efq)
+        private static void CollectAllGenerators(DIN18599Building pBuilding, SolarthermischeAnlageType pSTA)
         {
             float f1 = 0;   // Wärmeabgabe Trinkwasser
             float f2 = 0;   // Wärmeabgabe Heizung
@@ -370,7 +370,7 @@ namespace TorlaFen.Utilities
             float f3 = 0;   // Genutzte Wärme Trinkwasser
             float f4 = 0;   // Genutzte Wärme Heizung
 
-            foreach (P8DHWGenerationUnit aUnitDHW in efp.UnitDHW.Values)
+            foreach (P8DHWGenerationUnit aUnitDHW in pBuilding.UnitDHW.Values)
             {
                 foreach (P58HeatGeneratorComponent aComponent in aUnitDHW.Generators)
                 {
@@ -380,18 +380,18 @@ namespace TorlaFen.Utilities
                         P58HeatGeneratorSolar aSolar = aComponent.Generator as P58HeatGeneratorSolar;
 
                         // waermeabgabe starts at 0 from InitDatenObject.
-                        efq.waermeabgabe += Utilities.dec(aSolarComponent.fQ_w_sol.fValue, 0);
+                        pSTA.waermeabgabe += Utilities.dec(aSolarComponent.fQ_w_sol.fValue, 0);
 
                         // The collector type is overwritten per component, so the last solar
                         // component found sets the type for the whole record.
                         if (aSolar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector)
-                            efq.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
+                            pSTA.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                         else
-                            efq.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
+                            pSTA.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
 
                         // AddResidentialData adds the renewable measures' collector area only when
                         // no unit holds any.
-                        efq.kollektoren.kollektorengroesse += Utilities.dec(aSolarComponent.fA_c, 1);
+                        pSTA.kollektoren.kollektorengroesse += Utilities.dec(aSolarComponent.fA_c, 1);
 
                         f1 += aSolarComponent.fQ_outg_w_g.fValue;
                         f3 += aSolarComponent.fQ_w_sol.fValue;
@@ -399,7 +399,7 @@ namespace TorlaFen.Utilities
                 }
             }
 
-            foreach (P5HeatGenerationUnit aUnitHeating in efp.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit aUnitHeating in pBuilding.UnitHeating.Values)
             {
                 foreach (P58HeatGeneratorComponent aComponent in aUnitHeating.Generators)
                 {
@@ -411,18 +411,18 @@ namespace TorlaFen.Utilities
                         // Heating-unit solar components add both their heating and their hot-water
                         // heat to waermeabgabe, unlike the DHW loop, which adds only the hot-water
                         // heat.
-                        efq.waermeabgabe += Utilities.dec(aSolarComponent.fQ_h_sol.fValue + aSolarComponent.fQ_w_sol.fValue, 0);
+                        pSTA.waermeabgabe += Utilities.dec(aSolarComponent.fQ_h_sol.fValue + aSolarComponent.fQ_w_sol.fValue, 0);
 
                         if (aSolar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector)
-                            efq.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
+                            pSTA.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN;
                         else
-                            efq.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
+                            pSTA.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN;
 
                         // Overwritten per heating solar component; only the last one decides
                         // whether the heating support counts as simulated.
-                        efq.heizungsunterstuetzung.simulation = (aSolarComponent.ExternalDataFromSimulation_Heating != null);
+                        pSTA.heizungsunterstuetzung.simulation = (aSolarComponent.ExternalDataFromSimulation_Heating != null);
 
-                        efq.kollektoren.kollektorengroesse += Utilities.dec(aSolarComponent.fA_c, 1);
+                        pSTA.kollektoren.kollektorengroesse += Utilities.dec(aSolarComponent.fA_c, 1);
 
                         f1 += aSolarComponent.fQ_outg_w_g.fValue;
                         f2 += aSolarComponent.fQ_outg_h_g.fValue;
@@ -437,9 +437,9 @@ namespace TorlaFen.Utilities
             // output is positive; otherwise the zero defaults remain. Example: 1200 used over 2000
             // output gives 0.60.
             if (f1 > 0.0F)
-                efq.trinkwasserbereitung.deckungsanteil = Utilities.dec(f3 / f1, 2);
+                pSTA.trinkwasserbereitung.deckungsanteil = Utilities.dec(f3 / f1, 2);
             if (f2 > 0.0F)
-                efq.heizungsunterstuetzung.deckungsanteil = Utilities.dec(f4 / f2, 2);
+                pSTA.heizungsunterstuetzung.deckungsanteil = Utilities.dec(f4 / f2, 2);
         }
     }
 }

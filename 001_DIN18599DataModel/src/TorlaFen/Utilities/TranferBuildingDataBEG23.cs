@@ -244,9 +244,9 @@ namespace TorlaFen.Utilities
             }
         }
 
-        private static LueftungsanlageType CreateLueftungsanlageType(DIN18599Building egb)
+        private static LueftungsanlageType CreateLueftungsanlageType(DIN18599Building pBuilding)
         {
-            if (egb.UnitRV.Count > 0)
+            if (pBuilding.UnitRV.Count > 0)
             {
                 LueftungsanlageType t = new LueftungsanlageType();
                 t.abluftsystem = true;
@@ -289,9 +289,9 @@ namespace TorlaFen.Utilities
         /// heating class. Radiators map to the 70 class when the flow temperature is above 62 and
         /// to 55 otherwise. With no circuits or no known emitter, the 35/28 class is returned.
         /// </summary>
-        private static HeizkreistemperaturType CalculateHeizkreistemperatur(DIN18599Building egc)
+        private static HeizkreistemperaturType CalculateHeizkreistemperatur(DIN18599Building pBuilding)
         {
-            foreach (P5HeatWaterCircuit unit in egc.CircuitHeatWater.Values)
+            foreach (P5HeatWaterCircuit unit in pBuilding.CircuitHeatWater.Values)
             {
                 foreach (DIN18599DataModel.P58HeatingDHWSystems.P58EmissionComponent electricUnit in unit.Emissions)
                 {
@@ -324,13 +324,13 @@ namespace TorlaFen.Utilities
         /// heating output. For example, 1200 / 4000 = 0.30. Each ratio is written only when its
         /// divisor is positive, otherwise the 0 default stays.
         /// </summary>
-        private static void WriteCollectors(DIN18599Building egd, SolarthermischeAnlageType ege)
+        private static void WriteCollectors(DIN18599Building pBuilding, SolarthermischeAnlageType pSTA)
         {
             float fAgen = 0;
             float fQHGn = 0;
             float fQWSOLn = 0;
             float fQHSOLn = 0;
-            foreach (P8DHWGenerationUnit dhw in egd.UnitDHW.Values)
+            foreach (P8DHWGenerationUnit dhw in pBuilding.UnitDHW.Values)
             {
                 foreach (P58HeatGeneratorComponent gen in dhw.Generators)
                 {
@@ -341,17 +341,17 @@ namespace TorlaFen.Utilities
                         // P58HeatGeneratorSolar. Any other type throws here and ends the filling.
                         DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolar solarD = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolar)gen.Generator;
 
-                        ege.waermeabgabe += Utilities.dec(solar.fQ_w_sol.fValue, 0);
-                        if (solarD.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector) { ege.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
-                        else { ege.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN; }
-                        ege.kollektoren.kollektorengroesse += Utilities.dec(solar.fA_c, 1);
+                        pSTA.waermeabgabe += Utilities.dec(solar.fQ_w_sol.fValue, 0);
+                        if (solarD.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector) { pSTA.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
+                        else { pSTA.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN; }
+                        pSTA.kollektoren.kollektorengroesse += Utilities.dec(solar.fA_c, 1);
 
                         fAgen += solar.fQ_outg_w_g.fValue;
                         fQWSOLn += solar.fQ_w_sol.fValue;
                     }
                 }
             }
-            foreach (P5HeatGenerationUnit h in egd.UnitHeating.Values)
+            foreach (P5HeatGenerationUnit h in pBuilding.UnitHeating.Values)
             {
                 foreach (P58HeatGeneratorComponent g in h.Generators)
                 {
@@ -361,13 +361,13 @@ namespace TorlaFen.Utilities
                         DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolar solar = (DIN18599DataModel.P58HeatingDHWSystems.P58HeatGeneratorSolar)g.Generator;
                         // For heating units the heat output includes both space heating and DHW
                         // solar heat. DHW units contribute only the DHW part.
-                        ege.waermeabgabe += Utilities.dec(solarD.fQ_h_sol.fValue + solarD.fQ_w_sol.fValue, 0);
-                        if (solar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector) { ege.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
-                        else { ege.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN; }
+                        pSTA.waermeabgabe += Utilities.dec(solarD.fQ_h_sol.fValue + solarD.fQ_w_sol.fValue, 0);
+                        if (solar.enumCollectorType == (short)P58Enums.HgCollectorType.FlatPlateCollector) { pSTA.kollektoren.kollektorenart = KollektorenArtType.FLACHKOLLEKTOREN; }
+                        else { pSTA.kollektoren.kollektorenart = KollektorenArtType.ROEHRENKOLLEKTOREN; }
 
                         // The last heating solar generator decides the simulation flag.
-                        ege.heizungsunterstuetzung.simulation = (solarD.ExternalDataFromSimulation_Heating != null);
-                        ege.kollektoren.kollektorengroesse += Utilities.dec(solarD.fA_c, 1);
+                        pSTA.heizungsunterstuetzung.simulation = (solarD.ExternalDataFromSimulation_Heating != null);
+                        pSTA.kollektoren.kollektorengroesse += Utilities.dec(solarD.fA_c, 1);
                         fAgen += solarD.fQ_outg_w_g.fValue;
                         fQHGn += solarD.fQ_outg_h_g.fValue;
                         fQWSOLn += solarD.fQ_w_sol.fValue;
@@ -376,9 +376,9 @@ namespace TorlaFen.Utilities
                 }
             }
             if (fAgen > 0)
-                ege.trinkwasserbereitung.deckungsanteil = Utilities.dec(fQWSOLn / fAgen, 2);
+                pSTA.trinkwasserbereitung.deckungsanteil = Utilities.dec(fQWSOLn / fAgen, 2);
             if (fQHGn > 0)
-                ege.heizungsunterstuetzung.deckungsanteil = Utilities.dec(fQHSOLn / fQHGn, 2);
+                pSTA.heizungsunterstuetzung.deckungsanteil = Utilities.dec(fQHSOLn / fQHGn, 2);
         }
     }
 }
