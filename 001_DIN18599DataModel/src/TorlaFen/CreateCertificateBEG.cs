@@ -11,7 +11,7 @@ namespace TorlaFen
 	public class CreateCertificateBEG : ICreateCertificateBEG
 	{
 		#region --- locale variables ---
-		internal BeldeRen.AdditionalInterfaces b;
+		internal BeldeRen.AdditionalInterfaces theAdditionalInterfaces;
 		#endregion //locale variables
 
 		#region --- Construction and Destruction ---
@@ -37,7 +37,7 @@ namespace TorlaFen
 				{
 					return null;
 				}
-				this.b = pBuilding.AdditionalInterfaces;
+				this.theAdditionalInterfaces = pBuilding.AdditionalInterfaces;
 				// A building whose total final energy is below 0.1 counts as not yet calculated,
 				// so no confirmation object is built and null is returned, as for a missing
 				// building.
@@ -59,7 +59,7 @@ namespace TorlaFen
 				// pBuilding is not null here because the null case returned earlier. The error is
 				// raised through the event interface with code 42, and null is returned, so
 				// callers get the same result as for an unusable building.
-				this.b.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
+				this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
 					42, "general_error_0001",
 					e.ToString()+" "+e.StackTrace, false);
 				return null;

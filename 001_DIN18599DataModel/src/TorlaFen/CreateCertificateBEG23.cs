@@ -11,7 +11,7 @@ namespace TorlaFen
 	public class CreateCertificateBEG23 : ICreateCertificateBEG23
 	{
 		#region --- locale variables ---
-		internal BeldeRen.AdditionalInterfaces b;
+		internal BeldeRen.AdditionalInterfaces theAdditionalInterfaces;
 		#endregion //locale variables
 
 		#region --- Construction and Destruction ---
@@ -37,7 +37,7 @@ namespace TorlaFen
 				{
 					return null;
 				}
-				this.b = pBuilding.AdditionalInterfaces;
+				this.theAdditionalInterfaces = pBuilding.AdditionalInterfaces;
 				// A building whose total final energy is below 0.1 is treated as not calculated,
 				// and null is returned instead of a partly filled object.
 				if(pBuilding.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue<0.1f)
@@ -57,7 +57,7 @@ namespace TorlaFen
 			{
 				// pBuilding is known to be non-null here. The failure is reported with code 42 and
 				// then mapped to null, as for invalid input.
-				this.b.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
+				this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
 					42, "general_error_0001",
 					e.ToString()+" "+e.StackTrace, false);
 				return null;

@@ -10,7 +10,7 @@ namespace TorlaFen
     public class CreateCertificateBEG25
     {
         #region --- locale variables ---
-        internal BeldeRen.AdditionalInterfaces b;
+        internal BeldeRen.AdditionalInterfaces theAdditionalInterfaces;
         #endregion //locale variables
 
         #region --- Construction and Destruction ---
@@ -36,7 +36,7 @@ namespace TorlaFen
                 {
                     return null;
                 }
-                this.b = pBuilding.AdditionalInterfaces;
+                this.theAdditionalInterfaces = pBuilding.AdditionalInterfaces;
                 // The same rule applies as for BEG: a total final energy below 0.1 means no usable
                 // calculation, and null is returned.
                 if (pBuilding.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue < 0.1f)
@@ -57,7 +57,7 @@ namespace TorlaFen
                 // A failure is raised with error code 42 and the key general_error_0001, and then
                 // null is returned. pBuilding cannot be null here, since that case returned before
                 // the try body went further.
-                this.b.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
+                this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
                     42, "general_error_0001",
                     e.ToString() + " " + e.StackTrace, false);
                 return null;
@@ -76,7 +76,7 @@ namespace TorlaFen
                 {
                     return null;
                 }
-                this.b = pBuilding.AdditionalInterfaces;
+                this.theAdditionalInterfaces = pBuilding.AdditionalInterfaces;
                 // A total final energy below 0.1 returns null before any object is created.
                 if (pBuilding.FinalEnergyHi.TotalFinalEnergy.Q_f_in.fValue < 0.1f)
                 {
@@ -91,7 +91,7 @@ namespace TorlaFen
             }
             catch (Exception e)
             {
-                this.b.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
+                this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName,
                     42, "general_error_0001",
                     e.ToString() + " " + e.StackTrace, false);
                 return null;
