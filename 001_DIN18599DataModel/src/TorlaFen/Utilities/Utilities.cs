@@ -41,23 +41,23 @@ namespace TorlaFen.Utilities
                 List<string> ValidationErrorMessages = new List<string>();
 
                 // Load the XmlDocument with the XML.
-                XmlDocument doc390 = new XmlDocument();
-                doc390.Load(pFilename);
+                XmlDocument doc = new XmlDocument();
+                doc.Load(pFilename);
 
                 //Initialize texts
                 string strValidationErrors = "";
                 string strDetailErrors = "";
 
-                doc390.Schemas = sc;
+                doc.Schemas = sc;
                 // Validation errors go to this handler and are collected instead of thrown, so one
                 // run reports every failing node. Returning true means only that validation ran,
                 // not that the document is valid; callers must check for empty error texts.
-                doc390.Validate(delegate(object sender, ValidationEventArgs eda)
+                doc.Validate(delegate(object sender, ValidationEventArgs args)
                 {
                     // Only schema validation exceptions are recorded, and other warnings are
                     // dropped. An error with no source node still adds an empty name, so the name
                     // list and the message list stay the same length.
-                    XmlSchemaValidationException exc = eda.Exception as XmlSchemaValidationException;
+                    XmlSchemaValidationException exc = args.Exception as XmlSchemaValidationException;
                     if (exc != null)
                     {
                         // Get the node which has thrown this time the exception
@@ -192,22 +192,22 @@ namespace TorlaFen.Utilities
                 return null;
 
             //serialize file has to be closed after reading
-            FileStream fse = new FileStream(pFileName, FileMode.Open, FileAccess.Read, FileShare.Read);
-            fse.Seek(0, SeekOrigin.Begin);
+            FileStream fileStream = new FileStream(pFileName, FileMode.Open, FileAccess.Read, FileShare.Read);
+            fileStream.Seek(0, SeekOrigin.Begin);
             object pObject = null;
             System.Xml.Serialization.XmlSerializer XmlReadingSerializer = new System.Xml.Serialization.XmlSerializer(pType);
             try
             {
                 // Malformed XML or a type mismatch makes the result null, the same as a missing
                 // file.
-                pObject = XmlReadingSerializer.Deserialize(fse);
+                pObject = XmlReadingSerializer.Deserialize(fileStream);
             }
             catch
             {
-                fse.Close();
+                fileStream.Close();
                 return null;
             }
-            fse.Close();
+            fileStream.Close();
             return pObject;
         }
         #endregion
