@@ -429,20 +429,20 @@ namespace TorlaFen.Utilities
                     oZone.PraesenzkontrolleKunstlicht = GetIfPresenceControlOfArtificialLightingIsUsed(pZone, pBuilding);
                     oZone.TageslichtabhaengigeKontrollsysteme = GetIfDaylightDependentLightingControlSystemIsUsed(pZone, pBuilding);
 
-                    DIN18599DataModel.P1Navigator.P1EnergySummary fq = pZone.FinalEnergyHi.TotalFinalEnergy;
-                    oZone.EndenergiebedarfHeizung = (int)Math.Round(fq.Heating.fValue);
+                    DIN18599DataModel.P1Navigator.P1EnergySummary oEnergy = pZone.FinalEnergyHi.TotalFinalEnergy;
+                    oZone.EndenergiebedarfHeizung = (int)Math.Round(oEnergy.Heating.fValue);
                     // Cooling minus the st component is reported as cooling, and that st component
                     // is reported separately as humidification. Together they add up to the
                     // cooling total.
-                    oZone.EndenergiebedarfKuehlung = (int)Math.Round(fq.Cooling.fValue - fq.Cooling.st.fValue);
-                    oZone.EndenergiebedarfBefeuchtung = (int)Math.Round(fq.Cooling.st.fValue);
-                    oZone.EndenergiebedarfTrinkwarmwasser = (int)Math.Round(fq.DHW.fValue);
-                    oZone.EndenergiebedarfBeleuchtung = (int)Math.Round(fq.Lighting.fValue);
+                    oZone.EndenergiebedarfKuehlung = (int)Math.Round(oEnergy.Cooling.fValue - oEnergy.Cooling.st.fValue);
+                    oZone.EndenergiebedarfBefeuchtung = (int)Math.Round(oEnergy.Cooling.st.fValue);
+                    oZone.EndenergiebedarfTrinkwarmwasser = (int)Math.Round(oEnergy.DHW.fValue);
+                    oZone.EndenergiebedarfBeleuchtung = (int)Math.Round(oEnergy.Lighting.fValue);
                     // Air transport combines ventilation energy with ventilation auxiliary energy.
                     // The same auxiliary part is therefore taken out of the general auxiliary
                     // energy on the next line, so it is not counted twice.
-                    oZone.EndenergiebedarfLufttransport = (int)Math.Round(fq.Ventilation.fValue + fq.Aux.Ventilation.fValue);
-                    oZone.EndenergiebedarfHilfsenergie = (int)Math.Round(fq.Aux.fValue - fq.Aux.Ventilation.fValue);
+                    oZone.EndenergiebedarfLufttransport = (int)Math.Round(oEnergy.Ventilation.fValue + oEnergy.Aux.Ventilation.fValue);
+                    oZone.EndenergiebedarfHilfsenergie = (int)Math.Round(oEnergy.Aux.fValue - oEnergy.Aux.Ventilation.fValue);
               
                     lstResults.Add(oZone);
                 }
@@ -899,10 +899,10 @@ namespace TorlaFen.Utilities
         private static void GetFinalEnergy_HeatElectricity(DIN18599DataModel.EnEV.ResultsGEG20Building pGEGResults, DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding, out decimal decWaerme, out decimal decStrom)
         {
             float nWaerme = 0, nStrom = 0;
-            foreach (DIN18599DataModel.EnEV.ResultsEnEVEnergySummaryFinalEnergy fq in pGEGResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
+            foreach (DIN18599DataModel.EnEV.ResultsEnEVEnergySummaryFinalEnergy data in pGEGResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
             {
-                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource pES = pBuilding.GetEnergySource(fq.strEnergySourceID);
-                DIN18599DataModel.P1Navigator.P1EnergyTotalValues eq = null;
+                DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource pES = pBuilding.GetEnergySource(data.strEnergySourceID);
+                DIN18599DataModel.P1Navigator.P1EnergyTotalValues oEnergies = null;
                 // Only renewable electrical carriers are split between heat and electricity. Every
                 // other carrier's whole final energy counts as heat, and nStrom gets nothing from
                 // it.
@@ -911,19 +911,19 @@ namespace TorlaFen.Utilities
                     // The carrier ID from the GEG result table is used as a key into the
                     // building-wide final energy table. The cast with "as" yields null if the
                     // entry has another type.
-                    DIN18599DataModel.P1Navigator.P1FinalEnergyValues pFE = pBuilding.FinalEnergyHi.FinalEnergyByEnergySource[fq.strEnergySourceID] as DIN18599DataModel.P1Navigator.P1FinalEnergyValues;
-                    eq = pFE.Q_f;
+                    DIN18599DataModel.P1Navigator.P1FinalEnergyValues pFE = pBuilding.FinalEnergyHi.FinalEnergyByEnergySource[data.strEnergySourceID] as DIN18599DataModel.P1Navigator.P1FinalEnergyValues;
+                    oEnergies = pFE.Q_f;
                     // This is the share of this carrier's final energy that goes to heating, air
                     // heating, residential ventilation heat, hot water and cooling. Ventilation
                     // and auxiliary energy are left out. Example: 60 of 100 kWh gives 0.6. Then
                     // 0.6 of the carrier's total is booked as heat and 0.4 as electricity. If
-                    // eq.fValue is zero, the ratio becomes NaN, and so do both sums.
-                    float fFactorWithoutVenAux = (eq.Q_h.fValue + eq.Q_h_ac.fValue + eq.Q_rv.fValue + eq.Q_w.fValue + eq.Q_c.fValue + eq.Q_c_ac.fValue + eq.Q_rc.fValue) / eq.fValue;
-                    nStrom += fq.fValue * (1f - fFactorWithoutVenAux);
-                    nWaerme += fq.fValue * fFactorWithoutVenAux;
+                    // oEnergies.fValue is zero, the ratio becomes NaN, and so do both sums.
+                    float fFactorWithoutVenAux = (oEnergies.Q_h.fValue + oEnergies.Q_h_ac.fValue + oEnergies.Q_rv.fValue + oEnergies.Q_w.fValue + oEnergies.Q_c.fValue + oEnergies.Q_c_ac.fValue + oEnergies.Q_rc.fValue) / oEnergies.fValue;
+                    nStrom += data.fValue * (1f - fFactorWithoutVenAux);
+                    nWaerme += data.fValue * fFactorWithoutVenAux;
                 }
                 else
-                    nWaerme += fq.fValue;
+                    nWaerme += data.fValue;
             }
             // Negative totals, for example after credits, are clamped to zero before they are
             // divided by the net floor area.
