@@ -15,50 +15,50 @@ namespace TorlaFen
 {
     public class Worker_OutputGG
     {
-        static StringBuilder frm = new StringBuilder();
+        static StringBuilder outputBuilder = new StringBuilder();
 
         private static void wBlock(string strValue)
         {
-            frm.Append("[");
-            frm.Append(strValue);
-            frm.AppendLine("]");
+            outputBuilder.Append("[");
+            outputBuilder.Append(strValue);
+            outputBuilder.AppendLine("]");
         }
 
         private static void wLine(string strValue)
         {
-            frm.AppendLine(strValue);
+            outputBuilder.AppendLine(strValue);
         }
 
         private static void wComment(string strValue)
         {
-            frm.Append("; ");
-            frm.AppendLine(strValue);
+            outputBuilder.Append("; ");
+            outputBuilder.AppendLine(strValue);
         }
 
         private static void wPara(string strKey, string strValue)
         {
-            frm.Append(strKey);
-            frm.Append(" = ");
-            frm.AppendLine(strValue);
+            outputBuilder.Append(strKey);
+            outputBuilder.Append(" = ");
+            outputBuilder.AppendLine(strValue);
         }
 
         private static void wPara_short(string strKey, Int16 iValue)
         {
-            frm.Append(strKey);
-            frm.Append(" = ");
-            frm.AppendLine(iValue.ToString("f3"));
+            outputBuilder.Append(strKey);
+            outputBuilder.Append(" = ");
+            outputBuilder.AppendLine(iValue.ToString("f3"));
         }
 
         private static void wPara(string strKey, float fValue)
         {
-            frm.Append(strKey);
-            frm.Append(" = ");
-            frm.AppendLine(fValue.ToString("f3"));
+            outputBuilder.Append(strKey);
+            outputBuilder.Append(" = ");
+            outputBuilder.AppendLine(fValue.ToString("f3"));
         }
 
         private static void wParaEmptyLine()
         {
-            frm.AppendLine("");
+            outputBuilder.AppendLine("");
         }
 
         private static void WriteMonthlyValue(string strKey, P0MonthlyValue mv)
@@ -262,7 +262,7 @@ namespace TorlaFen
             {
                 return "INVALID_BUILDING";
             }
-            frm = new StringBuilder();
+            outputBuilder = new StringBuilder();
             SystemsStore systemsStore = ComputeSummaryValues(pBuildingGEG);
             if (pZoneGEG.P2Results == null)
             {
@@ -277,7 +277,7 @@ namespace TorlaFen
             WriteSystemsCooling(pBuildingGEG, pZoneGEG, systemsStore);
             WriteSystemsPV(pBuildingGEG, pZoneGEG, systemsStore);
 
-            return frm.ToString();
+            return outputBuilder.ToString();
         }
 
         /// <summary>
