@@ -175,7 +175,7 @@ namespace TorlaFen.DataModel.EnEV
         /// <remarks/>
         public BauteilOpakDaten AddBauteilOpak()
         {
-            BauteilOpakDaten mr = new BauteilOpakDaten();
+            BauteilOpakDaten newItem = new BauteilOpakDaten();
             if (BauteilOpak is null)
             {
                 BauteilOpak = new BauteilOpakDaten[] { };
@@ -183,7 +183,7 @@ namespace TorlaFen.DataModel.EnEV
 
             int num = bauteilOpakField.Length + 1;
             System.Array.Resize(ref bauteilOpakField, num);
-            bauteilOpakField[bauteilOpakField.Length - 1] = mr;
+            bauteilOpakField[bauteilOpakField.Length - 1] = newItem;
             return bauteilOpakField[bauteilOpakField.Length - 1];
         }
 
@@ -204,7 +204,7 @@ namespace TorlaFen.DataModel.EnEV
         /// <remarks/>
         public BauteilTransparentDaten AddBauteilTransparent()
         {
-            BauteilTransparentDaten mr = new BauteilTransparentDaten();
+            BauteilTransparentDaten newItem = new BauteilTransparentDaten();
             if (BauteilTransparent is null)
             {
                 BauteilTransparent = new BauteilTransparentDaten[] { };
@@ -212,7 +212,7 @@ namespace TorlaFen.DataModel.EnEV
 
             int num = bauteilTransparentField.Length + 1;
             System.Array.Resize(ref bauteilTransparentField, num);
-            bauteilTransparentField[bauteilTransparentField.Length - 1] = mr;
+            bauteilTransparentField[bauteilTransparentField.Length - 1] = newItem;
             return bauteilTransparentField[bauteilTransparentField.Length - 1];
         }
 
@@ -233,7 +233,7 @@ namespace TorlaFen.DataModel.EnEV
         /// <remarks/>
         public BauteilDachDaten AddBauteilDach()
         {
-            BauteilDachDaten mr = new BauteilDachDaten();
+            BauteilDachDaten newItem = new BauteilDachDaten();
             if (BauteilDach is null)
             {
                 BauteilDach = new BauteilDachDaten[] { };
@@ -241,7 +241,7 @@ namespace TorlaFen.DataModel.EnEV
 
             int num = bauteilDachField.Length + 1;
             System.Array.Resize(ref bauteilDachField, num);
-            bauteilDachField[bauteilDachField.Length - 1] = mr;
+            bauteilDachField[bauteilDachField.Length - 1] = newItem;
             return bauteilDachField[bauteilDachField.Length - 1];
         }
 
@@ -344,7 +344,7 @@ namespace TorlaFen.DataModel.EnEV
         /// <remarks/>
         public HeizungsanlageDaten AddHeizsystem()
         {
-            HeizungsanlageDaten mr = new HeizungsanlageDaten();
+            HeizungsanlageDaten newItem = new HeizungsanlageDaten();
             if (Heizsystem is null)
             {
                 Heizsystem = new HeizungsanlageDaten[] { };
@@ -352,7 +352,7 @@ namespace TorlaFen.DataModel.EnEV
 
             int num = heizsystemField.Length + 1;
             System.Array.Resize(ref heizsystemField, num);
-            heizsystemField[heizsystemField.Length - 1] = mr;
+            heizsystemField[heizsystemField.Length - 1] = newItem;
             return heizsystemField[heizsystemField.Length - 1];
         }
 
@@ -414,7 +414,7 @@ namespace TorlaFen.DataModel.EnEV
         /// <remarks/>
         public TrinkwarmwasseranlageDaten AddWarmwasserbereitungssystem()
         {
-            TrinkwarmwasseranlageDaten mr = new TrinkwarmwasseranlageDaten();
+            TrinkwarmwasseranlageDaten newItem = new TrinkwarmwasseranlageDaten();
             if (Warmwasserbereitungssystem is null)
             {
                 Warmwasserbereitungssystem = new TrinkwarmwasseranlageDaten[] { };
@@ -422,7 +422,7 @@ namespace TorlaFen.DataModel.EnEV
 
             int num = warmwasserbereitungssystemField.Length + 1;
             System.Array.Resize(ref warmwasserbereitungssystemField, num);
-            warmwasserbereitungssystemField[warmwasserbereitungssystemField.Length - 1] = mr;
+            warmwasserbereitungssystemField[warmwasserbereitungssystemField.Length - 1] = newItem;
             return warmwasserbereitungssystemField[warmwasserbereitungssystemField.Length - 1];
         }
 
