@@ -783,24 +783,24 @@ namespace TorlaFen.Utilities
 		{
 			float fEndenergieWaermeNGF = 0;
 			float fEndenergieStromNGF = 0;
-			foreach (ResultsEnEVEnergySummaryFinalEnergy pl in pEnEVResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
+			foreach (ResultsEnEVEnergySummaryFinalEnergy pFinalEnergy in pEnEVResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
 			{
-				DIN18599MethodParameters.P1Navigator.P1EnergySource pEnergySource = pBuilding.GetEnergySource(pl.strObjectID);
+				DIN18599MethodParameters.P1Navigator.P1EnergySource pEnergySource = pBuilding.GetEnergySource(pFinalEnergy.strObjectID);
 				// Energiequellen dienen teilweise auch anderen Kategorien (z.B. KWK ist RTLRV und optional HZG direkt)
 				P1Navigator.P1EnergyIn pEnIn = null;
 				if ((DIN18599Enumerations.P1Enums.CategoryEnergySource)pEnergySource.enumCategory == DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
 				{
-					P1Navigator.P1FinalEnergyValues pFinalEnergyValues = pBuilding.FinalEnergyHi.FinalEnergyByEnergySource[pl.strObjectID] as P1Navigator.P1FinalEnergyValues;
+					P1Navigator.P1FinalEnergyValues pFinalEnergyValues = pBuilding.FinalEnergyHi.FinalEnergyByEnergySource[pFinalEnergy.strObjectID] as P1Navigator.P1FinalEnergyValues;
 					pEnIn = pFinalEnergyValues.Q_f_in;
 					// Share of this electrical carrier's input that goes to the heating,
 					// ventilation, DHW and cooling services; that share is booked as heat and the
 					// remainder as electricity. For example, 60 of 100 kWh in gives 0.6, so a
 					// carrier total of 200 kWh adds 120 to heat and 80 to electricity.
 					float fPercPureElectric = (pEnIn.Q_h_f_in.fValue + pEnIn.Q_h_ac_f_in.fValue + pEnIn.Q_rv_f_in.fValue + pEnIn.Q_w_f_in.fValue + pEnIn.Q_c_f_in.fValue + pEnIn.Q_c_ac_f_in.fValue + pEnIn.Q_rc_f_in.fValue) / pFinalEnergyValues.Q_f_in.fValue;
-					fEndenergieStromNGF += (pl.fValue * ((1f - fPercPureElectric)));
-					fEndenergieWaermeNGF += (pl.fValue * (fPercPureElectric));
+					fEndenergieStromNGF += (pFinalEnergy.fValue * ((1f - fPercPureElectric)));
+					fEndenergieWaermeNGF += (pFinalEnergy.fValue * (fPercPureElectric));
 				}
-				else fEndenergieWaermeNGF += (pl.fValue);
+				else fEndenergieWaermeNGF += (pFinalEnergy.fValue);
 			}
 			// A negative sum is clamped to zero before it is divided by the net floor area, so the
 			// certificate never shows a negative final-energy figure.
@@ -816,11 +816,11 @@ namespace TorlaFen.Utilities
 		{
 			List<EndenergieEnergietraegerDaten> lDaten = new List<EndenergieEnergietraegerDaten>();
 			
-			foreach (ResultsEnEVEnergySummaryFinalEnergy pl in pEnEVResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
+			foreach (ResultsEnEVEnergySummaryFinalEnergy pFinalEnergy in pEnEVResults.NonResidential.htFinalEnergyByEnergySource_Exist.Values)
 			{
 				EndenergieEnergietraegerDaten pEndenergieEnergietraegerDaten = new EndenergieEnergietraegerDaten();
 				//Energietraeger
-				DIN18599MethodParameters.P1Navigator.P1EnergySource pEnergySource = pBuilding.GetEnergySource(pl.strObjectID);
+				DIN18599MethodParameters.P1Navigator.P1EnergySource pEnergySource = pBuilding.GetEnergySource(pFinalEnergy.strObjectID);
 				// The carrier name and primary-energy factor come from the building's
 				// energy-source definition with the same object ID.
 				pEndenergieEnergietraegerDaten.Energietraegerbezeichnung = GetEnergySource(pEnergySource);
@@ -830,12 +830,12 @@ namespace TorlaFen.Utilities
 
 				// Per-carrier values are split by service and divided by the building's net floor
 				// area, not by the area served.
-				pEndenergieEnergietraegerDaten.EndenergiebedarfHeizungspezifisch = Utilities.dec(pl.Heating.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
-				pEndenergieEnergietraegerDaten.EndenergiebedarfKuehlungBefeuchtungspezifisch = Utilities.dec(pl.Cooling.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
-				pEndenergieEnergietraegerDaten.EndenergiebedarfTrinkwarmwasserspezifisch = Utilities.dec(pl.DHW.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
-				pEndenergieEnergietraegerDaten.EndenergiebedarfBeleuchtungspezifisch = Utilities.dec(pl.Lighting.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
-				pEndenergieEnergietraegerDaten.EndenergiebedarfLueftungspezifisch = Utilities.dec(pl.Ventilation.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
-				pEndenergieEnergietraegerDaten.EndenergiebedarfEnergietraegerGesamtgebaeudespezifisch = Utilities.dec(pl.fValue / pEnEVResults.NonResidential.fA_NGF, 1); 
+				pEndenergieEnergietraegerDaten.EndenergiebedarfHeizungspezifisch = Utilities.dec(pFinalEnergy.Heating.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
+				pEndenergieEnergietraegerDaten.EndenergiebedarfKuehlungBefeuchtungspezifisch = Utilities.dec(pFinalEnergy.Cooling.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
+				pEndenergieEnergietraegerDaten.EndenergiebedarfTrinkwarmwasserspezifisch = Utilities.dec(pFinalEnergy.DHW.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
+				pEndenergieEnergietraegerDaten.EndenergiebedarfBeleuchtungspezifisch = Utilities.dec(pFinalEnergy.Lighting.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
+				pEndenergieEnergietraegerDaten.EndenergiebedarfLueftungspezifisch = Utilities.dec(pFinalEnergy.Ventilation.fValue / pEnEVResults.NonResidential.fA_NGF, 1);
+				pEndenergieEnergietraegerDaten.EndenergiebedarfEnergietraegerGesamtgebaeudespezifisch = Utilities.dec(pFinalEnergy.fValue / pEnEVResults.NonResidential.fA_NGF, 1); 
 
 				lDaten.Add(pEndenergieEnergietraegerDaten);
 			}
