@@ -248,12 +248,12 @@ namespace TorlaFen.Utilities
         {
             if (pBuilding.UnitRV.Count > 0)
             {
-                LueftungsanlageType t = new LueftungsanlageType();
-                t.abluftsystem = true;
-                t.waermeuebertrager = true;
-                t.andere = true;
-                t.kompaktgeraet = true;
-                return t;
+                LueftungsanlageType oLufttypen = new LueftungsanlageType();
+                oLufttypen.abluftsystem = true;
+                oLufttypen.waermeuebertrager = true;
+                oLufttypen.andere = true;
+                oLufttypen.kompaktgeraet = true;
+                return oLufttypen;
             }
             return null;
         }
