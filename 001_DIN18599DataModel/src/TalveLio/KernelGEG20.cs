@@ -32,25 +32,25 @@ namespace TalveLio
         internal ReferenceCoolingSystemSetup m_ReferenceAdjustment = new ReferenceCoolingSystemSetup();
 
         //!< Klasse für den allgemeinen Navigator
-        internal  P1NavigatorCalulationControl d = new  P1NavigatorCalulationControl();
+        internal  P1NavigatorCalulationControl m_CalculationControl = new  P1NavigatorCalulationControl();
 
         //!< Klsse für zusätzliche Interfaces
-        internal  AdditionalInterfaces f = new  AdditionalInterfaces();
+        internal  AdditionalInterfaces m_AdditionalInterfaces = new  AdditionalInterfaces();
 
         //!< Klasse für Teilberechnungen
-        internal  CalculatorsInterfaces g = new  CalculatorsInterfaces();
+        internal  CalculatorsInterfaces m_CalculatorsInterfaces = new  CalculatorsInterfaces();
 
-        internal DIN13370ForEvdaNia.DIN13370ForKernel h = new DIN13370ForEvdaNia.DIN13370ForKernel();
+        internal DIN13370ForEvdaNia.DIN13370ForKernel m_Calculator13370 = new DIN13370ForEvdaNia.DIN13370ForKernel();
 
         // The derived kernels (KernelGEG23, KernelGEG24, KernelLCA) reach the members above under these names.
-        internal AdditionalInterfaces theAddInterfaces { get { return f; } set { f = value; } }
-        internal AdditionalInterfaces theAdditionalInterfaces { get { return f; } set { f = value; } }
-        internal CalculatorsInterfaces theCalculatorsInterfaces { get { return g; } set { g = value; } }
-        internal CalculatorsInterfaces theCalculators { get { return g; } set { g = value; } }
-        internal P1NavigatorCalulationControl myNavigator { get { return d; } set { d = value; } }
-        internal P1NavigatorCalulationControl theP1NavigatorCalulationControl { get { return d; } set { d = value; } }
-        internal DIN13370ForEvdaNia.DIN13370ForKernel theCalculatorP13370 { get { return h; } set { h = value; } }
-        internal DIN13370ForEvdaNia.DIN13370ForKernel theMethodParametersInterface { get { return h; } set { h = value; } }
+        internal AdditionalInterfaces theAddInterfaces { get { return m_AdditionalInterfaces; } set { m_AdditionalInterfaces = value; } }
+        internal AdditionalInterfaces theAdditionalInterfaces { get { return m_AdditionalInterfaces; } set { m_AdditionalInterfaces = value; } }
+        internal CalculatorsInterfaces theCalculatorsInterfaces { get { return m_CalculatorsInterfaces; } set { m_CalculatorsInterfaces = value; } }
+        internal CalculatorsInterfaces theCalculators { get { return m_CalculatorsInterfaces; } set { m_CalculatorsInterfaces = value; } }
+        internal P1NavigatorCalulationControl myNavigator { get { return m_CalculationControl; } set { m_CalculationControl = value; } }
+        internal P1NavigatorCalulationControl theP1NavigatorCalulationControl { get { return m_CalculationControl; } set { m_CalculationControl = value; } }
+        internal DIN13370ForEvdaNia.DIN13370ForKernel theCalculatorP13370 { get { return m_Calculator13370; } set { m_Calculator13370 = value; } }
+        internal DIN13370ForEvdaNia.DIN13370ForKernel theMethodParametersInterface { get { return m_Calculator13370; } set { m_Calculator13370 = value; } }
         internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theUseOfRenewableEnergiesCalculator { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
         internal UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral theResultsMisc3Calculator_Sham { get { return m_RenewableEnergies; } set { m_RenewableEnergies = value; } }
         internal ResultsCalculatorGEG20 theEnEVCalculators { get { return m_EnergeticCalculation; } set { m_EnergeticCalculation = value; } }
@@ -68,16 +68,16 @@ namespace TalveLio
         public KernelGEG20()
         {
             //Das Mitteilungsobjekt erzeugen und einklinken
-            this.f.theEvents = new EventHandling();
+            this.m_AdditionalInterfaces.theEvents = new EventHandling();
 
             //Die Ein/-Ausgabefunktionen erzeugen und einklinken
-            this.f.theIIO = new IO(f);
+            this.m_AdditionalInterfaces.theIIO = new IO(m_AdditionalInterfaces);
 
             //Die Methodenparameteraklasse erzeugen und einklinken
-            this.f.theMethodParameters = new MethodParametersGEG20(this.f);
+            this.m_AdditionalInterfaces.theMethodParameters = new MethodParametersGEG20(this.m_AdditionalInterfaces);
 
             //Erzeugen der Verteilerklasse
-            this.f.theDistributionOfCEsFromBuildingToZone = new DIN18599DataModel.SimplifiedDistribution.DistributeCEsFromBuildingToZone();
+            this.m_AdditionalInterfaces.theDistributionOfCEsFromBuildingToZone = new DIN18599DataModel.SimplifiedDistribution.DistributeCEsFromBuildingToZone();
 
             //Die Datenbankobjekt aus einer Ressource lesen und in den Speicher laden:
             DataTablesAndStructures dataBase = null;
@@ -87,38 +87,38 @@ namespace TalveLio
             {
                 // The database is read from an embedded resource; a null result is reported as an
                 // error but still passed on to the method parameters.
-                dataBase = this.f.theIIO.ReadObjectFromStream(stream, true) as DataTablesAndStructures;
+                dataBase = this.m_AdditionalInterfaces.theIIO.ReadObjectFromStream(stream, true) as DataTablesAndStructures;
             }
 
             if (dataBase == null)
             {
-                this.f.theEvents.TriggerError(0x27, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+                this.m_AdditionalInterfaces.theEvents.TriggerError(0x27, "DataBase_Error_0002", "Could not read database object. Please check.", true);
             }
-            this.f.theMethodParameters.SetDataBaseobject(dataBase);
+            this.m_AdditionalInterfaces.theMethodParameters.SetDataBaseobject(dataBase);
 
             //CalculatorClasses
-            g.CalculatorP1 = new P1CalcGEG20(this.f, this.g);
-            g.CalculatorP2 = new DIN18599P2CalculatorGEG20.P2CalcGEG20(this.f, this.g);
-            g.CalculatorP3 = new P3Calc2018(this.f);
-            g.CalculatorP4 = new P4CalculatorGEG20.P4CalcGEG20(this.f);
-            g.CalculatorP58 = new P58Calc2018(this.f);
-            g.CalculatorP7 = new P7Calc2018(this.f);
+            m_CalculatorsInterfaces.CalculatorP1 = new P1CalcGEG20(this.m_AdditionalInterfaces, this.m_CalculatorsInterfaces);
+            m_CalculatorsInterfaces.CalculatorP2 = new DIN18599P2CalculatorGEG20.P2CalcGEG20(this.m_AdditionalInterfaces, this.m_CalculatorsInterfaces);
+            m_CalculatorsInterfaces.CalculatorP3 = new P3Calc2018(this.m_AdditionalInterfaces);
+            m_CalculatorsInterfaces.CalculatorP4 = new P4CalculatorGEG20.P4CalcGEG20(this.m_AdditionalInterfaces);
+            m_CalculatorsInterfaces.CalculatorP58 = new P58Calc2018(this.m_AdditionalInterfaces);
+            m_CalculatorsInterfaces.CalculatorP7 = new P7Calc2018(this.m_AdditionalInterfaces);
             // P9 is shared: the same instance is assigned to the calculator set and to the P58
             // calculator.
-            g.CalculatorP9 = g.CalculatorP58.m_CalculatorP9 = new P9CalcGEG20(this.f);
+            m_CalculatorsInterfaces.CalculatorP9 = m_CalculatorsInterfaces.CalculatorP58.m_CalculatorP9 = new P9CalcGEG20(this.m_AdditionalInterfaces);
 
             // Replaces the control created by the field initializer so that it is built with the
             // filled interfaces and calculators.
-            this.d = new P1NavigatorCalulationControl(f, g);
+            this.m_CalculationControl = new P1NavigatorCalulationControl(m_AdditionalInterfaces, m_CalculatorsInterfaces);
 
-            this.h.AdviseMethodParameters(this.f, this.g);
+            this.m_Calculator13370.AdviseMethodParameters(this.m_AdditionalInterfaces, this.m_CalculatorsInterfaces);
 
             // The helper objects are created last because they depend on the interfaces and
             // calculators set up above.
             this.m_RenewableEnergies = new UseOfRenewableEnergies.UseOfRenewableEnergiesGeneral(this);
-            this.m_EnergeticCalculation = new ResultsCalculatorGEG20(this.f);
-            this.m_ElementDistribution = new BuildingPreparationGEG20(f);
-            this.m_ZoneCalculation = new ReferenceHeatGenerationSetup(g, f);
+            this.m_EnergeticCalculation = new ResultsCalculatorGEG20(this.m_AdditionalInterfaces);
+            this.m_ElementDistribution = new BuildingPreparationGEG20(m_AdditionalInterfaces);
+            this.m_ZoneCalculation = new ReferenceHeatGenerationSetup(m_CalculatorsInterfaces, m_AdditionalInterfaces);
         }
 
         /// <summary>
@@ -193,9 +193,9 @@ namespace TalveLio
         {
             if (pOriginalBuilding == null)
             {
-                if (this.f.theEvents != null)
+                if (this.m_AdditionalInterfaces.theEvents != null)
                 {
-                    this.f.theEvents.TriggerError(0x15, "P1_Navigator_Error_0001", false);
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x15, "P1_Navigator_Error_0001", false);
                 }
                 return null;
             }
@@ -207,25 +207,25 @@ namespace TalveLio
             {
                 // The original building must be prepared, its automation class set and its zones
                 // filled from user profiles before HVAC links are generated and relations checked.
-                this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(pOriginalBuilding, 10);
-                this.g.CalculatorP1.DetermineAutomationClass(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(pOriginalBuilding, 10);
+                this.m_CalculatorsInterfaces.CalculatorP1.DetermineAutomationClass(pOriginalBuilding);
 
-                this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(pOriginalBuilding);
 
                 pOriginalBuilding.GenerateZoneHVACConfig();
 
-                this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(pOriginalBuilding);
-                this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(pOriginalBuilding, true);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(pOriginalBuilding, true);
 
-                this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(pOriginalBuilding);
             }
             catch (Exception exception)
             {
                 // DIN18599InternalException is not reported again here, only other exceptions; any
                 // failure yields null.
-                if (!(exception is DIN18599InternalException) && (this.f.theEvents != null))
+                if (!(exception is DIN18599InternalException) && (this.m_AdditionalInterfaces.theEvents != null))
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001",
                         exception.Source + ": " + exception.Message + "\r\n" + exception.StackTrace, false);
                 }
                 return null;
@@ -239,9 +239,9 @@ namespace TalveLio
             }
             catch (Exception exception3)
             {
-                if (!(exception3 is DIN18599InternalException) && (this.f.theEvents != null))
+                if (!(exception3 is DIN18599InternalException) && (this.m_AdditionalInterfaces.theEvents != null))
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
                 }
                 this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
@@ -249,7 +249,7 @@ namespace TalveLio
 
             //Rufe die gesamte Navigatorberechnung für die weitere energetische Berechnung und den Vergleich der Energiequellen
             //untereinander auf.
-            if (this.d.RunTheFullCalculation(pOriginalBuilding,true,true,false,pEnEVLIkeBezeichnung,pForBEGBuildAttribute) < 0)
+            if (this.m_CalculationControl.RunTheFullCalculation(pOriginalBuilding,true,true,false,pEnEVLIkeBezeichnung,pForBEGBuildAttribute) < 0)
             {
                 this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return null;
@@ -263,12 +263,12 @@ namespace TalveLio
             if (pOriginalBuilding.Settings.UseCopyConstructorForCloning)
                 reference = pOriginalBuilding.CloneThis();
             else
-                reference = this.f.theIIO.CloneBuilding(pOriginalBuilding);
+                reference = this.m_AdditionalInterfaces.theIIO.CloneBuilding(pOriginalBuilding);
             if (reference == null)
             {
-                if (this.f.theEvents !=null)
+                if (this.m_AdditionalInterfaces.theEvents !=null)
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001",
                         "Fehler beim Klonen des Gebäudes aufgetreten", false);
                 }
                 m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
@@ -278,7 +278,7 @@ namespace TalveLio
             // The clone must be pointed at this kernel's interfaces and have its method parameter
             // references resolved before any preparation step reads them.
             this.UpdateDataBaseAndReferences(reference);
-            this.f.theMethodParameters.CheckReferenceForMethodParametersAndGetObjectIfOnlyIDIsSet(reference);
+            this.m_AdditionalInterfaces.theMethodParameters.CheckReferenceForMethodParametersAndGetObjectIfOnlyIDIsSet(reference);
 
             #region PV limitation
 
@@ -293,16 +293,16 @@ namespace TalveLio
                 // then the building and its zones are prepared, HVAC links are regenerated, and
                 // consistency is checked before zone results are adjusted.
                 this.m_ElementDistribution.PrepareReferenceZones(pOriginalBuilding, reference, pForBEGBuildAttribute);
-                this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(reference, 10);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(reference, 10);
                 this.m_ElementDistribution.AdjustConditioningOfZones(reference);
                 //Generate Zone <-> HVAC "Links"
                 reference.GenerateZoneHVACConfig();
-                this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(reference);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(reference);
 
                 this.m_ElementDistribution.MarkExtensionZones(pOriginalBuilding, reference);
 
-                this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(reference);
-                this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(reference);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(reference);
+                this.m_CalculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(reference);
 
                 // i is applied a second time, after the consistency and air-conditioning link
                 // checks, which may have changed the reference.
@@ -311,7 +311,7 @@ namespace TalveLio
                 this.m_ElementDistribution.PrepareReferenceBuilding(pOriginalBuilding, reference, pForBEGBuildAttribute);
 
                 #region for current GEG
-                this.g.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(reference);
+                this.m_CalculatorsInterfaces.CalculatorP1.DetermineNetEnergyForDHWForRefBuilding(reference);
                 #endregion
 
                 // Air-conditioning data is collected only for non-residential zones, each from its
@@ -320,7 +320,7 @@ namespace TalveLio
                 {
                     if (zone2.ResultsParameterZone.bIsNonResidentialZone)
                     {
-                        this.g.CalculatorP3.P3Consistency.CollectACInformationForUnitFromZones(reference, zone2, zone2.ZoneVentilation.MechanicalVentilationForNonResZone, zone2.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation);
+                        this.m_CalculatorsInterfaces.CalculatorP3.P3Consistency.CollectACInformationForUnitFromZones(reference, zone2, zone2.ZoneVentilation.MechanicalVentilationForNonResZone, zone2.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation);
                     }
                 }
 
@@ -329,14 +329,14 @@ namespace TalveLio
 
                 this.m_ZoneCalculation.BeforeMainCalculaitionForReferenceBuilding(reference, pOriginalBuilding);
 
-                this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(reference, true);
+                this.m_CalculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(reference, true);
 
             }
             catch (Exception exception2)
             {
-                if (!(exception2 is DIN18599InternalException) && (this.f.theEvents != null))
+                if (!(exception2 is DIN18599InternalException) && (this.m_AdditionalInterfaces.theEvents != null))
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001",
                         exception2.Source + ": " + exception2.Message + "\r\n" + exception2.StackTrace, false);
                 }
                 this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
@@ -349,7 +349,7 @@ namespace TalveLio
             // makes the same call so the original is never left in its distributed state.
             this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
             //Now do final calculation
-            if (this.d.RunTheFullCalculation(reference, true, true, false, pEnEVLIkeBezeichnung, pForBEGBuildAttribute) < 0)
+            if (this.m_CalculationControl.RunTheFullCalculation(reference, true, true, false, pEnEVLIkeBezeichnung, pForBEGBuildAttribute) < 0)
             {
                 // The original's distribution was already undone above, so a failure here needs no
                 // further cleanup.
@@ -357,8 +357,8 @@ namespace TalveLio
             }
 
             //Lösche die Energiefinaldaten durch die verschiedenen Energiequellen, die in keiner Berechnung verwendet werden
-            this.d.CleanUpUnusedFinalEnergyByEnergySources(pOriginalBuilding);
-            this.d.CleanUpUnusedFinalEnergyByEnergySources(reference);
+            this.m_CalculationControl.CleanUpUnusedFinalEnergyByEnergySources(pOriginalBuilding);
+            this.m_CalculationControl.CleanUpUnusedFinalEnergyByEnergySources(reference);
 
             // Both buildings are fully calculated at this point; primary energy and the mean
             // U-value comparison read results from both, taking the electrical energy source from
@@ -407,18 +407,18 @@ namespace TalveLio
             // always overwrites them.
             if (pBuilding.AdditionalInterfaces == null)
             {
-                pBuilding.AdditionalInterfaces = this.f;
+                pBuilding.AdditionalInterfaces = this.m_AdditionalInterfaces;
             }
-            return this.h.CalculateHeatTransferToGroundDIN13370(pBuilding, true);
+            return this.m_Calculator13370.CalculateHeatTransferToGroundDIN13370(pBuilding, true);
         }
 
         public  bool CalculateHeatTransferCoefficientForExtensionOfBuilding(DIN18599Building pOriginalBuilding, bool pWithOverrulingForKfW)
         {
             if (pOriginalBuilding == null)
             {
-                if (this.f.theEvents != null)
+                if (this.m_AdditionalInterfaces.theEvents != null)
                 {
-                    this.f.theEvents.TriggerError(0x15, "P1_Navigator_Error_0001", false);
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x15, "P1_Navigator_Error_0001", false);
                 }
                 return false;
             }
@@ -426,21 +426,21 @@ namespace TalveLio
 
             try
             {
-                this.g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(pOriginalBuilding, 10);
-                this.g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(pOriginalBuilding, 10);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(pOriginalBuilding);
 
                 pOriginalBuilding.GenerateZoneHVACConfig();
-                this.g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(pOriginalBuilding);
 
-                this.g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(pOriginalBuilding, true);
-                this.g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(pOriginalBuilding);
+                this.m_CalculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(pOriginalBuilding, true);
+                this.m_CalculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(pOriginalBuilding);
 
             }
             catch (Exception exception)
             {
-                if (!(exception is DIN18599InternalException) && (this.f.theEvents != null))
+                if (!(exception is DIN18599InternalException) && (this.m_AdditionalInterfaces.theEvents != null))
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001",
                         exception.Source + ": " + exception.Message + "\r\n" + exception.StackTrace, false);
                 }
                 return false;
@@ -452,9 +452,9 @@ namespace TalveLio
             }
             catch (Exception exception3)
             {
-                if (!(exception3 is DIN18599InternalException) && (this.f.theEvents != null))
+                if (!(exception3 is DIN18599InternalException) && (this.m_AdditionalInterfaces.theEvents != null))
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001", exception3.Source + ": " + exception3.Message + "\r\n" + exception3.StackTrace, false);
                 }
                 this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return false;
@@ -462,7 +462,7 @@ namespace TalveLio
 
             // The extension case always uses "GEG20" and no KfW overruling for the full
             // calculation, whatever pWithOverrulingForKfW is.
-            if (this.d.RunTheFullCalculation(pOriginalBuilding,true,true,false,"GEG20",false) < 0)
+            if (this.m_CalculationControl.RunTheFullCalculation(pOriginalBuilding,true,true,false,"GEG20",false) < 0)
             {
                 this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
                 return false;
@@ -489,9 +489,9 @@ namespace TalveLio
         /// <returns>Returns the error handling interface</returns>
         public EventHandling GetEventHandling()
         {
-            if (this.f.theEvents != null)
+            if (this.m_AdditionalInterfaces.theEvents != null)
             {
-                return this.f.theEvents;
+                return this.m_AdditionalInterfaces.theEvents;
             }
             return null;
         }
@@ -499,18 +499,18 @@ namespace TalveLio
         public void ReplaceEventHandler(IDIN18599EventHandling pEventHandling)
         {
             // The cast throws if the handler passed in is not an EventHandling.
-            f.theEvents = (EventHandling)pEventHandling;
+            m_AdditionalInterfaces.theEvents = (EventHandling)pEventHandling;
 
         }
 
         public MethodParameters GetMethodParameters()
         {
-            return this.f.theMethodParameters;
+            return this.m_AdditionalInterfaces.theMethodParameters;
         }
 
         public  IO GetIO()
         {
-            return this.f.theIIO;
+            return this.m_AdditionalInterfaces.theIIO;
         }
 
         public  string GetKernelVersion()
@@ -524,17 +524,17 @@ namespace TalveLio
 
         public  AdditionalInterfaces GetAdditionalInterfaces()
         {
-            return this.f;
+            return this.m_AdditionalInterfaces;
         }
 
         public  object GetCalculatorsInterfaces()
         {
-            return this.g;
+            return this.m_CalculatorsInterfaces;
         }
 
         public  DIN18599Building NewBuilding()
         {
-            return new DIN18599Building(this.f);
+            return new DIN18599Building(this.m_AdditionalInterfaces);
         }
 
         public  float GetPrimaryEnergyFactor(DIN18599Building pBuilding, P1EnergySource pESrc, TypeOfPrimaryEnergyFactor pTypeOfPrimaryEnergyFactor)
@@ -549,7 +549,7 @@ namespace TalveLio
             {
                 return pESrc.ff_p_notRenewable;
             }
-            return this.g.CalculatorP1.GetPrimaryEnergyFactor(pBuilding, pESrc, pTypeOfPrimaryEnergyFactor);
+            return this.m_CalculatorsInterfaces.CalculatorP1.GetPrimaryEnergyFactor(pBuilding, pESrc, pTypeOfPrimaryEnergyFactor);
         }
 
         public  float GetCO2EmissionFactor(DIN18599Building pBuilding, P1EnergySource pESrc)
@@ -563,19 +563,19 @@ namespace TalveLio
             {
                 return pESrc.fCO2;
             }
-            return this.g.CalculatorP1.GetCO2EmissionFactor(pBuilding, pESrc);
+            return this.m_CalculatorsInterfaces.CalculatorP1.GetCO2EmissionFactor(pBuilding, pESrc);
         }
 
         public  DIN18599Building NewBuilding(string pID, string pName)
         {
-            return new DIN18599Building(pID, pName, this.f);
+            return new DIN18599Building(pID, pName, this.m_AdditionalInterfaces);
         }
 
         public  void UpdateDataBaseAndReferences(DIN18599Building pBuilding)
         {
             // Always overwrites, so every building processed by this kernel uses the same shared
             // interfaces.
-            pBuilding.AdditionalInterfaces = this.f;
+            pBuilding.AdditionalInterfaces = this.m_AdditionalInterfaces;
         }
 
         public  void DistributeConstructionElementsFromBuildingToZones(DIN18599Building pBuilding,bool AddElementsToFirstLightingDomain)
@@ -583,13 +583,13 @@ namespace TalveLio
             if (pBuilding == null) { return; }
             try
             {
-                this.f.theDistributionOfCEsFromBuildingToZone.Distribute(pBuilding, AddElementsToFirstLightingDomain);
+                this.m_AdditionalInterfaces.theDistributionOfCEsFromBuildingToZone.Distribute(pBuilding, AddElementsToFirstLightingDomain);
             }
             catch (Exception exception)
             {
-                if (this.f.theEvents != null)
+                if (this.m_AdditionalInterfaces.theEvents != null)
                 {
-                    this.f.theEvents.TriggerError(0x2a, "general_error_0001",
+                    this.m_AdditionalInterfaces.theEvents.TriggerError(0x2a, "general_error_0001",
                         exception.Source + ": " + exception.Message + "\r\n" + exception.StackTrace, false);
                 }
             }
