@@ -35,8 +35,8 @@ namespace BrivaLio
 		private BeldeRen.P1NavigatorCalulationControl calculationControl;
 		private EnEV09Calculation resultEvaluator;
 		private ReferenceCoolingCodeCreator airConditioningAdjuster = new ReferenceCoolingCodeCreator();
-		internal BeldeRen.AdditionalInterfaces f = new BeldeRen.AdditionalInterfaces();
-		internal BeldeRen.CalculatorsInterfaces g = new BeldeRen.CalculatorsInterfaces();
+		internal BeldeRen.AdditionalInterfaces additionalInterfaces = new BeldeRen.AdditionalInterfaces();
+		internal BeldeRen.CalculatorsInterfaces calculatorsInterfaces = new BeldeRen.CalculatorsInterfaces();
 		private DIN13370ForEvdaNia.DIN13370ForKernel din13370Kernel = new DIN13370ForEvdaNia.DIN13370ForKernel();
         private FenraRio.CalculationEnEV09.Supplement2CalculatorEnEV09 supplement2Calculator = new FenraRio.CalculationEnEV09.Supplement2CalculatorEnEV09();
 
@@ -46,16 +46,16 @@ namespace BrivaLio
 		public KernelEnEV09()
 		{
 			// Create Events
-			f.theEvents = new EventHandling();
+			additionalInterfaces.theEvents = new EventHandling();
 
 			// Create IO class
-			f.theIIO = new IO(f);
+			additionalInterfaces.theIIO = new IO(additionalInterfaces);
 
 			// Create Method Parameters
-			f.theMethodParameters = new MethodParameters(f);
+			additionalInterfaces.theMethodParameters = new MethodParameters(additionalInterfaces);
 
 			// Create distribution class
-			f.theDistributionOfCEsFromBuildingToZone = new DistributeCEsFromBuildingToZone();
+			additionalInterfaces.theDistributionOfCEsFromBuildingToZone = new DistributeCEsFromBuildingToZone();
 
 			//Lese methodenrelevante Daten (DataBase)
 			DataTablesAndStructures DataBaseobject = null;
@@ -63,35 +63,35 @@ namespace BrivaLio
 			// error event is raised but construction continues with a null database object.
 			using(System.IO.Stream s = new System.IO.MemoryStream(Properties.Resources.DataBase2007DAT))
 			{
-				DataBaseobject = f.theIIO.ReadObjectFromStream(s, true) as DataTablesAndStructures;
+				DataBaseobject = additionalInterfaces.theIIO.ReadObjectFromStream(s, true) as DataTablesAndStructures;
 			}
 
 			if (DataBaseobject==null)
 			{
-				f.theEvents.TriggerError((short)ErrorCodes.DataBase_Error_0002, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+				additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.DataBase_Error_0002, "DataBase_Error_0002", "Could not read database object. Please check.", true);
 			}
 			
-			f.theMethodParameters.SetDataBaseobject(DataBaseobject);		
+			additionalInterfaces.theMethodParameters.SetDataBaseobject(DataBaseobject);		
 			
 			// create and advise calculators
-			g.CalculatorP1 = new BrivaLio.P1CalculatorEnEV09.EnEV09P1Calculator(f, g);
-			g.CalculatorP2 = new BrivaLio.P2CalculatorEnEV09.P2CalcEnEV09(f, g);
-			g.CalculatorP3 = new DIN18599P3Calculator.P3Calculator(f);
-			g.CalculatorP4 = new BrivaLio.P4CalculatorEnEV09.P4CalcEnEV09(f);
-			g.CalculatorP58 = new DIN18599P58Calculator.P58Calculator(f);
-			g.CalculatorP7 = new DIN18599P7Calculator.P7Calculator(f);
-			g.CalculatorP9 = new DIN18599P9Calculator.P9Calculator(f);
+			calculatorsInterfaces.CalculatorP1 = new BrivaLio.P1CalculatorEnEV09.EnEV09P1Calculator(additionalInterfaces, calculatorsInterfaces);
+			calculatorsInterfaces.CalculatorP2 = new BrivaLio.P2CalculatorEnEV09.P2CalcEnEV09(additionalInterfaces, calculatorsInterfaces);
+			calculatorsInterfaces.CalculatorP3 = new DIN18599P3Calculator.P3Calculator(additionalInterfaces);
+			calculatorsInterfaces.CalculatorP4 = new BrivaLio.P4CalculatorEnEV09.P4CalcEnEV09(additionalInterfaces);
+			calculatorsInterfaces.CalculatorP58 = new DIN18599P58Calculator.P58Calculator(additionalInterfaces);
+			calculatorsInterfaces.CalculatorP7 = new DIN18599P7Calculator.P7Calculator(additionalInterfaces);
+			calculatorsInterfaces.CalculatorP9 = new DIN18599P9Calculator.P9Calculator(additionalInterfaces);
 
 			// The calculators must exist before the calculation control and the DIN 13370 kernel,
 			// because both receive g.
-			calculationControl = new BeldeRen.P1NavigatorCalulationControl(f, g);
-			din13370Kernel.AdviseMethodParameters(f, g);  // notwending für die Berechnung der Jahresschichtlinien für das Erdreich (DIN13370)
-			buildingPreparer = new BuildingPreparationEnEV09(f);
-			referenceParameterizer = new ReferenceHeatGenerationSetupEnEV09(f);
-			resultEvaluator = new EnEV09Calculation(f);
+			calculationControl = new BeldeRen.P1NavigatorCalulationControl(additionalInterfaces, calculatorsInterfaces);
+			din13370Kernel.AdviseMethodParameters(additionalInterfaces, calculatorsInterfaces);  // notwending für die Berechnung der Jahresschichtlinien für das Erdreich (DIN13370)
+			buildingPreparer = new BuildingPreparationEnEV09(additionalInterfaces);
+			referenceParameterizer = new ReferenceHeatGenerationSetupEnEV09(additionalInterfaces);
+			resultEvaluator = new EnEV09Calculation(additionalInterfaces);
             // The supplement calculator is initialised last, since it receives this fully built
             // kernel.
-            supplement2Calculator.InitFenraRio(f, g, this);
+            supplement2Calculator.InitFenraRio(additionalInterfaces, calculatorsInterfaces, this);
 
         }
 
@@ -118,9 +118,9 @@ namespace BrivaLio
 			referenceParameterizer.SetOverrulingForKfW(isKfW);
 			if (originalBuilding == null)
 			{
-				if (f.theEvents != null)
+				if (additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001", false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001", false);
 				}
 				return null;
 			}
@@ -128,20 +128,20 @@ namespace BrivaLio
 			DIN18599Building building;
 			try
 			{
-				g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(originalBuilding, 10);
-				g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(originalBuilding);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(originalBuilding, 10);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(originalBuilding);
 				originalBuilding.GenerateZoneHVACConfig();
-				g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(originalBuilding);
-				g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(originalBuilding, true);
-				g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(originalBuilding);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(originalBuilding);
+				calculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(originalBuilding, true);
+				calculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(originalBuilding);
 			}
 			catch (Exception ex)
 			{
 				// A DIN18599InternalException is not reported again here; only other exceptions
 				// are turned into a general error event.
-				if (!(ex is DIN18599InternalException) && f.theEvents != null)
+				if (!(ex is DIN18599InternalException) && additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
 				}
 				return null;
 			}
@@ -154,30 +154,30 @@ namespace BrivaLio
 			}
 			catch (Exception ex)
 			{
-				if (!(ex is DIN18599InternalException) && f.theEvents != null)
+				if (!(ex is DIN18599InternalException) && additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
 				}
 				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
 			}
 			if (calculationControl.RunTheFullCalculation(originalBuilding, true, true, false, regulation, isKfW) < 0)
 			{
-				if (f.theEvents != null)
+				if (additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Die Berechnung des Originalgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Die Berechnung des Originalgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
 				}
 				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
 			}
             // The clone is taken only after the original calculation has succeeded, so the
             // reference building starts from calculated results.
-            building = f.theIIO.CloneBuilding(originalBuilding);
+            building = additionalInterfaces.theIIO.CloneBuilding(originalBuilding);
 			if (building == null)
 			{
-				if (f.theEvents != null)
+				if (additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false);
 				}
 				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
@@ -185,22 +185,22 @@ namespace BrivaLio
 			// The clone is linked back to this kernel's interfaces and method parameter objects
 			// before any preparation runs on it.
 			UpdateDataBaseAndReferences(building);
-			f.theMethodParameters.CheckReferenceForMethodParametersAndGetObjectIfOnlyIDIsSet(building);
+			additionalInterfaces.theMethodParameters.CheckReferenceForMethodParametersAndGetObjectIfOnlyIDIsSet(building);
 			building.IsReferenceBuilding = true;
 			try
 			{
-				g.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(building, 10);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationBuilding(building, 10);
 				building.GenerateZoneHVACConfig();
-				g.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(building);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.PrepareCalculationZonesAndGetValuesFromUserProfiles(building);
 				// buildingPreparer.MarkExtensionZonesEnEV09 is called both before and after the consistency checks,
 				// because those checks can change the values it copies from the original building.
 				buildingPreparer.MarkExtensionZonesEnEV09(originalBuilding, building);
 				buildingPreparer.AdjustConditioningOfZones(building);
-				g.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(building);
-				g.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(building);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.CheckConsistencyAndCheckRelations(building);
+				calculatorsInterfaces.CalculatorP3.P3Consistency.CheckLinksToACSystemUnit(building);
 				buildingPreparer.MarkExtensionZonesEnEV09(originalBuilding, building);
 				buildingPreparer.PrepareReferenceBuildingEnEV09(originalBuilding, building, isKfW);
-				g.CalculatorP1.CheckConsistency.DetermineNetEnergyForDHWForRefBuilding(building);
+				calculatorsInterfaces.CalculatorP1.CheckConsistency.DetermineNetEnergyForDHWForRefBuilding(building);
 				bool considerCentralHVAC = true;
 				// For an extension under the named EnEV article, central HVAC is considered only
 				// when all central HVAC is renewed. In every other case it is considered.
@@ -221,19 +221,19 @@ namespace BrivaLio
 					{
 						if (zone.ResultsParameterZone.bIsNonResidentialZone)
 						{
-							g.CalculatorP3.P3Consistency.CollectACInformationForUnitFromZones(building, zone, zone.ZoneVentilation.MechanicalVentilationForNonResZone, zone.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation);
+							calculatorsInterfaces.CalculatorP3.P3Consistency.CollectACInformationForUnitFromZones(building, zone, zone.ZoneVentilation.MechanicalVentilationForNonResZone, zone.ZoneVentilation.MechanicalVentilationForNonResZone.ResultsParameterMechanicalVentilation);
 						}
 					}
 					airConditioningAdjuster.CreateCoolingCodeLists(building);
 					referenceParameterizer.SetUpReferenceHeatGeneration(building, originalBuilding);
 				}
-				g.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(building, true);
+				calculatorsInterfaces.CalculatorP58.CheckConsistencyP58.CheckConsistencyP6(building, true);
 			}
 			catch (Exception ex)
 			{
-				if (!(ex is DIN18599InternalException) && f.theEvents != null)
+				if (!(ex is DIN18599InternalException) && additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
 				}
 				buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 				return null;
@@ -243,9 +243,9 @@ namespace BrivaLio
 			buildingPreparer.RestoreOriginalUserProfiles(originalBuilding);
 			if (calculationControl.RunTheFullCalculation(building, true, true, false, regulation, isKfW) < 0)
 			{
-				if (f.theEvents != null)
+				if (additionalInterfaces.theEvents != null)
 				{
-					f.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Die Berechnung des Referenzgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
+					additionalInterfaces.theEvents.TriggerError((short)ErrorCodes.general_error_0001, "general_error_0001", "Die Berechnung des Referenzgebäudes hat Fehler verursacht. Umparametrierung abgebrochen.", false);
 				}
 				return null;
 			}
@@ -324,9 +324,9 @@ namespace BrivaLio
 				{
 					// A service area above 450.01 only raises a warning. It is still included in
 					// the cooling value.
-					if (existingBuilding.InputEnEV.fAreaOfCooledServiceArea > 450.01f && f.theEvents != null)
+					if (existingBuilding.InputEnEV.fAreaOfCooledServiceArea > 450.01f && additionalInterfaces.theEvents != null)
 					{
-						f.theEvents.TriggerError(existingBuilding.strObjectID, (short)ErrorCodes.EnEV_Error_0006, "EnEV_Error_0006", "", true);
+						additionalInterfaces.theEvents.TriggerError(existingBuilding.strObjectID, (short)ErrorCodes.EnEV_Error_0006, "EnEV_Error_0006", "", true);
 					}
 					value += existingBuilding.InputEnEV.fAreaOfCooledServiceArea * 50f;
 				}
@@ -366,11 +366,11 @@ namespace BrivaLio
 		/// </summary>
 		public EventHandling GetEventHandling()
 		{
-			if (f == null || f.theEvents == null)
+			if (additionalInterfaces == null || additionalInterfaces.theEvents == null)
 			{
 				return null;
 			}
-			return f.theEvents;
+			return additionalInterfaces.theEvents;
 		}
 
 		/// <summary>
@@ -379,7 +379,7 @@ namespace BrivaLio
 		public void ReplaceEventHandler(IDIN18599EventHandling pEventHandling)
 		{
 			// The cast throws if the handler passed in is not an EventHandling instance.
-			f.theEvents = (EventHandling)pEventHandling;
+			additionalInterfaces.theEvents = (EventHandling)pEventHandling;
 		}
 
 		/// <summary>
@@ -387,7 +387,7 @@ namespace BrivaLio
 		/// </summary>
 		public MethodParameters GetMethodParameters()
 		{
-			return f.theMethodParameters;
+			return additionalInterfaces.theMethodParameters;
 		}
 
 		/// <summary>
@@ -395,7 +395,7 @@ namespace BrivaLio
 		/// </summary>
 		public IO GetIO()
 		{
-			return f.theIIO;
+			return additionalInterfaces.theIIO;
 		}
 
 
@@ -413,12 +413,12 @@ namespace BrivaLio
 
 		public BeldeRen.AdditionalInterfaces GetAdditionalInterfaces()
 		{
-			return f;
+			return additionalInterfaces;
 		}
 
 		public object GetCalculatorsInterfaces()
 		{
-			return g;
+			return calculatorsInterfaces;
 		}
 
 		public short CalculateHeatTransferToGroundDIN13370(DIN18599Building pBuilding)
@@ -427,7 +427,7 @@ namespace BrivaLio
 			// elsewhere keeps its link.
 			if (pBuilding.AdditionalInterfaces == null)
 			{
-				pBuilding.AdditionalInterfaces = f;
+				pBuilding.AdditionalInterfaces = additionalInterfaces;
 			}
 			return din13370Kernel.CalculateHeatTransferToGroundDIN13370(pBuilding, true);
 		}
@@ -439,12 +439,12 @@ namespace BrivaLio
 
 		public DIN18599Building NewBuilding()
 		{
-			return new DIN18599Building(f);
+			return new DIN18599Building(additionalInterfaces);
 		}
 
 		public DIN18599Building NewBuilding(string pID, string pName)
 		{
-			return new DIN18599Building(pID, pName, f);
+			return new DIN18599Building(pID, pName, additionalInterfaces);
 		}
 
         public float GetPrimaryEnergyFactor(DIN18599Building pBuilding, P1EnergySource pESrc, TypeOfPrimaryEnergyFactor pTypeOfPrimaryEnergyFactor)
@@ -459,7 +459,7 @@ namespace BrivaLio
             {
                 return pESrc.ff_p_notRenewable;
             }
-            return g.CalculatorP1.GetPrimaryEnergyFactor(pBuilding, pESrc, pTypeOfPrimaryEnergyFactor);
+            return calculatorsInterfaces.CalculatorP1.GetPrimaryEnergyFactor(pBuilding, pESrc, pTypeOfPrimaryEnergyFactor);
         }
 
 		public float GetCO2EmissionFactor(DIN18599Building pBuilding, P1EnergySource pESrc)
@@ -474,12 +474,12 @@ namespace BrivaLio
 			{
 				return pESrc.fCO2;
 			}
-			return g.CalculatorP1.GetCO2EmissionFactor(pBuilding, pESrc);
+			return calculatorsInterfaces.CalculatorP1.GetCO2EmissionFactor(pBuilding, pESrc);
 		}
 
 		public void UpdateDataBaseAndReferences(DIN18599Building pBuilding)
 		{
-			pBuilding.AdditionalInterfaces = f;
+			pBuilding.AdditionalInterfaces = additionalInterfaces;
 		}
 
 
