@@ -30,68 +30,68 @@ namespace IxroVex.P2CalculatorEnEV07
         /// <summary>
         /// Main entry to ensure consitency
         /// </summary>
-        public void EnsureConsistency(DIN18599Building cbn, P0Zone cbo)
+        public void EnsureConsistency(DIN18599Building pBuilding, P0Zone pZone)
         {
             // A value of 0.9 is used for fF_v when the zone has no user profile. A profile with a
             // zero value is still passed through here. CalculateConsistencyOfFs then treats any
             // fF_V at or below 0.01 as missing and uses this value instead.
             float fl_BenutzerFv = 0.9F;
-            if (cbo.BoundaryCondition.UserProfile != null)
+            if (pZone.BoundaryCondition.UserProfile != null)
             {
-                fl_BenutzerFv = cbo.BoundaryCondition.UserProfile.fF_v;
+                fl_BenutzerFv = pZone.BoundaryCondition.UserProfile.fF_v;
             }
             // Each non-internal element is classified before any window is processed.
             // CheckConsistencyOfFSZone copies the element's adjacency, Fx and solar flag into its
             // windows, so this loop must run first.
-            foreach (P0ConstructionElement pce in cbo.ConstructionElements.Values)
+            foreach (P0ConstructionElement pce in pZone.ConstructionElements.Values)
             {
                 if (pce.enumAdjacentTo != (short)AdjacentTo.Internal)
                 {
-                    CheckConsistencyOfCE(cbn, cbo, pce, cbn.IsReferenceBuilding, fl_BenutzerFv);
+                    CheckConsistencyOfCE(pBuilding, pZone, pce, pBuilding.IsReferenceBuilding, fl_BenutzerFv);
                 }
             }
             // The second pass picks up windows that the first pass did not reach. Examples are
             // windows of internal elements and windows of elements that returned early as internal
             // for both heating and cooling. The bConsistencyCheckDone flag keeps a window from
             // being processed twice.
-            foreach (P0ConstructionElement c_constructionElements in cbo.ConstructionElements.Values)
+            foreach (P0ConstructionElement c_constructionElements in pZone.ConstructionElements.Values)
             {
-                CalculateConsistencyOfFs(cbn, cbo, c_constructionElements, cbn.IsReferenceBuilding, fl_BenutzerFv);
+                CalculateConsistencyOfFs(pBuilding, pZone, c_constructionElements, pBuilding.IsReferenceBuilding, fl_BenutzerFv);
             }
             // When lighting domains keep their own element lists, their windows also get results.
             // Windows already checked through the zone are skipped by the flag.
-            foreach (P4LightingDomain pld in cbo.LightingDomains.Values)
+            foreach (P4LightingDomain pld in pZone.LightingDomains.Values)
             {
-                if (!cbo.UseConstructionElementsFromZoneForAllLightingDomains)
+                if (!pZone.UseConstructionElementsFromZoneForAllLightingDomains)
                 {
                     foreach (P0ConstructionElement ce in pld.ConstructionElements)
                     {
-                        CalculateConsistencyOfFs(cbn, cbo, ce, cbn.IsReferenceBuilding, fl_BenutzerFv);
+                        CalculateConsistencyOfFs(pBuilding, pZone, ce, pBuilding.IsReferenceBuilding, fl_BenutzerFv);
                     }
                 }
             }
 
             // The area and ratio sums read fA_tot, and fA_tot is only complete after every window
             // has added its area.
-            CalculateCategoryAandWWR(cbn, cbo);
+            CalculateCategoryAandWWR(pBuilding, pZone);
         }
 
         /// <summary>
         /// Consistency
         /// </summary>
-        private void CheckConsistencyOfCE(DIN18599Building cbn, P0Zone cbo, P0ConstructionElement cpto, bool bIstReferenzGebaeude, float fUserbasedFv)
+        private void CheckConsistencyOfCE(DIN18599Building pBuilding, P0Zone pZone, P0ConstructionElement pCE, bool bIstReferenzGebaeude, float fUserbasedFv)
         {
-            P2ResultsParameterConstructionElement rPaCE = cpto.ResultsParameter;
-            P2ResultsTransmissionAndSolar rPaCEAndZone = cpto.GetResultsForCe(cbo.strObjectID);
+            P2ResultsParameterConstructionElement rPaCE = pCE.ResultsParameter;
+            P2ResultsTransmissionAndSolar rPaCEAndZone = pCE.GetResultsForCe(pZone.strObjectID);
 
             float l_infiltrationSet = 0F;
             float l_ventilationPhiSet = 0F;
 
             // Areas below 0.0001 are rounded down to zero, so rounding noise never produces a
             // transmission value.
-            if (cpto.fA < 0.0001F)
+            if (pCE.fA < 0.0001F)
             {
-                cpto.fA = 0.0F;
+                pCE.fA = 0.0F;
             }
 
             bool bDoExtraCalculateFx = false;
@@ -99,18 +99,18 @@ namespace IxroVex.P2CalculatorEnEV07
             bool bIssetPoint = false;
             // Both areas start at the opaque area. CheckConsistencyOfFSZone later adds each window
             // to fA_tot, while fA_net stays opaque only.
-            rPaCE.fA_tot = rPaCE.fA_net = cpto.fA;
-            switch (cpto.enumAdjacentTo)
+            rPaCE.fA_tot = rPaCE.fA_net = pCE.fA;
+            switch (pCE.enumAdjacentTo)
             {
                 case (short)AdjacentTo.ZoneZone:
-                    P0Zone p0z1 = cpto.GetAdjacentZone(cbo.strObjectID);
+                    P0Zone p0z1 = pCE.GetAdjacentZone(pZone.strObjectID);
                     // An adjacent zone that cannot be resolved is handled as outside air with
                     // solar gains, after a warning.
                     if (p0z1 == null)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
                         }
                         rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                         rPaCE.bHasSolarGains = true;
@@ -120,17 +120,17 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         // When both zones are unheated, the boundary carries no heat flow for
                         // heating.
-                        if (!cbo.ResultsParameterZone.IsHeated && !p0z1.ResultsParameterZone.IsHeated)
+                        if (!pZone.ResultsParameterZone.IsHeated && !p0z1.ResultsParameterZone.IsHeated)
                         {
                             //Internal
                             rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.Internal;
 
                         }
-                        else if (cbo.ResultsParameterZone.IsHeated && p0z1.ResultsParameterZone.IsHeated)
+                        else if (pZone.ResultsParameterZone.IsHeated && p0z1.ResultsParameterZone.IsHeated)
                         {
                             // Two heated zones exchange heat only if the zone interrelation
                             // enables it. Otherwise the wall is treated as internal.
-                            if (cbn.ZoneInterrelation.GetConsiderHeatTransferHeating(cbo.strObjectID, p0z1.strObjectID))
+                            if (pBuilding.ZoneInterrelation.GetConsiderHeatTransferHeating(pZone.strObjectID, p0z1.strObjectID))
                             {
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneZone;
                             }
@@ -178,17 +178,17 @@ namespace IxroVex.P2CalculatorEnEV07
             // type. This overrides the adjacency found from the element itself.
             if (bHasCeFxZone)
             {
-                if (cbo.ResultsParameterZone.IsHeated)
+                if (pZone.ResultsParameterZone.IsHeated)
                 {
-                    if (cpto.Fx.bCalculateCaseHeatingWithFx)
+                    if (pCE.Fx.bCalculateCaseHeatingWithFx)
                     {
                         rPaCEAndZone.bCalculateWithFXCaseHeating = true;
-                        switch (cpto.Fx.enumConstructionElementType)
+                        switch (pCE.Fx.enumConstructionElementType)
                         {
                             case (short)ConstructionElementType.Roof_SystemBoundary:
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0017");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0017");
                                 }
                                 rPaCEAndZone.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
                                 rPaCE.bHasSolarGains = true;
@@ -260,16 +260,16 @@ namespace IxroVex.P2CalculatorEnEV07
             }
             // This type always gets Fx 1. The GetFx call further down overwrites fFx for every
             // element that does not return early.
-            if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
+            if (pCE.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
             {
                 rPaCE.fFx = 1.0F;
             }
             // The cooling adjacency is set only when no point setting applies. bIssetPoint true
             // means the cooling case keeps its default. In that case an element whose heating case
             // is Internal also returns early below.
-            if (cbn.ResultsParameterBuilding.NumberOfZonesCooled > 0)
+            if (pBuilding.ResultsParameterBuilding.NumberOfZonesCooled > 0)
             {
-                if (cbo.ResultsParameterZone.IsCooled)
+                if (pZone.ResultsParameterZone.IsCooled)
                 {
                     bIssetPoint = false;
                 }
@@ -278,7 +278,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     // A zone that is not cooled counts as cooling-relevant if any interrelation
                     // with it is marked for cooling.
                     bool bHandSwCooling = false;
-                    P2ZoneInterrelationElement[] p2zie = cbn.ZoneInterrelation.GetAllZoneInterrelationElements(cbo.strObjectID);
+                    P2ZoneInterrelationElement[] p2zie = pBuilding.ZoneInterrelation.GetAllZoneInterrelationElements(pZone.strObjectID);
                     if (p2zie != null)
                     {
                         foreach (P2ZoneInterrelationElement iE in p2zie)
@@ -295,7 +295,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     {
                         // If that zone meets the summer heat protection requirements of DIN
                         // 4108-2, it needs no separate cooling adjacency.
-                        if (cbo.bSummerlyHeatProtectionAccordingDIN4108_2Fullfilled)
+                        if (pZone.bSummerlyHeatProtectionAccordingDIN4108_2Fullfilled)
                         {
                             bIssetPoint = true;
                         }
@@ -318,13 +318,13 @@ namespace IxroVex.P2CalculatorEnEV07
             if (!bIssetPoint)
             {
                 bool bUseFulfilledpoints = false;
-                if (cbo.ResultsParameterZone.IsCooled)
+                if (pZone.ResultsParameterZone.IsCooled)
                 {
                     // For existing buildings, Fx types in the ground or unconditioned group set
                     // the cooling case directly, and the adjacency switch below is skipped.
-                    if (cpto.Fx.bCalculateCaseCoolingWithFx && cbn.InputEnEV.bIsExistingBuilding)
+                    if (pCE.Fx.bCalculateCaseCoolingWithFx && pBuilding.InputEnEV.bIsExistingBuilding)
                     {
-                        switch (cpto.Fx.enumConstructionElementType)
+                        switch (pCE.Fx.enumConstructionElementType)
                         {
                             // AWD_ohne_Oenungen: row Wall_Window_Ceiling_2_Outside is outside air, not ground
                             // AW_ohne_Oenungen: row Wall_Window_Ceiling_2_Outside is outside air, not ground
@@ -338,7 +338,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             case (short)ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneGround;
                                 rPaCEAndZone.bCalculateWithFXCaseCooling = true;
-                                if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
+                                if (pCE.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
                                 {
                                     rPaCE.fFx = 1.0F;
                                 }
@@ -348,7 +348,7 @@ namespace IxroVex.P2CalculatorEnEV07
                             case (short)ConstructionElementType.Wall_Ceiling_2_UnheatedSpace:
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneUnconditionedZone;
                                 rPaCEAndZone.bCalculateWithFXCaseCooling = true;
-                                if (cpto.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
+                                if (pCE.Fx.enumConstructionElementType == (short)ConstructionElementType.Roof_SystemBoundary)
                                 {
                                     rPaCE.fFx = 1.0F;
                                 }
@@ -360,16 +360,16 @@ namespace IxroVex.P2CalculatorEnEV07
                 }
                 if (! bUseFulfilledpoints)
                 {
-                    switch (cpto.enumAdjacentTo)
+                    switch (pCE.enumAdjacentTo)
                     {
                         case (short)AdjacentTo.ZoneZone:
-                            P0Zone p0z2 = cpto.GetAdjacentZone(cbo.strObjectID);
+                            P0Zone p0z2 = pCE.GetAdjacentZone(pZone.strObjectID);
                             if (p0z2 == null)
                             {
                                 //only warning, stays since it is only cooling and adjacent to reference building
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0024");
                                 }
                                 rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneOutside;
                             }
@@ -378,13 +378,13 @@ namespace IxroVex.P2CalculatorEnEV07
                                 // The cooling adjacency mirrors the heating logic. In addition, a
                                 // boundary counts as internal when the side that is not cooled
                                 // meets the summer heat protection requirement.
-                                if ((!cbo.ResultsParameterZone.IsCooled) && (!p0z2.ResultsParameterZone.IsCooled))
+                                if ((!pZone.ResultsParameterZone.IsCooled) && (!p0z2.ResultsParameterZone.IsCooled))
                                 {
                                     rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.Internal;
                                 }
-                                else if (cbo.ResultsParameterZone.IsCooled && p0z2.ResultsParameterZone.IsCooled)
+                                else if (pZone.ResultsParameterZone.IsCooled && p0z2.ResultsParameterZone.IsCooled)
                                 {
-                                    if (cbn.ZoneInterrelation.GetConsiderHeatTransferCooling(cbo.strObjectID, p0z2.strObjectID))
+                                    if (pBuilding.ZoneInterrelation.GetConsiderHeatTransferCooling(pZone.strObjectID, p0z2.strObjectID))
                                     {
                                         rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.ZoneZone;
                                     }
@@ -393,7 +393,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                         rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.Internal;
                                     }
                                 }
-                                else if (!cbo.ResultsParameterZone.IsCooled && cbo.bSummerlyHeatProtectionAccordingDIN4108_2Fullfilled)
+                                else if (!pZone.ResultsParameterZone.IsCooled && pZone.bSummerlyHeatProtectionAccordingDIN4108_2Fullfilled)
                                 {
                                     rPaCEAndZone.enAdjacentToCaseCooling = AdjacentTo.Internal;
                                 }
@@ -434,49 +434,49 @@ namespace IxroVex.P2CalculatorEnEV07
             // element is flagged as not needing that check.
             if (bDoExtraCalculateFx)
             {
-                P2HeatTransmissionCoefficientDIN13370 p2htd = cpto.HeatTransferToGroundProperty;
+                P2HeatTransmissionCoefficientDIN13370 p2htd = pCE.HeatTransferToGroundProperty;
                 if (p2htd == null)
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Error_0001, "P2_Calculator_Error_0001", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Error_0001, "P2_Calculator_Error_0001", true);
                     }
                     return;
                 }
-                if ((p2htd.fL_s < 0.0001F) && (!cpto.DIN13370Ground.bNotNecessaryToBeConsidered))
+                if ((p2htd.fL_s < 0.0001F) && (!pCE.DIN13370Ground.bNotNecessaryToBeConsidered))
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cbo.strObjectID, cbo.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0001", "Bauteil: " + cpto.strName + " (" + cpto.strObjectID + ")");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0001", "Bauteil: " + pCE.strName + " (" + pCE.strObjectID + ")");
                     }
                 }
             }
             // The U-value source decides where fU comes from: SummerWinterU uses the assigned
             // construction, Uroof uses the design value, and Req uses the reference value.
-            switch (cpto.enumUseWhichHeatTransferCoefficient)
+            switch (pCE.enumUseWhichHeatTransferCoefficient)
             {
                 case (short)UseWhichHeatTransferCoefficient.Construction:
-                    if (cpto.Construction == null)
+                    if (pCE.Construction == null)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0001", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0001", true);
                         }
                     }
                     // The two out values are stored as reference U and maximum U. The names of the
                     // local variables do not describe their contents.
-                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(cpto.enumEnEV09ConstructionElementType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
+                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(pCE.enumEnEV09ConstructionElementType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
 
                     rPaCE.fU_Ref = l_infiltrationSet;
                     rPaCE.fU_Max = l_ventilationPhiSet;
 
-                    rPaCE.fU = cpto.Construction.fU;
+                    rPaCE.fU = pCE.Construction.fU;
 
                     if (rPaCE.bHasSolarGains)
                     {
                         // An absorption coefficient of 0.8 applies to dark-painted roofs when the
                         // element asks for it. Otherwise 0.5 is used.
-                        if (cpto.bUseSolarAbsorptionCoefficientForDarkPaintedRoofsForEnEV)
+                        if (pCE.bUseSolarAbsorptionCoefficientForDarkPaintedRoofsForEnEV)
                         {
                             rPaCE.fAlpha = 0.8F;
                         }
@@ -487,63 +487,63 @@ namespace IxroVex.P2CalculatorEnEV07
                         // With transparent thermal insulation, the TI parameters are used. Any
                         // missing value falls back to a default after a warning: R_e 0.04, F_F
                         // 1.0, g_TI 0.35, F_w 0.9.
-                        if (cpto.Construction.bHasTransparentThermalInsulation)
+                        if (pCE.Construction.bHasTransparentThermalInsulation)
                         {
-                            if (cpto.Construction.fR_e > 0.0001F)
+                            if (pCE.Construction.fR_e > 0.0001F)
                             {
-                                rPaCE.fR_e = cpto.Construction.fR_e;
+                                rPaCE.fR_e = pCE.Construction.fR_e;
                             }
                             else
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0007", "R_e");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0007", "R_e");
                                 }
                                 rPaCE.fR_e = 0.04F;
                             }
 
-                            if (cpto.Construction.fF_F > 0.0001F)
+                            if (pCE.Construction.fF_F > 0.0001F)
                             {
-                                rPaCE.fF_F = cpto.Construction.fF_F;
+                                rPaCE.fF_F = pCE.Construction.fF_F;
                             }
                             else
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
                                 }
                                 rPaCE.fF_F = 1.0F;
                             }
-                            if (cpto.Construction.fg_TI > 0.0001F)
+                            if (pCE.Construction.fg_TI > 0.0001F)
                             {
-                                rPaCE.fg_TI = cpto.Construction.fg_TI;
+                                rPaCE.fg_TI = pCE.Construction.fg_TI;
                             }
                             else
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                 }
                                 rPaCE.fg_TI = 0.35F;
                             }
                             // When F_w is already contained in g_TI, it and alpha are set to 1, so
                             // the same factor is not applied twice.
-                            if (cpto.Construction.bF_wAlreadyConsideredInG_TI)
+                            if (pCE.Construction.bF_wAlreadyConsideredInG_TI)
                             {
                                 rPaCE.fF_w = 1.0F;
                                 rPaCE.fAlpha = 1.0F;
                             }
                             else
                             {
-                                if (cpto.Construction.fF_w > 0.0001F)
+                                if (pCE.Construction.fF_w > 0.0001F)
                                 {
-                                    rPaCE.fF_w = cpto.Construction.fF_w;
+                                    rPaCE.fF_w = pCE.Construction.fF_w;
                                 }
                                 else
                                 {
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                     }
                                     rPaCE.fF_w = 0.9F;
                                 }
@@ -555,9 +555,9 @@ namespace IxroVex.P2CalculatorEnEV07
                             // and, unless a larger value is given, an external surface resistance
                             // R_se of 0.04.
                             rPaCE.fepsilon = 0.8F;
-                            if (cpto.Construction.fR_se > 0.0001F)
+                            if (pCE.Construction.fR_se > 0.0001F)
                             {
-                                rPaCE.fR_se = cpto.Construction.fR_se;
+                                rPaCE.fR_se = pCE.Construction.fR_se;
                             }
                             else
                             {
@@ -569,24 +569,24 @@ namespace IxroVex.P2CalculatorEnEV07
 
                     break;
                 case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
-                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(cpto.enumEnEV09ConstructionElementType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
+                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(pCE.enumEnEV09ConstructionElementType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
 
                     rPaCE.fU_Ref = l_infiltrationSet;
                     rPaCE.fU_Max = l_ventilationPhiSet;
 
 
-                    if (cpto.fU_design < 0.0001F)
+                    if (pCE.fU_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
                         }
                     }
-                    rPaCE.fU = cpto.fU_design;
+                    rPaCE.fU = pCE.fU_design;
 
                     if (rPaCE.bHasSolarGains)
                     {
-                        if (cpto.bUseSolarAbsorptionCoefficientForDarkPaintedRoofsForEnEV)
+                        if (pCE.bUseSolarAbsorptionCoefficientForDarkPaintedRoofsForEnEV)
                         {
                             rPaCE.fAlpha = 0.8F;
                         }
@@ -599,7 +599,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     }
                     break;
                 case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
-                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(cpto.enumEnEV09ConstructionElementType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
+                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForCe(pCE.enumEnEV09ConstructionElementType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, false, out l_infiltrationSet, out l_ventilationPhiSet);
 
                     // In Req mode the reference U-value also becomes the calculated U-value.
                     rPaCE.fU_Ref = rPaCE.fU = l_infiltrationSet;
@@ -608,7 +608,7 @@ namespace IxroVex.P2CalculatorEnEV07
 
                     if (rPaCE.bHasSolarGains)
                     {
-                        if (cpto.bUseSolarAbsorptionCoefficientForDarkPaintedRoofsForEnEV)
+                        if (pCE.bUseSolarAbsorptionCoefficientForDarkPaintedRoofsForEnEV)
                         {
                             rPaCE.fAlpha = 0.8F;
                         }
@@ -618,61 +618,61 @@ namespace IxroVex.P2CalculatorEnEV07
                         }
                         // In Req mode the construction may be missing. Transparent insulation is
                         // then assumed absent and R_se falls back to 0.04.
-                        if (cpto.Construction != null && cpto.Construction.bHasTransparentThermalInsulation)
+                        if (pCE.Construction != null && pCE.Construction.bHasTransparentThermalInsulation)
                         {
-                            if (cpto.Construction.fR_e > 0.0001F)
+                            if (pCE.Construction.fR_e > 0.0001F)
                             {
-                                rPaCE.fR_e = cpto.Construction.fR_e;
+                                rPaCE.fR_e = pCE.Construction.fR_e;
                             }
                             else
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "R_e");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "R_e");
                                 }
                                 rPaCE.fR_e = 0.04F;
                             }
 
-                            if (cpto.Construction.fF_F > 0.0001F)
+                            if (pCE.Construction.fF_F > 0.0001F)
                             {
-                                rPaCE.fF_F = cpto.Construction.fF_F;
+                                rPaCE.fF_F = pCE.Construction.fF_F;
                             }
                             else
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "F_f");
                                 }
                                 rPaCE.fF_F = 1.0F;
                             }
-                            if (cpto.Construction.fg_TI > 0.0001F)
+                            if (pCE.Construction.fg_TI > 0.0001F)
                             {
-                                rPaCE.fg_TI = cpto.Construction.fg_TI;
+                                rPaCE.fg_TI = pCE.Construction.fg_TI;
                             }
                             else
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                 }
                                 rPaCE.fg_TI = 0.35F;
                             }
-                            if (cpto.Construction.bF_wAlreadyConsideredInG_TI)
+                            if (pCE.Construction.bF_wAlreadyConsideredInG_TI)
                             {
                                 rPaCE.fF_w = 1.0F;
                                 rPaCE.fAlpha = 1.0F;
                             }
                             else
                             {
-                                if (cpto.Construction.fF_w > 0.0001F)
+                                if (pCE.Construction.fF_w > 0.0001F)
                                 {
-                                    rPaCE.fF_w = cpto.Construction.fF_w;
+                                    rPaCE.fF_w = pCE.Construction.fF_w;
                                 }
                                 else
                                 {
                                     if (theAdditionalInterfaces.theEvents != null)
                                     {
-                                        theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
+                                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_TI");
                                     }
                                     rPaCE.fF_w = 0.9F;
                                 }
@@ -681,9 +681,9 @@ namespace IxroVex.P2CalculatorEnEV07
                         else
                         {
                             rPaCE.fepsilon = 0.8F;
-                            if ((cpto.Construction != null) && (cpto.Construction.fR_se > 0.0001F))
+                            if ((pCE.Construction != null) && (pCE.Construction.fR_se > 0.0001F))
                             {
-                                rPaCE.fR_se = cpto.Construction.fR_se;
+                                rPaCE.fR_se = pCE.Construction.fR_se;
                             }
                             else
                             {
@@ -695,21 +695,21 @@ namespace IxroVex.P2CalculatorEnEV07
             }
 
             // Fx depends on the U-value, so it is computed only after fU has been set.
-            rPaCE.fFx = theAdditionalInterfaces.theP2MethodParameters.GetFx(cbn, cpto, cpto.Fx.enumConstructionElementType, cpto.Fx.fB, rPaCE.fU, cbo.strObjectID);
+            rPaCE.fFx = theAdditionalInterfaces.theP2MethodParameters.GetFx(pBuilding, pCE, pCE.Fx.enumConstructionElementType, pCE.Fx.fB, rPaCE.fU, pZone.strObjectID);
 
             // Example: 20 m² at U 0.3 gives fH_T_net = 6 W/K.
-            rPaCEAndZone.fH_T_net = cpto.fA * rPaCE.fU;
+            rPaCEAndZone.fH_T_net = pCE.fA * rPaCE.fU;
 
-            float fDeltaUWBCalculated = cpto.fdelta_U_wb_calculated;
-            short enDeltaUWBType = cpto.enumModeThermalBridge;
+            float fDeltaUWBCalculated = pCE.fdelta_U_wb_calculated;
+            short enDeltaUWBType = pCE.enumModeThermalBridge;
 
             // In FreeCalculation mode the element takes its thermal bridge mode and calculated
             // value from the zone.
             if (enDeltaUWBType == (short)ConsiderationOfThermalBridges.Use_Default)
             {
                 ///determine now from the zone, since it cannot be set in construction element level
-                enDeltaUWBType = cbo.enumModeThermalBridge;
-                fDeltaUWBCalculated = cbo.fdelta_U_wb_calculated;
+                enDeltaUWBType = pZone.enumModeThermalBridge;
+                fDeltaUWBCalculated = pZone.fdelta_U_wb_calculated;
             }
             switch (enDeltaUWBType)
             {
@@ -740,16 +740,16 @@ namespace IxroVex.P2CalculatorEnEV07
                 case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                     rPaCE.fDeltaU_wb = 0.0F;
                     rPaCEAndZone.fH_T_wb = 0.0F;
-                    if ((cpto.LinearThermalBridges == null) || (cpto.LinearThermalBridges.Count < 1))
+                    if ((pCE.LinearThermalBridges == null) || (pCE.LinearThermalBridges.Count < 1))
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
                         }
                     }
                     else
                     {
-                        foreach (P2LinearThermalBridge ltb in cpto.LinearThermalBridges)
+                        foreach (P2LinearThermalBridge ltb in pCE.LinearThermalBridges)
                         {
                             // Example: 10 m at 0.05 W/(mK) adds 0.5 W/K.
                             rPaCEAndZone.fH_T_wb += ltb.fL * ltb.fPhi;
@@ -775,7 +775,7 @@ namespace IxroVex.P2CalculatorEnEV07
                     // surcharge computed above is dropped from the total.
                     if (rPaCEAndZone.bUseValueOfDIN13370)
                     {
-                        rPaCEAndZone.fH_T_net = rPaCEAndZone.Heating.fH_T_s = rPaCEAndZone.fH_T_tot = cpto.GetHeatTransferToGround().fL_s;
+                        rPaCEAndZone.fH_T_net = rPaCEAndZone.Heating.fH_T_s = rPaCEAndZone.fH_T_tot = pCE.GetHeatTransferToGround().fL_s;
                     }
                     else
                     {
@@ -802,7 +802,7 @@ namespace IxroVex.P2CalculatorEnEV07
                 case AdjacentTo.ZoneGround:
                     if (rPaCEAndZone.bUseValueOfDIN13370)
                     {
-                        rPaCEAndZone.fH_T_net = rPaCEAndZone.Cooling.fH_T_s = rPaCEAndZone.fH_T_tot = cpto.GetHeatTransferToGround().fL_s;
+                        rPaCEAndZone.fH_T_net = rPaCEAndZone.Cooling.fH_T_s = rPaCEAndZone.fH_T_tot = pCE.GetHeatTransferToGround().fL_s;
                     }
                     else
                     {
@@ -819,12 +819,12 @@ namespace IxroVex.P2CalculatorEnEV07
             // The element results are copied into the combined element-and-window record, and
             // windows accumulate into that record. This copy must therefore come before the window
             // loop.
-            TransferResultsFromCEToCeAndFS(rPaCEAndZone, cpto.GetResultsForCeAndFs(cbo.strObjectID));
+            TransferResultsFromCEToCeAndFS(rPaCEAndZone, pCE.GetResultsForCeAndFs(pZone.strObjectID));
 
             // Each window takes its area, adjacency, Fx and solar flag from this element.
-            foreach (P0FenestrationSystem ffs in cpto.FenestrationSystems)
+            foreach (P0FenestrationSystem ffs in pCE.FenestrationSystems)
             {
-                CheckConsistencyOfFSZone(cbn, cbo, cpto, ffs, bIstReferenzGebaeude, fUserbasedFv);
+                CheckConsistencyOfFSZone(pBuilding, pZone, pCE, ffs, bIstReferenzGebaeude, fUserbasedFv);
             }
 
             return;
@@ -833,17 +833,17 @@ namespace IxroVex.P2CalculatorEnEV07
         /// <summary>
         /// Consistency of windows
         /// </summary>
-        private void CheckConsistencyOfFSZone(DIN18599Building cbn, P0Zone cbo, P0ConstructionElement cpto, P0FenestrationSystem cpd, bool bIstReferenzGebaeude, float fUserbasedFv)
+        private void CheckConsistencyOfFSZone(DIN18599Building pBuilding, P0Zone pZone, P0ConstructionElement pCE, P0FenestrationSystem pFS, bool bIstReferenzGebaeude, float fUserbasedFv)
         {
             float l_fU_Ref = 0.0F;
             float l_g_senkrecht_Ref = 0.0F;
             float l_tau_g_senkrecht_Ref = 0.0F;
             float l_fU_Max = 0.0F;
 
-            P2ResultsParameterConstructionElement rPaCE = cpto.ResultsParameter;
-            P2ResultsParameterFenestrationSystem rPaFS = cpd.ResultsParameter;
-            P2ResultsTransmissionAndSolar rPaFSAndZone = cpd.GetResultsForFs(cbo.strObjectID);
-            P2ResultsTransmissionAndSolar rPaCEAndZone = cpto.GetResultsForCeAndFs(cbo.strObjectID);
+            P2ResultsParameterConstructionElement rPaCE = pCE.ResultsParameter;
+            P2ResultsParameterFenestrationSystem rPaFS = pFS.ResultsParameter;
+            P2ResultsTransmissionAndSolar rPaFSAndZone = pFS.GetResultsForFs(pZone.strObjectID);
+            P2ResultsTransmissionAndSolar rPaCEAndZone = pCE.GetResultsForCeAndFs(pZone.strObjectID);
 
             // The window inherits the classification of its element. Its own adjacency type is
             // never consulted.
@@ -856,35 +856,35 @@ namespace IxroVex.P2CalculatorEnEV07
             rPaFS.fFx = rPaCE.fFx;
 
             rPaFS.bHasSolarGains = rPaCE.bHasSolarGains;
-            if (cpd.fA < 0.0001F)
+            if (pFS.fA < 0.0001F)
             {
-                cpd.fA = 0.0F;
+                pFS.fA = 0.0F;
             }
-            rPaFS.fA_net = rPaFS.fA_tot = cpd.fA;
+            rPaFS.fA_net = rPaFS.fA_tot = pFS.fA;
             // Adding window area to the element makes fA_tot the gross area that the ratio
             // calculation relies on.
-            rPaCE.fA_tot += cpd.fA;
+            rPaCE.fA_tot += pFS.fA;
 
             if (rPaFS.bHasSolarGains)
             {
                 // Residential zones cannot keep a Constant solar protection type. It is switched
                 // to InputOwnValue after a warning, and this changes the input object itself.
-                if (!cbo.ResultsParameterZone.bIsNonResidentialZone)
+                if (!pZone.ResultsParameterZone.bIsNonResidentialZone)
                 {
-                    if (cpd.enumTypeSolarProtection == (short)P0FenestrationSystem.enumFenestrationSolarProtection.DIN18599_Sonnenschutz)
+                    if (pFS.enumTypeSolarProtection == (short)P0FenestrationSystem.enumFenestrationSolarProtection.DIN18599_Sonnenschutz)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0022");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0022");
                         }
-                        cpd.enumTypeSolarProtection = (short)P0FenestrationSystem.enumFenestrationSolarProtection.None;
+                        pFS.enumTypeSolarProtection = (short)P0FenestrationSystem.enumFenestrationSolarProtection.None;
                     }
                 }
                 // An fF_V at or below 0.01 falls back to the value passed in from the user
                 // profile.
-                if (cpd.fF_V > 0.01F)
+                if (pFS.fF_V > 0.01F)
                 {
-                    rPaFS.fF_V = cpd.fF_V;
+                    rPaFS.fF_V = pFS.fF_V;
                 }
                 else
                 {
@@ -893,111 +893,111 @@ namespace IxroVex.P2CalculatorEnEV07
 
             }
 
-            switch (cpd.enumUseWhichHeatTransferCoefficient)
+            switch (pFS.enumUseWhichHeatTransferCoefficient)
             {
                 case (short)UseWhichHeatTransferCoefficient.Construction:
-                    if (cpd.Window == null)
+                    if (pFS.Window == null)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
                         }
                     }
                     // The reference values for U, g, tau and maximum U come from the EnEV window
                     // type and the zone.
-                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(cpd.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
+                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(pFS.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
 
                     rPaFS.fU_Ref = l_fU_Ref;
 
                     rPaFS.fU_Max = l_fU_Max;
                     rPaFS.ftau_D_65_SNA_Ref = l_tau_g_senkrecht_Ref;
 					rPaFS.fg_Ref = l_g_senkrecht_Ref;
-                    if (cpd.Window.fU < 0.01F)
+                    if (pFS.Window.fU < 0.01F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "U");
+                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "U");
                         }
                         rPaFS.fU = l_fU_Ref;
                     }
                     else
                     {
-                        rPaFS.fU = cpd.Window.fU;
+                        rPaFS.fU = pFS.Window.fU;
                     }
 
                     if (rPaFS.bHasSolarGains)
                     {
-                        if (cpd.Window.fF_F > 0.0001F)
+                        if (pFS.Window.fF_F > 0.0001F)
                         {
-                            rPaFS.fF_F = cpd.Window.fF_F;
+                            rPaFS.fF_F = pFS.Window.fF_F;
                         }
                         else
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
                             }
                             // When the frame factor is missing, 0.7 is used.
                             rPaFS.fF_F = 0.7F;
                         }
 
-                        if (cpd.Window.fg_perpendicular < 0.01F)
+                        if (pFS.Window.fg_perpendicular < 0.01F)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_senkrecht");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_senkrecht");
                             }
                             rPaFS.fg = l_g_senkrecht_Ref;
                         }
                         else
                         {
-                            rPaFS.fg = cpd.Window.fg_perpendicular;
+                            rPaFS.fg = pFS.Window.fg_perpendicular;
                         }
 
-                        if (cpd.Window.ftau_D65_SNA < 0.01F)
+                        if (pFS.Window.ftau_D65_SNA < 0.01F)
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
                             }
                             rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                         }
                         else
                         {
-                            rPaFS.ftau_D_65_SNA = cpd.Window.ftau_D65_SNA;
+                            rPaFS.ftau_D_65_SNA = pFS.Window.ftau_D65_SNA;
                         }
 
                         // For reference buildings, a given reference g_tot replaces the input
                         // g_tot. A g_tot below 0.01 falls back to the reference g.
-                        if (cbo.ResultsParameterZone.IsCooled)
+                        if (pZone.ResultsParameterZone.IsCooled)
                         {
-                            rPaFS.fg_tot = cpd.fg_tot;
+                            rPaFS.fg_tot = pFS.fg_tot;
 
-                            if (cbn.IsReferenceBuilding && (cpd.fg_tot_Reference > 0.0001F))
+                            if (pBuilding.IsReferenceBuilding && (pFS.fg_tot_Reference > 0.0001F))
                             {
-                                rPaFS.fg_tot = cpd.fg_tot_Reference;
+                                rPaFS.fg_tot = pFS.fg_tot_Reference;
                             }
                             if (rPaFS.fg_tot < 0.01F)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
                         }
                         else
                         {
-                            rPaFS.fg_tot = cpd.fg_tot;
-                            if (cbn.IsReferenceBuilding && (cpd.fg_tot_Reference > 0.0001F))
+                            rPaFS.fg_tot = pFS.fg_tot;
+                            if (pBuilding.IsReferenceBuilding && (pFS.fg_tot_Reference > 0.0001F))
                             {
-                                rPaFS.fg_tot = cpd.fg_tot_Reference;
+                                rPaFS.fg_tot = pFS.fg_tot_Reference;
                             }
                             if (rPaFS.fg_tot < 0.01F)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0010", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0010", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
@@ -1007,17 +1007,17 @@ namespace IxroVex.P2CalculatorEnEV07
 
                         // Here fF_V is chosen again with a threshold of 0.0001, from the profile
                         // or 0.9, replacing the value set above.
-                        if (cpd.fF_V > 0.0001F)
+                        if (pFS.fF_V > 0.0001F)
                         {
-                            rPaFS.fF_V = cpd.fF_V;
+                            rPaFS.fF_V = pFS.fF_V;
                         }
                         else
                         {
-                            if (cbo.BoundaryCondition.UserProfile != null)
+                            if (pZone.BoundaryCondition.UserProfile != null)
                             {
-                                if (cbo.BoundaryCondition.UserProfile.fF_v > 0.0001F)
+                                if (pZone.BoundaryCondition.UserProfile.fF_v > 0.0001F)
                                 {
-                                    rPaFS.fF_V = cbo.BoundaryCondition.UserProfile.fF_v;
+                                    rPaFS.fF_V = pZone.BoundaryCondition.UserProfile.fF_v;
                                 }
                                 else
                                 {
@@ -1031,33 +1031,33 @@ namespace IxroVex.P2CalculatorEnEV07
                         }
                     }
                     // The effective tau is derived from tau times the three reduction factors of the window.
-                    rPaFS.ftau_eff_D65_SNA = rPaFS.ftau_D_65_SNA * cpd.Window.fk_1 * cpd.Window.fk_2 * cpd.Window.fk_3;
+                    rPaFS.ftau_eff_D65_SNA = rPaFS.ftau_D_65_SNA * pFS.Window.fk_1 * pFS.Window.fk_2 * pFS.Window.fk_3;
                     break;
                 case (short)UseWhichHeatTransferCoefficient.DirectEntryInConstructionElement:
                     // Uroof requires design U, g and tau values. A missing value raises an error,
                     // and the zero design value is still used.
-                    if (cpd.fU_design < 0.0001F)
+                    if (pFS.fU_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0064", true);
                         }
                     }
-                    if (cpd.fg_design < 0.0001F)
+                    if (pFS.fg_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0066", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0066", true);
                         }
                     }
-                    if (cpd.ftau_d_65_SNA_design < 0.0001F)
+                    if (pFS.ftau_d_65_SNA_design < 0.0001F)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
                         }
                     }
-                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(cpd.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
+                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(pFS.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
                                                                                 out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
                     rPaFS.fU_Ref = l_fU_Ref;
                     rPaFS.fU_Max = l_fU_Max;
@@ -1065,9 +1065,9 @@ namespace IxroVex.P2CalculatorEnEV07
 
                     rPaFS.fg_Ref = l_g_senkrecht_Ref;
 
-                    rPaFS.fU = cpd.fU_design;
-                    rPaFS.fg = cpd.fg_design;
-                    rPaFS.ftau_D_65_SNA = cpd.ftau_d_65_SNA_design;
+                    rPaFS.fU = pFS.fU_design;
+                    rPaFS.fg = pFS.fg_design;
+                    rPaFS.ftau_D_65_SNA = pFS.ftau_d_65_SNA_design;
 
                     // Example: tau 0.78 × 0.7 × 0.9 × 0.85 gives an effective tau of about 0.418.
                     rPaFS.ftau_eff_D65_SNA = rPaFS.ftau_D_65_SNA * 0.7F * 0.9F * 0.85F;
@@ -1075,51 +1075,51 @@ namespace IxroVex.P2CalculatorEnEV07
                     if (rPaFS.bHasSolarGains)
                     {
                         rPaFS.fF_F = 0.7F;
-                        if (cbo.ResultsParameterZone.IsCooled)
+                        if (pZone.ResultsParameterZone.IsCooled)
                         {
-                            rPaFS.fg_tot = cpd.fg_tot;
-                            if (cbn.IsReferenceBuilding && (cpd.fg_tot_Reference > 0.0001F))
+                            rPaFS.fg_tot = pFS.fg_tot;
+                            if (pBuilding.IsReferenceBuilding && (pFS.fg_tot_Reference > 0.0001F))
                             {
-                                rPaFS.fg_tot = cpd.fg_tot_Reference;
+                                rPaFS.fg_tot = pFS.fg_tot_Reference;
                             }
                             if (rPaFS.fg_tot < 0.01F)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
                         }
                         else
                         {
-                            rPaFS.fg_tot = cpd.fg_tot;
-                            if (cbn.IsReferenceBuilding && (cpd.fg_tot_Reference > 0.0001F))
+                            rPaFS.fg_tot = pFS.fg_tot;
+                            if (pBuilding.IsReferenceBuilding && (pFS.fg_tot_Reference > 0.0001F))
                             {
-                                rPaFS.fg_tot = cpd.fg_tot_Reference;
+                                rPaFS.fg_tot = pFS.fg_tot_Reference;
                             }
                             if (rPaFS.fg_tot < 0.01F)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
                             }
                         }
 
-                        if (cpd.fF_V > 0.0001F)
+                        if (pFS.fF_V > 0.0001F)
                         {
-                            rPaFS.fF_V = cpd.fF_V;
+                            rPaFS.fF_V = pFS.fF_V;
                         }
                         else
                         {
-                            if (cbo.BoundaryCondition.UserProfile != null)
+                            if (pZone.BoundaryCondition.UserProfile != null)
                             {
-                                if (cbo.BoundaryCondition.UserProfile.fF_v > 0.0001F)
+                                if (pZone.BoundaryCondition.UserProfile.fF_v > 0.0001F)
                                 {
-                                    rPaFS.fF_V = cbo.BoundaryCondition.UserProfile.fF_v;
+                                    rPaFS.fF_V = pZone.BoundaryCondition.UserProfile.fF_v;
                                 }
                                 else
                                 {
@@ -1134,13 +1134,13 @@ namespace IxroVex.P2CalculatorEnEV07
                     }
                     break;
                 case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
-                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(cpd.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
+                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(pFS.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false,
                                                                                 out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
                     // For Req, the glazing type replaces the table reference g and tau with fixed
                     // pairs. Unlisted types keep the table values.
-                    if (cpd.Window != null)
+                    if (pFS.Window != null)
                     {
-                        switch ((EnEVEnums.EnEVGlazingType)cpd.Window.enumEnEVGlazingType)
+                        switch ((EnEVEnums.EnEVGlazingType)pFS.Window.enumEnEVGlazingType)
                         {
                             case EnEVEnums.EnEVGlazingType.TwoPaneGlazing:
                                 l_g_senkrecht_Ref = 0.65F;
@@ -1177,64 +1177,64 @@ namespace IxroVex.P2CalculatorEnEV07
                     
                     if (rPaFS.bHasSolarGains)
                     {
-                        if ((cpd.Window != null) && (cpd.Window.fF_F > 0.0001F))
+                        if ((pFS.Window != null) && (pFS.Window.fF_F > 0.0001F))
                         {
-                            rPaFS.fF_F = cpd.Window.fF_F;
+                            rPaFS.fF_F = pFS.Window.fF_F;
                         }
                         else
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpto.strObjectID, cpto.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "f_F");
                             }
                             rPaFS.fF_F = 0.7F;
                         }
 
-                        if (cbo.ResultsParameterZone.IsCooled)
+                        if (pZone.ResultsParameterZone.IsCooled)
                         {
-                            rPaFS.fg_tot = cpd.fg_tot;
-                            if (cbn.IsReferenceBuilding && (cpd.fg_tot_Reference > 0.0001F))
+                            rPaFS.fg_tot = pFS.fg_tot;
+                            if (pBuilding.IsReferenceBuilding && (pFS.fg_tot_Reference > 0.0001F))
                             {
-                                rPaFS.fg_tot = cpd.fg_tot_Reference;
+                                rPaFS.fg_tot = pFS.fg_tot_Reference;
                             }
                             if (rPaFS.fg_tot < 0.01F)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
                             }
                         }
                         else
                         {
-                            rPaFS.fg_tot = cpd.fg_tot;
-                            if (cbn.IsReferenceBuilding && (cpd.fg_tot_Reference > 0.0001F))
+                            rPaFS.fg_tot = pFS.fg_tot;
+                            if (pBuilding.IsReferenceBuilding && (pFS.fg_tot_Reference > 0.0001F))
                             {
-                                rPaFS.fg_tot = cpd.fg_tot_Reference;
+                                rPaFS.fg_tot = pFS.fg_tot_Reference;
                             }
                             if (rPaFS.fg_tot < 0.01F)
                             {
                                 if (theAdditionalInterfaces.theEvents != null)
                                 {
-                                    theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
+                                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "g_tot");
                                 }
                                 rPaFS.fg_tot = l_g_senkrecht_Ref;
 
                             }
                         }
 
-                        if (cpd.fF_V > 0.0001F)
+                        if (pFS.fF_V > 0.0001F)
                         {
-                            rPaFS.fF_V = cpd.fF_V;
+                            rPaFS.fF_V = pFS.fF_V;
                         }
                         else
                         {
-                            if (cbo.BoundaryCondition.UserProfile != null)
+                            if (pZone.BoundaryCondition.UserProfile != null)
                             {
-                                if (cbo.BoundaryCondition.UserProfile.fF_v > 0.0001F)
+                                if (pZone.BoundaryCondition.UserProfile.fF_v > 0.0001F)
                                 {
-                                    rPaFS.fF_V = cbo.BoundaryCondition.UserProfile.fF_v;
+                                    rPaFS.fF_V = pZone.BoundaryCondition.UserProfile.fF_v;
                                 }
                                 else
                                 {
@@ -1251,17 +1251,17 @@ namespace IxroVex.P2CalculatorEnEV07
                     break;
             }
 
-            rPaFSAndZone.fH_T_net = cpd.fA * rPaFS.fU;
+            rPaFSAndZone.fH_T_net = pFS.fA * rPaFS.fU;
             // In FreeCalculation mode the window uses the thermal bridge surcharge per area of its
             // element.
-            if (cpd.enumModeThermalBridge == (short)ConsiderationOfThermalBridges.Use_Default)
+            if (pFS.enumModeThermalBridge == (short)ConsiderationOfThermalBridges.Use_Default)
             {
                 rPaFS.fDeltaU_wb = rPaCE.fDeltaU_wb;
                 rPaFSAndZone.fH_T_wb = rPaFS.fA_net * rPaFS.fDeltaU_wb;
             }
             else
             {
-                switch (cpd.enumModeThermalBridge)
+                switch (pFS.enumModeThermalBridge)
                 {
                     case (short)ConsiderationOfThermalBridges.HeatBridgesIncluded:
                         rPaFS.fDeltaU_wb = 0.0F;
@@ -1280,7 +1280,7 @@ namespace IxroVex.P2CalculatorEnEV07
                         rPaFSAndZone.fH_T_wb = rPaFS.fA_net * rPaFS.fDeltaU_wb;
                         break;
                     case (short)ConsiderationOfThermalBridges.Delta_U_wb_Calculated:
-                        rPaFS.fDeltaU_wb = cpd.fdelta_U_wb_calculated;
+                        rPaFS.fDeltaU_wb = pFS.fdelta_U_wb_calculated;
                         rPaFSAndZone.fH_T_wb = rPaFS.fA_net* rPaFS.fDeltaU_wb;
                         break;
                     case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
@@ -1288,16 +1288,16 @@ namespace IxroVex.P2CalculatorEnEV07
                         rPaFSAndZone.fH_T_wb = 0.0F;
                         // Catalogue bridges are read from the element's list, so the same lengths
                         // are counted for the element and for each of its windows.
-                        if ((cpto.LinearThermalBridges == null) || (cpto.LinearThermalBridges.Count < 1))
+                        if ((pCE.LinearThermalBridges == null) || (pCE.LinearThermalBridges.Count < 1))
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
-                                theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, cpd.strObjectID, cpd.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
+                                theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
                             }
                         }
                         else
                         {
-                            foreach (P2LinearThermalBridge ltb in cpto.LinearThermalBridges)
+                            foreach (P2LinearThermalBridge ltb in pCE.LinearThermalBridges)
                             {
                                 rPaFSAndZone.fH_T_wb += ltb.fL * ltb.fPhi;
                             }
@@ -1367,41 +1367,41 @@ namespace IxroVex.P2CalculatorEnEV07
         /// <summary>
         /// Calculate categories 'A' and 'window to wall ratio'
         /// </summary>
-        private void CalculateCategoryAandWWR(DIN18599Building cbn, P0Zone cbo)
+        private void CalculateCategoryAandWWR(DIN18599Building pBuilding, P0Zone pZone)
         {
             // Zones that are neither heated nor cooled add nothing to the area sums or the
             // window-to-wall ratio.
-            if (cbo.ResultsParameterZone.IsNeitherHeatedNorCooled)
+            if (pZone.ResultsParameterZone.IsNeitherHeatedNorCooled)
             {
                 return;
             }
-            if (!cbo.ResultsParameterZone.bIsNonResidentialZone)
+            if (!pZone.ResultsParameterZone.bIsNonResidentialZone)
             {
                 //EnEV aspect does not apply to residential zones
                 return;
             }
 
             // alias results of area
-            P0HeatTransferringArea rPaA = cbo.ResultsParameterZone.A;
-            ResultsEnEVA revEV07A = cbo.ResultsEnEV07.A;
-            ResultsEnEVWindowWallRatio revEV07WWR = cbo.ResultsEnEV07.f;
+            P0HeatTransferringArea rPaA = pZone.ResultsParameterZone.A;
+            ResultsEnEVA revEV07A = pZone.ResultsEnEV07.A;
+            ResultsEnEVWindowWallRatio revEV07WWR = pZone.ResultsEnEV07.f;
 
             // Summary for Areas of ZoneWithHeatingSystem
             P2ResultsParameterConstructionElement rPaCE;
             P2ResultsTransmissionAndSolar rPaCEAndZone = null;
 
             // Summary for Areas of whole Building
-            P0HeatTransferringArea rPaBA = cbn.ResultsParameterBuilding.A;
+            P0HeatTransferringArea rPaBA = pBuilding.ResultsParameterBuilding.A;
 
             float fValue;
             float fValue2;
 
             // Elements whose heating adjacency is Internal contribute neither to the areas nor to
             // the ratio.
-            foreach (P0ConstructionElement pce in cbo.ConstructionElements.Values)
+            foreach (P0ConstructionElement pce in pZone.ConstructionElements.Values)
             {
                 rPaCE = pce.ResultsParameter;
-                rPaCEAndZone = pce.GetResultsForCeAndFs(cbo.strObjectID);
+                rPaCEAndZone = pce.GetResultsForCeAndFs(pZone.strObjectID);
                 if (rPaCEAndZone.enAdjacentToCaseHeating != AdjacentTo.Internal)
                 {
                     // base data
@@ -1485,7 +1485,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                 }
                                 break;
                             case AdjacentTo.ZoneUnconditionedZone:
-                                P0Zone p0z = pce.GetAdjacentZone(cbo.strObjectID);
+                                P0Zone p0z = pce.GetAdjacentZone(pZone.strObjectID);
                                 if (p0z == null)
                                 {
                                     // An adjacent zone that cannot be resolved leaves this element
@@ -1515,12 +1515,12 @@ namespace IxroVex.P2CalculatorEnEV07
                     revEV07WWR.AddUp();
                     revEV07A.AddUp();
                     // Overwrite of window to wall ratio if defined in zone.InputForEnEV
-                    if (cbo.InputForEnEV.ff_Design > 0.0001F)
+                    if (pZone.InputForEnEV.ff_Design > 0.0001F)
                     {
                         revEV07WWR.fA_AW = 0.0F;
                         revEV07WWR.fA_W = 0.0F;
 
-                        revEV07WWR.fValue = cbo.InputForEnEV.ff_Design;
+                        revEV07WWR.fValue = pZone.InputForEnEV.ff_Design;
                     }
                 }
             }
@@ -1529,14 +1529,14 @@ namespace IxroVex.P2CalculatorEnEV07
         /// <summary>
         /// Consistency of windows whose consistency check has not been done yet
         /// </summary>
-        private void CalculateConsistencyOfFs(DIN18599Building cbn, P0Zone cbo, P0ConstructionElement cco, bool bIstReferenzGebaeude, float fUserbasedFv)
+        private void CalculateConsistencyOfFs(DIN18599Building pBuilding, P0Zone pZone, P0ConstructionElement pCE, bool bIstReferenzGebaeude, float fUserbasedFv)
         {
             short enModeUseHeatTransferCoefficient = 0;
 
             P2ResultsParameterFenestrationSystem rPaFS = null;
             P2ResultsTransmissionAndSolar rPaCEAndZone = null;
             P2ResultsTransmissionAndSolar rPaFSAndZone = null;
-            foreach (P0FenestrationSystem fct in cco.FenestrationSystems)
+            foreach (P0FenestrationSystem fct in pCE.FenestrationSystems)
             {
                 enModeUseHeatTransferCoefficient = fct.enumUseWhichHeatTransferCoefficient;
                 // For the reference building, Req is forced for every window that is processed
@@ -1552,8 +1552,8 @@ namespace IxroVex.P2CalculatorEnEV07
                     float l_tau_g_senkrecht_Ref = 0.0F;
 
                     rPaFS = fct.ResultsParameter;
-                    rPaCEAndZone = cco.GetResultsForCe(cbo.strObjectID);
-                    rPaFSAndZone = fct.GetResultsForFs(cbo.strObjectID);
+                    rPaCEAndZone = pCE.GetResultsForCe(pZone.strObjectID);
+                    rPaFSAndZone = fct.GetResultsForFs(pZone.strObjectID);
                     // Only windows that CheckConsistencyOfFSZone has not handled get results here.
                     // These carry no area or transmission values, only adjacency, solar and
                     // optical data.
@@ -1583,10 +1583,10 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
+                                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0008", true);
                                         }
                                     }
-                                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
+                                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
 
                                     rPaFS.fU_Ref = l_fU_Ref;
                                     rPaFS.fU_Max = l_fU_Max;
@@ -1597,7 +1597,7 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerWarning(cbn.strObjectID, fct.strObjectID, fct.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
+                                            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, fct.strObjectID, fct.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0025", "tau_D65_SNA");
                                         }
                                         rPaFS.ftau_D_65_SNA = l_tau_g_senkrecht_Ref;
                                     }
@@ -1616,10 +1616,10 @@ namespace IxroVex.P2CalculatorEnEV07
                                     {
                                         if (theAdditionalInterfaces.theEvents != null)
                                         {
-                                            theAdditionalInterfaces.theEvents.TriggerError(cbn.strObjectID, cco.strObjectID, cco.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
+                                            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pCE.strObjectID, pCE.strName, (short)P0_DataModel_VocabularyKeys.VocKey_P0_DataModel_Error_0001, "P0_DataModel_Error_0067", true);
                                         }
                                     }
-                                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
+                                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
 
                                     rPaFS.fU_Ref = l_fU_Ref;
                                     rPaFS.fU_Max = l_fU_Max;
@@ -1636,7 +1636,7 @@ namespace IxroVex.P2CalculatorEnEV07
 
                                     break;
                                 case (short)UseWhichHeatTransferCoefficient.UseReferenceOfEnEV09:
-                                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, cbo.ResultsParameterZone.bIsNonResidentialZone, !cbo.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
+                                    theAdditionalInterfaces.theEnEV09MethodParameters.GetRefValueForFs(fct.enumEnEV09FenestrationSystemType, pZone.ResultsParameterZone.bIsNonResidentialZone, !pZone.ResultsParameterZone.btheta_i_h_setpointIsBelow19, false, false, false, false, out l_fU_Ref, out l_g_senkrecht_Ref, out l_tau_g_senkrecht_Ref, out l_fU_Max);
 
                                     if (fct.Window != null)
                                     {
