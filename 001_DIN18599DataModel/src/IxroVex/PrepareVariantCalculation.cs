@@ -30,8 +30,8 @@ namespace IxroVex
 			// Strom ist immer verfügbar
 			pBuilding.IsUsedEnergySourceAvailable(pBuilding.BuildingParameters.strEnergySourceIDForElectricalEnergy);
 
-			P10UserProfile usep;
-			P1EnergySource engs = pBuilding.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
+			P10UserProfile userProfile;
+			P1EnergySource electricalEnergySource = pBuilding.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
 
 			// nicht erneurebarer Primärenergiefaktor wird ausgewertet
 			pBuilding.BuildingParameters.enTypeOfPrimaryEnergyFactor = TypeOfPrimaryEnergyFactor.NonRenewable;
@@ -43,7 +43,7 @@ namespace IxroVex
 				// had.
 				if (zone.ResultsParameterZone.bIsNonResidentialZone == true)
 				{
-					usep = zone.BoundaryCondition.UserProfile;
+					userProfile = zone.BoundaryCondition.UserProfile;
 
 					// BetrZeit
 					if (zone.ResultsParameterZone.IsNeitherHeatedNorCooled == true)
@@ -62,7 +62,7 @@ namespace IxroVex
 						// more than four months of operation, with annual operating days divided
 						// by 30; 150 days gives 5 and counts, while 120 days gives exactly 4 and
 						// does not.
-						if ((zone.ResultsParameterZone.ftheta_i_h_setpoint >= 12f) && ((usep.fd_op_a/30f) > 4))
+						if ((zone.ResultsParameterZone.ftheta_i_h_setpoint >= 12f) && ((userProfile.fd_op_a/30f) > 4))
 						{
 							zone.ResultsEnEV07.bConsiderHeating = true;
 							// Building-level flags are only ever set to true here, so any single
@@ -78,7 +78,7 @@ namespace IxroVex
 						// Cooling, steam and auxiliary ventilation share one rule: more than two
 						// months of operation (over 60 days a year) and more than 2 hours of daily
 						// use.
-						if (((usep.fd_op_a/30f) > 2) && usep.ft_v_op_d > 2)
+						if (((userProfile.fd_op_a/30f) > 2) && userProfile.ft_v_op_d > 2)
 						{
 							zone.ResultsEnEV07.bConsiderCooling = true;
 							pBuilding.ResultsEnEV07.bConsiderCooling = true;
@@ -89,7 +89,7 @@ namespace IxroVex
 						}
 						#endregion
 						#region Dampf
-						if (((usep.fd_op_a/30f) > 2) && usep.ft_v_op_d > 2)
+						if (((userProfile.fd_op_a/30f) > 2) && userProfile.ft_v_op_d > 2)
 						{
 							zone.ResultsEnEV07.bConsiderSteam = true;
 							pBuilding.ResultsEnEV07.bConsiderSteam = true;
@@ -147,12 +147,12 @@ namespace IxroVex
 							if (pBuilding.Zones.ContainsKey(dhw.strZoneIDWhereDemandIsDefined))
 							{
 								P0Zone defZone = pBuilding.GetZone(dhw.strZoneIDWhereDemandIsDefined);
-								P10DHWDemand def = defZone.BoundaryCondition.GetDHWDemand(dhw.strDHWDemandID);
-								if (def != null)
+								P10DHWDemand dhwDemand = defZone.BoundaryCondition.GetDHWDemand(dhw.strDHWDemandID);
+								if (dhwDemand != null)
 								{
 									// The threshold for the external demand here is 0.002, not the
 									// 0.2 used for the zone's own demands.
-									if (def.fExternalDHWDemand > 0.002)
+									if (dhwDemand.fExternalDHWDemand > 0.002)
 									{
 										zone.ResultsEnEV07.bConsiderDHW = true;
 										pBuilding.ResultsEnEV07.bConsiderDHW = true;
@@ -160,7 +160,7 @@ namespace IxroVex
 									}
 									else
 									{
-										if (def.ApproxDHWDemand.fValueBasedOnUse > 0.2f)
+										if (dhwDemand.ApproxDHWDemand.fValueBasedOnUse > 0.2f)
 										{
 											zone.ResultsEnEV07.bConsiderDHW = true;
 											pBuilding.ResultsEnEV07.bConsiderDHW = true;
@@ -175,12 +175,12 @@ namespace IxroVex
 
 					// Lighting and auxiliary ventilation flags are set only when the zone has a
 					// user profile; otherwise they keep their earlier values.
-					if (usep != null)
+					if (userProfile != null)
 					{
 						#region Licht
 						// Lighting counts only with a maintained illuminance of at least 75 and
 						// more than 60 operating days and more than 2 hours of daily use.
-						if ((usep.fE_m >= 75) && ((usep.fd_op_a/30f) > 2) && (usep.fd_nutz_a > 2))
+						if ((userProfile.fE_m >= 75) && ((userProfile.fd_op_a/30f) > 2) && (userProfile.fd_nutz_a > 2))
 						{
 							zone.ResultsEnEV07.bConsiderLigthing = true;
 							pBuilding.ResultsEnEV07.bConsiderLigthing = true;
@@ -191,7 +191,7 @@ namespace IxroVex
 						}
 						#endregion
 						#region Hilfsenergie
-						if (((usep.fd_op_a/30f) > 2) && usep.ft_v_op_d > 2)
+						if (((userProfile.fd_op_a/30f) > 2) && userProfile.ft_v_op_d > 2)
 						{
 							zone.ResultsEnEV07.bConsiderAuxVentilation = true;
 							pBuilding.ResultsEnEV07.bConsiderAuxVentilation = true;
@@ -275,38 +275,38 @@ namespace IxroVex
 		/// Checks whether the simplified method can be used. Returning false leaves the normal
 		/// calculation in place, and each refusal raises a warning.
 		/// </summary>
-		private bool IsSimplifiedCalculationPossible(DIN18599Building buil)
+		private bool IsSimplifiedCalculationPossible(DIN18599Building pBuilding)
 		{
 			// Prüfen, ob das Gebäude genau eine Zone hat
-			if (buil.Zones.Count != 1)
+			if (pBuilding.Zones.Count != 1)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, buil.strObjectID, buil.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0001");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pBuilding.strObjectID, pBuilding.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0001");
 				return false;
 			}
 
 			// This is reached only when the building has exactly one zone, so the first zone is that
 			// zone.
-			P0Zone zone = System.Linq.Enumerable.First(System.Linq.Enumerable.OfType<P0Zone>(buil.Zones.Values));
+			P0Zone zone = System.Linq.Enumerable.First(System.Linq.Enumerable.OfType<P0Zone>(pBuilding.Zones.Values));
 			// Static conditioning beyond the allowed level, or air conditioning with a heating
 			// function, rules out the simplified method.
 			if ((zone.enumConditioningByStaticSystems > (short)ConditioningStatic.Only_Heated) ||
 				(zone.ZoneVentilation.MechanicalVentilationForNonResZone.enAirConditioning == AirConditioning.ACTemperaturControlledWithHeatingFunction))
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0002");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, zone.strObjectID, zone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0002");
 				return false;
 			}
 			// A restaurant building with no seats still qualifies; this case raises only a
 			// warning.
-			if (((buil.InputEnEV.enumBuildingTypesForSimplifiedCalculation == (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant) &&
-				(buil.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant < 1)))
+			if (((pBuilding.InputEnEV.enumBuildingTypesForSimplifiedCalculation == (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuildingWithRestaurant) &&
+				(pBuilding.InputEnEV.iNumberOfSeatsForOfficeBuildingsWithRestaurant < 1)))
 			{
 				// Das vereinfachte Verfahren für nicht Wohngebäude basiert auf der Definition von Standardnutzungsprofilen.
 				// Für eine weitergehende Anpassung des vereinfachten Verfahrens ist zu beachten, dass einige Faktoren, insbesondere zur
 				// Festlegung der Warmwasserbereitung für den Anteil des Restaurants im Gebäude anzupassen sind.
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(buil.strObjectID, zone.strObjectID, zone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0003");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, zone.strObjectID, zone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.EnEV, "EnEV_Warning_0003");
 			}
 			return true;
 		}
@@ -315,16 +315,16 @@ namespace IxroVex
 		/// Puts back the profile ID saved in strUserIDForSimplifiedCalculation and links the
 		/// lighting domains to that profile again.
 		/// </summary>
-		internal void Cleanup(DIN18599Building buil)
+		internal void Cleanup(DIN18599Building pBuilding)
 		{
 			// Power is always available
-			buil.IsUsedEnergySourceAvailable(buil.BuildingParameters.strEnergySourceIDForElectricalEnergy);
+			pBuilding.IsUsedEnergySourceAvailable(pBuilding.BuildingParameters.strEnergySourceIDForElectricalEnergy);
 
-			P1EnergySource esgl = buil.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
+			P1EnergySource electricalEnergySource = pBuilding.ResultsParameterBuilding.EnergySourceIDForElectricalEnergy;
 
-			foreach (P0Zone zone in buil.Zones.Values)
+			foreach (P0Zone zone in pBuilding.Zones.Values)
 			{
-				if (buil.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied == true)
+				if (pBuilding.ResultsEnEV07.bSimplifiedCalculationForNRBuildingsIsApplied == true)
 				{
 					zone.BoundaryCondition.strUserProfileID = zone.ResultsEnEV07.strUserIDForSimplifiedCalculation;
 
@@ -336,25 +336,25 @@ namespace IxroVex
 			}
 		}
 
-		internal void PrepareReference(DIN18599Building build, DIN18599Building buil)
+		internal void PrepareReference(DIN18599Building pBuilding, DIN18599Building pReferenceBuilding)
 		{
-			AssignResultsEnEV07(build, buil);
+			AssignResultsEnEV07(pBuilding, pReferenceBuilding);
 		}
 		/// <summary>
-		/// Builds the reference building in buil from the results of buil1. Service flags are
+		/// Builds the reference building in pReferenceBuilding from the results of pBuilding. Service flags are
 		/// copied, lighting and glazing are set to fixed reference values, and envelope sums are
-		/// collected in buil1 and then copied to buil.
+		/// collected in pBuilding and then copied to pReferenceBuilding.
 		/// </summary>
-		private void AssignResultsEnEV07(DIN18599Building buil1, DIN18599Building buil)
+		private void AssignResultsEnEV07(DIN18599Building pBuilding, DIN18599Building pReferenceBuilding)
 		{
 			P0Zone zoneCopy;
 			ResultsEnEVZone zoneRes1;
 			ResultsEnEVZone zoneRes;
-			ResultsEnEVBuilding buildingRes1 = buil1.ResultsEnEV07;
+			ResultsEnEVBuilding buildingRes1 = pBuilding.ResultsEnEV07;
 
 			// EnEV-Results of Building
-			buil.ResultsEnEV07 = new ResultsEnEVBuilding();
-			ResultsEnEVBuilding buildingRes = buil.ResultsEnEV07;
+			pReferenceBuilding.ResultsEnEV07 = new ResultsEnEVBuilding();
+			ResultsEnEVBuilding buildingRes = pReferenceBuilding.ResultsEnEV07;
 
 			buildingRes.bConsiderHeating = buildingRes1.bConsiderHeating;
 			buildingRes.bConsiderCooling = buildingRes1.bConsiderCooling;
@@ -365,19 +365,19 @@ namespace IxroVex
 			buildingRes.bSimplifiedCalculationForNRBuildingsIsApplied = buildingRes1.bSimplifiedCalculationForNRBuildingsIsApplied;
 			// Every artificial lighting and lighting control is set to the same reference
 			// configuration, whatever was entered.
-			foreach (P4ArtificialLighting al in buil.ArtificialLightings.Values)
+			foreach (P4ArtificialLighting al in pReferenceBuilding.ArtificialLightings.Values)
 			{
 				al.enumArtificialLightingMode = (short)P4Enums.ArtificialLightingMode.Tabular;
 				al.enumLigthingType = (Int16)P4Enums.LightingType.Direct;
 				al.enumLamp = (Int16)P4Enums.LampType.FluorescentTubeEB;
 			}
-			foreach (P4LightingControl lc in buil.LightingControls.Values)
+			foreach (P4LightingControl lc in pReferenceBuilding.LightingControls.Values)
 			{
 				lc.enumC_prae_kon = (Int16)P4Enums.PresenceControlType.Manual;
 				lc.enumDaylightDependingControl = (Int16)P4Enums.DaylightDependingControl.Manual;
 			}
 
-			foreach (P0Window win in buil.Windows.Values)
+			foreach (P0Window win in pReferenceBuilding.Windows.Values)
 			{
 				// Each glazing type gets a fixed g-value and light transmission; windows of any
 				// other type keep their entered values.
@@ -406,11 +406,11 @@ namespace IxroVex
 				}
 			}
 
-			foreach (P0Zone zone in buil1.Zones.Values)
+			foreach (P0Zone zone in pBuilding.Zones.Values)
 			{
 				if (zone.ResultsParameterZone.bIsNonResidentialZone == true)
 				{
-					zoneCopy = buil.GetZone(zone.strObjectID);
+					zoneCopy = pReferenceBuilding.GetZone(zone.strObjectID);
 
 					// Only define Result if Zone is Non Res
 					if (zoneCopy != null)
@@ -473,7 +473,7 @@ namespace IxroVex
 								if (zone.ResultsParameterZone.ftheta_i_h_setpoint < 12)
 								{
 									if (theAdditionalInterfaces.theEvents != null)
-										theAdditionalInterfaces.theEvents.TriggerError(buil1.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0003", "", true);
+										theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0003", "", true);
 								}
 								else
 								{
@@ -638,12 +638,12 @@ namespace IxroVex
 		/// building being assessed and computes the existing and maximum specific H_T for each
 		/// temperature group.
 		/// </summary>
-		internal void f(DIN18599Building buil)
+		internal void CalculateSpecificH_T(DIN18599Building pBuilding)
 		{
 			ResultsEnEVZone zoneRes;
-			ResultsEnEVBuilding buildingRes = buil.ResultsEnEV07;
+			ResultsEnEVBuilding buildingRes = pBuilding.ResultsEnEV07;
 
-			foreach (P0Zone zone in buil.Zones.Values)
+			foreach (P0Zone zone in pBuilding.Zones.Values)
 			{
 				if (zone.ResultsParameterZone.bIsNonResidentialZone == true)
 				{
@@ -737,9 +737,9 @@ namespace IxroVex
 		/// Collects the transmission losses of each conditioned non-residential zone by element
 		/// type and adds zone volume and floor area to the building totals.
 		/// </summary>
-		internal void PreparePostProcessing(DIN18599Building buil, bool vfOpen)
+		internal void PreparePostProcessing(DIN18599Building pBuilding, bool vfOpen)
 		{
-			ResultsEnEVBuilding buildingRes = buil.ResultsEnEV07;
+			ResultsEnEVBuilding buildingRes = pBuilding.ResultsEnEV07;
 			ResultsEnEVZone zoneRes;
 			ResultsEnEVHT htRes;
 			ResultsEnEVWindowWallRatio fRes;
@@ -762,7 +762,7 @@ namespace IxroVex
 			float fVe = 0;
 			float fFx = 1;
 
-			foreach (P0Zone zone in buil.Zones.Values)
+			foreach (P0Zone zone in pBuilding.Zones.Values)
 			{
 				if (zone.ResultsParameterZone.bIsNonResidentialZone == true)
 				{
@@ -774,7 +774,7 @@ namespace IxroVex
 						// A zone with no volume raises an error but is still processed.
 						if (zone.Geometry.fV_e < 0.0001f)
 							if (theAdditionalInterfaces.theEvents != null)
-								theAdditionalInterfaces.theEvents.TriggerError(buil.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0001", "", true);
+								theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, zone.strObjectID, zone.strName, (short)44, "EnEV_Error_0001", "", true);
 
 						zoneRes = zone.ResultsEnEV07;
 
