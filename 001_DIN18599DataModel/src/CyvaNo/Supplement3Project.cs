@@ -21,7 +21,7 @@ namespace CyvaNo
   public class Supplement3Project : BaseObject
   {
     [System.Xml.Serialization.XmlIgnore]
-    private const float fud = 0.001F;
+    private const float MinimumEnergyThreshold = 0.001F;
 
 		[XmlIgnoreAttribute]
 		public ControlVariablesForChapterVisibilities Visibilities { get; set; } = new ControlVariablesForChapterVisibilities();
@@ -265,12 +265,12 @@ namespace CyvaNo
         MemoryStream mem = Serialize(out pExcept);
         if (mem == null)
           return false;
-        using (FileStream ff = File.Create(pFilename)) // dieser Block sichert das Zugriffsendezusammen mit dem Schließen
+        using (FileStream fileStream = File.Create(pFilename)) // dieser Block sichert das Zugriffsendezusammen mit dem Schließen
         {
           using (var reader = new System.IO.StreamReader(mem))
           {
             reader.BaseStream.Seek(0, SeekOrigin.Begin);
-            reader.BaseStream.CopyTo(ff);
+            reader.BaseStream.CopyTo(fileStream);
           }
 
         }
@@ -458,20 +458,20 @@ namespace CyvaNo
       // was property "beheizt" (heated)
       if (Building?.EnergyResults?.EnergyNeed?.Absolute != null)
       {
-        Visibilities.IsHeated = (Building.EnergyResults.EnergyNeed.Absolute.HeatingTotal + Building.EnergyResults.EnergyNeed.Absolute.HeatingOnlyAC) > fud;
+        Visibilities.IsHeated = (Building.EnergyResults.EnergyNeed.Absolute.HeatingTotal + Building.EnergyResults.EnergyNeed.Absolute.HeatingOnlyAC) > MinimumEnergyThreshold;
 
         // 3.5 (Page 24) Chapter nsprechend (6a Heizung ohne kl.A.)
         // was property "beheizt_statisch" (heated_static)
-        Visibilities.IsHeatedStatic = (Building.EnergyResults.EnergyNeed.Absolute.HeatingTotal - Building.EnergyResults.EnergyNeed.Absolute.HeatingOnlyAC) > fud;
+        Visibilities.IsHeatedStatic = (Building.EnergyResults.EnergyNeed.Absolute.HeatingTotal - Building.EnergyResults.EnergyNeed.Absolute.HeatingOnlyAC) > MinimumEnergyThreshold;
 
         // chapter 3.5 (Page 24); IsHeatedByAC ("6a Heizung nur kl.A.", &)
-        Visibilities.IsHeatedByAC = (Building.EnergyResults.EnergyNeed.Absolute.HeatingOnlyAC > fud);
+        Visibilities.IsHeatedByAC = (Building.EnergyResults.EnergyNeed.Absolute.HeatingOnlyAC > MinimumEnergyThreshold);
 
         // was property "beheizt_kA_NWG" (heated_kA_NWG)
-        Visibilities.IsHeatedByAC_NonRes = heatingOnlyAC_NonResidentialZones > fud;
+        Visibilities.IsHeatedByAC_NonRes = heatingOnlyAC_NonResidentialZones > MinimumEnergyThreshold;
 
         // was property "beheizt_kA_WBT" (heated_kA_WBT)
-        Visibilities.IsHeatedByAC_Res = heatingEnergyFromResidentialZones > fud;
+        Visibilities.IsHeatedByAC_Res = heatingEnergyFromResidentialZones > MinimumEnergyThreshold;
 
         // was property "wird_gekühlt" (is_cooled)
         Visibilities.IsCooled = (Building.EnergyResults.EnergyNeed.Absolute.CoolingTotal + Building.EnergyResults.EnergyNeed.Absolute.CoolingOnlyAC) > 0;
@@ -487,11 +487,11 @@ namespace CyvaNo
 
         // was property "kühlung_kA_NWG" (cooling_kA_NWG)
         // chapter 3.11 (Page 37)
-        Visibilities.IsCooledByAC_NonRes = coolingEnergyFromNonResidentialZones > fud;
+        Visibilities.IsCooledByAC_NonRes = coolingEnergyFromNonResidentialZones > MinimumEnergyThreshold;
 
         // was property "kühlung_kA_WBT" (cooling_kA_WBT)
         // chapter 3.11 (Page 37)
-        Visibilities.IsCooledByAC_Res = coolingOnlyAC_ResidentialZones > fud;
+        Visibilities.IsCooledByAC_Res = coolingOnlyAC_ResidentialZones > MinimumEnergyThreshold;
 
         // chapter 3.7 (Page 29)
         Visibilities.HasDHW = Building.EnergyResults.EnergyNeed.Absolute.DHW > 0;
