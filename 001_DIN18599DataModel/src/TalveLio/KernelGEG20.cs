@@ -83,7 +83,7 @@ namespace TalveLio
             DataTablesAndStructures dataBase = null;
 
             //Lesen des in Ressource eingebetteten Objektes.
-            using (Stream stream = new MemoryStream(SyraTia.Properties.Resources.e))
+            using (Stream stream = new MemoryStream(SyraTia.Properties.Resources.DataBaseGEG20))
             {
                 // The database is read from an embedded resource; a null result is reported as an
                 // error but still passed on to the method parameters.

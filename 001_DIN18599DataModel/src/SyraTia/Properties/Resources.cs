@@ -20,7 +20,7 @@ namespace SyraTia.Properties
     /// <summary>
     ///   Database of the GEG 2020 kernel (KernelGEG20).
     /// </summary>
-    public static byte[] e => StandardDataBase.GetSerialized(StandardDataBaseEdition.GEG);
+    public static byte[] DataBaseGEG20 => StandardDataBase.GetSerialized(StandardDataBaseEdition.GEG);
 
     /// <summary>
     ///   Database of the GEG 2023 kernel (KernelGEG23).
