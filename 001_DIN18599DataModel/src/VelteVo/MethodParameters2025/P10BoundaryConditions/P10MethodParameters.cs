@@ -13,7 +13,7 @@ namespace VelteVo.MethodParameters2025.P10BoundaryConditions
     ///
     /// protected internal override void UpdateReferencesUserProfiles(DIN18599Building pBuilding)
     ///
-    /// private System.Boolean CheckIfIsStandardUserProfile(System.String byx)
+    /// private System.Boolean CheckIfIsStandardUserProfile(System.String pProfileID)
     /// </summary>
     /// 
     #region Docu of Class P10MethodParameters
@@ -115,14 +115,14 @@ namespace VelteVo.MethodParameters2025.P10BoundaryConditions
         /// <summary>
         /// This method checks if the given string is one of the standard user profile IDs used in DIN18599.
         /// </summary>
-        /// <param name="byx">the string to check</param>
+        /// <param name="pProfileID">the string to check</param>
         /// <returns>true if the string is one of the standard user profile IDs, false otherwise</returns>
-        private bool CheckIfIsStandardUserProfile( string byx )
+        private bool CheckIfIsStandardUserProfile( string pProfileID )
         {
             #region standard user profiles
             // Exact, case-sensitive match; any other spelling, including a null or empty string,
             // falls to default and counts as non-standard.
-            switch (byx)
+            switch (pProfileID)
                 {
                     case "u01_Single_Office":
                     case "dhw00_NoDemand":
