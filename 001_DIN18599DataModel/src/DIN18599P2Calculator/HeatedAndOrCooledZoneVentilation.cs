@@ -11,8 +11,8 @@ namespace DIN18599P2Calculator
     /// </summary>
     internal class HeatedAndOrCooledZoneVentilation : P2CalculatorVentilation
     {
-        internal HeatedAndOrCooledZoneVentilation(AdditionalInterfaces ava, CalculatorsInterfaces avb)
-            : base(ava, avb)
+        internal HeatedAndOrCooledZoneVentilation(AdditionalInterfaces pAdditionalInterfaces, CalculatorsInterfaces pCalculatorsInterfaces)
+            : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
         }
 

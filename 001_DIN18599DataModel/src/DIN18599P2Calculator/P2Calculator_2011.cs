@@ -152,8 +152,8 @@ namespace DIN18599P2Calculator
     #region RadiationCalculator
     internal class RadiationCalculator : P2CalculatorRadiation
     {
-        internal RadiationCalculator(AdditionalInterfaces auz)
-            : base(auz)
+        internal RadiationCalculator(AdditionalInterfaces pAdditionalInterfaces)
+            : base(pAdditionalInterfaces)
         {
         }
 

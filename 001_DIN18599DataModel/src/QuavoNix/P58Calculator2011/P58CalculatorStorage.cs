@@ -8,7 +8,7 @@ namespace QuavoNix.P58Calculator2011
     /// </summary>
     class P58CalculatorStorage : DIN18599P58Calculator.P58CalculatorStorage
     {
-        protected internal P58CalculatorStorage(BeldeRen.AdditionalInterfaces arg) : base(arg) { }
+        protected internal P58CalculatorStorage(BeldeRen.AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces) { }
 
         /// <summary>
         /// Führt die Berechnung für einen Speicher durch

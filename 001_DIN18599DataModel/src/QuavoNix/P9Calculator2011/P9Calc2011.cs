@@ -14,8 +14,8 @@ namespace QuavoNix.P9Calculator2011
 {
   public class P9Calc2011 : P9Calculator
   {
-    protected internal P9Calc2011(AdditionalInterfaces axu)
-      : base(axu)
+    protected internal P9Calc2011(AdditionalInterfaces pAdditionalInterfaces)
+      : base(pAdditionalInterfaces)
     {
     }
 

@@ -22,12 +22,12 @@ namespace SyraTia.P1Calculator2018
         /// <summary>
         /// Construct for <see cref="P1Calc2018"/>
         /// </summary>
-        /// <param name="bto">the interface <see cref="BeldeRen.AdditionalInterfaces"/></param>
-        /// <param name="btp">the interface <see cref="BeldeRen.CalculatorsInterfaces"/></param>
-        protected internal P1Calc2018(AdditionalInterfaces bto, BeldeRen.CalculatorsInterfaces btp)
-           : base(bto, btp)
+        /// <param name="pAdditionalInterfaces">the interface <see cref="BeldeRen.AdditionalInterfaces"/></param>
+        /// <param name="pCalculatorsInterfaces">the interface <see cref="BeldeRen.CalculatorsInterfaces"/></param>
+        protected internal P1Calc2018(AdditionalInterfaces pAdditionalInterfaces, BeldeRen.CalculatorsInterfaces pCalculatorsInterfaces)
+           : base(pAdditionalInterfaces, pCalculatorsInterfaces)
         {
-            this.CheckConsistency = new P1CheckConsistency2018(bto, btp);
+            this.CheckConsistency = new P1CheckConsistency2018(pAdditionalInterfaces, pCalculatorsInterfaces);
         }
 
         #region OverwriteCalculations

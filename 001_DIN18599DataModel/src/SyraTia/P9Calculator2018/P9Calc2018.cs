@@ -19,8 +19,8 @@ namespace SyraTia.P9Calculator2018
         /// <summary>
         /// Initializes the new generic calculator for 18599
         /// </summary>
-        /// <param name="bna">interface to base information about 18599 object</param>
-        protected internal P9Calc2018(AdditionalInterfaces bna) : base(bna) { }
+        /// <param name="pAdditionalInterfaces">interface to base information about 18599 object</param>
+        protected internal P9Calc2018(AdditionalInterfaces pAdditionalInterfaces) : base(pAdditionalInterfaces) { }
 
         protected internal override void CalculateRenewableUnit(P0GeneralModel.DIN18599Building pBuilding)
         {
