@@ -50,42 +50,42 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
     public class P2MethodParameters2025 : DIN18599DataModel.DIN18599MethodParameters.P2HeatingCooling.P2MethodParameters
     {
         //DIN V 18599-2; Beiblatt 7; also siehe 2006:Tabelle 7.3:S. 43
-        float[] fia = new float[] /*für das erdberührte Boden und Wand*/
+        float[] arfFloorWithoutPerimeter = new float[] /*für das erdberührte Boden und Wand*/
                                   { 0.25f, 0.50f, 0.60f, 0.65f, 0.15f, 0.40f, 0.45f, 0.55f, 0.10f, 0.25f, 0.35f, 0.40f, 0.05f, 0.15f, 0.25f, 0.30f, 0.05f, 0.10f, 0.15f, 0.20f };
 
         //DIN V 18599-2; Beiblatt 7; also siehe 2006:Tabelle 7.4:S. 44
-        float[] fib = {     0.05f, 0.25f, 0.35f, 0.42f, 0.05f, 0.25f, 0.35f, 0.42f,    0.04f, 0.19f, 0.28f, 0.34f, 0.03f, 0.14f, 0.21f, 0.26f, 0.02f, 0.09f, 0.14f, 0.19f};
+        float[] arfDirtPerimeterInsulation_UpTo1_5 = {     0.05f, 0.25f, 0.35f, 0.42f, 0.05f, 0.25f, 0.35f, 0.42f,    0.04f, 0.19f, 0.28f, 0.34f, 0.03f, 0.14f, 0.21f, 0.26f, 0.02f, 0.09f, 0.14f, 0.19f};
         /// <summary>
         /// Each 20-entry table is read as index = 4 · (B band) + (Rf band). There are 5 B bands
         /// (≤4, &gt;4, &gt;8, &gt;16, &gt;32) and 4 Rf bands (≤0.5, &gt;0.5, &gt;1.5, &gt;2.5).
         /// </summary>
-        float[] fic = {     0.03f, 0.20f, 0.30f, 0.34f, 0.03f, 0.20f, 0.30f, 0.34f,    0.03f, 0.16f, 0.24f, 0.31f, 0.02f, 0.12f, 0.19f, 0.25f, 0.02f, 0.08f, 0.13f, 0.18f};
-        float[] fid = {     0.03f, 0.16f, 0.25f, 0.30f, 0.03f, 0.16f, 0.25f, 0.30f,    0.02f, 0.13f, 0.22f, 0.29f, 0.02f, 0.11f, 0.17f, 0.23f, 0.02f, 0.07f, 0.12f, 0.17f};
-        float[] fie = {     0.09f, 0.30f, 0.39f, 0.44f, 0.06f, 0.23f, 0.32f, 0.37f,    0.04f, 0.17f, 0.27f, 0.30f, 0.02f, 0.12f, 0.18f, 0.22f, 0.02f, 0.08f, 0.13f, 0.16f};
-        float[] fif = {     0.09f, 0.25f, 0.34f, 0.38f, 0.06f, 0.22f, 0.31f, 0.35f,    0.04f, 0.17f, 0.26f, 0.29f, 0.02f, 0.12f, 0.18f, 0.22f, 0.02f, 0.08f, 0.13f, 0.16f};
-        float[] fih = {     0.09f, 0.23f, 0.32f, 0.36f, 0.06f, 0.21f, 0.29f, 0.34f,    0.04f, 0.17f, 0.24f, 0.28f, 0.02f, 0.12f, 0.18f, 0.22f, 0.02f, 0.08f, 0.13f, 0.16f};
-        float[] fii = {     0.04f, 0.20f, 0.30f, 0.36f, 0.05f, 0.20f, 0.28f, 0.34f,    0.03f, 0.15f, 0.24f, 0.29f, 0.02f, 0.09f, 0.18f, 0.22f, 0.01f, 0.07f, 0.14f, 0.16f};
-        float[] fij = {     0.02f, 0.15f, 0.22f, 0.28f, 0.03f, 0.17f, 0.25f, 0.30f,    0.03f, 0.14f, 0.22f, 0.27f, 0.02f, 0.09f, 0.16f, 0.22f, 0.01f, 0.07f, 0.13f, 0.15f};
-        float[] fik = {     0.01f, 0.10f, 0.17f, 0.24f, 0.02f, 0.14f, 0.22f, 0.27f,    0.03f, 0.11f, 0.20f, 0.26f, 0.02f, 0.09f, 0.15f, 0.22f, 0.01f, 0.07f, 0.12f, 0.15f};
+        float[] arfDirtPerimeterInsulation_UpTo2_5 = {     0.03f, 0.20f, 0.30f, 0.34f, 0.03f, 0.20f, 0.30f, 0.34f,    0.03f, 0.16f, 0.24f, 0.31f, 0.02f, 0.12f, 0.19f, 0.25f, 0.02f, 0.08f, 0.13f, 0.18f};
+        float[] arfDirtPerimeterInsulation_Above2_5 = {     0.03f, 0.16f, 0.25f, 0.30f, 0.03f, 0.16f, 0.25f, 0.30f,    0.02f, 0.13f, 0.22f, 0.29f, 0.02f, 0.11f, 0.17f, 0.23f, 0.02f, 0.07f, 0.12f, 0.17f};
+        float[] arfPerimeterInsulation_UpTo1_5 = {     0.09f, 0.30f, 0.39f, 0.44f, 0.06f, 0.23f, 0.32f, 0.37f,    0.04f, 0.17f, 0.27f, 0.30f, 0.02f, 0.12f, 0.18f, 0.22f, 0.02f, 0.08f, 0.13f, 0.16f};
+        float[] arfPerimeterInsulation_UpTo2_5 = {     0.09f, 0.25f, 0.34f, 0.38f, 0.06f, 0.22f, 0.31f, 0.35f,    0.04f, 0.17f, 0.26f, 0.29f, 0.02f, 0.12f, 0.18f, 0.22f, 0.02f, 0.08f, 0.13f, 0.16f};
+        float[] arfPerimeterInsulation_Above2_5 = {     0.09f, 0.23f, 0.32f, 0.36f, 0.06f, 0.21f, 0.29f, 0.34f,    0.04f, 0.17f, 0.24f, 0.28f, 0.02f, 0.12f, 0.18f, 0.22f, 0.02f, 0.08f, 0.13f, 0.16f};
+        float[] arfDirtColumn_UpTo1_5 = {     0.04f, 0.20f, 0.30f, 0.36f, 0.05f, 0.20f, 0.28f, 0.34f,    0.03f, 0.15f, 0.24f, 0.29f, 0.02f, 0.09f, 0.18f, 0.22f, 0.01f, 0.07f, 0.14f, 0.16f};
+        float[] arfDirtColumn_UpTo2_5 = {     0.02f, 0.15f, 0.22f, 0.28f, 0.03f, 0.17f, 0.25f, 0.30f,    0.03f, 0.14f, 0.22f, 0.27f, 0.02f, 0.09f, 0.16f, 0.22f, 0.01f, 0.07f, 0.13f, 0.15f};
+        float[] arfDirtColumn_Above2_5 = {     0.01f, 0.10f, 0.17f, 0.24f, 0.02f, 0.14f, 0.22f, 0.27f,    0.03f, 0.11f, 0.20f, 0.26f, 0.02f, 0.09f, 0.15f, 0.22f, 0.01f, 0.07f, 0.12f, 0.15f};
 
         //DIN V 18599-2; Beiblatt 7; also siehe 2006:Tabelle 7.5:S. 45
-        float[] fil = { 0.45f, 0.45f, 0.50f, 0.55f, 0.35f, 0.35f, 0.45f, 0.50f, 0.25f, 0.25f, 0.35f, 0.45f, 0.15f, 0.15f, 0.25f, 0.3f, 0.15f, 0.15f, 0.2f, 0.25f};
+        float[] arfHeatedBasement = { 0.45f, 0.45f, 0.50f, 0.55f, 0.35f, 0.35f, 0.45f, 0.50f, 0.25f, 0.25f, 0.35f, 0.45f, 0.15f, 0.15f, 0.25f, 0.3f, 0.15f, 0.15f, 0.2f, 0.25f};
 
         /// <summary>
         /// The five-entry tables are indexed by B band only (≤4, &gt;4, &gt;8, &gt;16, &gt;32) and
         /// are used where bBandB stays true.
         /// </summary>
-        float[] fim = {     0.75f, 0.65f, 0.55f, 0.50f, 0.40f};
-        float[] fin = {     0.80f, 0.75f, 0.65f, 0.55f, 0.50f};
-        float[] fio = {     0.80f, 0.75f, 0.70f, 0.60f, 0.55f};
-        float[] fip = {     0.60f, 0.50f, 0.45f, 0.35f, 0.35f};
-        float[] fiq = {     0.70f, 0.60f, 0.55f, 0.45f, 0.45f};
-        float[] fir = {     0.75f, 0.70f, 0.60f, 0.50f, 0.50f};
+        float[] arfWalls_UpTo1_5 = {     0.75f, 0.65f, 0.55f, 0.50f, 0.40f};
+        float[] arfWalls_UpTo2_5 = {     0.80f, 0.75f, 0.65f, 0.55f, 0.50f};
+        float[] arfWalls_Above2_5 = {     0.80f, 0.75f, 0.70f, 0.60f, 0.55f};
+        float[] arfCeilings_UpTo1_5 = {     0.60f, 0.50f, 0.45f, 0.35f, 0.35f};
+        float[] arfCeilings_UpTo2_5 = {     0.70f, 0.60f, 0.55f, 0.45f, 0.45f};
+        float[] arfCeilings_Above2_5 = {     0.75f, 0.70f, 0.60f, 0.50f, 0.50f};
 
         //DIN V 18599-2; Beiblatt 7; also siehe 2006:Tabelle 7.6:S. 46
-        float[] fis = {     0.55f,    0.55f, 0.55f, 0.50f, 0.50f, 0.50f, 0.50f, 0.45f, 0.40f, 0.40f, 0.40f, 0.40f, 0.35f, 0.35f, 0.35f, 0.35f, 0.35f, 0.35f, 0.30f, 0.30f};
-        float[] fit = {     0.65f,    0.65f, 0.60f, 0.60f, 0.55f, 0.55f, 0.55f, 0.55f, 0.50f, 0.50f, 0.50f, 0.50f, 0.45f, 0.45f, 0.45f, 0.45f, 0.40f, 0.40f, 0.40f, 0.40f};
-        float[] fiu = { 0.7f, 0.7f, 0.65f, 0.65f, 0.6f, 0.6f, 0.6f, 0.6f, 0.55f, 0.55f, 0.55f, 0.55f, 0.5f, 0.5f, 0.5f, 0.5f, 0.5f, 0.5f, 0.45f, 0.45f};
+        float[] arfInnerColumn_UpTo1_5 = {     0.55f,    0.55f, 0.55f, 0.50f, 0.50f, 0.50f, 0.50f, 0.45f, 0.40f, 0.40f, 0.40f, 0.40f, 0.35f, 0.35f, 0.35f, 0.35f, 0.35f, 0.35f, 0.30f, 0.30f};
+        float[] arfInnerColumn_UpTo2_5 = {     0.65f,    0.65f, 0.60f, 0.60f, 0.55f, 0.55f, 0.55f, 0.55f, 0.50f, 0.50f, 0.50f, 0.50f, 0.45f, 0.45f, 0.45f, 0.45f, 0.40f, 0.40f, 0.40f, 0.40f};
+        float[] arfInnerColumn_Above2_5 = { 0.7f, 0.7f, 0.65f, 0.65f, 0.6f, 0.6f, 0.6f, 0.6f, 0.55f, 0.55f, 0.55f, 0.55f, 0.5f, 0.5f, 0.5f, 0.5f, 0.5f, 0.5f, 0.45f, 0.45f};
 
 
         /// <summary>
@@ -115,7 +115,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
             bool bDirtLayer = false;
             bool bVerticalUpDown = false;
             bool bHorizontal = false;
-            float fqf = 1.0f;
+            float fR_f = 1.0f;
             float fByn = 1f;
 
             bool bBandB = true;
@@ -154,9 +154,9 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    // fqf is the Rf band input for the 20-entry lookup.
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
-                    pTB = fia;
+                    // fR_f is the Rf band input for the 20-entry lookup.
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
+                    pTB = arfFloorWithoutPerimeter;
                     bBandB = false;
                     break;
 
@@ -166,10 +166,10 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    // fqf is assigned twice with the same value; the order has no effect.
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    // fR_f is assigned twice with the same value; the order has no effect.
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     bDirtLayer = true;
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     fByn = pBuilding.ResultsParameterBuilding.fR_WD_RD;
 
                     // R_WD_RD chooses one of three tables, and B and Rf then choose the entry.
@@ -182,7 +182,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     bDirtLayer = true;
 
                     fByn = pBuilding.ResultsParameterBuilding.fR_WD_RD;
@@ -197,7 +197,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     bDirtLayer = true;
 
                     fByn = pBuilding.ResultsParameterBuilding.fR_WD_RD;
@@ -209,20 +209,20 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                 case 8:
                 case 9:
 
-                    pTB = fil;
+                    pTB = arfHeatedBasement;
                     bBandB = false;
 
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     break;
 
                 case 15:
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     bTwoFixedLayers = true;
                     // bBandB stays true, so the wall tables are read by B alone.
                     fByn = pBuilding.ResultsParameterBuilding.f_R_ub;
@@ -236,7 +236,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     bTwoFixedLayers = true;
                     // As with walls, R_ub chooses the table and B alone chooses the entry.
                     fByn = pBuilding.ResultsParameterBuilding.f_R_ub;
@@ -248,7 +248,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
-                    fqf = pBuilding.ResultsParameterBuilding.fR_f;
+                    fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     bTwoFixedLayers = true;
                     fByn = pBuilding.ResultsParameterBuilding.f_R_ub;
 
@@ -274,7 +274,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: B charakteristisches Bodenplattenmaß, mit B = Ag / (0, 5⋅P)");
 
 
-            if (bHorizontal && fqf < 0.0001f && fha.theEvents != null)
+            if (bHorizontal && fR_f < 0.0001f && fha.theEvents != null)
                 fha.theEvents.TriggerWarning(pZoneID, pCE.strObjectID, pCE.strName, (Int16)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.MethodParameters,
                                         "MethodParameters_Error_0004", "Wert nicht gesetzt: Rf Wärmedurchlasswiderstand erdberührter Bodenflächen (ohne Randdämmung) des Gebäudes bzw. des bilanzierten Gebäudeteils");
 
@@ -322,15 +322,15 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                 {
                     // E.g. B = 20 and Rf = 2 select the >16 row (entries 12–15) and the >1.5
                     // column, which gives pTB[14].
-                    if (fqf > 2.5f)
+                    if (fR_f > 2.5f)
                     {
                         return pTB[19];
                     }
-                    else if (fqf > 1.5f)
+                    else if (fR_f > 1.5f)
                     {
                         return pTB[18];
                     }
-                    else if (fqf > 0.5f)
+                    else if (fR_f > 0.5f)
                     {
                         return pTB[17];
                     }
@@ -341,15 +341,15 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                 }
                 else if (pBuilding.ResultsParameterBuilding.f_B > 16f)
                 {
-                    if (fqf > 2.5f)
+                    if (fR_f > 2.5f)
                     {
                         return pTB[15];
                     }
-                    else if (fqf > 1.5f)
+                    else if (fR_f > 1.5f)
                     {
                         return pTB[14];
                     }
-                    else if (fqf > 0.5f)
+                    else if (fR_f > 0.5f)
                     {
                         return pTB[13];
                     }
@@ -360,15 +360,15 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                 }
                 else if (pBuilding.ResultsParameterBuilding.f_B > 8f)
                 {
-                    if (fqf > 2.5f)
+                    if (fR_f > 2.5f)
                     {
                         return pTB[11];
                     }
-                    else if (fqf > 1.5f)
+                    else if (fR_f > 1.5f)
                     {
                         return pTB[10];
                     }
-                    else if (fqf > 0.5f)
+                    else if (fR_f > 0.5f)
                     {
                         return pTB[9];
                     }
@@ -379,15 +379,15 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                 }
                 else if (pBuilding.ResultsParameterBuilding.f_B > 4f)
                 {
-                    if (fqf > 2.5f)
+                    if (fR_f > 2.5f)
                     {
                         return pTB[7];
                     }
-                    else if (fqf > 1.5f)
+                    else if (fR_f > 1.5f)
                     {
                         return pTB[6];
                     }
-                    else if (fqf > 0.5f)
+                    else if (fR_f > 0.5f)
                     {
                         return pTB[5];
                     }
@@ -399,15 +399,15 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                 else
                 {
                     //  letztes mögliches Ergebnis
-                    if (fqf > 2.5f)
+                    if (fR_f > 2.5f)
                     {
                         return pTB[3];
                     }
-                    else if (fqf > 1.5f)
+                    else if (fR_f > 1.5f)
                     {
                         return pTB[2];
                     }
-                    else if (fqf > 0.5f)
+                    else if (fR_f > 0.5f)
                     {
                         return pTB[1];
                     }
@@ -423,103 +423,103 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
         /// These band limits are inclusive (≤ 1.5, ≤ 2.5), unlike the strict &gt; used for B and
         /// Rf.
         /// </summary>
-        private float[] GetDirtPerimeterInsulation(float byn)
+        private float[] GetDirtPerimeterInsulation(float pR_WD_RD)
         {
-            if (byn <= 1.5f)
+            if (pR_WD_RD <= 1.5f)
             {
-                return fib;
+                return arfDirtPerimeterInsulation_UpTo1_5;
 
             }
-            else if (byn <= 2.5f)
+            else if (pR_WD_RD <= 2.5f)
             {
-                return fic;
+                return arfDirtPerimeterInsulation_UpTo2_5;
             }
             else
             {
-                return fid;
+                return arfDirtPerimeterInsulation_Above2_5;
             }
 
         }
 
-        private float[] GetPerimeterInsulation(float byo)
+        private float[] GetPerimeterInsulation(float pR_WD_RD)
         {
-            if (byo <= 1.5f)
+            if (pR_WD_RD <= 1.5f)
             {
-                return fie;
+                return arfPerimeterInsulation_UpTo1_5;
             }
-            else if (byo <= 2.5f)
+            else if (pR_WD_RD <= 2.5f)
             {
-                return fif;
+                return arfPerimeterInsulation_UpTo2_5;
             }
             else
             {
-                return fih;
+                return arfPerimeterInsulation_Above2_5;
             }
         }
 
-        private float[] GetDirtColumn(float byp)
+        private float[] GetDirtColumn(float pR_WD_RD)
         {
-            if (byp <= 1.5f)
+            if (pR_WD_RD <= 1.5f)
             {
-                return fii;
+                return arfDirtColumn_UpTo1_5;
             }
-            else if (byp <= 2.5f)
+            else if (pR_WD_RD <= 2.5f)
             {
-                return fij;
+                return arfDirtColumn_UpTo2_5;
             }
             else
             {
-                return fik;
+                return arfDirtColumn_Above2_5;
             }
         }
 
-        private float[] GetWalls(float byq)
+        private float[] GetWalls(float pR_ub)
         {
-            if (byq <= 1.5f)
+            if (pR_ub <= 1.5f)
             {
-                return this.fim;
+                return this.arfWalls_UpTo1_5;
             }
-            else if (byq <= 2.5f)
+            else if (pR_ub <= 2.5f)
             {
-                return fin;
+                return arfWalls_UpTo2_5;
             }
             else
             {
-                return fio;
-            }
-
-        }
-
-        private float[] GetCeilings(float byr)
-        {
-            if (byr <= 1.5f)
-            {
-                return this.fip;
-            }
-            else if (byr <= 2.5f)
-            {
-                return fiq;
-            }
-            else
-            {
-                return fir;
+                return arfWalls_Above2_5;
             }
 
         }
 
-        private float[] GetInnerColum(float bys)
+        private float[] GetCeilings(float pR_ub)
         {
-            if (bys <= 1.5f)
+            if (pR_ub <= 1.5f)
             {
-                return fis;
+                return this.arfCeilings_UpTo1_5;
             }
-            else if (bys <= 2.5f)
+            else if (pR_ub <= 2.5f)
             {
-                return fit;
+                return arfCeilings_UpTo2_5;
             }
             else
             {
-                return fiu;
+                return arfCeilings_Above2_5;
+            }
+
+        }
+
+        private float[] GetInnerColum(float pR_ub)
+        {
+            if (pR_ub <= 1.5f)
+            {
+                return arfInnerColumn_UpTo1_5;
+            }
+            else if (pR_ub <= 2.5f)
+            {
+                return arfInnerColumn_UpTo2_5;
+            }
+            else
+            {
+                return arfInnerColumn_Above2_5;
             }
         }
 
