@@ -14,10 +14,10 @@ namespace FenraRio.CalculationEnEV09
         internal IBrivaLio m_calculatorInterface;
 
         protected internal Supplement2CalculationEnEV09(BeldeRen.AdditionalInterfaces pAdditionalInterfaces
-                            , IBeldeRenBase pnav)
-            : base(pAdditionalInterfaces, pnav)
+                            , IBeldeRenBase pNavigator)
+            : base(pAdditionalInterfaces, pNavigator)
         {
-            m_calculatorInterface = pnav as IBrivaLio;
+            m_calculatorInterface = pNavigator as IBrivaLio;
         }
 
         protected internal override void SetEnEVResults(DIN18599Building pBuilding)
