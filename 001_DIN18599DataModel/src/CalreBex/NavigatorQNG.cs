@@ -74,7 +74,7 @@ namespace CalreBex
             // Codes are assigned before parsing, since the parse step collects data by strQNGCode.
             AssignQNGCodes(pBuilding);
 
-            DBRechenwerttabelle fug = null;
+            DBRechenwerttabelle rechenwert = null;
 
             try
             {
@@ -88,12 +88,12 @@ namespace CalreBex
                     {
                         continue;
                     }
-                    fug = DataAdmin.GetRechenwertByCode(pData.strQNGCode);
+                    rechenwert = DataAdmin.GetRechenwertByCode(pData.strQNGCode);
                     // A material whose code has no table entry is silently left out of both impact
                     // and mass.
-                    if (fug != null)
+                    if (rechenwert != null)
                     {
-                        ImpactCalculator.CalculateImpactProducts(pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, fug, pData, false);
+                        ImpactCalculator.CalculateImpactProducts(pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, rechenwert, pData, false);
                         BuildingMassCalculator.CalculateBuildingMassTotalAndOnlyRenewable(pBuilding, pData);
                     }
                 }
@@ -123,16 +123,16 @@ namespace CalreBex
                 }
                 foreach (LCACalculationData pData in pBuilding.EnergyResultsLCA.theLCACalculationData_Energysources)
                 {
-                    fug = DataAdmin.GetRechenwertByCode(pData.strQNGCode);
-                    if (fug != null)
+                    rechenwert = DataAdmin.GetRechenwertByCode(pData.strQNGCode);
+                    if (rechenwert != null)
                     {
                         // An energy source keeps its own name and takes the table name only when
                         // its name is empty.
                         if (pData.strName == "")
                         {
-                            pData.strName = fug.name;
+                            pData.strName = rechenwert.name;
                         }
-                        ImpactCalculator.CalculateImpactEnergyDemandB6_1(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, fug, DataAdmin.activePValueTable, pData);
+                        ImpactCalculator.CalculateImpactEnergyDemandB6_1(pBuilding.EnergyResultsLCA, pBuilding.EnergyResultsLCA.theResultsBuildingAsIs, rechenwert, DataAdmin.activePValueTable, pData);
                         // B6_2 and B6_3 run only for the electricity dataset named in the version
                         // annotations.
                         if (pData.strQNGCode == DataAdmin.activePValueTable.DatasetID_Electrical)
@@ -213,7 +213,7 @@ namespace CalreBex
                 return;
             }
             string curQNGCode = "";
-            DBRechenwerttabelle fug = null;
+            DBRechenwerttabelle rechenwert = null;
             foreach (LCACalculationData pData in pDatas)
             {
                 curQNGCode = pData.strQNGCode_design;
@@ -221,10 +221,10 @@ namespace CalreBex
                 {
                     curQNGCode = pData.strQNGCode;
                 }
-                fug = DataAdmin.GetRechenwertByCode(curQNGCode);
-                if (fug != null)
+                rechenwert = DataAdmin.GetRechenwertByCode(curQNGCode);
+                if (rechenwert != null)
                 {
-                    pData.strQNGName = fug.name;
+                    pData.strQNGName = rechenwert.name;
                 }
             }
         }

@@ -71,29 +71,29 @@ namespace CalreBex.Parser
 
             foreach (var le in results.OtherEnergySourcesByEnergyCarrier_HI)
             {
-                P1EnergySource sc = building.GetEnergySource(le.strEnergySourceID);
+                P1EnergySource energySource = building.GetEnergySource(le.strEnergySourceID);
                 // A carrier with a design code is keyed by that code and named from the Rechenwert
                 // table. A carrier without one keeps its own source ID and model name.
                 // GetQNGCodeFromEnergysource maps that ID later.
-                if (sc.strQNGCode_design != "")
+                if (energySource.strQNGCode_design != "")
                 {
                     // Carriers that share the same design code are summed under that code. A source
                     // ID that equals another source's code can still make Add below fail.
                     // GetAllCodesFromBuilding then catches and reports the exception.
-                    if (pDictionary_EnergySourcesAndDemand.ContainsKey(sc.strQNGCode_design))
+                    if (pDictionary_EnergySourcesAndDemand.ContainsKey(energySource.strQNGCode_design))
                     {
-                        pDictionary_EnergySourcesAndDemand[sc.strQNGCode_design] += le.fValue;
+                        pDictionary_EnergySourcesAndDemand[energySource.strQNGCode_design] += le.fValue;
                     }
                     else
                     {
-                        pDictionary_EnergySourcesAndDemand.Add(sc.strQNGCode_design, le.fValue);
+                        pDictionary_EnergySourcesAndDemand.Add(energySource.strQNGCode_design, le.fValue);
                     }
-                    if (dicEnergySources.ContainsKey(sc.strQNGCode_design) == false)
+                    if (dicEnergySources.ContainsKey(energySource.strQNGCode_design) == false)
                     {
-                        DBRechenwerttabelle rw = dataAdminQNG.GetRechenwertByCode(sc.strQNGCode_design);
+                        DBRechenwerttabelle rw = dataAdminQNG.GetRechenwertByCode(energySource.strQNGCode_design);
                         if (rw != null)
                         {
-                            dicEnergySources.Add(sc.strQNGCode_design, rw.name);
+                            dicEnergySources.Add(energySource.strQNGCode_design, rw.name);
                         }
                     }
                 }
@@ -102,7 +102,7 @@ namespace CalreBex.Parser
                     pDictionary_EnergySourcesAndDemand.Add(le.strEnergySourceID, le.fValue);
                     if (dicEnergySources.ContainsKey(le.strEnergySourceID) == false)
                     {
-                        dicEnergySources.Add(le.strEnergySourceID, sc.strName);
+                        dicEnergySources.Add(le.strEnergySourceID, energySource.strName);
                     }
                 }
             }
@@ -589,7 +589,7 @@ namespace CalreBex.Parser
                 return;
             }
 
-            LCAMaterial zp = null;
+            LCAMaterial material = null;
             LCAMaterial zp3 = null;
             float material1_percentage = 1;
             float material2_percentage = 0;
@@ -602,7 +602,7 @@ namespace CalreBex.Parser
                 material1_percentage = 1;
                 material2_percentage = 0;
 
-                zp = additionalInputLCA.GetMaterialByID(l.IDOfMaterial);
+                material = additionalInputLCA.GetMaterialByID(l.IDOfMaterial);
                 if (l.IsCompartmentedlayer)
                 {
                     zp3 = additionalInputLCA.GetMaterialByID(l.IDOfMaterial2);
@@ -633,17 +633,17 @@ namespace CalreBex.Parser
                     }
                 }
 
-                if (zp != null)
+                if (material != null)
                 {
                     lca = new LCACalculationData()
                     {
-                        strObjectID = zp.strObjectID,
-                        strName = zp.strName,
+                        strObjectID = material.strObjectID,
+                        strName = material.strName,
                         fThickness = l.Thickness,
                         fArea = area,
                         fVolume = l.Thickness * area * material1_percentage,
                         iTechnicalLifetime = l.TechnicalLifeTime,
-                        strQNGCode = zp.strQNGCode,
+                        strQNGCode = material.strQNGCode,
                         strAdditionalInfo = constructionElement.strObjectID,
                         strAdditionalInfo2 = constructionElement.strName,
                         strAdditionalInfo3 = l.IDOfMaterial,
