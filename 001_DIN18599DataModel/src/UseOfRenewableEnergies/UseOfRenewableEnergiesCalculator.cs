@@ -39,12 +39,12 @@ namespace UseOfRenewableEnergies
         {
             if (this.HasHeatRecovery())
             {
-                Supplement2MeasureHeatRecovery ics = new Supplement2MeasureHeatRecovery(supplement2Input.bIsExistingPublicBuilding);
-                ics.fQ_outg_mitWRG = this.GetHeatOutputWithHeatRecovery(building);
+                Supplement2MeasureHeatRecovery heatRecoveryMeasure = new Supplement2MeasureHeatRecovery(supplement2Input.bIsExistingPublicBuilding);
+                heatRecoveryMeasure.fQ_outg_mitWRG = this.GetHeatOutputWithHeatRecovery(building);
                 // A heat recovery measure is proposed only when it strictly lowers the generation
                 // output; an equal value adds nothing.
-                if (ics.fQ_outg_mitWRG < supplement2Result.fQ_outg)
-                    supplement2Result.Measures.Add(ics);
+                if (heatRecoveryMeasure.fQ_outg_mitWRG < supplement2Result.fQ_outg)
+                    supplement2Result.Measures.Add(heatRecoveryMeasure);
             }
         }
 

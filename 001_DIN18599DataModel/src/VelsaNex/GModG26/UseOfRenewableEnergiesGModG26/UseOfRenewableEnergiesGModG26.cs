@@ -2411,14 +2411,14 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
             {
                 if(interrelation.strIDUnit == pHVACSystemUnit.strObjectID)
                 {
-                    P5HeatWaterForChillerCircuit hwor = clonedBuildingForIntBoolCalculation.CircuitHeatWaterChiller[interrelation.strIDCircuit] as P5HeatWaterForChillerCircuit;
+                    P5HeatWaterForChillerCircuit heatWaterCircuit = clonedBuildingForIntBoolCalculation.CircuitHeatWaterChiller[interrelation.strIDCircuit] as P5HeatWaterForChillerCircuit;
 
-                    if(hwor!=null)
+                    if(heatWaterCircuit!=null)
                     {
                         // Zähler = sum ( Beitrag_Kreislauf_zu_Lufttechnik * Beitrag_Kälteerzeugung  Fraktion der Kälte für die HW-Erzeugung  * tatsächlicher Bedarf der Lufttechnik)
                         float fFractionChillingHW = interrelation.fContribution;
 
-                        foreach(P5HeatEmissionComponent emission in hwor.Emissions)
+                        foreach(P5HeatEmissionComponent emission in heatWaterCircuit.Emissions)
                         {
                             float fFraction = emission.fContribution;
                             P7ColdGenerationUnit unit = clonedBuildingForIntBoolCalculation.GetUnitCooling(emission.strIDLink);
