@@ -118,17 +118,17 @@ namespace DIN18599P3Calculator
             {
                 // Each monthly total is the usage part (nutz) plus the non-usage part (we). For
                 // example, 120 + 30 gives 150 for that month.
-                for (int et = 0; et < 12; et++) // monatsweise
+                for (int month = 0; month < 12; month++) // monatsweise
                 {
-                    unit.P3ResultsForUnit.fQ_V_h_b[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].fQ_V_h_b + unit.P3ResultsForUnit.ResultsAC_we[et].fQ_V_h_b;
-                    unit.P3ResultsForUnit.fQ_V_c_b[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].fQ_V_c_b + unit.P3ResultsForUnit.ResultsAC_we[et].fQ_V_c_b;
-                    unit.P3ResultsForUnit.fQ_V_St_b[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].fQ_V_St_b + unit.P3ResultsForUnit.ResultsAC_we[et].fQ_V_St_b;
+                    unit.P3ResultsForUnit.fQ_V_h_b[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_h_b + unit.P3ResultsForUnit.ResultsAC_we[month].fQ_V_h_b;
+                    unit.P3ResultsForUnit.fQ_V_c_b[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_c_b + unit.P3ResultsForUnit.ResultsAC_we[month].fQ_V_c_b;
+                    unit.P3ResultsForUnit.fQ_V_St_b[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_St_b + unit.P3ResultsForUnit.ResultsAC_we[month].fQ_V_St_b;
 
-                    unit.P3ResultsForUnit.ft_H[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].ft_H + unit.P3ResultsForUnit.ResultsAC_we[et].ft_H;
-                    unit.P3ResultsForUnit.ft_C[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].ft_C + unit.P3ResultsForUnit.ResultsAC_we[et].ft_C;
-                    unit.P3ResultsForUnit.ft_St[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].ft_St + unit.P3ResultsForUnit.ResultsAC_we[et].ft_St;
-                    unit.P3ResultsForUnit.ft_WRG[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].ft_WRG + unit.P3ResultsForUnit.ResultsAC_we[et].ft_WRG;
-                    unit.P3ResultsForUnit.ft_VB[et] = unit.P3ResultsForUnit.ResultsAC_nutz[et].ft_VB + unit.P3ResultsForUnit.ResultsAC_we[et].ft_VB;
+                    unit.P3ResultsForUnit.ft_H[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].ft_H + unit.P3ResultsForUnit.ResultsAC_we[month].ft_H;
+                    unit.P3ResultsForUnit.ft_C[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].ft_C + unit.P3ResultsForUnit.ResultsAC_we[month].ft_C;
+                    unit.P3ResultsForUnit.ft_St[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].ft_St + unit.P3ResultsForUnit.ResultsAC_we[month].ft_St;
+                    unit.P3ResultsForUnit.ft_WRG[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].ft_WRG + unit.P3ResultsForUnit.ResultsAC_we[month].ft_WRG;
+                    unit.P3ResultsForUnit.ft_VB[month] = unit.P3ResultsForUnit.ResultsAC_nutz[month].ft_VB + unit.P3ResultsForUnit.ResultsAC_we[month].ft_VB;
                 }
                 // AddUp is called only after all twelve months are written, so the totals include
                 // every month.

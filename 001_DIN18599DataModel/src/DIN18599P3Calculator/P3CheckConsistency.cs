@@ -377,43 +377,43 @@ namespace DIN18599P3Calculator
             {
                 // Unit sums are zeroed before accumulation, because the code below only adds with
                 // +=.
-                for (int we = 0; we < 12; we++)
+                for (int month = 0; month < 12; month++)
                 {
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fQ_V_h_b = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fQ_V_c_b = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fQ_V_St_b = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fQ_v_E_ABL_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fQ_v_E_ZUL_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fQ_V_E_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].ft_H = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].ft_C = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].ft_St = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].ft_WRG = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].ft_VB = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fVdot_mech_b_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fVdot_mech_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fVdot_ABL = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fSumVdot_ZUL = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fSumVdot_ABL = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_nutz[we].fVdot_mech_max_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_h_b = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_c_b = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_St_b = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fQ_v_E_ABL_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fQ_v_E_ZUL_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fQ_V_E_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].ft_H = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].ft_C = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].ft_St = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].ft_WRG = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].ft_VB = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fVdot_mech_b_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fVdot_mech_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fVdot_ABL = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fSumVdot_ZUL = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fSumVdot_ABL = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_nutz[month].fVdot_mech_max_m = 0;
 
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fQ_V_h_b = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fQ_V_c_b = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fQ_V_St_b = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fQ_v_E_ABL_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fQ_v_E_ZUL_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fQ_V_E_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].ft_H = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].ft_C = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].ft_St = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].ft_WRG = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].ft_VB = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fVdot_mech_b_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fVdot_mech_m = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fVdot_ABL = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fSumVdot_ZUL = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fSumVdot_ABL = 0;
-                    xAC.P3ResultsForUnit.ResultsAC_we[we].fVdot_mech_max_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fQ_V_h_b = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fQ_V_c_b = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fQ_V_St_b = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fQ_v_E_ABL_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fQ_v_E_ZUL_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fQ_V_E_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].ft_H = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].ft_C = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].ft_St = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].ft_WRG = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].ft_VB = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fVdot_mech_b_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fVdot_mech_m = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fVdot_ABL = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fSumVdot_ZUL = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fSumVdot_ABL = 0;
+                    xAC.P3ResultsForUnit.ResultsAC_we[month].fVdot_mech_max_m = 0;
                 }
                 xAC.P3ResultsForUnit.fVdot_ac_ZUL = 0;
                 xAC.P3ResultsForUnit.fVdot_ac_ABL = 0;
@@ -459,25 +459,25 @@ namespace DIN18599P3Calculator
                             xFacCorrOperatingTime = (xFacCorrOperatingTime * xZone.ResultsParameterZone.fd_op_a) / xUnitP3Res.fd_op_a;
                             xFacCorrOperatingTimeWe = xFacCorrOperatingTime;
                         }
-                        for (int we = 0; we < 12; we++)
+                        for (int month = 0; month < 12; month++)
                         {
                             // Each zone contributes its flows weighted by its connection share and
                             // the operating-time factor.
-                            xUnitP3Res.ResultsAC_nutz[we].fVdot_mech_b_m += xP3ResZone.ResultsAC_nutz[we].fVdot_mech_b_m * xFacConnectedZoneSystem * xFacCorrOperatingTime;
-                            xUnitP3Res.ResultsAC_nutz[we].fVdot_mech_m += xP3ResZone.ResultsAC_nutz[we].fVdot_mech_m * xFacConnectedZoneSystem * xFacCorrOperatingTime;
-                            xUnitP3Res.ResultsAC_nutz[we].fVdot_ABL += xP3ResZone.ResultsAC_nutz[we].fVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
+                            xUnitP3Res.ResultsAC_nutz[month].fVdot_mech_b_m += xP3ResZone.ResultsAC_nutz[month].fVdot_mech_b_m * xFacConnectedZoneSystem * xFacCorrOperatingTime;
+                            xUnitP3Res.ResultsAC_nutz[month].fVdot_mech_m += xP3ResZone.ResultsAC_nutz[month].fVdot_mech_m * xFacConnectedZoneSystem * xFacCorrOperatingTime;
+                            xUnitP3Res.ResultsAC_nutz[month].fVdot_ABL += xP3ResZone.ResultsAC_nutz[month].fVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
 
-                            xUnitP3Res.ResultsAC_nutz[we].fSumVdot_ZUL += xP3ResZone.ResultsAC_nutz[we].fSumVdot_ZUL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
-                            xUnitP3Res.ResultsAC_nutz[we].fSumVdot_ABL += xP3ResZone.ResultsAC_nutz[we].fSumVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
-                            xUnitP3Res.ResultsAC_nutz[we].fVdot_mech_max_m += xP3ResZone.ResultsAC_nutz[we].fVdot_mech_max_m * xFacConnectedZoneSystem * xFacCorrOperatingTime;
+                            xUnitP3Res.ResultsAC_nutz[month].fSumVdot_ZUL += xP3ResZone.ResultsAC_nutz[month].fSumVdot_ZUL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
+                            xUnitP3Res.ResultsAC_nutz[month].fSumVdot_ABL += xP3ResZone.ResultsAC_nutz[month].fSumVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
+                            xUnitP3Res.ResultsAC_nutz[month].fVdot_mech_max_m += xP3ResZone.ResultsAC_nutz[month].fVdot_mech_max_m * xFacConnectedZoneSystem * xFacCorrOperatingTime;
 
-                            xUnitP3Res.ResultsAC_we[we].fVdot_mech_b_m += xP3ResZone.ResultsAC_we[we].fVdot_mech_b_m * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
-                            xUnitP3Res.ResultsAC_we[we].fVdot_mech_m += xP3ResZone.ResultsAC_we[we].fVdot_mech_m * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
-                            xUnitP3Res.ResultsAC_we[we].fVdot_ABL += xP3ResZone.ResultsAC_we[we].fVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
+                            xUnitP3Res.ResultsAC_we[month].fVdot_mech_b_m += xP3ResZone.ResultsAC_we[month].fVdot_mech_b_m * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
+                            xUnitP3Res.ResultsAC_we[month].fVdot_mech_m += xP3ResZone.ResultsAC_we[month].fVdot_mech_m * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
+                            xUnitP3Res.ResultsAC_we[month].fVdot_ABL += xP3ResZone.ResultsAC_we[month].fVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
 
-                            xUnitP3Res.ResultsAC_we[we].fSumVdot_ZUL += xP3ResZone.ResultsAC_we[we].fSumVdot_ZUL * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
-                            xUnitP3Res.ResultsAC_we[we].fSumVdot_ABL += xP3ResZone.ResultsAC_we[we].fSumVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
-                            xUnitP3Res.ResultsAC_we[we].fVdot_mech_max_m += xP3ResZone.ResultsAC_we[we].fVdot_mech_max_m * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
+                            xUnitP3Res.ResultsAC_we[month].fSumVdot_ZUL += xP3ResZone.ResultsAC_we[month].fSumVdot_ZUL * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
+                            xUnitP3Res.ResultsAC_we[month].fSumVdot_ABL += xP3ResZone.ResultsAC_we[month].fSumVdot_ABL * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
+                            xUnitP3Res.ResultsAC_we[month].fVdot_mech_max_m += xP3ResZone.ResultsAC_we[month].fVdot_mech_max_m * xFacConnectedZoneSystem * xFacCorrOperatingTimeWe;
                         }
 
                         xUnitP3Res.fVdot_ac_ZUL += xP3ResZone.fVdot_ac_ZUL * xFacConnectedZoneSystem * xFacCorrOperatingTime;
@@ -542,15 +542,15 @@ namespace DIN18599P3Calculator
                         if ((xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.fd_op_a < xZone.ResultsParameterZone.fd_op_a)
                         { (xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.fd_op_a = xZone.ResultsParameterZone.fd_op_a; }
 
-                        for (int we = 0; we < 12; we++)
+                        for (int month = 0; month < 12; month++)
                         {
-                            if ((xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_nutz[we] < xZone.ResultsParameterZone.d_nutz[we])
+                            if ((xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_nutz[month] < xZone.ResultsParameterZone.d_nutz[month])
                             {
-                                (xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_nutz[we] = xZone.ResultsParameterZone.d_nutz[we];
+                                (xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_nutz[month] = xZone.ResultsParameterZone.d_nutz[month];
                             }
-                            if ((xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_we[we] < xZone.ResultsParameterZone.d_we[we])
+                            if ((xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_we[month] < xZone.ResultsParameterZone.d_we[month])
                             {
-                                (xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_we[we] = xZone.ResultsParameterZone.d_we[we];
+                                (xConnectedUnit.Unit as P7ACSystemUnit).P3ResultsForUnit.d_we[month] = xZone.ResultsParameterZone.d_we[month];
                             }
                         }
                     }
@@ -624,7 +624,7 @@ namespace DIN18599P3Calculator
                         {
                             xFacCorrOperatingTime = 1f;
                         }
-                        for (int we = 0; we < 12; we++)
+                        for (int month = 0; month < 12; month++)
                         {
                             xFacConnectedZoneSystemSupplyAir = 0;
                             xFacConnectedZoneSystemExhaustAir = 0;
@@ -633,55 +633,55 @@ namespace DIN18599P3Calculator
                             // A zone's share of unit energy equals its part of the unit flow.
                             // Example: a zone flow of 300 in a unit flow of 1200 gives 0.25. A
                             // unit flow of zero leaves the share at 0.
-                            if (xUnitP3Res.ResultsAC_nutz[we].fVdot_mech_b_m > 0)
+                            if (xUnitP3Res.ResultsAC_nutz[month].fVdot_mech_b_m > 0)
                             {
-                                xFacConnectedZoneSystemSupplyAir = xP3ResZone.ResultsAC_nutz[we].fVdot_mech_b_m / xUnitP3Res.ResultsAC_nutz[we].fVdot_mech_b_m;
+                                xFacConnectedZoneSystemSupplyAir = xP3ResZone.ResultsAC_nutz[month].fVdot_mech_b_m / xUnitP3Res.ResultsAC_nutz[month].fVdot_mech_b_m;
                             }
-                            if (xUnitP3Res.ResultsAC_nutz[we].fVdot_ABL > 0)
+                            if (xUnitP3Res.ResultsAC_nutz[month].fVdot_ABL > 0)
                             {
-                                xFacConnectedZoneSystemExhaustAir = xP3ResZone.ResultsAC_nutz[we].fVdot_ABL / xUnitP3Res.ResultsAC_nutz[we].fVdot_ABL;
+                                xFacConnectedZoneSystemExhaustAir = xP3ResZone.ResultsAC_nutz[month].fVdot_ABL / xUnitP3Res.ResultsAC_nutz[month].fVdot_ABL;
                             }
-                            if (xUnitP3Res.ResultsAC_we[we].fVdot_mech_b_m > 0)
+                            if (xUnitP3Res.ResultsAC_we[month].fVdot_mech_b_m > 0)
                             {
-                                xFacConnectedZoneSystemSupplyAir_we = xP3ResZone.ResultsAC_we[we].fVdot_mech_b_m / xUnitP3Res.ResultsAC_we[we].fVdot_mech_b_m;
+                                xFacConnectedZoneSystemSupplyAir_we = xP3ResZone.ResultsAC_we[month].fVdot_mech_b_m / xUnitP3Res.ResultsAC_we[month].fVdot_mech_b_m;
                             }
-                            if (xUnitP3Res.ResultsAC_we[we].fVdot_ABL > 0)
+                            if (xUnitP3Res.ResultsAC_we[month].fVdot_ABL > 0)
                             {
-                                xFacConnectedZoneSystemExhaustAir_we = xP3ResZone.ResultsAC_we[we].fVdot_ABL / xUnitP3Res.ResultsAC_we[we].fVdot_ABL;
+                                xFacConnectedZoneSystemExhaustAir_we = xP3ResZone.ResultsAC_we[month].fVdot_ABL / xUnitP3Res.ResultsAC_we[month].fVdot_ABL;
                             }
 
-                            xP3ResZone.fQ_V_E_m[we] += xUnitP3Res.ResultsAC_nutz[we].fQ_v_E_ZUL_m * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
-                            xP3ResZone.fQ_V_E_m[we] += xUnitP3Res.ResultsAC_nutz[we].fQ_v_E_ABL_m * xFacConnectedZoneSystemExhaustAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                            xP3ResZone.fQ_V_E_m[month] += xUnitP3Res.ResultsAC_nutz[month].fQ_v_E_ZUL_m * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                            xP3ResZone.fQ_V_E_m[month] += xUnitP3Res.ResultsAC_nutz[month].fQ_v_E_ABL_m * xFacConnectedZoneSystemExhaustAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
 
-                            xP3ResZone.fQ_V_E_m[we] += xUnitP3Res.ResultsAC_we[we].fQ_v_E_ZUL_m * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
-                            xP3ResZone.fQ_V_E_m[we] += xUnitP3Res.ResultsAC_we[we].fQ_v_E_ABL_m * xFacConnectedZoneSystemExhaustAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                            xP3ResZone.fQ_V_E_m[month] += xUnitP3Res.ResultsAC_we[month].fQ_v_E_ZUL_m * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                            xP3ResZone.fQ_V_E_m[month] += xUnitP3Res.ResultsAC_we[month].fQ_v_E_ABL_m * xFacConnectedZoneSystemExhaustAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
 
                             if (xCurrentResZoneMechVent.bWithHeating)
                             {
-                                xP3ResZone.fQ_V_h_b[we] += xUnitP3Res.ResultsAC_nutz[we].fQ_V_h_b * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
-                                xP3ResZone.fQ_V_h_b[we] += xUnitP3Res.ResultsAC_we[we].fQ_V_h_b * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                                xP3ResZone.fQ_V_h_b[month] += xUnitP3Res.ResultsAC_nutz[month].fQ_V_h_b * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                                xP3ResZone.fQ_V_h_b[month] += xUnitP3Res.ResultsAC_we[month].fQ_V_h_b * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
 
                                 // Operating hours are added unweighted, once per connection.
-                                xP3ResZone.ft_H[we] += xUnitP3Res.ResultsAC_nutz[we].ft_H;
-                                xP3ResZone.ft_H[we] += xUnitP3Res.ResultsAC_we[we].ft_H;
+                                xP3ResZone.ft_H[month] += xUnitP3Res.ResultsAC_nutz[month].ft_H;
+                                xP3ResZone.ft_H[month] += xUnitP3Res.ResultsAC_we[month].ft_H;
                             }
 
                             if (xCurrentResZoneMechVent.bWithCooling)
                             {
-                                xP3ResZone.fQ_V_c_b[we] += xUnitP3Res.ResultsAC_nutz[we].fQ_V_c_b * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
-                                xP3ResZone.fQ_V_c_b[we] += xUnitP3Res.ResultsAC_we[we].fQ_V_c_b * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                                xP3ResZone.fQ_V_c_b[month] += xUnitP3Res.ResultsAC_nutz[month].fQ_V_c_b * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                                xP3ResZone.fQ_V_c_b[month] += xUnitP3Res.ResultsAC_we[month].fQ_V_c_b * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
 
-                                xP3ResZone.ft_C[we] += xUnitP3Res.ResultsAC_nutz[we].ft_C;
-                                xP3ResZone.ft_C[we] += xUnitP3Res.ResultsAC_we[we].ft_C;
+                                xP3ResZone.ft_C[month] += xUnitP3Res.ResultsAC_nutz[month].ft_C;
+                                xP3ResZone.ft_C[month] += xUnitP3Res.ResultsAC_we[month].ft_C;
                             }
 
                             if (xCurrentResZoneMechVent.bWithHumidification)
                             {
-                                xP3ResZone.fQ_V_St_b[we] += xUnitP3Res.ResultsAC_nutz[we].fQ_V_St_b * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
-                                xP3ResZone.fQ_V_St_b[we] += xUnitP3Res.ResultsAC_we[we].fQ_V_St_b * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                                xP3ResZone.fQ_V_St_b[month] += xUnitP3Res.ResultsAC_nutz[month].fQ_V_St_b * xFacConnectedZoneSystemSupplyAir * xFacCorrOperatingTime * xFacConnectedZoneSystem;
+                                xP3ResZone.fQ_V_St_b[month] += xUnitP3Res.ResultsAC_we[month].fQ_V_St_b * xFacConnectedZoneSystemSupplyAir_we * xFacCorrOperatingTime * xFacConnectedZoneSystem;
 
-                                xP3ResZone.ft_St[we] += xUnitP3Res.ResultsAC_nutz[we].ft_St;
-                                xP3ResZone.ft_St[we] += xUnitP3Res.ResultsAC_we[we].ft_St;
+                                xP3ResZone.ft_St[month] += xUnitP3Res.ResultsAC_nutz[month].ft_St;
+                                xP3ResZone.ft_St[month] += xUnitP3Res.ResultsAC_we[month].ft_St;
                             }
                         }
 
@@ -946,10 +946,10 @@ namespace DIN18599P3Calculator
 
             bool xNoACSystem_VentSupply = ((xZoneVent.MechanicalVentilationForNonResZone.fVdot_ac_ZUL_Design < 0.0001f));
             float xMaxVal = 0f;
-            for (short we = 0; we < 12; we++)
+            for (short month = 0; month < 12; month++)
             {
-                xUsedP3Result = xP3Result.ResultsAC_nutz[we];
-                xQ_j_Aj = pZone.P2Results.Q_c_b_a.Q_b_mth[we].Q_b_nutz;
+                xUsedP3Result = xP3Result.ResultsAC_nutz[month];
+                xQ_j_Aj = pZone.P2Results.Q_c_b_a.Q_b_mth[month].Q_b_nutz;
                 if (pIsFirstRun)
                 {
                     // First run sizes the cooling reference flow from the zone's peak cooling
@@ -971,7 +971,7 @@ namespace DIN18599P3Calculator
                     xVRefCooling = xUsedP3Result.fVdot_mech_max_m;
                 }
                 xRho_c_e = (0.34f * (xQ_j_Aj.ftheta_i - xQ_j_Aj.H_V.ftheta_V_mech));
-                xD = pZone.ResultsParameterZone.d_nutz[we];
+                xD = pZone.ResultsParameterZone.d_nutz[month];
 
                 // A zero operating time or a zero temperature gap would divide by zero, so the
                 // zone then keeps only its base flow.
@@ -1010,10 +1010,10 @@ namespace DIN18599P3Calculator
                 // ventilation keeps running during them.
                 if (xIsOpenMonthSummer)
                 {
-                    xUsedP3Result = xP3Result.ResultsAC_we[we];
-                    xQ_j_Aj = pZone.P2Results.Q_c_b_a.Q_b_mth[we].Q_b_we;
+                    xUsedP3Result = xP3Result.ResultsAC_we[month];
+                    xQ_j_Aj = pZone.P2Results.Q_c_b_a.Q_b_mth[month].Q_b_we;
                     xRho_c_e = (0.34f * (xQ_j_Aj.ftheta_i - xQ_j_Aj.H_V.ftheta_V_mech));
-                    xD = pZone.ResultsParameterZone.d_we[we];
+                    xD = pZone.ResultsParameterZone.d_we[month];
 
                     if (xFacCorrOperatingTime * xRho_c_e != 0)
                     {

@@ -39,9 +39,9 @@ namespace SyraTia.P58Calculator2018
                     );
                 // Keep a copy of the heat output before storage and pipe losses are added, so
                 // later steps can tell the raw demand from the loaded total.
-                for (int cn = 0; cn < 12; cn++)
+                for (int month = 0; month < 12; month++)
                 {
-                    unit.OperatingData.Monthly[cn].fQ_x_outg_total = unit.OperatingData.Monthly[cn].fQ_x_outg;
+                    unit.OperatingData.Monthly[month].fQ_x_outg_total = unit.OperatingData.Monthly[month].fQ_x_outg;
                 }
 
                 foreach (P58StorageComponent store in unit.Storage)
@@ -50,9 +50,9 @@ namespace SyraTia.P58Calculator2018
                     // before generation; generator-specific temperatures are set in the generator
                     // loop below.
                     m_CalculatorOperatingData.CalcMediumTemperature(unit.OperatingData, null);
-                    for (Int16 cn = 0; cn < 12; cn++)
+                    for (Int16 month = 0; month < 12; month++)
                     {
-                        store.AmbientTemperature.ft_h[cn] = unit.OperatingData.Monthly[cn].ft_x;
+                        store.AmbientTemperature.ft_h[month] = unit.OperatingData.Monthly[month].ft_x;
                     }
                     // Monthly node temperatures are copied in first, then the ambient temperature
                     // is derived from the ambient type; storage losses depend on both.
@@ -68,7 +68,7 @@ namespace SyraTia.P58Calculator2018
                                 P58HeatGeneratorSolarComponent solar = (P58HeatGeneratorSolarComponent)g;
                                 if (solar.enumStorageType == P58HeatGeneratorSolarComponent.StorageType.Single)
                                 {
-                                    for (Int16 cn = 0; cn < 12; cn++)
+                                    for (Int16 month = 0; month < 12; month++)
                                     {
                                         P58StorageComponent storageDHW = solar.LinkedStorageHeating;
                                         Single partDHW = 0;
@@ -77,30 +77,30 @@ namespace SyraTia.P58Calculator2018
                                         // unit is based on that unit's DHW output plus this unit's
                                         // heating total for the month; the sum must be positive to
                                         // divide.
-                                        if (solar.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w.outg +
-                                            unit.ResultsEnergy.Monthly[cn].fValue > 0)
+                                        if (solar.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w.outg +
+                                            unit.ResultsEnergy.Monthly[month].fValue > 0)
                                         {
                                             // partDHW is multiplied by 0, so it is always 0 and
                                             // the transfers below move nothing; the guard above
                                             // still keeps the divisor positive whenever the
                                             // quotient is evaluated.
-                                            partDHW = 0 * solar.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w.outg
-                                                / (solar.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w.outg +
-                                                unit.ResultsEnergy.Monthly[cn].fValue);
+                                            partDHW = 0 * solar.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w.outg
+                                                / (solar.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w.outg +
+                                                unit.ResultsEnergy.Monthly[month].fValue);
 
                                             // Whatever is moved to the DHW unit is subtracted from
                                             // the storage result, so the total loss across both
                                             // units stays the same.
-                                            actual = storageDHW.ResultsEnergy.fQ_x[cn] * partDHW;
-                                            solar.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w.s += actual;
-                                            solar.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg += actual;
-                                            storageDHW.ResultsEnergy.fQ_x[cn] -= actual;
+                                            actual = storageDHW.ResultsEnergy.fQ_x[month] * partDHW;
+                                            solar.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w.s += actual;
+                                            solar.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg += actual;
+                                            storageDHW.ResultsEnergy.fQ_x[month] -= actual;
 
                                             // Auxiliary energy is split with the same share as the
                                             // heat loss, keeping the two consistent.
-                                            actual = storageDHW.ResultsEnergy.fQ_x_aux[cn] * partDHW;
-                                            solar.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w_aux.s_aux += actual;
-                                            storageDHW.ResultsEnergy.fQ_x_aux[cn] -= actual;
+                                            actual = storageDHW.ResultsEnergy.fQ_x_aux[month] * partDHW;
+                                            solar.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w_aux.s_aux += actual;
+                                            storageDHW.ResultsEnergy.fQ_x_aux[month] -= actual;
                                         }
 
                                     }
@@ -111,12 +111,12 @@ namespace SyraTia.P58Calculator2018
                             }
                         }
                     }
-                    for (Int16 cn = 0; cn < 12; cn++)
+                    for (Int16 month = 0; month < 12; month++)
                     {
                         // Storage losses raise the heat the generators must deliver, in both the
                         // operating data and the energy results.
-                        unit.OperatingData.Monthly[cn].fQ_x_outg += store.ResultsEnergy.fQ_x[cn];
-                        unit.ResultsEnergy.Monthly[cn].fQ_h.outg += store.ResultsEnergy.fQ_x[cn];
+                        unit.OperatingData.Monthly[month].fQ_x_outg += store.ResultsEnergy.fQ_x[month];
+                        unit.ResultsEnergy.Monthly[month].fQ_h.outg += store.ResultsEnergy.fQ_x[month];
                     }
                 }
 
@@ -128,26 +128,26 @@ namespace SyraTia.P58Calculator2018
                     // temperatures; for example 70 and 50 give 60.
                     if (unit.Storage.Count > 0)
                     {
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            unit.OperatingData.Monthly[cn].ftheta_HK =
-                                (unit.Storage[0] as P58StorageComponent).ftheta_h_s[cn];
+                            unit.OperatingData.Monthly[month].ftheta_HK =
+                                (unit.Storage[0] as P58StorageComponent).ftheta_h_s[month];
                         }
                     }
                     else if (unit.Generators.Count > 0)
                     {
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            unit.OperatingData.Monthly[cn].ftheta_HK =
+                            unit.OperatingData.Monthly[month].ftheta_HK =
                                 ((unit.Generators[0] as P58HeatGeneratorComponent).ftheta_VA
                                 + (unit.Generators[0] as P58HeatGeneratorComponent).ftheta_RA) / 2;
                         }
                     }
                     foreach (P58CircuitPipeComponent p in pd.Pipes)
                     {
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            p.AmbientTemperature.ft_h[cn] = unit.OperatingData.Monthly[cn].ft_x;
+                            p.AmbientTemperature.ft_h[month] = unit.OperatingData.Monthly[month].ft_x;
                         }
 
                         // Pipes pass true so an external ambient uses a fixed 13 degrees instead
@@ -158,13 +158,13 @@ namespace SyraTia.P58Calculator2018
                         m_CalculatorDistribution.CalculatePipe(p, pd, unit.OperatingData, pBuilding,
                             unit.Geometry.fL * unit.Geometry.fB);
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            pd.ResultsEnergy.fQ_x[cn] += p.ResultsEnergy.fQ_x[cn];
+                            pd.ResultsEnergy.fQ_x[month] += p.ResultsEnergy.fQ_x[month];
                             // Pipe losses are added on top of storage losses to the output the
                             // generators must cover.
-                            unit.OperatingData.Monthly[cn].fQ_x_outg += p.ResultsEnergy.fQ_x[cn];
-                            unit.ResultsEnergy.Monthly[cn].fQ_h.outg += p.ResultsEnergy.fQ_x[cn];
+                            unit.OperatingData.Monthly[month].fQ_x_outg += p.ResultsEnergy.fQ_x[month];
+                            unit.ResultsEnergy.Monthly[month].fQ_h.outg += p.ResultsEnergy.fQ_x[month];
                         }
                         // Pipe losses are also booked as internal sources or sinks of the zones
                         // they run through.
@@ -174,9 +174,9 @@ namespace SyraTia.P58Calculator2018
                     foreach (P58CircuitPumpComponent p in pd.Pumps)
                     {
                         m_CalculatorDistribution.CalculatePump(p, pd, unit.OperatingData);
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            pd.ResultsEnergy.fQ_x_aux[cn] += p.ResultsEnergy.fQ_x_aux[cn];
+                            pd.ResultsEnergy.fQ_x_aux[month] += p.ResultsEnergy.fQ_x_aux[month];
                         }
                     }
                 }
@@ -201,9 +201,9 @@ namespace SyraTia.P58Calculator2018
 
                     m_CalculatorOperatingData.CalcMediumTemperature(unit.OperatingData, g);
 
-                    for (Int16 cn = 0; cn < 12; cn++)
+                    for (Int16 month = 0; month < 12; month++)
                     {
-                        g.AmbientTemperature.ft_h[cn] = unit.OperatingData.Monthly[cn].ft_x;
+                        g.AmbientTemperature.ft_h[month] = unit.OperatingData.Monthly[month].ft_x;
                     }
                     CalcAmbientTemperature(pBuilding, g.AmbientTemperature, false);
                     if (g.enumGenerationType == (short)DIN18599Enumerations.P58Enums.HgHeatGenerationType.Solar)
@@ -212,43 +212,43 @@ namespace SyraTia.P58Calculator2018
                         m_CalculatorGeneration.CalculateGeneratorSolar(g, unit.OperatingData, unit.enUnitType, pBuilding);
                         unit.ResultsEnergy.AddUp();
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            Single e_g_aux = s.fQ_w_g_aux[cn];
-                            Single e_g_storage = s.ResultsEnergy.fQ_x_aux[cn];
+                            Single e_g_aux = s.fQ_w_g_aux[month];
+                            Single e_g_storage = s.ResultsEnergy.fQ_x_aux[month];
 
-                            s.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w_aux.g_aux = e_g_aux;
-                            s.ResultsEnergy.fQ_x_aux[cn] = e_g_storage;
+                            s.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w_aux.g_aux = e_g_aux;
+                            s.ResultsEnergy.fQ_x_aux[month] = e_g_storage;
 
                             // Solar yield is capped at the remaining heating output, so solar can
                             // never cover more than is asked for.
-                            if (s.fQ_h_sol[cn] > unit.OperatingData.Monthly[cn].fQ_x_outg)
+                            if (s.fQ_h_sol[month] > unit.OperatingData.Monthly[month].fQ_x_outg)
                             {
-                                s.fQ_h_sol[cn] = unit.OperatingData.Monthly[cn].fQ_x_outg;
+                                s.fQ_h_sol[month] = unit.OperatingData.Monthly[month].fQ_x_outg;
                             }
                             // Likewise DHW solar yield is capped at the linked DHW unit's
                             // remaining output.
-                            if (s.fQ_w_sol[cn] > s.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg)
+                            if (s.fQ_w_sol[month] > s.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg)
                             {
-                                s.fQ_w_sol[cn] = s.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg;
+                                s.fQ_w_sol[month] = s.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg;
                             }
 
-                            unit.OperatingData.Monthly[cn].fQ_x_outg -= s.fQ_h_sol[cn];
+                            unit.OperatingData.Monthly[month].fQ_x_outg -= s.fQ_h_sol[month];
                             // Output is clamped at zero after subtracting solar, so later
                             // generators never receive a negative load.
-                            unit.OperatingData.Monthly[cn].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_x_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_x_outg, 0);
 
                             // Solar DHW yield counts as regenerative supply and as produced energy
                             // of the linked DHW unit.
-                            s.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_reg += s.fQ_w_sol[cn];
-                            s.LinkedDHWUnit.ResultsEnergy.Monthly[cn].fQ_w.f_prod += s.fQ_w_sol[cn];
+                            s.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_reg += s.fQ_w_sol[month];
+                            s.LinkedDHWUnit.ResultsEnergy.Monthly[month].fQ_w.f_prod += s.fQ_w_sol[month];
 
-                            unit.OperatingData.Monthly[cn].fQ_w_outg -= s.fQ_w_sol[cn];
-                            unit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_w_outg -= s.fQ_w_sol[month];
+                            unit.OperatingData.Monthly[month].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_w_outg, 0);
 
-                            s.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg -= s.fQ_w_sol[cn];
-                            s.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(
-                                s.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                            s.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg -= s.fQ_w_sol[month];
+                            s.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg = (Single)Math.Max(
+                                s.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg, 0);
 
                             // Marks which heating unit supplies this DHW unit, so the DHW side can
                             // find it later.
@@ -269,18 +269,18 @@ namespace SyraTia.P58Calculator2018
                         m_CalculatorGeneration.CalculateGeneratorHeatPump(heatpump, unit.OperatingData, unit.enUnitType, pBuilding);
                         unit.ResultsEnergy.AddUp();
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            unit.OperatingData.Monthly[cn].fQ_h_outg_bu = heatpump.fQ_h_outg_bu[cn];
+                            unit.OperatingData.Monthly[month].fQ_h_outg_bu = heatpump.fQ_h_outg_bu[month];
                             // After a heat pump only its backup part is left for the following
                             // generators; the previous output value is replaced, not reduced.
-                            unit.OperatingData.Monthly[cn].fQ_x_outg = heatpump.fQ_h_outg_bu[cn];
-                            unit.OperatingData.Monthly[cn].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_x_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_x_outg = heatpump.fQ_h_outg_bu[month];
+                            unit.OperatingData.Monthly[month].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_x_outg, 0);
                             if (heatpump.bIntegratedBackupSystemHeating)
                             {
                                 // An integrated backup means the heat pump covers everything
                                 // itself, so nothing remains for other generators.
-                                unit.OperatingData.Monthly[cn].fQ_x_outg = 0;
+                                unit.OperatingData.Monthly[month].fQ_x_outg = 0;
                             }
                             if (heatpump.bCombinedHeatPump)
                             {
@@ -288,12 +288,12 @@ namespace SyraTia.P58Calculator2018
                                 // remaining output is set the same way.
                                 P8DHWGenerationUnit dhwunit = heatpump.LinkedDHWUnit;
                                 dhwunit.OperatingData.strLinkingHeatUnitID = unit.strObjectID;
-                                dhwunit.OperatingData.Monthly[cn].fQ_w_outg_bu = heatpump.fQ_w_outg_bu[cn];
-                                dhwunit.OperatingData.Monthly[cn].fQ_w_outg = heatpump.fQ_w_outg_bu[cn];
-                                dhwunit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(dhwunit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                                dhwunit.OperatingData.Monthly[month].fQ_w_outg_bu = heatpump.fQ_w_outg_bu[month];
+                                dhwunit.OperatingData.Monthly[month].fQ_w_outg = heatpump.fQ_w_outg_bu[month];
+                                dhwunit.OperatingData.Monthly[month].fQ_w_outg = (Single)Math.Max(dhwunit.OperatingData.Monthly[month].fQ_w_outg, 0);
                                 if (heatpump.bIntegratedBackupSystemDHW)
                                 {
-                                    dhwunit.OperatingData.Monthly[cn].fQ_w_outg = 0;
+                                    dhwunit.OperatingData.Monthly[month].fQ_w_outg = 0;
                                 }
                             }
                         }
@@ -319,31 +319,31 @@ namespace SyraTia.P58Calculator2018
 
                         unit.ResultsEnergy.AddUp();
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            unit.OperatingData.Monthly[cn].fQ_h_outg_bu = heatpump.fQ_h_outg_remaining[cn];
+                            unit.OperatingData.Monthly[month].fQ_h_outg_bu = heatpump.fQ_h_outg_remaining[month];
                             if (heatpump.bReheatingElectric)
                             {
                                 // With electric reheating the ventilation heat pump's shortfall is
                                 // covered by the heater, so no output is left for other
                                 // generators.
-                                unit.OperatingData.Monthly[cn].fQ_x_outg = 0;
+                                unit.OperatingData.Monthly[month].fQ_x_outg = 0;
                             }
                             else
                             {
-                                unit.OperatingData.Monthly[cn].fQ_x_outg = heatpump.fQ_h_outg_remaining[cn];
-                                unit.OperatingData.Monthly[cn].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_x_outg, 0);
+                                unit.OperatingData.Monthly[month].fQ_x_outg = heatpump.fQ_h_outg_remaining[month];
+                                unit.OperatingData.Monthly[month].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_x_outg, 0);
                             }
                             if (heatpump.bCombinedHeatPump)
                             {
-                                heatpump.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg_bu = heatpump.fQ_w_outg_remaining[cn];
+                                heatpump.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg_bu = heatpump.fQ_w_outg_remaining[month];
                                 if (heatpump.bReheatingElectric)
                                 {
-                                    heatpump.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg = 0;
+                                    heatpump.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg = 0;
                                 }
                                 else
                                 {
-                                    heatpump.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg = heatpump.fQ_w_outg_remaining[cn];
+                                    heatpump.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg = heatpump.fQ_w_outg_remaining[month];
                                 }
                             }
                         }
@@ -385,9 +385,9 @@ namespace SyraTia.P58Calculator2018
                         // runs.
                         if (unit.OperatingData.Configuration.bHeatPump)
                         {
-                            for (Int16 cn = 0; cn < 12; cn++)
+                            for (Int16 month = 0; month < 12; month++)
                             {
-                                unit.OperatingData.Monthly[cn].fQ_x_outg = unit.OperatingData.Monthly[cn].fQ_h_outg_bu;
+                                unit.OperatingData.Monthly[month].fQ_x_outg = unit.OperatingData.Monthly[month].fQ_h_outg_bu;
 
                             }
                             unit.OperatingData.AddUpMonth();
@@ -396,27 +396,27 @@ namespace SyraTia.P58Calculator2018
                             if (cogen.LinkedDHWUnit != null)
                             {
                                 cogen.bCombinedHeatingDHW = true;
-                                for (Int16 cn = 0; cn < 12; cn++)
+                                for (Int16 month = 0; month < 12; month++)
                                 {
-                                    cogen.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg = cogen.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg_bu;
+                                    cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg = cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg_bu;
                                 }
                                 cogen.LinkedDHWUnit.OperatingData.AddUpMonth();
                             }
                         }
 
                         m_CalculatorP9.CalculateCombinedHeatPowerGeneration(cogen, unit.OperatingData, pBuilding, unit.enUnitType, unit);
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
                             // After the CHP only the part it could not cover stays for any peak
                             // boiler.
-                            unit.OperatingData.Monthly[cn].fQ_x_outg = cogen.fQ_h_outg_HP[cn];
-                            unit.OperatingData.Monthly[cn].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_x_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_x_outg = cogen.fQ_h_outg_HP[month];
+                            unit.OperatingData.Monthly[month].fQ_x_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_x_outg, 0);
                             if (cogen.bCombinedHeatingDHW)
                             {
                                 // CHP DHW output is taken off the linked DHW unit's remaining
                                 // demand.
-                                cogen.LinkedDHWUnit.OperatingData.Monthly[cn].fQ_w_outg -=
-                                    cogen.fQ_w_outg_CHP[cn];
+                                cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg -=
+                                    cogen.fQ_w_outg_CHP[month];
                             }
 
                         }
@@ -437,13 +437,13 @@ namespace SyraTia.P58Calculator2018
                 m_CalculatorGeneration.CalculateNominalCapacity(unit, pBuilding);
 
                 unit.ResultsEnergy.AddUp();
-                for (Int16 cn = 0; cn < 12; cn++)
+                for (Int16 month = 0; month < 12; month++)
                 {
                     // DHW output is the unit's total demand less the heat recovered from drain
                     // water.
-                    unit.ResultsEnergy.Monthly[cn].fQ_w.outg = unit.ResultsEnergy.Monthly[cn].fValue -
-                        unit.OperatingData.Monthly[cn].Q_w_DWHR;
-                    unit.OperatingData.Monthly[cn].fQ_w_outg = unit.ResultsEnergy.Monthly[cn].fQ_w.outg;
+                    unit.ResultsEnergy.Monthly[month].fQ_w.outg = unit.ResultsEnergy.Monthly[month].fValue -
+                        unit.OperatingData.Monthly[month].Q_w_DWHR;
+                    unit.OperatingData.Monthly[month].fQ_w_outg = unit.ResultsEnergy.Monthly[month].fQ_w.outg;
                 }
                 unit.OperatingData.AddUpMonth();
 
@@ -471,9 +471,9 @@ namespace SyraTia.P58Calculator2018
                 // to the zones as sources or sinks.
                 foreach (P58StorageComponent s in unit.Storage)
                 {
-                    for (Int16 cn = 0; cn < 12; cn++)
+                    for (Int16 month = 0; month < 12; month++)
                     {
-                        s.AmbientTemperature.ft_h[cn] = unit.OperatingData.Monthly[cn].ft_x;
+                        s.AmbientTemperature.ft_h[month] = unit.OperatingData.Monthly[month].ft_x;
                     }
 
                     CalcAmbientTemperature(pBuilding, s.AmbientTemperature, false);
@@ -493,9 +493,9 @@ namespace SyraTia.P58Calculator2018
                     m_CalculatorDistribution.CalculateDistribution(pd, unit.OperatingData, unit.Geometry);
                     foreach (P58CircuitPipeComponent p in pd.Pipes)
                     {
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            p.AmbientTemperature.ft_h[cn] = unit.OperatingData.Monthly[cn].ft_x;
+                            p.AmbientTemperature.ft_h[month] = unit.OperatingData.Monthly[month].ft_x;
                         }
 
                         CalcAmbientTemperature(pBuilding, p.AmbientTemperature, true);
@@ -503,10 +503,10 @@ namespace SyraTia.P58Calculator2018
                         m_CalculatorDistribution.CalculatePipe(p, pd, unit.OperatingData, pBuilding,
                             unit.Geometry.fL * unit.Geometry.fB);
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            pd.ResultsEnergy.fQ_x[cn] += p.ResultsEnergy.fQ_x[cn];
-                            unit.OperatingData.Monthly[cn].fQ_w_outg += p.ResultsEnergy.fQ_x[cn];
+                            pd.ResultsEnergy.fQ_x[month] += p.ResultsEnergy.fQ_x[month];
+                            unit.OperatingData.Monthly[month].fQ_w_outg += p.ResultsEnergy.fQ_x[month];
                         }
                         this.AddUpSinksAndSourcesZone(pBuilding, p.AmbientTemperature, p.ResultsEnergy,
                             pd.enTypeOfDistribution);
@@ -514,25 +514,25 @@ namespace SyraTia.P58Calculator2018
                     foreach (P58CircuitPumpComponent p in pd.Pumps)
                     {
                         m_CalculatorDistribution.CalculatePump(p, pd, unit.OperatingData);
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            pd.ResultsEnergy.fQ_x_aux[cn] += p.ResultsEnergy.fQ_x_aux[cn];
+                            pd.ResultsEnergy.fQ_x_aux[month] += p.ResultsEnergy.fQ_x_aux[month];
                         }
                     }
-                    for (Int16 cn = 0; cn < 12; cn++)
+                    for (Int16 month = 0; month < 12; month++)
                     {
-                        unit.ResultsEnergy.Monthly[cn].fQ_w.d += pd.ResultsEnergy.fQ_x[cn];
-                        unit.ResultsEnergy.Monthly[cn].fQ_w_aux.d_aux += pd.ResultsEnergy.fQ_x_aux[cn];
+                        unit.ResultsEnergy.Monthly[month].fQ_w.d += pd.ResultsEnergy.fQ_x[month];
+                        unit.ResultsEnergy.Monthly[month].fQ_w_aux.d_aux += pd.ResultsEnergy.fQ_x_aux[month];
                     }
                 }
                 // Output is recomputed from the new totals so storage and distribution losses are
                 // included before generation.
                 unit.ResultsEnergy.AddUp();
-                for (Int16 cn = 0; cn < 12; cn++)
+                for (Int16 month = 0; month < 12; month++)
                 {
-                    unit.ResultsEnergy.Monthly[cn].fQ_w.outg = unit.ResultsEnergy.Monthly[cn].fValue -
-                        unit.OperatingData.Monthly[cn].Q_w_DWHR;
-                    unit.OperatingData.Monthly[cn].fQ_w_outg = unit.ResultsEnergy.Monthly[cn].fQ_w.outg;
+                    unit.ResultsEnergy.Monthly[month].fQ_w.outg = unit.ResultsEnergy.Monthly[month].fValue -
+                        unit.OperatingData.Monthly[month].Q_w_DWHR;
+                    unit.OperatingData.Monthly[month].fQ_w_outg = unit.ResultsEnergy.Monthly[month].fQ_w.outg;
                 }
 
                 // The power-to-heat hook runs after losses and before the generators, so it sees
@@ -547,13 +547,13 @@ namespace SyraTia.P58Calculator2018
                     {
                         m_CalculatorGeneration.CalculateGeneratorSolar(g, unit.OperatingData, unit.enUnitType, pBuilding);
                         P58HeatGeneratorSolarComponent solar = (P58HeatGeneratorSolarComponent)g;
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
                             // Solar DHW yield is subtracted and clamped at zero so later
                             // generators never get a negative load.
-                            unit.OperatingData.Monthly[cn].fQ_w_outg -= solar.fQ_w_sol[cn];
-                            unit.OperatingData.Monthly[cn].fQ_w_outg =
-                                (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_w_outg -= solar.fQ_w_sol[month];
+                            unit.OperatingData.Monthly[month].fQ_w_outg =
+                                (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_w_outg, 0);
                         }
                         unit.OperatingData.AddUpMonth();
                     }
@@ -570,20 +570,20 @@ namespace SyraTia.P58Calculator2018
                         m_CalculatorGeneration.CalculateGeneratorHeatPump(heatpump, unit.OperatingData, unit.enUnitType, pBuilding);
                         unit.ResultsEnergy.AddUp();
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            unit.OperatingData.Monthly[cn].fQ_w_outg_bu = heatpump.fQ_w_outg_bu[cn];
+                            unit.OperatingData.Monthly[month].fQ_w_outg_bu = heatpump.fQ_w_outg_bu[month];
                             // Only a bivalent heat pump with an integrated backup covers all DHW
                             // itself; otherwise its backup share remains.
                             if (heatpump.bBivalentOperationDHW && heatpump.bIntegratedBackupSystemDHW)
                             {
-                                unit.OperatingData.Monthly[cn].fQ_w_outg = 0;
+                                unit.OperatingData.Monthly[month].fQ_w_outg = 0;
                             }
                             else
                             {
-                                unit.OperatingData.Monthly[cn].fQ_w_outg = heatpump.fQ_w_outg_bu[cn];
+                                unit.OperatingData.Monthly[month].fQ_w_outg = heatpump.fQ_w_outg_bu[month];
                             }
-                            unit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_w_outg, 0);
                         }
                         unit.OperatingData.AddUpMonth();
                     }
@@ -595,17 +595,17 @@ namespace SyraTia.P58Calculator2018
 
                         unit.ResultsEnergy.AddUp();
 
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
-                            unit.OperatingData.Monthly[cn].fQ_w_outg_bu = heatpump.fQ_w_outg_remaining[cn];
+                            unit.OperatingData.Monthly[month].fQ_w_outg_bu = heatpump.fQ_w_outg_remaining[month];
                             if (heatpump.bReheatingElectric)
                             {
-                                unit.OperatingData.Monthly[cn].fQ_w_outg = 0;
+                                unit.OperatingData.Monthly[month].fQ_w_outg = 0;
                             }
                             else
                             {
-                                unit.OperatingData.Monthly[cn].fQ_w_outg = heatpump.fQ_w_outg_remaining[cn];
-                                unit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                                unit.OperatingData.Monthly[month].fQ_w_outg = heatpump.fQ_w_outg_remaining[month];
+                                unit.OperatingData.Monthly[month].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_w_outg, 0);
                             }
                         }
                         unit.OperatingData.AddUpMonth();
@@ -618,12 +618,12 @@ namespace SyraTia.P58Calculator2018
                     {
                         P9CombinedHeatPowerGeneration cogen = (P9CombinedHeatPowerGeneration)g;
                         m_CalculatorP9.CalculateCombinedHeatPowerGeneration(cogen, unit.OperatingData, pBuilding, unit.enUnitType, unit);
-                        for (Int16 cn = 0; cn < 12; cn++)
+                        for (Int16 month = 0; month < 12; month++)
                         {
                             // After the CHP only the uncovered DHW part remains for further
                             // generators.
-                            unit.OperatingData.Monthly[cn].fQ_w_outg = cogen.fQ_w_outg_HP[cn];
-                            unit.OperatingData.Monthly[cn].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[cn].fQ_w_outg, 0);
+                            unit.OperatingData.Monthly[month].fQ_w_outg = cogen.fQ_w_outg_HP[month];
+                            unit.OperatingData.Monthly[month].fQ_w_outg = (Single)Math.Max(unit.OperatingData.Monthly[month].fQ_w_outg, 0);
                         }
                     }
                 }
@@ -662,32 +662,32 @@ namespace SyraTia.P58Calculator2018
                             if (zone != null)
                             {
                                 NGFtot += zone.ResultsParameterZone.fA_NGF;
-                                for (Int16 cn = 0; cn < 12; cn++)
+                                for (Int16 month = 0; month < 12; month++)
                                 {
                                     // A zone uses its heating or cooling internal temperature
                                     // depending on which it has; if it has both, whichever runs
                                     // longer in that month wins.
                                     if (zone.ResultsParameterZone.IsHeated && !zone.ResultsParameterZone.IsCooled)
-                                        actualTheta = zone.P2Results.Q_h_b_a.Q_b_mth[cn].Q_b_nutz.ftheta_i;
+                                        actualTheta = zone.P2Results.Q_h_b_a.Q_b_mth[month].Q_b_nutz.ftheta_i;
                                     else if (!zone.ResultsParameterZone.IsHeated && zone.ResultsParameterZone.IsCooled)
-                                        actualTheta = zone.P2Results.Q_c_b_a.Q_b_mth[cn].Q_b_nutz.ftheta_i;
+                                        actualTheta = zone.P2Results.Q_c_b_a.Q_b_mth[month].Q_b_nutz.ftheta_i;
                                     else if (zone.ResultsParameterZone.IsHeated && zone.ResultsParameterZone.IsCooled)
                                     {
-                                        if (zone.P2Results.Q_h_b_a.t_x[cn] > zone.P2Results.Q_c_b_a.t_x[cn])
+                                        if (zone.P2Results.Q_h_b_a.t_x[month] > zone.P2Results.Q_c_b_a.t_x[month])
                                             //heating is used in this month
-                                            actualTheta = zone.P2Results.Q_h_b_a.Q_b_mth[cn].Q_b_nutz.ftheta_i;
+                                            actualTheta = zone.P2Results.Q_h_b_a.Q_b_mth[month].Q_b_nutz.ftheta_i;
                                         else
                                             //cooling is used in this month
-                                            actualTheta = zone.P2Results.Q_c_b_a.Q_b_mth[cn].Q_b_nutz.ftheta_i;
+                                            actualTheta = zone.P2Results.Q_c_b_a.Q_b_mth[month].Q_b_nutz.ftheta_i;
                                     }
                                     else if (!zone.ResultsParameterZone.IsHeated && !zone.ResultsParameterZone.IsCooled)
-                                        actualTheta = zone.P2Results.Theta_u_h.theta_u_h[cn].fValue;
+                                        actualTheta = zone.P2Results.Theta_u_h.theta_u_h[month].fValue;
                                     else
                                         actualTheta = 13;
 
                                     // Zone temperatures are weighted by net floor area; for
                                     // example 100 m² at 20 and 50 m² at 17 give 19.
-                                    pAmbient.ftheta_i[cn] += zone.ResultsParameterZone.fA_NGF * actualTheta;
+                                    pAmbient.ftheta_i[month] += zone.ResultsParameterZone.fA_NGF * actualTheta;
                                 }
                             }
                         }
@@ -695,23 +695,23 @@ namespace SyraTia.P58Calculator2018
                         // dividing by zero.
                         if (NGFtot > 0)
                         {
-                            for (Int16 cn = 0; cn < 12; cn++) pAmbient.ftheta_i[cn] = pAmbient.ftheta_i[cn] / NGFtot;
+                            for (Int16 month = 0; month < 12; month++) pAmbient.ftheta_i[month] = pAmbient.ftheta_i[month] / NGFtot;
                         }
                     }
                     break;
                 case (short)DIN18599Enumerations.P58Enums.HAmbientType.StandardBoundaryUnheated:
-                    for (Int16 cn = 0; cn < 12; cn++)
+                    for (Int16 month = 0; month < 12; month++)
                     {
-                        if (bPipesDHW) pAmbient.ftheta_i[cn] = 13;
+                        if (bPipesDHW) pAmbient.ftheta_i[month] = 13;
                         else
                         {
                             // A month whose outside temperature is about 15 degrees or more counts
                             // as warm and uses 22 degrees, otherwise 13.
-                            if (pBuilding.ResultsParameterBuilding.ClimaticZone.OutsideTemperatures[cn]
+                            if (pBuilding.ResultsParameterBuilding.ClimaticZone.OutsideTemperatures[month]
                                 >= 14.9999f)
-                                pAmbient.ftheta_i[cn] = 22;
+                                pAmbient.ftheta_i[month] = 22;
                             else
-                                pAmbient.ftheta_i[cn] = 13;
+                                pAmbient.ftheta_i[month] = 13;
                         }
                     }
                     break;
@@ -719,7 +719,7 @@ namespace SyraTia.P58Calculator2018
                 case (short)DIN18599Enumerations.P58Enums.HAmbientType.StandardBoundaryHeatedWithDistributionOfInternalGainsWithinBuilding:
                     // Placements inside the heated envelope use a fixed 20
                     // degrees.
-                    for (Int16 cn = 0; cn < 12; cn++) pAmbient.ftheta_i[cn] = 20;
+                    for (Int16 month = 0; month < 12; month++) pAmbient.ftheta_i[month] = 20;
                     break;
             }
         }
