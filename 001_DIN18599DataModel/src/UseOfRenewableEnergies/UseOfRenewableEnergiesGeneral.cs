@@ -1621,7 +1621,7 @@ namespace UseOfRenewableEnergies
         /// Weights each chiller's zeta_AV by its cold output and by the contributions of the unit
         /// link and of the emission. It returns 0 when nothing is linked.
         /// </summary>
-        private float GetZetaAV(P58HeatGeneratorComponent g, P58GenerationUnit u)
+        private float GetZetaAV(P58HeatGeneratorComponent pGenerator, P58GenerationUnit pUnit)
         {
             //auf die Umrechnung von Kältemitteltemperaturen auf Kälteerzeugertemperaturen wird verzichtet, ebensowie auf Doppelbelegungen.
 
@@ -1630,7 +1630,7 @@ namespace UseOfRenewableEnergies
 
             foreach (P0UnitCircuitInterrelationElement p in this.calculationBuilding.UnitCircuitInterrelation.Interrelations.Values)
             {
-                if (p.strIDUnit == u.strObjectID)
+                if (p.strIDUnit == pUnit.strObjectID)
                 {
                     // Only circuits that feed heat water to chillers count. The cast yields null
                     // for other circuit types, and those are skipped.
