@@ -43,23 +43,22 @@ namespace CyvaNo
       // stays at its reset value, and the factor then scales zeros.
       foreach (Zone zone in pBuilding.Zones)
       {
-        // The net floor area is cast to float, so each zone's weight carries float precision.
-        pSourceObject.EnergyNeed.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.EnergyNeed.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.EnergyNeed.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.EnergyNeed.Absolute, zone.Geometry.NetFloorArea);
 
-        pSourceObject.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalWithoutAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalOnlyAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.DeliveredEnergy.EnergyIncludingEnvironmentalIncludingAux.Absolute, zone.Geometry.NetFloorArea);
 
-        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalOnlyAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalIncludingAux.Absolute, zone.Geometry.NetFloorArea);
 
-        pSourceObject.CO2.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.CO2.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux.Absolute, (float) zone.Geometry.NetFloorArea);
-        pSourceObject.CO2.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux.Absolute, (float) zone.Geometry.NetFloorArea);
+        pSourceObject.CO2.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.CO2.EnergyWithoutEnvironmentalOnlyAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalOnlyAux.Absolute, zone.Geometry.NetFloorArea);
+        pSourceObject.CO2.EnergyWithoutEnvironmentalIncludingAux.RelatedToArea.AddEnergyMultipliedByArea(zone.EnergyResults.CO2.EnergyWithoutEnvironmentalIncludingAux.Absolute, zone.Geometry.NetFloorArea);
       }
 
       // Scaling comes after the loop, so pFactor applies once to the whole sum. For example, zones
