@@ -185,7 +185,7 @@ namespace CyvaNo
     #region own code
     public void CalculateValuesAndValidateValues()
     {
-      float f = AreaFactor.Reciprocal((float)Geometry.NetFloorArea);
+      float f = AreaFactor.Reciprocal(Geometry.NetFloorArea);
 
       ExtensionEnergyResult.FillResultsFromAbsoluteValuesAndFactor(EnergyResults.EnergyNeed, EnergyResults.EnergyNeed.Absolute, f);
       BuildDelivered(EnergyResults.DeliveredEnergy, f);
