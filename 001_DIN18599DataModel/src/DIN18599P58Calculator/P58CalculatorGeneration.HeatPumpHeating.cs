@@ -161,7 +161,7 @@ namespace DIN18599P58Calculator
 						// Unadjusted share of the month's degree hours falling in this bin; kept
 						// in Sum_deltatheta because the bivalent branches below change
 						// HDH_theta_uG.
-						Sum_deltatheta[m] = (float)Math.Max(0f, (pHeatPump.bin[i].HDH_theta_oG[m] - pHeatPump.bin[i].HDH_theta_uG[m]) / pHeatPump.fHDH_t[m]);
+						Sum_deltatheta[m] = Math.Max(0f, (pHeatPump.bin[i].HDH_theta_oG[m] - pHeatPump.bin[i].HDH_theta_uG[m]) / pHeatPump.fHDH_t[m]);
 						Sum_w[m] += Sum_deltatheta[m];
 						if (pHeatPump.bBivalentOperationHeating)
 						{
@@ -395,7 +395,7 @@ namespace DIN18599P58Calculator
 				pHeatPump.ResultsEnergy.fQ_x[i] = pHeatPump.fQ_h_g[i];
 				pHeatPump.ResultsEnergy.fQ_x_aux[i] = pHeatPump.fQ_h_g_aux[i];
 				pHeatPump.ResultsEnergy.fQ_I_x[i] = pHeatPump.fQ_h_g[i];
-				pHeatPump.fQ_outg_g[i] = (float)Math.Max(0f, pOP.Monthly[i].fQ_x_outg + pOP.Monthly[i].fQ_w_outg);
+				pHeatPump.fQ_outg_g[i] = Math.Max(0f, pOP.Monthly[i].fQ_x_outg + pOP.Monthly[i].fQ_w_outg);
 
                 pHeatPump.fQ_outg_h_g[i] = pOP.Monthly[i].fQ_x_outg;
 				pHeatPump.fQ_outg_w_g[i] = pOP.Monthly[i].fQ_w_outg;
