@@ -123,9 +123,7 @@ namespace TorlaFen.Utilities
 
         private static TEnergietr GetEnergiestraegerStromHeuteFromEnevModel(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
-            TEnergietr strom = new TEnergietr();
-            strom = GetStromFromEnevModel(pBuilding, pEnEVResults);
-            return strom;
+            return GetStromFromEnevModel(pBuilding, pEnEVResults);
         }
         private static List<TEnergietr> GetEnergiestraegerHeuteFromEnevModel(DIN18599Building pBuilding, ResultsGEG20Building pEnEVResults)
         {
