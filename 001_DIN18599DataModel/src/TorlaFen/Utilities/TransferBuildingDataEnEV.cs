@@ -1216,7 +1216,7 @@ namespace TorlaFen.Utilities
 				foreach (P58HeatGeneratorComponent pHGC in pHGU.Generators)
 				{
 					// Keeps the oldest generator year across all heating units.
-					nResult = (short)Math.Min(nResult, pHGC.Generator.sGeneratorAge);
+					nResult = Math.Min(nResult, pHGC.Generator.sGeneratorAge);
 				}
 			}
 			return nResult;
