@@ -581,7 +581,7 @@ namespace VelsaNex.GModG26
             }
             // The zone check compares strictly with no tolerance, and only the zone's own flag is
             // set; the building-wide flag is left alone.
-            if ((double)zoneMeanUValues.OpaqueCEsToOutside.MeanUValue > (double)zoneMeanUValues.OpaqueCEsToOutside.MaxMeanUValue)
+            if (zoneMeanUValues.OpaqueCEsToOutside.MeanUValue > zoneMeanUValues.OpaqueCEsToOutside.MaxMeanUValue)
             {
                 zoneMeanUValues.OpaqueCEsToOutside.bIsMaxMeanUValueNotExceeded = false;
             }
@@ -597,7 +597,7 @@ namespace VelsaNex.GModG26
             {
                 zoneMeanUValues.TransparentFenestrationSystems.MeanUValue = 0f;
             }
-            if ((double)zoneMeanUValues.TransparentFenestrationSystems.MeanUValue > (double)zoneMeanUValues.TransparentFenestrationSystems.MaxMeanUValue)
+            if (zoneMeanUValues.TransparentFenestrationSystems.MeanUValue > zoneMeanUValues.TransparentFenestrationSystems.MaxMeanUValue)
             {
                 zoneMeanUValues.TransparentFenestrationSystems.bIsMaxMeanUValueNotExceeded = false;
             }
@@ -613,7 +613,7 @@ namespace VelsaNex.GModG26
             {
                 zoneMeanUValues.CurtainWalls.MeanUValue = 0f;
             }
-            if ((double)zoneMeanUValues.CurtainWalls.MeanUValue > (double)zoneMeanUValues.CurtainWalls.MaxMeanUValue)
+            if (zoneMeanUValues.CurtainWalls.MeanUValue > zoneMeanUValues.CurtainWalls.MaxMeanUValue)
             {
                 zoneMeanUValues.CurtainWalls.bIsMaxMeanUValueNotExceeded = false;
             }
@@ -629,7 +629,7 @@ namespace VelsaNex.GModG26
             {
                 zoneMeanUValues.Rooflights.MeanUValue = 0f;
             }
-            if ((double)zoneMeanUValues.Rooflights.MeanUValue > (double)zoneMeanUValues.Rooflights.MaxMeanUValue)
+            if (zoneMeanUValues.Rooflights.MeanUValue > zoneMeanUValues.Rooflights.MaxMeanUValue)
             {
                 zoneMeanUValues.Rooflights.bIsMaxMeanUValueNotExceeded = false;
             }
