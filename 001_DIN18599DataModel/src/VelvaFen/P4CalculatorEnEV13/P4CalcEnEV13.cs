@@ -70,20 +70,20 @@ namespace VelvaFen.P4CalculatorEnEV13
             {
                 if (pUserProfile.strObjectID.StartsWith("u06"))
                 {
-                    if ((double)pLD.fE_m_design > 0.0)
+                    if (pLD.fE_m_design > 0.0)
                         fE_m = pLD.fE_m_design;
-                    if ((double)pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance > 0.0)
+                    if (pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance > 0.0)
                         fE_m = pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance;
-                    if ((double)fE_m > 1500.0)
+                    if (fE_m > 1500.0)
                         fE_m = 1500f;
                 }
                 if (pUserProfile.strObjectID.StartsWith("u07"))
                 {
-                    if ((double)pLD.fE_m_design > 0.0)
+                    if (pLD.fE_m_design > 0.0)
                         fE_m = pLD.fE_m_design;
-                    if ((double)pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance > 0.0)
+                    if (pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance > 0.0)
                         fE_m = pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance;
-                    if ((double)fE_m > 1000.0)
+                    if (fE_m > 1000.0)
                         fE_m = 1000f;
                 }
             }
@@ -101,7 +101,7 @@ namespace VelvaFen.P4CalculatorEnEV13
             }
             // This overwrites the illuminance set above: a design value wins, otherwise the
             // profile chosen above is looked up again, or 300 is used if there is none.
-            if ((double)pLD.fE_m_design > 0.0)
+            if (pLD.fE_m_design > 0.0)
             {
                 pLD.ResultsParameterLightingDomain.fE_m = pLD.fE_m_design;
             }
