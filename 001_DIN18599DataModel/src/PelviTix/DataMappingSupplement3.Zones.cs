@@ -94,16 +94,14 @@ namespace PelviTix
 				};
 				// The reciprocal is formed only for a positive area. For example, 250 m² gives
 				// num3 = 0.004, so a yearly total of 20000 kWh becomes 80 kWh/m².
-				bool flag9 = num2 > 0f;
-                if (flag9)
+                if (num2 > 0f)
                 {
                     num3 = 1f / num2;
                 }
 
                 // The volume reciprocal feeds the air exchange at line 210. A design volume of 600
                 // m³ gives num4 ≈ 0.00167.
-                bool flag10 = P0Zone.Geometry.fV_design > 0f;
-                if (flag10)
+                if (P0Zone.Geometry.fV_design > 0f)
                 {
                     num4 = 1f / P0Zone.Geometry.fV_design;
                 }
@@ -139,8 +137,7 @@ namespace PelviTix
 					}
 					// Lighting counts only above 0.1, which keeps near-zero lighting results from
 					// adding the zone area to the lighting total.
-					bool flag16 = P0Zone.P4LightingResults.Q_l_f.fValue > 0.1f;
-					if (flag16)
+					if (P0Zone.P4LightingResults.Q_l_f.fValue > 0.1f)
 					{
 						zone.Charateristics.hasLighting = true;
 						building.Geometry.NotConditionedAreas.Lighting += num2;
@@ -179,8 +176,7 @@ namespace PelviTix
 						zone.Charateristics.hasDHW = true;
 						building.Geometry.ThermalConditionedAreas.DHW += num2;
 					}
-					bool flag22 = P0Zone.P4LightingResults.Q_l_f.fValue > 0.1f;
-					if (flag22)
+					if (P0Zone.P4LightingResults.Q_l_f.fValue > 0.1f)
 					{
 						zone.Charateristics.hasLighting = true;
 						building.Geometry.ThermalConditionedAreas.Lighting += num2;
@@ -206,8 +202,7 @@ namespace PelviTix
                     // 30 m² at 2.5 m give (150 + 75) / 80 ≈ 2.81 m.
                     foreach (DIN18599DataModel.P4Lighting.P4LightingDomain p4LightingDomain in P0Zone.LightingDomains.Values)
                     {
-                        bool flag24 = p4LightingDomain.fh_R > 0.1f;
-                        if (flag24)
+                        if (p4LightingDomain.fh_R > 0.1f)
                         {
                             num12 += p4LightingDomain.fA;
                             num11 += p4LightingDomain.fh_R * p4LightingDomain.fA;
@@ -216,8 +211,7 @@ namespace PelviTix
                     }
                     // With no usable domain area the room height is 0 rather than a division by
                     // zero.
-                    bool flag25 = num12 > 0.1f;
-                    if (flag25)
+                    if (num12 > 0.1f)
                     {
                         zone.Geometry.RoomHeight = num11 / num12;
                     }
@@ -258,8 +252,7 @@ namespace PelviTix
                     }
                     // The window air change is the plain mean of the twelve monthly values, so
                     // Q_h_b_a must provide months 0 to 11 whenever it is present.
-                    bool flag30 = ((P0Zone.P2Results != null) ? P0Zone.P2Results.Q_h_b_a : null) != null;
-                    if (flag30)
+                    if (((P0Zone.P2Results != null) ? P0Zone.P2Results.Q_h_b_a : null) != null)
                     {
                         zone.UsageBoundaryCondition.AirChangeRate_Windows = (P0Zone.P2Results.Q_h_b_a[0].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[1].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[2].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[3].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[4].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[5].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[6].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[7].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[8].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[9].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[10].Q_b_nutz.H_V.H_V_win.fn_win + P0Zone.P2Results.Q_h_b_a[11].Q_b_nutz.H_V.H_V_win.fn_win) / 12f;
                     }
@@ -282,13 +275,11 @@ namespace PelviTix
                             // dropped by taking the single character at index 2, so "05" becomes
                             // "5".
                             zone.UserProfile.NumberOfUserProfile = P0Zone.BoundaryCondition.UserProfile.strObjectID.Substring(1, 2);
-                            bool flag35 = zone.UserProfile.NumberOfUserProfile == "22";
-                            if (flag35)
+                            if (zone.UserProfile.NumberOfUserProfile == "22")
                             {
                                 zone.UserProfile.NumberOfUserProfile = P0Zone.BoundaryCondition.UserProfile.strObjectID.Substring(1, 4).Replace("_", ".");
                             }
-                            bool flag36 = zone.UserProfile.NumberOfUserProfile[0] == '0';
-                            if (flag36)
+                            if (zone.UserProfile.NumberOfUserProfile[0] == '0')
                             {
                                 zone.UserProfile.NumberOfUserProfile = P0Zone.BoundaryCondition.UserProfile.strObjectID.Substring(2, 1);
                             }
@@ -297,8 +288,7 @@ namespace PelviTix
                         {
                             // Only this exact residential profile ID maps to "EFH". Every other
                             // residential standard profile maps to "MFH".
-                            bool flag37 = P0Zone.BoundaryCondition.UserProfile.strObjectID == "w01_ResidentialBuilding_EFH";
-                            if (flag37)
+                            if (P0Zone.BoundaryCondition.UserProfile.strObjectID == "w01_ResidentialBuilding_EFH")
                             {
                                 zone.UserProfile.NumberOfUserProfile = "EFH";
                             }
@@ -322,23 +312,20 @@ namespace PelviTix
                     else
                     {
                         building.Utilization.TypeOfBuildingUse.Residential = true;
-                        bool flag39 = building.Geometry.LivingArea == null;
-                        if (flag39)
+                        if (building.Geometry.LivingArea == null)
                         {
                             // The living-area object is created only when it is missing, so it is
                             // reused across residential zones.
                             building.Geometry.LivingArea = new ConditionedAreaQuantities();
                         }
                         building.Geometry.LivingArea.NetArea = P0Zone.ResultsParameterZone.fA_NGF;
-                        bool flag40 = calculatedBuilding.ResultsGEG20 != null;
-                        if (flag40)
+                        if (calculatedBuilding.ResultsGEG20 != null)
                         {
                             building.Geometry.CalculatedArea.NetArea = calculatedBuilding.ResultsGEG20.fA_N;
                         }
                         building.Geometry.NumberOfLivingUnits = P0Zone.Geometry.sn_we;
                     }
-                    bool flag41 = P0Zone.Geometry.fV_design > 0f;
-                    if (flag41)
+                    if (P0Zone.Geometry.fV_design > 0f)
                     {
                         building.Characteristics.IsNetVolumeFromNetFloorAreaAndRoomHeight = true;
                         building.Characteristics.IsNetVolumeSimplifiedFromTotalVolume = false;
@@ -350,13 +337,11 @@ namespace PelviTix
                     }
                     // Values at or below 0.015 are treated as not given and leave the envelope
                     // field at its default.
-                    bool flag42 = P0Zone.ResultsParameterZone.fn_50 > 0.015f;
-                    if (flag42)
+                    if (P0Zone.ResultsParameterZone.fn_50 > 0.015f)
                     {
                         zone.Envelope.AirTightnessPerVolume_n_50 = P0Zone.ResultsParameterZone.fn_50;
                     }
-                    bool flag43 = P0Zone.ResultsParameterZone.fq_50 > 0.015f;
-                    if (flag43)
+                    if (P0Zone.ResultsParameterZone.fq_50 > 0.015f)
                     {
                         zone.Envelope.AirTightnessPerArea_q_50 += P0Zone.ResultsParameterZone.fq_50;
                     }
@@ -376,8 +361,7 @@ namespace PelviTix
                             building.Characteristics.IsAirTightnessFreeEntry = true;
                             break;
                     }
-                    bool flag45 = P0Zone.ResultsParameterZone.fDelta_U_WB > 0.0001f;
-                    if (flag45)
+                    if (P0Zone.ResultsParameterZone.fDelta_U_WB > 0.0001f)
                     {
                         zone.Envelope.ThermalBridgesSurcharge = P0Zone.ResultsParameterZone.fDelta_U_WB;
                     }
@@ -420,11 +404,9 @@ namespace PelviTix
                     zone.ConstructionWeight.EffectiveStorageCapacity = P0Zone.P2Results.fC_wirk;
                     foreach (DIN18599DataModel.P4Lighting.P4LightingDomain p4LightingDomain2 in P0Zone.LightingDomains.Values)
                     {
-                        bool flag46 = p4LightingDomain2.ArtificialLighting != null;
-                        if (flag46)
+                        if (p4LightingDomain2.ArtificialLighting != null)
                         {
-                            bool flag47 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.Tabular;
-                            if (flag47)
+                            if (p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.Tabular)
                             {
                                 building.Characteristics.IsLightingPowerCalculatedWithTabularApproach = true;
                                 switch ((DIN18599DataModel.DIN18599Enumerations.P4Enums.LampType)p4LightingDomain2.ArtificialLighting.enumLamp)
@@ -458,13 +440,11 @@ namespace PelviTix
                                         break;
                                 }
                             }
-                            bool flag53 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.SplitFlux;
-                            if (flag53)
+                            if (p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.SplitFlux)
                             {
                                 building.Characteristics.IsLightingPowerCalculatedWithSplitFluxMethod = true;
                             }
-                            bool flag54 = p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.Extern;
-                            if (flag54)
+                            if (p4LightingDomain2.ArtificialLighting.enumArtificialLightingMode == (short)DIN18599DataModel.DIN18599Enumerations.P4Enums.ArtificialLightingMode.Extern)
                             {
                                 building.Characteristics.IsLightingPowerCalculatedWithDetailedSimulationValues = true;
                             }
@@ -494,17 +474,14 @@ namespace PelviTix
 						{
 							building.Characteristics.IsHeatFlowToSoilWithTemperatureCorrectionFactors = true;
 						}
-						bool flag63 = p0ConstructionElement2.ResultsCe_Zone1 != null && p0ConstructionElement2.ResultsCe_Zone1.bUseValueOfDIN13370;
-						if (flag63)
+						if (p0ConstructionElement2.ResultsCe_Zone1 != null && p0ConstructionElement2.ResultsCe_Zone1.bUseValueOfDIN13370)
 						{
 							building.Characteristics.IsHeatFlowToSoilDetailedWithStationaryIndex = true;
 						}
-						bool flag64 = p0ConstructionElement2.fA > 0f;
-						if (flag64)
+						if (p0ConstructionElement2.fA > 0f)
 						{
 							elementCollection = Lorrevio.GetEnvelopeElementFromTypeOfConstructionElement(building, calculatedBuilding, true, p0ConstructionElement2);
-							bool flag65 = elementCollection != null;
-							if (flag65)
+							if (elementCollection != null)
 							{
 								// The index continues the numbering of the building-wide
 								// collection, counting only elements that are not additional
@@ -569,8 +546,7 @@ namespace PelviTix
 								windowElement.TotalSolarTransmissionSummer = windowElement.TotalSolarTransmissionWinter;
 							}
 							elementCollection = Lorrevio.GetFenestrationElementFromFenestrationType(building, calculatedBuilding, true, p0ConstructionElement2, p0FenestrationSystem);
-							bool flag75 = elementCollection != null;
-							if (flag75)
+							if (elementCollection != null)
 							{
 								windowElement.Index = (from e in elementCollection.ListOfElements
 												 where !e.IsAdditionalFacade
@@ -591,8 +567,7 @@ namespace PelviTix
 					// lists. Ground types not listed in the switch are not added anywhere.
 					foreach (DIN18599DataModel.P0GeneralModel.P0ConstructionElement p0ConstructionElement3 in P0Zone.ConstructionElements.Values)
 					{
-                        bool flag78 = p0ConstructionElement3.DIN13370Ground != null && p0ConstructionElement3.DIN13370Ground.enConstructionElementToGroundType != DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.NotDefined;
-                        if (flag78)
+                        if (p0ConstructionElement3.DIN13370Ground != null && p0ConstructionElement3.DIN13370Ground.enConstructionElementToGroundType != DIN18599DataModel.DIN18599Enumerations.P2Enums.ConstructionElementToGroundType.NotDefined)
 						{
                             opaqueElement = new CyvaNo.EnvelopeElement
                             {
@@ -642,8 +617,7 @@ namespace PelviTix
 						zone.EnvelopeElements.TransparentElements.Area += envelopeElement2.Area;
 					}
 					zone.Envelope.WindowAreaShares = new WindowAreaRatios();
-					bool flag87 = P0Zone.Geometry.fA_NGF > 0f;
-                    if (flag87)
+                    if (P0Zone.Geometry.fA_NGF > 0f)
                     {
                         zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = num13 / P0Zone.Geometry.fA_NGF;
 					}
@@ -651,8 +625,7 @@ namespace PelviTix
 					{
                         zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = 0f;
                     }
-                    bool flag88 = P0Zone.ResultsParameterZone.A.fValue > 0f;
-                    if (flag88)
+                    if (P0Zone.ResultsParameterZone.A.fValue > 0f)
                     {
                         zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = num13 / P0Zone.ResultsParameterZone.A.fValue;
 					}
@@ -662,8 +635,7 @@ namespace PelviTix
                     }
                     // The window share uses the summed element areas, which may differ from the
                     // hull area A used for compactness.
-                    bool flag89 = zone.EnvelopeElements.OpaqueElements.Area + zone.EnvelopeElements.TransparentElements.Area > 0f;
-                    if (flag89)
+                    if (zone.EnvelopeElements.OpaqueElements.Area + zone.EnvelopeElements.TransparentElements.Area > 0f)
                     {
                         zone.Envelope.WindowAreaShares.AreaPerTotalHullArea = num13 / (zone.EnvelopeElements.OpaqueElements.Area + zone.EnvelopeElements.TransparentElements.Area);
 					}
@@ -698,12 +670,10 @@ namespace PelviTix
                         for (int i = 0; i < 12; i++)
                         {
                             num5 += p2NetEnergyAnnual.t_x[i];
-                            bool flag93 = p2NetEnergyAnnual.t_x[i] > 0.1f;
-                            if (flag93)
+                            if (p2NetEnergyAnnual.t_x[i] > 0.1f)
                             {
                                 num6 += p2NetEnergyAnnual[i].Q_b_nutz.ftheta_i * p2NetEnergyAnnual.t_x_nutz[i] + p2NetEnergyAnnual[i].Q_b_we.ftheta_i * p2NetEnergyAnnual.t_x_we[i];
-                                bool flag94 = P0Zone.P2Results.H_V_mech_nutz != null;
-                                if (flag94)
+                                if (P0Zone.P2Results.H_V_mech_nutz != null)
                                 {
                                     num8 = P0Zone.P2Results.H_V_mech_nutz[i].fn_mech;
                                 }
@@ -711,8 +681,7 @@ namespace PelviTix
                                 {
                                     num8 = 0f;
                                 }
-                                bool flag95 = P0Zone.P2Results.H_V_mech_we != null;
-                                if (flag95)
+                                if (P0Zone.P2Results.H_V_mech_we != null)
                                 {
                                     num9 = P0Zone.P2Results.H_V_mech_we[i].fn_mech;
                                 }
@@ -777,8 +746,7 @@ namespace PelviTix
                         catch
                         {
                         }
-                        bool flag98 = zone.ThermalDemand.HeatingDemandPerYear.ExternalUtilizationFactor < 0f;
-                        if (flag98)
+                        if (zone.ThermalDemand.HeatingDemandPerYear.ExternalUtilizationFactor < 0f)
                         {
                             zone.ThermalDemand.HeatingDemandPerYear.ExternalUtilizationFactor = 0f;
                         }
@@ -788,8 +756,7 @@ namespace PelviTix
                     {
                         // A zone that is only cooled needs a new demand object. A heated and
                         // cooled zone keeps its heating results and gains the cooling parts.
-                        bool flag99 = !P0Zone.ResultsParameterZone.IsHeated;
-                        if (flag99)
+                        if (!P0Zone.ResultsParameterZone.IsHeated)
                         {
                             zone.ThermalDemand = new ThermalDemandCharacteristics
                             {
@@ -819,12 +786,10 @@ namespace PelviTix
                         for (int j = 0; j < 12; j++)
                         {
                             num5 += p2NetEnergyAnnual.t_x[j];
-                            bool flag102 = p2NetEnergyAnnual.t_x[j] > 0.1f;
-                            if (flag102)
+                            if (p2NetEnergyAnnual.t_x[j] > 0.1f)
                             {
                                 num6 += p2NetEnergyAnnual[j].Q_b_nutz.ftheta_i * p2NetEnergyAnnual.t_x_nutz[j] + p2NetEnergyAnnual[j].Q_b_we.ftheta_i * p2NetEnergyAnnual.t_x_we[j];
-                                bool flag103 = P0Zone.P2Results.H_V_mech_nutz != null;
-                                if (flag103)
+                                if (P0Zone.P2Results.H_V_mech_nutz != null)
                                 {
                                     num8 = P0Zone.P2Results.H_V_mech_nutz[j].fn_mech;
                                 }
@@ -832,8 +797,7 @@ namespace PelviTix
                                 {
                                     num8 = 0f;
                                 }
-                                bool flag104 = P0Zone.P2Results.H_V_mech_we != null;
-                                if (flag104)
+                                if (P0Zone.P2Results.H_V_mech_we != null)
                                 {
                                     num9 = P0Zone.P2Results.H_V_mech_we[j].fn_mech;
                                 }
@@ -921,8 +885,7 @@ namespace PelviTix
                         zone.EnergyResults.DeliveredEnergy = new CyvaNo.DeliveredEnergy();
                         zone.EnergyResults.PrimaryEnergy = new CyvaNo.EnergyResultPrimaryEnergyCO2();
                         zone.EnergyResults.CO2 = new CyvaNo.EnergyResultPrimaryEnergyCO2();
-                        bool flag106 = p1EnergySource != null;
-                        if (flag106)
+                        if (p1EnergySource != null)
                         {
                             // Conversion factors are taken from the source only when final energy
                             // is not shown on the lower calorific value and the Hs/Hi ratio is
@@ -981,8 +944,7 @@ namespace PelviTix
                                     }
                                     break;
                             }
-                            bool flag120 = energyResultsWithSharesAndListOfEnergyCarriers != null;
-                            if (flag120)
+                            if (energyResultsWithSharesAndListOfEnergyCarriers != null)
                             {
                                 Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
                                 Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
@@ -1030,8 +992,7 @@ namespace PelviTix
 			}
             // A building with both residential and non-residential zones is reported only as mixed
             // use, so both single-use flags are cleared.
-            bool flag82 = building.Utilization.TypeOfBuildingUse.Residential && building.Utilization.TypeOfBuildingUse.NonResidential;
-            if (flag82)
+            if (building.Utilization.TypeOfBuildingUse.Residential && building.Utilization.TypeOfBuildingUse.NonResidential)
             {
                 building.Utilization.TypeOfBuildingUse.MixedResidentialAndNonResidentialPart = true;
                 building.Utilization.TypeOfBuildingUse.Residential = false;
