@@ -318,9 +318,9 @@ namespace AlveRel
             numbers.s = SafeDivide((float)(absolute.b + absolute.ce + absolute.d + absolute.s), (float)(absolute.b + absolute.ce + absolute.d));
             // The last three ratios are taken against outg, so any outg at or below 0.001 turns
             // all three into 0.
-            numbers.g = SafeDivide((float)numbers.f, (float)numbers.outg);
-            numbers.f_in = SafeDivide((float)numbers.f_in, (float)numbers.outg);
-            numbers.f_prod = SafeDivide((float)numbers.f_prod, (float)numbers.outg);
+            numbers.g = SafeDivide(numbers.f, numbers.outg);
+            numbers.f_in = SafeDivide(numbers.f_in, numbers.outg);
+            numbers.f_prod = SafeDivide(numbers.f_prod, numbers.outg);
         }
 
         /// <summary>

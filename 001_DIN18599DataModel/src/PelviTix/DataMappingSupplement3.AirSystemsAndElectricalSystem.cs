@@ -644,9 +644,9 @@ namespace PelviTix
 			hp.ce = ajAuxSetNorm((float)(h.b + h.ce), (float)h.b);
 			hp.d = ajAuxSetNorm((float)(h.b + h.ce + h.d), (float)(h.b + h.ce));
 			hp.s = ajAuxSetNorm((float)(h.b + h.ce + h.d + h.s), (float)(h.b + h.ce + h.d));
-			hp.g = ajAuxSetNorm((float)hp.f, (float)hp.outg);
-			hp.f_in = ajAuxSetNorm((float)hp.f_in, (float)hp.outg);
-			hp.f_prod = ajAuxSetNorm((float)hp.f_prod, (float)hp.outg);
+			hp.g = ajAuxSetNorm(hp.f, hp.outg);
+			hp.f_in = ajAuxSetNorm(hp.f_in, hp.outg);
+			hp.f_prod = ajAuxSetNorm(hp.f_prod, hp.outg);
 		}
 
 		/// <summary>
