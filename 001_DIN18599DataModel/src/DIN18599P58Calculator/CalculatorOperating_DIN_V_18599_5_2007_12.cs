@@ -439,8 +439,8 @@ namespace DIN18599P58Calculator
                 if ((bool)(config.bHeatPump && headGC.enumGenerationType == (short)DIN18599DataModel.DIN18599Enumerations.P58Enums.HgHeatGenerationType.HeatPump)
                     || (!(bool)config.bHeatPump))
                 {
-                    config.ftheta_VA = (float)Math.Max(config.ftheta_VA, headGC.ftheta_VA);
-                    config.ftheta_RA = (float)Math.Max(config.ftheta_RA, headGC.ftheta_RA);
+                    config.ftheta_VA = Math.Max(config.ftheta_VA, headGC.ftheta_VA);
+                    config.ftheta_RA = Math.Max(config.ftheta_RA, headGC.ftheta_RA);
                 }
                 // The cast runs before the null check, so a Generator of another type throws
                 // rather than being skipped.
@@ -477,8 +477,8 @@ namespace DIN18599P58Calculator
                     #endregion
                     // Ventilation heat pumps always add to the design temperatures, even when a
                     // normal heat pump has already restricted which generators count.
-                    config.ftheta_VA = (float)Math.Max(config.ftheta_VA, headGC.ftheta_VA);
-                    config.ftheta_RA = (float)Math.Max(config.ftheta_RA, headGC.ftheta_RA);
+                    config.ftheta_VA = Math.Max(config.ftheta_VA, headGC.ftheta_VA);
+                    config.ftheta_RA = Math.Max(config.ftheta_RA, headGC.ftheta_RA);
                 }
             }
             #region MultiGeneratorPlant
