@@ -85,7 +85,7 @@ namespace BeldeRen
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                 {
-                    this.theAdditionalInterfaces.theEvents.TriggerError((short)21, "P1_Navigator_Error_0001"); //object reference not set
+                    this.theAdditionalInterfaces.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001"); //object reference not set
                 }
                 return -1;
             }

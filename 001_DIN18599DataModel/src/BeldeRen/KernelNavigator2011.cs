@@ -51,7 +51,7 @@ namespace BeldeRen
 
             if (_dbaseObject == null)
             {
-                this.theAdditionalInterfaces.theEvents.TriggerError((short)39, "DataBase_Error_0002", "Could not read database object. Please check.", true);
+                this.theAdditionalInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.DataBase_Error_0002, "DataBase_Error_0002", "Could not read database object. Please check.", true);
             }
             
             this.theAdditionalInterfaces.theMethodParameters.SetDataBaseobject(_dbaseObject);
@@ -87,7 +87,7 @@ namespace BeldeRen
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                 {
-                    this.theAdditionalInterfaces.theEvents.TriggerError((short)21, "P1_Navigator_Error_0001", false);
+                    this.theAdditionalInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001", false);
                 }
                 return -1;
             }
@@ -298,7 +298,7 @@ namespace BeldeRen
             {
                 if (this.theAdditionalInterfaces.theEvents != null)
                 {
-                    this.theAdditionalInterfaces.theEvents.TriggerError((short)42, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
+                    this.theAdditionalInterfaces.theEvents.TriggerError((short)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.general_error_0001, "general_error_0001", ex.Source + ": " + ex.Message + "\r\n" + ex.StackTrace, false);
                 }
             }
         }

@@ -136,7 +136,7 @@ namespace TalveLio
           {
             if (theAddInterfaces.theEvents != null)
             {
-              theAddInterfaces.theEvents.TriggerError((short)21, "P1_Navigator_Error_0001");
+              theAddInterfaces.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001");
             }
             return null;
           }
@@ -362,7 +362,7 @@ namespace TalveLio
           {
             if (theAddInterfaces.theEvents != null)
             {
-              theAddInterfaces.theEvents.TriggerError((short)21, "P1_Navigator_Error_0001");
+              theAddInterfaces.theEvents.TriggerError((short)ErrorCodes.P1_Navigator_Error_0001, "P1_Navigator_Error_0001");
             }
             return false;
           }
