@@ -26,7 +26,7 @@ namespace DIN18599P58Calculator
         {
             if (this.theAdditionalInterfaces.theEvents != null)
             {
-                this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short)31, "P58_Calculator_Error_0040", "DHWGenerationType: P8DHWGeneratorGasFlowHeater", true);
+                this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pGenerator.strObjectID, pGenerator.strName, (short)EventManager.MessageTypes.ActionMayContainError, "P58_Calculator_Error_0040", "DHWGenerationType: P8DHWGeneratorGasFlowHeater", true);
                 return;
             }
         }
@@ -39,7 +39,7 @@ namespace DIN18599P58Calculator
         {
             if (this.theAdditionalInterfaces.theEvents != null)
             {
-                this.theAdditionalInterfaces.theEvents.TriggerError((short)11, "P58_DataModel_Error_0015", pGenerator.strObjectID, true);
+                this.theAdditionalInterfaces.theEvents.TriggerError((short)EventManager.MessageTypes.PreconditionIsNotFulfilled, "P58_DataModel_Error_0015", pGenerator.strObjectID, true);
                 return;
             }
         }
