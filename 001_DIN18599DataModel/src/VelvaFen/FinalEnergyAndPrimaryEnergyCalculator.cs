@@ -329,7 +329,7 @@ namespace VelvaFen
                     {
                         if (theInterface.theEvents != null)
                         {
-                            theInterface.theEvents.TriggerError(building.strObjectID, (short)44, "EnEV_Error_0006", "", true);
+                            theInterface.theEvents.TriggerError(building.strObjectID, (short)DIN18599DataModel.DIN18599EventHandling.ErrorCodes.EnEV_Error_0006, "EnEV_Error_0006", "", true);
                         }
                     }
 
