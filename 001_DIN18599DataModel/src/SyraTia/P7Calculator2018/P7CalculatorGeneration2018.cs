@@ -99,7 +99,7 @@ namespace SyraTia.P7Calculator2018
 				if (pGenerator is P7ColdGeneratorComponentAbsorptionChiller) { pGenerator.fQdot_R_outg = pOP.fQdot_c_x_max * (1 + 1 / pGenerator.fzeta); }
 
 				float fWert6 = theAdditionalInterfaces.theP7MethodParameters.Get_q_R_elektr(pGenerator.Generator.enumRecooling, pGenerator.Generator.enumRecoolingCircuit, pGenerator.Generator.bAdditionalSilencer);
-				if (fWert6 <= -99f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)35, "P7_Calculator_Error_0001", "q_R_elektr für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 28."); } pGenerator.fq_R_elektr = 0.0f; }
+				if (fWert6 <= -99f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "q_R_elektr für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 28."); } pGenerator.fq_R_elektr = 0.0f; }
 				else { pGenerator.fq_R_elektr = fWert6; }
 
 				pGenerator.ff_R_FC = pGenerator.ff_R_FC_design > -0.0001f ? pGenerator.ff_R_FC_design : pOP.ff_R_FC;
@@ -125,7 +125,7 @@ namespace SyraTia.P7Calculator2018
 			if (!pGenerator.bzeta_ExternalData)
 			{
 				float fWert = theAdditionalInterfaces.theP7MethodParameters.Get_zeta_2011(pType.fHeatWaterInletTemperature, pType.enumRecooling, pType.fWaterOutletTemperature, pGenerator.enumRefrigerantMedium);
-				if (fWert <= -99f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)35, "P7_Calculator_Error_0001", "zeta für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 27."); } pGenerator.fzeta = 0.0f; }
+				if (fWert <= -99f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "zeta für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabelle 27."); } pGenerator.fzeta = 0.0f; }
 				else { pGenerator.fzeta = fWert; }
 
 				fzeta = pGenerator.fzeta;
@@ -230,7 +230,7 @@ namespace SyraTia.P7Calculator2018
 				if (!pGenerator.bEER_ExternalData)
 				{
 					float fWert7 = theAdditionalInterfaces.theP7MethodParameters.Get_EER(pOP.Configuration.enumSystemType, lType.enumRefrigerantMedium, lType.enumRecooling, lType.enumCompressor, pGenerator.enumSystem, lType.fWaterOutletTemperature, lType.fEvaporationTemperature, lType.enumRoomSystem);
-					if (fWert7 <= -99f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)35, "P7_Calculator_Error_0001", "EER für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen 20, 22, 24 und 25."); } pGenerator.fEER_B = 0.0f; }
+					if (fWert7 <= -99f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "EER für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen 20, 22, 24 und 25."); } pGenerator.fEER_B = 0.0f; }
 					else { pGenerator.fEER_B = fWert7; }
 					if (lType.enumCompressionChiller == 1)
 					{
@@ -377,7 +377,7 @@ namespace SyraTia.P7Calculator2018
 				fWert1 = theAdditionalInterfaces.theP6MethodParameters.Get_PLVAV_RV(iSystemTypeHelp, pGenerator.enumSystemControlRV, pGenerator.enumExtendedBuildingInformation);
 				// Unlike the other lookups, a failed value here is not set to 0. The value that
 				// failed the check is returned as it is.
-				if (fWert1 < 0.0001f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)35, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-6, Tabelle 36.", true); } }
+				if (fWert1 < 0.0001f) { if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-6, Tabelle 36.", true); } }
 				return fWert1;
 			}
 		}
@@ -502,7 +502,7 @@ namespace SyraTia.P7Calculator2018
 
 				if (pfInterZonfAveragedPLVAV < -99f && pUnit.OperatingData.Configuration.bIsGasVRFSystem == false)
 				{
-					if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)35, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
+					if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
 					pCircuit.OperatingData.fPLV_AV = 0;
 				}
 
@@ -534,7 +534,7 @@ namespace SyraTia.P7Calculator2018
 
 				if (pfInterZonfAveragedPLVAV < -99f && pUnit.OperatingData.Configuration.bIsGasVRFSystem == false)
 				{
-					if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)35, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
+					if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
 					pCircuit.OperatingData.fPLV_AV = 0;
 				}
 
@@ -553,7 +553,7 @@ namespace SyraTia.P7Calculator2018
 			// pull the average down without raising an error.
 			if (pfZonfNumenator <= -99f && pUnit.OperatingData.Configuration.bIsGasVRFSystem == false)
 			{
-				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)35, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
+				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
 				pCircuit.OperatingData.fPLV_AV = 0;
 			}
 
@@ -615,7 +615,7 @@ namespace SyraTia.P7Calculator2018
 
 			if (pfZonfNumenator <= -99f && pUnit.OperatingData.Configuration.bIsGasVRFSystem == false)
 			{
-				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)35, "P7_Calculator_Error_0001", "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
+				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
 				pCircuit.OperatingData.ff_R_AV = 0;
 			}
 			else { pCircuit.OperatingData.ff_R_AV = pfZonfNumenator; }
@@ -687,7 +687,7 @@ namespace SyraTia.P7Calculator2018
 
 			if (pfZonfNumenator <= -99f && pUnit.OperatingData.Configuration.bIsGasVRFSystem == false)
 			{
-				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)35, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
+				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "PLV_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
 				pUnit.OperatingData.fPLV_AV = 0;
 			}
 			else { pUnit.OperatingData.fPLV_AV = pfZonfNumenator; }
@@ -748,7 +748,7 @@ namespace SyraTia.P7Calculator2018
 
 			if (pfZonfNumenator <= -99f && pUnit.OperatingData.Configuration.bIsGasVRFSystem == false)
 			{
-				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)35, "P7_Calculator_Error_0001", "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
+				if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pUnit.strObjectID, pUnit.strName, (short)CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "f_R_AV für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen A.2 bis A.15."); }
 				pUnit.OperatingData.ff_R_AV = 0;
 			}
 			else { pUnit.OperatingData.ff_R_AV = pfZonfNumenator; }

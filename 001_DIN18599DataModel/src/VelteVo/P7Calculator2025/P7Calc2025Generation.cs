@@ -77,7 +77,7 @@ namespace VelteVo.P7Calculator2025
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)35, "P7_Calculator_Error_0001", "EER für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen 20, 22, 24 und 25.", false);
+                            theAdditionalInterfaces.theEvents.TriggerError(pGenerator.strObjectID, pGenerator.strName, (short)DIN18599P7Calculator.CalcFeedbackConstants.Substep_Error.DataDeterminationError, "P7_Calculator_Error_0001", "EER für diese Konfiguration nicht verfügbar. Siehe hierzu DIN V 18599-7, Tabellen 20, 22, 24 und 25.", false);
                         }
                         pGenerator.fEER_B = 0;
                     }
