@@ -20,7 +20,7 @@ namespace QuavoNix.P1Calculator2011
             if (pZone.BoundaryCondition.UserProfile == null)
             {
                 // The error is reported and no values are taken from the profile.
-                if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0002", true); }
+                if (theAdditionalInterfaces.theEvents != null) { theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true); }
                 return;
             }
 
@@ -122,7 +122,7 @@ namespace QuavoNix.P1Calculator2011
 
                 if (icountHeatedZones > 1 && theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24, "P2_Calculator_Warning_0029");
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0029");
                 }
             }
                                 
@@ -144,7 +144,7 @@ namespace QuavoNix.P1Calculator2011
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24, "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
                     }
                     // The flag set before must be reset here because this path returns before the
                     // final assignment.
@@ -182,7 +182,7 @@ namespace QuavoNix.P1Calculator2011
                 // Warnungen ausgeben:
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)24, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
+                    theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
                 }
                 _f_tb = 0.5f;
 
@@ -235,7 +235,7 @@ namespace QuavoNix.P1Calculator2011
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0002", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0002", true);
                     }
                 }                
 
@@ -243,7 +243,7 @@ namespace QuavoNix.P1Calculator2011
                 {
                     if (_pPU.UserProfile.bIsNonResidential == false && theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0002", true);
+                        theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0002", true);
                     }
 
                     _fa_temp -= _pPU.fArea;
@@ -253,7 +253,7 @@ namespace QuavoNix.P1Calculator2011
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                         {
-                            theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0001", true);
+                            theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0001", true);
                         }
                     }
                     _fFacFactor = _pPU.fArea / _fa;
@@ -536,7 +536,7 @@ namespace QuavoNix.P1Calculator2011
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0003", _error, true);
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.ErrorReferences.DIN18599Building, "P10_DataModel_Error_0003", _error, true);
                 }
                 return 0f;
             }
@@ -607,7 +607,7 @@ namespace QuavoNix.P1Calculator2011
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0003", _error, true);
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.ErrorReferences.DIN18599Building, "P10_DataModel_Error_0003", _error, true);
                 }
 
                 return 0f;
@@ -676,7 +676,7 @@ namespace QuavoNix.P1Calculator2011
             {
                 if (theAdditionalInterfaces.theEvents != null)
                 {
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)0, "P0_DataModel_Warning_0013", errorMissingValues, pAsError);
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.DefaultValueUsed, "P0_DataModel_Warning_0013", errorMissingValues, pAsError);
                 }
             }
 
@@ -738,7 +738,7 @@ namespace QuavoNix.P1Calculator2011
                 {
                     if (theAdditionalInterfaces.theEvents != null)
                     {
-                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)22, "P1_Calculator_Warning_0008");
+                        theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.DataModel, "P1_Calculator_Warning_0008");
                     }
                 }
             }
