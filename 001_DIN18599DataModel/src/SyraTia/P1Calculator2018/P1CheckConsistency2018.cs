@@ -43,7 +43,7 @@ namespace SyraTia.P1Calculator2018
 			if (pZone.BoundaryCondition.UserProfile == null)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0002", true);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
 			}
 
 
@@ -142,7 +142,7 @@ namespace SyraTia.P1Calculator2018
 				//teilbeheizte Zonen
 
 				if(iZoneCounter > 1 && theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 24, "P2_Calculator_Warning_0029");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0029");
 			}
 			pZone.ResultsParameterZone.bPartialHeatingForSingleZoneBuildingsIsUsed = bApply;
 
@@ -158,7 +158,7 @@ namespace SyraTia.P1Calculator2018
 				if(pZone.ResultsParameterZone.bIsNonResidentialZone == true)
 				{
 					if (theAdditionalInterfaces.theEvents != null)
-						theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 24, "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
+						theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0015", "P0Zone.BoundaryCondition.fa_tb");
 
 					pZone.ResultsParameterZone.bPartialHeatingForSingleZoneBuildingsIsUsed = false;
 					return;
@@ -182,7 +182,7 @@ namespace SyraTia.P1Calculator2018
 			if (fFactor > 0.5)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 24, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
+					theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
 
 				fFactor = 0.5f;
 			}
@@ -230,7 +230,7 @@ namespace SyraTia.P1Calculator2018
 				if (UP.bIsNonResidential == false)
 				{
 					if (theAdditionalInterfaces.theEvents != null)
-						theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 19, "P10_DataModel_Error_0002", true);
+						theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0002", true);
 				}
 
 				foreach (P10PartialUse tempUse in bc.alPartialUse)
@@ -239,7 +239,7 @@ namespace SyraTia.P1Calculator2018
 					if (tempUse.UserProfile.bIsNonResidential == false)
 					{
 						if (theAdditionalInterfaces.theEvents != null)
-							theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 19, "P10_DataModel_Error_0002", true);
+							theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0002", true);
 					}
 
 
@@ -251,7 +251,7 @@ namespace SyraTia.P1Calculator2018
 					if (fA_B_Residual < 0.0001f)
 					{
 						if (theAdditionalInterfaces.theEvents != null)
-							theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 19, "P10_DataModel_Error_0001", true);
+							theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.GetParameterInvalid, "P10_DataModel_Error_0001", true);
 					}
 
 					fMultiplier = tempUse.fArea / fA_B_Total;
@@ -529,7 +529,7 @@ namespace SyraTia.P1Calculator2018
 			if (strError.Length > 2)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0003", strError, true);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.ErrorReferences.DIN18599Building, "P10_DataModel_Error_0003", strError, true);
 
 				return 0;
 			}
@@ -607,7 +607,7 @@ namespace SyraTia.P1Calculator2018
 			if (strError.Length > 2)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)19, "P10_DataModel_Error_0003", strError, true);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.ErrorReferences.DIN18599Building, "P10_DataModel_Error_0003", strError, true);
 
 				return 0;
 			}
@@ -697,7 +697,7 @@ namespace SyraTia.P1Calculator2018
 			if (bValustionComplete == false)
 			{
 				if (theAdditionalInterfaces.theEvents != null)
-					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)0, "P0_DataModel_Warning_0013", strError, pAsError);
+					theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.DefaultValueUsed, "P0_DataModel_Warning_0013", strError, pAsError);
 			}
 
 
@@ -780,7 +780,7 @@ namespace SyraTia.P1Calculator2018
 					if (Utilities.CompareFloats3(pZone.ResultsParameterZone.fA_NGF, pZone.ResultsParameterZone.fA_Wfl) == true)
 					{
 						if (theAdditionalInterfaces.theEvents != null)
-							theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 22, "P1_Calculator_Warning_0008");
+							theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.DataModel, "P1_Calculator_Warning_0008");
 					}
 				}
 
@@ -952,7 +952,7 @@ namespace SyraTia.P1Calculator2018
 					if (tempDHWDemand.ApproxDHWDemand == null)
 					{
 						if (theAdditionalInterfaces.theEvents != null)
-							theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, tempDHWDemand.strObjectID, tempDHWDemand.strName, (short)40, "MethodParameters_Error_0005", tempDHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
+							theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, tempDHWDemand.strObjectID, tempDHWDemand.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.AnotherObjectWarning, "MethodParameters_Error_0005", tempDHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 
 						continue;
 					}
@@ -977,7 +977,7 @@ namespace SyraTia.P1Calculator2018
 						else
 						{
 							if (theAdditionalInterfaces.theEvents != null)
-								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0004", tempDHWDemand.strObjectID, true);
+								theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0004", tempDHWDemand.strObjectID, true);
 						}
 					}
 
@@ -1028,7 +1028,7 @@ namespace SyraTia.P1Calculator2018
 					if (tempDHWDemand == null)
 					{
 						if (theAdditionalInterfaces.theEvents != null)
-							theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0005", pD_Another.strDHWDemandID, true);
+							theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0005", pD_Another.strDHWDemandID, true);
 					}
 					else
 					{
@@ -1045,7 +1045,7 @@ namespace SyraTia.P1Calculator2018
 							if (tempDHWDemand.ApproxDHWDemand == null)
 							{
 								if (theAdditionalInterfaces.theEvents != null)
-									theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, tempDHWDemand.strObjectID, tempDHWDemand.strName, (short)40, "MethodParameters_Error_0005", tempDHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
+									theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, tempDHWDemand.strObjectID, tempDHWDemand.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.AnotherObjectWarning, "MethodParameters_Error_0005", tempDHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
 
 							}
 							else
@@ -1069,7 +1069,7 @@ namespace SyraTia.P1Calculator2018
 									else
 									{
 										if (theAdditionalInterfaces.theEvents != null)
-											theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)23, "P1_Calculator_Error_0004", tempDHWDemand.strObjectID, true);
+											theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0004", tempDHWDemand.strObjectID, true);
 									}
 
 								}
