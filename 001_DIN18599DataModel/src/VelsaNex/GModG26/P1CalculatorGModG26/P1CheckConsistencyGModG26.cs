@@ -115,7 +115,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                 {
                     if (this.theAdditionalInterfaces.theEvents != null)
                     {
-                        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, oZone.strObjectID, oZone.strName, (short)23, "P1_Calculator_Error_0002", true);
+                        this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, oZone.strObjectID, oZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
                     }
                 }
 
@@ -363,7 +363,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                   this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, 
                                                                       pZone.strObjectID, 
                                                                       pZone.strName, 
-                                                                      (short)19, 
+                                                                      (short)DIN18599DataModel.DINEventReferences.ErrorReferences.DIN18599Building, 
                                                                       "P10_DataModel_Error_0003", // Der angegebene Wert {0}> muss größer 0 sein.
                                                                       _strError,
                                                                       true);
@@ -477,7 +477,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                 this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, 
                                                                     pZone.strObjectID, 
                                                                     pZone.strName, 
-                                                                    (short)0, 
+                                                                    (short)DIN18599P1Calculator.DIN18599EnumsError.DefaultValueUsed, 
                                                                     "P0_DataModel_Warning_0013", // Einige wichtige Gebäudeattribute sind nicht definiert (denen wurde der 
                                                                     // Standardwert -1 zugewiesen): {0}
                                                                     _strError, 
@@ -571,7 +571,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, 
                                                                           pZone.strObjectID, 
                                                                           pZone.strName, 
-                                                                          (short)22, 
+                                                                          (short)DIN18599DataModel.DINEventReferences.WarningReferences.DataModel, 
                                                                           "P1_Calculator_Warning_0008");
                 }
             }
@@ -626,7 +626,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                     if (this.theAdditionalInterfaces.theEvents != null)
                     {
                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName,
-                            (short)23, "P1_Calculator_Error_0002", true);
+                            (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
                     }
                 }
                 else
@@ -1017,7 +1017,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                 if (this.theAdditionalInterfaces.theEvents != null)
                                 {
                                     this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, _oDHW.strObjectID, _oDHW.strName, 
-                                        (short)40, "MethodParameters_Error_0005", _oDHW.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
+                                        (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters, "MethodParameters_Error_0005", _oDHW.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
                                 }
                             }
                             else
@@ -1054,7 +1054,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                     else if (this.theAdditionalInterfaces.theEvents != null)
                                     {
                                         this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                            (short)23, "P1_Calculator_Error_0004", _oDHW.strObjectID, true);
+                                                                                            (Int16)SOLRETEC18599error_navigator_codes.E_input, "P1_Calculator_Error_0004", _oDHW.strObjectID, true);
                                     }
                                 }
                                 fTW *= _fFactorDueToTappingTemperatureOrHydraulicallyControlledWaterHeaters;
@@ -1082,7 +1082,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                 if (this.theAdditionalInterfaces.theEvents != null)
                                 {
                                     this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                        (short)23, "P1_Calculator_Error_0005", _oDHW.strDHWDemandID, true);
+                                                                                        (Int16)SOLRETEC18599error_navigator_codes.E_input, "P1_Calculator_Error_0005", _oDHW.strDHWDemandID, true);
                                 }
                             }
                             else
@@ -1121,7 +1121,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                         if (this.theAdditionalInterfaces.theEvents != null)
                                         {
                                             this.theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, _oDHWZoneArt.strObjectID, _oDHWZoneArt.strName,
-                                               (short)40, "MethodParameters_Error_0005", _oDHWZoneArt.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
+                                               (Int16)SOLRETEC18599Navigator.e_ModuleState.MethodParameters, "MethodParameters_Error_0005", _oDHWZoneArt.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
                                         }
                                     }
                                     else
@@ -1155,7 +1155,7 @@ namespace VelsaNex.GModG26.P1CalculatorGModG26
                                             else if (this.theAdditionalInterfaces.theEvents != null)
                                             {
                                                 this.theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName,
-                                                                                                    (short)23, "P1_Calculator_Error_0004", _oDHWZoneArt.strObjectID, true);
+                                                                                                    (Int16)SOLRETEC18599error_navigator_codes.E_input, "P1_Calculator_Error_0004", _oDHWZoneArt.strObjectID, true);
                                             }
                                         }
                                         fTW *= _fFactorDueToTappingTemperatureOrHydraulicallyControlledWaterHeaters;
