@@ -62,7 +62,7 @@ namespace VelvaFen.P1CalculatorEnEV13
         if (iZone.BoundaryCondition.UserProfile == null)
         {
           if (theAdditionalInterfaces.theEvents != null)
-            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, iZone.strObjectID, iZone.strName, 23, "P1_Calculator_Error_0002", true);
+            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, iZone.strObjectID, iZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
         }
         if (iZone.BoundaryCondition.UserProfile == null)
           iZone.ResultsParameterZone.IsNeitherHeatedNorCooled = true;
@@ -219,7 +219,7 @@ namespace VelvaFen.P1CalculatorEnEV13
 
       if ((!bWasOK) && (theAdditionalInterfaces.theEvents != null))
       {
-        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 0, "P0_DataModel_Warning_0013", strErrorCause, bGiveWarning);
+        theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.DefaultValueUsed, "P0_DataModel_Warning_0013", strErrorCause, bGiveWarning);
       }
 
       if (pZone.ResultsParameterZone.bIsNonResidentialZone)
@@ -259,7 +259,7 @@ namespace VelvaFen.P1CalculatorEnEV13
        if ((pZone.ResultsParameterZone.fA_NGF > 1f) && Utilities.CompareFloats3(pZone.ResultsParameterZone.fA_NGF, pZone.ResultsParameterZone.fA_Wfl))
         {
           if (theAdditionalInterfaces.theEvents != null)
-            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 22, "P1_Calculator_Warning_0008");
+            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599DataModel.DINEventReferences.WarningReferences.DataModel, "P1_Calculator_Warning_0008");
         }
       }
 
@@ -307,7 +307,7 @@ namespace VelvaFen.P1CalculatorEnEV13
         else
         {
           if (theAdditionalInterfaces.theEvents != null)
-            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 23, "P1_Calculator_Error_0002", true);
+            theAdditionalInterfaces.theEvents.TriggerError(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, "P1_Calculator_Error_0002", true);
         }
       }
       else
@@ -616,7 +616,7 @@ namespace VelvaFen.P1CalculatorEnEV13
           if (DHWDemand.ApproxDHWDemand == null)
           {
             if (theAdditionalInterfaces.theEvents != null)
-              theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, DHWDemand.strObjectID, DHWDemand.strName, 40, "MethodParameters_Error_0005",
+              theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, DHWDemand.strObjectID, DHWDemand.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.AnotherObjectWarning, "MethodParameters_Error_0005",
                 DHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
             continue;
           }
@@ -643,7 +643,7 @@ namespace VelvaFen.P1CalculatorEnEV13
             else
             {
               if (theAdditionalInterfaces.theEvents != null)
-                theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 23, 
+                theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, 
                   "P1_Calculator_Error_0004", DHWDemand.strObjectID, true);
             }
           }
@@ -667,7 +667,7 @@ namespace VelvaFen.P1CalculatorEnEV13
           if (DHWDemand == null)
           {
             if (theAdditionalInterfaces.theEvents != null)
-              theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 23, 
+              theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel, 
                 "P1_Calculator_Error_0005", iDHWDemand.strDHWDemandID, true);
             continue;
           }
@@ -688,7 +688,7 @@ namespace VelvaFen.P1CalculatorEnEV13
           if (DHWDemand.ApproxDHWDemand == null)
           {
             if (theAdditionalInterfaces.theEvents != null)
-              theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, DHWDemand.strObjectID, DHWDemand.strName, 40, "MethodParameters_Error_0005",
+              theAdditionalInterfaces.theEvents.TriggerWarning(pBuild.strObjectID, DHWDemand.strObjectID, DHWDemand.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.AnotherObjectWarning, "MethodParameters_Error_0005",
                 DHWDemand.strObjectID + " ist nicht im DIN18599Building vorhanden und ist auch kein Standard-Richtwert des Trinkwarmwasserbedarfs");
             continue;
           }
@@ -718,7 +718,7 @@ namespace VelvaFen.P1CalculatorEnEV13
                 else
                 {
                   if (theAdditionalInterfaces.theEvents != null)
-                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, 23,
+                    theAdditionalInterfaces.theEvents.TriggerError(pBuild.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.ResultParameterNotInDataModel,
                     "P1_Calculator_Error_0004", DHWDemand.strObjectID, true);
                 }
               }
@@ -807,7 +807,7 @@ namespace VelvaFen.P1CalculatorEnEV13
         if (fa_tb < 0.0001f)
         {
           if (theAdditionalInterfaces.theEvents != null)
-            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 24, "P2_Calculator_Warning_0015",
+            theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0015",
               "P0Zone.BoundaryCondition.fa_tb");
           pZone.ResultsParameterZone.bPartialHeatingForSingleZoneBuildingsIsUsed = false;
           return;
@@ -825,7 +825,7 @@ namespace VelvaFen.P1CalculatorEnEV13
       if (fa_tb > 0.5f)
       {
         if (theAdditionalInterfaces.theEvents != null)
-          theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, 24, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
+          theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pZone.strObjectID, pZone.strName, (short)DIN18599P1Calculator.DIN18599EnumsError.P2_Aufruf, "P2_Calculator_Warning_0016", "P0Zone.BoundaryCondition.fa_tb");
         // values greater than 0.5 are not allowed
         fa_tb = 0.5f;
       }
