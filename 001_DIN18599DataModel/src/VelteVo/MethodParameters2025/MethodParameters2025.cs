@@ -125,31 +125,31 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
             // 0.8.
             switch (pConstructionElementType)
             {
-                case 0:
-                case 1:
+                case (short)P2Enums.ConstructionElementType.Wall_Window_Ceiling_2_Outside:
+                case (short)P2Enums.ConstructionElementType.Roof_SystemBoundary:
                     return 1.0f;
-                case 2:
-                case 3:
+                case (short)P2Enums.ConstructionElementType.Ceiling_2_UnheatedAttic:
+                case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_Abseite:
                     return 0.8f;
-                case 4:
-                case 23:
+                case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedSpace:
+                case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_UnheatedRoofSpace:
                     return 0.5f;
-                case 22:
+                case (short)P2Enums.ConstructionElementType.Wall_Ceiling_2_LowHeatedSpace:
                     return 0.35f;
-                case 5:
+                case (short)P2Enums.ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer:
                     return 0.8f;
-                case 6:
+                case (short)P2Enums.ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_DoubleGlazing:
                     return 0.7f;
-                case 7:
+                case (short)P2Enums.ConstructionElementType.Wall_Window_2_UnheatedGlazedBuffer_ThermalInsulationGlazing:
                     return 0.5f;
-                case 21:
+                case (short)P2Enums.ConstructionElementType.NotDefined:
                     return 1.0f;
-                case 16:
-                case 17:
-                case 20:
+                case (short)P2Enums.ConstructionElementType.Elevated_Floor:
+                case (short)P2Enums.ConstructionElementType.Baseplate_Low_Heated_Spaces:
+                case (short)P2Enums.ConstructionElementType.SimplifiedToGround:
                     return 0.8f;
-                case 10:
-                case 11:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_Without_Perimeter_GroundWaterFlows:
 
                     bVerticalUpDown = true;
                     bHorizontal = true;
@@ -160,8 +160,8 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bBandB = false;
                     break;
 
-                case 12:
-                case 13:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_GroundWaterFlows:
 
                     bVerticalUpDown = true;
                     bHorizontal = true;
@@ -177,7 +177,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bBandB = false;
                     break;
 
-                case 24:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_between_0_5m_and_1_5mDeep:
 
                     bVerticalUpDown = true;
                     bHorizontal = true;
@@ -191,8 +191,8 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bBandB = false;
                     break;
 
-                case 18:
-                case 19:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep:
+                case (short)P2Enums.ConstructionElementType.Floor_2_Ground_With_Perimeter_2mDeep_GroundWaterFlows:
                     //# Stütze Ringbalken zum Erdreich
                     bVerticalUpDown = true;
                     bHorizontal = true;
@@ -206,8 +206,8 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     bBandB = false;
                     break;
 
-                case 8:
-                case 9:
+                case (short)P2Enums.ConstructionElementType.HeatedBasementFloor_2_Ground:
+                case (short)P2Enums.ConstructionElementType.HeatedBasementWall_2_Ground:
 
                     pTB = arfHeatedBasement;
                     bBandB = false;
@@ -218,7 +218,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     fR_f = pBuilding.ResultsParameterBuilding.fR_f;
                     break;
 
-                case 15:
+                case (short)P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_Without_PerimeterInsulation:
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
@@ -230,7 +230,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     pTB = GetWalls(fByn);
                     break;
 
-                case 14:
+                case (short)P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulation:
                     //# Decken zum unbeheizten Kellerraum:
 
                     bVerticalUpDown = true;
@@ -244,7 +244,7 @@ namespace VelteVo.MethodParameters2025.P2HeatingCooling
                     pTB = GetCeilings(fByn);
                     break;
 
-                case 25:
+                case (short)P2Enums.ConstructionElementType.Ceiling_InteriorWall_2_Unheated_Basement_With_PerimeterInsulationOfWallsAndBasePlate:
                     bVerticalUpDown = true;
                     bHorizontal = true;
 
