@@ -1362,20 +1362,20 @@ namespace PelviTix
                 // to PF.
                 switch (((P0FenestrationSystem)Element)?.enumEnEV09FenestrationSystemType)
                 {
-                    case (short)1:
-                    case (short)2:
+                    case (short)EnEV09FenestrationSystemType.CurtainWall:
+                    case (short)EnEV09FenestrationSystemType.CurtainWall_WithSolarGlazing:
                         return enumCodePrefix.PF;
-                    case (short)3:
+                    case (short)EnEV09FenestrationSystemType.GlassRoof:
                         return enumCodePrefix.PF;
-                    case (short)4:
+                    case (short)EnEV09FenestrationSystemType.LightBand:
                         return enumCodePrefix.PF;
-                    case (short)5:
+                    case (short)EnEV09FenestrationSystemType.LightDome:
                         return enumCodePrefix.PF;
-                    case (short)6:
-                    case (short)7:
+                    case (short)EnEV09FenestrationSystemType.Window_GlazedDoor:
+                    case (short)EnEV09FenestrationSystemType.Window_GlazedDoor_WithSolarGlazing:
                         return enumCodePrefix.FA;
-                    case (short)8:
-                    case (short)9:
+                    case (short)EnEV09FenestrationSystemType.Skylight:
+                    case (short)EnEV09FenestrationSystemType.Skylight_WithSolarGlazing:
                         return enumCodePrefix.PF;
                     default:
                         return enumCodePrefix.FA;
