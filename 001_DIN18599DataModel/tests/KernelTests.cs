@@ -653,7 +653,7 @@ namespace DIN18599DataModel.Tests
         }
 
         // Lighting (part 4): the office with one lighting domain on the zone, lit as the GEG 2024 reference building
-        // lights it (db.cs id_AL_Ref: tabular, LED, direct/indirect; manual switching); with daylight through the zone's
+        // lights it (BuildingPreparationGEG20.cs id_AL_Ref: tabular, LED, direct/indirect; manual switching); with daylight through the zone's
         // window (facade model analytical) and presence control.
         internal static P4Lighting.P4LightingDomain AddOfficeLighting(DIN18599Building b, bool bDaylight)
         {
