@@ -819,8 +819,14 @@ Partial Public Class Modul_DynaPDF
             ReDim Attributes.Separations(_Attributes.SeparationsCount - 1)
             For i = 0 To _Attributes.SeparationsCount - 1
                 'Hier müssen wir umsetzen !!!
-                b = System.Text.Encoding.Unicode.GetBytes(Marshal.PtrToStringAnsi(_Attributes.ProcessColorants(i)))
-                Attributes.ProcessColorants(i) = System.Text.Encoding.UTF8.GetString(b)
+                Dim p As IntPtr = Marshal.ReadIntPtr(_Attributes.Separations, i * IntPtr.Size)
+                Dim n As Integer = 0
+                Do While Marshal.ReadByte(p, n) <> 0
+                    n += 1
+                Loop
+                ReDim b(n - 1)
+                Marshal.Copy(p, b, 0, n)
+                Attributes.Separations(i) = System.Text.Encoding.UTF8.GetString(b)
             Next i
         Else
             Attributes.Separations = Nothing
