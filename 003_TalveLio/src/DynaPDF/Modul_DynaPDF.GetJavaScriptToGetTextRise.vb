@@ -10,12 +10,12 @@ Partial Public Class Modul_DynaPDF
         Dim Ret As Int32
 
         ' u receives the script length and Ret a flag that is handed to ToString with it. This
-        ' method returns True regardless of the native result, so Script is the only output to
-        ' inspect.
+        ' method returns False when the native call returns a null pointer, for example when no
+        ' script has the given name.
         p = pdfGetJavaScriptEx(m_Instance, Name, u, Ret)
         Script = ToString(p, u, Ret <> 0)
 
-        Return True
+        Return Not IntPtr.Equals(p, IntPtr.Zero)
     End Function
 
     Public Function GetJavaScriptName(Handle As Integer) As String
