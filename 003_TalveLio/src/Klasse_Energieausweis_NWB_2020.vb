@@ -18,8 +18,8 @@ Public Class Klasse_Energieausweis_NWB_2020
             'Definition einer Fehlerroutine, um im Zweifelsfall abzubrechen und alle Meldungen nachfolgend auszublenden
             pdf.SetLicenseKey(My.Settings.PDF_Key)
             pdf.CreateNewPDF(Nothing)
-            ' PDFError returns 0 for every error. Failures therefore show only through return
-            ' values, such as OpenImportFile below 0 or CloseFileEx returning False.
+            ' PDFError logs every error and returns 0, so a failing call such as OpenImportFile
+            ' below 0 or CloseFileEx returning False is logged and then seen in its return value.
             pdf.SetOnErrorProc(AddressOf PDFError)
 
             'Ausgabequalität
@@ -65,8 +65,8 @@ Public Class Klasse_Energieausweis_NWB_2020
             AktuelleSeite += 1
             'Vorlage als PDF laden
             If pdf.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GEG2020_NWB_Seite_1.pdf", DynaPDF.TPwdType.ptOpen, Nothing) < 0 Then
-                ' When a template cannot be opened, the whole run stops without saving or logging.
-                ' Pages built so far are discarded.
+                ' When a template cannot be opened, the failure is logged and the whole run stops
+                ' without saving. Pages built so far are discarded.
                 pdf = Nothing
                 Exit Sub
             End If
@@ -948,14 +948,13 @@ Public Class Klasse_Energieausweis_NWB_2020
             End If
 
             'Überläufe Energieverbrauchsausweis Gebäudenutzung
-            Select Case Variable_Steuerung.Berechnungsart
-                ' This overflow runs only for a pure consumption certificate. Here Berechnungsart
-                ' is Energieverbrauchsausweis and Berechnungsverfahren is Verbrauchsberechnung, so
-                ' the page 3 block has run and Gebaeudenutzung_Anzahl is current.
-                Case "Energieverbrauchsausweis"
+            Select Case True
+                ' This overflow uses the same condition as the page 3 block, so that block has
+                ' run and Gebaeudenutzung_Anzahl is current.
+                Case Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung
                     With Variable_XML_Import
-                        Select Case .Berechnungsverfahren
-                            Case "Verbrauchsberechnung"
+                        Select Case True
+                            Case .Berechnungsverfahren = "Verbrauchsberechnung" Or .Zusaetzliche_Verbrauchsberechnung
                                 'Für den Verbrauchsausweis können maximal 2 Gebäudenutzungen dargestellt werden.
                                 If .Gebaeudenutzung_Anzahl > 3 Then
 
@@ -1128,7 +1127,11 @@ Public Class Klasse_Energieausweis_NWB_2020
                                 PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum), 641, 1339, 718, 818, 10, False)
                                 PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 90)
 
-                                PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False)
+                                If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                                    PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False)
+                                Else
+                                    PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1065, 1210, 9, False)
+                                End If
                                 PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1214, 1358, 9, False)
                                 PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1362, 1459, 9, False)
                                 PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1463, 1606, 9, False)
@@ -1197,7 +1200,11 @@ Public Class Klasse_Energieausweis_NWB_2020
                     PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum), 641, 1339, 718, 818, 10, False)
                     PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 90)
 
-                    PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False)
+                    If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                        PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False)
+                    Else
+                        PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1053, 1198, 9, False)
+                    End If
                     PDF_Text_schreiben(pdf, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1202, 1346, 9, False)
                     PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1350, 1447, 9, False)
                     PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1451, 1594, 9, False)
@@ -1329,10 +1336,10 @@ Public Class Klasse_Energieausweis_NWB_2020
     End Sub
 
     ''' <summary>
-    ''' This is the error callback registered with SetOnErrorProc. It ignores code, message and type
-    ''' and returns the same value for every error.
+    ''' This is the error callback registered with SetOnErrorProc. It logs each error and returns 0.
     ''' </summary>
     Private Function PDFError(ByVal Data As IntPtr, ByVal ErrCode As Integer, ByVal ErrMessage As IntPtr, ByVal ErrType As Integer) As Integer
+        Fehlerlog("Klasse_Energieausweis_NWB_2020.PDFError", "DynaPDF Fehler " & ErrCode & ": " & System.Runtime.InteropServices.Marshal.PtrToStringAnsi(ErrMessage))
         Return 0
     End Function
 
