@@ -20,7 +20,7 @@ Public Class Klasse_Energieausweis_NWB_2023
             Dim PDF_Datei_Energiebedarf As New DynaPDF.Modul_DynaPDF
             PDF_Datei_Energiebedarf.SetLicenseKey(My.Settings.PDF_Key)
             PDF_Datei_Energiebedarf.CreateNewPDF(Nothing)
-            ' Every DynaPDF error goes to PDFError, which returns 0 without looking at the error.
+            ' Every DynaPDF error goes to PDFError, which logs it and returns 0.
             PDF_Datei_Energiebedarf.SetOnErrorProc(AddressOf PDFError)
 
             Dim Summe_Heizung, Summe_TWW As Integer
@@ -65,8 +65,8 @@ Public Class Klasse_Energieausweis_NWB_2023
             '##############################################################
             'Seite 1 
             aktuelle_Seite += 1
-            ' If a template cannot be opened, the instance is dropped and the method ends. No file
-            ' is written and no error is logged. Every later template import follows the same
+            ' If a template cannot be opened, PDFError logs it, the instance is dropped and the
+            ' method ends. No file is written. Every later template import follows the same
             ' pattern.
             If PDF_Datei_Energiebedarf.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GEG2023_NWB_Seite_1.pdf", DynaPDF.TPwdType.ptOpen, vbNullString) < 0 Then
                 PDF_Datei_Energiebedarf = Nothing
@@ -982,12 +982,12 @@ Public Class Klasse_Energieausweis_NWB_2023
                                     PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
-                                    ' At most two more categories are placed here. With 4
-                                    ' categories, Laufzahl is 4 - 3 = 1. With 5 or more it stays
-                                    ' 2, so only the 4th and 5th appear on this page.
-                                    Laufzahl = 2
+                                    ' Up to 50 more categories are placed here. With 4
+                                    ' categories, Laufzahl is 4 - 3 = 1. With 53 or more it stays
+                                    ' 50, so the 4th to 53rd appear on this page.
+                                    Laufzahl = 50
                                     Hohe_Linie = 80.02
-                                    If .Gebaeudenutzung_Anzahl < 5 Then
+                                    If .Gebaeudenutzung_Anzahl < 53 Then
                                         Laufzahl = .Gebaeudenutzung_Anzahl - 3
                                     End If
 
@@ -1317,11 +1317,12 @@ Public Class Klasse_Energieausweis_NWB_2023
                             ' The saved file is opened with the program associated with its type.
                             Dim proc As New Process
                             proc.StartInfo.FileName = PDFDatei_Pfad_Name
-                            proc.Start()
-                            ' This polls once a second and blocks the method until the opened
-                            ' viewer process ends.
-                            While Not proc.WaitForExit(1000)
-                            End While
+                            If proc.Start() Then
+                                ' This polls once a second and blocks the method until the opened
+                                ' viewer process ends.
+                                While Not proc.WaitForExit(1000)
+                                End While
+                            End If
                         End If
                     Else
                         ' Both save failures log the same message, so the text does not say which
@@ -1340,10 +1341,10 @@ Public Class Klasse_Energieausweis_NWB_2023
     End Sub
 
     ''' <summary>
-    ''' This is the error callback registered at the start. It returns 0 for every error and ignores
-    ''' its arguments.
+    ''' This is the error callback registered at the start. It logs each error and returns 0.
     ''' </summary>
     Private Function PDFError(Data As IntPtr, ErrCode As Integer, ErrMessage As IntPtr, ErrType As Integer) As Integer
+        Fehlerlog("Klasse_Energieausweis_NWB_2023.PDFError", "DynaPDF Fehler " & ErrCode & ": " & System.Runtime.InteropServices.Marshal.PtrToStringAnsi(ErrMessage))
         Return 0
     End Function
 
