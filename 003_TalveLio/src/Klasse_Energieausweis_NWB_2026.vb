@@ -841,9 +841,9 @@ Public Class Klasse_Energieausweis_NWB_2026
                                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
 
-                                    Anzahl_Zeilen = 2
+                                    Anzahl_Zeilen = 50
                                     Zeilenhoehe = 80.02F
-                                    If .Gebaeudenutzung_Anzahl < 5 Then
+                                    If .Gebaeudenutzung_Anzahl < 53 Then
                                         Anzahl_Zeilen = .Gebaeudenutzung_Anzahl - 3
                                     End If
 
