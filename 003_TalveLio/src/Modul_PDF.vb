@@ -46,16 +46,16 @@ Module Modul_PDF
                         pdf.WriteText(Punkt.X, Punkt.Y, gekürzter_Text)
                     Case Ausrichtung.EinzeiligMitte
                         Dim Punkt As PointF
-                        Punkt.X = X1 + (X2 - X1) / 2 - pdf.GetTextWidth(Text) * 0.5
-                        Punkt.Y = Y1 + (Y2 - Y1) / 2 - pdf.GetFTextHeight(DynaPDF.TTextAlign.taCenter, Text) * 0.65
                         Dim gekürzter_Text As String = PDFTextAbschneiden(pdf, Text, X2 - X1 - 10)
+                        Punkt.X = X1 + (X2 - X1) / 2 - pdf.GetTextWidth(gekürzter_Text) * 0.5
+                        Punkt.Y = Y1 + (Y2 - Y1) / 2 - pdf.GetFTextHeight(DynaPDF.TTextAlign.taCenter, Text) * 0.65
                         pdf.WriteText(Punkt.X, Punkt.Y, gekürzter_Text)
                     Case Ausrichtung.EinzeiligRechts
                         Dim Punkt As PointF
                         ' Right-aligned: the text ends at X2.
-                        Punkt.X = X2 - pdf.GetTextWidth(Text)
-                        Punkt.Y = Y1 + (Y2 - Y1) / 2 - pdf.GetFTextHeight(DynaPDF.TTextAlign.taCenter, Text) * 0.65
                         Dim gekürzter_Text As String = PDFTextAbschneiden(pdf, Text, X2 - X1 - 10)
+                        Punkt.X = X2 - pdf.GetTextWidth(gekürzter_Text)
+                        Punkt.Y = Y1 + (Y2 - Y1) / 2 - pdf.GetFTextHeight(DynaPDF.TTextAlign.taCenter, Text) * 0.65
                         pdf.WriteText(Punkt.X, Punkt.Y, gekürzter_Text)
                     Case Ausrichtung.MehrzeiligLinksMitte
                         ' The box is passed as X, Y, width and height, and the text is wrapped but
@@ -251,7 +251,10 @@ Module Modul_PDF
             If String.IsNullOrEmpty(text) Then Return text
             Dim resultLines As New List(Of String)
             ' Only CRLF and LF count as paragraph breaks; a lone CR stays inside the text.
-            For Each para In text.Replace(vbCrLf, vbLf).Split(ChrW(10))
+            Dim paragraphs As String() = text.Replace(vbCrLf, vbLf).Split(ChrW(10))
+            Dim paraNr As Integer = 0
+            For Each para In paragraphs
+                paraNr += 1
                 ' Splits on single spaces, so two spaces in a row yield an empty word and an extra
                 ' space in the line.
                 Dim words As String() = para.Split(New Char() {" "c})
@@ -283,7 +286,7 @@ Module Modul_PDF
                 End If
                 If currentLine.Length > 0 Then
                     resultLines.Add(currentLine.ToString())
-                    If resultLines.Count >= maxLines Then
+                    If resultLines.Count >= maxLines AndAlso paraNr < paragraphs.Length Then
                         resultLines.Add("[Originaltext wurde gekürzt]".ToString())
                         Return String.Join(vbCrLf, resultLines)
                     End If
@@ -679,6 +682,7 @@ Module Modul_PDF
                         PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Width - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
                     End If
                     PDF.SetUseTransparency(True)
+                    img_src.Dispose()
                 Else
                     ' A missing file is only logged. An empty path is skipped without a log entry.
                     Call Fehlerlog("Modul_PDF.PDF_Grafik_Projekt_schreiben", "Die angegebene Bilddatei (" & Bilddatei & ") konnte nicht gefunden werden.")
@@ -718,6 +722,7 @@ Module Modul_PDF
                         PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Width - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
                     End If
 
+                    img_src.Dispose()
                 Else
                     Call Fehlerlog("Modul_PDF.PDF_Grafik_Unterschrift_schreiben", "Die angegebene Bilddatei (" & Bilddatei & ") konnte nicht gefunden werden.")
                 End If
@@ -776,6 +781,7 @@ Module Modul_PDF
                         PDF.InsertImageEx(Zeichenflaeche_X + CInt((Zeichenflaeche_Width - Zeichenflaeche_Height / img_src.Height * img_src.Width) / 2), Zeichenflaeche_Y, CInt(Zeichenflaeche_Height / img_src.Height * img_src.Width), Zeichenflaeche_Height, Bilddatei, 1)
                     End If
                     PDF.SetUseTransparency(True)
+                    img_src.Dispose()
                 Else
                     Call Fehlerlog("Modul_PDF.PDF_Grafik_Aussteller_schreiben", "Die angegebene Bilddatei (" & Bilddatei & ") konnte nicht gefunden werden.")
                 End If
