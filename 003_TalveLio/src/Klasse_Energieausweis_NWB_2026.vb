@@ -1174,7 +1174,7 @@ Public Class Klasse_Energieausweis_NWB_2026
     Private Function PDFError(ByVal Data As IntPtr, ByVal ErrCode As Integer,
          ByVal ErrMessage As IntPtr, ByVal ErrType As Integer) As Integer
 
-        ' Note: ErrMessage can be converted with Marshal.PtrToStringAnsi(ErrMessage)
+        Fehlerlog("Klasse_Energieausweis_NWB_2026.PDFError", "DynaPDF Fehler " & ErrCode & ": " & System.Runtime.InteropServices.Marshal.PtrToStringAnsi(ErrMessage))
 
         Return 0
     End Function

@@ -755,11 +755,12 @@ Public Class Klasse_Energieausweis_WB_2026
 
 	End Sub
 	''' <summary>
-	''' DynaPDF calls this for every library error. Returning 0 lets processing continue, so errors
-	''' are neither logged nor stop the run. Failures surface only through return values such as
-	''' OpenImportFile &lt; 0 or CloseFileEx = False.
+	''' DynaPDF calls this for every library error. It logs the error and returns 0, which lets
+	''' processing continue; the failing call's return value, such as OpenImportFile &lt; 0 or
+	''' CloseFileEx = False, then decides.
 	''' </summary>
 	Private Function PDFError(ByVal Data As IntPtr, ByVal ErrCode As Integer, ByVal ErrMessage As IntPtr, ByVal ErrType As Integer) As Integer
+		Call Fehlerlog("Klasse_Energieausweis_WB_2026.PDFError", "DynaPDF Fehler " & ErrCode & ": " & System.Runtime.InteropServices.Marshal.PtrToStringAnsi(ErrMessage))
 		Return 0
 	End Function
 
