@@ -1310,11 +1310,12 @@ Public Class Klasse_Energieausweis_NWB_2020
                             ' PDF files.
                             Dim Betrachter As New Process
                             Betrachter.StartInfo.FileName = pdf_Dateiname
-                            Betrachter.Start()
-                            ' The method waits, checking every second, until the started viewer
-                            ' process has exited. The caller stays blocked until then.
-                            Do Until Betrachter.WaitForExit(1000)
-                            Loop
+                            If Betrachter.Start() Then
+                                ' The method waits, checking every second, until the started viewer
+                                ' process has exited. The caller stays blocked until then.
+                                Do Until Betrachter.WaitForExit(1000)
+                                Loop
+                            End If
                         End If
                     Else
                         ' Saving failed after the output file was opened. The file may be open in

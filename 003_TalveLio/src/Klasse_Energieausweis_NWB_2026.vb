@@ -1141,17 +1141,17 @@ Public Class Klasse_Energieausweis_NWB_2026
                         ' Reached only after a successful save.
                         Speicher_freigeben()
 
-                        ' The file is started with its default application. The loop then waits,
-                        ' one second at a time, until that process ends, so the method does not
-                        ' return while the viewer stays open.
+                        ' The file is started with its default application. When that starts a
+                        ' new process, the loop waits, one second at a time, until it ends, so the
+                        ' method does not return while the viewer stays open.
                         If PDF_offnen = True Then
                             Dim myProcess As New Process()
                             myProcess.StartInfo.FileName = Datei_speichern
-                            myProcess.Start()
+                            If myProcess.Start() = True Then
+                                Do Until myProcess.WaitForExit(1000) = True
 
-                            Do Until myProcess.WaitForExit(1000) = True
-
-                            Loop
+                                Loop
+                            End If
 
                         End If
                     Else

@@ -734,11 +734,12 @@ Public Class Klasse_Energieausweis_WB_2026
 							If PDF_offnen = True Then
 								Dim Betrachter As New Process()
 								Betrachter.StartInfo.FileName = Pfad
-								Betrachter.Start()
-								' This polls every second until the viewer process ends, which
-								' blocks the calling thread for that whole time.
-								Do
-								Loop Until Betrachter.WaitForExit(1000) = True
+								If Betrachter.Start() = True Then
+									' This polls every second until the viewer process ends, which
+									' blocks the calling thread for that whole time.
+									Do
+									Loop Until Betrachter.WaitForExit(1000) = True
+								End If
 							End If
 						Else
 							' Both save failures log the same message.
