@@ -530,7 +530,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                         'Endenergieverbrauchsanteile nach Anlagensysteme-Tabelle
                         'Nach Gebäudekategorie
                         .Gebaeudenutzung_Anzahl = Anzahl_Gebaeudenutzung()
-                        ' Page 3 shows up to 3 building uses. Entries 4 and 5 go to the
+                        ' Page 3 shows up to 3 building uses. Entries 4 to 53 go to the
                         ' building-use overflow page.
                         Anzahl_Zeilen = 3
                         ' Three rows of 109.333336 units span 4955 to 5283.
@@ -955,7 +955,6 @@ Public Class Klasse_Energieausweis_NWB_2020
                     With Variable_XML_Import
                         Select Case True
                             Case .Berechnungsverfahren = "Verbrauchsberechnung" Or .Zusaetzliche_Verbrauchsberechnung
-                                'Für den Verbrauchsausweis können maximal 2 Gebäudenutzungen dargestellt werden.
                                 If .Gebaeudenutzung_Anzahl > 3 Then
 
                                     'Überlauf Gebäudenutzung muss erstellt werden
@@ -975,12 +974,12 @@ Public Class Klasse_Energieausweis_NWB_2020
                                     PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
                                     'Gebäudenutzung
-                                    Anzahl_Zeilen = 2
-                                    ' Two rows of 80.02 units start at 1299.
+                                    Anzahl_Zeilen = 50
+                                    ' Rows of 80.02 units start at 1299.
                                     Zeilenabstand = 80.02
-                                    ' Only entries 4 and 5 are placed on this page. With 4 entries
-                                    ' one row is filled, and with 5 or more two rows are filled.
-                                    If .Gebaeudenutzung_Anzahl < 5 Then
+                                    ' Entries 4 to 53 are placed on this page. With 4 entries one
+                                    ' row is filled, and with 53 or more all 50 rows are filled.
+                                    If .Gebaeudenutzung_Anzahl < 53 Then
                                         Anzahl_Zeilen = .Gebaeudenutzung_Anzahl - 3
                                     End If
 
