@@ -960,10 +960,10 @@ Public Class Klasse_Energieausweis_NWB_2023
             End If
 
             '##############################################################
-            Select Case Variable_Steuerung.Berechnungsart
-                Case "Energieverbrauchsausweis"
-                    Select Case Variable_XML_Import.Berechnungsverfahren
-                        Case "Verbrauchsberechnung"
+            Select Case True
+                Case Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
+                    Select Case True
+                        Case Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
                             ' Page 3 holds three usage categories. This single page is added only
                             ' when a fourth or later one exists.
                             If Variable_XML_Import.Gebaeudenutzung_Anzahl > 3 Then

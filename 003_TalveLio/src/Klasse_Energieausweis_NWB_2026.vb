@@ -816,14 +816,12 @@ Public Class Klasse_Energieausweis_NWB_2026
 
 
             ' Mehr als 3 Gebaeudenutzunge
-            Select Case Variable_Steuerung.Berechnungsart
-                Case "Energieverbrauchsausweis"
-                    Select Case Variable_XML_Import.Berechnungsverfahren
-                        Case "Verbrauchsberechnung"
-                            ' Unlike page 3 and the consumption overflow, this page appears only
-                            ' for a consumption certificate with Berechnungsverfahren
-                            ' "Verbrauchsberechnung". An additional consumption calculation alone
-                            ' does not add it.
+            Select Case True
+                Case Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
+                    Select Case True
+                        Case Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
+                            ' As page 3 and the consumption overflow, this page appears for a
+                            ' consumption certificate and with additional consumption data.
                             If Variable_XML_Import.Gebaeudenutzung_Anzahl > 3 Then
 
                                 Seite = Seite + 1
