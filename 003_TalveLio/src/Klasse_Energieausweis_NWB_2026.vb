@@ -968,7 +968,11 @@ Public Class Klasse_Energieausweis_NWB_2026
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, CType(DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum), String), 641, 1339, 718, 818, 10, False, 100)
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 90)
                                 ' Gebäudebezogene Daten                    
-                                PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                                    PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                Else
+                                    PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                End If
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1214, 1358, 9, False, 100)
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1362, 1459, 9, False, 100)
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1463, 1606, 9, False, 100)
@@ -1040,7 +1044,11 @@ Public Class Klasse_Energieausweis_NWB_2026
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, CType(DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum), String), 641, 1339, 718, 818, 10, False, 100)
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 90)
                     ' Gebäudebezogene Daten
-                    PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                        PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    Else
+                        PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    End If
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1202, 1346, 9, False, 100)
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1350, 1447, 9, False, 100)
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1451, 1594, 9, False, 100)
