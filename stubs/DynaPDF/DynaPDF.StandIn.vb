@@ -571,8 +571,9 @@ Friend Module DynaPDFStandIn
             Case TDocumentInfo.diKeywords : I.Document.Info.Keywords = Value
             Case TDocumentInfo.diSubject : I.Document.Info.Subject = Value
             Case TDocumentInfo.diTitle : I.Document.Info.Title = Value
+            ' PDFsharp keeps this Producer as "Original: ..." beside its own when it saves.
+            Case TDocumentInfo.diProducer : I.Document.Info.Elements.SetString("/Producer", Value)
             Case Else
-                ' PDFsharp writes its own Producer entry.
                 Return Failed(I, "Document info " & DInfo & " cannot be set.")
         End Select
         Return 1
