@@ -1,6 +1,7 @@
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Text
+Imports System.Xml.Linq
 Imports Xunit
 
 ''' <summary>
@@ -50,6 +51,19 @@ Public Class EnergieausweisTests
             Ablauf.WaitForExit()
             Return Text
         End Using
+    End Function
+
+    ' Saves the sample's XML after Aendern as test_<Beispiel>.xml and returns the control-file line
+    ' that names it.
+    Private Shared Function XML_Variante(ByVal Beispiel As String, ByVal Aendern As Action(Of XDocument)) As String
+        Dim Xml As XDocument = XDocument.Load(Path.Combine(Arbeitsverzeichnis, "beispiele", Beispiel & ".xml"))
+        Aendern(Xml)
+        Xml.Save(Path.Combine(Arbeitsverzeichnis, "beispiele", "test_" & Beispiel & ".xml"))
+        Return "XML_Datei=beispiele/test_" & Beispiel & ".xml"
+    End Function
+
+    Private Shared Function Element(ByVal Xml As XContainer, ByVal Name As String) As XElement
+        Return Xml.Descendants().First(Function(e) e.Name.LocalName = Name)
     End Function
 
     Private Shared Function Seiten(ByVal Text As String) As Integer
@@ -110,6 +124,15 @@ Public Class EnergieausweisTests
         Assert.Contains("Technik", Text.Split(ChrW(12))(6))
         Assert.Contains("Lüftungsanlage mit Wärmerückgewinnung", Text.Split(ChrW(12))(7))
         Assert.Contains("7:Bürogebäude", Text.Split(ChrW(12))(8))
+
+        ' With additional consumption data of four building uses (those of the consumption
+        ' sample), the fourth goes to a building-use overflow page.
+        Programm_starten(Beispiel, XML_Variante(Beispiel, Sub(Xml)
+                                                              Dim Verbrauch As XElement = Element(XDocument.Load(Path.Combine(Arbeitsverzeichnis, "beispiele", Beispiel.Replace("bedarf", "verbrauch") & ".xml")), "Verbrauchswerte-NWG")
+                                                              Verbrauch.Name = Verbrauch.Name.Namespace + "Zusaetzliche-Verbrauchsdaten"
+                                                              Element(Xml, "Bedarfswerte-NWG").Add(Verbrauch)
+                                                          End Sub))
+        Assert.Contains("44:Rechenzentren", PDF_Text(Beispiel & ".pdf"))
     End Sub
 
     <Theory>
@@ -126,6 +149,17 @@ Public Class EnergieausweisTests
         Assert.Contains("94.020", Text.Split(ChrW(12))(5))
         Assert.Contains("44:Rechenzentren", Text.Split(ChrW(12))(6))
         Assert.Contains("38,9 kWh/(m²·a)", Text.Split(ChrW(12))(7))
+
+        ' A sixth building use is printed on the overflow page too.
+        Programm_starten(Beispiel, XML_Variante(Beispiel, Sub(Xml)
+                                                              Dim Nutzung As XElement = Xml.Descendants().Last(Function(e) e.Name.LocalName = "Nutzung-Gebaeudekategorie")
+                                                              For Each Name As String In {"26:Sporthallen", "20:Hotels"}
+                                                                  Dim Kopie As New XElement(Nutzung)
+                                                                  Element(Kopie, "Gebaeudekategorie").Value = Name
+                                                                  Nutzung.AddAfterSelf(Kopie)
+                                                              Next
+                                                          End Sub))
+        Assert.Contains("26:Sporthallen", PDF_Text(Beispiel & ".pdf").Split(ChrW(12))(6))
     End Sub
 
     <Fact>
