@@ -20,7 +20,7 @@ Public Class Klasse_Energieausweis_NWB_2023
             Dim PDF_Datei_Energiebedarf As New DynaPDF.Modul_DynaPDF
             PDF_Datei_Energiebedarf.SetLicenseKey(My.Settings.PDF_Key)
             PDF_Datei_Energiebedarf.CreateNewPDF(Nothing)
-            ' Every DynaPDF error goes to PDFError, which returns 0 without looking at the error.
+            ' Every DynaPDF error goes to PDFError, which logs it and returns 0.
             PDF_Datei_Energiebedarf.SetOnErrorProc(AddressOf PDFError)
 
             Dim Summe_Heizung, Summe_TWW As Integer
@@ -65,8 +65,8 @@ Public Class Klasse_Energieausweis_NWB_2023
             '##############################################################
             'Seite 1 
             aktuelle_Seite += 1
-            ' If a template cannot be opened, the instance is dropped and the method ends. No file
-            ' is written and no error is logged. Every later template import follows the same
+            ' If a template cannot be opened, PDFError logs it, the instance is dropped and the
+            ' method ends. No file is written. Every later template import follows the same
             ' pattern.
             If PDF_Datei_Energiebedarf.OpenImportFile(Variable_Parameter.Arbeitsverzeichnis & "/pdf/GEG2023_NWB_Seite_1.pdf", DynaPDF.TPwdType.ptOpen, vbNullString) < 0 Then
                 PDF_Datei_Energiebedarf = Nothing
@@ -960,10 +960,10 @@ Public Class Klasse_Energieausweis_NWB_2023
             End If
 
             '##############################################################
-            Select Case Variable_Steuerung.Berechnungsart
-                Case "Energieverbrauchsausweis"
-                    Select Case Variable_XML_Import.Berechnungsverfahren
-                        Case "Verbrauchsberechnung"
+            Select Case True
+                Case Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
+                    Select Case True
+                        Case Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
                             ' Page 3 holds three usage categories. This single page is added only
                             ' when a fourth or later one exists.
                             If Variable_XML_Import.Gebaeudenutzung_Anzahl > 3 Then
@@ -982,12 +982,12 @@ Public Class Klasse_Energieausweis_NWB_2023
                                     PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
-                                    ' At most two more categories are placed here. With 4
-                                    ' categories, Laufzahl is 4 - 3 = 1. With 5 or more it stays
-                                    ' 2, so only the 4th and 5th appear on this page.
-                                    Laufzahl = 2
+                                    ' Up to 50 more categories are placed here. With 4
+                                    ' categories, Laufzahl is 4 - 3 = 1. With 53 or more it stays
+                                    ' 50, so the 4th to 53rd appear on this page.
+                                    Laufzahl = 50
                                     Hohe_Linie = 80.02
-                                    If .Gebaeudenutzung_Anzahl < 5 Then
+                                    If .Gebaeudenutzung_Anzahl < 53 Then
                                         Laufzahl = .Gebaeudenutzung_Anzahl - 3
                                     End If
 
@@ -1144,7 +1144,11 @@ Public Class Klasse_Energieausweis_NWB_2023
                                 PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, CStr(DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum)), 641, 1339, 718, 818, 10, False, 100)
                                 PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 100)
 
-                                PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                                    PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                Else
+                                    PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                End If
                                 PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1214, 1358, 9, False, 100)
                                 PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1362, 1459, 9, False, 100)
                                 PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1463, 1606, 9, False, 100)
@@ -1215,7 +1219,11 @@ Public Class Klasse_Energieausweis_NWB_2023
                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, CStr(DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum)), 641, 1339, 718, 818, 10, False, 100)
                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 100)
 
-                    PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                        PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    Else
+                        PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    End If
                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1202, 1346, 9, False, 100)
                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1350, 1447, 9, False, 100)
                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1451, 1594, 9, False, 100)
@@ -1317,11 +1325,12 @@ Public Class Klasse_Energieausweis_NWB_2023
                             ' The saved file is opened with the program associated with its type.
                             Dim proc As New Process
                             proc.StartInfo.FileName = PDFDatei_Pfad_Name
-                            proc.Start()
-                            ' This polls once a second and blocks the method until the opened
-                            ' viewer process ends.
-                            While Not proc.WaitForExit(1000)
-                            End While
+                            If proc.Start() Then
+                                ' This polls once a second and blocks the method until the opened
+                                ' viewer process ends.
+                                While Not proc.WaitForExit(1000)
+                                End While
+                            End If
                         End If
                     Else
                         ' Both save failures log the same message, so the text does not say which
@@ -1340,10 +1349,10 @@ Public Class Klasse_Energieausweis_NWB_2023
     End Sub
 
     ''' <summary>
-    ''' This is the error callback registered at the start. It returns 0 for every error and ignores
-    ''' its arguments.
+    ''' This is the error callback registered at the start. It logs each error and returns 0.
     ''' </summary>
     Private Function PDFError(Data As IntPtr, ErrCode As Integer, ErrMessage As IntPtr, ErrType As Integer) As Integer
+        Fehlerlog("Klasse_Energieausweis_NWB_2023.PDFError", "DynaPDF Fehler " & ErrCode & ": " & System.Runtime.InteropServices.Marshal.PtrToStringAnsi(ErrMessage))
         Return 0
     End Function
 

@@ -816,14 +816,12 @@ Public Class Klasse_Energieausweis_NWB_2026
 
 
             ' Mehr als 3 Gebaeudenutzunge
-            Select Case Variable_Steuerung.Berechnungsart
-                Case "Energieverbrauchsausweis"
-                    Select Case Variable_XML_Import.Berechnungsverfahren
-                        Case "Verbrauchsberechnung"
-                            ' Unlike page 3 and the consumption overflow, this page appears only
-                            ' for a consumption certificate with Berechnungsverfahren
-                            ' "Verbrauchsberechnung". An additional consumption calculation alone
-                            ' does not add it.
+            Select Case True
+                Case Variable_Steuerung.Berechnungsart = "Energieverbrauchsausweis" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
+                    Select Case True
+                        Case Variable_XML_Import.Berechnungsverfahren = "Verbrauchsberechnung" Or Variable_XML_Import.Zusaetzliche_Verbrauchsberechnung = True
+                            ' As page 3 and the consumption overflow, this page appears for a
+                            ' consumption certificate and with additional consumption data.
                             If Variable_XML_Import.Gebaeudenutzung_Anzahl > 3 Then
 
                                 Seite = Seite + 1
@@ -841,9 +839,9 @@ Public Class Klasse_Energieausweis_NWB_2026
                                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
 
-                                    Anzahl_Zeilen = 2
+                                    Anzahl_Zeilen = 50
                                     Zeilenhoehe = 80.02F
-                                    If .Gebaeudenutzung_Anzahl < 5 Then
+                                    If .Gebaeudenutzung_Anzahl < 53 Then
                                         Anzahl_Zeilen = .Gebaeudenutzung_Anzahl - 3
                                     End If
 
@@ -970,7 +968,11 @@ Public Class Klasse_Energieausweis_NWB_2026
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, CType(DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum), String), 641, 1339, 718, 818, 10, False, 100)
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 90)
                                 ' Gebäudebezogene Daten                    
-                                PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                                    PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                Else
+                                    PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1065, 1210, 9, False, 100)
+                                End If
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1214, 1358, 9, False, 100)
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1362, 1459, 9, False, 100)
                                 PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1463, 1606, 9, False, 100)
@@ -1042,7 +1044,11 @@ Public Class Klasse_Energieausweis_NWB_2026
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, CType(DateAdd(DateInterval.Year, 10, Variable_Steuerung.Ausstellungsdatum), String), 641, 1339, 718, 818, 10, False, 100)
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 2770, 3489, 722, 820, 10, False, 90)
                     ' Gebäudebezogene Daten
-                    PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    If .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert = "" Then
+                        PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    Else
+                        PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksOben, .Energieausweis_Daten.Nichtwohngebaeude.Hauptnutzung_Gebaeudekategorie_Sonstiges_Beschreibung.Wert, 1503, 3262, 1053, 1198, 9, False, 100)
+                    End If
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.MehrzeiligLinksMitte, .Gebaeudebezogene_Daten.Gebaeudeadresse_Strasse_Nr.Wert & ", " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Postleitzahl.Wert & " " & .Gebaeudebezogene_Daten.Gebaeudeadresse_Ort.Wert, 1503, 3262, 1202, 1346, 9, False, 100)
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Gebaeudeteil.Wert, 1503, 3262, 1350, 1447, 9, False, 100)
                     PDF_Text_schreiben(Pdf_Document, Ausrichtung.EinzeiligLinks, .Energieausweis_Daten.Baujahr_Gebaeude.Wert, 1503, 3262, 1451, 1594, 9, False, 100)
@@ -1141,17 +1147,17 @@ Public Class Klasse_Energieausweis_NWB_2026
                         ' Reached only after a successful save.
                         Speicher_freigeben()
 
-                        ' The file is started with its default application. The loop then waits,
-                        ' one second at a time, until that process ends, so the method does not
-                        ' return while the viewer stays open.
+                        ' The file is started with its default application. When that starts a
+                        ' new process, the loop waits, one second at a time, until it ends, so the
+                        ' method does not return while the viewer stays open.
                         If PDF_offnen = True Then
                             Dim myProcess As New Process()
                             myProcess.StartInfo.FileName = Datei_speichern
-                            myProcess.Start()
+                            If myProcess.Start() = True Then
+                                Do Until myProcess.WaitForExit(1000) = True
 
-                            Do Until myProcess.WaitForExit(1000) = True
-
-                            Loop
+                                Loop
+                            End If
 
                         End If
                     Else
@@ -1174,7 +1180,7 @@ Public Class Klasse_Energieausweis_NWB_2026
     Private Function PDFError(ByVal Data As IntPtr, ByVal ErrCode As Integer,
          ByVal ErrMessage As IntPtr, ByVal ErrType As Integer) As Integer
 
-        ' Note: ErrMessage can be converted with Marshal.PtrToStringAnsi(ErrMessage)
+        Fehlerlog("Klasse_Energieausweis_NWB_2026.PDFError", "DynaPDF Fehler " & ErrCode & ": " & System.Runtime.InteropServices.Marshal.PtrToStringAnsi(ErrMessage))
 
         Return 0
     End Function
