@@ -713,7 +713,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         ' AktuelleSeite is the 1-based position in the output
                                         ' document. With 60 Energietraeger the two overflow pages
                                         ' print 6 and 7.
-                                        PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CInt(AktuelleSeite), 0, "", 3893, 4040, 688, 840, 14, True, True)
+                                        PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, AktuelleSeite, 0, "", 3893, 4040, 688, 840, 14, True, True)
                                         PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligMitte, datum, 2128, 2616, 422, 516, 10, False)
                                         PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
@@ -810,7 +810,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                                         pdf.ImportPDFFile(AktuelleSeite, 1, 1)
                                         pdf.CloseImportFile()
                                         pdf.EditPage(AktuelleSeite)
-                                        PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CInt(AktuelleSeite), 0, "", 3893, 4040, 688, 840, 14, True, True)
+                                        PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, AktuelleSeite, 0, "", 3893, 4040, 688, 840, 14, True, True)
                                         PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligMitte, datum, 2129, 2617, 422, 517, 10, False)
                                         PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3032, 3748, 718, 818, 10, False, 90)
 
@@ -888,7 +888,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                             pdf.ImportPDFFile(AktuelleSeite, 1, 1)
                             pdf.CloseImportFile()
                             pdf.EditPage(AktuelleSeite)
-                            PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CInt(AktuelleSeite), 0, "", 3893, 4040, 688, 840, 14, True, True)
+                            PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, AktuelleSeite, 0, "", 3893, 4040, 688, 840, 14, True, True)
                             PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligMitte, datum, 2128, 2616, 422, 516, 10, False)
                             PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
@@ -969,7 +969,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                                     pdf.ImportPDFFile(AktuelleSeite, 1, 1)
                                     pdf.CloseImportFile()
                                     pdf.EditPage(AktuelleSeite)
-                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CInt(AktuelleSeite), 0, "", 3893, 4040, 688, 840, 14, True, True)
+                                    PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, AktuelleSeite, 0, "", 3893, 4040, 688, 840, 14, True, True)
                                     PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligMitte, datum, 2128, 2616, 422, 516, 10, False)
                                     PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
@@ -1039,7 +1039,7 @@ Public Class Klasse_Energieausweis_NWB_2020
                         pdf.ImportPDFFile(AktuelleSeite, 1, 1)
                         pdf.CloseImportFile()
                         pdf.EditPage(AktuelleSeite)
-                        PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, CInt(AktuelleSeite), 0, "", 3893, 4040, 688, 840, 14, True, True)
+                        PDF_Zahl_schreiben(pdf, Ausrichtung.EinzeiligMitte, AktuelleSeite, 0, "", 3893, 4040, 688, 840, 14, True, True)
                         PDF_Text_schreiben(pdf, Ausrichtung.EinzeiligMitte, datum, 2128, 2616, 422, 516, 10, False)
                         PDF_Text_schreiben(pdf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3053, 3768, 722, 820, 10, False, 90)
 

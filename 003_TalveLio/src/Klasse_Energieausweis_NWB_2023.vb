@@ -719,7 +719,7 @@ Public Class Klasse_Energieausweis_NWB_2023
                                         ' first energy carrier overflow page is labelled 6. Moving
                                         ' any of the page blocks below changes the labels of every
                                         ' later overflow page.
-                                        PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
+                                        PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, aktuelle_Seite, 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
@@ -825,7 +825,7 @@ Public Class Klasse_Energieausweis_NWB_2023
 
                                         PDF_Datei_Energiebedarf.EditPage(aktuelle_Seite)
 
-                                        PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
+                                        PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, aktuelle_Seite, 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2129, 2617, 422, 517, 10, False, 100)
                                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3032, 3748, 718, 818, 10, False, 90)
 
@@ -900,7 +900,7 @@ Public Class Klasse_Energieausweis_NWB_2023
                             PDF_Datei_Energiebedarf.CloseImportFile()
 
                             PDF_Datei_Energiebedarf.EditPage(aktuelle_Seite)
-                            PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
+                            PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, aktuelle_Seite, 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                             PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                             PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
 
@@ -979,7 +979,7 @@ Public Class Klasse_Energieausweis_NWB_2023
 
                                 With Variable_XML_Import
 
-                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
+                                    PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, aktuelle_Seite, 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                                     PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3049, 3764, 722, 820, 10, False, 90)
                                     ' Up to 50 more categories are placed here. With 4
@@ -1049,7 +1049,7 @@ Public Class Klasse_Energieausweis_NWB_2023
 
                         PDF_Datei_Energiebedarf.EditPage(aktuelle_Seite)
 
-                        PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, CSng(aktuelle_Seite), 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
+                        PDF_Zahl_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, aktuelle_Seite, 0, "", 3893, 4040, 688, 840, 14, True, True, 100)
                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.EinzeiligMitte, Ausstellungsdatum, 2128, 2616, 422, 516, 10, False, 100)
                         PDF_Text_schreiben(PDF_Datei_Energiebedarf, Ausrichtung.Mitte_kein_Abschneiden, Variable_Steuerung.Registriernummer, 3053, 3768, 722, 820, 10, False, 90)
 
