@@ -271,7 +271,7 @@ Module Modul_PDF
                         ' hold maxLines + 1 lines. With maxLines 0 or less, the first completed
                         ' line already triggers it.
                         If resultLines.Count >= maxLines Then
-                            resultLines.Add("[Originaltext wurde gekürzt]".ToString())
+                            resultLines.Add("[Originaltext wurde gekürzt]")
                             Return String.Join(vbCrLf, resultLines)
                         End If
                         currentLine.Clear()
@@ -287,7 +287,7 @@ Module Modul_PDF
                 If currentLine.Length > 0 Then
                     resultLines.Add(currentLine.ToString())
                     If resultLines.Count >= maxLines AndAlso paraNr < paragraphs.Length Then
-                        resultLines.Add("[Originaltext wurde gekürzt]".ToString())
+                        resultLines.Add("[Originaltext wurde gekürzt]")
                         Return String.Join(vbCrLf, resultLines)
                     End If
                 End If
