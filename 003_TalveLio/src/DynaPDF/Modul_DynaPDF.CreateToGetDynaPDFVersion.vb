@@ -818,7 +818,6 @@ Partial Public Class Modul_DynaPDF
         If _Attributes.SeparationsCount > 0 Then
             ReDim Attributes.Separations(_Attributes.SeparationsCount - 1)
             For i = 0 To _Attributes.SeparationsCount - 1
-                'Hier müssen wir umsetzen !!!
                 Dim p As IntPtr = Marshal.ReadIntPtr(_Attributes.Separations, i * IntPtr.Size)
                 Dim n As Integer = 0
                 Do While Marshal.ReadByte(p, n) <> 0
