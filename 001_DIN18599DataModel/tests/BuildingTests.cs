@@ -5,8 +5,11 @@ using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
+using DIN18599DataModel.EnEV;
 using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P58HeatingDHWSystems;
+using DIN18599DataModel.P7Cooling;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -80,6 +83,47 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(read);
             Assert.Equal("Elektro-Speicher", read.strName);
             Assert.True(read.beta_k_100_Standard);
+        }
+
+        // Results written and read back lost the simplified-calculation flag, the annual sum of the net
+        // energy, n_ue and H_V_ue of an unconditioned zone and the regenerated cold of a ground water
+        // generator. The annual net energy is read from its own entries, as its months cannot yet be read
+        // back by the formatter.
+        [Fact]
+        public void ResultsAreKeptWhenWrittenAndReadBack()
+        {
+            var io = new IO();
+            var results = new ResultsEnEVBuilding { bSimplifiedCalculationForNRBuildingsIsApplied = true };
+            var annual = new P2NetEnergyAnnual();
+            annual[0].fValue = 10f;
+            annual[11].fValue = 5f;
+            annual.AddUp();
+            var heating = new P2ResultsUnconditionedZoneCaseHeating();
+            heating.n_ue[0] = 0.5f;
+            heating.H_V_ue[0] = 17f;
+            var cooling = new P2ResultsUnconditionedZoneCaseCooling();
+            cooling.n_ue[6] = 0.7f;
+            cooling.H_V_ue[6] = 23f;
+            var generator = new P7ColdGeneratorComponentGroundWater();
+            generator.QC_reg_GW[6] = 120f;
+
+            Assert.True(((ResultsEnEVBuilding)io.CloneObject(results)).bSimplifiedCalculationForNRBuildingsIsApplied);
+            var entries = new SerializationInfo(typeof(P2NetEnergyAnnual), new FormatterConverter());
+            annual.GetObjectData(entries, new StreamingContext(StreamingContextStates.All));
+            Assert.Equal(15f, new AnnualNetEnergyRead(entries).fValue);
+            var heatingRead = (P2ResultsUnconditionedZoneCaseHeating)io.CloneObject(heating);
+            Assert.Equal(0.5f, heatingRead.n_ue[0]);
+            Assert.Equal(17f, heatingRead.H_V_ue[0]);
+            var coolingRead = (P2ResultsUnconditionedZoneCaseCooling)io.CloneObject(cooling);
+            Assert.Equal(0.7f, coolingRead.n_ue[6]);
+            Assert.Equal(23f, coolingRead.H_V_ue[6]);
+            Assert.Equal(120f, ((P7ColdGeneratorComponentGroundWater)io.CloneObject(generator)).QC_reg_GW[6]);
+        }
+
+        // Reads an annual net energy from written entries, as the formatter does.
+        private class AnnualNetEnergyRead : P2NetEnergyAnnual
+        {
+            public AnnualNetEnergyRead(SerializationInfo info) : base(info, new StreamingContext(StreamingContextStates.All)) { }
         }
 
         // Writes the storage as a version before 17-04 did: all entries but the two BKI 2017 values.

@@ -21,10 +21,10 @@ namespace DIN18599DataModel.EnEV
         private float m_fQ_p_exist = 0.0f;
 
 		/// <summary>
-		/// Current layout number. 20015 added the scalar Q_p values, and 20018 added the H_T
-		/// building-part lists and A_NGF.
+		/// Current layout number. 20015 added the scalar Q_p values, 20018 added the H_T
+		/// building-part lists and A_NGF, and 20019 the flag of the simplified calculation.
 		/// </summary>
-		private int	m_iSerVersionResultsEnEVBuilding = 20018;
+		private int	m_iSerVersionResultsEnEVBuilding = 20019;
 
 		private float m_fV_e		= 0.0f;
 
@@ -355,7 +355,7 @@ namespace DIN18599DataModel.EnEV
 		protected ResultsEnEVBuilding(SerializationInfo info, StreamingContext context)  //ISerializable
 		{
 			// The version entry is searched for rather than read directly, so a stream without it
-			// does not throw. In that case the field's initializer value of 20018 is used.
+			// does not throw. In that case the field's initializer value of 20019 is used.
 			foreach (SerializationEntry entry in info)
 			{
 				if (entry.Name == "m_SerVersionResultsEnEVBuilding")
@@ -406,9 +406,13 @@ namespace DIN18599DataModel.EnEV
 		        m_fA_NGF = (float)info.GetSingle("m_fA_NGF");
             }
 
+            // Streams before 20019 lack the flag of the simplified calculation; it stays false.
+            if (m_iSerVersionResultsEnEVBuilding >= 20019)
+                m_bSimplifiedCalculationForNRBuildingsIsApplied = info.GetBoolean("m_bSimplifiedCalculationForNRBuildingsIsApplied");
+
             // After loading, the object counts as the current layout, so saving it again upgrades
             // the file.
-            m_iSerVersionResultsEnEVBuilding = 20018; // reset version number
+            m_iSerVersionResultsEnEVBuilding = 20019; // reset version number
 	    }
 
 		/// <summary>
@@ -437,6 +441,7 @@ namespace DIN18599DataModel.EnEV
 			info.AddValue("m_fA_NGF", m_fA_NGF);
             info.AddValue("m_H_T_BuildingPartsBelow19", m_H_T_BuildingPartsBelow19);
             info.AddValue("m_H_T_BuildingPartsEqualOrGreater19", m_H_T_BuildingPartsEqualOrGreater19);
+            info.AddValue("m_bSimplifiedCalculationForNRBuildingsIsApplied", m_bSimplifiedCalculationForNRBuildingsIsApplied);
 		}
 	}
 }

@@ -188,7 +188,7 @@ namespace DIN18599DataModel.P2HeatingCooling
         /// The monthly array is restored from the stream by key, even though the field is marked
         /// NonSerialized. That attribute only affects field-wise formatting, not ISerializable.
         /// </summary>
-        protected P2NetEnergyAnnual(SerializationInfo info, StreamingContext context) {
+        protected P2NetEnergyAnnual(SerializationInfo info, StreamingContext context) : base(info, context) {
             this.m_enumTypeNetEnergy = info.GetInt16("m_enumTypeNetEnergy");
             // The array length is taken from the stream; nothing here checks that it holds 12
             // entries.
@@ -200,10 +200,11 @@ namespace DIN18599DataModel.P2HeatingCooling
             this.m_SerVersionP2NetEnergyAnnual = 10702;
 		}
 
-		public void GetObjectData(SerializationInfo info, StreamingContext context)
+		public new void GetObjectData(SerializationInfo info, StreamingContext context)
 		{
             info.AddValue("m_SerVersionP2NetEnergyAnnual",
                           this.m_SerVersionP2NetEnergyAnnual);
+            base.GetObjectData(info, context);
             info.AddValue("m_enumTypeNetEnergy", this.m_enumTypeNetEnergy);
             info.AddValue("m_Q_b_mth", this.m_Q_b_mth);
             info.AddValue("m_t_x", this.m_t_x);

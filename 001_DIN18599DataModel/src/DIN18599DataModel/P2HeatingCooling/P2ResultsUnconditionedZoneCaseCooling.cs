@@ -13,10 +13,9 @@ namespace DIN18599DataModel.P2HeatingCooling
     {
         #region Member Variables
         /// <summary>
-        /// Separate version line from the P2 result classes; it is written but not checked when
-        /// reading.
+        /// Separate version line from the P2 result classes; 20001 added n_ue and H_V_ue.
         /// </summary>
-        private int mVersion = 20000;
+        private int mVersion = 20001;
 
         #region serializable members
         private float m_fH_T_ue;
@@ -27,8 +26,8 @@ namespace DIN18599DataModel.P2HeatingCooling
         private float m_fSumH;
 
         /// <summary>
-        /// Created here and replaced by Reset, and copied by the copy constructor but not
-        /// serialized, so both come back empty after deserialization.
+        /// Created here and replaced by Reset, copied by the copy constructor and serialized from
+        /// version 20001 on; older streams give them back empty.
         /// </summary>
         private P0MonthlyValue m_n_ue = new P0MonthlyValue();
         private P0MonthlyValue m_H_V_ue = new P0MonthlyValue();
@@ -172,6 +171,7 @@ namespace DIN18599DataModel.P2HeatingCooling
 
         protected P2ResultsUnconditionedZoneCaseCooling(SerializationInfo info, StreamingContext context)
         {
+            int iVersion = info.GetInt32("m_SerVersionP2ResultsUnconditionedZoneCaseCooling");
             // The array is read as stored, so its length follows the saved data rather than the
             // fixed 12.
             m_theta_u_c = (P2TemperatureUnheatedZone[])info.GetValue("m_theta_u_c", typeof(P2TemperatureUnheatedZone[]));
@@ -183,7 +183,12 @@ namespace DIN18599DataModel.P2HeatingCooling
             m_fH_T_iu = info.GetSingle("m_fH_T_iu");
             m_fH_V_iu = info.GetSingle("m_fH_V_iu");
             m_fSumH = info.GetSingle("m_fSumH");
-            mVersion = 20000;
+            if (iVersion >= 20001)
+            {
+                m_n_ue = (P0MonthlyValue)info.GetValue("m_n_ue", typeof(P0MonthlyValue));
+                m_H_V_ue = (P0MonthlyValue)info.GetValue("m_H_V_ue", typeof(P0MonthlyValue));
+            }
+            mVersion = 20001;
         }
 
         /// <summary>
@@ -202,6 +207,8 @@ namespace DIN18599DataModel.P2HeatingCooling
             info.AddValue("m_fH_T_iu", m_fH_T_iu);
             info.AddValue("m_fH_V_iu", m_fH_V_iu);
             info.AddValue("m_fSumH", m_fSumH);
+            info.AddValue("m_n_ue", m_n_ue);
+            info.AddValue("m_H_V_ue", m_H_V_ue);
         }
         #endregion
     }

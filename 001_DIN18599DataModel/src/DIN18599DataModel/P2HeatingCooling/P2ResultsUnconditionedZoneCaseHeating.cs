@@ -37,7 +37,7 @@ namespace DIN18599DataModel.P2HeatingCooling
 		/// Written under the key "m_SerVersionP2ResultsUnconditionedZoneCaseHeating" even though
 		/// the field name differs, so readers must look up that key.
 		/// </summary>
-		int m_SerVersionP2ResultsUnconditionedZoneMonthYear = 20000;
+		int m_SerVersionP2ResultsUnconditionedZoneMonthYear = 20001;
 		#endregion
 
 		#region Members
@@ -208,10 +208,11 @@ namespace DIN18599DataModel.P2HeatingCooling
 		#region De/Serialization
 		/// <summary>
 		/// Reads every key unconditionally, so a stream missing any of them throws; n_ue and H_V_ue
-		/// are not stored and come back from their initialisers as empty values.
+		/// are stored from version 20001 on and come back empty from older streams.
 		/// </summary>
 		protected P2ResultsUnconditionedZoneCaseHeating( SerializationInfo info, StreamingContext context )
 		{
+            int iVersion = info.GetInt32("m_SerVersionP2ResultsUnconditionedZoneCaseHeating");
             m_theta_u_h = (P2TemperatureUnheatedZone[])info.GetValue("m_theta_u_h", typeof(P2TemperatureUnheatedZone[]));
 			m_theta_u_h_MaxHeatingPower = (P2TemperatureUnheatedZone)info.GetValue("m_theta_u_h_MaxHeatingPower", typeof(P2TemperatureUnheatedZone));
 
@@ -222,10 +223,14 @@ namespace DIN18599DataModel.P2HeatingCooling
 			m_fH_T_iu = info.GetSingle("m_fH_T_iu");
 			m_fH_V_iu = info.GetSingle("m_fH_V_iu");
             m_fSumH = info.GetSingle("m_fSumH");
+            if (iVersion >= 20001)
+            {
+                m_n_ue = (P0MonthlyValue)info.GetValue("m_n_ue", typeof(P0MonthlyValue));
+                m_H_V_ue = (P0MonthlyValue)info.GetValue("m_H_V_ue", typeof(P0MonthlyValue));
+            }
 
-            // The stored version is not read back; the object always reports the current version
-            // after loading.
-            m_SerVersionP2ResultsUnconditionedZoneMonthYear = 20000;
+            // The object always reports the current version after loading.
+            m_SerVersionP2ResultsUnconditionedZoneMonthYear = 20001;
 		}
 
 		/// <summary>
@@ -246,6 +251,8 @@ namespace DIN18599DataModel.P2HeatingCooling
 			info.AddValue("m_fH_T_iu", this.m_fH_T_iu);
 			info.AddValue("m_fH_V_iu", this.m_fH_V_iu);
             info.AddValue("m_fSumH", this.m_fSumH);
+            info.AddValue("m_n_ue", this.m_n_ue);
+            info.AddValue("m_H_V_ue", this.m_H_V_ue);
 		}
 		#endregion	
 	}

@@ -277,7 +277,7 @@ namespace DIN18599DataModel.P7Cooling
 		}
 
 		// object definitions: begin             
-		private Int32	m_SerVersionP7ColdGeneratorComponentGroundWater = 30068;
+		private Int32	m_SerVersionP7ColdGeneratorComponentGroundWater = 49901;
 
 		private float			m_fm_dot_GW;
 		private float			m_ftheta_W_Rueck;
@@ -390,17 +390,18 @@ namespace DIN18599DataModel.P7Cooling
 		protected P7ColdGeneratorComponentGroundWater( SerializationInfo pInfoP7ColdGeneratorComponentGroundWater, StreamingContext pContextP7ColdGeneratorComponentGroundWater )
 			: base( pInfoP7ColdGeneratorComponentGroundWater, pContextP7ColdGeneratorComponentGroundWater )
 		{
-			// The stored version is never read here and no key is optional. An older file that
-			// lacks one of these keys throws during loading.
+			// The version gates the monthly values added with 49901. An older file that lacks one
+			// of the other keys throws during loading.
+			Int32 iVersionPower = pInfoP7ColdGeneratorComponentGroundWater.GetInt32( "m_SerVersionP7ColdGeneratorComponentGroundWater" );
+
 			m_fm_dot_GW									= pInfoP7ColdGeneratorComponentGroundWater.GetSingle		( "m_fm_dot_GW"										);										
 			m_ftheta_W_Rueck							= pInfoP7ColdGeneratorComponentGroundWater.GetSingle		( "m_ftheta_W_Rueck"								);									
 			m_enumGroundWaterPumpType                   = pInfoP7ColdGeneratorComponentGroundWater.GetInt16		( "m_enumGroundWaterPumpType"                       );                                          
 			m_enumGroundWaterPumpControl                = pInfoP7ColdGeneratorComponentGroundWater.GetInt16		( "m_enumGroundWaterPumpControl"                    );                                          
-			// The stamp is overwritten with 30454 after loading, although a newly created object
-			// writes 30068. A loaded and re-saved object therefore carries a different version
-			// number than a new one. Any future version check for this class has to accept both
-			// numbers.
-			m_SerVersionP7ColdGeneratorComponentGroundWater = 30454;
+			// Files before 49901 (stamped 30068 or 30454) carry no monthly values; they stay empty.
+			if( iVersionPower >= 49901 )
+				m_QC_reg_GW = (P0GeneralModel.P0MonthlyValue) pInfoP7ColdGeneratorComponentGroundWater.GetValue( "m_QC_reg_GW", typeof(P0GeneralModel.P0MonthlyValue) );
+			m_SerVersionP7ColdGeneratorComponentGroundWater = 49901;
 		}
 
 		// implementation of the ISerializable interface
@@ -417,6 +418,7 @@ namespace DIN18599DataModel.P7Cooling
 			info.AddValue( "m_ftheta_W_Rueck", m_ftheta_W_Rueck );
 			info.AddValue( "m_enumGroundWaterPumpType", m_enumGroundWaterPumpType );
 			info.AddValue( "m_enumGroundWaterPumpControl", m_enumGroundWaterPumpControl );
+			info.AddValue( "m_QC_reg_GW", m_QC_reg_GW );
 		}
 	} // *** Ende: class P7ColdGeneratorComponentGroundWater
 
