@@ -120,6 +120,21 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(120f, ((P7ColdGeneratorComponentGroundWater)io.CloneObject(generator)).QC_reg_GW[6]);
         }
 
+        // A circuit written and read back through IO came back with new operating data, so the operation
+        // mode in non-operating times, which the pumps' standard values read, was lost.
+        [Fact]
+        public void ACircuitKeepsItsOperatingDataThroughACopyByIO()
+        {
+            var circuit = new P5Circuit();
+            circuit.OperatingData.enumOperationModeNonOperatingTimes = 2;
+            circuit.OperatingData.bHasOverflowValveOrEqual = true;
+
+            var read = (P5Circuit)new IO().CloneObject(circuit);
+
+            Assert.Equal(2, read.OperatingData.enumOperationModeNonOperatingTimes);
+            Assert.True(read.OperatingData.bHasOverflowValveOrEqual);
+        }
+
         // Reads an annual net energy from written entries, as the formatter does.
         private class AnnualNetEnergyRead : P2NetEnergyAnnual
         {

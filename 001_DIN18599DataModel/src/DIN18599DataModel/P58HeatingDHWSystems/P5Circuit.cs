@@ -6,8 +6,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 {
     /// <summary>
     /// A heating circuit holding its emission components and heat distributions; only the two
-    /// temperature fields are copied and serialized here, everything else comes from the base
-    /// class.
+    /// temperature fields are copied here, and they and the operating data are serialized here,
+    /// everything else comes from the base class.
     /// </summary>
     [Serializable]
     [ClassInterface(ClassInterfaceType.AutoDual)]
@@ -34,9 +34,9 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
         /// <summary>
         /// Written under its own key so each level of the hierarchy keeps a separate version number
-        /// in the same SerializationInfo.
+        /// in the same SerializationInfo. 10703 added the operating data.
         /// </summary>
-        private int m_SerVersion = 10702;
+        private int m_SerVersion = 10703;
         protected P5OperatingData m_OperatingData = new P5OperatingData();
         /// <summary>
         /// Results are not saved; after loading, this field is not set by the deserialization
@@ -153,9 +153,12 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         {
             m_ftheta_VA = data.GetSingle("m_ftheta_VA");
             m_ftheta_RA = data.GetSingle("m_ftheta_RA");
+            // Streams before 10703 carry no operating data; the circuit keeps a new one.
+            if (data.GetInt32("m_SerVersionP5Circuit") >= 10703)
+                m_OperatingData = (P5OperatingData)data.GetValue("m_OperatingData", typeof(P5OperatingData));
             // Loading always sets the current version, so a reload and resave writes the new
             // format.
-            m_SerVersion = 10702;
+            m_SerVersion = 10703;
         }
 
         /// <summary>
@@ -170,6 +173,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             base.GetObjectData(info, context);
             info.AddValue("m_ftheta_VA", m_ftheta_VA);
             info.AddValue("m_ftheta_RA", m_ftheta_RA);
+            info.AddValue("m_OperatingData", m_OperatingData);
         }
     } // class P5Circuit
 } //DIN18599DataModel.P58HeatingDHWSystems 
