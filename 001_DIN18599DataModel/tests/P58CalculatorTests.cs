@@ -1,4 +1,5 @@
 using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P58HeatingDHWSystems;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -6,6 +7,14 @@ namespace DIN18599DataModel.Tests
     // The heating part (DIN V 18599-5) as the kernels create its calculator.
     public class P58CalculatorTests
     {
+        // P58Calc2025 offers its power-to-heat step to the kernels only (protected internal).
+        private sealed class P58Calc2025AsTheKernelCallsIt : SyraTia.P58Calculator2025.P58Calc2025
+        {
+            public P58Calc2025AsTheKernelCallsIt(BeldeRen.AdditionalInterfaces pInterfaces) : base(pInterfaces) { }
+            public void PowerToHeat(DIN18599Building pBuilding, P8DHWGenerationUnit pUnit) { ProcessPowerToHeat(pBuilding, pUnit); }
+            public void PowerToHeat(DIN18599Building pBuilding, P5HeatGenerationUnit pUnit) { ProcessPowerToHeat(pBuilding, pUnit); }
+        }
+
         [Fact]
         public void ExpenditureFactorsOfAHeatingUnitFollowItsAnnualEnergies()
         {
@@ -26,6 +35,36 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(115f / 110f, unit.ExpenditureNumbers.e_d.fe, 4);
             Assert.Equal(120f / 115f, unit.ExpenditureNumbers.e_s.fe, 4);
             Assert.Equal(1.1f, unit.ExpenditureNumbers.e_g.fe, 4);
+        }
+
+        // Power to heat takes 10 % of a unit's monthly output off its generation and its storage, once for the unit
+        // however many generators it has (two generators took 19 %).
+        [Fact]
+        public void PowerToHeatTakesTenPercentOnceForAUnitWithTwoGenerators()
+        {
+            var interfaces = new BeldeRen.AdditionalInterfaces();
+            var b = new DIN18599Building("B1", "Haus", interfaces);
+            P8DHWGenerationUnit dhw = b.NewUnitDHW("WU1", "Warmwasser");
+            dhw.bPowerToHeat = true;
+            dhw.NewGeneratorElectric("WU1_E1", "Heizstab");
+            dhw.NewGeneratorElectric("WU1_E2", "Heizstab");
+            P5HeatGenerationUnit heating = b.NewUnitHeating("HU1", "Heizung");
+            heating.bPowerToHeat = true;
+            heating.NewGeneratorElectric("HU1_E1", "Heizstab");
+            heating.NewGeneratorElectric("HU1_E2", "Heizstab");
+            dhw.ResultsEnergy.Monthly[0].fQ_w.outg = 1000f;
+            heating.ResultsEnergy.Monthly[0].fQ_h.outg = 1000f;
+
+            var calculator = new P58Calc2025AsTheKernelCallsIt(interfaces);
+            calculator.PowerToHeat(b, dhw);
+            calculator.PowerToHeat(b, heating);
+
+            Assert.Equal(900f, dhw.ResultsEnergy.Monthly[0].fQ_w.outg, 3);
+            Assert.Equal(900f, dhw.OperatingData.Monthly[0].fQ_w_outg, 3);
+            Assert.Equal(-100f, dhw.ResultsEnergy.Monthly[0].fQ_w.s, 3);
+            Assert.Equal(900f, heating.ResultsEnergy.Monthly[0].fQ_h.outg, 3);
+            Assert.Equal(900f, heating.OperatingData.Monthly[0].fQ_x_outg, 3);
+            Assert.Equal(-100f, heating.ResultsEnergy.Monthly[0].fQ_h.s, 3);
         }
     }
 }

@@ -52,8 +52,8 @@ namespace SyraTia.P58Calculator2025
         {
             if (unit.bPowerToHeat)
             {
-                // The scaling sits inside the generator loop and does not use the generator, so a
-                // unit with two generators is scaled twice (0.81 of the original). A unit with no
+                // The scaling sits inside the generator loop and does not use the generator; the
+                // loop ends after the first pass, so the output is scaled once. A unit with no
                 // generators stays unchanged.
                 foreach (P58HeatGeneratorComponent generator in unit.Generators)
                 {
@@ -66,13 +66,14 @@ namespace SyraTia.P58Calculator2025
                         unit.OperatingData.Monthly[i].fQ_w_outg = lfQ_gen_out * 0.9f;
                         unit.ResultsEnergy.Monthly[i].fQ_w.s = unit.ResultsEnergy.Monthly[i].fQ_w.s - lfQ_gen_out * 0.1f;
                     }
+                    break;
                 }
             }
         }
 
         /// <summary>
-        /// Heating counterpart of the hot-water overload above. It keeps the same 90/10 split and
-        /// the same repetition for each generator.
+        /// Heating counterpart of the hot-water overload above. It keeps the same 90/10 split,
+        /// applied once.
         /// </summary>
         protected internal override void ProcessPowerToHeat(DIN18599Building pBuilding, P5HeatGenerationUnit unit)
         {
@@ -87,6 +88,7 @@ namespace SyraTia.P58Calculator2025
                         unit.OperatingData.Monthly[i].fQ_x_outg = lfQ_gen_out * 0.9f;
                         unit.ResultsEnergy.Monthly[i].fQ_h.s = unit.ResultsEnergy.Monthly[i].fQ_h.s - lfQ_gen_out * 0.1f;
                     }
+                    break;
                 }
             }
         }
