@@ -66,5 +66,24 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(900f, heating.OperatingData.Monthly[0].fQ_x_outg, 3);
             Assert.Equal(-100f, heating.ResultsEnergy.Monthly[0].fQ_h.s, 3);
         }
+
+        // A hot-water generator linked to heating that is then given the ID of a generator no heating unit holds
+        // links nothing and releases the old unit (it kept the old unit, counted it again and ended in a null reference).
+        [Fact]
+        public void ALinkToAGeneratorNoHeatingUnitHoldsReleasesTheOldUnit()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new BeldeRen.KernelNavigator2018().NewBuilding);
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            int iUnitCount = unit.iReferenceCount;
+            P8DHWGeneratorLinkedToHeating linked = b.NewUnitDHW("WU1", "Warmwasser").NewGeneratorLinkedToHeating("WU1_G", "Über die Heizung");
+            linked.strLinkedGeneratorID = "HU1_B";
+            Assert.Same(unit.GetGenerator("HU1_B"), linked.LinkedGenerator);
+            Assert.Equal(iUnitCount + 1, unit.iReferenceCount);
+
+            linked.strLinkedGeneratorID = "HU9_B";
+            Assert.Null(linked.LinkedGenerator);
+            Assert.Null(linked.LinkedUnit);
+            Assert.Equal(iUnitCount, unit.iReferenceCount);
+        }
     }
 }

@@ -144,9 +144,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 }
 
                 m_strLinkedGeneratorID = value;
+                m_strLinkedUnitID = "";
 
                 // Every heating unit is searched for a generator with this ID. If several match,
-                // the last one wins. If none match, m_strLinkedUnitID keeps its previous value.
+                // the last one wins. If none match, m_strLinkedUnitID stays empty.
                 foreach (P58GenerationUnit u2 in m_Building.UnitHeating.Values)
                 {
                     foreach (P58HeatGeneratorComponent e2 in u2.Generators)
@@ -156,7 +157,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                     }
                 }
 
-                P58HeatGeneratorComponent o = Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
+                P58HeatGeneratorComponent o = Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID);
                 if (o != null)
                     o.iReferenceCount++;
                 P5HeatGenerationUnit p = Building.GetUnitHeating(m_strLinkedUnitID);
@@ -165,8 +166,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
                 // The generator found must be a P58HeatGeneratorBoilerComponent, or the cast
                 // throws. It gets a back link to this DHW unit and key, and this generator takes
-                // the boiler's energy source.
-                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
+                // the boiler's energy source. If no unit holds it, nothing is linked.
+                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID);
+                if (r == null)
+                    return;
                 r.strLinkedUnitDHWID = m_strParentUnitID;
                 r.strLinkedGeneratorDHWID = m_strObjectID;
 
@@ -210,6 +213,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 }
 
                 m_strLinkedGeneratorID = value.strObjectID;
+                m_strLinkedUnitID = "";
 
                 foreach (P58GenerationUnit u2 in m_Building.UnitHeating.Values)
                 {
@@ -220,14 +224,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                     }
                 }
 
-                P58HeatGeneratorComponent o = Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
+                P58HeatGeneratorComponent o = Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID);
                 if (o != null)
                     o.iReferenceCount++;
                 P5HeatGenerationUnit p = Building.GetUnitHeating(m_strLinkedUnitID);
                 if (p != null)
                     p.iReferenceCount++;
 
-                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID);
+                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID);
+                if (r == null)
+                    return;
                 r.strLinkedUnitDHWID = m_strParentUnitID;
                 r.strLinkedGeneratorDHWID = m_strObjectID;
 
@@ -235,7 +241,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             }
             get
             {
-                return (m_Building.GetUnitHeating(m_strLinkedUnitID).GetGenerator(m_strLinkedGeneratorID));
+                return (m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID));
             }
         }
 
