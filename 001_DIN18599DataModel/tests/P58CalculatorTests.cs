@@ -1,3 +1,6 @@
+using System;
+using System.Reflection;
+using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
 using Xunit;
@@ -13,6 +16,11 @@ namespace DIN18599DataModel.Tests
             public P58Calc2025AsTheKernelCallsIt(BeldeRen.AdditionalInterfaces pInterfaces) : base(pInterfaces) { }
             public void PowerToHeat(DIN18599Building pBuilding, P8DHWGenerationUnit pUnit) { ProcessPowerToHeat(pBuilding, pUnit); }
             public void PowerToHeat(DIN18599Building pBuilding, P5HeatGenerationUnit pUnit) { ProcessPowerToHeat(pBuilding, pUnit); }
+        }
+
+        private static T NewComponent<T>(params object[] args)
+        {
+            return (T)Activator.CreateInstance(typeof(T), BindingFlags.NonPublic | BindingFlags.Instance, null, args, null);
         }
 
         [Fact]
@@ -84,6 +92,44 @@ namespace DIN18599DataModel.Tests
             Assert.Null(linked.LinkedGenerator);
             Assert.Null(linked.LinkedUnit);
             Assert.Equal(iUnitCount, unit.iReferenceCount);
+        }
+
+        // A heat pump with an integrated backup heater covers all the heat, so a CHP after it in the unit gets none
+        // (2011 and 2018 editions; the CHP took the heat pump's backup demand once more).
+        [Fact]
+        public void ACHPAfterAHeatPumpWithAnIntegratedBackupGetsNoHeat()
+        {
+            var kernel2011 = new BeldeRen.KernelNavigator2011();
+            var kernel2018 = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b2011 = KernelTests.SmallHouse(kernel2011.NewBuilding), b2018 = KernelTests.SmallHouse(kernel2018.NewBuilding);
+            P9CombinedHeatPowerGeneration chp2011 = AddHeatPumpWithBackupAndCHP(b2011), chp2018 = AddHeatPumpWithBackupAndCHP(b2018);
+            Assert.True(kernel2011.CalculateForDIN18599Ver2011(b2011) >= 0);
+            Assert.True(kernel2018.CalculateForDIN18599Ver2018(b2018) >= 0);
+            foreach (DIN18599Building x in new[] { b2011, b2018 })
+            {
+                var pump = (P58HeatGeneratorHeatPumpComponent)x.GetUnitHeating("HU1").GetGenerator("HU1_WP");
+                Assert.True(pump.fQ_h_outg_bu[0] > 0f);
+            }
+            Assert.Equal(0f, chp2011.fQ_h_outg_CHP_a);
+            Assert.Equal(0f, chp2018.fQ_h_outg_CHP_a);
+        }
+
+        // The house's boiler replaced by an air/water heat pump (year 2020, flow up to 55 °C) with an integrated
+        // backup heater, and a gas CHP after it.
+        private static P9CombinedHeatPowerGeneration AddHeatPumpWithBackupAndCHP(DIN18599Building b)
+        {
+            P58HeatGeneratorHeatPump hp = b.NewHeatGeneratorHeatPump("HP1", "Wärmepumpe");
+            hp.enumHeatPumpType = (short)P58Enums.HpHeatPumpType.AirToWater; hp.enumHeatPumpDrive = (short)P58Enums.HpHeatPumpDrive.ElectricDriven;
+            hp.sGeneratorAge = 2020; hp.ftheta_upper_hp = 55f;
+            var pump = NewComponent<P58HeatGeneratorHeatPumpComponent>("HU1_WP", "Wärmepumpe", b, "HU1");
+            pump.strGeneratorID = "HP1"; pump.strEnergySource = "id_Electrical"; pump.bIntegratedBackupSystemHeating = true;
+            var chp = NewComponent<P9CombinedHeatPowerGeneration>("HU1_BHKW", "BHKW", b);
+            chp.enumCHPType = (short)P58Enums.HgCHPType.OtherCHP; chp.strEnergySource = "id_NaturalGas"; chp.feta_HN_design = 0.9f;
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            unit.Generators.Clear();
+            unit.Generators.Add(pump);
+            unit.Generators.Add(chp);
+            return chp;
         }
     }
 }

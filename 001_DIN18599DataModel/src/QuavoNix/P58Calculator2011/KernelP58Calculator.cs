@@ -388,12 +388,14 @@ namespace QuavoNix.P58Calculator2011
                                 // CHP
                                 P9CombinedHeatPowerGeneration varGenHPCHP = (P9CombinedHeatPowerGeneration) varGenerator;
                                 // With a heat pump in the unit, the CHP works on the backup demand
-                                // the heat pump left, for heating and for linked hot water.
+                                // the heat pump left, for heating and for linked hot water, but on
+                                // no more than is still open (none where an integrated backup
+                                // covers it).
                                 if (varP5HeatGenerationUnit.OperatingData.Configuration.bHeatPump)
                                 {
                                     for (short shI = 0; shI < 12; shI++)
                                     {
-                                        varP5HeatGenerationUnit.OperatingData.Monthly[shI].fQ_x_outg = varP5HeatGenerationUnit.OperatingData.Monthly[shI].fQ_h_outg_bu;
+                                        varP5HeatGenerationUnit.OperatingData.Monthly[shI].fQ_x_outg = Math.Min(varP5HeatGenerationUnit.OperatingData.Monthly[shI].fQ_x_outg, varP5HeatGenerationUnit.OperatingData.Monthly[shI].fQ_h_outg_bu);
                                     }
                                     varP5HeatGenerationUnit.OperatingData.AddUpMonth();
 
@@ -405,7 +407,7 @@ namespace QuavoNix.P58Calculator2011
                                         varGenHPCHP.bCombinedHeatingDHW = true;
                                         for (short shI = 0; shI < 12; shI++)
                                         {
-                                            varGenHPCHP.LinkedDHWUnit.OperatingData.Monthly[shI].fQ_w_outg = varGenHPCHP.LinkedDHWUnit.OperatingData.Monthly[shI].fQ_w_outg_bu;
+                                            varGenHPCHP.LinkedDHWUnit.OperatingData.Monthly[shI].fQ_w_outg = Math.Min(varGenHPCHP.LinkedDHWUnit.OperatingData.Monthly[shI].fQ_w_outg, varGenHPCHP.LinkedDHWUnit.OperatingData.Monthly[shI].fQ_w_outg_bu);
                                         }
                                         varGenHPCHP.LinkedDHWUnit.OperatingData.AddUpMonth();
                                     }

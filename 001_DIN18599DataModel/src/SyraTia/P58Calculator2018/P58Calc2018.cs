@@ -381,24 +381,24 @@ namespace SyraTia.P58Calculator2018
                         P9CombinedHeatPowerGeneration cogen = (P9CombinedHeatPowerGeneration)g;
 
                         // With a heat pump in the unit the CHP only serves the heat pump backup,
-                        // so the remaining output is reset to that backup value before the CHP
-                        // runs.
+                        // so the remaining output is limited to that backup value before the CHP
+                        // runs (none is left where an integrated backup covers it).
                         if (unit.OperatingData.Configuration.bHeatPump)
                         {
                             for (Int16 month = 0; month < 12; month++)
                             {
-                                unit.OperatingData.Monthly[month].fQ_x_outg = unit.OperatingData.Monthly[month].fQ_h_outg_bu;
+                                unit.OperatingData.Monthly[month].fQ_x_outg = Math.Min(unit.OperatingData.Monthly[month].fQ_x_outg, unit.OperatingData.Monthly[month].fQ_h_outg_bu);
 
                             }
                             unit.OperatingData.AddUpMonth();
                             // When a DHW unit is linked, the CHP is marked as serving both, and
-                            // the DHW remaining output is also reset to its backup value.
+                            // the DHW remaining output is also limited to its backup value.
                             if (cogen.LinkedDHWUnit != null)
                             {
                                 cogen.bCombinedHeatingDHW = true;
                                 for (Int16 month = 0; month < 12; month++)
                                 {
-                                    cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg = cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg_bu;
+                                    cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg = Math.Min(cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg, cogen.LinkedDHWUnit.OperatingData.Monthly[month].fQ_w_outg_bu);
                                 }
                                 cogen.LinkedDHWUnit.OperatingData.AddUpMonth();
                             }
