@@ -94,7 +94,7 @@ namespace QuavoNix.P58Calculator2011 {
 
                         // Single-pipe parallel networks that have not been renewed take their own
                         // temperature-based eta_L1.
-                        if ((p58Distribution != null) && (short)((P5HeatDistribution)p58Distribution).enNetworkType == (short)P58Enums.HdNetworkType.SinglePipeNetwork && p5Radiator.bSinglePipeIsNotRenewed) {
+                        if ((p58Distribution is P5HeatDistribution) && (short)((P5HeatDistribution)p58Distribution).enNetworkType == (short)P58Enums.HdNetworkType.SinglePipeNetwork && p5Radiator.bSinglePipeIsNotRenewed) {
                             p5Radiator.feta_L = (theAdditionalInterfaces.theP58MethodParameters.Get_eta_L1_Radiator_SinglePipeSystems(p5EmissionComponent.fTemperatureRise) + theAdditionalInterfaces.theP58MethodParameters.Get_eta_L2_Radiator(p5Radiator.enumPositionCircuit)) / 2;
                         }
 
