@@ -32,5 +32,30 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(19f / 70f, zone.ResultsParameterZone.fH_T_rel_IncludingFX, 4);
             Assert.Equal(24f / 70f, building.ResultsParameterBuilding.fH_T_rel_18599, 4);
         }
+
+        [Fact]
+        public void SpecificTransmissionHeatLossOfTwoZonesKeepsEachZoneApartAndSumsTheBuilding()
+        {
+            var interfaces = new BeldeRen.AdditionalInterfaces();
+            var building = new DIN18599Building("B1", "Haus", interfaces);
+            foreach (var (id, area, loss, bridges) in new[] { ("Z1", 50f, 14f, 5f), ("Z2", 30f, 6f, 3f) })
+            {
+                P0Zone zone = building.NewZone(id, id);
+                zone.P2Results.H_T_h.fH_T_WB = bridges;
+                var wall = new P0ConstructionElement(building, "CE" + id, "Außenwand") { fA = area };
+                zone.ConstructionElements.Add("CE" + id, wall);
+                var wallToOutside = wall.GetResultsForCe(id);
+                wallToOutside.enAdjacentToCaseHeating = AdjacentTo.ZoneOutside;
+                wallToOutside.Heating.fH_T_D = loss;
+            }
+
+            new DIN18599P1Calculator.P1Calculator(interfaces, new BeldeRen.CalculatorsInterfaces()).CalculateHtrelatedAndMeanUValue(building);
+
+            // each zone only its own elements; the building all elements and both zones' thermal bridges: (14 + 5 + 6 + 3) / 80
+            Assert.Equal(14f / 50f, building.GetZone("Z1").ResultsParameterZone.fH_T_rel_18599, 4);
+            Assert.Equal(6f / 30f, building.GetZone("Z2").ResultsParameterZone.fH_T_rel_18599, 4);
+            Assert.Equal(28f / 80f, building.ResultsParameterBuilding.fH_T_rel_18599, 4);
+            Assert.Equal(28f / 80f, building.ResultsParameterBuilding.fH_T_rel_IncludingFX, 4);
+        }
     }
 }

@@ -3033,9 +3033,11 @@ namespace DIN18599P1Calculator
             {
                 if (!zone.ResultsParameterZone.IsNeitherHeatedNorCooled)
                 {
-                    lvSumBuildingHT_RelatedToAHeated = zone.P2Results.H_T_h.fH_T_WB;
-                    lvSumBuildingHT_RelatedToAHeated_IncFX = zone.P2Results.H_T_h.fH_T_WB;
+                    lvSumBuildingHT_RelatedToAHeated += zone.P2Results.H_T_h.fH_T_WB;
+                    lvSumBuildingHT_RelatedToAHeated_IncFX += zone.P2Results.H_T_h.fH_T_WB;
                     lvSumZoneHT_RelatedToAHeated = 0.0f;
+                    lvSumHT = 0.0f;
+                    lvSumHT_IncFX = 0.0f;
 
                     foreach (P0ConstructionElement ce in zone.ConstructionElements.Values)
                     {
