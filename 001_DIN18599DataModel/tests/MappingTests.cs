@@ -30,6 +30,11 @@ namespace DIN18599DataModel.Tests
             Assert.Equal("FS1", window.ReferenceID);
             Assert.Equal(20f, window.Area);
             Assert.Equal(20f, building.Zones[0].EnvelopeElements.TransparentElements.Area);
+            // The window share of the zone's floor area stays beside its share of the envelope area A.
+            P0Zone z1 = b.GetZone("Z1");
+            WindowAreaRatios shares = building.Zones[0].Envelope.WindowAreaShares;
+            Assert.Equal(20f / 150f, shares.AreaPerNetFloorArea, 4);
+            Assert.Equal(20f / z1.ResultsParameterZone.A.fValue, shares.AreaPerTotalHullAreaToOutsideAir, 4);
 
             string file = Path.GetTempFileName();
             try

@@ -590,11 +590,11 @@ namespace AlveRel
                     }
                     if (dinZone.ResultsParameterZone.A.fValue > 0f)
                     {
-                        zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = windowArea / dinZone.ResultsParameterZone.A.fValue;
+                        zone.Envelope.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = windowArea / dinZone.ResultsParameterZone.A.fValue;
                     }
                     else
                     {
-                        zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = 0f;
+                        zone.Envelope.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = 0f;
                     }
                     // The window share of the hull is the window area over the opaque plus
                     // transparent area. For example, 30 / (270 + 30) = 0.1. Opaque elements with

@@ -548,9 +548,9 @@ namespace DalveDex
                         theZone.Geometry.WindowAreaShares.AreaPerNetFloorArea = 0;
 
                     if (zone.ResultsParameterZone.A.fValue > 0)
-                        theZone.Geometry.WindowAreaShares.AreaPerNetFloorArea= fArea / zone.ResultsParameterZone.A.fValue;
+                        theZone.Geometry.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir= fArea / zone.ResultsParameterZone.A.fValue;
                     else
-                        theZone.Geometry.WindowAreaShares.AreaPerNetFloorArea = 0;
+                        theZone.Geometry.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = 0;
 
                     // The hull here is opaque plus window area. Example: 30 m² of windows and 120
                     // m² opaque give 30 / 150 = 0.2.

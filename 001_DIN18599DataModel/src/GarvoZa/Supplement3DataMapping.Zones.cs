@@ -554,15 +554,14 @@ namespace GarvoZa
 					{
 						objZone.Geometry.WindowAreaShares.AreaPerNetFloorArea = 0;
 					}
-					// This overwrites AreaPerNetFloorArea with the ratio to the thermal envelope
-					// area A, so the floor-area result above does not remain.
+					// The ratio to the thermal envelope area A goes beside the floor-area ratio above.
 					if (zone.ResultsParameterZone.A.fValue > 0)
 					{
-						objZone.Geometry.WindowAreaShares.AreaPerNetFloorArea = (areaOfTransparents / zone.ResultsParameterZone.A.fValue);
+						objZone.Geometry.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = (areaOfTransparents / zone.ResultsParameterZone.A.fValue);
 					}
 					else
 					{
-						objZone.Geometry.WindowAreaShares.AreaPerNetFloorArea = 0;
+						objZone.Geometry.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = 0;
 					}
 					float fAreaOfTotalEnvelope = 0;
 

@@ -627,11 +627,11 @@ namespace PelviTix
                     }
                     if (P0Zone.ResultsParameterZone.A.fValue > 0f)
                     {
-                        zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = num13 / P0Zone.ResultsParameterZone.A.fValue;
+                        zone.Envelope.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = num13 / P0Zone.ResultsParameterZone.A.fValue;
 					}
 					else
 					{
-                        zone.Envelope.WindowAreaShares.AreaPerNetFloorArea = 0f;
+                        zone.Envelope.WindowAreaShares.AreaPerTotalHullAreaToOutsideAir = 0f;
                     }
                     // The window share uses the summed element areas, which may differ from the
                     // hull area A used for compactness.
