@@ -1,7 +1,10 @@
 using System;
 using System.IO;
+using System.Linq;
 using CyvaNo;
 using DIN18599DataModel.P0GeneralModel;
+using DIN18599DataModel.P1Navigator;
+using DIN18599DataModel.P58HeatingDHWSystems;
 using Xunit;
 
 namespace DIN18599DataModel.Tests
@@ -15,6 +18,8 @@ namespace DIN18599DataModel.Tests
             var kernel = new BeldeRen.KernelNavigator2018();
             DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
             ((P0ConstructionElement)b.GetZone("Z1").ConstructionElements["Wand"]).fIncline = 90f;   // the window's host is a facade, no roof
+            KernelTests.AddHotWater(b, false);
+            ((P58HeatGeneratorComponent)b.GetUnitDHW("WU1").Generators[0]).strEnergySource = "id_Wood";   // wood heats the water, gas the rooms
             Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
 
             Supplement3Project project = map(b);
@@ -35,6 +40,11 @@ namespace DIN18599DataModel.Tests
             WindowAreaRatios shares = building.Zones[0].Envelope.WindowAreaShares;
             Assert.Equal(20f / 150f, shares.AreaPerNetFloorArea, 4);
             Assert.Equal(20f / z1.ResultsParameterZone.A.fValue, shares.AreaPerTotalHullAreaToOutsideAir, 4);
+            // The zone's carriers (gas, wood, the auxiliary electricity) are each booked once.
+            DeliveredEnergy delivered = building.Zones[0].EnergyResults.DeliveredEnergy;
+            Assert.Equal(2, delivered.OtherEnergySources.Absolute.ByEnergyCarrier.Count);
+            Assert.Equal(z1.FinalEnergyHs.FinalEnergyByEnergySource.Values.Cast<P1EnergySummary>().Sum(s => s.fValue),
+                delivered.OtherEnergySources.Absolute.Total + delivered.ElectricalEnergyDemand.Absolute.Total, 1);
 
             string file = Path.GetTempFileName();
             try

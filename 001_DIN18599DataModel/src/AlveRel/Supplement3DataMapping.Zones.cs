@@ -876,36 +876,29 @@ namespace AlveRel
                             DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfEnergySource enTypeOfEnergySource = energySummary.enTypeOfEnergySource;
                             switch (enTypeOfEnergySource)
                             {
-                                // For each group, a second carrier of the same kind replaces the
-                                // objects built for the first, so only the last carrier of a group
-                                // remains attached to the zone.
+                                // Carriers of the same group add up in that group's objects,
+                                // which the zone's results already hold.
                                 case DIN18599DataModel.DIN18599Enumerations.P1Enums.TypeOfEnergySource.In:
                                     {
                                         if (p1EnergySource.enCategory == DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Electrical)
                                         {
-                                            zone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new CyvaNo.EnergyResult();
-                                            zone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            zone.EnergyResults.CO2.ElectricalEnergyDemand = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            deliveredShares = (zone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
-                                            primaryShares = (zone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            co2Shares = (zone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            deliveredShares = zone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute;
+                                            primaryShares = zone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute;
+                                            co2Shares = zone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute;
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
-                                            primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            primaryCarriers = primaryShares.ByEnergyCarrier;
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         else
                                         {
-                                            zone.EnergyResults.DeliveredEnergy.OtherEnergySources = new CyvaNo.EnergyResult();
-                                            zone.EnergyResults.PrimaryEnergy.OtherEnergySources = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            zone.EnergyResults.CO2.OtherEnergySources = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            deliveredShares = (zone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
-                                            primaryShares = (zone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            co2Shares = (zone.EnergyResults.CO2.OtherEnergySources.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            deliveredShares = zone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute;
+                                            primaryShares = zone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute;
+                                            co2Shares = zone.EnergyResults.CO2.OtherEnergySources.Absolute;
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
-                                            primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            primaryCarriers = primaryShares.ByEnergyCarrier;
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         break;
                                     }
@@ -917,37 +910,26 @@ namespace AlveRel
                                         // thermal group.
                                         if (p1EnergySource.strObjectID.Contains("Electrical"))
                                         {
-                                            zone.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = new CyvaNo.EnergyResult();
-                                            zone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            zone.EnergyResults.CO2.ElectricalEnergyProduced = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            deliveredShares = (zone.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
-                                            primaryShares = (zone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            co2Shares = (zone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            deliveredShares = zone.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute;
+                                            primaryShares = zone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute;
+                                            co2Shares = zone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute;
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
-                                            primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            primaryCarriers = primaryShares.ByEnergyCarrier;
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         else
                                         {
-                                            zone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new CyvaNo.EnergyResult();
-                                            zone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            zone.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new CyvaNo.EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                            deliveredShares = (zone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new CyvaNo.EnergyResultsWithSharesAndListOfEnergyCarriers());
-                                            primaryShares = (zone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            co2Shares = (zone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new CyvaNo.EnergyResultConversionSharesAndListOfEnergyCarriers());
-                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsWithShares>(), deliveredShares, energySummary, 1f);
+                                            deliveredShares = zone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute;
+                                            primaryShares = zone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute;
+                                            co2Shares = zone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute;
+                                            carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
                                             List<CyvaNo.EnergyResultsConversion> primaryCarriers;
-                                            primaryCarriers = (primaryShares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>());
-                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier = new List<CyvaNo.EnergyResultsConversion>(), co2Shares, energySummary, primaryFactor, co2Factor);
+                                            primaryCarriers = primaryShares.ByEnergyCarrier;
+                                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryCarriers, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
                                         }
                                         break;
                                     }
-                            }
-                            if (deliveredShares != null)
-                            {
-                                carrierShares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierToResults(deliveredShares.ByEnergyCarrier, deliveredShares, energySummary, 1f);
-                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(primaryShares.ByEnergyCarrier, primaryShares, co2Shares.ByEnergyCarrier, co2Shares, energySummary, primaryFactor, co2Factor);
                             }
                         }
                     }

@@ -940,38 +940,37 @@ namespace GarvoZa
 								calorificValueToCO2 = 0;
 							}
 
-							// Each branch creates a fresh result for its category. A second energy
-							// source of the same category in this zone replaces the earlier one
-							// instead of adding to it.
+							// Each branch creates the result of its category only when it is missing,
+							// so a second energy source of the same category adds to the first.
 							switch (summTemp.enTypeOfEnergySource)
 							{
 								case TypeOfEnergySource.In:
 
 									if (energySource.enCategory == CategoryEnergySource.Electrical)
 									{
-										objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
-										objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultConversion();
-										objZone.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultConversion();
+										objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand ?? new EnergyResult();
+										objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand ?? new EnergyResultConversion();
+										objZone.EnergyResults.CO2.ElectricalEnergyDemand = objZone.EnergyResults.CO2.ElectricalEnergyDemand ?? new EnergyResultConversion();
 
-										eDelivered = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-										ePrimary = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionAndEnergyCarriers();
-										eCO2 = objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionAndEnergyCarriers();
+										eDelivered = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+										ePrimary = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+										eCO2 = objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = objZone.EnergyResults.CO2.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
 
-										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
-										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
+										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = eDelivered.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
+										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = ePrimary.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = eCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
 									}
 									else
 									{
-										objZone.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
-										objZone.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultConversion();
-										objZone.EnergyResults.CO2.OtherEnergySources = new EnergyResultConversion();
+										objZone.EnergyResults.DeliveredEnergy.OtherEnergySources = objZone.EnergyResults.DeliveredEnergy.OtherEnergySources ?? new EnergyResult();
+										objZone.EnergyResults.PrimaryEnergy.OtherEnergySources = objZone.EnergyResults.PrimaryEnergy.OtherEnergySources ?? new EnergyResultConversion();
+										objZone.EnergyResults.CO2.OtherEnergySources = objZone.EnergyResults.CO2.OtherEnergySources ?? new EnergyResultConversion();
 
-										eDelivered = objZone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-										ePrimary = objZone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionAndEnergyCarriers();
-										eCO2 = objZone.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionAndEnergyCarriers();
+										eDelivered = objZone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = objZone.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+										ePrimary = objZone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = objZone.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+										eCO2 = objZone.EnergyResults.CO2.OtherEnergySources.Absolute = objZone.EnergyResults.CO2.OtherEnergySources.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
 
-										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
-										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
+										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = eDelivered.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
+										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = ePrimary.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = eCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
 									}
 									break;
 								case TypeOfEnergySource.Produced:
@@ -979,29 +978,29 @@ namespace GarvoZa
 									// rather than by category.
 									if (energySource.strObjectID.Contains("Electrical"))
 									{
-										objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced = new EnergyResult();
-										objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultConversion();
-										objZone.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultConversion();
+										objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced ?? new EnergyResult();
+										objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced ?? new EnergyResultConversion();
+										objZone.EnergyResults.CO2.ElectricalEnergyProduced = objZone.EnergyResults.CO2.ElectricalEnergyProduced ?? new EnergyResultConversion();
 
-										eDelivered = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-										ePrimary = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionAndEnergyCarriers();
-										eCO2 = objZone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionAndEnergyCarriers();
+										eDelivered = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute = objZone.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+										ePrimary = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = objZone.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+										eCO2 = objZone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = objZone.EnergyResults.CO2.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
 
-										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
-										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
+										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = eDelivered.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
+										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = ePrimary.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = eCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
 									}
 									else
 									{
-										objZone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
-										objZone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
-										objZone.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
+										objZone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = objZone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResult();
+										objZone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = objZone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
+										objZone.EnergyResults.CO2.ProducedAndUsedThermalEnergies = objZone.EnergyResults.CO2.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
 
-										eDelivered = objZone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-										ePrimary = objZone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionAndEnergyCarriers();
-										eCO2 = objZone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionAndEnergyCarriers();
+										eDelivered = objZone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = objZone.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+										ePrimary = objZone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = objZone.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+										eCO2 = objZone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = objZone.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
 
-										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
-										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
+										resultWithShares = Supplement3MappingActive.Map_Zone_Results_Share(eDelivered.ByEnergyCarrier = eDelivered.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), eDelivered, summTemp, 1);
+										Supplement3MappingActive.batNDMap(ePrimary.ByEnergyCarrier = ePrimary.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), ePrimary, eCO2.ByEnergyCarrier = eCO2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), eCO2, summTemp, calorificValueToPrimaryEnergy, calorificValueToCO2);
 									}
 									break;
 							}

@@ -882,9 +882,6 @@ namespace PelviTix
                         num14 = 1f;
                         num15 = 1f;
                         p1EnergySource = calculatedBuilding.GetEnergySource(P1EnergySummary.strEnergySourceID);
-                        zone.EnergyResults.DeliveredEnergy = new CyvaNo.DeliveredEnergy();
-                        zone.EnergyResults.PrimaryEnergy = new CyvaNo.EnergyResultPrimaryEnergyCO2();
-                        zone.EnergyResults.CO2 = new CyvaNo.EnergyResultPrimaryEnergyCO2();
                         if (p1EnergySource != null)
                         {
                             // Conversion factors are taken from the source only when final energy
@@ -943,11 +940,6 @@ namespace PelviTix
                                         Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                                     }
                                     break;
-                            }
-                            if (energyResultsWithSharesAndListOfEnergyCarriers != null)
-                            {
-                                Lorrevio.AddSummaryOfOneEnergyCarrierToResults(energyResultsWithSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultsWithSharesAndListOfEnergyCarriers, P1EnergySummary, 1f);
-                                Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(energyResultConversionSharesAndListOfEnergyCarriers.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers, energyResultConversionSharesAndListOfEnergyCarriers2.ByEnergyCarrier, energyResultConversionSharesAndListOfEnergyCarriers2, P1EnergySummary, num14, num15);
                             }
                         }
                     }
