@@ -534,7 +534,7 @@ namespace DalveDex
                 return;
             }
 
-            float fSumNormTransmissionArea = 0;
+            float fSumNormTransmissionArea = this.m_lcaBuilding.BuildingFabric.AddUpAndGetShares(m_lcaBuilding.Geometry.ThermalConditionedAreas.Area);
             float fSumNormTransparentArea = (float) this.m_lcaBuilding.BuildingFabric.TotalTransparentAreas.Area;
 
             // A single conditioned zone sets the single-zone flags, and more than one sets the

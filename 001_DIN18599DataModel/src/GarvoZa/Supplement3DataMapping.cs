@@ -389,7 +389,7 @@ namespace GarvoZa
         private void Create_Report_BuildingVolume()
         {
             if (_P1Building.ResultsParameterBuilding == null) return;
-            float fConditionedButUntemperedVentilatedNetFloorArea = 0f;
+            float fConditionedButUntemperedVentilatedNetFloorArea = _Suppl3Building.BuildingFabric.AddUpAndGetShares(_Suppl3Building.Geometry.ThermalConditionedAreas.Area);
             float fTransparentHullArea = (float)_Suppl3Building.BuildingFabric.TotalTransparentAreas.Area;
             // More than one thermally conditioned zone means a multi-zone model, and exactly one
             // means a single-zone model. With zero zones, neither flag is changed here.
