@@ -521,9 +521,13 @@ namespace DalveDex
                 // the previous one.
                 _project.LCA = lca;
 
+                // The carriers are listed again from the QNG energy sources, each with its name, QNG
+                // code and amount.
                 this._project.LCA.EnergyResultsLCA.ResultsAssessedObject.OtherEnergySources.ByEnergyCarrier.Clear();
                 Results.theLCACalculationData_Energysources.ForEach(eInfo =>
                 {
+                    this._project.LCA.EnergyResultsLCA.ResultsAssessedObject.OtherEnergySources.ByEnergyCarrier.Add(
+                        new RawEnergyResultsByService { Name = eInfo.strName, qngID = eInfo.strQNGCode, Total = eInfo.fAmount });
                 });
             }
             catch (Exception e)
