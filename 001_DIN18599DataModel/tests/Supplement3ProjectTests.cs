@@ -31,6 +31,27 @@ namespace DIN18599DataModel.Tests
             finally { File.Delete(file); }
         }
 
+        // The building's primary energy and CO2 per m² are the zones' own, weighted by their areas.
+        [Fact]
+        public void CyvaNo_WeighsTheZonesPrimaryEnergyAndCO2ByArea()
+        {
+            CyvaNo.Building building = new CyvaNo.Supplement3Project().Building;
+            foreach (float area in new[] { 100f, 200f })
+            {
+                var zone = new CyvaNo.Zone();
+                zone.Geometry.NetFloorArea = area;
+                zone.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute.Total = 50f;
+                zone.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.Absolute.Total = area == 100f ? 60f : 90f;
+                zone.EnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.Absolute.Total = 12f;
+                building.Zones.Add(zone);
+            }
+
+            CyvaNo.ExtensionEnergyResults.FillResultsFromAbsoluteValuesAndFactorAreaWeighted(building.EnergyResults, building, 1f / 300f);
+            Assert.Equal(50f, building.EnergyResults.DeliveredEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.Total, 3);
+            Assert.Equal(80f, building.EnergyResults.PrimaryEnergy.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.Total, 3);
+            Assert.Equal(12f, building.EnergyResults.CO2.EnergyWithoutEnvironmentalWithoutAux.RelatedToArea.Total, 3);
+        }
+
         [Fact]
         public void MappingsWriteNoResultFileForAnUncalculatedBuilding()
         {
