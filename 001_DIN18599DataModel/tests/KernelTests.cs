@@ -1,5 +1,8 @@
 using System;
+using System.Collections.Generic;
 using System.Reflection;
+using System.Runtime.Remoting.Messaging;
+using System.Runtime.Remoting.Proxies;
 using DIN18599DataModel.DIN18599Enumerations;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P58HeatingDHWSystems;
@@ -1366,6 +1369,37 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(55f, generator.ftheta_VA);
             Assert.Equal(generator.ftheta_VA, circuit.ftheta_VA);
             Assert.Equal(generator.ftheta_RA, circuit.ftheta_RA);
+        }
+
+        // A host's own event handler, as IDIN18599EventHandling alone: it notes the event code of each call.
+        private class HostEvents : RealProxy
+        {
+            internal readonly List<string> Codes = new List<string>();
+            internal HostEvents() : base(typeof(DIN18599EventHandling.IDIN18599EventHandling)) { }
+            public override IMessage Invoke(IMessage msg)
+            {
+                var call = (IMethodCallMessage)msg;
+                Codes.Add(call.MethodName + " " + call.Args[4]);
+                return new ReturnMessage(null, null, 0, call.LogicalCallContext, call);
+            }
+        }
+
+        // Every kernel takes a host's own event handler (the cast to EventHandling threw) and passes it the
+        // warnings and errors of its calculators.
+        [Fact]
+        public void EveryKernelPassesItsEventsToTheHostsOwnHandler()
+        {
+            foreach (object kernel in new object[] { new BeldeRen.KernelNavigator(), new BeldeRen.KernelNavigator2011(), new BeldeRen.KernelNavigator2018(),
+                new BeldeRen.KernelNavigator2025(), new IxroVex.KernelEnEV07(), new BrivaLio.KernelEnEV09(), new VelvaFen.KernelEnEV13(), new TalveLio.KernelGEG20(),
+                new TalveLio.KernelGEG23(), new TalveLio.KernelGEG24(), new VelsaNex.KernelGModG26(), new CalreBex.NavigatorQNG() })
+            {
+                var host = new HostEvents();
+                kernel.GetType().GetMethod("ReplaceEventHandler").Invoke(kernel, new[] { host.GetTransparentProxy() });
+                var events = (DIN18599EventHandling.EventHandling)kernel.GetType().GetMethod("GetEventHandling").Invoke(kernel, null);
+                events.TriggerWarning(1, "W1");
+                Assert.Throws<DIN18599EventHandling.DIN18599InternalException>(() => events.TriggerError(1, "E1", true));
+                Assert.Equal(new[] { "TriggerWarning W1", "TriggerError E1" }, host.Codes);
+            }
         }
     }
 }

@@ -232,9 +232,16 @@ namespace BeldeRen
         /// <param name="pEventHandling"> The event handling.</param>
         public void ReplaceEventHandler(IDIN18599EventHandling pEventHandling)
         {
-            // The handler is cast to the concrete EventHandling type, so an implementation of the
-            // interface that does not derive from it throws InvalidCastException.
-            frm_AdditionalInterfaces.theEvents = (EventHandling)pEventHandling;
+            // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
+            // passes it each warning and error.
+            EventHandling lEvents = pEventHandling as EventHandling;
+            if (lEvents == null && pEventHandling != null)
+            {
+                lEvents = new EventHandling();
+                lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
+                lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
+            }
+            frm_AdditionalInterfaces.theEvents = lEvents;
         }
 
         #endregion

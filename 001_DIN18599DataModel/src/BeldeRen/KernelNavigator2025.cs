@@ -181,9 +181,16 @@ namespace BeldeRen
         /// <param name="pEventHandling">A eventhandling obj that inherits the IDIN18599EventHandling interface.</param>
         public void ReplaceEventHandler( DIN18599DataModel.DIN18599EventHandling.IDIN18599EventHandling pEventHandling )
         {
-            // The argument is cast to the concrete EventHandling class, so an interface
-            // implementation of any other type throws InvalidCastException here.
-            mAddInterface.theEvents = (DIN18599DataModel.DIN18599EventHandling.EventHandling)pEventHandling;
+            // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
+            // passes it each warning and error.
+            DIN18599DataModel.DIN18599EventHandling.EventHandling lEvents = pEventHandling as DIN18599DataModel.DIN18599EventHandling.EventHandling;
+            if( lEvents == null && pEventHandling != null )
+            {
+                lEvents = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
+                lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
+                lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
+            }
+            mAddInterface.theEvents = lEvents;
         }
 
         /// <summary>

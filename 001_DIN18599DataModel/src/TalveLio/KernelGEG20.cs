@@ -498,9 +498,16 @@ namespace TalveLio
 
         public void ReplaceEventHandler(IDIN18599EventHandling pEventHandling)
         {
-            // The cast throws if the handler passed in is not an EventHandling.
-            m_AdditionalInterfaces.theEvents = (EventHandling)pEventHandling;
-
+            // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
+            // passes it each warning and error.
+            EventHandling lEvents = pEventHandling as EventHandling;
+            if (lEvents == null && pEventHandling != null)
+            {
+                lEvents = new EventHandling();
+                lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
+                lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
+            }
+            m_AdditionalInterfaces.theEvents = lEvents;
         }
 
         public MethodParameters GetMethodParameters()

@@ -451,9 +451,16 @@ namespace TalveLio
         /// <param name="pEventHandling">the new event handling (this also enables to active/deactive the internal EventHandling</param>
         public void ReplaceEventHandler(IDIN18599EventHandling pEventHandling)
         {
-          // The cast throws if the handler passed in is not an EventHandling. Passing null sets
-          // the events to null, and every event call then skips on that null check.
-          theAddInterfaces.theEvents = (EventHandling)pEventHandling;
+          // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
+          // passes it each warning and error. Null switches event reporting off.
+          EventHandling lEvents = pEventHandling as EventHandling;
+          if (lEvents == null && pEventHandling != null)
+          {
+            lEvents = new EventHandling();
+            lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
+            lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
+          }
+          theAddInterfaces.theEvents = lEvents;
         }
         /// <summary> Is used to select the mehtod parameters.</summary>
         /// <returns> The mehtod parameters.</returns>
