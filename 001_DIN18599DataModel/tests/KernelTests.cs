@@ -1401,5 +1401,22 @@ namespace DIN18599DataModel.Tests
                 Assert.Equal(new[] { "TriggerWarning W1", "TriggerError E1" }, host.Codes);
             }
         }
+
+        // A material of the host's own, which cannot be serialized.
+        private class HostMaterial : LCA.LCAMaterial { }
+
+        // EnEV 2007 on a building that cannot be copied for its reference building (it holds the host's own
+        // material): the kernel reports the failed copy and returns null (it used the null copy).
+        [Fact]
+        public void EnEV07ReportsABuildingThatCannotBeCopied()
+        {
+            var kernel = new IxroVex.KernelEnEV07();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            b.theAdditionalInputLCA.Materials.Add(new HostMaterial());
+
+            Assert.Null(kernel.CalculateForEnEV(b));
+            Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strAdditionalInfo == "Fehler beim Klonen des Gebäudes aufgetreten");
+        }
     }
 }

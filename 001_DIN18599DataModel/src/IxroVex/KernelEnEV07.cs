@@ -220,12 +220,12 @@ namespace IxroVex
 					myAdditionalInterfaces.theEvents.TriggerError( (short)ErrorCodes.general_error_0001, "general_error_0001", "Fehler beim Klonen des Gebäudes aufgetreten", false );
 				}
 
-				UpdateDataBaseAndReferences( myRefBuilding );
-
 				prepareVariantCalculation.Cleanup( pOriginalBuilding );
 
 				return null;
 			}
+
+			UpdateDataBaseAndReferences( myRefBuilding );
 
 			myRefBuilding.IsReferenceBuilding = true;
 
