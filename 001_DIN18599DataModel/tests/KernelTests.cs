@@ -1418,5 +1418,26 @@ namespace DIN18599DataModel.Tests
             Assert.Null(kernel.CalculateForEnEV(b));
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strAdditionalInfo == "Fehler beim Klonen des Gebäudes aufgetreten");
         }
+
+        // Supplement 2 of a building with a residential and an office zone, by a calculator whose interfaces hold
+        // no event handler: it ends in false (the run went on without a result and ended in a null reference).
+        [Fact]
+        public void Supplement2EndsAMixedBuildingInFalse()
+        {
+            var kernel = new BrivaLio.KernelEnEV09();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            P0Zone z = b.NewZone("Z2", "Büro");
+            z.Geometry.fA_NGF = 100f; z.Geometry.fV_e = 400f; z.Geometry.fV_design = 300f; z.Geometry.fh_G = 3f; z.Geometry.sn_G = 1;
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
+            b.GetZone("Z1").ConstructionElements.Remove("Boden");
+            z.ConstructionElements.Add("Boden", floor);
+            floor.strAdjacentZoneID1 = "Z2";
+            var calculator = new FenraRio.CalculationEnEV09.Supplement2CalculatorEnEV09();
+            calculator.InitFenraRio(new BeldeRen.AdditionalInterfaces(), null, kernel);
+
+            Assert.False(calculator.CalculateSupplement2(b));
+            Assert.True(b.ResultsEnEV09.Residential.fA > 0f && b.ResultsEnEV09.NonResidential.fA > 0f);
+        }
     }
 }

@@ -97,11 +97,14 @@ namespace FenraRio.Calculation
 				m_bResidential = false;
 			}
 			else
-			if (theAdditionalInterfaces != null && theAdditionalInterfaces.theEvents != null)
+			{
+				if (theAdditionalInterfaces != null && theAdditionalInterfaces.theEvents != null)
 					theAdditionalInterfaces.theEvents.TriggerError(42,
 																		 "general_error_0001",
 																		 "Mixed buildings cannot be calculated yet.",
 																		 true);
+				return false;
+			}
 
 			// This must run before CalculateResults, because every share below is divided by
 			// fQ_outg. It also clears the result, so measures and sums from an earlier run do not
