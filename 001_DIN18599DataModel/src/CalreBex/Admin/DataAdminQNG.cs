@@ -111,8 +111,8 @@ namespace CalreBex.Admin
         }
 
         /// <summary>
-        /// REGULAR and EARLYBIRD both select the rechenwerte and pValueTable sets; every other
-        /// version selects the rechenwerteRegular and pValueTableRegular sets.
+        /// The two QNG 1.2 versions select the 1.2 sets (rechenwerte, pValueTable); every other
+        /// version, 1.3.1 among them, selects the regular 1.3 sets (rechenwerteRegular, pValueTableRegular).
         /// </summary>
         internal void SetVersion(EnEVEnums.VersionQNGDefinition version)
         {
