@@ -106,14 +106,7 @@ namespace BeldeRen
         {
             // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
             // passes it each warning and error.
-            DIN18599EventHandling.EventHandling lEvents = pEventHandling as DIN18599EventHandling.EventHandling;
-            if (lEvents == null && pEventHandling != null)
-            {
-                lEvents = new DIN18599EventHandling.EventHandling();
-                lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
-                lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
-            }
-            this.theAdditionalInterfaces.theEvents = lEvents;
+            this.theAdditionalInterfaces.theEvents = DIN18599EventHandling.EventHandling.ForHost(pEventHandling);
         }
 
         public DIN18599MethodParameters.MethodParameters GetMethodParameters()

@@ -234,14 +234,7 @@ namespace BeldeRen
         {
             // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
             // passes it each warning and error.
-            EventHandling lEvents = pEventHandling as EventHandling;
-            if (lEvents == null && pEventHandling != null)
-            {
-                lEvents = new EventHandling();
-                lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
-                lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
-            }
-            frm_AdditionalInterfaces.theEvents = lEvents;
+            frm_AdditionalInterfaces.theEvents = EventHandling.ForHost(pEventHandling);
         }
 
         #endregion

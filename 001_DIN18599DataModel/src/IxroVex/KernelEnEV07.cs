@@ -616,14 +616,7 @@ namespace IxroVex
 		{
 			// An EventHandling is taken as it is; any other implementation gets a new EventHandling that
 			// passes it each warning and error.
-			EventHandling lEvents = pEventHandling as EventHandling;
-			if ( null == lEvents && null != pEventHandling )
-			{
-				lEvents = new EventHandling();
-				lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
-				lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
-			}
-			myAdditionalInterfaces.theEvents = lEvents;
+			myAdditionalInterfaces.theEvents = EventHandling.ForHost(pEventHandling);
 		}
 
 		public DIN18599DataModel.DIN18599MethodParameters.MethodParameters GetMethodParameters()

@@ -453,14 +453,7 @@ namespace TalveLio
         {
           // An EventHandling is taken as it is; any other implementation gets a new EventHandling that
           // passes it each warning and error. Null switches event reporting off.
-          EventHandling lEvents = pEventHandling as EventHandling;
-          if (lEvents == null && pEventHandling != null)
-          {
-            lEvents = new EventHandling();
-            lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
-            lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
-          }
-          theAddInterfaces.theEvents = lEvents;
+          theAddInterfaces.theEvents = EventHandling.ForHost(pEventHandling);
         }
         /// <summary> Is used to select the mehtod parameters.</summary>
         /// <returns> The mehtod parameters.</returns>

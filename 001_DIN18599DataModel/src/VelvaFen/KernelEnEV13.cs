@@ -298,14 +298,7 @@ namespace VelvaFen
 		{
 			// An EventHandling is taken as it is; any other implementation gets a new EventHandling that
 			// passes it each warning and error.
-			DIN18599DataModel.DIN18599EventHandling.EventHandling lEvents = pEventHandling as DIN18599DataModel.DIN18599EventHandling.EventHandling;
-			if (lEvents == null && pEventHandling != null)
-			{
-				lEvents = new DIN18599DataModel.DIN18599EventHandling.EventHandling();
-				lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
-				lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
-			}
-			this.theAddedInterfaces.theEvents = lEvents;
+			this.theAddedInterfaces.theEvents = DIN18599DataModel.DIN18599EventHandling.EventHandling.ForHost(pEventHandling);
 		}
 
 

@@ -26,6 +26,22 @@ namespace DIN18599DataModel.DIN18599EventHandling
         private bool m_bSwitchedOff = false;
         private CultureInfo m_Culture = CultureInfo.CurrentUICulture;
 
+        /// <summary>
+        /// The handler a kernel takes in ReplaceEventHandler: an EventHandling as it is, any other
+        /// implementation behind a new EventHandling that passes it each warning and error; null stays null.
+        /// </summary>
+        public static EventHandling ForHost(IDIN18599EventHandling pEventHandling)
+        {
+            EventHandling lEvents = pEventHandling as EventHandling;
+            if (lEvents == null && pEventHandling != null)
+            {
+                lEvents = new EventHandling();
+                lEvents.OnDIN18599KernelWarning += e => pEventHandling.TriggerWarning(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo);
+                lEvents.OnDIN18599KernelError += e => pEventHandling.TriggerError(e.strBuildingID, e.strElementID, e.strElementName, e.sEventWasTriggeredBy, e.strEventCode, e.strAdditionalInfo, false);
+            }
+            return lEvents;
+        }
+
         #region Warnings
         public void TriggerWarning(short pEventWasTriggeredBy, string pEventCode)
         {
