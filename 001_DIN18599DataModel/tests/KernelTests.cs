@@ -1439,5 +1439,33 @@ namespace DIN18599DataModel.Tests
             Assert.False(calculator.CalculateSupplement2(b));
             Assert.True(b.ResultsEnEV09.Residential.fA > 0f && b.ResultsEnEV09.NonResidential.fA > 0f);
         }
+
+        // The office on its own copy of the single-office profile, on the simplified method for an office building:
+        // the extension check of GEG 2020, 2023 and 2024 calculates on the standard profile and gives the zone its
+        // own profile back (it kept the standard one after a successful check).
+        [Fact]
+        public void TheExtensionCheckGivesTheZoneItsOwnProfileBack()
+        {
+            var geg20 = new TalveLio.KernelGEG20();
+            var geg23 = new TalveLio.KernelGEG23();
+            var geg24 = new TalveLio.KernelGEG24();
+            foreach (var (newBuilding, check) in new (Func<string, string, DIN18599Building>, Func<DIN18599Building, bool>)[] {
+                (geg20.NewBuilding, b => geg20.CalculateHeatTransferCoefficientForExtensionOfBuilding(b, false)),
+                (geg23.NewBuilding, b => geg23.CalculateHeatTransferCoefficientForExtensionOfBuilding(b, false)),
+                (geg24.NewBuilding, b => geg24.CalculateHeatTransferCoefficientForExtensionOfBuilding(b, false)) })
+            {
+                DIN18599Building b = SmallHouse(newBuilding);
+                var profile = b.GetUserProfile("u01_Single_Office").CloneThis();
+                profile.strObjectID = "Buero";
+                b.AddUserProfile(profile);
+                b.GetZone("Z1").BoundaryCondition.strUserProfileID = "Buero";
+                b.InputEnEV.bApplyIfPossibleSimplifiedCalculationForNRBuildings = true;
+                b.InputEnEV.enumBuildingTypesForSimplifiedCalculation = (short)EnEVEnums.BuildingTypesForSimplifiedCalculation.OfficeBuilding;
+
+                Assert.True(check(b));
+                Assert.True(b.ResultsGEG20.bSimplifiedCalculationForNRBuildingsIsApplied);
+                Assert.Equal("Buero", b.GetZone("Z1").BoundaryCondition.strUserProfileID);
+            }
+        }
     }
 }

@@ -474,6 +474,7 @@ namespace TalveLio
             this.m_EnergeticCalculation.CalculateValuesFor19Paragraph14Und15ForExtensionKfWHouses(pOriginalBuilding);
             #endregion
 
+            this.m_ElementDistribution.RestoreOriginalUserProfiles(pOriginalBuilding);
             return true;
         }
 

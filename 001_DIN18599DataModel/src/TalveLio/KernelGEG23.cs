@@ -426,6 +426,7 @@ namespace TalveLio
 
 
           theEnEVCalculators.CalculateValuesFor19Paragraph14Und15ForExtensionKfWHouses(pOriginalBuilding);
+          theEnEVReferenceBuildingCalculator.RestoreOriginalUserProfiles(pOriginalBuilding);
           return true;
         }
 

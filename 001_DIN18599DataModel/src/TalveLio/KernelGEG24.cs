@@ -598,6 +598,7 @@ namespace TalveLio
             // Transfer
             OutputProvider.CalculateValuesFor19Paragraph14Und15ForExtensionKfWHouses(pOriginalBuilding);
 
+            theThermalTransmittanceOfBuildingEnvelopeCalculatorGEG20.RestoreOriginalUserProfiles(pOriginalBuilding);
             return true;
         }
 
