@@ -1106,9 +1106,10 @@ namespace TalveLio
                 blflTypeLightingControlWithPD = false;
                 tmpLightingDomain.ArtificialLighting = artificialLighting;
 
-                // Profiles listed in the first switch get daylight-dependent control. The second
-                // switch sets presence detection and constant lighting control. Some profiles
-                // appear in both.
+                // Profiles listed in the first switch get presence detection, those of the second
+                // switch's last group daylight-dependent control (the flags are named the other way
+                // round, so the branches below cross them); the second switch also sets constant
+                // lighting control. Some profiles appear in both.
                 switch (tmpLightingDomain.strIDUserProfile)
                 {
                     #region daylight depending control:
