@@ -3,9 +3,12 @@ using System.Collections.Generic;
 using System.IO;
 using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
+using System.Xml.Serialization;
+using DIN18599DataModel.AdditionalElements;
 using DIN18599DataModel.DIN18599EventHandling;
 using DIN18599DataModel.DIN18599IO;
 using DIN18599DataModel.EnEV;
+using DIN18599DataModel.EnEV.Supplement2.Measures;
 using DIN18599DataModel.P0GeneralModel;
 using DIN18599DataModel.P2HeatingCooling;
 using DIN18599DataModel.P58HeatingDHWSystems;
@@ -133,6 +136,67 @@ namespace DIN18599DataModel.Tests
 
             Assert.Equal(2, read.OperatingData.enumOperationModeNonOperatingTimes);
             Assert.True(read.OperatingData.bHasOverflowValveOrEqual);
+        }
+
+        // Written and read back, a compartment layer lost its flag, an emission its number of units (which the
+        // 2011 actuator energy multiplies with) and a heat generator component its two flags of a new generator.
+        [Fact]
+        public void LayerEmissionAndGeneratorFlagsAreKeptWhenWrittenAndReadBack()
+        {
+            var io = new IO();
+            var layer = new LayerOfConstruction(0.2f, "M1", "M2", 0.8f) { bIsCompartmentLAyer = true };
+            var radiator = new P5HeatEmissionWaterRadiator { sNumUnits = 6 };
+            var generator = new P58HeatGeneratorBoilerComponent { bGeneratorIsNewDeterminedByAge = false, bGeneratorIsNew = false };
+
+            Assert.True(((LayerOfConstruction)io.CloneObject(layer)).bIsCompartmentLAyer);
+            Assert.Equal(6, ((P5HeatEmissionWaterRadiator)io.CloneObject(radiator)).sNumUnits);
+            var generatorRead = (P58HeatGeneratorBoilerComponent)io.CloneObject(generator);
+            Assert.False(generatorRead.bGeneratorIsNewDeterminedByAge);
+            Assert.False(generatorRead.bGeneratorIsNew);
+        }
+
+        // A renewable-energy measure read from XML reported a share of 0 instead of the share written.
+        [Fact]
+        public void AMeasureReadFromXmlKeepsItsShare()
+        {
+            var serializer = new XmlSerializer(typeof(Supplement2MeasureBiomassBoiler));
+            var text = new StringWriter();
+            serializer.Serialize(text, new Supplement2MeasureBiomassBoiler(true));
+
+            var read = (Supplement2MeasureBiomassBoiler)serializer.Deserialize(new StringReader(text.ToString()));
+
+            Assert.Equal(0.15f, read.fPA);
+        }
+
+        // With the flag "new generator determined by age" set (its default), a generator component is new
+        // when its generator is from 2012 or later (the stored flag was returned instead).
+        [Fact]
+        public void AGeneratorIsNewByItsYearWhenThatFlagIsSet()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new BeldeRen.KernelNavigator2018().NewBuilding);
+            P58HeatGeneratorComponent boiler = b.GetUnitHeating("HU1").GetGenerator("HU1_B");
+            b.GetP58Generator("HG1").sGeneratorAge = 1995;
+            Assert.False(boiler.GetGeneratorIsNew());
+            b.GetP58Generator("HG1").sGeneratorAge = 2015;
+            Assert.True(boiler.GetGeneratorIsNew());
+        }
+
+        // A hot-water generator linked to a heating generator that is no boiler (district heating) failed with an
+        // invalid cast after the reference counts were raised; it is linked and counted once.
+        [Fact]
+        public void AHotWaterGeneratorLinksToAHeatingGeneratorThatIsNoBoiler()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new BeldeRen.KernelNavigator2018().NewBuilding);
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            P58HeatGeneratorDistrictComponent district = unit.NewGeneratorDistrict("HU1_FW", "Fernwärme");
+            int iUnitCount = unit.iReferenceCount, iDistrictCount = district.iReferenceCount;
+            P8DHWGeneratorLinkedToHeating linked = b.NewUnitDHW("WU1", "Warmwasser").NewGeneratorLinkedToHeating("WU1_G", "Über die Heizung");
+
+            linked.strLinkedGeneratorID = "HU1_FW";
+
+            Assert.Same(district, linked.LinkedGenerator);
+            Assert.Equal(iUnitCount + 1, unit.iReferenceCount);
+            Assert.Equal(iDistrictCount + 1, district.iReferenceCount);
         }
 
         // Reads an annual net energy from written entries, as the formatter does.

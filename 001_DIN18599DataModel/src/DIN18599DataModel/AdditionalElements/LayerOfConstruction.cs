@@ -20,10 +20,10 @@ namespace DIN18599DataModel.AdditionalElements
         #region private fields
 
         /// <summary>
-        /// Written as the version entry when serializing. The deserializing constructor reads it
-        /// but does not branch on it.
+        /// Written as the version entry when serializing; 1 added the compartment flag, which older
+        /// data (version 0) lacks.
         /// </summary>
-        private int m_SerVersionLayerOfConstruction;
+        private int m_SerVersionLayerOfConstruction = 1;
         private string m_strMaterialID;
         private bool m_bCompartmentLAyer = false;
         /// <summary>
@@ -193,13 +193,15 @@ namespace DIN18599DataModel.AdditionalElements
         protected LayerOfConstruction(SerializationInfo info, StreamingContext ctxt)
         {
             // Keys must match the names written in GetObjectData exactly; a missing key makes the
-            // info getters throw SerializationException. The version number is read here but not
-            // used to choose a format.
+            // info getters throw SerializationException. The compartment flag is read from
+            // version 1 on.
             int version = info.GetInt32("m_SerVersionLayerOfConstruction");
             this.fThickness = info.GetSingle("fThickness");
             this.strMaterialID = info.GetString("strMaterialID");
             this.strMaterialID_RafterOrRip = info.GetString("strMaterialID_RafterOrRip");
             this.fFractionCompartment = info.GetSingle("fFractionCompartment");
+            if (version >= 1)
+                this.bIsCompartmentLAyer = info.GetBoolean("bIsCompartmentLAyer");
         }
 
         /// <summary>
@@ -217,6 +219,7 @@ namespace DIN18599DataModel.AdditionalElements
             info.AddValue("strMaterialID", this.strMaterialID);
             info.AddValue("strMaterialID_RafterOrRip", this.strMaterialID_RafterOrRip);
             info.AddValue("fFractionCompartment", this.fFractionCompartment);
+            info.AddValue("bIsCompartmentLAyer", this.bIsCompartmentLAyer);
         }
         #endregion
     }

@@ -48,7 +48,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             return (new P5HeatEmissionAuxiliary(this));
         }
 
-        private int m_SerVersion = 10901;
+        private int m_SerVersion = 10902;
 
         public P5HeatEmissionAuxiliary(P5HeatEmissionAuxiliary pExistingObject)
             : base(pExistingObject)
@@ -260,9 +260,14 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 m_fQ_C = (P0MonthlyValue)data.GetValue("m_fQ_C", typeof(P0MonthlyValue));
                 m_fQ_VP = (P0MonthlyValue)data.GetValue("m_fQ_VP", typeof(P0MonthlyValue));
             }
+            // The number of units is stored from version 10902 on; older files keep 0.
+            if (m_SerVersion >= 10902)
+            {
+                m_sNumUnits = data.GetInt16("m_sNumUnits");
+            }
             // Marks the object as converted so the next save writes the monthly objects in the new
             // format.
-            m_SerVersion = 10901;
+            m_SerVersion = 10902;
         }
 
         // Methode für Serialisierung: Diese Funktion wird beim Speichern durch den Formatter aufgerufen.
@@ -286,6 +291,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
             info.AddValue("m_fQdot_LH", m_fQdot_LH);
             info.AddValue("m_fQ_C", m_fQ_C);
             info.AddValue("m_fQ_VP", m_fQ_VP);
+            info.AddValue("m_sNumUnits", m_sNumUnits);
         }
     }
 } // DIN18599DataModel.P58HeatingDHWSystems 

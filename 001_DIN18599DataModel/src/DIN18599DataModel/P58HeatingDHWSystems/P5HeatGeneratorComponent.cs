@@ -17,7 +17,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         /// <summary>
         /// Serialization version of this class
         /// </summary>
-        private int iSerVersionP58HeatGeneratorComponent = 49977;
+        private int iSerVersionP58HeatGeneratorComponent = 49978;
 
         /// <summary>
         /// The object ID of the parent generator
@@ -634,13 +634,13 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
         }
 
         /// <summary>
-        /// With the flag set, the stored bGeneratorIsNew is used; otherwise the generator's age is
-        /// compared with 2012. A null age makes the comparison false, so the generator counts as
-        /// not new.
+        /// With the flag set, the generator's age is compared with 2012; otherwise the stored
+        /// bGeneratorIsNew is used. A null age makes the comparison false, so the generator counts
+        /// as not new.
         /// </summary>
         public bool GetGeneratorIsNew()
         {
-            if (bGeneratorIsNewDeterminedByAge)
+            if (!bGeneratorIsNewDeterminedByAge)
                 return bGeneratorIsNew;
             else
             {
@@ -981,9 +981,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 m_strLinkedDHWUnitID = info.GetString("m_strLinkedDHWUnitID");
             }
 
-            // These two flags are only read from version 49978 on, which is higher than the
-            // version this class writes; files written by this class therefore keep both defaults
-            // of true.
+            // These two flags are read from version 49978 on; older files keep both defaults of
+            // true.
             if (SerVersionP58HeatGeneratorComponent >= 49978)
             {
                 bGeneratorIsNewDeterminedByAge = info.GetBoolean("bGeneratorIsNewDeterminedByAge");

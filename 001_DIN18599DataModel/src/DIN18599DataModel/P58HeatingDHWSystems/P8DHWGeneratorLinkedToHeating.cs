@@ -164,10 +164,10 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 if (p != null)
                     p.iReferenceCount++;
 
-                // The generator found must be a P58HeatGeneratorBoilerComponent, or the cast
-                // throws. It gets a back link to this DHW unit and key, and this generator takes
-                // the boiler's energy source. If no unit holds it, nothing is linked.
-                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID);
+                // A boiler found gets a back link to this DHW unit and key, and this generator
+                // takes the boiler's energy source. Another kind of generator stays linked without
+                // them; if no unit holds it, nothing is linked.
+                P58HeatGeneratorBoilerComponent r = m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID) as P58HeatGeneratorBoilerComponent;
                 if (r == null)
                     return;
                 r.strLinkedUnitDHWID = m_strParentUnitID;
@@ -231,7 +231,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
                 if (p != null)
                     p.iReferenceCount++;
 
-                P58HeatGeneratorBoilerComponent r = (P58HeatGeneratorBoilerComponent)m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID);
+                P58HeatGeneratorBoilerComponent r = m_Building.GetUnitHeating(m_strLinkedUnitID)?.GetGenerator(m_strLinkedGeneratorID) as P58HeatGeneratorBoilerComponent;
                 if (r == null)
                     return;
                 r.strLinkedUnitDHWID = m_strParentUnitID;

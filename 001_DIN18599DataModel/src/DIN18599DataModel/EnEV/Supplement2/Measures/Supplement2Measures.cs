@@ -19,8 +19,8 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 		/// </summary>
 		private short m_enumTypeMeasure = 0;
 		/// <summary>
-		/// The share is a fraction, not a percent, so 0.15 means 15 %. Only constructors and the
-		/// district heating override write it, because the base fPA setter discards its input.
+		/// The share is a fraction, not a percent, so 0.15 means 15 %. The constructors and fPA
+		/// write it.
 		/// </summary>
 		protected float paValue = 0;
 		private float m_fDG = 0;//Nachgeschaltete Generatoren
@@ -55,14 +55,12 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 			get { return this.m_enumTypeMeasure; }
 		}
 		/// <summary>
-		/// This is written as an XML attribute, but the setter ignores its input. A share read back
-		/// from XML is therefore whatever the parameterless constructor left in paValue, which is 0
-		/// for most measures. Only district heating keeps an assigned share.
+		/// This is written as an XML attribute and read back through the setter.
 		/// </summary>
 		[XmlAttribute]
 		public virtual float fPA
 		{
-			set { }
+			set { this.paValue = value; }
 			get { return this.paValue; }
 		}
 
@@ -119,8 +117,8 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 		#endregion
 		#region public memberfunctions: Supplement2MeasureBiomassBoiler, fQ_outg_renewable_BEG
 		/// <summary>
-		/// XML reading uses this constructor. It leaves the share and the gas share at 0; the type
-		/// code comes back through its setter.
+		/// XML reading uses this constructor. It leaves the share and the gas share at 0; the share
+		/// and the type code come back through their setters.
 		/// </summary>
 		public Supplement2MeasureBiomassBoiler()
 		{
@@ -243,7 +241,7 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 		#endregion
 		#region public memberfunctions: Supplement2MeasureCoGenBiogas, fQ_outg_renewable_BEG
 		/// <summary>
-		/// Leaves the share at 0 and the type code for XML reading to restore.
+		/// Leaves the share and the type code at 0 for XML reading to restore.
 		/// </summary>
 		public Supplement2MeasureCoGenBiogas()
 		{
@@ -417,8 +415,8 @@ namespace DIN18599DataModel.EnEV.Supplement2.Measures
 	#endregion
 	#region public Supplement2MeasureDistrictHeatingCooling
 	/// <summary>
-	/// District heating/cooling, type 9. It is the only measure whose fPA has a working setter, so
-	/// the share is set by callers and round-trips through XML. The constructor leaves it at 0.
+	/// District heating/cooling, type 9. Its share is set by callers and round-trips through XML.
+	/// The constructor leaves it at 0.
 	/// </summary>
 	[Serializable, ClassInterfaceAttribute(ClassInterfaceType.AutoDual), ComVisibleAttribute(true)]
 	public class Supplement2MeasureDistrictHeatingCooling : Supplement2Measure
