@@ -114,6 +114,38 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(0f, chp2018.fQ_h_outg_CHP_a);
         }
 
+        // A brine/water heat pump's auxiliary energy holds its brine pump and its heating-side pump, an air/water heat
+        // pump's only the heating-side pump (2011 and 2018 editions; the brine/water pump had neither, the air/water pump
+        // a brine pump).
+        [Fact]
+        public void ABrineWaterHeatPumpsAuxiliaryEnergyHoldsItsBrinePump()
+        {
+            foreach (P58Enums.HpHeatPumpType type in new[] { P58Enums.HpHeatPumpType.AirToWater, P58Enums.HpHeatPumpType.BrineToWater })
+            {
+                var kernel2011 = new BeldeRen.KernelNavigator2011();
+                var kernel2018 = new BeldeRen.KernelNavigator2018();
+                DIN18599Building b2011 = KernelTests.SmallHouse(kernel2011.NewBuilding), b2018 = KernelTests.SmallHouse(kernel2018.NewBuilding);
+                AddHeatPumpWithBackupAndCHP(b2011); AddHeatPumpWithBackupAndCHP(b2018);
+                foreach (DIN18599Building x in new[] { b2011, b2018 })
+                {
+                    P58HeatGeneratorHeatPump hp = x.GetHeatGeneratorHeatPump("HP1");
+                    hp.enumHeatPumpType = (short)type; hp.fdeltap_prim = 30000f; hp.fdeltap_sek = 20000f; hp.feta_aux = 0.3f;
+                }
+                Assert.True(kernel2011.CalculateForDIN18599Ver2011(b2011) >= 0);
+                Assert.True(kernel2018.CalculateForDIN18599Ver2018(b2018) >= 0);
+                foreach (DIN18599Building x in new[] { b2011, b2018 })
+                {
+                    P58HeatGeneratorHeatPump hp = x.GetHeatGeneratorHeatPump("HP1");
+                    var pump = (P58HeatGeneratorHeatPumpComponent)x.GetUnitHeating("HU1").GetGenerator("HU1_WP");
+                    Assert.Equal(type == P58Enums.HpHeatPumpType.AirToWater ? 0f : 30000f * hp.fVdot_prim / (3600f * 0.3f), hp.fPhi_prim_aux, 3);
+                    Assert.True(hp.fVdot_sek > 0f);
+                    Assert.Equal(20000f * hp.fVdot_sek / (3600f * 0.3f), hp.fPhi_sek_aux, 3);
+                    Assert.Equal((hp.fPhi_prim_aux + hp.fPhi_sek_aux) * pump.ft_ON_h_aux[0], pump.fQ_h_g_aux[0], 3);
+                    Assert.True(pump.fQ_h_g_aux[0] > 0f);
+                }
+            }
+        }
+
         // The house's boiler replaced by an air/water heat pump (year 2020, flow up to 55 °C) with an integrated
         // backup heater, and a gas CHP after it.
         private static P9CombinedHeatPowerGeneration AddHeatPumpWithBackupAndCHP(DIN18599Building b)

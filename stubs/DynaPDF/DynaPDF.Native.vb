@@ -305,7 +305,7 @@ Friend Module DynaPDFNative
     Declare Ansi Function pdfGetTemplHandle Lib "dynapdf" (ByVal IPDF As IntPtr) As Integer
     Declare Ansi Function pdfGetTemplHeight Lib "dynapdf" (ByVal IPDF As IntPtr, ByVal Handle As Integer) As Double
     Declare Ansi Function pdfGetTemplWidth Lib "dynapdf" (ByVal IPDF As IntPtr, ByVal Handle As Integer) As Double
-    Declare Unicode Function pdfGetTextBBoxW Lib "dynapdf" (ByVal IPDF As IntPtr, ByVal Text As Integer, ByVal TextLen As Integer, ByRef BBox As TBBox) As Integer
+    Declare Unicode Function pdfGetTextBBoxW Lib "dynapdf" (ByVal IPDF As IntPtr, ByVal Text As String, ByVal TextLen As Integer, ByRef BBox As TBBox) As Integer
     Declare Ansi Function pdfGetTextDrawMode Lib "dynapdf" (ByVal IPDF As IntPtr) As Integer
     Declare Ansi Function pdfGetTextFieldValue Lib "dynapdf" (ByVal IPDF As IntPtr, ByVal AField As Integer, ByRef ptr1 As IntPtr, ByRef len1 As Integer, ByRef ptr2 As IntPtr, ByRef len2 As Integer) As Integer
     Declare Ansi Function pdfGetTextRect Lib "dynapdf" (ByVal IPDF As IntPtr, ByRef PosX As Double, ByRef PosY As Double, ByRef Width As Double, ByRef Height As Double) As Integer

@@ -345,18 +345,18 @@ namespace DIN18599P58Calculator
 					}
 				}
 			}
-			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.BrineToWater)
+			if (theHeatPump.enumHeatPumpType == (int) HpHeatPumpType.AirToWater)
 			{
-				// Brine-to-water pumps get no primary auxiliary power, and their primary flow is
+				// Air-to-water pumps get no primary auxiliary power, and their primary flow is
 				// not recomputed.
 				theHeatPump.fPhi_prim_aux = 0f;
 			}
 			else
 			{
 				theHeatPump.fVdot_prim = Standard_Vdot_prim(pHeatPump, theHeatPump, pOP);
-				theHeatPump.fVdot_sek = Standard_Vdot_sek(pHeatPump, theHeatPump, pOP);
 				theHeatPump.fPhi_prim_aux = Standard_Phi_aux(theHeatPump.bPhi_prim_aux_Standard, theHeatPump.fPhi_prim_aux, theHeatPump.fdeltap_prim, theHeatPump.fVdot_prim, theHeatPump.feta_aux);
 			}
+			theHeatPump.fVdot_sek = Standard_Vdot_sek(pHeatPump, theHeatPump, pOP);
 			theHeatPump.fPhi_sek_aux = Standard_Phi_aux(theHeatPump.bPhi_sek_aux_Standard, theHeatPump.fPhi_sek_aux, theHeatPump.fdeltap_sek, theHeatPump.fVdot_sek, theHeatPump.feta_aux);
 
             float fQ_h_g_aux_sum = 0f;

@@ -214,8 +214,8 @@ namespace DIN18599P58Calculator
                 }
             }
 
-            // The heating loop reads DataPerBinHeating up to this count, and the DHW loops read
-            // entry 0 of DataPerBinDHW, so those lists must hold at least that many entries.
+            // The heating loops read each entry of DataPerBinHeating, and the DHW loops read
+            // entry 0 of DataPerBinDHW.
             pHeatPump.bin = new P6ResidentialVentilation.P6ResultsHeatPumpPerBin[nNoOfTempBins];
             for (short bin = 0; bin < nNoOfTempBins; bin++)
             {
@@ -369,7 +369,7 @@ namespace DIN18599P58Calculator
 
                 if (bHeating)
                 {
-                    for (short bin = 0; bin < nNoOfTempBins; bin++)
+                    for (short bin = 0; bin < oGen.DataPerBinHeating.Count; bin++)
                     {
                         oBinDataHeating = (P6ResidentialVentilation.P6HeatGeneratorHeatPumpDataPerBin)oGen.DataPerBinHeating[bin];
                         // determine max heat output per bin:
@@ -478,7 +478,7 @@ namespace DIN18599P58Calculator
                 }
                 if (bHeating)
                 {
-                    for (short bin = 0; bin < nNoOfTempBins; bin++)
+                    for (short bin = 0; bin < oGen.DataPerBinHeating.Count; bin++)
                     {
                         oBinDataHeating = (P6ResidentialVentilation.P6HeatGeneratorHeatPumpDataPerBin)oGen.DataPerBinHeating[bin];
                         if (bWater || bHeatingWater_PumpMech || bHeatingElec)

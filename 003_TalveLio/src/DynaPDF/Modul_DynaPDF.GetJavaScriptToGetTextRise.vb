@@ -1149,7 +1149,7 @@ Partial Public Class Modul_DynaPDF
         Return Ret
     End Function
 
-    Public Function GetTextBBoxW(Text As Integer, ByRef BBox As TBBox) As Boolean
+    Public Function GetTextBBoxW(Text As String, ByRef BBox As TBBox) As Boolean
         Dim Ret As Boolean
 
         Ret = pdfGetTextBBoxW(m_Instance, Text, Len(Text), BBox) <> 0
