@@ -1439,5 +1439,22 @@ namespace DIN18599DataModel.Tests
             Assert.False(calculator.CalculateSupplement2(b));
             Assert.True(b.ResultsEnEV09.Residential.fA > 0f && b.ResultsEnEV09.NonResidential.fA > 0f);
         }
+
+        // A wood boiler beside a heat pump in one unit, the hybrid confirmed: GEG 2024's check rates the boiler on
+        // its biomass (the biomass check reported false, so the hybrid search overwrote it).
+        [Fact]
+        public void GEG24RatesAWoodBoilerBesideAHeatPumpOnItsBiomass()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            NewHeatPump(b, "HU1", P58Enums.HpHeatPumpType.AirToWater);
+            P58HeatGeneratorBoilerComponent boiler = NewBoiler(b, "HU1_B");
+            boiler.strEnergySource = "id_Wood";
+            b.GetUnitHeating("HU1").Generators.Add(boiler);
+            b.InputEnEV.Supplement2.bGEG24HybridHeatPumpFulfillsRequirement = true;
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var result = Assert.Single(b.ResultsGEG20.Residential.UseOfRenewableEnergies.ResultsGEG24HeatGeneration, r => r.strGeneratorID == "HU1_B");
+            Assert.Equal(EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biomass, result.enumFulfillsGEG65PercentType);
+        }
     }
 }

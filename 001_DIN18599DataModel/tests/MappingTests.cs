@@ -71,6 +71,27 @@ namespace DIN18599DataModel.Tests
             MapsTheCalculatedHouseAndRoundTripsTheFile(new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building);
         }
 
+        // The calculated house with a cold water for AC circuit and its emission (added after the calculation: part 7's
+        // table of the cooling coil's efficiency is empty here): both mappings code the emission as CACce, apart
+        // from its distribution's CACd (both were CACd1).
+        [Fact]
+        public void TheColdWaterForACCircuitsEmissionIsCodedApartFromItsDistribution()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            var emission = b.NewCircuitColdWaterAC("KAC1", "Kühlregister").NewEmission("KAC1_E", "Kühlregister RLT");
+            emission.strEmissionID = b.NewEmissionColdWaterAC("KEA1", "Kühlregister").strObjectID; emission.strIDLink = "Z1";
+
+            foreach (Func<DIN18599Building, Supplement3Project> map in new Func<DIN18599Building, Supplement3Project>[] {
+                new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building, new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building })
+            {
+                HVACSystem ac = map(b).Building.CoolingSystem_AC;
+                Assert.Equal(enumCodePrefix.CACd, Assert.Single(ac.ListDistribution).Prefix);
+                Assert.Equal(enumCodePrefix.CACce, Assert.Single(ac.ListControlAndEmission).Prefix);
+            }
+        }
+
         [Fact]
         public void AFailingTransferReachesTheCallerAsTheMappingsException()
         {

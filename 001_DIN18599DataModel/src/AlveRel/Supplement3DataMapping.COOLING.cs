@@ -434,7 +434,7 @@ namespace AlveRel
                     hvacSys.ListControlAndEmission.Add(new ControlAndEmission()
                     {
                         Name = dinEmissionComponent.strName,
-                        Prefix = enumCodePrefix.CACd,
+                        Prefix = enumCodePrefix.CACce,
                         Index = cceCount++,
                         ObjectID = dinEmissionComponent.strObjectID,
                         SystemInfo = new SystemInfo()

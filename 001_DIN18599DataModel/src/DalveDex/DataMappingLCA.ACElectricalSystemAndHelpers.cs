@@ -293,7 +293,7 @@ namespace DalveDex
                         // Allgemein
                         ///////////////////////////////
                         Name = ec.strName,
-                        Prefix = AlsaDex.enumCodePrefix.CACd,
+                        Prefix = AlsaDex.enumCodePrefix.CACce,
                         Index = theIndex++,
                         objectID = ec.strObjectID,
 

@@ -270,7 +270,7 @@ namespace GarvoZa
                         new ControlAndEmission()
                         {
                             Name = ecwfac.strName,
-                            Prefix = enumCodePrefix.CACd,
+                            Prefix = enumCodePrefix.CACce,
                             Index = iControlPart++,
                             objectID = ecwfac.strObjectID,
                             SystemInfo = new SystemInfo() { Description = cwfac.strName },

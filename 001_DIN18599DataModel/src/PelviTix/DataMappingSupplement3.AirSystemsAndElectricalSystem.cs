@@ -276,7 +276,7 @@ namespace PelviTix
 					hVACSystem.ListControlAndEmission.Add(new ControlAndEmission
 					{
 						Name = emission.strName,
-						Prefix = enumCodePrefix.CACd,
+						Prefix = enumCodePrefix.CACce,
 						Index = num3++,
 						ObjectID = emission.strObjectID,
 						SystemInfo = new SystemInfo

@@ -1098,9 +1098,6 @@ namespace UseOfRenewableEnergies
                     // no biogas, fossile gas: we do not support this for the moment
                     break;
 
-                // Biomass breaks instead of returning true, so callers see false even though
-                // Complete has been set. A boiler then goes on to look for heat pump or solar
-                // partners, which may overwrite this verdict.
                 case P1Enums.CategoryEnergySource.Biomass:
                     // this works...
                     Results.enumFulfillsGEG65PercentType = EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biomass;
@@ -1109,7 +1106,7 @@ namespace UseOfRenewableEnergies
                     Results.fQ_outg_renewable_h = Results.fQ_outg_h;
                     Results.fQ_outg_renewable_w = Results.fQ_outg_w;
 
-                    break;
+                    return true;
             }
 
             // False also covers categories with no case here, such as oil or electricity, which

@@ -1018,7 +1018,7 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
 
         /// <summary>
         /// Evaluates the energy source of a fuel based heat generator for the GEG65% rule. Returns true if the generator
-        /// fulfills the rule by its share of biogas or bio oil.
+        /// fulfills the rule by its share of biogas or bio oil, or burns biomass.
         /// </summary>
         /// <param name="pResultGEG24"></param>
         /// <param name="strEnergySource"></param>
@@ -1070,15 +1070,14 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                     }
 
                     break;
-                // A biomass fuel is fully renewable. The method still returns false here, so a
-                // boiler on biomass goes on into the hybrid search in CollectDataBoiler.
+                // A biomass fuel is fully renewable.
                 case P1Enums.CategoryEnergySource.Biomass:
                     pResultGEG24.enumFulfillsGEG65PercentType = GEG65PercentFulfillmentTypeOfSystem.Biomass;
                     pResultGEG24.enumFulfillsGEG65PercentResult = GEG65PercentFulfillmentResult.Complete;
                     pResultGEG24.fQ_outg_renewable = pResultGEG24.fQ_outg_total;
                     pResultGEG24.fQ_outg_renewable_h = pResultGEG24.fQ_outg_h;
                     pResultGEG24.fQ_outg_renewable_w = pResultGEG24.fQ_outg_w;
-                    break;
+                    return true;
             }
 
             return false;
