@@ -301,5 +301,61 @@ namespace DIN18599DataModel.Tests
             XDocument doc24 = WriteAndValidate(f => export24.WriteCertificateXML(data24, f), export24.ValidateCertificateXml, export24.GetDetailErrors);
             Assert.Equal("über 6/12", (string)doc24.Descendants().Single(e => e.Name.LocalName == "Kaelteverteilung-Primaerkreis-Temperatur"));
         }
+
+        // The EnEV residential tightening under partial credit scales the H_T limit with the measure's H_T share
+        // (10 % for an existing building), as the full-credit branch does (it took the primary energy share, 15 %).
+        [Fact]
+        public void EnEVPartialCreditTightensTheHTLimitByTheHTShare()
+        {
+            var supplement = new DIN18599DataModel.EnEV.Supplement2.Supplement2Result { fEG_Solar = 0.5f, fEG_EnEV = 0.6f };
+            supplement.Measures.Add(new DIN18599DataModel.EnEV.Supplement2.Measures.Supplement2MeasureEnEV(true, false));
+            var results = new DIN18599DataModel.EnEV.ResultsEnEV09Building();
+            results.Residential.fH_T_max = 0.8f; results.Residential.fQ_p_max = 10000f; results.Residential.fA_N = 100f;
+            var data = new TorlaFen.DataModel.EnEV.WohngebaeudeBedarfsDaten18599();
+            TorlaFen.Utilities.TransferBuildingDataEnEV.AddWohngebaeudeEEWG(supplement, data, results);
+            Assert.Equal(0.8m, data.spezifischerTransmissionswaermetransferkoeffizientverschaerft);   // 0.8 × (1 - 0.5 × 0.10) = 0.76
+        }
+
+        // The GEG 2024 control file of the house reports its greenhouse gas emissions per m² of A_N (the building's
+        // total was written).
+        [Fact]
+        public void GEG24ControlFileOfTheHouseReportsItsEmissionsPerM2()
+        {
+            DIN18599Building b = CalculatedGEG24House();
+            Kontrollsystem_GEG_2024.GEGDaten data = new TorlaFen.CreateCertificateGEG24().CreateCertificateDataObjectFromBuildingResidential(b);
+            Assert.Equal(Math.Round((decimal)(b.ResultsGEG20.Residential.CO2_tot.fValue / b.ResultsGEG20.Residential.fA_N), 2),
+                data.EnergieausweisDaten.Treibhausgasemissionen);
+        }
+
+        // An office has no heated residential zone: the residential control files and the roadmap report the failed
+        // transfer (null, or the exception where the caller has no catch) instead of a half-filled document.
+        [Fact]
+        public void ResidentialExportsOfAnOfficeReportTheFailure()
+        {
+            var kernel24 = new TalveLio.KernelGEG24();
+            DIN18599Building b24 = KernelTests.SmallHouse(kernel24.NewBuilding);
+            KernelTests.AddOfficeLighting(b24, false);
+            Assert.NotNull(kernel24.CalculateForGEG24(b24));
+            Assert.Null(new TorlaFen.CreateCertificateGEG24().CreateCertificateDataObjectFromBuildingResidential(b24));
+
+            var kernel23 = new TalveLio.KernelGEG23();
+            DIN18599Building b23 = KernelTests.SmallHouse(kernel23.NewBuilding);
+            KernelTests.AddOfficeLighting(b23, false);
+            Assert.NotNull(kernel23.CalculateForGEG23AndUseOfRenewables(b23));
+            Assert.Null(new TorlaFen.CreateCertificateGEG23().CreateCertificateDataObjectFromBuildingResidential(b23));
+            Assert.ThrowsAny<Exception>(() => new TorlaFen.CreateCertificateSFP().CreateCertificateDataObjectFromBuildingResidential(b23));
+
+            var kernel20 = new TalveLio.KernelGEG20();
+            DIN18599Building b20 = KernelTests.SmallHouse(kernel20.NewBuilding);
+            KernelTests.AddOfficeLighting(b20, false);
+            Assert.NotNull(kernel20.CalculateForGEG20AndUseOfRenewables(b20));
+            Assert.Null(new TorlaFen.CreateCertificateGEG().CreateCertificateDataObjectFromBuildingResidential(b20));
+
+            var kernel13 = new VelvaFen.KernelEnEV13();
+            DIN18599Building b13 = KernelTests.SmallHouse(kernel13.NewBuilding);
+            KernelTests.AddOfficeLighting(b13, false);
+            Assert.NotNull(kernel13.CalculateForEnEV13(b13));
+            Assert.Null(new TorlaFen.CreateCertificateEnEV().CreateCertificateDataObjectFromBuildingResidential(b13));
+        }
     }
 }

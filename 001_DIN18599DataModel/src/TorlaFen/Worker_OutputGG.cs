@@ -782,17 +782,17 @@ namespace TorlaFen
 
             wLine("; Strahlungswärmesenken durch Abstrahlung über opake Bauteile - Teil 2 / Gl. (111)-------------------------------");
             wBlock("Wärmesenken_solare Abstrahlung_opake Bauteile_RE_kWhproMonat");
-            WriteMonthlyValue("QS,op,sink,RE", GetMonthlyValue_Q(pZone, "Q_sink", "Q_S", "fQ_s_op", pZone.ResultsParameterZone.d_nutz, true));
+            WriteMonthlyValue("QS,op,sink,RE", GetMonthlyValue_Q(pZone, "Q_sink", "Q_S", "fQ_s_op", pZone.ResultsParameterZone.d_nutz, false));
             wParaEmptyLine();
 
             wLine("; Strahlungswärmequellen durch solare Einstrahlung durch transparente Flächen - Teil 2 / Gl. (105)---------------");
             wBlock("Wärmequellen_solare_Einstrahlung_RE_kWhproMonat");
-            WriteMonthlyValue("QS,RE", GetMonthlyValue_Q(pZone, "Q_source", "Q_S", "fQ_s_tr", pZone.ResultsParameterZone.d_nutz, true));
+            WriteMonthlyValue("QS,RE", GetMonthlyValue_Q(pZone, "Q_source", "Q_S", "fQ_s_tr", pZone.ResultsParameterZone.d_nutz, false));
             wParaEmptyLine();
 
             wLine("; Strahlungswärmequellen durch solare Wärmeeinträge über opake Bauteile - Teil 2 / Gl. (110)---------------------");
             wBlock("Wärmequellen_solare Wärmeeinträge_opake Bauteile_RE_kWhproMonat");
-            WriteMonthlyValue("QS,op,source,RE", GetMonthlyValue_Q(pZone, "Q_source", "Q_S", "fQ_s_op", pZone.ResultsParameterZone.d_nutz, true));
+            WriteMonthlyValue("QS,op,source,RE", GetMonthlyValue_Q(pZone, "Q_source", "Q_S", "fQ_s_op", pZone.ResultsParameterZone.d_nutz, false));
             wParaEmptyLine();
 
 

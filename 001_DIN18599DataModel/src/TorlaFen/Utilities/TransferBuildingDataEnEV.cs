@@ -122,15 +122,16 @@ namespace TorlaFen.Utilities
 				WohngebaeudeDaten pWohngebaeudeDaten = new WohngebaeudeDaten();
 				pDataObject.EnergieausweisDaten.Item = pWohngebaeudeDaten;
 				// This is null when the building has no residential zone. AddResidentialData then
-				// throws, and the exception is caught and printed below.
+				// throws, and the exception is printed and rethrown below.
 				P0Zone pFirstResidentialZone = GetFirstResidentialZone(pBuilding);
 				AddResidentialData(pWohngebaeudeDaten, pBuilding, pFirstResidentialZone, ENEVRES);
 			}
 			catch (Exception ex)
 			{
-				// Errors are reported on the console only. The data object keeps its partial
-				// content.
+				// As in the non-residential path: written to the console and rethrown, so no
+				// partly filled pDataObject reaches the caller.
 				Console.WriteLine(ex.Message);
+				throw;
 			}
 		}
 
@@ -923,7 +924,7 @@ namespace TorlaFen.Utilities
 					// The limit is reduced by the same scaled factor. For example, fQ_p_max 10000
 					// kWh with factor 0.06 over 100 m² gives 94.00.
 					pDaten.PrimaerenergiebedarfHoechstwertverschaerft = Utilities.dec(pBuildingResults.Residential.fQ_p_max * (1 - (fPerc_EEWaermeG * pEnEVMeasure.fPA)) / pBuildingResults.Residential.fA_N, 2);
-					pDaten.spezifischerTransmissionswaermetransferkoeffizientverschaerft = Utilities.dec( pBuildingResults.Residential.fH_T_max * (1 - (fPerc_EEWaermeG * pEnEVMeasure.fPA)), 1);
+					pDaten.spezifischerTransmissionswaermetransferkoeffizientverschaerft = Utilities.dec( pBuildingResults.Residential.fH_T_max * (1 - (fPerc_EEWaermeG * pEnEVMeasure.fPA_HT)), 1);
 				}
 				else
 				{

@@ -69,8 +69,8 @@ namespace TorlaFen.Utilities
         }
 
         /// <summary>
-        /// Residential counterpart of the method above. Here exceptions are swallowed and only
-        /// written to the console.
+        /// Residential counterpart of the method above; exceptions are likewise written to the
+        /// console and rethrown.
         /// </summary>
         public static void SetGEGDataObjectFromDIN1899Building_Residential(Kontrollsystem_GEG_2020.GEGDaten pDataObject, DIN18599Building pBuilding)
         {
@@ -91,7 +91,7 @@ namespace TorlaFen.Utilities
                 pDataObject.EnergieausweisDaten.Item = oWohngebaeudeDaten;
                 // Only the first heated residential zone is exported. GetFirstResidentialZone
                 // returns null when there is none, and the resulting exception in
-                // AddResidentialData is then caught below.
+                // AddResidentialData is then printed and rethrown below.
                 P0Zone pZone = GetFirstResidentialZone(pBuilding);
 
                 AddResidentialData(oWohngebaeudeDaten, pBuilding, pZone, pGEGResults);
@@ -99,6 +99,7 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 Console.WriteLine(e.Message);
+                throw;
             }
         }
 

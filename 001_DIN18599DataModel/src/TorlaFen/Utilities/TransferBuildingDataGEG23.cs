@@ -75,7 +75,7 @@ namespace TorlaFen.Utilities
                 pDataObject.EnergieausweisDaten.Item = oData;
 
                 // This returns null when no heated residential zone exists. Later zone access then
-                // throws, and the catch below only writes the message to the console.
+                // throws, and the catch below writes the message to the console and rethrows it.
                 P0Zone pZone = GetFirstResidentialZone(pBuilding);      //we support only residential buildings with uniform residential units.
 
                 AddResidentialData(oData, pBuilding, pZone, pResults);
@@ -84,6 +84,7 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 Console.WriteLine(e.Message);
+                throw;
             }
         }
 

@@ -25,9 +25,8 @@ namespace TorlaFen.Utilities
         /// </summary>
         public static void SetGEGDataObjectFromDIN1899Building_NonResidential(GEGDaten pDataObject, DIN18599Building pBuilding)
         {
-            // Both entry points write into pDataObject step by step; an exception stops partway
-            // and is written to the console. Here it is rethrown; the residential entry point
-            // leaves whatever was set up to then.
+            // Both entry points write into pDataObject step by step; an exception stops partway,
+            // is written to the console and is rethrown.
             var gegResult = pBuilding.ResultsGEG20;
             try
             {
@@ -94,6 +93,7 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 System.Console.WriteLine(e.Message);
+                throw;
             }
         }
 
@@ -302,8 +302,7 @@ namespace TorlaFen.Utilities
             P0Zone pZone, ResultsGEG20Building pGEGResults, anonymeGEGDaten energieausweisDaten)
         {
 
-            // Set per m² here, then overwritten further below with the absolute building total;
-            // the later assignment is the one that stays.
+            // Set per m² here, and again per m² further below from the building's CO2 total.
             energieausweisDaten.Treibhausgasemissionen = Utilities.dec(pGEGResults.Residential.fCO2_exist / pGEGResults.Residential.fA_N, 2);
 
             // More than two dwelling units counts as a multi-family house, so 3 or more.
@@ -431,8 +430,8 @@ namespace TorlaFen.Utilities
 
             oBedarfsconfig.SommerlicherWaermeschutz = false;
             oBedarfsconfig.SommerlicherWaermeschutzSpecified = true;
-            // Overwrites the per-area value set at the start with the total CO2 value.
-            energieausweisDaten.Treibhausgasemissionen = Utilities.dec(pGEGResults.Residential.CO2_tot.fValue, 2);
+            // Sets the per-area value again, from the building's total CO2 value.
+            energieausweisDaten.Treibhausgasemissionen = Utilities.dec(pGEGResults.Residential.CO2_tot.fValue / pGEGResults.Residential.fA_N, 2);
 
             if (pZone.ResultsParameterZone.IsVentilated)
             {

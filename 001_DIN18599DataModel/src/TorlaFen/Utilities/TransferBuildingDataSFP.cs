@@ -47,13 +47,14 @@ namespace TorlaFen.Utilities
             {
                 // Takes the first non-residential-flag-false zone only. If there is none, resZone
                 // is null, and the exception raised while filling the data is written to the
-                // console and swallowed, so the object may be left partly filled.
+                // console and rethrown to the caller.
                 DIN18599DataModel.P0GeneralModel.P0Zone resZone = GetFirstResidentialZone(pBuilding);  //Here: Only first zone!!!! Multiple zones need multiple machinery, no support yet
                 AddResidentialData(pDataObject, pBuilding, resZone, pEnEVResults);
             }
             catch (Exception ex)
             {
                 Console.WriteLine(ex.Message);
+                throw;
             }
         }
 
