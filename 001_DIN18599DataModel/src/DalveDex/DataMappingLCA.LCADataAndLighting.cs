@@ -101,7 +101,7 @@ namespace DalveDex
             {
                 // The exchange object is built completely before it is assigned to the project. If
                 // anything throws before that assignment, the project keeps its earlier LCA
-                // object.
+                // object and the exception is rethrown to the caller.
                 var lca = new AlsaDex.LCA();
 
                 // Mapping additional inputs
@@ -287,7 +287,7 @@ namespace DalveDex
 
                     // This emits one system entry per counted system, each with the same
                     // efficiency class. A count of zero gives an empty list. A negative count
-                    // makes Enumerable.Range throw, and the catch below absorbs it, so no LCA
+                    // makes Enumerable.Range throw, and the catch below rethrows it, so no LCA
                     // object is assigned.
                     addit_obj.LowVoltageSystemInformation = new LowVoltageSystemInformation
                     {
@@ -532,6 +532,7 @@ namespace DalveDex
             }
             catch (Exception e)
             {
+                throw;
             }
         }
 
