@@ -163,5 +163,27 @@ namespace DIN18599DataModel.Tests
             unit.Generators.Add(chp);
             return chp;
         }
+
+        // A heat pump of a hot-water unit, with no heating unit behind it, is calculated by the 2025 edition
+        // (its missing heating operating data ended the run in a null reference).
+        [Fact]
+        public void AHotWaterUnitsOwnHeatPumpIsCalculatedIn2025()
+        {
+            var kernel = new BeldeRen.KernelNavigator2025();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddHotWater(b, false);
+            P58HeatGeneratorHeatPump hp = b.NewHeatGeneratorHeatPump("HP1", "Wärmepumpe");
+            hp.enumHeatPumpType = (short)P58Enums.HpHeatPumpType.AirToWater; hp.enumHeatPumpDrive = (short)P58Enums.HpHeatPumpDrive.ElectricDriven;
+            hp.sGeneratorAge = 2020; hp.ftheta_upper_hp = 55f;
+            var pump = NewComponent<P58HeatGeneratorHeatPumpComponent>("WU1_WP", "Wärmepumpe", b, "WU1");
+            pump.strGeneratorID = "HP1"; pump.strEnergySource = "id_Electrical";
+            P8DHWGenerationUnit unit = b.GetUnitDHW("WU1");
+            unit.Generators.Clear();
+            unit.Generators.Add(pump);
+
+            Assert.True(kernel.CalculateForDIN18599Ver2025(b) >= 0);
+            Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+            Assert.True(pump.fQ_w_f.fValue > 0f);
+        }
     }
 }

@@ -517,17 +517,16 @@ namespace DIN18599P58Calculator
                     // Generator loss as a factor of output; ff_ce_WP_mth is taken from a standard
                     // table at line 233 when not given.
                     pHeatPump.fQ_rv_w_g_WP[mon] = pHeatPump.ff_ce_WP_mth[mon] * pHeatPump.fQ_rv_w_outg[mon];
+                    // add to Gen and Pump Q_g output, in DHW-only mode as well
+                    pHeatPump.ResultsEnergy.fQ_x[mon] += pHeatPump.fQ_rv_w_g_WP[mon];
+                    pHeatPump.ResultsEnergy.fQ_I_x[mon] += pHeatPump.fQ_rv_w_g_WP[mon];
                 }
                 if (bHeating)
                 {
-                    // The hot-water loss from line 458 is also added to fQ_x only inside this
-                    // heating branch, so in DHW-only mode fQ_x and fQ_I_x stay unchanged.
                     pHeatPump.fQ_rv_h_g_WP[mon] = pHeatPump.ff_ce_WP_mth[mon] * pHeatPump.fQ_rv_h_outg[mon];
                     // add to Gen and Pump Q_g output
                     pHeatPump.ResultsEnergy.fQ_x[mon] += pHeatPump.fQ_rv_h_g_WP[mon];
                     pHeatPump.ResultsEnergy.fQ_I_x[mon] += pHeatPump.fQ_rv_h_g_WP[mon];
-                    pHeatPump.ResultsEnergy.fQ_x[mon] += pHeatPump.fQ_rv_w_g_WP[mon];
-                    pHeatPump.ResultsEnergy.fQ_I_x[mon] += pHeatPump.fQ_rv_w_g_WP[mon];
                     if (enSystemHeating == DIN18599Enumerations.P6Enums.RVSystem.AirHeatingSystem)
                     {
                         pHeatPump.fQ_rv_h_g_NH[mon] = pHeatPump.ff_ce_NH_mth[mon] * pHeatPump.fQ_rv_h_outg_NH[mon];

@@ -634,18 +634,20 @@ namespace DIN18599P58Calculator
 
             for (short t=0;t<12;t++)
             {
-                if (bDHW) pHeatPump.fQ_rv_w_g_WP[t] = pHeatPump.ff_ce_WP_mth[t] * pHeatPump.fQ_rv_w_outg[t];
+                if (bDHW)
+                {
+                    // Hot water generator losses reach ResultsEnergy in a hot-water-only call as
+                    // well as in a combined one.
+                    pHeatPump.fQ_rv_w_g_WP[t] = pHeatPump.ff_ce_WP_mth[t] * pHeatPump.fQ_rv_w_outg[t];
+                    pHeatPump.ResultsEnergy.fQ_x[t] += pHeatPump.fQ_rv_w_g_WP[t];
+                    pHeatPump.ResultsEnergy.fQ_I_x[t] += pHeatPump.fQ_rv_w_g_WP[t];
+                }
 
                 if (bHeating)
                 {
                     pHeatPump.fQ_rv_h_g_WP[t] = pHeatPump.ff_ce_WP_mth[t] * pHeatPump.fQ_rv_h_outg[t];
-                    // Hot water generator losses are added only when heating is calculated, so in
-                    // a hot-water-only call they never reach ResultsEnergy.
                     pHeatPump.ResultsEnergy.fQ_x[t] += pHeatPump.fQ_rv_h_g_WP[t];
                     pHeatPump.ResultsEnergy.fQ_I_x[t] += pHeatPump.fQ_rv_h_g_WP[t];
-
-                    pHeatPump.ResultsEnergy.fQ_x[t] += pHeatPump.fQ_rv_w_g_WP[t];
-                    pHeatPump.ResultsEnergy.fQ_I_x[t] += pHeatPump.fQ_rv_w_g_WP[t];
 
                     if (enumRVSystem == RVSystem.AirHeatingSystem)
                     {

@@ -310,7 +310,7 @@ namespace SyraTia.P58Calculator2025
 			P5OperatingData lHeatingOP = null;
 			// Heating operating data is read only when a hot-water unit is linked; otherwise null
 			// flows into the operating condition steps, which then use 60 °C as the flow
-			// temperature at -10 °C.
+			// temperature at -10 °C, and into the power step, which then has no heating load.
 			if ( pHeatPump.LinkedDHWUnit != null )
 			{
 				lHeatingOP = pBuilding.GetUnitHeating( pHeatPump.strParentUnitID ).OperatingData;
@@ -900,7 +900,9 @@ namespace SyraTia.P58Calculator2025
 				lType.fTheta_VL_minus10 = pOP.ftheta_i_h_soll + ( pOP.Configuration.ftheta_VA - pOP.ftheta_i_h_soll ) * (float)Math.Pow( ( pOP.ftheta_i_h_soll + 10 ) / ( pOP.ftheta_i_h_soll - lType.fTheta_e_min ) , 1 / pOP.fn );
 			}
 
-			lType.ftheta_e_WTOL = get_WP_e( lType , pOP );
+			// Without heating operating data there is no heating curve, so the flow limit is taken
+			// as reached only at the design outside temperature, as for DX heat pumps.
+			lType.ftheta_e_WTOL = pOP == null ? lType.fTheta_e_min : get_WP_e( lType , pOP );
 
 			lType.sn_bin = 4;
 			for ( short i = 0 ; i < lType.sn_bin ; i++ )
@@ -922,7 +924,8 @@ namespace SyraTia.P58Calculator2025
 					t_hp_max = Math.Max( t_hp_max , pHeatPump.t_off_hp[ i ] / Utilities.GetDaysPerMonth( i ) );
 				}
 
-				pHeatPump.fPhi_HL_biv = pOP.fQdot_x_max * ( pHeatPump.ftheta_HG - pHeatPump.ftheta_bp ) / ( pHeatPump.ftheta_HG - pHeatPump.fTheta_e_min ); // Gleichung 4.2-7
+				// A heat pump for hot water only (no heating operating data) has no heating load.
+				pHeatPump.fPhi_HL_biv = ( pOP == null ? 0 : pOP.fQdot_x_max ) * ( pHeatPump.ftheta_HG - pHeatPump.ftheta_bp ) / ( pHeatPump.ftheta_HG - pHeatPump.fTheta_e_min ); // Gleichung 4.2-7
 
 				// January's hot-water demand per day is added to daily heating demand, then spread
 				// over the unblocked hours. Example: 5 kW, 93 kWh, 2 h blocked gives (120 + 3) /
@@ -997,7 +1000,7 @@ namespace SyraTia.P58Calculator2025
 			}
 			else
 			{
-				if ( pOP.Configuration.bHeatPumpSourceIsAir )
+				if ( pOP != null && pOP.Configuration.bHeatPumpSourceIsAir )
 				{
 					foreach ( string str in DataPointLetters )
 					{

@@ -60,6 +60,7 @@ namespace VelvaFen.P4CalculatorEnEV13
             }
             P10UserProfile pUserProfile = pBuilding.GetUserProfile(str1);
             float fE_m = 0.0f;
+            bool bAlternativeValueRule = false;
             if ((P0BaseClass)pUserProfile == (P0BaseClass)null)
                 fE_m = 300f;
             else
@@ -70,6 +71,7 @@ namespace VelvaFen.P4CalculatorEnEV13
             {
                 if (pUserProfile.strObjectID.StartsWith("u06"))
                 {
+                    bAlternativeValueRule = true;
                     if (pLD.fE_m_design > 0.0)
                         fE_m = pLD.fE_m_design;
                     if (pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance > 0.0)
@@ -79,6 +81,7 @@ namespace VelvaFen.P4CalculatorEnEV13
                 }
                 if (pUserProfile.strObjectID.StartsWith("u07"))
                 {
+                    bAlternativeValueRule = true;
                     if (pLD.fE_m_design > 0.0)
                         fE_m = pLD.fE_m_design;
                     if (pZone.BoundaryCondition.fAlternativeValueForMaintenanceIlluminance > 0.0)
@@ -99,13 +102,14 @@ namespace VelvaFen.P4CalculatorEnEV13
             {
                 pLD.ResultsParameterLightingDomain.fF_KL = 1f;
             }
-            // This overwrites the illuminance set above: a design value wins, otherwise the
-            // profile chosen above is looked up again, or 300 is used if there is none.
-            if (pLD.fE_m_design > 0.0)
+            // Unless the u06/u07 rule above has set it, the illuminance is set again: a design
+            // value wins, otherwise the profile chosen above is looked up again, or 300 is used if
+            // there is none.
+            if (!bAlternativeValueRule && pLD.fE_m_design > 0.0)
             {
                 pLD.ResultsParameterLightingDomain.fE_m = pLD.fE_m_design;
             }
-            else
+            else if (!bAlternativeValueRule)
             {
                 pUserProfile = pBuilding.GetUserProfile(str1);
                 if ((P0BaseClass)pUserProfile == (P0BaseClass)null)
