@@ -1484,5 +1484,24 @@ namespace DIN18599DataModel.Tests
             var result = Assert.Single(b.ResultsGEG20.Residential.UseOfRenewableEnergies.ResultsGEG24HeatGeneration, r => r.strGeneratorID == "HU1_B");
             Assert.Equal(EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biomass, result.enumFulfillsGEG65PercentType);
         }
+
+        // A zero patch of 10 m² beside the house's envelope, an element not to be considered for the GEG: GEG 2024's
+        // H_T' leaves it out of the envelope area (the check let every element in).
+        [Fact]
+        public void GEG24LeavesAnElementNotToBeConsideredOutOfTheEnvelopeArea()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.NewConstruction("C_Null", "Null", 1f);
+            var patch = new P0ConstructionElement(b, "Null", "Nullfläche");
+            b.GetZone("Z1").ConstructionElements.Add("Null", patch);
+            patch.strAdjacentZoneID1 = "Z1"; patch.ConstructionID = "C_Null"; patch.fA = 10f; patch.enAdjacentTo = P2Enums.AdjacentTo.ZoneOutside;
+            patch.enOrientation = P0Enums.Orientations.North; patch.enIncline = P0Enums.Inclines.Incline_90;
+            patch.enEnEV09ConstructionElementType = EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV;
+            patch.Fx.enumConstructionElementType = (short)P2Enums.ConstructionElementType.Wall_Window_Ceiling_2_Outside;
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            Assert.Equal(120f + 20f + 90f + 80f, b.ResultsGEG20.Residential.fA, 1);
+        }
     }
 }

@@ -832,14 +832,10 @@ namespace DIN18599P2Calculator {
 				case P0FenestrationSystem.enumModeThermalBridgeFS.AccordingToNumericProof: {
 					theResParamFS.fDeltaU_wb = 0.0F;
 					theResultsFsZoneX.fH_T_wb = 0.0F;
-					// Numeric proof for a window sums the linear bridges listed on the element,
-					// not on the window.
+					// Numeric proof for a window: its linear bridges are listed on the element and
+					// count once, with the element; the window adds none of its own.
 					if (pCE.LinearThermalBridges == null || pCE.LinearThermalBridges.Count < 1) {
 						theAdditionalInterfaces.theEvents?.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, 24, "P2_Calculator_Warning_0003");
-					} else {
-						foreach (P2LinearThermalBridge temp in pCE.LinearThermalBridges) {
-							theResultsFsZoneX.fH_T_wb += temp.fL * temp.fPhi;
-						}
 					}
 				}
 				break;

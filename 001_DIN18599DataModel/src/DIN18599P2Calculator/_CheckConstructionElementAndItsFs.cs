@@ -1026,21 +1026,14 @@ namespace DIN18599P2Calculator
                     fsPara.fDeltaU_wb = 0f;
                     resultsFs.fH_T_wb = 0f;
 
-                    // In this mode the linear bridges are read from the element, not from the
-                    // fenestration system, so each window with this mode adds the element's full
-                    // sum again.
+                    // In this mode the linear bridges are listed on the element, not on the
+                    // fenestration system, and count once, with the element; the window adds
+                    // none of its own.
                     if (pCE.LinearThermalBridges == null || pCE.LinearThermalBridges.Count < 1)
                     {
                         if (theAdditionalInterfaces.theEvents != null)
                             theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)CheckCategory.DataConsitencyWarning,
                                     "P2_Calculator_Warning_0003");//"The Zone demands a linear thermal bridge, but there is not one defined")
-                    }
-                    else
-                    {
-                        foreach (P2LinearThermalBridge tb in pCE.LinearThermalBridges)
-                        {
-                            resultsFs.fH_T_wb += tb.fL * tb.fPhi;
-                        }
                     }
                     break;
             }

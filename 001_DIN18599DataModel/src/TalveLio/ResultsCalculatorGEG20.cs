@@ -1455,7 +1455,7 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarDataHeatingBuildngLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined &&
                         ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         // With the DIN 13370 option the net H_T of the element is used as given,
@@ -1530,7 +1530,7 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined &&
                         ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fH_T_WithoutModifier += tmpCeTransAndSolarHeatingBuildingLevel.Heating.fH_T_D;
@@ -1597,7 +1597,7 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarDataHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined &&
                         ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fU = tmpCeParameter.fU;
@@ -1681,7 +1681,7 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarDataHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined &&
                         ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         usedFRefForCES = tmpCeParameter.fU_Ref;
@@ -1766,7 +1766,7 @@ namespace TalveLio
 
                 if (tmpCeTransAndSolarHeatingBuildingLevel.enAdjacentToCaseHeating != DIN18599Enumerations.P2Enums.AdjacentTo.Internal)
                 {
-                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined ||
+                    if (ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotYetDefined &&
                         ce.enumEnEV09ConstructionElementType != (short)DIN18599Enumerations.EnEVEnums.EnEV09ConstructionElementType.NotToBeConsideredForEnEV)
                     {
                         fH_T_Ref += tmpCeTransAndSolarHeatingBuildingLevel.Heating.fH_T_D;

@@ -1286,20 +1286,13 @@ namespace IxroVex.P2CalculatorEnEV07
                     case (short)ConsiderationOfThermalBridges.LinearThermalHeatCoefficients:
                         rPaFS.fDeltaU_wb = 0.0F;
                         rPaFSAndZone.fH_T_wb = 0.0F;
-                        // Catalogue bridges are read from the element's list, so the same lengths
-                        // are counted for the element and for each of its windows.
+                        // Catalogue bridges are on the element's list and count once, with the
+                        // element; the window adds none of its own.
                         if ((pCE.LinearThermalBridges == null) || (pCE.LinearThermalBridges.Count < 1))
                         {
                             if (theAdditionalInterfaces.theEvents != null)
                             {
                                 theAdditionalInterfaces.theEvents.TriggerWarning(pBuilding.strObjectID, pFS.strObjectID, pFS.strName, (short)P2_Calculator_VocabularyKeys.VocKey_P2_Calculator_Warning_0024, "P2_Calculator_Warning_0003");
-                            }
-                        }
-                        else
-                        {
-                            foreach (P2LinearThermalBridge ltb in pCE.LinearThermalBridges)
-                            {
-                                rPaFSAndZone.fH_T_wb += ltb.fL * ltb.fPhi;
                             }
                         }
                         break;
