@@ -357,5 +357,75 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(kernel13.CalculateForEnEV13(b13));
             Assert.Null(new TorlaFen.CreateCertificateEnEV().CreateCertificateDataObjectFromBuildingResidential(b13));
         }
+
+        // The KFN application of the house with a 10 m² collector under the solar keymark reports its area once (the
+        // renewable check's total area was added to the units' area a second time).
+        [Fact]
+        public void KFNApplicationReportsTheCollectorsAreaOnce()
+        {
+            var kernel = new TalveLio.KernelGEG20();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            var solar = KernelTests.AddSolarHotWater(b);
+            solar.bA_c_Standard = false; solar.fA_c = 10f;
+            b.InputEnEV.Supplement2.bSolarKeymark = true;
+            Assert.NotNull(kernel.CalculateForGEG20AndUseOfRenewables(b));
+            TorlaFen.KfWMarch2025KFN.kfn kfn = new TorlaFen.CreateCertificateBEG25().CreateCertificateDataObjectFromBuildingKFN(b);
+            Assert.Equal(10m, kfn.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse);
+        }
+
+        // In the GEG 2024 control file a direct electric heating that fully meets the 65 % rule marks the direct electric
+        // heating option (it marked decentral electric hot water), and a solar thermal system under the partial rule is
+        // of the kind solar thermal (it was geothermal or ambient heat).
+        [Fact]
+        public void GEG24ControlFileMarksDirectElectricHeatingAndTheSolarKind()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new TalveLio.KernelGEG24().NewBuilding);
+            var supplement = new DIN18599DataModel.EnEV.Supplement2.Supplement2Result { fQ_outg = 100f,
+                enGEG65PercentFulfillmentResult = DIN18599Enumerations.EnEVEnums.GEG65PercentFulfillmentResult.Complete };
+            supplement.ResultsGEG24HeatGeneration.Add(new DIN18599DataModel.EnEV.Supplement2.GEGResultHeatGenerator { fQ_outg_total = 100f, fQ_outg_renewable = 100f,
+                enumFulfillsGEG65PercentType = DIN18599Enumerations.EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.DirectElectricHeating });
+            var data = new Kontrollsystem_GEG_2024.anonymeGEGDaten();
+            TorlaFen.Utilities.TransferBuildingDataGEG24.AddWohngebaeudeEEWG(b, supplement, new Kontrollsystem_GEG_2024.WohngebaeudeBedarfsDaten18599(), null, data);
+            Assert.Equal(new[] { Kontrollsystem_GEG_2024.Items1ChoiceType.Stromdirektheizung },
+                data.Items1ElementName.Where((name, i) => data.Items1[i]).ToArray());
+
+            supplement.enGEG65PercentFulfillmentResult = DIN18599Enumerations.EnEVEnums.GEG65PercentFulfillmentResult.Partial;
+            supplement.ResultsGEG24HeatGeneration[0].enumFulfillsGEG65PercentType = DIN18599Enumerations.EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarThermal;
+            var residential = new Kontrollsystem_GEG_2024.WohngebaeudeBedarfsDaten18599();
+            TorlaFen.Utilities.TransferBuildingDataGEG24.AddWohngebaeudeEEWG(b, supplement, residential, null, data);
+            Assert.Equal(Kontrollsystem_GEG_2024.ArtderNutzungerneuerbarenEnergieenum.solarthermischeAnlagen,
+                residential.AngabenerneuerbareEnergien65EERegel.Single().ArtderNutzungerneuerbarenEnergie);
+        }
+
+        // The EnEV 2013 control file of the office heated by district heat from fossil CHP lists that carrier (it was
+        // district heat from heating plants with renewable fuel).
+        [Fact]
+        public void EnEV13ControlFileOfTheOfficeListsFossilCHPDistrictHeat()
+        {
+            var kernel = new VelvaFen.KernelEnEV13();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddOfficeLighting(b, false);
+            ((P58HeatingDHWSystems.P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0]).strEnergySource = "id_CoGen_Fossil";
+            Assert.NotNull(kernel.CalculateForEnEV13(b));
+            var export = new TorlaFen.CreateCertificateEnEV();
+            TorlaFen.DataModel.EnEV.EnEVDaten data = export.CreateCertificateDataObjectFromBuildingNonResidential(b);
+            Assert.NotNull(data);
+            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
+            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem_Versionsstand_2016-06-30.xsd";
+            Assert.Contains("Nah-/Fernwärme aus KWK, fossiler Brennstoff", doc.Descendants(ns + "Energietraegerbezeichnung").Select(e => (string)e));
+        }
+
+        // A boiler burning brown coal is reported with brown coal in the GEG 2020/2023/2024 and EnEV control files (the
+        // carrier was looked up under its name instead of its ID and became grid electricity or "other").
+        [Fact]
+        public void ControlFilesReportBrownCoalAsBrownCoal()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new TalveLio.KernelGEG24().NewBuilding);
+            var coal = b.GetEnergySource("id_BrownCoal");
+            Assert.Equal(Kontrollsystem_GEG_2020.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataGEG.GetEnergySource(coal));
+            Assert.Equal(Kontrollsystem_GEG_2023.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataGEG23.GetEnergySource(coal));
+            Assert.Equal(Kontrollsystem_GEG_2024.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataGEG24.GetEnergySource(coal));
+            Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(coal));
+        }
     }
 }

@@ -173,9 +173,10 @@ namespace TorlaFen.Utilities
                         break;
                 }
 
-                // This runs before the measures loop below, so collector area from the solar
-                // generators and from the renewable-energy measures are summed together.
+                // This runs before the measures loop below, which adds the measures' collector area
+                // only when the solar generators gave none.
                 SetSolarenergySupportedAnlage(pBuilding, pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage);
+                decimal dCollectorAreaUnits = pAntragsbestaetigung.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse;
 
 
                 pAntragsbestaetigung.energieeffizienzangaben.anlagentechnik = new KfWMarch2025KFN.AnlagenTechnikKfnType();
@@ -200,7 +201,7 @@ namespace TorlaFen.Utilities
 
                 foreach (Supplement2Measure measure in bresult.UseOfRenewableEnergies.Measures)
                 {
-                    if (measure is Supplement2MeasureSolar)
+                    if (measure is Supplement2MeasureSolar && dCollectorAreaUnits == 0m)
                     {
                         // Measure areas are rounded one by one before summing. For example, 5.04 +
                         // 5.04 gives 10.0 rather than 10.1.

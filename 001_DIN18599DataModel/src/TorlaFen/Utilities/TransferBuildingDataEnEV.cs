@@ -1473,14 +1473,14 @@ namespace TorlaFen.Utilities
 						return Energietraegerenum.Fluessiggas;
 					case "id_MineralCoal":
 						return Energietraegerenum.Steinkohle;
-					case "Braunkohle":
+					case "id_BrownCoal":
 						return Energietraegerenum.Braunkohle;
 					case "id_Wood":
 						return Energietraegerenum.Holz;
 					case "id_CoGen_Fossil":
-						return Energietraegerenum.NahFernwaermeausHeizwerkenerneuerbarerBrennstoff;
+						return Energietraegerenum.NahFernwaermeausKWKfossilerBrennstoff;
 					case "id_CoGen_Renewable":
-						return Energietraegerenum.NahFernwaermeausHeizwerkenerneuerbarerBrennstoff;
+						return Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoff;
 					case "id_HeatPlant_Fossil":
 						return Energietraegerenum.NahFernwaermeausHeizwerkenfossilerBrennstoff;
 					case "id_HeatPlant_Renewable":

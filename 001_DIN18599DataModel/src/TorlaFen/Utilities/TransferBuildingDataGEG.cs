@@ -1318,7 +1318,7 @@ namespace TorlaFen.Utilities
                         return Energietraegerenum.Fluessiggas;
                     case "id_MineralCoal":
                         return Energietraegerenum.Steinkohle;
-                    case "Braunkohle":
+                    case "id_BrownCoal":
                         return Energietraegerenum.Braunkohle;
                     case "id_Wood":
                         return Energietraegerenum.Holz;

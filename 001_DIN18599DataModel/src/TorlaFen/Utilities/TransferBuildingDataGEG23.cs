@@ -1614,7 +1614,7 @@ namespace TorlaFen.Utilities
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Fluessiggas;
                     case "id_MineralCoal":
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Steinkohle;
-                    case "Braunkohle":
+                    case "id_BrownCoal":
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Braunkohle;
                     case "id_Wood":
                         return Kontrollsystem_GEG_2023.Energietraegerenum.Holz;

@@ -1268,10 +1268,10 @@ namespace TorlaFen.Utilities
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.DirectElectricHeating:
                         angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
                         angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.DezentraleelektrischeDirektheizung;
-                        dictHeatGenFulfills[Items1ChoiceType.DezentralelektrischeWarmwasserbereitung] = true;
+                        dictHeatGenFulfills[Items1ChoiceType.Stromdirektheizung] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarThermal:
-                        angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
+                        angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.solarthermischeAnlagen;
                         angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.SolarthermischeAnlage;
                         dictHeatGenFulfills[Items1ChoiceType.SolarthermischeAnlage] = true;
                         break;
@@ -1291,7 +1291,7 @@ namespace TorlaFen.Utilities
                         dictHeatGenFulfills[Items1ChoiceType.WaermepumpenHybridheizung] = true;
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.SolarthermalHybrid:
-                        angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.GeothermieoderUmweltwaerme;
+                        angabenerneuerbareEnergien65EERegelDaten.ArtderNutzungerneuerbarenEnergie = angabenerneuerbareEnergienDaten.ArtderNutzungerneuerbarenEnergie = ArtderNutzungerneuerbarenEnergieenum.solarthermischeAnlagen;
                         angabenerneuerbareEnergien65EERegelDaten.WaermeerzeugerBauweise18599 = angabenerneuerbareEnergienDaten.WaermeerzeugerBauweise18599 = HeizwaermeerzeugerTyp18599enum.SolarthermieHybridheizungaussolarthermischenAnlageinKombinationmiteinerGasbrennstofffeuerung;
                         dictHeatGenFulfills[Items1ChoiceType.SolarthermieHybridheizung] = true;
                         break;
@@ -1868,7 +1868,7 @@ namespace TorlaFen.Utilities
                     case "id_NaturalGas":       return Kontrollsystem_GEG_2024.Energietraegerenum.Erdgas;
                     case "id_LiquidGas":        return Kontrollsystem_GEG_2024.Energietraegerenum.Fluessiggas;
                     case "id_MineralCoal":      return Kontrollsystem_GEG_2024.Energietraegerenum.Steinkohle;
-                    case "Braunkohle":          return Kontrollsystem_GEG_2024.Energietraegerenum.Braunkohle;
+                    case "id_BrownCoal":       return Kontrollsystem_GEG_2024.Energietraegerenum.Braunkohle;
                     case "id_Wood":             return Kontrollsystem_GEG_2024.Energietraegerenum.Holz;
                     case "id_CoGen_Fossil":     return Kontrollsystem_GEG_2024.Energietraegerenum.NahFernwaermeausKWKfossilerBrennstoffGasfoermigeundfluessigeBrennstoffebzwEnergietraeger;
                     case "id_CoGen_Renewable":  return Kontrollsystem_GEG_2024.Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoffbzwEnergietraeger;
