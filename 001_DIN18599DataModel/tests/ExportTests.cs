@@ -49,6 +49,49 @@ namespace DIN18599DataModel.Tests
         // Primary energy per m² of A_N, as the exports round it.
         private static decimal PrimaryEnergyAN(DIN18599Building b) => Math.Round((decimal)(b.ResultsGEG20.Residential.fQ_p_exist / b.ResultsGEG20.Residential.fA_N), 1);
 
+        // The quality report of the house with two heating and two hot water circuits, each with a distribution pipe
+        // in the zone, holds the uncontrolled distribution losses of all of them (they were reset for each circuit:
+        // only the last circuit's pipes counted).
+        [Fact]
+        public void QualityAssociationReportHoldsTheDistributionLossesOfAllCircuits()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            P58HeatingDHWSystems.P8DHWCircuit wc1 = KernelTests.AddHotWater(b, false);
+            P58HeatingDHWSystems.P58Distribution Pipe(P58HeatingDHWSystems.P58Distribution d)
+            {
+                P58HeatingDHWSystems.P58CircuitPipeComponent pipe = d.NewPipe(d.strObjectID + "_V", "Verteilung");
+                pipe.enPipeType = DIN18599Enumerations.P58Enums.HdPipeType.DistributionPipe; pipe.strPipeID = "PI1";
+                pipe.AmbientTemperature.enumAmbientType = 2; pipe.AmbientTemperature.NewAmbientZoneLink("Z1");
+                return d;
+            }
+            P58HeatingDHWSystems.P8DHWCircuit wc2 = b.NewCircuitDHW("WC2", "Warmwasser 2");
+            b.UnitCircuitInterrelation.AddRelation("WU1", "WC2");
+            var tap = wc2.NewEmissionDHW("WC2_E", "Zapfstelle"); tap.strEmissionID = "DE1"; tap.strIDLink = "Z1";
+            P58HeatingDHWSystems.P5HeatWaterCircuit hc2 = b.NewCircuitHeatWater("HC2", "Heizkreis 2");
+            hc2.ftheta_VA = 55f; hc2.ftheta_RA = 45f;
+            b.UnitCircuitInterrelation.AddRelation("HU1", "HC2");
+            var radiator = hc2.NewEmissionHeatWater("HC2_E", "Übergabe"); radiator.strEmissionID = "HE1"; radiator.strIDLink = "Z1";
+            var heating = new[] { Pipe(b.GetCircuitHeatWater("HC1").NewDistribution("HC1_D", "Verteilung")), Pipe(hc2.NewDistribution("HC2_D", "Verteilung")) };
+            var hotWater = new[] { (P58HeatingDHWSystems.P58Distribution)wc1.Distributions[0], Pipe(wc2.NewDistribution("WC2_D", "Verteilung")) };
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+
+            string report = new TorlaFen.CreateOutputGG().CreateOutputForGuetegemeinschaft(b, "Programm", "Hersteller", "Bearbeiter");
+            float January(string key) => float.Parse(report.Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries).Single(l => l.StartsWith(key + ",Jan = ")).Substring(key.Length + 7));
+            float Losses(P58HeatingDHWSystems.P58Distribution[] ds) => ds.Sum(d => d.Pipes.Cast<P58HeatingDHWSystems.P58CircuitPipeComponent>().Sum(p => p.ResultsEnergy.fQ_I_x[0]));
+            Assert.True(Losses(new[] { heating[0] }) > 0f && Losses(new[] { hotWater[0] }) > 0f);
+            Assert.Equal(Losses(heating), January("Ql,h,d"), 0.01f);
+            Assert.Equal(Losses(hotWater), January("Ql,w,d"), 0.01f);
+        }
+
+        // The KfW KFN application of a house calculated without its life cycle assessment (no net room area) cannot be
+        // filled and gives no document (the failed filling was ignored: the application went out with zero emissions).
+        [Fact]
+        public void AKFNApplicationWithoutALifeCycleAssessmentGivesNoDocument()
+        {
+            Assert.Null(new TorlaFen.CreateCertificateBEG25().CreateCertificateDataObjectFromBuildingKFN(CalculatedGEG24House()));
+        }
+
         [Fact]
         public void GEG24ControlFileOfTheCalculatedHouseIsValid()
         {

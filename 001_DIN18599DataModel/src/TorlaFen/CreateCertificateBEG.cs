@@ -48,9 +48,12 @@ namespace TorlaFen
 				antragsbestaetigung pAntragsbestaetigung = new antragsbestaetigung();
 
 				// InitDatenObject fills the new object from the building. The object is returned
-				// only if this step completes without an exception.
-				TorlaFen.Utilities.TranferBuildingDataBEG.InitDatenObject(ref pAntragsbestaetigung,
-					pBuilding);
+				// only if this step completes without an exception; a failed filling gives null.
+				if(!TorlaFen.Utilities.TranferBuildingDataBEG.InitDatenObject(ref pAntragsbestaetigung,
+					pBuilding))
+				{
+					return null;
+				}
 
 				return pAntragsbestaetigung;
 			}

@@ -47,9 +47,12 @@ namespace TorlaFen
 				antragsbestaetigung pAntragsbestaetigung = new antragsbestaetigung();
 
 				// The object is filled through the BEG23 transfer helper. It is returned only if
-				// this completes without an exception.
-				TorlaFen.Utilities.TranferBuildingDataBEG23.InitDatenObject(ref pAntragsbestaetigung,
-					pBuilding);
+				// this completes without an exception; a failed filling gives null.
+				if(!TorlaFen.Utilities.TranferBuildingDataBEG23.InitDatenObject(ref pAntragsbestaetigung,
+					pBuilding))
+				{
+					return null;
+				}
 
 				return pAntragsbestaetigung;
 			}

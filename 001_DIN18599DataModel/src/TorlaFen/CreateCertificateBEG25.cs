@@ -46,9 +46,12 @@ namespace TorlaFen
                 KfWMarch2025KFN.kfn pBzA = new KfWMarch2025KFN.kfn();
 
                 // The KFN object is filled through TranferBuildingDataBEG25KFN. It is returned
-                // only if no exception occurs.
-                TorlaFen.Utilities.TranferBuildingDataBEG25KFN.InitDatenObject(ref pBzA,
-                    pBuilding);
+                // only if no exception occurs; a failed filling gives null.
+                if (!TorlaFen.Utilities.TranferBuildingDataBEG25KFN.InitDatenObject(ref pBzA,
+                    pBuilding))
+                {
+                    return null;
+                }
 
                 return pBzA;
             }
@@ -84,8 +87,11 @@ namespace TorlaFen
                 }
                 KfWMarch2025BEG.beg pBzA = new KfWMarch2025BEG.beg();
 
-                TorlaFen.Utilities.TranferBuildingDataBEG25BEG.InitDatenObject(ref pBzA,
-                    pBuilding);
+                if (!TorlaFen.Utilities.TranferBuildingDataBEG25BEG.InitDatenObject(ref pBzA,
+                    pBuilding))
+                {
+                    return null;
+                }
 
                 return pBzA;
             }

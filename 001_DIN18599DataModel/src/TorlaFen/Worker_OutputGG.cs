@@ -1121,7 +1121,6 @@ namespace TorlaFen
                     P5HeatDistribution hd = (P5HeatDistribution)hc.Distributions[0];
                     systemsStore.QI_h_d += hd.ResultsEnergy.fQ_I_x.fValue;
                     systemsStore.Qh_d += hd.ResultsEnergy.fQ_x;
-                    systemsStore.Qh_I_d.Reset();
                     systemsStore.Qh_d_aux += hd.ResultsEnergy.fQ_x_aux;
 
 
@@ -1161,7 +1160,6 @@ namespace TorlaFen
                     P8DHWDistribution hd = (P8DHWDistribution)hc.Distributions[0];
                     systemsStore.QI_w_d += hd.ResultsEnergy.fQ_I_x.fValue;
                     systemsStore.Qw_d += hd.ResultsEnergy.fQ_x;
-                    systemsStore.Qw_I_d.Reset();
                     systemsStore.Qw_d_aux += hd.ResultsEnergy.fQ_x_aux;
 
                     foreach (P58CircuitPipeComponent p58CircuitPipeComponent in hd.Pipes)

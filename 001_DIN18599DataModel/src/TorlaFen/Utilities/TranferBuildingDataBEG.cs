@@ -23,8 +23,8 @@ namespace TorlaFen.Utilities
         /// </summary>
         public static bool InitDatenObject(ref antragsbestaetigung oantragsbestaetigung, DIN18599Building pBuilding)
         {
-            // Returns false only if building the default structure fails. Errors inside the data
-            // transfer are caught in AddResidentialData, so this still returns true then.
+            // Returns false if building the default structure or the data transfer fails. Errors
+            // inside the data transfer are printed in AddResidentialData and rethrown.
             try
             {
                 // Every sub-object used later is created here first, because AddResidentialData
@@ -278,8 +278,8 @@ namespace TorlaFen.Utilities
                     }
                 }
 
-                // These yields are read without null checks; a missing value throws, is caught
-                // below and leaves all later fields at their defaults.
+                // These yields are read without null checks; a missing value throws, is printed
+                // below and rethrown.
                 pAntragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.photovoltaikanlage.jahresertrag = Utilities.dec(pBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_prod.Q_f_prod_PV.fValue, 3);
                 pAntragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.windkraftanlage.jahresertrag = Utilities.dec(pBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_prod.Q_f_prod_WEA.fValue, 3);
                 pAntragsbestaetigung.energieeffizienzangaben.anlagenstromerzeugung.kwkanlage.jahresertrag = Utilities.dec(pBuilding.FinalEnergyHs.TotalFinalEnergy.Q_f_prod.Q_f_prod_CHP.fValue, 3);
@@ -293,6 +293,7 @@ namespace TorlaFen.Utilities
             catch (Exception ex)
             {
                 Console.WriteLine(ex.Message);
+                throw;
             }
         }
 

@@ -19,8 +19,8 @@ namespace TorlaFen.Utilities
         /// <summary>
         /// Resets every section to defaults before filling, so it must run before
         /// AddResidentialData. AddResidentialData and SumupAreas add to some fields with +=.
-        /// Returns false only if the default setup or an uncaught fault throws. Faults inside
-        /// AddResidentialData's own try block are caught there and still return true.
+        /// Returns false if the default setup or the filling throws. Faults inside
+        /// AddResidentialData's own try block are printed there and rethrown.
         /// </summary>
         public static bool InitDatenObject(ref BzA_Aantragsbestaetigung_V6.antragsbestaetigung oantragsbestaetigung, DIN18599Building pBuilding)
         {
@@ -241,6 +241,7 @@ namespace TorlaFen.Utilities
             catch (System.Exception ex)
             {
                 System.Console.WriteLine(ex.Message);
+                throw;
             }
         }
 

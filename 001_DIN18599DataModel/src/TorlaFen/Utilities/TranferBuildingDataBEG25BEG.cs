@@ -14,9 +14,9 @@ namespace TorlaFen.Utilities
     {
         /// <summary>
         /// Creates all required sub-objects with zero or default values before filling them, so
-        /// that every field exists even when AddResidentialData returns early. Returns false only
-        /// if this setup throws. Failures inside AddResidentialData are caught there and still give
-        /// true.
+        /// that every field exists even when AddResidentialData returns early. Returns false if
+        /// this setup throws or the filling fails. Failures inside AddResidentialData are printed
+        /// there and rethrown.
         /// </summary>
         public static bool InitDatenObject(ref beg oantragsbestaetigung, DIN18599Building pBuilding)
         {
@@ -288,6 +288,7 @@ namespace TorlaFen.Utilities
             catch (System.Exception e)
             {
                 System.Console.WriteLine(e.Message);
+                throw;
             }
         }
         /// <summary>

@@ -65,7 +65,7 @@ namespace TorlaFen.Utilities
 
                 oantragsbestaetigung.investitionsobjekt = new KfWMarch2025KFN.InvestitionsobjektKfnType();
 
-                // AddResidentialData catches its own errors, so only an exception from
+                // An exception from AddResidentialData (printed there and rethrown) or from
                 // AddIndividualData makes this method return false.
                 AddResidentialData(ref oantragsbestaetigung, pBuilding);
                 AddIndividualData(ref oantragsbestaetigung, pBuilding);
@@ -104,8 +104,8 @@ namespace TorlaFen.Utilities
                 return;
 
             EnEV.ResultsGEG20BuildingResidential bresult = bresults.Residential;
-            // Any exception here is written to the console and swallowed. Fields set before the
-            // failing line keep their values, and InitDatenObject still reports success.
+            // Any exception here is written to the console and rethrown, so InitDatenObject
+            // reports the failure.
             try
             {
                 pAntragsbestaetigung.basisangaben.gebaeudevolumen = Utilities.dec(bresult.fV_e, 1);
@@ -233,6 +233,7 @@ namespace TorlaFen.Utilities
             catch (Exception e)
             {
                 Console.WriteLine(e.Message);
+                throw;
             }
         }
 
