@@ -42,7 +42,7 @@ namespace DIN18599Example
             DIN18599Building b24 = Run("GEG 2024", geg24.NewBuilding, geg24.CalculateForGEG24, geg24.GetEventHandling);
             DIN18599Building b23 = Run("GEG 2023", geg23.NewBuilding, geg23.CalculateForGEG23, geg23.GetEventHandling);
             DIN18599Building b20 = Run("GEG 2020", geg20.NewBuilding, geg20.CalculateForGEG20AndUseOfRenewables, geg20.GetEventHandling);
-            Run("QNG/LCA", lca.NewBuilding, b => { if (input.ContainsKey("NRF_beheizt")) b.theAdditionalInputLCA.fArea_nrf_heated = Number("NRF_beheizt"); return lca.CalculateForQNG(b); }, lca.GetEventHandling);
+            DIN18599Building bLca = Run("QNG/LCA", lca.NewBuilding, b => { if (input.ContainsKey("NRF_beheizt")) b.theAdditionalInputLCA.fArea_nrf = b.theAdditionalInputLCA.fArea_nrf_heated = Number("NRF_beheizt"); return lca.CalculateForQNG(b); }, lca.GetEventHandling);
             RunNavigatorQNG(lca.NewBuilding);
             Run("GModG 2026", gmodg26.NewBuilding, gmodg26.CalculateForGModG26, gmodg26.GetEventHandling);
             DIN18599Building b13 = Run("EnEV 2013", enev13.NewBuilding, enev13.CalculateForEnEV13, enev13.GetEventHandling);
@@ -73,7 +73,8 @@ namespace DIN18599Example
             var enev = new TorlaFen.CreateCertificateEnEV();
             if (b13 != null) Export("EnEV 2013", outDir, "EnEV2013.xml", () => enev.CreateCertificateDataObjectFromBuildingResidential(b13), enev.WriteCertificateXML, enev.ValidateCertificateXml);
             var beg25 = new TorlaFen.CreateCertificateBEG25();
-            Export("KFN 2025", outDir, "KFN2025.xml", () => beg25.CreateCertificateDataObjectFromBuildingKFN(b24), beg25.WriteCertificateKFNXML, null);
+            // The KFN application reports the life cycle assessment: it takes the house calculated for QNG.
+            if (bLca != null) Export("KFN 2025", outDir, "KFN2025.xml", () => beg25.CreateCertificateDataObjectFromBuildingKFN(bLca), beg25.WriteCertificateKFNXML, null);
             Export("BEG 2025", outDir, "BEG2025.xml", () => beg25.CreateCertificateDataObjectFromBuildingBEG(b24), beg25.WriteCertificateKFNBEG, null);
 
             string gg = Path.Combine(outDir, "Guetegemeinschaft.txt");

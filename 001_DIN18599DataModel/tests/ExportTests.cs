@@ -286,9 +286,9 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(",Jan = 744.000", lines[Array.IndexOf(lines, "[Laufzeit_RE_h]") + 1]);
         }
 
-        // The BEG confirmations of the house with a 10 m² collector under the solar keymark report its area once and
-        // its heat as the collector's yield (the renewable check's total area was added to the units' area a second
-        // time, and the heat started at 1).
+        // The BEG confirmations and the KFN application of the house with a 10 m² collector under the solar keymark
+        // report its area once and its heat as the collector's yield (the renewable check's total area was added to the
+        // units' area a second time, and the heat started at 1).
         [Fact]
         public void BEGConfirmationsReportTheCollectorsAreaOnceAndItsHeat()
         {
@@ -310,6 +310,10 @@ namespace DIN18599DataModel.Tests
             var beg23 = new TorlaFen.CreateCertificateBEG23().CreateCertificateDataObjectFromBuilding(b).energieeffizienzangaben.solarthermischeanlage;
             Assert.Equal(10m, beg23.kollektoren.kollektorengroesse);
             Assert.Equal(heat, beg23.waermeabgabe);
+            b.EnergyResultsLCA = new DIN18599DataModel.LCA.ResultsLCABuilding();   // the KFN application also reports a life cycle assessment
+            b.theAdditionalInputLCA.fArea_nrf = 150f;
+            var kfn = new TorlaFen.CreateCertificateBEG25().CreateCertificateDataObjectFromBuildingKFN(b).energieeffizienzangaben.solarthermischeanlage;
+            Assert.Equal(10m, kfn.kollektoren.kollektorengroesse);
         }
 
         // A chiller's cold water at 7/13 °C is "über 6/12" in the GEG 2020 and GEG 2024 control files of the office
@@ -399,21 +403,6 @@ namespace DIN18599DataModel.Tests
             KernelTests.AddOfficeLighting(b13, false);
             Assert.NotNull(kernel13.CalculateForEnEV13(b13));
             Assert.Null(new TorlaFen.CreateCertificateEnEV().CreateCertificateDataObjectFromBuildingResidential(b13));
-        }
-
-        // The KFN application of the house with a 10 m² collector under the solar keymark reports its area once (the
-        // renewable check's total area was added to the units' area a second time).
-        [Fact]
-        public void KFNApplicationReportsTheCollectorsAreaOnce()
-        {
-            var kernel = new TalveLio.KernelGEG20();
-            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
-            var solar = KernelTests.AddSolarHotWater(b);
-            solar.bA_c_Standard = false; solar.fA_c = 10f;
-            b.InputEnEV.Supplement2.bSolarKeymark = true;
-            Assert.NotNull(kernel.CalculateForGEG20AndUseOfRenewables(b));
-            TorlaFen.KfWMarch2025KFN.kfn kfn = new TorlaFen.CreateCertificateBEG25().CreateCertificateDataObjectFromBuildingKFN(b);
-            Assert.Equal(10m, kfn.energieeffizienzangaben.solarthermischeanlage.kollektoren.kollektorengroesse);
         }
 
         // In the GEG 2024 control file a direct electric heating that fully meets the 65 % rule marks the direct electric
