@@ -429,28 +429,11 @@ namespace DIN18599DataModel.Tests
                 residential.AngabenerneuerbareEnergien65EERegel.Single().ArtderNutzungerneuerbarenEnergie);
         }
 
-        // The EnEV 2013 control file of the office heated by district heat from fossil CHP lists that carrier (it was
-        // district heat from heating plants with renewable fuel).
-        [Fact]
-        public void EnEV13ControlFileOfTheOfficeListsFossilCHPDistrictHeat()
-        {
-            var kernel = new VelvaFen.KernelEnEV13();
-            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
-            KernelTests.AddOfficeLighting(b, false);
-            ((P58HeatingDHWSystems.P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0]).strEnergySource = "id_CoGen_Fossil";
-            Assert.NotNull(kernel.CalculateForEnEV13(b));
-            var export = new TorlaFen.CreateCertificateEnEV();
-            TorlaFen.DataModel.EnEV.EnEVDaten data = export.CreateCertificateDataObjectFromBuildingNonResidential(b);
-            Assert.NotNull(data);
-            XDocument doc = WriteAndValidate(f => export.WriteCertificateXML(data, f), export.ValidateCertificateXml, export.GetDetailErrors);
-            XNamespace ns = "https://energieausweis.dibt.de/schema/Kontrollsystem_Versionsstand_2016-06-30.xsd";
-            Assert.Contains("Nah-/Fernwärme aus KWK, fossiler Brennstoff", doc.Descendants(ns + "Energietraegerbezeichnung").Select(e => (string)e));
-        }
-
         // A boiler burning brown coal is reported with brown coal in the GEG 2020/2023/2024 and EnEV control files (the
-        // carrier was looked up under its name instead of its ID and became grid electricity or "other").
+        // carrier was looked up under its name instead of its ID and became grid electricity or "other"), and district
+        // heat from CHP as such in the EnEV file (it was district heat from heating plants with renewable fuel).
         [Fact]
-        public void ControlFilesReportBrownCoalAsBrownCoal()
+        public void ControlFilesReportBrownCoalAndCHPDistrictHeatAsSuch()
         {
             DIN18599Building b = KernelTests.SmallHouse(new TalveLio.KernelGEG24().NewBuilding);
             var coal = b.GetEnergySource("id_BrownCoal");
@@ -458,6 +441,8 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(Kontrollsystem_GEG_2023.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataGEG23.GetEnergySource(coal));
             Assert.Equal(Kontrollsystem_GEG_2024.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataGEG24.GetEnergySource(coal));
             Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.Braunkohle, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(coal));
+            Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.NahFernwaermeausKWKfossilerBrennstoff, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(b.GetEnergySource("id_CoGen_Fossil")));
+            Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoff, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(b.GetEnergySource("id_CoGen_Renewable")));
         }
     }
 }
