@@ -57,5 +57,32 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(28f / 80f, building.ResultsParameterBuilding.fH_T_rel_18599, 4);
             Assert.Equal(28f / 80f, building.ResultsParameterBuilding.fH_T_rel_IncludingFX, 4);
         }
+
+        // A solar collector's monthly heating share counts its output only up to the month's demand, as its annual
+        // share and its hot-water share do (120 kWh against 100 kWh gave 1.2).
+        [Fact]
+        public void SolarHeatingShareOfAMonthIsCappedAtOne()
+        {
+            var interfaces = new BeldeRen.AdditionalInterfaces();
+            var building = new DIN18599Building("B1", "Haus", interfaces);
+            building.NewUnitDHW("WU1", "Warmwasser");
+            P58HeatingDHWSystems.P5HeatGenerationUnit unit = building.NewUnitHeating("HU1", "Heizung");
+            var solar = (P58HeatingDHWSystems.P58HeatGeneratorSolarComponent)System.Activator.CreateInstance(typeof(P58HeatingDHWSystems.P58HeatGeneratorSolarComponent),
+                System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance, null, new object[] { "HU1_S", "Solar", building, "HU1" }, null);
+            building.NewHeatGeneratorSolar("HS1", "Flachkollektor");
+            solar.strGeneratorID = "HS1";
+            solar.strLinkedDHWUnitID = "WU1";
+            unit.Generators.Add(solar);
+            unit.ResultsEnergy.Monthly[0].fQ_h.b = 100f;
+            unit.ResultsEnergy.Monthly[1].fQ_h.b = 100f;
+            solar.fQ_h_sol[0] = 120f;
+            solar.fQ_h_sol[1] = 50f;
+
+            new DIN18599P1Calculator.P1Calculator(interfaces, new BeldeRen.CalculatorsInterfaces()).GetGeneratorFraction(building);
+
+            Assert.Equal(1f, solar.fGeneratorFractionHeating[0], 4);
+            Assert.Equal(0.5f, solar.fGeneratorFractionHeating[1], 4);
+            Assert.Equal(150f / 200f, solar.fGeneratorFractionHeating.fValue, 4);
+        }
     }
 }

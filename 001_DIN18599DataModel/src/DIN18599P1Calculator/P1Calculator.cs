@@ -703,11 +703,11 @@ namespace DIN18599P1Calculator
                                     if (lvEnergyForHeat[month] > 0)
                                     {
                                         // Solar output counted as delivered is capped at the
-                                        // month's demand. Annual fraction is capped output over
-                                        // annual demand, e.g. min(120, 100) / 100 = 1.
+                                        // month's demand. Monthly and annual fractions are capped
+                                        // output over demand, e.g. min(120, 100) / 100 = 1.
                                         lvENGEN_Qout_h_sol[month] = (float)Math.Min(lvHeatGenSolar.fQ_h_sol[month], lvEnergyForHeat[month]);
 
-                                        lvHeatGen.fGeneratorFractionHeating[month] = lvHeatGenSolar.fQ_h_sol[month] / lvEnergyForHeat[month];
+                                        lvHeatGen.fGeneratorFractionHeating[month] = lvENGEN_Qout_h_sol[month] / lvEnergyForHeat[month];
                                     }
                                     else
                                     {
