@@ -185,5 +185,25 @@ namespace DIN18599DataModel.Tests
             Assert.DoesNotContain(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
             Assert.True(pump.fQ_w_f.fValue > 0f);
         }
+
+        // A heat pump with an integrated backup heater takes from its surroundings what its output and losses need beyond
+        // its final energy, the backup heater's included (2011 and 2018 editions; the backup energy was taken off twice).
+        [Fact]
+        public void AHeatPumpsAmbientHeatLeavesItsBackupEnergyOutOnce()
+        {
+            var kernel2011 = new BeldeRen.KernelNavigator2011();
+            var kernel2018 = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b2011 = KernelTests.SmallHouse(kernel2011.NewBuilding), b2018 = KernelTests.SmallHouse(kernel2018.NewBuilding);
+            AddHeatPumpWithBackupAndCHP(b2011); AddHeatPumpWithBackupAndCHP(b2018);
+            Assert.True(kernel2011.CalculateForDIN18599Ver2011(b2011) >= 0);
+            Assert.True(kernel2018.CalculateForDIN18599Ver2018(b2018) >= 0);
+            foreach (DIN18599Building x in new[] { b2011, b2018 })
+            {
+                var pump = (P58HeatGeneratorHeatPumpComponent)x.GetUnitHeating("HU1").GetGenerator("HU1_WP");
+                Assert.True(pump.fQ_h_f_bu[0] > 0f);
+                Assert.True(pump.fQ_h_in[0] > 0f);
+                Assert.Equal(pump.fQ_outg_h_g[0] + pump.fQ_h_g[0], pump.fQ_h_in[0] + pump.fQ_h_f[0], 2);
+            }
+        }
     }
 }

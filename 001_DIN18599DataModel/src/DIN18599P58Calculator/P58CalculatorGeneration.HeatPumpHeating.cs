@@ -376,7 +376,7 @@ namespace DIN18599P58Calculator
 				pHeatPump.fQ_h_f[i] = pHeatPump.fQ_h_f_1[i] + pHeatPump.fQ_h_f_bu[i];
 				pHeatPump.fQ_h_in[i] = pOP.Monthly[i].fQ_x_outg - pHeatPump.fQ_h_f[i] + pHeatPump.fQ_h_g[i];
 				// This line overwrites the previous result; only this formula takes effect.
-				pHeatPump.fQ_h_in[i] = pOP.Monthly[i].fQ_x_outg - pHeatPump.fQ_h_outg_bu[i] - pHeatPump.fQ_h_f[i] + pHeatPump.fQ_h_g[i];
+				pHeatPump.fQ_h_in[i] = pOP.Monthly[i].fQ_x_outg - pHeatPump.fQ_h_outg_bu[i] - pHeatPump.fQ_h_f_1[i] + pHeatPump.fQ_h_g[i];
 				// Negative input energy is clamped to zero.
 				if (pHeatPump.fQ_h_in[i] < 0)
 				{
