@@ -84,5 +84,19 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(0.5f, solar.fGeneratorFractionHeating[1], 4);
             Assert.Equal(150f / 200f, solar.fGeneratorFractionHeating.fValue, 4);
         }
+
+        // A hot-water tap linked to a zone the building doesn't hold stops the geometry step, and the calculation ends
+        // with the error (the step dropped it and the calculation went on with the hot-water circuit's old geometry).
+        [Fact]
+        public void AFailingGeometryStepEndsTheCalculationWithItsError()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            P58HeatingDHWSystems.P8DHWEmissionComponent tap = KernelTests.AddHotWater(b, false).NewEmissionDHW("WC1_E2", "Zapfstelle Keller");
+            tap.strEmissionID = "DE1"; tap.strIDLink = "Z9";
+
+            Assert.Equal(-1, kernel.CalculateForDIN18599Ver2018(b));
+            Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strEventCode == "general_error_0001");
+        }
     }
 }

@@ -449,8 +449,8 @@ namespace DIN18599P1Calculator
 
 
 		/// <summary>
-		/// Any exception inside this method is swallowed. If one circuit or unit fails, every
-		/// geometry after it in the loop order keeps its previous values and no error is reported.
+		/// Any exception inside this method goes on to the caller, which reports it and stops the
+		/// calculation, so no geometry after the failing circuit or unit is used with stale values.
 		/// </summary>
 		protected internal void ProcessAllBuildingGeometries(DIN18599DataModel.P0GeneralModel.DIN18599Building pBuilding)
 		{
@@ -1085,6 +1085,7 @@ namespace DIN18599P1Calculator
 			}
 			catch (Exception)
 			{
+				throw;
 			}
 
 		}//ProcessAllBuildingGeometries(DIN18599Building pBuilding)
