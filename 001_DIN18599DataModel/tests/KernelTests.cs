@@ -1503,5 +1503,26 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.Equal(120f + 20f + 90f + 80f, b.ResultsGEG20.Residential.fA, 1);
         }
+
+        // The office's final energy in EnEV 2009 is its carriers' final energy, each counted once (the zone's totals
+        // were added beside the carriers', counting the gas and the electricity twice).
+        [Fact]
+        public void EnEV09CountsTheOfficesFinalEnergyOncePerCarrier()
+        {
+            var kernel = new BrivaLio.KernelEnEV09();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
+
+            Assert.NotNull(kernel.CalculateForEnEV09(b));
+            var nonRes = b.ResultsEnEV09.NonResidential;
+            float fValue = 0f, fHeating = 0f;
+            foreach (EnEV.ResultsEnEVEnergySummaryFinalEnergy carrier in nonRes.htFinalEnergyByEnergySource_Exist.Values)
+            {
+                fValue += carrier.fValue; fHeating += carrier.Heating.fValue;
+            }
+            Assert.True(fHeating > 0f);
+            Assert.Equal(fValue, nonRes.FinalEnergy_Exist.fValue, 0);
+            Assert.Equal(fHeating, nonRes.FinalEnergy_Exist.fHeating, 0);
+        }
     }
 }

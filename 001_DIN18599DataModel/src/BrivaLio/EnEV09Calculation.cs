@@ -282,7 +282,7 @@ namespace BrivaLio
 
         /// <summary>
         /// Adds the actual building's non-residential net, final and primary energy for one zone.
-        /// Electricity final energy is also kept per energy source and per month, for the later PV
+        /// Final energy is summed per energy source and also kept per month, for the later PV
         /// deduction.
         /// </summary>
         private void SumUpFinalEnergyForNonResidentialBuilding(DIN18599Building theBuilding, P0Zone theZone,
@@ -299,23 +299,15 @@ namespace BrivaLio
             theResultsEnEV09NonRes.NetEnergy_Exist.fLighting += theZone.NetEnergy.Lighting.fValue;
             theResultsEnEV09NonRes.NetEnergy_Exist.fCooling += theZone.NetEnergy.Cooling.fValue;
 
-            // Totals are added here from the zone summary and then added again inside the
-            // electricity loop below. Each electrical source therefore appears in
-            // FinalEnergy_Exist twice.
-            theResultsEnEV09NonRes.FinalEnergy_Exist.fValue += theZone.FinalEnergyHs.TotalFinalEnergy.fValue;
-            theResultsEnEV09NonRes.FinalEnergy_Exist.fHeating += theZone.FinalEnergyHs.TotalFinalEnergy.GetTotalHeating();
-            theResultsEnEV09NonRes.FinalEnergy_Exist.fDHW += theZone.FinalEnergyHs.TotalFinalEnergy.GetTotalDHW();
-            theResultsEnEV09NonRes.FinalEnergy_Exist.fLighting += theZone.FinalEnergyHs.TotalFinalEnergy.GetTotalLighting();
-            theResultsEnEV09NonRes.FinalEnergy_Exist.fVentilation += theZone.FinalEnergyHs.TotalFinalEnergy.GetTotalVentilation();
-            theResultsEnEV09NonRes.FinalEnergy_Exist.fCooling += theZone.FinalEnergyHs.TotalFinalEnergy.GetTotalCoolingIncludingHumidification();
+            // Final energy totals are added per source in the loop below.
             // The factor converts from gross to net calorific value. It is reset for every source
             // below, so it never carries over from the previous source.
             float fConversion_HS_HI = 1f;
 
             foreach (DIN18599DataModel.P1Navigator.P1EnergySummary theEnergySummary in theZone.FinalEnergyHs.FinalEnergyByEnergySource.Values)
             {
-                // Only electrical sources are collected per source, because only they can be
-                // offset by on-site PV.
+                // Only energy supplied to the building is collected per source; it makes the
+                // final energy totals.
                 if (theEnergySummary.enTypeOfEnergySource != DIN18599Enumerations.P1Enums.TypeOfEnergySource.In)
                 {
                     continue;
@@ -372,9 +364,8 @@ namespace BrivaLio
 
         /// <summary>
         /// Reference-building counterpart of SumUpFinalEnergyForNonResidentialBuilding. It writes
-        /// the _Reference fields and htFinalEnergyByEnergySource_Reference. Unlike the exist
-        /// variant, it does not add the zone summary totals before the loop, but it does add
-        /// fQ_prod_x per source.
+        /// the _Reference fields and htFinalEnergyByEnergySource_Reference. Like the exist
+        /// variant, it adds final energy per source, and it also adds fQ_prod_x per source.
         /// </summary>
         private void SumUpFinalEnergyForNonResidentialBuildingbyMax(DIN18599Building theBuilding, P0Zone theZone,
     DIN18599DataModel.EnEV.ResultsEnev09BuildingNonResidential theResultsEnEV09NonRes)
