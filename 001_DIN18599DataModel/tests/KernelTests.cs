@@ -1504,25 +1504,45 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(120f + 20f + 90f + 80f, b.ResultsGEG20.Residential.fA, 1);
         }
 
-        // The office's final energy in EnEV 2009 is its carriers' final energy, each counted once (the zone's totals
-        // were added beside the carriers', counting the gas and the electricity twice).
+        // The office's final energy in EnEV 2009 is its carriers' final energy, each counted once, in the building
+        // and, with a second office zone on the same boiler, in its reference building (the zone's totals were
+        // added beside the carriers'; and each zone added its carriers' sums over the zones so far).
         [Fact]
         public void EnEV09CountsTheOfficesFinalEnergyOncePerCarrier()
         {
-            var kernel = new BrivaLio.KernelEnEV09();
-            DIN18599Building b = SmallHouse(kernel.NewBuilding);
-            b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
-
-            Assert.NotNull(kernel.CalculateForEnEV09(b));
-            var nonRes = b.ResultsEnEV09.NonResidential;
-            float fValue = 0f, fHeating = 0f;
-            foreach (EnEV.ResultsEnEVEnergySummaryFinalEnergy carrier in nonRes.htFinalEnergyByEnergySource_Exist.Values)
+            foreach (bool bTwoZones in new[] { false, true })
             {
-                fValue += carrier.fValue; fHeating += carrier.Heating.fValue;
+                var kernel = new BrivaLio.KernelEnEV09();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
+                if (bTwoZones)
+                {
+                    P0Zone z = b.NewZone("Z2", "Büro 2");
+                    z.Geometry.fA_NGF = 100f; z.Geometry.fV_e = 400f; z.Geometry.fV_design = 300f; z.Geometry.fh_G = 3f; z.Geometry.sn_G = 1;
+                    z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+                    P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
+                    b.GetZone("Z1").ConstructionElements.Remove("Boden");
+                    z.ConstructionElements.Add("Boden", floor);
+                    floor.strAdjacentZoneID1 = "Z2";
+                    P58EmissionComponent emission = b.GetCircuitHeatWater("HC1").NewEmissionHeatWater("HC1_E2", "Übergabe Büro 2");
+                    emission.strEmissionID = "HE1"; emission.strIDLink = "Z2";
+                }
+
+                DIN18599Building reference = kernel.CalculateForEnEV09(b);
+                Assert.NotNull(reference);
+                foreach (var (results, carriers) in new[] { (b.ResultsEnEV09.NonResidential.FinalEnergy_Exist, b.ResultsEnEV09.NonResidential.htFinalEnergyByEnergySource_Exist),
+                    (reference.ResultsEnEV09.NonResidential.FinalEnergy_Reference, reference.ResultsEnEV09.NonResidential.htFinalEnergyByEnergySource_Reference) })
+                {
+                    float fValue = 0f, fHeating = 0f;
+                    foreach (EnEV.ResultsEnEVEnergySummaryFinalEnergy carrier in carriers.Values)
+                    {
+                        fValue += carrier.fValue; fHeating += carrier.Heating.fValue;
+                    }
+                    Assert.True(fHeating > 0f);
+                    Assert.Equal(fValue, results.fValue, 0);
+                    Assert.Equal(fHeating, results.fHeating, 0);
+                }
             }
-            Assert.True(fHeating > 0f);
-            Assert.Equal(fValue, nonRes.FinalEnergy_Exist.fValue, 0);
-            Assert.Equal(fHeating, nonRes.FinalEnergy_Exist.fHeating, 0);
         }
     }
 }

@@ -343,12 +343,14 @@ namespace BrivaLio
                         theFinalEnergy.fQ_prod_x.fValues[i] += theEnergySummary.GetTotalProdPerMonth(i) * fConversion_HS_HI;
                     }
                     theFinalEnergy.AddUp();
-                    theResultsEnEV09NonRes.FinalEnergy_Exist.fValue += theFinalEnergy.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Exist.fHeating += theFinalEnergy.Heating.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Exist.fDHW += theFinalEnergy.DHW.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Exist.fLighting += theFinalEnergy.Lighting.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Exist.fVentilation += theFinalEnergy.Ventilation.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Exist.fCooling += theFinalEnergy.Cooling.fValue;
+                    // The zone adds its own share; theFinalEnergy already holds the earlier zones.
+                    theResultsEnEV09NonRes.FinalEnergy_Exist.fValue += (theEnergySummary.GetTotalHeating() + theEnergySummary.GetTotalDHW() + theEnergySummary.GetTotalLighting() + theEnergySummary.GetTotalVentilation()
+                        + theEnergySummary.GetTotalCoolingIncludingHumidification() - theEnergySummary.GetTotalProd()) * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Exist.fHeating += theEnergySummary.GetTotalHeating() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Exist.fDHW += theEnergySummary.GetTotalDHW() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Exist.fLighting += theEnergySummary.GetTotalLighting() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Exist.fVentilation += theEnergySummary.GetTotalVentilation() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Exist.fCooling += theEnergySummary.GetTotalCoolingIncludingHumidification() * fConversion_HS_HI;
                 }
             }
 
@@ -412,13 +414,15 @@ namespace BrivaLio
                         theFinalEnergy.fQ_prod_x.fValues[i] += theEnergySummary.GetTotalProdPerMonth(i)*fConversion_HS_HI;
                     }
                     theFinalEnergy.AddUp();
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fValue += theFinalEnergy.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fHeating += theFinalEnergy.Heating.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fDHW += theFinalEnergy.DHW.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fLighting += theFinalEnergy.Lighting.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fVentilation += theFinalEnergy.Ventilation.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fCooling += theFinalEnergy.Cooling.fValue;
-                    theResultsEnEV09NonRes.FinalEnergy_Reference.fQ_prod_x += theFinalEnergy.fQ_prod_x.fValue;
+                    // The zone adds its own share; theFinalEnergy already holds the earlier zones.
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fValue += (theEnergySummary.GetTotalHeating() + theEnergySummary.GetTotalDHW() + theEnergySummary.GetTotalLighting() + theEnergySummary.GetTotalVentilation()
+                        + theEnergySummary.GetTotalCoolingIncludingHumidification() - theEnergySummary.GetTotalProd()) * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fHeating += theEnergySummary.GetTotalHeating() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fDHW += theEnergySummary.GetTotalDHW() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fLighting += theEnergySummary.GetTotalLighting() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fVentilation += theEnergySummary.GetTotalVentilation() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fCooling += theEnergySummary.GetTotalCoolingIncludingHumidification() * fConversion_HS_HI;
+                    theResultsEnEV09NonRes.FinalEnergy_Reference.fQ_prod_x += theEnergySummary.GetTotalProd() * fConversion_HS_HI;
                 }
             }
 
