@@ -1544,5 +1544,26 @@ namespace DIN18599DataModel.Tests
                 }
             }
         }
+
+        // Two boilers on biogas with a bio share of 60 % heat the house side by side: GEG 2024's report gives the
+        // biogas share of their heat, 0.6 (the shares of the boilers were added up to 1.2).
+        [Fact]
+        public void GEG24GivesTheBiogasShareOfTwoBiogasBoilers()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.GetEnergySource("id_Biomass_BioGas").fa_bio = 0.6f;
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            unit.Generators.Add(NewBoiler(b, "HU1_B2"));
+            unit.enumMultiGeneratorPrinciple = (short)P58Enums.HgMultiGeneratorPrinciple.Parallel;
+            foreach (P58HeatGeneratorComponent boiler in unit.Generators)
+                boiler.strEnergySource = "id_Biomass_BioGas";
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var renewables = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
+            Assert.Equal(2, renewables.ResultsGEG24HeatGeneration.FindAll(r => r.fQ_outg_h > 0f).Count);
+            Assert.True(renewables.ResultsGEG24.bSimpleResult);
+            Assert.Equal(0.6f, renewables.ResultsGEG24.fSimpleBiogasBiooilRatioHeating, 3);
+        }
     }
 }

@@ -281,6 +281,8 @@ namespace UseOfRenewableEnergies
                 m_ListSummaryResourceEfficiency_GEG74.bCertificationForDHW     = bDHW;
             }
 
+            // Output and renewable output of the bio gas and bio oil generators, for their ratios.
+            float fBioQ_outg_h = 0.0f, fBioQ_outg_renewable_h = 0.0f, fBioQ_outg_w = 0.0f, fBioQ_outg_renewable_w = 0.0f;
             foreach (var HeatGen in supplement2Result.ResultsGEG24HeatGeneration)
             {
                 switch (HeatGen.enumFulfillsGEG65PercentType)
@@ -356,13 +358,15 @@ namespace UseOfRenewableEnergies
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.Biogas:
                         if (HeatGen.fQ_outg_h > 0.0f)
                         {
-                            // Ratios are added across generators rather than weighted, e.g. two
-                            // biogas units at 0.5 each give 1.0.
-                            m_ListSummaryResourceEfficiency_GEG74.fSimpleBiogasBiooilRatioHeating += (HeatGen.fQ_outg_renewable_h / HeatGen.fQ_outg_h);
+                            // The ratio is taken over the output of all such generators, e.g. two
+                            // biogas units at 0.5 each give 0.5.
+                            fBioQ_outg_h += HeatGen.fQ_outg_h; fBioQ_outg_renewable_h += HeatGen.fQ_outg_renewable_h;
+                            m_ListSummaryResourceEfficiency_GEG74.fSimpleBiogasBiooilRatioHeating = (fBioQ_outg_renewable_h / fBioQ_outg_h);
                         }
                         if (HeatGen.fQ_outg_w > 0.0f)
                         {
-                            m_ListSummaryResourceEfficiency_GEG74.fSimpleBiogasBiooilRatioDHW     += (HeatGen.fQ_outg_renewable_w / HeatGen.fQ_outg_w);
+                            fBioQ_outg_w += HeatGen.fQ_outg_w; fBioQ_outg_renewable_w += HeatGen.fQ_outg_renewable_w;
+                            m_ListSummaryResourceEfficiency_GEG74.fSimpleBiogasBiooilRatioDHW     = (fBioQ_outg_renewable_w / fBioQ_outg_w);
                         }
                         break;
                     case EnEVEnums.GEG65PercentFulfillmentTypeOfSystem.HeatpumpHybrid:

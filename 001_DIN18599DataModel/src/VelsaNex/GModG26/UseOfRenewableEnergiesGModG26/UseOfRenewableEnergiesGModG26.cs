@@ -298,6 +298,8 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                 localResultsGEG24.bCertificationForDHW = bHasDHWHeatGeneration;
             }
 
+            // Output and renewable output of the bio gas and bio oil generators, for their ratios.
+            float fBioQ_outg_h = 0.0f, fBioQ_outg_renewable_h = 0.0f, fBioQ_outg_w = 0.0f, fBioQ_outg_renewable_w = 0.0f;
             foreach (GEGResultHeatGenerator genGEGResult in supplement2ResultValues.ResultsGEG24HeatGeneration)
             {
                 switch (genGEGResult.enumFulfillsGEG65PercentType)
@@ -370,15 +372,17 @@ namespace VelsaNex.GModG26.UseOfRenewableEnergiesGModG26
                         localResultsGEG24.bSimpleBiomassDHW |= genGEGResult.fQ_outg_renewable_w > 0.0f;
                         break;
                     case GEG65PercentFulfillmentTypeOfSystem.Biogas:
-                        // The bio ratio of each bio gas or bio oil generator is added up. With two
-                        // such generators each at 0.3, the report shows 0.6.
+                        // The bio ratio is taken over the output of all bio gas and bio oil
+                        // generators. With two such generators each at 0.3, the report shows 0.3.
                         if (genGEGResult.fQ_outg_h > 0.0f)
                         {
-                            localResultsGEG24.fSimpleBiogasBiooilRatioHeating += genGEGResult.fQ_outg_renewable_h / genGEGResult.fQ_outg_h;
+                            fBioQ_outg_h += genGEGResult.fQ_outg_h; fBioQ_outg_renewable_h += genGEGResult.fQ_outg_renewable_h;
+                            localResultsGEG24.fSimpleBiogasBiooilRatioHeating = fBioQ_outg_renewable_h / fBioQ_outg_h;
                         }
                         if (genGEGResult.fQ_outg_w > 0.0f)
                         {
-                            localResultsGEG24.fSimpleBiogasBiooilRatioDHW += genGEGResult.fQ_outg_renewable_w / genGEGResult.fQ_outg_w;
+                            fBioQ_outg_w += genGEGResult.fQ_outg_w; fBioQ_outg_renewable_w += genGEGResult.fQ_outg_renewable_w;
+                            localResultsGEG24.fSimpleBiogasBiooilRatioDHW = fBioQ_outg_renewable_w / fBioQ_outg_w;
                         }
                         break;
                     case GEG65PercentFulfillmentTypeOfSystem.HeatpumpHybrid:
