@@ -1503,5 +1503,67 @@ namespace DIN18599DataModel.Tests
             Assert.NotNull(kernel.CalculateForGEG24(b));
             Assert.Equal(120f + 20f + 90f + 80f, b.ResultsGEG20.Residential.fA, 1);
         }
+
+        // The office's final energy in EnEV 2009 is its carriers' final energy, each counted once, in the building
+        // and, with a second office zone on the same boiler, in its reference building (the zone's totals were
+        // added beside the carriers'; and each zone added its carriers' sums over the zones so far).
+        [Fact]
+        public void EnEV09CountsTheOfficesFinalEnergyOncePerCarrier()
+        {
+            foreach (bool bTwoZones in new[] { false, true })
+            {
+                var kernel = new BrivaLio.KernelEnEV09();
+                DIN18599Building b = SmallHouse(kernel.NewBuilding);
+                b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
+                if (bTwoZones)
+                {
+                    P0Zone z = b.NewZone("Z2", "Büro 2");
+                    z.Geometry.fA_NGF = 100f; z.Geometry.fV_e = 400f; z.Geometry.fV_design = 300f; z.Geometry.fh_G = 3f; z.Geometry.sn_G = 1;
+                    z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+                    P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
+                    b.GetZone("Z1").ConstructionElements.Remove("Boden");
+                    z.ConstructionElements.Add("Boden", floor);
+                    floor.strAdjacentZoneID1 = "Z2";
+                    P58EmissionComponent emission = b.GetCircuitHeatWater("HC1").NewEmissionHeatWater("HC1_E2", "Übergabe Büro 2");
+                    emission.strEmissionID = "HE1"; emission.strIDLink = "Z2";
+                }
+
+                DIN18599Building reference = kernel.CalculateForEnEV09(b);
+                Assert.NotNull(reference);
+                foreach (var (results, carriers) in new[] { (b.ResultsEnEV09.NonResidential.FinalEnergy_Exist, b.ResultsEnEV09.NonResidential.htFinalEnergyByEnergySource_Exist),
+                    (reference.ResultsEnEV09.NonResidential.FinalEnergy_Reference, reference.ResultsEnEV09.NonResidential.htFinalEnergyByEnergySource_Reference) })
+                {
+                    float fValue = 0f, fHeating = 0f;
+                    foreach (EnEV.ResultsEnEVEnergySummaryFinalEnergy carrier in carriers.Values)
+                    {
+                        fValue += carrier.fValue; fHeating += carrier.Heating.fValue;
+                    }
+                    Assert.True(fHeating > 0f);
+                    Assert.Equal(fValue, results.fValue, 0);
+                    Assert.Equal(fHeating, results.fHeating, 0);
+                }
+            }
+        }
+
+        // Two boilers on biogas with a bio share of 60 % heat the house side by side: GEG 2024's report gives the
+        // biogas share of their heat, 0.6 (the shares of the boilers were added up to 1.2).
+        [Fact]
+        public void GEG24GivesTheBiogasShareOfTwoBiogasBoilers()
+        {
+            var kernel = new TalveLio.KernelGEG24();
+            DIN18599Building b = SmallHouse(kernel.NewBuilding);
+            b.GetEnergySource("id_Biomass_BioGas").fa_bio = 0.6f;
+            P5HeatGenerationUnit unit = b.GetUnitHeating("HU1");
+            unit.Generators.Add(NewBoiler(b, "HU1_B2"));
+            unit.enumMultiGeneratorPrinciple = (short)P58Enums.HgMultiGeneratorPrinciple.Parallel;
+            foreach (P58HeatGeneratorComponent boiler in unit.Generators)
+                boiler.strEnergySource = "id_Biomass_BioGas";
+
+            Assert.NotNull(kernel.CalculateForGEG24(b));
+            var renewables = b.ResultsGEG20.Residential.UseOfRenewableEnergies;
+            Assert.Equal(2, renewables.ResultsGEG24HeatGeneration.FindAll(r => r.fQ_outg_h > 0f).Count);
+            Assert.True(renewables.ResultsGEG24.bSimpleResult);
+            Assert.Equal(0.6f, renewables.ResultsGEG24.fSimpleBiogasBiooilRatioHeating, 3);
+        }
     }
 }
