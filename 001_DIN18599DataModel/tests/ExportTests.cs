@@ -444,5 +444,15 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.NahFernwaermeausKWKfossilerBrennstoff, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(b.GetEnergySource("id_CoGen_Fossil")));
             Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.NahFernwaermeausKWKerneuerbarerBrennstoff, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(b.GetEnergySource("id_CoGen_Renewable")));
         }
+
+        // A user-defined carrier of the biomass category (solid biomass) is wood in the EnEV and GEG 2020 control files, as
+        // in the GEG 2023/2024 files and as the standard biomass carriers are (it was biogas).
+        [Fact]
+        public void ControlFilesReportAUserDefinedBiomassCarrierAsWood()
+        {
+            var biomass = new DIN18599MethodParameters.P1Navigator.P1EnergySource { enCategory = DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass };
+            Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.Holz, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(biomass));
+            Assert.Equal(Kontrollsystem_GEG_2020.Energietraegerenum.Holz, TorlaFen.Utilities.TransferBuildingDataGEG.GetEnergySource(biomass));
+        }
     }
 }

@@ -1514,7 +1514,7 @@ namespace TorlaFen.Utilities
 					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas:
 						return Energietraegerenum.Biogas;
 					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass:
-						return Energietraegerenum.Biogas;
+						return Energietraegerenum.Holz;
 					case DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil:
 						return Energietraegerenum.Biooel;
 					case DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration:

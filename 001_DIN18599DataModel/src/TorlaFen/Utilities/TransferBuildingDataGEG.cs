@@ -1355,7 +1355,7 @@ namespace TorlaFen.Utilities
                     case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biogas:
                         return Energietraegerenum.Biogas;
                     case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biomass:
-                        return Energietraegerenum.Biogas;
+                        return Energietraegerenum.Holz;
                     case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.Biooil:
                         return Energietraegerenum.Biooel;
                     case (short)DIN18599DataModel.DIN18599Enumerations.P1Enums.CategoryEnergySource.DistrictHeating_Cogeneration:
