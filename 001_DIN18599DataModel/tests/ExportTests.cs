@@ -454,5 +454,51 @@ namespace DIN18599DataModel.Tests
             Assert.Equal(TorlaFen.DataModel.EnEV.Energietraegerenum.Holz, TorlaFen.Utilities.TransferBuildingDataEnEV.GetEnergySource(biomass));
             Assert.Equal(Kontrollsystem_GEG_2020.Energietraegerenum.Holz, TorlaFen.Utilities.TransferBuildingDataGEG.GetEnergySource(biomass));
         }
+
+        // The office's electric compression chiller is reported with electricity as its carrier in the EnEV 2013 and GEG
+        // 2020/2023/2024 control files (the carrier was always process waste heat, beside the electricity's factor).
+        [Fact]
+        public void ControlFilesReportTheChillersOwnCarrier()
+        {
+            DIN18599Building Office(Func<string, string, DIN18599Building> newBuilding)
+            {
+                DIN18599Building b = KernelTests.SmallHouse(newBuilding);
+                KernelTests.AddOfficeLighting(b, true);
+                KernelTests.AddChiller(b, false);
+                return b;
+            }
+            string Carrier(XDocument doc) => (string)doc.Descendants().Single(e => e.Name.LocalName == "Kaelteanlage").Elements().Single(e => e.Name.LocalName == "Energietraeger");
+
+            var kernel13 = new VelvaFen.KernelEnEV13();
+            DIN18599Building b13 = Office(kernel13.NewBuilding);
+            P0ConstructionElement floor = b13.GetZone("Z1").GetConstructionElement("Boden");   // EnEV 2013 asks the cooled zone's ground value
+            floor.HeatTransferToGroundProperty = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+            floor.HeatTransferToGroundProperty_ReferenceBuilding = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+            Assert.NotNull(kernel13.CalculateForEnEV13(b13));
+            var export13 = new TorlaFen.CreateCertificateEnEV();
+            var data13 = export13.CreateCertificateDataObjectFromBuildingNonResidential(b13);
+            Assert.Equal("allgemeiner Strommix", Carrier(WriteAndValidate(f => export13.WriteCertificateXML(data13, f), export13.ValidateCertificateXml, export13.GetDetailErrors)));
+
+            var kernel20 = new TalveLio.KernelGEG20();
+            DIN18599Building b20 = Office(kernel20.NewBuilding);
+            Assert.NotNull(kernel20.CalculateForGEG20AndUseOfRenewables(b20));
+            var export20 = new TorlaFen.CreateCertificateGEG();
+            var data20 = export20.CreateCertificateDataObjectFromBuildingNonResidential(b20);
+            Assert.Equal("Strom netzbezogen", Carrier(WriteAndValidate(f => export20.WriteCertificateXML(data20, f), export20.ValidateCertificateXml, export20.GetDetailErrors)));
+
+            var kernel23 = new TalveLio.KernelGEG23();
+            DIN18599Building b23 = Office(kernel23.NewBuilding);
+            Assert.NotNull(kernel23.CalculateForGEG23AndUseOfRenewables(b23));
+            var export23 = new TorlaFen.CreateCertificateGEG23();
+            var data23 = export23.CreateCertificateDataObjectFromBuildingNonResidential(b23);
+            Assert.Equal("Strom netzbezogen", Carrier(WriteAndValidate(f => export23.WriteCertificateXML(data23, f), export23.ValidateCertificateXml, export23.GetDetailErrors)));
+
+            var kernel24 = new TalveLio.KernelGEG24();
+            DIN18599Building b24 = Office(kernel24.NewBuilding);
+            Assert.NotNull(kernel24.CalculateForGEG24(b24));
+            var export24 = new TorlaFen.CreateCertificateGEG24();
+            var data24 = export24.CreateCertificateDataObjectFromBuildingNonResidential(b24);
+            Assert.Equal("Strom netzbezogen", Carrier(WriteAndValidate(f => export24.WriteCertificateXML(data24, f), export24.ValidateCertificateXml, export24.GetDetailErrors)));
+        }
     }
 }

@@ -414,10 +414,9 @@ namespace TorlaFen.Utilities
 					pCool.KaelteerzeugerBaujahr = pCGC.Generator.sGeneratorAge.ToString();
 
 					pCool.Anzahlbaugleiche = 1;
-					// The carrier is fixed to process waste heat for every cooling unit. The
-					// primary-energy factor is still read from the component's own source.
-					pCool.Energietraeger = Energietraegerenum.AbwaermeausProzessen; 
+					// The carrier and the primary-energy factor are read from the component's own source.
 					DIN18599MethodParameters.P1Navigator.P1EnergySource pEnergySource = pBuilding.GetEnergySource(pCGC.strEnergySource);
+					pCool.Energietraeger = GetEnergySource(pEnergySource);
 					pCool.Primaerenergiefaktor = Utilities.dec(pEnergySource.ff_p_notRenewable, 2);
 					lHeating.Add(pCool);
 				}

@@ -721,10 +721,9 @@ namespace TorlaFen.Utilities
                     oDaten.Nennkaelteleistung = (int)Math.Round(oUnitDaten.OperatingData.fQdot_c_x_max);
                     oDaten.KaelteerzeugerBaujahr = oCooler.Generator.sGeneratorAge.ToString();
                     oDaten.Anzahlbaugleiche = 1;
-                    // The carrier is always reported as process waste heat. The primary energy
-                    // factor, however, comes from the generator's actual carrier.
-                    oDaten.Energietraeger = Energietraegerenum.AbwaermeausProzessenprod;
+                    // The carrier and the primary energy factor come from the generator's actual carrier.
                     P1EnergySource pES = pBuilding.GetEnergySource(oCooler.strEnergySource);
+                    oDaten.Energietraeger = GetEnergySource(pES);
                     oDaten.Primaerenergiefaktor = Utilities.dec(pES.ff_p_notRenewable, 2);
                     lstDaten.Add(oDaten);
                 }

@@ -627,12 +627,9 @@ namespace TorlaFen.Utilities
                     oSystem.KaelteerzeugerBaujahr = oGen.Generator.sGeneratorAge.ToString();
                     oSystem.Anzahlbaugleiche = 1;
 
-                    // The carrier is fixed to process waste heat for every chiller. The looked-up
-                    // energy source below affects only the primary energy factor.
-                    oSystem.Energietraeger = Kontrollsystem_GEG_2023.Energietraegerenum.AbwaermeausProzessenprod;
-
-
+                    // The carrier and the primary energy factor come from the chiller's energy source.
                     DIN18599DataModel.DIN18599MethodParameters.P1Navigator.P1EnergySource pES = pBuilding.GetEnergySource(oGen.strEnergySource);
+                    oSystem.Energietraeger = GetEnergySource(pES);
                     // The energy source is not checked for null here.
                     oSystem.Primaerenergiefaktor = Utilities.dec(pES.ff_p_notRenewable, 2);
 

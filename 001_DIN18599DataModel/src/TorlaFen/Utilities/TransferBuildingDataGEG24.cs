@@ -746,10 +746,9 @@ namespace TorlaFen.Utilities
                     kaelteanlagenDaten.Nennkaelteleistung = (int)Math.Round(unit.OperatingData.fQdot_c_x_max);
                     kaelteanlagenDaten.KaelteerzeugerBaujahr = "" + gen.Generator.sGeneratorAge;
                     kaelteanlagenDaten.Anzahlbaugleiche = 1;
-                    // The carrier is always the waste-heat value, whatever the source; the primary
-                    // energy factor still comes from the generator's own source.
-                    kaelteanlagenDaten.Energietraeger = Energietraegerenum.AbwaermeausProzessenprod;
+                    // The carrier and the primary energy factor come from the generator's own source.
                     var source = pBuilding.GetEnergySource(gen.strEnergySource);
+                    kaelteanlagenDaten.Energietraeger = GetEnergySource(source);
                     kaelteanlagenDaten.Primaerenergiefaktor = Utilities.dec(source.ff_p_notRenewable, 2);
                     listKaelteanlageDaten.Add(kaelteanlagenDaten);
                 }
