@@ -500,5 +500,19 @@ namespace DIN18599DataModel.Tests
             var data24 = export24.CreateCertificateDataObjectFromBuildingNonResidential(b24);
             Assert.Equal("Strom netzbezogen", Carrier(WriteAndValidate(f => export24.WriteCertificateXML(data24, f), export24.ValidateCertificateXml, export24.GetDetailErrors)));
         }
+
+        // The renovation roadmap rates the heat emission of a radiator that is no certified product at a surface
+        // temperature difference up to 0.9 K yellow; only a certified one up to 0.5 K is green (both were green).
+        [Fact]
+        public void RenovationRoadmapRatesAnUncertifiedEmissionUpTo09KYellow()
+        {
+            DIN18599Building b = KernelTests.SmallHouse(new TalveLio.KernelGEG23().NewBuilding);
+            var emission = (P58HeatingDHWSystems.P5HeatEmissionComponent)((P58HeatingDHWSystems.P5HeatWaterCircuit)b.CircuitHeatWater.Values.Cast<object>().Single()).Emissions.Cast<object>().Single();
+            emission.fDeltaTheta.ctr_1 = 0.7f;
+            Assert.Equal(TorlaFen.Utilities.TransferBuildingDataSFP.ClassYellow, TorlaFen.Utilities.TransferBuildingDataSFP.Calculate_heizung_uebergaben(b));
+            ((P58HeatingDHWSystems.P5EmissionData)emission.Emission).bCertifiedProduct = true;
+            emission.fDeltaTheta.ctr_1 = 0.5f;
+            Assert.Equal(TorlaFen.Utilities.TransferBuildingDataSFP.ClassGreen, TorlaFen.Utilities.TransferBuildingDataSFP.Calculate_heizung_uebergaben(b));
+        }
     }
 }

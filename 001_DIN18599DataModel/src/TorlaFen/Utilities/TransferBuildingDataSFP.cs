@@ -528,9 +528,9 @@ namespace TorlaFen.Utilities
                 {
                     if ((emissionc.Emission is P5EmissionData) && (emissionc.Emission as P5EmissionData).bCertifiedProduct)
                     {
-                        // Units marked as certified products reach the best mark only at a surface
-                        // temperature difference of 0.5 or less, while uncertified units reach it
-                        // at 0.9 or less. Above 1.4 both get the worst mark.
+                        // Only units marked as certified products reach the best mark, at a surface
+                        // temperature difference of 0.5 or less; uncertified units at 0.9 or less get
+                        // the middle mark (yellow). Above 1.4 both get the worst mark.
                         if (emissionc.fDeltaTheta.ctr_1 <= 0.5f)
                         {
                             marking += 1f;
@@ -548,7 +548,7 @@ namespace TorlaFen.Utilities
                     {
                         if (emissionc.fDeltaTheta.ctr_1 <= 0.9f)
                         {
-                            marking += 1f;
+                            marking += 4f;
                         }
                         else if (emissionc.fDeltaTheta.ctr_1 <= 1.4f)
                         {
