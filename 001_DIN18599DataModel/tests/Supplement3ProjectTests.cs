@@ -61,5 +61,29 @@ namespace DIN18599DataModel.Tests
             Assert.Null(new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building(building));
             Assert.Null(new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(building));
         }
+
+        // Beside the calculated house a zone neither heated nor cooled and without lighting: both mappings note it
+        // as unconditioned and without lighting (the test was inverted: it counted as lit).
+        [Fact]
+        public void MappingsNoteAnUnconditionedZoneWithoutLightingAsUnlit()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            var b = KernelTests.SmallHouse(kernel.NewBuilding);
+            var z = b.NewZone("Z2", "Lager");
+            z.Geometry.fA_NGF = 50f; z.Geometry.fV_e = 200f; z.Geometry.fV_design = 150f; z.Geometry.fh_G = 2.5f; z.Geometry.sn_G = 1;
+            z.BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
+            z.ZoneVentilation.enumAirTightness = (short)DIN18599DataModel.DIN18599Enumerations.P2Enums.AirTightness.Category_II;
+            z.enConditioningByStaticSystems = DIN18599DataModel.DIN18599Enumerations.P2Enums.ConditioningStatic.NotConditionioned;
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(z.P4LightingResults.Q_l_f.fValue < 0.1f);
+
+            foreach (CyvaNo.Supplement3Project project in new[] { new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building(b),
+                new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(b) })
+            {
+                CyvaNo.ZoneCharateristics zone = project.Building.Zones.Find(x => x.ObjectID == "Z2").Charateristics;
+                Assert.True(zone.notConditioned);
+                Assert.False(zone.hasLighting);
+            }
+        }
     }
 }

@@ -109,7 +109,7 @@ namespace AlveRel
                     zone.Charateristics.notConditioned = true;
                     zone.Charateristics.hasVentilation = dinZone.ResultsParameterZone.IsVentilated;
                     zone.Charateristics.hasDHW = dinZone.ResultsParameterZone.HasDHWDemand;
-                    zone.Charateristics.hasLighting = (dinZone.P4LightingResults.Q_l_f.fValue < 1f);
+                    zone.Charateristics.hasLighting = (dinZone.P4LightingResults.Q_l_f.fValue > 0.1f);
                     if (dinZone.ResultsParameterZone.IsVentilated)
                     {
                         zone.Charateristics.hasVentilation = true;

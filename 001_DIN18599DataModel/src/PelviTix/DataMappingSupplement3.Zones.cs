@@ -122,7 +122,7 @@ namespace PelviTix
 					zone.Charateristics.notConditioned = true;
 					zone.Charateristics.hasVentilation = P0Zone.ResultsParameterZone.IsVentilated;
 					zone.Charateristics.hasDHW = P0Zone.ResultsParameterZone.HasDHWDemand;
-					zone.Charateristics.hasLighting = (P0Zone.P4LightingResults.Q_l_f.fValue < 1f);
+					zone.Charateristics.hasLighting = (P0Zone.P4LightingResults.Q_l_f.fValue > 0.1f);
 					bool isVentilated = P0Zone.ResultsParameterZone.IsVentilated;
 					if (isVentilated)
 					{
