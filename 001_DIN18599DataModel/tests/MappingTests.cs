@@ -99,5 +99,26 @@ namespace DIN18599DataModel.Tests
                 () => new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(null)).InnerException);
             Assert.Throws<TorlaFen.OutputTemplateException>(() => new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building(null));
         }
+
+        // The calculated house heats its rooms with gas and its water with wood: the building's other energy
+        // sources hold both carriers, as its zone's do (each source replaced the one before: only the last was left).
+        [Fact]
+        public void TheBuildingsOtherEnergySourcesHoldEachIncomingCarrier()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddHotWater(b, false);
+            ((P58HeatGeneratorComponent)b.GetUnitDHW("WU1").Generators[0]).strEnergySource = "id_Wood";
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+
+            foreach (Func<DIN18599Building, Supplement3Project> map in new Func<DIN18599Building, Supplement3Project>[] {
+                new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building, new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building })
+            {
+                Building building = map(b).Building;
+                EnergyResultsWithSharesAndListOfEnergyCarriers other = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute;
+                Assert.Equal(2, other.ByEnergyCarrier.Count);
+                Assert.Equal(building.Zones[0].EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute.Total, other.Total, 1);
+            }
+        }
     }
 }

@@ -286,56 +286,55 @@ namespace AlveRel
                         IsSourceIn = true;
                         if (energySource.enCategory == CategoryEnergySource.Electrical)
                         {
-                            // Each matching source creates new category objects. With several
-                            // sources of one category, only the values of the last one in
-                            // enumeration order remain.
-                            building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
-                            building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                            building.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            // The category objects are created only when missing. With several
+                            // sources of one category, their values add up there.
+                            building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand ?? new EnergyResult();
+                            building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.CO2.ElectricalEnergyDemand = building.EnergyResults.CO2.ElectricalEnergyDemand ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                            ergys = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                            pEns = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                            Co2 = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            ergys = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                            pEns = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            Co2 = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                             if (ergys == null)
                                 continue;
 
-                            // A fresh ByEnergyCarrier list is attached before mapping, so the
-                            // carrier list holds only this source's entries.
-                            var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                            // A ByEnergyCarrier list is attached when missing, so the carrier list
+                            // holds an entry for each source of the category.
+                            var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = ergys.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
                             // The primary energy and CO2 results are mapped in one call, each with
                             // its own carrier list and its own conversion factor.
-                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = pEns.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = Co2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
 
-                            building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = new EnergyResult();
-                            building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                            building.EnergyResults.CO2.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn ?? new EnergyResult();
+                            building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.CO2.ElectricalEnergyIn = building.EnergyResults.CO2.ElectricalEnergyIn ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                            ergys = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                            pEns = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                            Co2 = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            ergys = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                            pEns = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            Co2 = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                             if (ergys == null)
                                 continue;
 
-                            enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                            enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = ergys.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = pEns.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = Co2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                         }
                         else
                         {
-                            building.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
-                            building.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                            building.EnergyResults.CO2.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.DeliveredEnergy.OtherEnergySources = building.EnergyResults.DeliveredEnergy.OtherEnergySources ?? new EnergyResult();
+                            building.EnergyResults.PrimaryEnergy.OtherEnergySources = building.EnergyResults.PrimaryEnergy.OtherEnergySources ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.CO2.OtherEnergySources = building.EnergyResults.CO2.OtherEnergySources ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                            ergys = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                            pEns = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                            Co2 = building.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            ergys = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                            pEns = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            Co2 = building.EnergyResults.CO2.OtherEnergySources.Absolute = building.EnergyResults.CO2.OtherEnergySources.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                             if (ergys == null)
                                 continue;
 
-                            var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                            var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = ergys.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                            PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = pEns.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = Co2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                         }
                         break;
 
@@ -346,36 +345,36 @@ namespace AlveRel
                         // containing "Electrical", not by enCategory as in the fed-in branch.
                         if (energySource.strObjectID.Contains("Electrical"))
                         {
-                            building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = new EnergyResult();
-                            building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                            building.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced ?? new EnergyResult();
+                            building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.CO2.ElectricalEnergyProduced = building.EnergyResults.CO2.ElectricalEnergyProduced ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                            ergys = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                            pEns = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                            Co2 = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            ergys = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                            pEns = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            Co2 = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                             if (ergys != null)
                             {
-                                var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                                var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = ergys.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = pEns.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = Co2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                             }
                         }
                         else
                         {
                             // Every produced source whose ID does not contain "Electrical" is
                             // reported under ProducedAndUsedThermalEnergies.
-                            building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
-                            building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                            building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResult();
+                            building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                            building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                            ergys = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                            pEns = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                            Co2 = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            ergys = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                            pEns = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                            Co2 = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                             if (ergys != null)
                             {
-                                var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
-                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
+                                var enshares = PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(ergys.ByEnergyCarrier = ergys.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), ergys, fEnergyHSSource, 1);
+                                PelviTix.Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(pEns.ByEnergyCarrier = pEns.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), pEns, Co2.ByEnergyCarrier = Co2.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), Co2, fEnergyHSSource, primaryConversionFactor, CO2ConversionFactor);
                             }
                         }
 

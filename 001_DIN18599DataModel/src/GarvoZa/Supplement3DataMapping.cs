@@ -182,9 +182,8 @@ namespace GarvoZa
                 float fPrimaryFactor = 0f;
                 float fCO2Factor = 0f;
                 // Each final energy entry is written into one report slot, chosen by its direction
-                // (In or Produced) and its carrier. Each matching entry creates a new container
-                // for its slot. So when several sources map to the same slot, only the last one
-                // processed is kept.
+                // (In or Produced) and its carrier. A slot's container is created only when it
+                // is missing, so several sources that map to the same slot add up there.
                 foreach (P1FinalEnergyValues Finalenergy in _P1Building.FinalEnergyHs.FinalEnergyByEnergySource.Values)
                 {
                     electricalenergyproduced = null;
@@ -216,39 +215,39 @@ namespace GarvoZa
                             // the In slot with the energy-in helpers.
                             if (energysource.enCategory == CategoryEnergySource.Electrical)
                             {
-                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
-                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultConversion();
-                                this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultConversion();
-                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionAndEnergyCarriers();
-                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand ?? new EnergyResult();
+                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand ?? new EnergyResultConversion();
+                                this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand ?? new EnergyResultConversion();
+                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
                                 if (electricalenergyproduced == null) continue;
-                                EnergyResultMappingHelper.AssignElectricalDemandWithShares(electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
-                                EnergyResultMappingHelper.AssignElectricalDemandConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
-                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn = new EnergyResult();
-                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultConversion();
-                                this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn = new EnergyResultConversion();
-                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = new EnergyResultConversionAndEnergyCarriers();
-                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                                EnergyResultMappingHelper.AssignElectricalDemandWithShares(electricalenergyproduced.ByEnergyCarrier = electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
+                                EnergyResultMappingHelper.AssignElectricalDemandConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = primaryenergyelectricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = CO2electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
+                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn ?? new EnergyResult();
+                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn ?? new EnergyResultConversion();
+                                this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn ?? new EnergyResultConversion();
+                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn.Absolute = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyIn.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyIn.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
                                 if (electricalenergyproduced != null)
                                 {
-                                    EnergyResultMappingHelper.AssignEnergyInWithShares(electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
-                                    EnergyResultMappingHelper.AssignEnergyInConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
+                                    EnergyResultMappingHelper.AssignEnergyInWithShares(electricalenergyproduced.ByEnergyCarrier = electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
+                                    EnergyResultMappingHelper.AssignEnergyInConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = primaryenergyelectricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = CO2electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
                                 }
                             }
                             else
                             {
-                                this._Suppl3Building.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
-                                this._Suppl3Building.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultConversion();
-                                this._Suppl3Building.EnergyResults.CO2.OtherEnergySources = new EnergyResultConversion();
-                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionAndEnergyCarriers();
-                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                                this._Suppl3Building.EnergyResults.DeliveredEnergy.OtherEnergySources = this._Suppl3Building.EnergyResults.DeliveredEnergy.OtherEnergySources ?? new EnergyResult();
+                                this._Suppl3Building.EnergyResults.PrimaryEnergy.OtherEnergySources = this._Suppl3Building.EnergyResults.PrimaryEnergy.OtherEnergySources ?? new EnergyResultConversion();
+                                this._Suppl3Building.EnergyResults.CO2.OtherEnergySources = this._Suppl3Building.EnergyResults.CO2.OtherEnergySources ?? new EnergyResultConversion();
+                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = this._Suppl3Building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = this._Suppl3Building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.OtherEnergySources.Absolute = this._Suppl3Building.EnergyResults.CO2.OtherEnergySources.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
                                 if (electricalenergyproduced != null)
                                 {
-                                    EnergyResultMappingHelper.AssignEnergyInWithShares(electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
-                                    EnergyResultMappingHelper.AssignEnergyInConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
+                                    EnergyResultMappingHelper.AssignEnergyInWithShares(electricalenergyproduced.ByEnergyCarrier = electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
+                                    EnergyResultMappingHelper.AssignEnergyInConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = primaryenergyelectricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = CO2electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
                                 }
                             }
                             break;
@@ -259,30 +258,30 @@ namespace GarvoZa
                             // source is reported as thermal energy that is produced and used.
                             if (energysource.strObjectID.Contains("Electrical"))
                             {
-                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced = new EnergyResult();
-                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultConversion();
-                                this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultConversion();
-                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionAndEnergyCarriers();
-                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced ?? new EnergyResult();
+                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced ?? new EnergyResultConversion();
+                                this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyProduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyProduced ?? new EnergyResultConversion();
+                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute = this._Suppl3Building.EnergyResults.DeliveredEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = this._Suppl3Building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = this._Suppl3Building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
                                 if (electricalenergyproduced != null)
                                 {
-                                    EnergyResultMappingHelper.AssignProducedWithShares(electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
-                                    EnergyResultMappingHelper.AssignProducedConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
+                                    EnergyResultMappingHelper.AssignProducedWithShares(electricalenergyproduced.ByEnergyCarrier = electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
+                                    EnergyResultMappingHelper.AssignProducedConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = primaryenergyelectricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = CO2electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
                                 }
                             }
                             else
                             {
-                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
-                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
-                                this._Suppl3Building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultConversion();
-                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultWithShareAndEnergyCarriers();
-                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionAndEnergyCarriers();
-                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionAndEnergyCarriers();
+                                this._Suppl3Building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = this._Suppl3Building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResult();
+                                this._Suppl3Building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = this._Suppl3Building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
+                                this._Suppl3Building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = this._Suppl3Building.EnergyResults.CO2.ProducedAndUsedThermalEnergies ?? new EnergyResultConversion();
+                                electricalenergyproduced = this._Suppl3Building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = this._Suppl3Building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultWithShareAndEnergyCarriers();
+                                primaryenergyelectricalenergyproduced = this._Suppl3Building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = this._Suppl3Building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
+                                CO2electricalenergyproduced = this._Suppl3Building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = this._Suppl3Building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionAndEnergyCarriers();
                                 if (electricalenergyproduced != null)
                                 {
-                                    EnergyResultMappingHelper.AssignProducedWithShares(electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
-                                    EnergyResultMappingHelper.AssignProducedConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
+                                    EnergyResultMappingHelper.AssignProducedWithShares(electricalenergyproduced.ByEnergyCarrier = electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), electricalenergyproduced, Finalenergy, 1f);
+                                    EnergyResultMappingHelper.AssignProducedConversion(primaryenergyelectricalenergyproduced.ByEnergyCarrier = primaryenergyelectricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), primaryenergyelectricalenergyproduced, CO2electricalenergyproduced.ByEnergyCarrier = CO2electricalenergyproduced.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), CO2electricalenergyproduced, Finalenergy, fPrimaryFactor, fCO2Factor);
                                 }
                             }
                             break;

@@ -239,57 +239,56 @@ namespace PelviTix
 
                     switch (finalEnergyValue.enTypeOfEnergySource)
                     {
-                        // A purchased carrier fills its own result slots. Every block is created
-                        // fresh here, so if two purchased electrical carriers appear, the later
-                        // one replaces the earlier. Only the last carrier of each kind stays in
-                        // the result.
+                        // A purchased carrier fills its own result slots. A block is created only
+                        // when it is missing, so two purchased electrical carriers add up in the
+                        // same block, each with its own entry in ByEnergyCarrier.
                         case P1Enums.TypeOfEnergySource.In:
                             Demand = true;
                             if (energySource.enCategory == P1Enums.CategoryEnergySource.Electrical)
                             {
-                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = new EnergyResult();
-                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                building.EnergyResults.CO2.ElectricalEnergyDemand = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand ?? new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ElectricalEnergyDemand = building.EnergyResults.CO2.ElectricalEnergyDemand ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
                                 // The chained assignments fill the output model and keep a local
                                 // handle in one step. The helper calls below then write into the
                                 // same objects that end up in building.
-                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute = building.EnergyResults.DeliveredEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute = building.EnergyResults.PrimaryEnergy.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute = building.EnergyResults.CO2.ElectricalEnergyDemand.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                                 if (DeliEnergySum != null)
                                 {
                                     // Electrical demand is mapped with the demand-sum helpers. The
                                     // plain "in" block below uses the ordinary sum helpers on the
                                     // same final-energy value, so the two blocks can differ.
-                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalAfterDistribution(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalAfterDistribution(DeliEnergySum.ByEnergyCarrier = DeliEnergySum.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
-                                    Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>(), PrimarySum, CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(), CO2Sum, finalEnergyValue, dblConversionP, dblConversionCO2);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierFinalToFinalConversion(PrimarySum.ByEnergyCarrier = PrimarySum.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), PrimarySum, CO2Sum.ByEnergyCarrier = CO2Sum.ByEnergyCarrier ?? new List<EnergyResultsConversion>(), CO2Sum, finalEnergyValue, dblConversionP, dblConversionCO2);
                                 }
 
                                 // Grid-drawn electricity is mapped after the demand block. Its
                                 // Total is subtracted from the demand Total further down to get
                                 // the self-used share.
-                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = new EnergyResult();
-                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                building.EnergyResults.CO2.ElectricalEnergyIn = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn ?? new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ElectricalEnergyIn = building.EnergyResults.CO2.ElectricalEnergyIn ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyIn.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute = building.EnergyResults.PrimaryEnergy.ElectricalEnergyIn.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute = building.EnergyResults.CO2.ElectricalEnergyIn.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
 
                                 if (DeliEnergySum != null)
                                 {
-                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(DeliEnergySum.ByEnergyCarrier = DeliEnergySum.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
-                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    PrimarySum.ByEnergyCarrier = PrimarySum.ByEnergyCarrier ?? new List<EnergyResultsConversion>();
                                     Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
-                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum.ByEnergyCarrier = CO2Sum.ByEnergyCarrier ?? new List<EnergyResultsConversion>(),
                                         CO2Sum,
                                         finalEnergyValue,
                                         dblConversionP,
@@ -298,25 +297,25 @@ namespace PelviTix
                             }
                             else
                             {
-                                building.EnergyResults.DeliveredEnergy.OtherEnergySources = new EnergyResult();
-                                building.EnergyResults.PrimaryEnergy.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                building.EnergyResults.CO2.OtherEnergySources = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.OtherEnergySources = building.EnergyResults.DeliveredEnergy.OtherEnergySources ?? new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.OtherEnergySources = building.EnergyResults.PrimaryEnergy.OtherEnergySources ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.OtherEnergySources = building.EnergyResults.CO2.OtherEnergySources ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = building.EnergyResults.CO2.OtherEnergySources.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute = building.EnergyResults.PrimaryEnergy.OtherEnergySources.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.OtherEnergySources.Absolute = building.EnergyResults.CO2.OtherEnergySources.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                                 if (DeliEnergySum != null)
                                 {
-                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinal(DeliEnergySum.ByEnergyCarrier = DeliEnergySum.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
 
-                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    PrimarySum.ByEnergyCarrier = PrimarySum.ByEnergyCarrier ?? new List<EnergyResultsConversion>();
                                     Lorrevio.AddSummaryOfOneEnergyCarrierInFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
-                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum.ByEnergyCarrier = CO2Sum.ByEnergyCarrier ?? new List<EnergyResultsConversion>(),
                                         CO2Sum,
                                         finalEnergyValue,
                                         dblConversionP, dblConversionCO2);
@@ -334,24 +333,24 @@ namespace PelviTix
                             // goes to produced and used thermal energy.
                             if (energySource.strObjectID.Contains("Electrical"))
                             {
-                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = new EnergyResult();
-                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                building.EnergyResults.CO2.ElectricalEnergyProduced = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced ?? new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ElectricalEnergyProduced = building.EnergyResults.CO2.ElectricalEnergyProduced ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
-                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute = building.EnergyResults.DeliveredEnergy.ElectricalEnergyEnergyProduced.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute = building.EnergyResults.PrimaryEnergy.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute = building.EnergyResults.CO2.ElectricalEnergyProduced.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
                                 if (DeliEnergySum != null)
                                 {
-                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinal(DeliEnergySum.ByEnergyCarrier = DeliEnergySum.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
-                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    PrimarySum.ByEnergyCarrier = PrimarySum.ByEnergyCarrier ?? new List<EnergyResultsConversion>();
                                     Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
-                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum.ByEnergyCarrier = CO2Sum.ByEnergyCarrier ?? new List<EnergyResultsConversion>(),
                                         CO2Sum,
                                         finalEnergyValue,
                                         dblConversionP,
@@ -360,26 +359,26 @@ namespace PelviTix
                             }
                             else
                             {
-                                building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = new EnergyResult();
-                                building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
-                                building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResult();
+                                building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
+                                building.EnergyResults.CO2.ProducedAndUsedThermalEnergies = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies ?? new EnergyResultAbsoluteOrRelatedToAreaConversion();
 
 
-                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultsWithSharesAndListOfEnergyCarriers();
-                                PrimarySum = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
-                                CO2Sum = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                DeliEnergySum = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute = building.EnergyResults.DeliveredEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultsWithSharesAndListOfEnergyCarriers();
+                                PrimarySum = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute = building.EnergyResults.PrimaryEnergy.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
+                                CO2Sum = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute = building.EnergyResults.CO2.ProducedAndUsedThermalEnergies.Absolute ?? new EnergyResultConversionSharesAndListOfEnergyCarriers();
 
 
                                 if (DeliEnergySum != null)
                                 {
-                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinal(DeliEnergySum.ByEnergyCarrier = new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
+                                    Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinal(DeliEnergySum.ByEnergyCarrier = DeliEnergySum.ByEnergyCarrier ?? new List<EnergyResultsWithShares>(), DeliEnergySum, finalEnergyValue, 1);
 
 
-                                    PrimarySum.ByEnergyCarrier = new List<EnergyResultsConversion>();
+                                    PrimarySum.ByEnergyCarrier = PrimarySum.ByEnergyCarrier ?? new List<EnergyResultsConversion>();
                                     Lorrevio.AddSummaryOfOneEnergyCarrierInFinalProductionToFinalToFinalConversion(
                                         PrimarySum.ByEnergyCarrier,
                                         PrimarySum,
-                                        CO2Sum.ByEnergyCarrier = new List<EnergyResultsConversion>(),
+                                        CO2Sum.ByEnergyCarrier = CO2Sum.ByEnergyCarrier ?? new List<EnergyResultsConversion>(),
                                         CO2Sum,
                                         finalEnergyValue,
                                         dblConversionP,
