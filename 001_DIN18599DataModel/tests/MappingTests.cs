@@ -120,5 +120,33 @@ namespace DIN18599DataModel.Tests
                 Assert.Equal(building.Zones[0].EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute.Total, other.Total, 1);
             }
         }
+
+        // The house's zone, an office or a residential zone, heated, not cooled, by an air handling unit whose coil
+        // the boiler feeds.
+        private static DIN18599Building HouseHeatedByAnAirHandlingUnit(bool bResidential)
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddAirHandlingUnit(b, true);
+            if (bResidential) b.GetZone("Z1").BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(b.GetZone("Z1").ResultsParameterZone.IsHeatedByACSystem);
+            Assert.False(b.GetZone("Z1").ResultsParameterZone.IsCooledByACSystem);
+            return b;
+        }
+
+        // The residential AC cooling balances serve the zones the AC cools: none here (they counted the heated zone).
+        [Fact]
+        public void TheResidentialACCoolingBalancesServeNoZoneThatTheACOnlyHeats()
+        {
+            DIN18599Building b = HouseHeatedByAnAirHandlingUnit(true);
+            foreach (Func<DIN18599Building, Supplement3Project> map in new Func<DIN18599Building, Supplement3Project>[] {
+                new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building, new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building })
+            {
+                Building building = map(b).Building;
+                Assert.Equal(0f, building.CoolingSystem_AC.EnergyBalanceAirRes.TotalServicedArea);
+                Assert.Equal(0f, building.CoolingSystem_AC.EnergyBalanceWaterForACRes.TotalServicedArea);
+            }
+        }
     }
 }

@@ -63,8 +63,8 @@ namespace AlveRel
 
             foreach (P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
-                // Counts zones not flagged non-residential and heated by an AC system.
-                if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsHeatedByACSystem)
+                // Counts zones not flagged non-residential and cooled by an AC system.
+                if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsCooledByACSystem)
                 {
                     totalServicedArea += P0Zone.Geometry.fA_NGF;
                 }
@@ -114,7 +114,7 @@ namespace AlveRel
 
         /// <summary>
         /// Replaces only EnergyBalanceWaterForACRes. The serviced area counts zones not flagged
-        /// non-residential that are heated by an AC system, and the results come from fQ_c_rc.
+        /// non-residential that are cooled by an AC system, and the results come from fQ_c_rc.
         /// </summary>
         void MapCoolingEnergyBalanceWaterForACRes()
         {
@@ -131,7 +131,7 @@ namespace AlveRel
 
             foreach (P0Zone P0Zone in calculatedBuilding.Zones.Values)
             {
-                if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsHeatedByACSystem)
+                if (!P0Zone.ResultsParameterZone.bIsNonResidentialZone && P0Zone.ResultsParameterZone.IsCooledByACSystem)
                 {
                     totalServicedArea += P0Zone.Geometry.fA_NGF;
                 }

@@ -616,11 +616,11 @@ namespace DalveDex
             var totalServicedArea = 0.0f;
             foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
-                // Counts residential zones heated by the AC system, and merges the unit
+                // Counts residential zones cooled by the AC system, and merges the unit
                 // results from fQ_c_rc.
-                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsHeatedByACSystem))
+                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsCooledByACSystem))
                 {
-                    // nicht geheizt
+                    // nicht gekühlt
                     continue;
                 }
 
@@ -690,11 +690,11 @@ namespace DalveDex
             var totalServicedArea = 0.0f;
             foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
-                // Counts zones that are not non-residential and are heated by the AC system, and
+                // Counts zones that are not non-residential and are cooled by the AC system, and
                 // merges the unit results from fQ_c_rc.
-                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsHeatedByACSystem))
+                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsCooledByACSystem))
                 {
-                    // nicht geheizt
+                    // nicht gekühlt
                     continue;
                 }
 

@@ -576,7 +576,7 @@ namespace GarvoZa
 			float fServicedArea = 0;
 			foreach (var bZone in bBuildingResults.Zones.Values)
 			{
-				if (!bZone.ResultsParameterZone.bIsNonResidentialZone && bZone.ResultsParameterZone.IsHeatedByACSystem)
+				if (!bZone.ResultsParameterZone.bIsNonResidentialZone && bZone.ResultsParameterZone.IsCooledByACSystem)
 					fServicedArea += bZone.Geometry.fA_NGF;
 			}
 			HVACEnergyBalance.TotalServicedArea = fServicedArea;

@@ -694,7 +694,7 @@ namespace PelviTix
             hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_conho = 0;
             foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
-                if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
+                if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsCooledByACSystem)
                     a_conho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_conho;
 
@@ -758,7 +758,7 @@ namespace PelviTix
             hvac_aebl.TotalConditionedArea = calculatedBuilding.BuildingAreaAndVolume.AreaVolume_OnlyThermallyConditioned.fA_NGF;
             float a_conho = 0;
             foreach (DIN18599DataModel.P0GeneralModel.P0Zone z in this.calculatedBuilding.Zones.Values)
-                if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsHeatedByACSystem)
+                if (!z.ResultsParameterZone.bIsNonResidentialZone && z.ResultsParameterZone.IsCooledByACSystem)
                     a_conho += z.Geometry.fA_NGF; //Zone must be conditioned
             hvac_aebl.TotalServicedArea = a_conho;
 
