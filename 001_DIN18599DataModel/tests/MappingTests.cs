@@ -148,5 +148,19 @@ namespace DIN18599DataModel.Tests
                 Assert.Equal(0f, building.CoolingSystem_AC.EnergyBalanceWaterForACRes.TotalServicedArea);
             }
         }
+
+        // The boiler that feeds the office's coil is listed in the AC heating with its heating output and share (its
+        // hot water output and share were reported: both 0).
+        [Fact]
+        public void TheACHeatingListsItsGeneratorWithItsHeatingOutput()
+        {
+            DIN18599Building b = HouseHeatedByAnAirHandlingUnit(false);
+            var boiler = (P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0];
+            Assert.True(boiler.fQ_outg_h_g.fValue > 0f);
+
+            Generation generation = Assert.Single(new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(b).Building.HeatingSystemAC.ListGeneration);
+            Assert.Equal(boiler.fQ_outg_h_g.fValue / 150f, generation.BalancingOfGeneratedEnergy.EnergyOutput, 3);
+            Assert.Equal(boiler.fGeneratorFractionHeating.fValue, generation.Integration.Contribution, 3);
+        }
     }
 }

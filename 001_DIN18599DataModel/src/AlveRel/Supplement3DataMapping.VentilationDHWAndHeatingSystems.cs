@@ -451,22 +451,22 @@ namespace AlveRel
 								Prefix = enumCodePrefix.H,
 								Name = unit.strName,
 							},
-							Contribution = generator.fGeneratorFractionDHW.fValue,
+							Contribution = generator.fGeneratorFractionHeating.fValue,
 						},
 						BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
 						{
 							GeneratorLoss = generator.ResultsEnergy.fQ_x.fValue * myEnergyConversionFactor,
-							EnergyOutput = generator.fQ_outg_w_g.fValue * myEnergyConversionFactor,
-							TotalFinalEnergy = (generator.fQ_outg_w_g.fValue + generator.ResultsEnergy.fQ_x.fValue) * myEnergyConversionFactor,
+							EnergyOutput = generator.fQ_outg_h_g.fValue * myEnergyConversionFactor,
+							TotalFinalEnergy = (generator.fQ_outg_h_g.fValue + generator.ResultsEnergy.fQ_x.fValue) * myEnergyConversionFactor,
 							ProducedEnergy = generator.ResultsEnergy.fQ_x_prod.fValue * myEnergyConversionFactor,
-							FinalEnergyIn = (generator.fQ_outg_w_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue) * myEnergyConversionFactor,
+							FinalEnergyIn = (generator.fQ_outg_h_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue) * myEnergyConversionFactor,
 						},
 						EnergyResults = new HVACEnergyResults()
 						{
 							HeatLoss = generator.ResultsEnergy.fQ_x.fValue * myEnergyConversionFactor,
 							AuxiliaryEnergy = generator.ResultsEnergy.fQ_x_aux.fValue * myEnergyConversionFactor,
-							COP = ((generator.fQ_outg_w_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue) > .1f) ? (generator.fQ_outg_w_g.fValue / (generator.fQ_outg_w_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue)) : 0f,
-							ExpenditureNumber = ((generator.fQ_outg_w_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue) > .1f) ? 1.0f / (generator.fQ_outg_w_g.fValue / ((generator.fQ_outg_w_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue))) : 0f,
+							COP = ((generator.fQ_outg_h_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue) > .1f) ? (generator.fQ_outg_h_g.fValue / (generator.fQ_outg_h_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue)) : 0f,
+							ExpenditureNumber = ((generator.fQ_outg_h_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue) > .1f) ? 1.0f / (generator.fQ_outg_h_g.fValue / ((generator.fQ_outg_h_g.fValue + generator.ResultsEnergy.fQ_x.fValue - generator.ResultsEnergy.fQ_x_prod.fValue))) : 0f,
 
 						},
 						TechnicalCharacteristic = new TechnicalCharacteristic()

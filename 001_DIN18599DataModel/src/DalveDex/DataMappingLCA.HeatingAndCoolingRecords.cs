@@ -64,22 +64,22 @@ namespace DalveDex
                                 Prefix = AlsaDex.enumCodePrefix.H,
                                 Name = inputUnit.strName
                             },
-                            Contribution = inputGenerator.fGeneratorFractionDHW.fValue
+                            Contribution = inputGenerator.fGeneratorFractionHeating.fValue
                         },
                         BalancingOfGeneratedEnergy = new AlsaDex.BalancingOfGeneratedEnergy
                         {
                             GeneratorLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
-                            EnergyOutput = inputGenerator.fQ_outg_w_g.fValue * this.inverseConditionedArea,
-                            TotalFinalEnergy = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
+                            EnergyOutput = inputGenerator.fQ_outg_h_g.fValue * this.inverseConditionedArea,
+                            TotalFinalEnergy = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
                             ProducedEnergy = inputGenerator.ResultsEnergy.fQ_x_prod.fValue * this.inverseConditionedArea,
-                            FinalEnergyIn = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
+                            FinalEnergyIn = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
                             HeatLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
                             AuxiliaryEnergy = inputGenerator.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
-                            COP = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (inputGenerator.fQ_outg_w_g.fValue) / (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0f,
-                            ExpenditureNumber = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (inputGenerator.fQ_outg_w_g.fValue / (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0f
+                            COP = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (inputGenerator.fQ_outg_h_g.fValue) / (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0f,
+                            ExpenditureNumber = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (inputGenerator.fQ_outg_h_g.fValue / (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0f
                         },
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {

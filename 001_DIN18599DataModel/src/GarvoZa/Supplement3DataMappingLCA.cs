@@ -196,22 +196,22 @@ namespace GarvoZa
 								Prefix = FenreRia.enumCodePrefix.H,
 								Name = bGenerationUnit.strName
 							},
-							Contribution = bGenerator.fGeneratorFractionDHW.fValue
+							Contribution = bGenerator.fGeneratorFractionHeating.fValue
 						},
 						BalancingOfGeneratedEnergy = new FenreRia.BalancingOfGeneratedEnergy()
 						{
 							GeneratorLoss = bGenerator.ResultsEnergy.fQ_x.fValue * fNormiertAuf,
-							EnergyOutput = bGenerator.fQ_outg_w_g.fValue * fNormiertAuf,
-							TotalFinalEnergy = (bGenerator.fQ_outg_w_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue) * fNormiertAuf,
+							EnergyOutput = bGenerator.fQ_outg_h_g.fValue * fNormiertAuf,
+							TotalFinalEnergy = (bGenerator.fQ_outg_h_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue) * fNormiertAuf,
 							ProducedEnergy = bGenerator.ResultsEnergy.fQ_x_prod.fValue * fNormiertAuf,
-							FinalEnergyIn = (bGenerator.fQ_outg_w_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) * fNormiertAuf
+							FinalEnergyIn = (bGenerator.fQ_outg_h_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) * fNormiertAuf
 						},
 						EnergyResults = new FenreRia.HVACEnergyResults()
 						{
 							HeatLoss = bGenerator.ResultsEnergy.fQ_x.fValue * fNormiertAuf,
 							AuxiliaryEnergy = bGenerator.ResultsEnergy.fQ_x_aux.fValue * fNormiertAuf,
-							COP = (bGenerator.fQ_outg_w_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? bGenerator.fQ_outg_w_g.fValue / (bGenerator.fQ_outg_w_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0,
-							ExpenditureNumber = (bGenerator.fQ_outg_w_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (bGenerator.fQ_outg_w_g.fValue / (bGenerator.fQ_outg_w_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0
+							COP = (bGenerator.fQ_outg_h_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? bGenerator.fQ_outg_h_g.fValue / (bGenerator.fQ_outg_h_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0,
+							ExpenditureNumber = (bGenerator.fQ_outg_h_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (bGenerator.fQ_outg_h_g.fValue / (bGenerator.fQ_outg_h_g.fValue + bGenerator.ResultsEnergy.fQ_x.fValue - bGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0
 						},
 						TechnicalCharacteristic = new FenreRia.TechnicalCharacteristic()
 						{

@@ -239,22 +239,22 @@ namespace PelviTix
                                 Prefix = enumCodePrefix.H,
                                 Name = u.strName
                             },
-                            Contribution = g.fGeneratorFractionDHW.fValue
+                            Contribution = g.fGeneratorFractionHeating.fValue
                         },
                         BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                         {
                             GeneratorLoss = g.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
-                            EnergyOutput = g.fQ_outg_w_g.fValue * this.inverseConditionedArea,
-                            TotalFinalEnergy = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
+                            EnergyOutput = g.fQ_outg_h_g.fValue * this.inverseConditionedArea,
+                            TotalFinalEnergy = (g.fQ_outg_h_g.fValue + g.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
                             ProducedEnergy = g.ResultsEnergy.fQ_x_prod.fValue * this.inverseConditionedArea,
-                            FinalEnergyIn = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
+                            FinalEnergyIn = (g.fQ_outg_h_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
                         },
                         EnergyResults = new HVACEnergyResults()
                         {
                             HeatLoss = g.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
                             AuxiliaryEnergy = g.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
-                            COP = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (g.fQ_outg_w_g.fValue / (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue)) : 0,
-                            ExpenditureNumber = (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (1 / (g.fQ_outg_w_g.fValue / (g.fQ_outg_w_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue))) : 0
+                            COP = (g.fQ_outg_h_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (g.fQ_outg_h_g.fValue / (g.fQ_outg_h_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue)) : 0,
+                            ExpenditureNumber = (g.fQ_outg_h_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (1 / (g.fQ_outg_h_g.fValue / (g.fQ_outg_h_g.fValue + g.ResultsEnergy.fQ_x.fValue - g.ResultsEnergy.fQ_x_prod.fValue))) : 0
                         },
                         TechnicalCharacteristic = new TechnicalCharacteristic()
                         {

@@ -247,15 +247,15 @@ namespace PelviTix
                     hvacGenerator.Integration = new Integration()
                     {
                         IsPartOf = new Designation() { Index = generationUnitNumber, Prefix = enumCodePrefix.H, Name = generationUnit.strName },
-                        Contribution = componentGenerator.fGeneratorFractionDHW.fValue
+                        Contribution = componentGenerator.fGeneratorFractionHeating.fValue
                     };
                     hvacGenerator.BalancingOfGeneratedEnergy = new BalancingOfGeneratedEnergy()
                     {
                         GeneratorLoss = componentGenerator.ResultsEnergy.fQ_x.fValue * m_fConvertEnergyResult,
-                        EnergyOutput = componentGenerator.fQ_outg_w_g.fValue * m_fConvertEnergyResult,
-                        TotalFinalEnergy = (componentGenerator.fQ_outg_w_g.fValue + componentGenerator.ResultsEnergy.fQ_x.fValue) * m_fConvertEnergyResult,
+                        EnergyOutput = componentGenerator.fQ_outg_h_g.fValue * m_fConvertEnergyResult,
+                        TotalFinalEnergy = (componentGenerator.fQ_outg_h_g.fValue + componentGenerator.ResultsEnergy.fQ_x.fValue) * m_fConvertEnergyResult,
                         ProducedEnergy = componentGenerator.ResultsEnergy.fQ_x_prod.fValue * m_fConvertEnergyResult,
-                        FinalEnergyIn = (componentGenerator.fQ_outg_w_g.fValue +
+                        FinalEnergyIn = (componentGenerator.fQ_outg_h_g.fValue +
                                                             componentGenerator.ResultsEnergy.fQ_x.fValue -
                                                             componentGenerator.ResultsEnergy.fQ_x_prod.fValue) * m_fConvertEnergyResult
                     };
@@ -264,17 +264,17 @@ namespace PelviTix
                         HeatLoss = componentGenerator.ResultsEnergy.fQ_x.fValue * m_fConvertEnergyResult,
                         AuxiliaryEnergy = componentGenerator.ResultsEnergy.fQ_x_aux.fValue * m_fConvertEnergyResult,
                         COP =
-                        componentGenerator.fQ_outg_w_g.fValue + componentGenerator.ResultsEnergy.fQ_x.fValue - componentGenerator.ResultsEnergy.fQ_x_prod.fValue > 0.1f ?
-                        componentGenerator.fQ_outg_w_g.fValue /
-                            (componentGenerator.fQ_outg_w_g.fValue +
+                        componentGenerator.fQ_outg_h_g.fValue + componentGenerator.ResultsEnergy.fQ_x.fValue - componentGenerator.ResultsEnergy.fQ_x_prod.fValue > 0.1f ?
+                        componentGenerator.fQ_outg_h_g.fValue /
+                            (componentGenerator.fQ_outg_h_g.fValue +
                             componentGenerator.ResultsEnergy.fQ_x.fValue -
                             componentGenerator.ResultsEnergy.fQ_x_prod.fValue)
                         : 0f,
                         ExpenditureNumber =
-                        componentGenerator.fQ_outg_w_g.fValue + componentGenerator.ResultsEnergy.fQ_x.fValue - componentGenerator.ResultsEnergy.fQ_x_prod.fValue > 0.1f ?
+                        componentGenerator.fQ_outg_h_g.fValue + componentGenerator.ResultsEnergy.fQ_x.fValue - componentGenerator.ResultsEnergy.fQ_x_prod.fValue > 0.1f ?
                         1f /
-                            (componentGenerator.fQ_outg_w_g.fValue /
-                            (componentGenerator.fQ_outg_w_g.fValue +
+                            (componentGenerator.fQ_outg_h_g.fValue /
+                            (componentGenerator.fQ_outg_h_g.fValue +
                             componentGenerator.ResultsEnergy.fQ_x.fValue -
                             componentGenerator.ResultsEnergy.fQ_x_prod.fValue))
                         : 0f
