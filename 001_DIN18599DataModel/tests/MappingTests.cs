@@ -99,5 +99,68 @@ namespace DIN18599DataModel.Tests
                 () => new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(null)).InnerException);
             Assert.Throws<TorlaFen.OutputTemplateException>(() => new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building(null));
         }
+
+        // The calculated house heats its rooms with gas and its water with wood: the building's other energy
+        // sources hold both carriers, as its zone's do (each source replaced the one before: only the last was left).
+        [Fact]
+        public void TheBuildingsOtherEnergySourcesHoldEachIncomingCarrier()
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddHotWater(b, false);
+            ((P58HeatGeneratorComponent)b.GetUnitDHW("WU1").Generators[0]).strEnergySource = "id_Wood";
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+
+            foreach (Func<DIN18599Building, Supplement3Project> map in new Func<DIN18599Building, Supplement3Project>[] {
+                new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building, new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building })
+            {
+                Building building = map(b).Building;
+                EnergyResultsWithSharesAndListOfEnergyCarriers other = building.EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute;
+                Assert.Equal(2, other.ByEnergyCarrier.Count);
+                Assert.Equal(building.Zones[0].EnergyResults.DeliveredEnergy.OtherEnergySources.Absolute.Total, other.Total, 1);
+            }
+        }
+
+        // The house's zone, an office or a residential zone, heated, not cooled, by an air handling unit whose coil
+        // the boiler feeds.
+        private static DIN18599Building HouseHeatedByAnAirHandlingUnit(bool bResidential)
+        {
+            var kernel = new BeldeRen.KernelNavigator2018();
+            DIN18599Building b = KernelTests.SmallHouse(kernel.NewBuilding);
+            KernelTests.AddAirHandlingUnit(b, true);
+            if (bResidential) b.GetZone("Z1").BoundaryCondition.strUserProfileID = "w01_ResidentialBuilding_EFH";
+            Assert.True(kernel.CalculateForDIN18599Ver2018(b) >= 0);
+            Assert.True(b.GetZone("Z1").ResultsParameterZone.IsHeatedByACSystem);
+            Assert.False(b.GetZone("Z1").ResultsParameterZone.IsCooledByACSystem);
+            return b;
+        }
+
+        // The residential AC cooling balances serve the zones the AC cools: none here (they counted the heated zone).
+        [Fact]
+        public void TheResidentialACCoolingBalancesServeNoZoneThatTheACOnlyHeats()
+        {
+            DIN18599Building b = HouseHeatedByAnAirHandlingUnit(true);
+            foreach (Func<DIN18599Building, Supplement3Project> map in new Func<DIN18599Building, Supplement3Project>[] {
+                new AlveRel.Supplement3DataMapping().TransferdataFromDIN18599Building, new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building })
+            {
+                Building building = map(b).Building;
+                Assert.Equal(0f, building.CoolingSystem_AC.EnergyBalanceAirRes.TotalServicedArea);
+                Assert.Equal(0f, building.CoolingSystem_AC.EnergyBalanceWaterForACRes.TotalServicedArea);
+            }
+        }
+
+        // The boiler that feeds the office's coil is listed in the AC heating with its heating output and share (its
+        // hot water output and share were reported: both 0).
+        [Fact]
+        public void TheACHeatingListsItsGeneratorWithItsHeatingOutput()
+        {
+            DIN18599Building b = HouseHeatedByAnAirHandlingUnit(false);
+            var boiler = (P58HeatGeneratorComponent)b.GetUnitHeating("HU1").Generators[0];
+            Assert.True(boiler.fQ_outg_h_g.fValue > 0f);
+
+            Generation generation = Assert.Single(new PelviTix.DataMappingSupplement3().TransferdataFromDIN18599Building(b).Building.HeatingSystemAC.ListGeneration);
+            Assert.Equal(boiler.fQ_outg_h_g.fValue / 150f, generation.BalancingOfGeneratedEnergy.EnergyOutput, 3);
+            Assert.Equal(boiler.fGeneratorFractionHeating.fValue, generation.Integration.Contribution, 3);
+        }
     }
 }

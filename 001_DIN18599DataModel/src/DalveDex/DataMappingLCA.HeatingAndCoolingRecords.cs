@@ -64,22 +64,22 @@ namespace DalveDex
                                 Prefix = AlsaDex.enumCodePrefix.H,
                                 Name = inputUnit.strName
                             },
-                            Contribution = inputGenerator.fGeneratorFractionDHW.fValue
+                            Contribution = inputGenerator.fGeneratorFractionHeating.fValue
                         },
                         BalancingOfGeneratedEnergy = new AlsaDex.BalancingOfGeneratedEnergy
                         {
                             GeneratorLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
-                            EnergyOutput = inputGenerator.fQ_outg_w_g.fValue * this.inverseConditionedArea,
-                            TotalFinalEnergy = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
+                            EnergyOutput = inputGenerator.fQ_outg_h_g.fValue * this.inverseConditionedArea,
+                            TotalFinalEnergy = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue) * this.inverseConditionedArea,
                             ProducedEnergy = inputGenerator.ResultsEnergy.fQ_x_prod.fValue * this.inverseConditionedArea,
-                            FinalEnergyIn = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
+                            FinalEnergyIn = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) * this.inverseConditionedArea
                         },
                         EnergyResults = new AlsaDex.HVACEnergyResults
                         {
                             HeatLoss = inputGenerator.ResultsEnergy.fQ_x.fValue * this.inverseConditionedArea,
                             AuxiliaryEnergy = inputGenerator.ResultsEnergy.fQ_x_aux.fValue * this.inverseConditionedArea,
-                            COP = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (inputGenerator.fQ_outg_w_g.fValue) / (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0f,
-                            ExpenditureNumber = (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (inputGenerator.fQ_outg_w_g.fValue / (inputGenerator.fQ_outg_w_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0f
+                            COP = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? (inputGenerator.fQ_outg_h_g.fValue) / (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) : 0f,
+                            ExpenditureNumber = (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue) > 0.1f ? 1 / (inputGenerator.fQ_outg_h_g.fValue / (inputGenerator.fQ_outg_h_g.fValue + inputGenerator.ResultsEnergy.fQ_x.fValue - inputGenerator.ResultsEnergy.fQ_x_prod.fValue)) : 0f
                         },
                         TechnicalCharacteristic = new AlsaDex.TechnicalCharacteristic
                         {
@@ -616,11 +616,11 @@ namespace DalveDex
             var totalServicedArea = 0.0f;
             foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
-                // Counts residential zones heated by the AC system, and merges the unit
+                // Counts residential zones cooled by the AC system, and merges the unit
                 // results from fQ_c_rc.
-                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsHeatedByACSystem))
+                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsCooledByACSystem))
                 {
-                    // nicht geheizt
+                    // nicht gekühlt
                     continue;
                 }
 
@@ -690,11 +690,11 @@ namespace DalveDex
             var totalServicedArea = 0.0f;
             foreach (var zone in this.calculatedBuilding.Zones.Values)
             {
-                // Counts zones that are not non-residential and are heated by the AC system, and
+                // Counts zones that are not non-residential and are cooled by the AC system, and
                 // merges the unit results from fQ_c_rc.
-                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsHeatedByACSystem))
+                if (!(zone.ResultsParameterZone.bIsNonResidentialZone == false && zone.ResultsParameterZone.IsCooledByACSystem))
                 {
-                    // nicht geheizt
+                    // nicht gekühlt
                     continue;
                 }
 
