@@ -218,5 +218,15 @@ namespace DIN18599DataModel.Tests
             }
             public object SetObjectData(object obj, SerializationInfo info, StreamingContext context, ISurrogateSelector selector) => throw new NotSupportedException();
         }
+
+        // Heat results written and read back lost the SPF and the specific fan power of a solid fuel stove.
+        [Fact]
+        public void HeatResultsKeepTheStoveValuesWhenWrittenAndReadBack()
+        {
+            var read = (P5ResultsEnergyHeat)new IO().CloneObject(new P5ResultsEnergyHeat { fSPF = 0.85f, fSFP = 1.2f });
+
+            Assert.Equal(0.85f, read.fSPF);
+            Assert.Equal(1.2f, read.fSFP);
+        }
     }
 }

@@ -220,12 +220,16 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <param name="pContext"></param>
 		protected P5ResultsEnergyHeat( SerializationInfo pInfo, StreamingContext pContext)
 		{
-			// Neither m_fStoveSPF nor m_fVentStoveSFP is saved, so after loading both are 0.
 			m_Annual = (P5Results) pInfo.GetValue("m_Annual", typeof(P5Results));
 			m_Monthly = (P5Results[]) pInfo.GetValue("m_Monthly", typeof(P5Results[]));
-			// The version is fixed to the current constant. The version stored in the stream is
-			// never read.
-			m_SerVersion = 10702;
+			// The stove values are saved from version 10703 on; older files keep them at 0.
+			if (pInfo.GetInt32("m_SerVersionP5ResultsEnergyHeat") >= 10703)
+			{
+				m_fStoveSPF = pInfo.GetSingle("m_fStoveSPF");
+				m_fVentStoveSFP = pInfo.GetSingle("m_fVentStoveSFP");
+			}
+			// The version is set to the current constant, as the next save writes every field.
+			m_SerVersion = 10703;
 		}
 
 		public void GetObjectData(SerializationInfo info, StreamingContext context)
@@ -236,6 +240,8 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 
 			info.AddValue("m_Annual",m_Annual);
 			info.AddValue("m_Monthly",m_Monthly);
+			info.AddValue("m_fStoveSPF",m_fStoveSPF);
+			info.AddValue("m_fVentStoveSFP",m_fVentStoveSFP);
 		}
 
 		#endregion
@@ -244,7 +250,7 @@ namespace DIN18599DataModel.P58HeatingDHWSystems
 		/// <summary>
 		/// Serialization saving
 		/// </summary>
-		private int m_SerVersion = 10702;
+		private int m_SerVersion = 10703;
 
 		/// <summary>
 		/// all annual input and output data of the heat generator
