@@ -987,7 +987,8 @@ namespace FenraRio.Calculation
 			foreach (P7ColdGenerationUnit unitCold in pBuilding.GetAllColdGenerationUnits())
 			{
 				fResult += unitCold.ResultsEnergy.Annual.fQ_c.outg +
-						   unitCold.ResultsEnergy.Annual.fQ_c_ac.outg;
+						   unitCold.ResultsEnergy.Annual.fQ_c_ac.outg +
+						   unitCold.ResultsEnergy.Annual.fQ_c_rc.outg;
 			}
 
 			foreach (P7ACSystemUnit unitAC in pBuilding.GetAllACUnits())
