@@ -471,9 +471,7 @@ namespace DIN18599DataModel.Tests
 
             var kernel13 = new VelvaFen.KernelEnEV13();
             DIN18599Building b13 = Office(kernel13.NewBuilding);
-            P0ConstructionElement floor = b13.GetZone("Z1").GetConstructionElement("Boden");   // EnEV 2013 asks the cooled zone's ground value
-            floor.HeatTransferToGroundProperty = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
-            floor.HeatTransferToGroundProperty_ReferenceBuilding = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
+            KernelTests.SetGroundValue(b13);   // EnEV 2013 asks the cooled zone's ground value
             Assert.NotNull(kernel13.CalculateForEnEV13(b13));
             var export13 = new TorlaFen.CreateCertificateEnEV();
             var data13 = export13.CreateCertificateDataObjectFromBuildingNonResidential(b13);

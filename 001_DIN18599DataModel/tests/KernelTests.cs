@@ -1184,7 +1184,7 @@ namespace DIN18599DataModel.Tests
 
         // The floor's ground value (steady coefficient L_s, DIN EN ISO 13370), which the 2007 and 2011 editions ask
         // for in a cooled zone.
-        private static void SetGroundValue(DIN18599Building b)
+        internal static void SetGroundValue(DIN18599Building b)
         {
             P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
             floor.HeatTransferToGroundProperty = new P2HeatingCooling.P2HeatTransmissionCoefficientDIN13370 { fL_s = 44.1f };
@@ -1419,6 +1419,18 @@ namespace DIN18599DataModel.Tests
             Assert.Contains(kernel.GetEventHandling().GetArrayErrors(), e => e.strAdditionalInfo == "Fehler beim Klonen des Gebäudes aufgetreten");
         }
 
+        // A 100 m² office zone Z2 that takes the house's floor, so that it lies under zone Z1.
+        private static void AddOfficeUnderTheHouse(DIN18599Building b, string name)
+        {
+            P0Zone z = b.NewZone("Z2", name);
+            z.Geometry.fA_NGF = 100f; z.Geometry.fV_e = 400f; z.Geometry.fV_design = 300f; z.Geometry.fh_G = 3f; z.Geometry.sn_G = 1;
+            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
+            P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
+            b.GetZone("Z1").ConstructionElements.Remove("Boden");
+            z.ConstructionElements.Add("Boden", floor);
+            floor.strAdjacentZoneID1 = "Z2";
+        }
+
         // Supplement 2 of a building with a residential and an office zone, by a calculator whose interfaces hold
         // no event handler: it ends in false (the run went on without a result and ended in a null reference).
         [Fact]
@@ -1426,13 +1438,7 @@ namespace DIN18599DataModel.Tests
         {
             var kernel = new BrivaLio.KernelEnEV09();
             DIN18599Building b = SmallHouse(kernel.NewBuilding);
-            P0Zone z = b.NewZone("Z2", "Büro");
-            z.Geometry.fA_NGF = 100f; z.Geometry.fV_e = 400f; z.Geometry.fV_design = 300f; z.Geometry.fh_G = 3f; z.Geometry.sn_G = 1;
-            z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
-            P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
-            b.GetZone("Z1").ConstructionElements.Remove("Boden");
-            z.ConstructionElements.Add("Boden", floor);
-            floor.strAdjacentZoneID1 = "Z2";
+            AddOfficeUnderTheHouse(b, "Büro");
             var calculator = new FenraRio.CalculationEnEV09.Supplement2CalculatorEnEV09();
             calculator.InitFenraRio(new BeldeRen.AdditionalInterfaces(), null, kernel);
 
@@ -1517,13 +1523,7 @@ namespace DIN18599DataModel.Tests
                 b.GetZone("Z1").BoundaryCondition.strUserProfileID = "u01_Single_Office";
                 if (bTwoZones)
                 {
-                    P0Zone z = b.NewZone("Z2", "Büro 2");
-                    z.Geometry.fA_NGF = 100f; z.Geometry.fV_e = 400f; z.Geometry.fV_design = 300f; z.Geometry.fh_G = 3f; z.Geometry.sn_G = 1;
-                    z.BoundaryCondition.strUserProfileID = "u01_Single_Office";
-                    P0ConstructionElement floor = b.GetZone("Z1").GetConstructionElement("Boden");
-                    b.GetZone("Z1").ConstructionElements.Remove("Boden");
-                    z.ConstructionElements.Add("Boden", floor);
-                    floor.strAdjacentZoneID1 = "Z2";
+                    AddOfficeUnderTheHouse(b, "Büro 2");
                     P58EmissionComponent emission = b.GetCircuitHeatWater("HC1").NewEmissionHeatWater("HC1_E2", "Übergabe Büro 2");
                     emission.strEmissionID = "HE1"; emission.strIDLink = "Z2";
                 }
